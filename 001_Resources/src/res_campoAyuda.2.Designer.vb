@@ -1,0 +1,1225 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class res_campoAyuda
+    
+    Public Shared ReadOnly Property cat_usoseccionatributo_usoseccionatributo_codigo() As String
+        Get
+            Return ResourceManager.GetString("cat_usoseccionatributo_usoseccionatributo_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cat_versionequipo_detalletempario_id_detalletempario() As String
+        Get
+            Return ResourceManager.GetString("cat_versionequipo_detalletempario_id_detalletempario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cat_versionequipo_detalletempario_id_versionequipo() As String
+        Get
+            Return ResourceManager.GetString("cat_versionequipo_detalletempario_id_versionequipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cat_versionequipo_detalletempario_versionequipo_detalletempario() As String
+        Get
+            Return ResourceManager.GetString("cat_versionequipo_detalletempario_versionequipo_detalletempario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cat_versionequipo_id_catalogo_equipo() As String
+        Get
+            Return ResourceManager.GetString("cat_versionequipo_id_catalogo_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cat_versionequipo_versionequipo() As String
+        Get
+            Return ResourceManager.GetString("cat_versionequipo_versionequipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cat_versionequipo_versionequipo_codigo() As String
+        Get
+            Return ResourceManager.GetString("cat_versionequipo_versionequipo_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_consumida() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_consumida", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_contrato_catalogo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_contrato_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_incluida() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_incluida", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_notas() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_notas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_precioventa() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_precioventa", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_catalogo_saldo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_catalogo_saldo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_condiciones() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_condiciones", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_contrato_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_contrato_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_diahabil() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_diahabil", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_diascumplimiento() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_diascumplimiento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_fechafin_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_fechafin_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_fechainicio_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_fechainicio_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_departamentosolicitud() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_departamentosolicitud", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_periodocontrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_periodocontrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_subtipodocumento() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_subtipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_tercero() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_tercero", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_tercero_servicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_tercero_servicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_tipocontrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_tipocontrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_tiposervicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_tiposervicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_id_usuario_coordinador() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_id_usuario_coordinador", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_numero() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_numero", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_presupuesto() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_presupuesto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_sucursal_contrato_sucursal() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_sucursal_contrato_sucursal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_sucursal_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_sucursal_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_sucursal_id_sucursal() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_sucursal_id_sucursal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_sucursal_precioservicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_sucursal_precioservicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_sucursal_preciovisita() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_sucursal_preciovisita", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_tiposervicio_contrato_tiposervicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_tiposervicio_contrato_tiposervicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_tiposervicio_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_tiposervicio_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_tiposervicio_id_listaprecio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_tiposervicio_id_listaprecio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_tiposervicio_id_tiposervicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_tiposervicio_id_tiposervicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_totalcontrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_totalcontrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_zona_contrato_zona() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_zona_contrato_zona", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_zona_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_zona_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_zona_id_zona() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_zona_id_zona", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_zona_precioservicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_zona_precioservicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contrato_zona_preciovisita() As String
+        Get
+            Return ResourceManager.GetString("cnt_contrato_zona_preciovisita", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_aproximara() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_aproximara", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_cadan() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_cadan", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_contratodetallevisita() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_contratodetallevisita", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_contratodetallevisita_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_contratodetallevisita_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_dia() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_dia", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_estrategia() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_estrategia", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_fecha_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_fecha_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_frecuencia() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_frecuencia", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_incluirmenores() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_incluirmenores", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratodetallevisita_portrabajo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratodetallevisita_portrabajo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_contratoequipo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_contratoequipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_contratoequipo_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_contratoequipo_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_fecha_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_fecha_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_id_contratodetallevisita() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_id_contratodetallevisita", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_precioservicio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_precioservicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_preciovisita() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_preciovisita", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_contratoequipo_promedio() As String
+        Get
+            Return ResourceManager.GetString("cnt_contratoequipo_promedio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_corrimientovisitafija_corrimientovisitafija() As String
+        Get
+            Return ResourceManager.GetString("cnt_corrimientovisitafija_corrimientovisitafija", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_corrimientovisitafija_corrimientovisitafija_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_corrimientovisitafija_corrimientovisitafija_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_corrimientovisitafija_fechaoriginal_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_corrimientovisitafija_fechaoriginal_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_corrimientovisitafija_id_visitafija() As String
+        Get
+            Return ResourceManager.GetString("cnt_corrimientovisitafija_id_visitafija", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_pagoscontrato_fecha_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_pagoscontrato_fecha_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_pagoscontrato_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_pagoscontrato_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_pagoscontrato_pagoscontrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_pagoscontrato_pagoscontrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_pagoscontrato_pagoscontrato_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_pagoscontrato_pagoscontrato_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_pagoscontrato_valor() As String
+        Get
+            Return ResourceManager.GetString("cnt_pagoscontrato_valor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_periodocontrato_periodocontrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_periodocontrato_periodocontrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_periodocontrato_periodocontrato_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_periodocontrato_periodocontrato_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tiemporespuesta_id_contrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_tiemporespuesta_id_contrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tiemporespuesta_id_estrategiaprioridad() As String
+        Get
+            Return ResourceManager.GetString("cnt_tiemporespuesta_id_estrategiaprioridad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tiemporespuesta_id_prioridaddocumento() As String
+        Get
+            Return ResourceManager.GetString("cnt_tiemporespuesta_id_prioridaddocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tiemporespuesta_tiempolimite() As String
+        Get
+            Return ResourceManager.GetString("cnt_tiemporespuesta_tiempolimite", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tiemporespuesta_tiemporespuesta() As String
+        Get
+            Return ResourceManager.GetString("cnt_tiemporespuesta_tiemporespuesta", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tiemporespuesta_tiemporespuesta_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_tiemporespuesta_tiemporespuesta_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tipocontrato_tipocontrato() As String
+        Get
+            Return ResourceManager.GetString("cnt_tipocontrato_tipocontrato", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_tipocontrato_tipocontrato_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_tipocontrato_tipocontrato_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_catalogo_cantidad() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_catalogo_cantidad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_catalogo_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_catalogo_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_catalogo_id_visitafija() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_catalogo_id_visitafija", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_catalogo_precio() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_catalogo_precio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_catalogo_visitafija_catalogo() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_catalogo_visitafija_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_fecha_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_fecha_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_fechacreada_ff() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_fechacreada_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_horometro() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_horometro", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_id_catalogo_tempario() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_id_catalogo_tempario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_id_contratodetallevisita() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_id_contratodetallevisita", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_id_contratoequipo() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_id_contratoequipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_id_documento_ot() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_id_documento_ot", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_visitafija() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_visitafija", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property cnt_visitafija_visitafija_codigo() As String
+        Get
+            Return ResourceManager.GetString("cnt_visitafija_visitafija_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_comision() As String
+        Get
+            Return ResourceManager.GetString("com_comision_comision", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_comision_codigo() As String
+        Get
+            Return ResourceManager.GetString("com_comision_comision_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_costear() As String
+        Get
+            Return ResourceManager.GetString("com_comision_costear", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_descuentomaximo() As String
+        Get
+            Return ResourceManager.GetString("com_comision_descuentomaximo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_descuentominimo() As String
+        Get
+            Return ResourceManager.GetString("com_comision_descuentominimo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_id_cargo() As String
+        Get
+            Return ResourceManager.GetString("com_comision_id_cargo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_id_condicion() As String
+        Get
+            Return ResourceManager.GetString("com_comision_id_condicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_id_opcioncondicion() As String
+        Get
+            Return ResourceManager.GetString("com_comision_id_opcioncondicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_id_subtipocatalogo() As String
+        Get
+            Return ResourceManager.GetString("com_comision_id_subtipocatalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_id_zona() As String
+        Get
+            Return ResourceManager.GetString("com_comision_id_zona", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_nivelnegocio() As String
+        Get
+            Return ResourceManager.GetString("com_comision_nivelnegocio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property com_comision_porc_comision() As String
+        Get
+            Return ResourceManager.GetString("com_comision_porc_comision", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_estadoevento_estadoevento() As String
+        Get
+            Return ResourceManager.GetString("dis_estadoevento_estadoevento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_estadoevento_estadoevento_codigo() As String
+        Get
+            Return ResourceManager.GetString("dis_estadoevento_estadoevento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_afectacliente() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_afectacliente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_afectaproduccion() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_afectaproduccion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_cantidad() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_cantidad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_equipoauxiliar() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_equipoauxiliar", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_evento_catalogo() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_evento_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_id_evento() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_id_evento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_id_unidad() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_id_unidad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_observaciones() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_observaciones", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_total() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_total", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_catalogo_valorunitario() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_catalogo_valorunitario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_duracion_hh() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_duracion_hh", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_estadoEvento_afectacliente() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_estadoEvento_afectacliente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_estadoEvento_sistema() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_estadoEvento_sistema", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_evento() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_evento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_evento_codigo() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_evento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_eventotipo() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_eventotipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_fechahoraestimada_fh() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_fechahoraestimada_fh", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_fechahorainicio_ff() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_fechahorainicio_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_horometro() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_horometro", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_estadoequipo() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_estadoequipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_estadoevento() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_estadoevento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_falla() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_falla", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_falla_causa() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_falla_causa", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_metododeteccion() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_metododeteccion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_motivoevento() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_motivoevento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_id_usuario() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_id_usuario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_evento_notas() As String
+        Get
+            Return ResourceManager.GetString("dis_evento_notas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_metododeteccion_metododeteccion() As String
+        Get
+            Return ResourceManager.GetString("dis_metododeteccion_metododeteccion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_metododeteccion_metododeteccion_codigo() As String
+        Get
+            Return ResourceManager.GetString("dis_metododeteccion_metododeteccion_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_motivoevento_esfalla() As String
+        Get
+            Return ResourceManager.GetString("dis_motivoevento_esfalla", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_motivoevento_motivoevento() As String
+        Get
+            Return ResourceManager.GetString("dis_motivoevento_motivoevento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_motivoevento_motivoevento_codigo() As String
+        Get
+            Return ResourceManager.GetString("dis_motivoevento_motivoevento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_motivoevento_responsableservicio() As String
+        Get
+            Return ResourceManager.GetString("dis_motivoevento_responsableservicio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_motivoevento_varadaproduccion() As String
+        Get
+            Return ResourceManager.GetString("dis_motivoevento_varadaproduccion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_cantidad() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_cantidad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_id_obra() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_id_obra", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_obra_catalogo() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_obra_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_promediodia() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_promediodia", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_total() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_total", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_catalogo_valorunitario() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_catalogo_valorunitario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_equipo_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_equipo_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_equipo_id_obra() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_equipo_id_obra", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_equipo_obra_equipo() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_equipo_obra_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_equipo_promedioesperado() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_equipo_promedioesperado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_fechafinal_ff() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_fechafinal_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_fechainicial_ff() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_fechainicial_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_id_sucursal() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_id_sucursal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_obra() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_obra", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property dis_obra_obra_codigo() As String
+        Get
+            Return ResourceManager.GetString("dis_obra_obra_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_centrocosto_centrocosto() As String
+        Get
+            Return ResourceManager.GetString("doc_centrocosto_centrocosto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_centrocosto_centrocosto_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_centrocosto_centrocosto_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_condicion_condicion() As String
+        Get
+            Return ResourceManager.GetString("doc_condicion_condicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_condicion_condicion_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_condicion_condicion_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_condicion_textolibre() As String
+        Get
+            Return ResourceManager.GetString("doc_condicion_textolibre", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_costeo_costeo() As String
+        Get
+            Return ResourceManager.GetString("doc_costeo_costeo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_costeo_costeo_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_costeo_costeo_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler_fechacompromiso_ff() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler_fechacompromiso_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler_fechafin_ff() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler_fechafin_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler_id_cliente() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler_id_cliente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler_observaciones() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler_observaciones", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_alquiler_tipofacturacion() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_alquiler_tipofacturacion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_catalogo_tempario_documento_catalogo_tempario() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_catalogo_tempario_documento_catalogo_tempario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_catalogo_tempario_id_catalogo_tempario() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_catalogo_tempario_id_catalogo_tempario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_catalogo_tempario_id_documento() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_catalogo_tempario_id_documento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_contacto_cargo() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_contacto_cargo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_contacto_documento_contacto() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_contacto_documento_contacto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_contacto_id_contacto() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_contacto_id_contacto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_contacto_id_documento() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_contacto_id_documento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_costo() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_costo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_costoplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_costoplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_cargo() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_cargo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condicion_documento_cotizacion_condicion() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condicion_documento_cotizacion_condicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condicion_documento_cotizacion_condicion_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condicion_documento_cotizacion_condicion_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condicion_id_condicion() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condicion_id_condicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condicion_id_documento_cotizacion() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condicion_id_documento_cotizacion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condicion_id_opcioncondicion() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condicion_id_opcioncondicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condicion_imprimir() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condicion_imprimir", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_condiciones() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_condiciones", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_contacto() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_contacto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_documento_cotizacion() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_documento_cotizacion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_email() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_email", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_encabezado() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_encabezado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_esaiu() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_esaiu", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_documento_cotizacion_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("doc_documento_cotizacion_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+End Class

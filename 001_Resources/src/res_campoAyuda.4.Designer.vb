@@ -1,0 +1,1207 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class res_campoAyuda
+    
+    Public Shared ReadOnly Property doc_flujodocumento_flujodocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_flujodocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_id_estadotipodocumento_origen() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_id_estadotipodocumento_origen", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_id_estadotipodocumento_resultado() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_id_estadotipodocumento_resultado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_id_subtipodocumento_destino() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_id_subtipodocumento_destino", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_id_subtipodocumento_origen() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_id_subtipodocumento_origen", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_replicaratributos() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_replicaratributos", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_replicarcomentario() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_replicarcomentario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_replicaritems() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_replicaritems", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_replicaritemsactividades() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_replicaritemsactividades", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_flujodocumento_restrictivo() As String
+        Get
+            Return ResourceManager.GetString("doc_flujodocumento_restrictivo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_formapago_formapago() As String
+        Get
+            Return ResourceManager.GetString("doc_formapago_formapago", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_formapago_formapago_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_formapago_formapago_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_formapago_formapago_dias() As String
+        Get
+            Return ResourceManager.GetString("doc_formapago_formapago_dias", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_incoterm_incoterm() As String
+        Get
+            Return ResourceManager.GetString("doc_incoterm_incoterm", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_incoterm_incoterm_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_incoterm_incoterm_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_afectoinventario() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_afectoinventario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_cantidadejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_cantidadejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_cantidadplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_cantidadplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_costear() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_costear", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_costoejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_costoejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_costoplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_costoplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_detalle() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_detalle", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_doc_itemdocumento_padre() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_doc_itemdocumento_padre", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_dtoejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_dtoejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_dtoplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_dtoplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_esurgente() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_esurgente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_horasfestivas() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_horasfestivas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_horasgarantia() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_horasgarantia", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_horasnocturnas() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_horasnocturnas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_horasordinales() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_horasordinales", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_bodega() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_bodega", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_centrocosto() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_centrocosto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_documento() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_documento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_incoterm() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_incoterm", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_itemdocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_itemdocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_id_itemdocumento_superior() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_id_itemdocumento_superior", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_itemdocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_itemdocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_itemdocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_itemdocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemDocumento_itemDocumento_superior() As String
+        Get
+            Return ResourceManager.GetString("doc_itemDocumento_itemDocumento_superior", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_ivaejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_ivaejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_ivaplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_ivaplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_porcdto() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_porcdto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_porcentajecliente() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_porcentajecliente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_porcentajedistribuidor() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_porcentajedistribuidor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_porcentajefabricante() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_porcentajefabricante", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_porciva() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_porciva", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_subtotalejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_subtotalejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_subtotalplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_subtotalplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_totalejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_totalejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_totalplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_totalplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_valorunitarioejecutado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_valorunitarioejecutado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_valorunitarioplaneado() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_valorunitarioplaneado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_itemdocumento_vencimientogarantia_ff() As String
+        Get
+            Return ResourceManager.GetString("doc_itemdocumento_vencimientogarantia_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_mediosolicitud_mediosolicitud() As String
+        Get
+            Return ResourceManager.GetString("doc_mediosolicitud_mediosolicitud", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_mediosolicitud_mediosolicitud_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_mediosolicitud_mediosolicitud_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_motivoestado_id_estadotipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_motivoestado_id_estadotipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_motivoestado_motivoestado() As String
+        Get
+            Return ResourceManager.GetString("doc_motivoestado_motivoestado", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_motivoestado_motivoestado_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_motivoestado_motivoestado_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcioncondicion_id_condicion() As String
+        Get
+            Return ResourceManager.GetString("doc_opcioncondicion_id_condicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcioncondicion_opcioncondicion() As String
+        Get
+            Return ResourceManager.GetString("doc_opcioncondicion_opcioncondicion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcioncondicion_opcioncondicion_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_opcioncondicion_opcioncondicion_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcionrespuesta_activa() As String
+        Get
+            Return ResourceManager.GetString("doc_opcionrespuesta_activa", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcionrespuesta_id_pregunta() As String
+        Get
+            Return ResourceManager.GetString("doc_opcionrespuesta_id_pregunta", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcionrespuesta_opcionrespuesta() As String
+        Get
+            Return ResourceManager.GetString("doc_opcionrespuesta_opcionrespuesta", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcionrespuesta_opcionrespuesta_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_opcionrespuesta_opcionrespuesta_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcionrespuesta_orden() As String
+        Get
+            Return ResourceManager.GetString("doc_opcionrespuesta_orden", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_opcionrespuesta_valor() As String
+        Get
+            Return ResourceManager.GetString("doc_opcionrespuesta_valor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_cantidad() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_cantidad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_id_documento() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_id_documento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_id_reportetecnico() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_id_reportetecnico", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_id_tipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_id_tipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_id_tipopendiente() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_id_tipopendiente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_olvidar() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_olvidar", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_pendientedocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_pendientedocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pendientedocumento_pendientedocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_pendientedocumento_pendientedocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pregunta_activa() As String
+        Get
+            Return ResourceManager.GetString("doc_pregunta_activa", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pregunta_id_evaluacion() As String
+        Get
+            Return ResourceManager.GetString("doc_pregunta_id_evaluacion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pregunta_orden() As String
+        Get
+            Return ResourceManager.GetString("doc_pregunta_orden", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pregunta_pregunta() As String
+        Get
+            Return ResourceManager.GetString("doc_pregunta_pregunta", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pregunta_pregunta_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_pregunta_pregunta_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_pregunta_valor() As String
+        Get
+            Return ResourceManager.GetString("doc_pregunta_valor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_prioridaddocumento_id_estrategiaprioridad() As String
+        Get
+            Return ResourceManager.GetString("doc_prioridaddocumento_id_estrategiaprioridad", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_prioridaddocumento_id_tipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_prioridaddocumento_id_tipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_prioridaddocumento_prioridaddocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_prioridaddocumento_prioridaddocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_prioridaddocumento_prioridaddocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_prioridaddocumento_prioridaddocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_prioridaddocumento_tiemporespuesta() As String
+        Get
+            Return ResourceManager.GetString("doc_prioridaddocumento_tiemporespuesta", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_costo() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_costo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_duracionejecutada() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_duracionejecutada", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_duracionplaneada() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_duracionplaneada", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_horasfestivas() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_horasfestivas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_horasnocturnas() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_horasnocturnas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_horasordinales() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_horasordinales", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_id_cargo() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_id_cargo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_id_itemdocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_id_itemdocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_periodo() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_periodo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_soporteitemdocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_soporteitemdocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_soporteitemdocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_soporteitemdocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_soporteitemdocumento_valor() As String
+        Get
+            Return ResourceManager.GetString("doc_soporteitemdocumento_valor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_atributo_id_atributo() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_atributo_id_atributo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_atributo_id_subtipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_atributo_id_subtipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_atributo_orden() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_atributo_orden", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_atributo_subtipodocumento_atributo() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_atributo_subtipodocumento_atributo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_atributo_subtipodocumento_atributo_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_atributo_subtipodocumento_atributo_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_cargarSolicitante() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_cargarSolicitante", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_cerrarSol() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_cerrarSol", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_consecutivo() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_consecutivo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_id_tipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_id_tipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_prefijo() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_prefijo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_programarplaneadas() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_programarplaneadas", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_subtipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_subtipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_subtipodocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_subtipodocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipoDocumento_subtipoDocumento_destino() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipoDocumento_subtipoDocumento_destino", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipoDocumento_subtipoDocumento_origen() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipoDocumento_subtipoDocumento_origen", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_valUrgente() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_valUrgente", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_vercentroCosto() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_vercentroCosto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_subtipodocumento_verIncoterm() As String
+        Get
+            Return ResourceManager.GetString("doc_subtipodocumento_verIncoterm", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_fechaplaneada_fh() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_fechaplaneada_fh", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_id_cargo() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_id_cargo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_id_catalogo() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_id_catalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_id_documento() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_id_documento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_porcentajeavance() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_porcentajeavance", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_tarea() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_tarea", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tarea_tarea_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_tarea_tarea_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_essalida() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_essalida", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_mostrarbodega() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_mostrarbodega", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_mostrarcentrocosto() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_mostrarcentrocosto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_mostrarincoterm() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_mostrarincoterm", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_puedesermayor() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_puedesermayor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_puedesermenor() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_puedesermenor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_tipodocumento() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_tipodocumento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property doc_tipodocumento_tipodocumento_codigo() As String
+        Get
+            Return ResourceManager.GetString("doc_tipodocumento_tipodocumento_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_afiliar() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_afiliar", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_alquiler() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_alquiler", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_alquiler_codigo() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_alquiler_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_alquiler_numero() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_alquiler_numero", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_fechacompromiso_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_fechacompromiso_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_id_documento() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_id_documento", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_id_documento_ot() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_id_documento_ot", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_id_sucursal() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_id_sucursal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_id_tercero() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_id_tercero", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_alquiler_observaciones() As String
+        Get
+            Return ResourceManager.GetString("equ_alquiler_observaciones", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_activo() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_activo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_campana() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_campana", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_campana_codigo() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_campana_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_detallecampana() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_detallecampana", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_documento_ot_campana_documento_ot() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_documento_ot_campana_documento_ot", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_documento_ot_id_campana() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_documento_ot_id_campana", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_documento_ot_id_documento_ot() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_documento_ot_id_documento_ot", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_fechafin_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_fechafin_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_fechainicio_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_fechainicio_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_id_catalogo_tempario() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_id_catalogo_tempario", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_campana_id_tercero() As String
+        Get
+            Return ResourceManager.GetString("equ_campana_id_tercero", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_afectarproyeccion() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_afectarproyeccion", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_ciclohorometro() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_ciclohorometro", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_ciclohorometro_codigo() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_ciclohorometro_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_horometrofinal() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_horometrofinal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_horometroinicial() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_horometroinicial", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_nciclo1() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_nciclo1", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_reiniciarhorometro() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_reiniciarhorometro", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_ciclohorometro_reparacionmayor() As String
+        Get
+            Return ResourceManager.GetString("equ_ciclohorometro_reparacionmayor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_detallealquiler() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_detallealquiler", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_detallealquiler_codigo() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_detallealquiler_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_fechacompromisodevolucion_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_fechacompromisodevolucion_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_fechadespacho_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_fechadespacho_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_fechadevolucion_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_fechadevolucion_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_fechainiciofactura_fh() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_fechainiciofactura_fh", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_horometro() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_horometro", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_id_alquiler() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_id_alquiler", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_id_sucursal() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_id_sucursal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_id_tercero() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_id_tercero", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_valorhora() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_valorhora", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_valorhorastandby() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_valorhorastandby", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_valormulta() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_valormulta", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallealquiler_valorperiodo() As String
+        Get
+            Return ResourceManager.GetString("equ_detallealquiler_valorperiodo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallepagoalquiler_detallepagoalquiler() As String
+        Get
+            Return ResourceManager.GetString("equ_detallepagoalquiler_detallepagoalquiler", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallepagoalquiler_detallepagoalquiler_codigo() As String
+        Get
+            Return ResourceManager.GetString("equ_detallepagoalquiler_detallepagoalquiler_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallepagoalquiler_horometro() As String
+        Get
+            Return ResourceManager.GetString("equ_detallepagoalquiler_horometro", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallepagoalquiler_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("equ_detallepagoalquiler_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallepagoalquiler_id_pagoalquiler() As String
+        Get
+            Return ResourceManager.GetString("equ_detallepagoalquiler_id_pagoalquiler", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_detallepagoalquiler_valor() As String
+        Get
+            Return ResourceManager.GetString("equ_detallepagoalquiler_valor", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_costo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_costo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_equ_equipo_padre() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_equ_equipo_padre", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_equipo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_equipo_codigo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_equipo_codigo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_equipo_padre() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_equipo_padre", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_equipo_serial() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_equipo_serial", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_estaactivo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_estaactivo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_fechaimportacion_ff() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_fechaimportacion_ff", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_fechapuestamarcha_fh() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_fechapuestamarcha_fh", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_garantiacancelada() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_garantiacancelada", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_horasgarantia() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_horasgarantia", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_horometroactual() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_horometroactual", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_id_catalogo_equipo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_id_catalogo_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_id_centroCosto() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_id_centroCosto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_id_equipo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_id_equipo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property equ_equipo_id_estadoequipo() As String
+        Get
+            Return ResourceManager.GetString("equ_equipo_id_estadoequipo", resourceCulture)
+        End Get
+    End Property
+    
+End Class

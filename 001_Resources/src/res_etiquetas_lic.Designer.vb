@@ -1,0 +1,87 @@
+
+'''<summary>
+'''  Clase de recurso fuertemente tipado, para buscar cadenas traducidas, etc.
+'''</summary>
+<Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
+ Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+Public Class res_etiquetas_lic
+    
+    Private Shared resourceMan As Global.System.Resources.ResourceManager
+    
+    Private Shared resourceCulture As Global.System.Globalization.CultureInfo
+    
+    <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")>  _
+    Friend Sub New()
+        MyBase.New
+    End Sub
+    
+    '''<summary>
+    '''  Devuelve la instancia de ResourceManager almacenada en caché utilizada por esta clase.
+    '''</summary>
+    <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Public Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+        Get
+            If Object.ReferenceEquals(resourceMan, Nothing) Then
+                Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Resources.res_etiquetas_lic", GetType(res_etiquetas_lic).Assembly)
+                resourceMan = temp
+            End If
+            Return resourceMan
+        End Get
+    End Property
+    
+    '''<summary>
+    '''  Reemplaza la propiedad CurrentUICulture del subproceso actual para todas las
+    '''  búsquedas de recursos mediante esta clase de recurso fuertemente tipado.
+    '''</summary>
+    <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Public Shared Property Culture() As Global.System.Globalization.CultureInfo
+        Get
+            Return resourceCulture
+        End Get
+        Set
+            resourceCulture = value
+        End Set
+    End Property
+    
+    Public Shared ReadOnly Property agregarCatalogo() As String
+        Get
+            Return ResourceManager.GetString("agregarCatalogo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property calculoModulos() As String
+        Get
+            Return ResourceManager.GetString("calculoModulos", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property esParteSerial() As String
+        Get
+            Return ResourceManager.GetString("esParteSerial", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property generarSerial() As String
+        Get
+            Return ResourceManager.GetString("generarSerial", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property pop_calculoModulos() As String
+        Get
+            Return ResourceManager.GetString("pop_calculoModulos", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property pop_GenerarSerial() As String
+        Get
+            Return ResourceManager.GetString("pop_GenerarSerial", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property tituloModulos() As String
+        Get
+            Return ResourceManager.GetString("tituloModulos", resourceCulture)
+        End Get
+    End Property
+End Class

@@ -1,0 +1,2 @@
+Partial Public Class controles_general_bocadillo
+End Class

@@ -1,0 +1,4 @@
+Partial Class controles_general_bocadillo
+    Inherits System.Web.UI.UserControl
+
+End Class

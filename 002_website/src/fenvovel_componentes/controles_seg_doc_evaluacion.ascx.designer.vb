@@ -1,0 +1,166 @@
+Namespace fenvovel_componentes
+Partial Public Class controles_seg_doc_evaluacion
+    
+    '''<summary>
+    '''Control pan_formulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents pan_formulario As Global.System.Web.UI.WebControls.Panel
+    
+    '''<summary>
+    '''Control ToggleButtonExtender1.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents ToggleButtonExtender1 As Global.AjaxControlToolkit.ToggleButtonExtender
+    
+    '''<summary>
+    '''Control lbl_estadoFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_estadoFormulario As Global.System.Web.UI.WebControls.Label
+    
+    '''<summary>
+    '''Control chb_ayudaCampo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents chb_ayudaCampo As Global.System.Web.UI.WebControls.CheckBox
+    
+    '''<summary>
+    '''Control lbl_evaluacion.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_evaluacion As Global.System.Web.UI.WebControls.Label
+    
+    '''<summary>
+    '''Control txt_evaluacion.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents txt_evaluacion As Global.System.Web.UI.WebControls.TextBox
+    
+    '''<summary>
+    '''Control rfv_evaluacion.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents rfv_evaluacion As Global.System.Web.UI.WebControls.RequiredFieldValidator
+    
+    '''<summary>
+    '''Control lbl_evaluacion_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_evaluacion_codigo As Global.System.Web.UI.WebControls.Label
+    
+    '''<summary>
+    '''Control txt_evaluacion_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents txt_evaluacion_codigo As Global.System.Web.UI.WebControls.TextBox
+    
+    '''<summary>
+    '''Control lbl_activa.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_activa As Global.System.Web.UI.WebControls.Label
+    
+    '''<summary>
+    '''Control rbl_activa.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents rbl_activa As Global.System.Web.UI.WebControls.RadioButtonList
+    
+    '''<summary>
+    '''Control rfv_activa.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents rfv_activa As Global.System.Web.UI.WebControls.RequiredFieldValidator
+    
+    '''<summary>
+    '''Control lbl_id_subTipodocumento.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_id_subTipodocumento As Global.System.Web.UI.WebControls.Label
+    
+    '''<summary>
+    '''Control bus_subTipodocumento.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents bus_subTipodocumento As Global.website.fenvovel_controles.controles_busquedaAvanzada
+    
+    '''<summary>
+    '''Control vlsFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
+    
+    '''<summary>
+    '''Control imbGuardar.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents imbGuardar As Global.controles.BotonImagen
+    
+    '''<summary>
+    '''Control hddEstadoFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
+    
+    '''<summary>
+    '''Control Bocadillo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Partial Public Class forms_general_firma
+    Inherits System.Web.UI.Page
+
+End Class

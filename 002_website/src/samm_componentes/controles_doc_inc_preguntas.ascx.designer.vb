@@ -1,0 +1,53 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace samm_componentes
+Partial Public Class controles_doc_inc_preguntas
+
+    '''<summary>
+    '''Control bti_nuevo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents bti_nuevo As Global.controles.BotonImagen
+
+    '''<summary>
+    '''Control bti_editar.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents bti_editar As Global.controles.BotonImagen
+
+    '''<summary>
+    '''Control btiOpciones.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents btiOpciones As Global.controles.BotonImagen
+
+    '''<summary>
+    '''Control bti_actualizar.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents bti_actualizar As Global.controles.BotonImagen
+
+    '''<summary>
+    '''Control gri_preguntas.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents gri_preguntas As Global.website.samm_controles.controles_grilla
+End Class
+End Namespace

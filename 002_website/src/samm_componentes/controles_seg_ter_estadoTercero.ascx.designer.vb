@@ -1,0 +1,152 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace samm_componentes
+Partial Public Class controles_seg_ter_estadoTercero
+
+    '''<summary>
+    '''pan_formulario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents pan_formulario As Global.System.Web.UI.WebControls.Panel
+
+    '''<summary>
+    '''ToggleButtonExtender1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ToggleButtonExtender1 As Global.AjaxControlToolkit.ToggleButtonExtender
+
+    '''<summary>
+    '''lbl_estadoFormulario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lbl_estadoFormulario As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''chb_ayudaCampo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents chb_ayudaCampo As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''lbl_estadoTercero control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lbl_estadoTercero As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''txt_estadoTercero control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents txt_estadoTercero As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''rfv_estadoTercero control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents rfv_estadoTercero As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''lbl_estadoTercero_codigo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lbl_estadoTercero_codigo As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''txt_estadoTercero_codigo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents txt_estadoTercero_codigo As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''lbl_activo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lbl_activo As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''rbl_activo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents rbl_activo As Global.System.Web.UI.WebControls.RadioButtonList
+
+    '''<summary>
+    '''rfv_activo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents rfv_activo As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''vlsFormulario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
+
+    '''<summary>
+    '''imbGuardar control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents imbGuardar As Global.controles.BotonImagen
+
+    '''<summary>
+    '''hddEstadoFormulario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
+
+    '''<summary>
+    '''Bocadillo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents Bocadillo As controles_general_bocadillo
+End Class
+End Namespace

@@ -1,0 +1,124 @@
+Option Strict Off
+Option Explicit On
+
+Namespace samm_componentes
+Partial Public Class controles_seg_dis_estadoEvento_N
+
+    '''<summary>
+    '''Control pan_formulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents pan_formulario As Global.System.Web.UI.WebControls.Panel
+
+    '''<summary>
+    '''Control ToggleButtonExtender1.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents ToggleButtonExtender1 As Global.AjaxControlToolkit.ToggleButtonExtender
+
+    '''<summary>
+    '''Control lbl_estadoFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_estadoFormulario As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control chb_ayudaCampo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents chb_ayudaCampo As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''Control lbl_estadoEvento.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_estadoEvento As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control txt_estadoEvento.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents txt_estadoEvento As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''Control rfv_estadoEvento.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents rfv_estadoEvento As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''Control lbl_estadoEvento_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_estadoEvento_codigo As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control txt_estadoEvento_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents txt_estadoEvento_codigo As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''Control vlsFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
+
+    '''<summary>
+    '''Control imbGuardar.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents imbGuardar As Global.controles.BotonImagen
+
+    '''<summary>
+    '''Control hddEstadoFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
+
+    '''<summary>
+    '''Control Bocadillo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+End Class
+End Namespace

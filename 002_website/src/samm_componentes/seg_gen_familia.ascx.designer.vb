@@ -1,0 +1,161 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace samm_componentes
+Partial Public Class controles_seg_gen_familia
+
+    '''<summary>
+    '''Control pan_formulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents pan_formulario As Global.System.Web.UI.WebControls.Panel
+
+    '''<summary>
+    '''Control ToggleButtonExtender1.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents ToggleButtonExtender1 As Global.AjaxControlToolkit.ToggleButtonExtender
+
+    '''<summary>
+    '''Control lbl_estadoFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_estadoFormulario As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control chb_ayudaCampo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents chb_ayudaCampo As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''Control lbl_familia.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_familia As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control txt_familia.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents txt_familia As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''Control rfv_familia.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents rfv_familia As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''Control lbl_familia_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_familia_codigo As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control lbl_familia_codigo_auto.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_familia_codigo_auto As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control txt_familia_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents txt_familia_codigo As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''Control rfv_familia_codigo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents rfv_familia_codigo As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''Control lbl_id_familia.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents lbl_id_familia As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''Control bus_familia.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents bus_familia As Global.website.samm_controles.controles_busquedaAvanzada
+
+    '''<summary>
+    '''Control vlsFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
+
+    '''<summary>
+    '''Control imbGuardar.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents imbGuardar As Global.controles.BotonImagen
+
+    '''<summary>
+    '''Control hddEstadoFormulario.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
+
+    '''<summary>
+    '''Control Bocadillo.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Modificar la declaración del campo para trasladarlo al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents Bocadillo As controles_general_bocadillo
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace samm_controles
+Partial Public MustInherit Class busquedaAvanzada
+End Class
+End Namespace

@@ -1,0 +1,10 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace samm_web
+Partial Public Class forms_gen_maestros
+    Inherits FormularioASPX
+
+End Class
+End Namespace

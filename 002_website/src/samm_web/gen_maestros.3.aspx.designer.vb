@@ -1,0 +1,6 @@
+Namespace samm_web
+Partial Public Class forms_gen_maestros
+    Inherits FormularioASPX
+
+End Class
+End Namespace

@@ -1,0 +1,16 @@
+Option Strict On
+Option Explicit On
+
+Namespace samm_web
+Partial Public Class servicios_img_rdrmnu
+
+    '''<summary>
+    '''form1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+End Class
+End Namespace

@@ -1,0 +1,40 @@
+Imports samm_logica
+Namespace samm_web
+Public Class master_master_mas_FormularioAyudaSinMenu
+    Inherits MasterPage
+
+    ''' <summary>
+    ''' Returns ClientID, the id as rendered under the master page's naming prefix, which client
+    ''' script must use to find the field.
+    ''' </summary>
+    Public Overrides Function s_clientHiddenPOPUP() As String
+        s_clientHiddenPOPUP = Me.hdd_popup.ClientID
+
+    End Function
+
+    Public Overrides Function f_hdd_HiddenPOPUP() As String
+        f_hdd_HiddenPOPUP = hdd_popup.Value
+
+    End Function
+
+    Public Overrides Sub s_establecerHiddenPOPUP(ByVal p_str_value As String)
+        hdd_popup.Value = p_str_value
+
+    End Sub
+
+    Protected Sub Page_Load1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        ' Set only on first load; view state keeps these attributes on postbacks.
+        If Not Page.IsPostBack Then
+
+            img_menuAnterior.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + f_str_textoDesdeArchivoRecurso("res_etiquetas", "cambioMenu") + "')"
+            img_menuAnterior.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + f_str_textoDesdeArchivoRecurso("res_etiquetas", "cambioMenu") + "')"
+            img_menuAnterior.Attributes("onmouseover") = "document.onmousedown = null;"
+            img_menuAnterior.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
+
+        End If
+
+    End Sub
+
+End Class
+End Namespace

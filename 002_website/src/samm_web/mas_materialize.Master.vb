@@ -1,0 +1,6 @@
+Namespace samm_web
+Partial Public Class mas_materialize
+    Inherits MasterPage
+
+End Class
+End Namespace

@@ -1,0 +1,17 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace samm_web
+Partial Public Class forms_publica_sie_accede
+
+    '''<summary>
+    '''Control form1.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+End Class
+End Namespace
