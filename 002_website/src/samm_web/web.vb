@@ -398,7 +398,6 @@ Namespace samm_web
                 fs.Close()
             End If
 
-            ExcelPackage.LicenseContext = OfficeOpenXml.LicenseContext.NonCommercial
             Dim package As ExcelPackage = New ExcelPackage()
             Dim ws As ExcelWorksheet = package.Workbook.Worksheets.Add(p_dtt.TableName.ToString.Replace(".", "_"))
 
