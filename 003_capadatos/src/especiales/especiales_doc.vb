@@ -1,0 +1,267 @@
+Imports System.Data.Common
+
+' Miembros propios de las clases de documentos (fuera del patrón de tabla).
+Namespace samm_datos
+
+    Partial Public Class doc_documento
+
+        ''' <summary>Tipos de documento (id de doc_tipoDocumento).</summary>
+        Public Enum enu_tipoDocumento
+            Solicitud = 1
+            Ot = 2
+            Requisicion = 3
+            Cotizacion = 4
+            Entrada = 5
+            Salida = 6
+            OrdenCompra = 7
+            Traslado = 8
+            Alquiler = 9
+            Gasto = 11
+        End Enum
+
+        ''' <summary>Documentos descendientes (por id_documento, en todos los niveles) de un documento: columna id.</summary>
+        Public Shared Function f_dtt_documentoshijos(p_int_id As Integer) As DataTable
+            Dim l_dtt As DataTable = f_dtt_consultaParametros("SELECT id FROM doc_documento WHERE id_documento=@p_id AND active=1", "@p_id", p_int_id)
+            Dim l_int_i As Integer = 0
+            While l_int_i < l_dtt.Rows.Count
+                Dim l_dtt_hijos As DataTable = f_dtt_consultaParametros("SELECT id FROM doc_documento WHERE id_documento=@p_id AND active=1", "@p_id", l_dtt.Rows(l_int_i)("id"))
+                For Each l_dtr As DataRow In l_dtt_hijos.Rows
+                    If l_dtt.Select("id=" & CInt(l_dtr("id"))).Length = 0 Then l_dtt.ImportRow(l_dtr)
+                Next
+                l_int_i += 1
+            End While
+            Return l_dtt
+        End Function
+
+        ''' <summary>Resumen de un documento por secciones (ventana, titulo, dato).</summary>
+        Public Shared Function f_dtt_resumenDocumento(p_int_id As Integer, p_str_eid As String) As DataTable
+            Dim l_dtt As DataTable = f_dtt_resumenVacio()
+            Dim l_dtt_doc As DataTable = f_dtt_consultaParametros("SELECT * FROM view_doc_documento WHERE id=@p_id", "@p_id", p_int_id)
+            If l_dtt_doc.Rows.Count = 0 Then Return l_dtt
+            Dim l_dtr As DataRow = l_dtt_doc.Rows(0)
+            s_agregarResumen(l_dtt, "documento", "documento_codigo", l_dtr("documento_codigo"))
+            s_agregarResumen(l_dtt, "documento", "doc_estadoTipoDocumento_estadoTipoDocumento", l_dtr("doc_estadoTipoDocumento_estadoTipoDocumento"))
+            s_agregarResumen(l_dtt, "documento", "fecha_fh", l_dtr("fecha_fh"))
+            s_agregarResumen(l_dtt, "documento", "ter_tercero_cliente_tercero", l_dtr("ter_tercero_cliente_tercero"))
+            s_agregarResumen(l_dtt, "items", "cantidadItems", f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento WHERE id_documento=@p_id AND active=1", p_int_id))
+            s_agregarResumen(l_dtt, "items", "total", f_obj_escalar("SELECT COALESCE(SUM(totalPlaneado),0) FROM doc_itemDocumento WHERE id_documento=@p_id AND active=1", p_int_id))
+            s_agregarResumen(l_dtt, "seguimiento", "comentarios", f_obj_escalar("SELECT COUNT(*) FROM doc_documentoComentario WHERE id_documento=@p_id AND active=1", p_int_id))
+            s_agregarResumen(l_dtt, "seguimiento", "documentosHijos", f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_documento=@p_id AND active=1", p_int_id))
+            Return l_dtt
+        End Function
+
+    End Class
+
+    Partial Public Class doc_documento_ot
+
+        ''' <summary>Horas programadas (suma de duracion de las programaciones activas) de la OT, como texto.</summary>
+        Public Shared Function f_str_duracionOT(p_int_id As Integer) As String
+            Dim l_obj As Object = f_obj_escalar("SELECT COALESCE(SUM(duracion),0) FROM ort_programacion WHERE [id_documento.ot]=@p_id AND active=1", p_int_id)
+            Return CDbl(l_obj).ToString("0.##")
+        End Function
+
+        ''' <summary>Tercero fabricante de la marca del modelo del equipo de la OT (0 si no hay).</summary>
+        Public Function f_int_RetornaFabricante(p_int_idOT As Integer) As Integer
+            Dim l_obj As Object = f_obj_escalar("SELECT m.id_tercero_fabricante FROM [doc_documento.ot] o INNER JOIN equ_equipo e ON e.id=o.id_equipo " &
+                                                "INNER JOIN [cat_catalogo.equipo] c ON c.id=e.[id_catalogo.equipo] INNER JOIN cat_marca m ON m.id=c.id_marca WHERE o.id=@p_id", p_int_idOT)
+            If l_obj Is Nothing OrElse IsDBNull(l_obj) Then Return 0
+            Return CInt(l_obj)
+        End Function
+
+        ''' <summary>Condición " and id_zona in (...)" con las zonas dadas y sus hijas (por prefijo de zona_codigo).</summary>
+        Public Shared Function f_str_consultaZonasHijas(p_str_listaZonas As String) As String
+            Dim l_str_ids As String = ""
+            For Each l_str As String In p_str_listaZonas.Split(","c)
+                If IsNumeric(l_str.Trim()) Then l_str_ids &= If(l_str_ids = "", "", ",") & CInt(l_str.Trim())
+            Next
+            If l_str_ids = "" Then Return ""
+            Return " and id_zona in (select z.id from gen_zona z inner join gen_zona p on z.zona_codigo like concat(p.zona_codigo, '%') where p.id in (" & l_str_ids & "))"
+        End Function
+
+    End Class
+
+    Partial Public Class doc_documento_alquiler
+
+        ''' <summary>Ítems adicionales (que no son equipos) del alquiler, para despacharlos con él.</summary>
+        Public Shared Function f_dtt_obtenerAdicionalesDespacho(p_int_idAlquiler As Integer) As DataTable
+            Return f_dtt_consultaParametros("SELECT i.id, i.id_catalogo, c.catalogo, c.catalogo_codigo, i.cantidadPlaneado, i.cantidadEjecutado, i.detalle FROM doc_itemDocumento i " &
+                                            "INNER JOIN cat_catalogo c ON c.id=i.id_catalogo WHERE i.id_documento=@p_id AND i.active=1 " &
+                                            "AND i.id_catalogo NOT IN (SELECT id FROM [cat_catalogo.equipo]) ORDER BY i.id", "@p_id", p_int_idAlquiler)
+        End Function
+
+        ''' <summary>Líneas liquidadas de un adicional (catálogo) del alquiler cuyo periodo empieza entre las dos fechas.</summary>
+        Public Shared Function f_dtt_detalleLiquidacionAdicionales(p_int_idAlquiler As Integer, p_int_idCatalogo As Integer, p_dat_desde As Date, p_dat_hasta As Date) As DataTable
+            Return f_dtt_consultaParametros("SELECT l.* FROM alq_detalleLiquidacion l INNER JOIN doc_itemDocumento i ON i.id=l.id_itemDocumento " &
+                                            "WHERE l.active=1 AND i.id_documento=@p_alq AND i.id_catalogo=@p_cat AND l.fechaInicio_fh>=@p_desde AND l.fechaInicio_fh<=@p_hasta",
+                                            "@p_alq", p_int_idAlquiler, "@p_cat", p_int_idCatalogo, "@p_desde", p_dat_desde, "@p_hasta", p_dat_hasta)
+        End Function
+
+        ''' <summary>Guarda en el subtipo de documento si ejecuta la devolución.</summary>
+        Public Shared Function f_str_actualizarEjecutaDevolucion(p_int_idSubtipo As Integer, p_str_valor As String) As String
+            Try
+                f_int_ejecutarParametros(Nothing, "UPDATE doc_subtipoDocumento SET ejecutaDevolucion=@p_v, fechaModificacion=NOW() WHERE id=@p_id",
+                                         "@p_v", If(IsNumeric(p_str_valor), CInt(p_str_valor) <> 0, CBool(p_str_valor)), "@p_id", p_int_idSubtipo)
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
+        End Function
+
+    End Class
+
+    Partial Public Class doc_itemDocumento
+
+        Private Const c_str_genealogia As String = "SELECT i.id, i.id_documento, i.id_itemDocumento, CONCAT(COALESCE(d.prefijo,''), '-', COALESCE(d.documento_numero,0)) AS documento " &
+                                                   "FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id=i.id_documento WHERE "
+
+        ''' <summary>El ítem y sus antecesores (el ítem del que salió, por id_itemDocumento, hasta el primero).</summary>
+        Public Shared Function f_dtt_obtenerGenealogiaItemDocumento_asc(p_int_id As Integer, p_str_eid As String, p_int_usuario As Integer) As DataTable
+            Dim l_dtt As DataTable = f_dtt_consultaParametros(c_str_genealogia & "i.id=@p_id", "@p_id", p_int_id)
+            Dim l_int_i As Integer = 0
+            While l_int_i < l_dtt.Rows.Count AndAlso l_int_i < 1000
+                Dim l_obj_padre As Object = l_dtt.Rows(l_int_i)("id_itemDocumento")
+                l_int_i += 1
+                If IsDBNull(l_obj_padre) OrElse CInt(l_obj_padre) = 0 OrElse l_dtt.Select("id=" & CInt(l_obj_padre)).Length > 0 Then Continue While
+                l_dtt.Merge(f_dtt_consultaParametros(c_str_genealogia & "i.id=@p_id", "@p_id", CInt(l_obj_padre)))
+            End While
+            Return l_dtt
+        End Function
+
+        ''' <summary>El ítem y sus descendientes (ítems creados a partir de él, en todos los niveles).</summary>
+        Public Shared Function f_dtt_obtenerGenealogiaItemDocumento_desc(p_int_id As Integer, p_str_eid As String, p_int_usuario As Integer) As DataTable
+            Dim l_dtt As DataTable = f_dtt_consultaParametros(c_str_genealogia & "i.id=@p_id", "@p_id", p_int_id)
+            Dim l_int_i As Integer = 0
+            While l_int_i < l_dtt.Rows.Count AndAlso l_int_i < 1000
+                Dim l_dtt_hijos As DataTable = f_dtt_consultaParametros(c_str_genealogia & "i.id_itemDocumento=@p_id AND i.active=1", "@p_id", l_dtt.Rows(l_int_i)("id"))
+                For Each l_dtr As DataRow In l_dtt_hijos.Rows
+                    If l_dtt.Select("id=" & CInt(l_dtr("id"))).Length = 0 Then l_dtt.ImportRow(l_dtr)
+                Next
+                l_int_i += 1
+            End While
+            Return l_dtt
+        End Function
+
+        ''' <summary>Historia del ítem: una fila con la columna Resumen (HTML) con los documentos de los que viene; sin filas si no tiene.</summary>
+        Public Shared Function f_dtt_HistoricoDocumento(p_int_id As Integer) As DataTable
+            Dim l_dtt_gen As DataTable = f_dtt_obtenerGenealogiaItemDocumento_asc(p_int_id, "", 0)
+            Dim l_dtt As New DataTable
+            l_dtt.Columns.Add("Resumen", GetType(String))
+            If l_dtt_gen.Rows.Count <= 1 Then Return l_dtt
+            Dim l_str As New System.Text.StringBuilder("<ul>")
+            For l_int_i As Integer = l_dtt_gen.Rows.Count - 1 To 1 Step -1
+                l_str.Append("<li>").Append(System.Web.HttpUtility.HtmlEncode(CStr(l_dtt_gen.Rows(l_int_i)("documento")))).Append("</li>")
+            Next
+            l_str.Append("</ul>")
+            l_dtt.Rows.Add(l_str.ToString())
+            Return l_dtt
+        End Function
+
+        ''' <summary>Marca con la opción dada los ítems (lista de id separada por comas) del documento.</summary>
+        Public Shared Function f_str_aplicarOpcion(p_int_idDocumento As Object, p_str_items As String, p_str_idOpcion As String, p_str_uid As String, p_str_eid As String, p_int_usuario As Integer) As String
+            Try
+                Dim l_int_n As Integer = 0
+                For Each l_str As String In p_str_items.Split(","c)
+                    If Not IsNumeric(l_str.Trim()) Then Continue For
+                    l_int_n += f_int_ejecutarParametros(Nothing, "UPDATE doc_itemDocumento SET id_opcion=@p_opcion, fechaModificacion=NOW(), id_usuario_modifico=@p_usuario WHERE id=@p_id AND id_documento=@p_doc",
+                                                        "@p_opcion", CInt(Val(p_str_idOpcion)), "@p_usuario", p_int_usuario, "@p_id", CInt(l_str.Trim()), "@p_doc", CInt(p_int_idDocumento))
+                Next
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
+        End Function
+
+        ''' <summary>Texto que da la rutina de edición del ítem (configurable por cliente); "" si no existe.</summary>
+        Public Shared Function f_str_ejecutarEdicionItemDocumento(p_int_id As Integer, p_str_rutina As String, p_str_parametros As String, p_int_usuario As Integer) As String
+            Return f_str_ejecutarRutina(p_str_rutina, p_int_id, p_int_usuario)
+        End Function
+
+        ''' <summary>Texto que da la rutina de resumen de los ítems de un documento; "" si no existe.</summary>
+        Public Shared Function f_str_ejecutarResumenItemDocumento(p_str_idDocumento As String, p_str_rutina As String, p_str_parametros As String, p_int_usuario As Integer) As String
+            Return f_str_ejecutarRutina(p_str_rutina, p_str_idDocumento, p_int_usuario)
+        End Function
+
+    End Class
+
+    Partial Public Class doc_documentoComentario
+
+        ''' <summary>Comentarios (recordatorios) abiertos de un documento que cumplen el filtro.</summary>
+        Public Shared Function f_dtt_recordatoriosXItems(p_int_idDocumento As Integer, p_str_filtro As String, p_int_usuario As Integer) As DataTable
+            Return f_dtt_consultar(str_vista, "id_documento=" & p_int_idDocumento & If(String.IsNullOrWhiteSpace(p_str_filtro), "", " and " & p_str_filtro), "fechaRecordar_fh desc", "", "")
+        End Function
+
+        ''' <summary>Recordatorios que cumplen un filtro.</summary>
+        Public Shared Function f_dtt_recordatoriosXFiltro(p_str_filtro As String) As DataTable
+            Return f_dtt_consultar(str_vista, p_str_filtro, "fechaRecordar_fh desc", "", "")
+        End Function
+
+        ''' <summary>Recordatorios vencidos y abiertos del usuario: columna cantidad.</summary>
+        Public Shared Function f_dtt_totalComentarios(p_int_usuario As Integer) As DataTable
+            Return f_dtt_consultaParametros("SELECT COUNT(*) AS cantidad FROM doc_documentoComentario WHERE active=1 AND cerrada=0 AND recordar=1 AND id_usuario=@p_u AND fechaRecordar_fh<=NOW()", "@p_u", p_int_usuario)
+        End Function
+
+        ''' <summary>Recordatorios agrupados por documento (id, cantidad); con p_bol_pendientes solo los no cerrados.</summary>
+        Public Shared Function f_dtt_recordatorios(p_bol_pendientes As Boolean, p_str_filtro As String) As DataTable
+            Return f_dtt_consultar(str_vista, "recordar=1" & If(p_bol_pendientes, " and cerrada=0", "") & If(String.IsNullOrWhiteSpace(p_str_filtro), "", " and " & p_str_filtro) & ") group by (id_documento",
+                                   "id_documento", "id_documento as id, count(*) as cantidad, min(fechaRecordar_fh) as min, count(*) as total", "")
+        End Function
+
+        ''' <summary>Comentarios del usuario por documento (comentario, detalle, id_tercero, cantidadComentarios).</summary>
+        Public Shared Function f_dtt_recordatoriosXtabla(p_str_filtro As String, p_int_usuario As Integer) As DataTable
+            Return f_dtt_consultaParametros("SELECT c.id_documento AS id, MAX(c.comentario) AS comentario, MAX(d.documento) AS detalle, MAX(d.id_tercero_cliente) AS id_tercero, COUNT(*) AS cantidadComentarios " &
+                                            "FROM doc_documentoComentario c INNER JOIN doc_documento d ON d.id=c.id_documento WHERE c.active=1 AND c.id_usuario=@p_u" &
+                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & " GROUP BY c.id_documento", "@p_u", p_int_usuario)
+        End Function
+
+    End Class
+
+    Partial Public Class doc_documento_estadoTipoDocumento
+        ''' <summary>Usuario que hizo el último cambio de la fila.</summary>
+        Public Function f_int_getIdUsuarioModifico() As Integer
+            Return a_int_idUsuarioModificoRegistro
+        End Function
+    End Class
+
+    Partial Public Class doc_estadoTipoDocumento
+        ''' <summary>Envíos de correo configurados para este estado.</summary>
+        Public Function f_dtt_envioCorreos(p_str_filtro As String) As DataTable
+            Return f_dtt_consultar("view_gen_envioCorreo", "active=1 and id_estadoTipoDocumento=" & a_int_id & If(String.IsNullOrWhiteSpace(p_str_filtro), "", " and " & p_str_filtro), "", "", "")
+        End Function
+    End Class
+
+    Partial Public Class doc_estadoTipoDocumento_subtipoDocumento
+        ''' <summary>Guarda las transiciones de estado (origen -> destino) permitidas en un subtipo; reemplaza las que tenía.</summary>
+        Public Function f_str_guardarAsignacion(p_int_idSubtipo As Integer, p_arl_transiciones As ArrayList, p_str_eid As String, p_str_uid As String) As String
+            Dim l_lst As New List(Of Object())
+            For Each l_obj As Object In p_arl_transiciones
+                Dim l_ent As DictionaryEntry = CType(l_obj, DictionaryEntry)
+                l_lst.Add(New Object() {CInt(l_ent.Key), CInt(l_ent.Value)})
+            Next
+            Return f_str_reemplazarRelacion("id_subtipodocumento", p_int_idSubtipo, New String() {"id_estadoTipoDocumento_origen", "id_estadotipodocumento"}, l_lst, p_str_eid, p_str_uid)
+        End Function
+    End Class
+
+    Partial Public Class doc_tipoDocumento
+        Public Const ot As Integer = 2
+        Public Const cotizacion As Integer = 4
+        Public Const contrato As Integer = 16
+        Public Const visita As Integer = 31
+        Public Const incidente As Integer = 47
+        Public Const proyecto As Integer = 48
+        Public Const pedido As Integer = 49
+        Public Const garantia As Integer = 50
+        Public Const itinerario As Integer = 51
+        Public Const generico As Integer = 52
+    End Class
+
+    Partial Public Class doc_condicion
+        ''' <summary>Condiciones activas con sus opciones (id_condicion, doc_condicion, opcionCondicion).</summary>
+        Public Shared Function f_dttListadoc_condiciones(p_str_eid As String) As DataTable
+            Dim l_str_sql As String = "SELECT c.id AS id_condicion, c.condicion AS doc_condicion, c.textoLibre, o.id AS id_opcionCondicion, o.opcionCondicion " &
+                                      "FROM doc_condicion c LEFT JOIN doc_opcionCondicion o ON o.id_condicion=c.id AND o.active=1 WHERE c.active=1"
+            If String.IsNullOrEmpty(p_str_eid) Then Return f_dtt_consultaParametros(l_str_sql & " ORDER BY c.condicion, o.opcionCondicion")
+            Return f_dtt_consultaParametros(l_str_sql & " AND c.eid=@p_eid ORDER BY c.condicion, o.opcionCondicion", "@p_eid", p_str_eid)
+        End Function
+    End Class
+
+End Namespace
