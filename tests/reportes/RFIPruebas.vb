@@ -10,7 +10,7 @@ Namespace pruebas_reportes
 
         ''' <summary>Ejecuta SQL directo en la base de pruebas y devuelve el último id insertado.</summary>
         Private Shared Function f_int_ejecutar(ByVal p_str_sql As String) As Integer
-            Dim l_str_cadena As String = System.Configuration.ConfigurationManager.ConnectionStrings("samm2008").ConnectionString
+            Dim l_str_cadena As String = Microsoft.Practices.EnterpriseLibrary.Data.DatabaseFactory.CreateDatabase("samm2008").ConnectionString
             Using l_obj_conexion As New MySqlConnection(l_str_cadena)
                 l_obj_conexion.Open()
                 Using l_obj_comando As New MySqlCommand(p_str_sql, l_obj_conexion)

@@ -1,0 +1,1539 @@
+    Public Enum enu_estadoFormulario
+        [buscar] = 1
+        [Busqueda] = 2
+        [duplicar] = 3
+        [Nuevo] = 4
+        [Consulta] = 5
+        [Edicion] = 6
+        [buscando] = 7
+        [insertar] = 8
+        [Editar] = 9
+        [Consultar] = 10
+        [Duplicando] = 11
+        [insercion] = 12
+        [Creando] = 13
+        [Consultando] = 14
+        [crear] = 15
+        [inicial] = 16
+        [creacion] = 17
+        [insertando] = 18
+        [editando] = 19
+        [soloLectura] = 20
+        [ver] = 21
+        [duplicado] = 22
+        [inserta] = 23
+        [Visualizar] = 24
+        [Lectura] = 25
+        [modificar] = 26
+        [Vista] = 27
+        [Inserccion] = 28
+        [visualizacion] = 29
+        [adicionando] = 30
+        [Normal] = 31
+        [bloqueado] = 32
+        [inserting] = 33
+        [MOSTRAR] = 34
+        [Adicionar] = 35
+        [duplicarRegistro] = 36
+        [EnEdicion] = 37
+        [leer] = 38
+        [Nuevo_Registro] = 39
+        [tradicional] = 40
+        [creandoRegistro] = 41
+        [duplicacion] = 42
+        [guardado] = 43
+        [navegacion] = 44
+        [registro] = 45
+        [duplica] = 46
+        [EnEdicionDuplicar] = 47
+        [filtro] = 48
+        [registro_nuevo] = 49
+        [Buscar_Registro] = 50
+        [creado] = 51
+        [deshabilitado] = 52
+        [duplicandoRegistro] = 53
+        [Duplicar_Registro] = 54
+        [enlazar] = 55
+        [Ingresar] = 56
+        [Modificacion] = 57
+        [Viendo] = 58
+        [actualizacion] = 59
+        [adicion] = 60
+        [Buscado] = 61
+        [copiar] = 62
+        [crear_registro] = 63
+        [Editar_Registro] = 64
+        [eInserta] = 65
+        [emergenteEditar] = 66
+        [Enlazado] = 67
+        [g] = 68
+        [insert] = 69
+        [NuevoRegistro] = 70
+        [search] = 71
+        [visualizando] = 72
+        [_editar] = 73
+        [Alta] = 74
+        [Browse] = 75
+        [bus] = 76
+        [Busca] = 77
+        [buscaAvanzado] = 78
+        [busquedaAvanzada] = 79
+        [Consultado] = 80
+        [Copia] = 81
+        [Copiando] = 82
+        [CrearModificar] = 83
+        [Create] = 84
+        [Detalle] = 85
+        [e_buscar] = 86
+        [ed] = 87
+        [Eliminar] = 88
+        [enu_estadoFormulario_Insert] = 89
+        [estado_editar] = 90
+        [estadoFormulario_Inserta] = 91
+        [FORMULARIOEDICION] = 92
+        [frm_estado_busqueda] = 93
+        [guardando] = 94
+        [Guardar] = 95
+        [lee] = 96
+        [predeterminar] = 97
+        [registroNuevo] = 98
+        [seleccion] = 99
+        [t_buscar] = 100
+        [view] = 101
+        [_bloquear] = 102
+        [_duplicar] = 103
+        [bloqueo] = 104
+        [CARGAR] = 105
+        [Clonando] = 106
+        [co] = 107
+        [Constulta] = 108
+        [Consultar_Registro] = 109
+        [ConsultarDetalle] = 110
+        [ConsultaTodos] = 111
+        [despliegue] = 112
+        [diferido] = 113
+        [dp] = 114
+        [Dúplica] = 115
+        [DuplicarInsertar] = 116
+        [EdicionDuplicado] = 117
+        [EdicionMultiple] = 118
+        [Edita] = 119
+        [editandoExistente] = 120
+        [EditarDuplicar] = 121
+        [eDuplica] = 122
+        [eLista] = 123
+        [EnBusqueda] = 124
+        [Enlazando] = 125
+        [enReposo] = 126
+        [enu_estadoFormulario_Detail] = 127
+        [EnVisualizacion] = 128
+        [estado_visualizar] = 129
+        [estadoFormulario_Consulta] = 130
+        [FORMULARIODUPLICAR] = 131
+        [FORMULARIOVISUALIZAR] = 132
+        [Inicializando] = 133
+        [InsercionXDuplicacion] = 134
+        [lectura_escritura] = 135
+        [leido] = 136
+        [modoInsercionDuplicar] = 137
+        [modoLectura] = 138
+        [MostrarRegistro] = 139
+        [Navegando] = 140
+        [noEditable] = 141
+        [nueva] = 142
+        [NuevoMasivo] = 143
+        [nuevoPorDuplicar] = 144
+        [registrar] = 145
+        [registro_eliminado] = 146
+        [update] = 147
+        [vacio] = 148
+        [Ver_Detalle_Registro] = 149
+        [verDetalle] = 150
+        [verRegistro] = 151
+        [visualizandoRegistro] = 152
+        [_buscar] = 153
+        [bu] = 154
+        [buscando_registro] = 155
+        [buscandoRegistro] = 156
+        [busquedaEnFormulario] = 157
+        [Crear_Nuevo] = 158
+        [DuplicarCreacion] = 159
+        [duplicarNuevo] = 160
+        [e_nuevo] = 161
+        [eBusca] = 162
+        [enu_estadoFormulario_Find] = 163
+        [estado_buscar] = 164
+        [estadoFormulario_Busqueda] = 165
+        [fnu_nuevo] = 166
+        [FORMULARIOBUSQUEDA] = 167
+        [frm_estado_creacion] = 168
+        [i] = 169
+        [Inactivo] = 170
+        [modificando] = 171
+        [modoBusqueda] = 172
+        [nue] = 173
+        [ParaBuscar] = 174
+        [registrando] = 175
+        [registro_busqueda] = 176
+        [Relacionar] = 177
+        [solo_lectura] = 178
+        [t_insertar] = 179
+        [activo] = 180
+        [actualiza] = 181
+        [borrar] = 182
+        [completo] = 183
+        [crearDuplicado] = 184
+        [d] = 185
+        [dup] = 186
+        [Duplicate] = 187
+        [e_duplicar] = 188
+        [Edicion_Registro] = 189
+        [EdicionComponentes] = 190
+        [edit] = 191
+        [elimina] = 192
+        [enu_estadoFormulario_Update] = 193
+        [estado] = 194
+        [fnu_consultar] = 195
+        [fnu_editar] = 196
+        [forms_estado_nuevo] = 197
+        [frm_estado_duplicar] = 198
+        [insertarSoloLectura] = 199
+        [Listar] = 200
+        [modificando_temporal] = 201
+        [ninguno] = 202
+        [NoEnlazado] = 203
+        [Nuevo_Duplicado] = 204
+        [Original] = 205
+        [parcial] = 206
+        [read] = 207
+        [registrandoCopia] = 208
+        [registro_duplicado] = 209
+        [Replicar] = 210
+        [resultadoAsociado] = 211
+        [t_duplicar] = 212
+    End Enum
+
+    Public Enum enu_config
+        [moneda] = 1
+        [bodegaPerdidos] = 2
+        [detallealquilerliquidar] = 3
+        [Horaevento] = 4
+        [ots_tipoFlujo] = 5
+        [verReservasAlquiler] = 6
+        [aprobarAlCrearOT] = 7
+        [arhivosEnBD] = 8
+        [bloquearCamposOrdenServicio] = 9
+        [campos_actividad] = 10
+        [cantidadRegistrosDrop] = 11
+        [caracterBusquedaMultiple] = 12
+        [cargoTecnicoExterno] = 13
+        [cerrarOT] = 14
+        [cierreEvaluacion] = 15
+        [cobroActividadHora] = 16
+        [configuracionHorasPorDefecto] = 17
+        [correoCertificado] = 18
+        [correoCredenciales] = 19
+        [correoPuerto] = 20
+        [correoRemitente] = 21
+        [correoServidor] = 22
+        [cotizacion] = 23
+        [crearcontactosuc] = 24
+        [crearusuariocon] = 25
+        [cuadrosViewState] = 26
+        [decimalesCant] = 27
+        [DiasExpiracion] = 28
+        [dis_horaCambioDia] = 29
+        [disponibilidadHoraFin] = 30
+        [disponibilidadHoraInicio] = 31
+        [doc_usar_recordatorios] = 32
+        [documentosPreferencia] = 33
+        [duracionProgramacion] = 34
+        [efectuarAlquiler] = 35
+        [exigeClave] = 36
+        [exigeMayusculas] = 37
+        [exigeNumeros] = 38
+        [exigeSimbolos] = 39
+        [ExpresionURL] = 40
+        [formatoOT] = 41
+        [formatoSOL] = 42
+        [GuardarImagenesenCarpetasDiferentes] = 43
+        [horaFinNocturno] = 44
+        [horaFinProgramacion] = 45
+        [horaInicioNocturno] = 46
+        [horaInicioProgramacion] = 47
+        [IdSubtipoDocumentoAlquiler] = 48
+        [kionAndroidComentarios] = 49
+        [kionAndroidRecomendaciones] = 50
+        [LongitudMinima] = 51
+        [nivelXDefecto] = 52
+        [nombreVariables] = 53
+        [numeroDecimales] = 54
+        [numeroDecimalesFloat] = 55
+        [perfilTecnicoExterno] = 56
+        [preliquidacionConsolidadoCliente] = 57
+        [preliquidacionConsolidadoDistribuidor] = 58
+        [preliquidacionConsolidadoFabricante] = 59
+        [prf_administrar_contactos_x_jerarquia] = 60
+        [prf_archivos_items_cotizacion] = 61
+        [prf_cot_costear_valor_ingreso] = 62
+        [prf_cot_dias_alrm_fech_lim] = 63
+        [prf_cot_por_adm] = 64
+        [prf_cot_por_impre] = 65
+        [prf_cot_por_util] = 66
+        [prf_cot_validez] = 67
+        [prf_crear_doc_attr_obligatorio] = 68
+        [prf_doc_prl_detalle_pre_encabezado] = 69
+        [prf_estrategia_costo] = 70
+        [prf_facturar_todo_elemento] = 71
+        [prf_maneja_almacen] = 72
+        [prf_servicio_a_prospecto] = 73
+        [prf_usar_clientes_asociados_documentos] = 74
+        [prf_usar_devolucion_x_elemento] = 75
+        [prf_usar_soporte_item] = 76
+        [recargoFestivo] = 77
+        [recargoNocturno] = 78
+        [recargoSabado] = 79
+        [registrosEnCheckList] = 80
+        [reportesNumerados] = 81
+        [salariominimo] = 82
+        [seccionesReporte] = 83
+        [sesionTiempo] = 84
+        [sincronizacion_WS] = 85
+        [textoEnriquecido] = 86
+        [tiposCobroPreliquidaciones] = 87
+        [urlPbi] = 88
+        [usarControlTiempo] = 89
+        [usarTaxonomia] = 90
+        [validacionNIT] = 91
+        [a_prorizar_repuestos_posalquiler] = 92
+        [ActivarAlertas] = 93
+        [alq_activarusodereservas] = 94
+        [aplicacion_filtraOTs] = 95
+        [calcular_margen_doc] = 96
+        [CalidadRegistro] = 97
+        [cantidadLineas_CargueOt_Actionview] = 98
+        [CONF_TIPODOCCRE] = 99
+        [config_Secciones_Reporte_Trabajo] = 100
+        [Contratos] = 101
+        [costeoGastos] = 102
+        [decimales] = 103
+        [defaultHoraOT] = 104
+        [enlazarSugeridosOTOrigen] = 105
+        [equiposPorTercerocomprador] = 106
+        [formatoHoraReloj] = 107
+        [horaFinLaboro] = 108
+        [horaInicioLaboro] = 109
+        [int_decimales] = 110
+        [logotipoClientePrincipal] = 111
+        [motivosCancelacionOTobligatorio] = 112
+        [OCULTAR_CAMPOS_DOCUMENTO] = 113
+        [ordenesTrabajo] = 114
+        [ots] = 115
+        [p_mostrardocumentoSinObjetoEnServicio] = 116
+        [proxy] = 117
+        [tempariosParaOts] = 118
+        [textoMapearMime] = 119
+        [tiempoejecucion] = 120
+        [usar_hilos_conversacion] = 121
+        [a_equ_detalleAlquiler_dato_subtipoPreliquidaciones] = 122
+        [actualizarVisitas] = 123
+        [alq_ejecutardevolucion] = 124
+        [bodegaFaltantes] = 125
+        [cantidadDecimalesParaCalculos] = 126
+        [caracterBusquedaAyuda] = 127
+        [caracterBusquedas] = 128
+        [cfg_maxRegistrosAutocomplete] = 129
+        [cfg_motivoCancelacionObligatorio] = 130
+        [cfg_viewStateServidor] = 131
+        [config_vistacontrato] = 132
+        [contratoVista] = 133
+        [correoDestinoPanelControl] = 134
+        [correoInformacion] = 135
+        [cot_valor] = 136
+        [CotClientesAsociados] = 137
+        [crearDocumentoOtAS] = 138
+        [dec_valorMonetario] = 139
+        [DecimalesPrecios] = 140
+        [defaultTmpOT] = 141
+        [diasAlarmaContratos] = 142
+        [diasDisponibles] = 143
+        [dirPlantilla] = 144
+        [doc_facturaTempario_usarCantidadCatalogoTempario] = 145
+        [Doc_SubTipo_Doc] = 146
+        [documentos] = 147
+        [emailSamm] = 148
+        [et_intercambio_expresionRegularNit] = 149
+        [eventos] = 150
+        [fechaLimite] = 151
+        [formato_numeros] = 152
+        [general] = 153
+        [general_reporteOt] = 154
+        [HoraCambioDia] = 155
+        [horaDescargaInventario] = 156
+        [horaInicioOperaciones] = 157
+        [HorarioLaboralFinNormal] = 158
+        [HorarioLaboralInicioNormal] = 159
+        [intV_tipoCatalogoTempario_doc_item] = 160
+        [Localizacion_Catagolo_bodega] = 161
+        [manejoTextoAmplioOTS] = 162
+        [Modulo_inventario] = 163
+        [mostrarTaxonomia] = 164
+        [num_decimales] = 165
+        [numDecimales] = 166
+        [numeroReporteTecnico] = 167
+        [ordenServicio_preliquidaciones] = 168
+        [ordenServicio_preliquidacionMaximo] = 169
+        [ordenServicio_preliquidacionMinimo] = 170
+        [ort_calcularNumReporteTecnico] = 171
+        [ots_controlTextoEnriquecido] = 172
+        [p_sesionVencida] = 173
+        [ParametroRestricionEstadoEquipoAlquiler] = 174
+        [parValidezPropuesta] = 175
+        [pbi_urlGenerica] = 176
+        [regexNit] = 177
+        [rep_reportePbi] = 178
+        [reporte_control_tiempo] = 179
+        [reportes_numerados] = 180
+        [reservarEquipoSinDisponibilidad] = 181
+        [restaurarClaveSesion] = 182
+        [rutaArchivos] = 183
+        [seguridad] = 184
+        [sitioTecnicoRT_defectoSeccionesOT] = 185
+        [sitioTecnicoRT_usarCKEditor] = 186
+        [ter_activarTraductoresContactos] = 187
+        [tiempoEjecucionQueries] = 188
+        [timesheet] = 189
+        [tipoCargueArchivos] = 190
+        [tomaFotoEnBD] = 191
+        [txtPorDefecto] = 192
+        [Urls_systemExternal] = 193
+        [val_cotizacion] = 194
+        [validarProgramacion] = 195
+        [valorFechaActual] = 196
+        [ver_fotos_publicas] = 197
+    End Enum
+
+    Public Enum enu_preferencias
+        [GraficaOrd] = 1
+        [CambiarPresentacion] = 2
+        [tabReporteTecnicoActivo] = 3
+        [ConsultaVisita] = 4
+        [descargarpdf] = 5
+        [IDsubTipoAlquiler] = 6
+        [IDsubtipocot] = 7
+        [IDsubTipoDocumentoOt] = 8
+        [IDsubtipoentrada] = 9
+        [IDsubtipointernoOrd] = 10
+        [IDsubtipoOC] = 11
+        [IDsubtiporequisicion] = 12
+        [IDsubtiposalidas] = 13
+        [IDsubtipoSol] = 14
+        [IDsubtipotraslado] = 15
+        [ordenamientoCalendario] = 16
+        [suguerirHorometro] = 17
+        [VerCerrados] = 18
+        [aialto] = 19
+        [aiancho] = 20
+        [airef] = 21
+        [CambiarVerProgramaciones] = 22
+        [editarDrop] = 23
+        [homeCodInventario] = 24
+        [modoEdicion] = 25
+        [Ott_campoTecnicoHome] = 26
+        [pre_tercero_filtrovisualizado] = 27
+        [redireccionNuevaOrden] = 28
+        [reportarProgramacion] = 29
+        [reporteUrlRedireccion] = 30
+        [BusquedaAutomaticaVisitas] = 31
+        [cronogramaOrd] = 32
+        [mostrar_existencia] = 33
+        [ordenarCalendario] = 34
+        [PaginaInicio] = 35
+        [PredCot] = 36
+        [PredInfE] = 37
+        [PredInfT] = 38
+        [PredOC] = 39
+        [PredOTI] = 40
+        [PredPre] = 41
+        [PredSol] = 42
+        [PredVis] = 43
+        [ultimoSubTipoDocOrdenServicio] = 44
+        [default_contratosDoc_doc] = 45
+        [default_facturaDoc_doc] = 46
+        [default_memoDoc_doc] = 47
+        [default_minutasDoc_doc] = 48
+        [default_oCompraDoc_doc] = 49
+        [default_otroDoc_doc] = 50
+        [default_presDoc_doc] = 51
+        [default_tareaDoc_doc] = 52
+        [detalle] = 53
+        [doc_contrato_subtipo] = 54
+        [doc_cotizacion_subtipo] = 55
+        [doc_cotizacion_subtipoPredeterminado] = 56
+        [doc_cotizacioncc_subtipoPredeterminado] = 57
+        [doc_documento_visita_subtipo] = 58
+        [doc_email_subtipoPredeterminado] = 59
+        [doc_factura_subtipoPredeterminado] = 60
+        [doc_facturadecompras_subtipoPredeterminado] = 61
+        [doc_garantia_subtipo] = 62
+        [doc_generico_subtipo] = 63
+        [doc_incidente_subtipo] = 64
+        [doc_itinerario_subtipo] = 65
+        [doc_oportunidadNegocio_subtipoPredeterminado] = 66
+        [doc_ot_subtipo] = 67
+        [doc_pedido_repuestos_subtipo] = 68
+        [doc_pedidoventa_subtipoPredeterminado] = 69
+        [doc_proyecto_subtipo] = 70
+        [doc_subtipoDocumento] = 71
+        [exportarReportesPDF] = 72
+        [exportarTextoPDF] = 73
+        [impresionPreferencial] = 74
+        [imprimirPDF] = 75
+        [modificadorHorometro] = 76
+        [Modo_trabajo_rapido] = 77
+        [MostrarHTMLPDF] = 78
+        [Ott_noRegistrosHome] = 79
+        [PredOTE] = 80
+        [ReporteDesdePDF] = 81
+        [usar_ImpresionPDF] = 82
+        [UsarFirma] = 83
+        [usarReportesPDFEnWindowsOpen] = 84
+        [UsarVisorPDF] = 85
+        [VisorReportes] = 86
+        [calendario] = 87
+        [cnt_cronogramaDetalleVisita] = 88
+        [despacho_subtipoalquiler] = 89
+        [doc_reporteTecnico_firmaDigital] = 90
+        [EnviarRGdespuesdecrear] = 91
+        [f_intPaginarGrillas] = 92
+        [intV_mostrarIDEnCatalogo] = 93
+        [nombre_control_actual] = 94
+        [ort_usarAppReporteLegalizadoTecnico] = 95
+        [ort_usarReporteLegalizadoTecnico] = 96
+        [pdf] = 97
+        [porDefectoAbrir_Documento_en] = 98
+        [porDefectoMostrarServicioBloque] = 99
+        [pre_dashboard_docs_codigos_todas_bodegas_todosLosSubDocumentos] = 100
+        [pre_documento_filtro] = 101
+        [pre_tipoPresentacionDashBoardColeccion] = 102
+        [pref_flujoDocumento] = 103
+        [pvImpresionConFirmasVirtuales] = 104
+        [Registros_por_pagina] = 105
+        [SammId_subtipoDocumentoContrato] = 106
+        [seleccion_grupos_usuario] = 107
+        [SeleccionarGrupo] = 108
+        [ST_PRECARGA] = 109
+        [str_buscarEncabezado] = 110
+        [Subtipo_de_documento] = 111
+        [SUBTIPO_DOCUMENTO_RECIENTE_GASTO] = 112
+        [tabEnviarRG] = 113
+        [tabs_seleccionadas] = 114
+    End Enum
+
+    Public Enum enu_tipoDocumento
+        [sol] = 1
+        [SolicitudServicio] = 1
+        [rad] = 1
+        [Solicitud_de_servicio] = 1
+        [solOrden] = 1
+        [solicitud] = 1
+        [solicituddeservicio] = 1
+        [ORD_TRA] = 2
+        [OrdenTrabajo] = 2
+        [ordendeTrabajo] = 2
+        [orden_de_trabajo] = 2
+        [ORD_SERV] = 2
+        [ot] = 2
+        [ordenServicio] = 2
+        [OrdenTrabajoInterno] = 2
+        [doc_OT] = 2
+        [enu_7_ot] = 2
+        [intV_ordenServicioEjecucion] = 2
+        [orden_trabajo] = 2
+        [Ordenes_Servicio] = 2
+        [OrdenTrabajoExterno] = 2
+        [SOLPROD] = 3
+        [DOCUMENTO_REQUISICION] = 3
+        [requisicionDeCompra] = 3
+        [solicitudDeRepuesto] = 3
+        [requisicion] = 3
+        [enu_8_requisicion] = 3
+        [COT_COMP] = 4
+        [cot] = 4
+        [solReCotizacion] = 4
+        [documento_cotizacion] = 4
+        [cotizacion] = 4
+        [COT_VENT] = 4
+        [enu_4_cotizacion] = 4
+        [entradaInventario] = 5
+        [entradas] = 5
+        [InventarioEntrada] = 5
+        [recepcionEntrada] = 5
+        [entrada] = 5
+        [devolucion] = 5
+        [DOCUMENTO_ENTRADA] = 5
+        [ingresoEquipoReparacion] = 5
+        [compras_inventario] = 5
+        [dev] = 5
+        [Entrada_de_inventario] = 5
+        [remision_salida] = 6
+        [enu_6_ordenSalida] = 6
+        [salidas] = 6
+        [doc_remision] = 6
+        [documentoSalida] = 6
+        [entregaRepuesto] = 6
+        [salida] = 6
+        [Salida_de_inventario] = 6
+        [COM] = 7
+        [Orden_de_Compra] = 7
+        [orden_compra] = 7
+        [ORD_COMP] = 7
+        [ordenCompra] = 7
+        [enu_5_solicitudTraslado] = 8
+        [doc_traslado] = 8
+        [traslado] = 8
+        [OrdenTraslado] = 8
+        [AfliacionEquipoAlquiler] = 9
+        [sub_alquiler] = 9
+        [alquiler] = 9
+        [AlquilerDeEquipo] = 9
+        [ServicioAlquiler] = 9
+        [SolicitudAlquiler] = 9
+        [GastoCaja] = 11
+        [Anticipos] = 11
+        [gasto] = 11
+        [doc_documento] = 12
+        [Documento] = 13
+        [Acta_de_reemplazos] = 14
+        [Actas_de_cartera] = 15
+        [contrato] = 16
+        [fac_factura_proveedor] = 17
+        [Preliquidacion] = 18
+        [evento] = 19
+        [Elaboracion] = 20
+        [FacturaVenta] = 21
+        [Implementacion] = 22
+        [InformeTecnico] = 23
+        [ORD_CONTT] = 24
+        [Orden_de_venta] = 25
+        [OrdenCliente] = 26
+        [Prefactura] = 27
+        [reforma] = 28
+        [SOLDEV] = 29
+        [VEN_DIR] = 30
+        [Visita] = 31
+        [AccionManto] = 32
+        [aprobacion] = 33
+        [doc_comentario] = 34
+        [doc_inventario] = 35
+        [doc_modulo_financiero] = 36
+        [Informe] = 37
+        [intV_ordenServicioPedido] = 38
+        [L] = 39
+        [M] = 40
+        [N] = 41
+        [Tempario] = 42
+        [ter] = 43
+    End Enum
+
+    Public Enum enu_tipoAtributo
+        [Fecha] = 1
+        [texto] = 2
+        [Lista] = 3
+        [ListaMultiple] = 4
+        [Hora] = 5
+        [ListaDesignada] = 6
+        [combo] = 7
+        [Entero] = 8
+        [ListaArchivo] = 9
+        [Memo] = 10
+        [Memo_Avanzado] = 11
+        [Monetario] = 12
+        [Numero] = 13
+        [radiobutton] = 14
+        [abierto] = 15
+        [Archivo] = 16
+        [documento] = 17
+        [Drop] = 18
+        [fotografia] = 19
+        [ImagenPostData] = 20
+        [ListaConTextoMultiple] = 21
+        [numerico] = 22
+        [opcionAtributo] = 23
+        [SimpleTexto] = 24
+        [area] = 25
+        [checkbox] = 26
+        [EpocaPoliniza] = 27
+        [fecha_hora] = 28
+        [lista_desplegableDatos] = 29
+        [lista_desplegablePrueba] = 30
+        [Lista_Multiple_Afirmaciones] = 31
+        [listaCheck] = 32
+        [ListaConTexto] = 33
+        [listaControlada] = 34
+        [Listado] = 35
+        [moneda] = 36
+        [Multiple] = 37
+        [opcion] = 38
+        [personaDocente] = 39
+        [personalAdministrativo] = 40
+        [SencibleTexto] = 41
+        [SencibleTextoCalculado] = 42
+        [texto_largo] = 43
+        [texto_sugerido] = 44
+        [TextoLargo] = 45
+        [tools_consultaBaseDatos] = 46
+    End Enum
+
+    Public Enum enu_seccionesReporte
+        [Diagnostico] = 1
+        [fallas] = 2
+        [horometro] = 3
+        [Chequeo] = 4
+        [Compromisos] = 5
+        [Estado] = 6
+        [Evaluacion] = 7
+        [Gastos] = 8
+        [informacionBasica] = 9
+        [Recomendaciones] = 10
+        [Sugeridos] = 11
+        [taller_chequeo] = 12
+        [taller_tiempos] = 13
+        [Tareas] = 14
+        [Tecnicos] = 15
+        [Tiempos] = 16
+        [Variables] = 17
+        [AdiconarTarea] = 18
+        [CanalServicio] = 19
+        [codigo] = 20
+        [Comentario] = 21
+        [documentacion] = 22
+        [encabezado] = 23
+        [encuesta] = 24
+        [Encuesta360] = 25
+        [EstadoEquipo] = 26
+        [gastosTaller] = 27
+        [Informacion_General] = 28
+        [MedioSolicitud] = 29
+        [productoSugeridos] = 30
+        [respuestasEncuesta] = 31
+        [VariablesAdicionales] = 32
+    End Enum
+
+    Public Enum enu_tipoFuncionalidad
+        [TAB] = 3
+        [Formulario] = 3
+        [Control] = 3
+        [SECCION] = 1
+        [Menu_Clases_equipos] = 6
+        [comando] = 5
+        [Funcionalidad] = 2
+        [ReporteTecnico] = 4
+        [Tabla] = 3
+        [comandoFormulario] = 5
+        [form] = 3
+        [Forma] = 3
+        [formularioListaSeccion] = 3
+        [formularioSeccion] = 1
+        [Grupo_de_tabuladores] = 1
+        [secc] = 1
+        [tabs] = 3
+        [Tabulador] = 3
+        [VISTA] = 1
+        [vistas] = 1
+    End Enum
+
+    Public Enum enu_tipoCatalogo
+        [EQUIPO] = 1
+        [Equipos] = 1
+        [repuesto] = 2
+        [Repuestos] = 2
+        [SERVICIOS] = 3
+        [actividad] = 3
+        [a_Servicios] = 3
+        [Actividades] = 3
+        [TEMPARIO] = 4
+        [Productos] = 5
+        [Producto] = 5
+        [Otros] = 6
+        [catalogo_otro] = 6
+        [Otro] = 6
+        [adicional] = 7
+    End Enum
+
+    Public Enum enu_campos
+        [cargo] = 1
+        [codigo] = 2
+        [contacto] = 3
+        [departamendo_solicitud] = 4
+        [direccion] = 5
+        [email] = 6
+        [fax] = 7
+        [fecha_sugerida] = 8
+        [medio_solicitud] = 9
+        [proveedor] = 10
+        [telefono] = 11
+        [usuarioAsignado] = 12
+        [zona] = 13
+    End Enum
+
+    Public Enum enu_camposSOLN
+        [cargo] = 1
+        [Contactos] = 2
+        [direccion] = 3
+        [documentoCodigo] = 4
+        [email] = 5
+        [fax] = 6
+        [fecha_fecha_fh] = 7
+        [id_departamentosolicitud] = 8
+        [id_mediosolicitud] = 9
+        [id_usuarioasignado] = 10
+        [id_zona] = 11
+        [proveedor] = 12
+        [telefono] = 13
+    End Enum
+
+    Public Enum enu_gen_config
+        [Cargo_Ocultar] = 1
+        [Cod_Zona_Ocultar] = 2
+        [Comp_Servicio_Ocultar] = 3
+        [Contacto_Ocultar] = 4
+        [Depto_Ocultar] = 5
+        [Direccion_Ocultar] = 6
+        [email_Ocultar] = 7
+        [EnTaller_Ocultar] = 8
+        [estado_Ocultar] = 9
+        [Fax_Ocultar] = 10
+        [Fecha_Sugerida_Ocultar] = 11
+        [Recla_Fabrica] = 12
+        [Telefono_Ocultar] = 13
+    End Enum
+
+    Public Enum enu_detalleVisitaCronogramaLight
+        [categoria_equipo] = 1
+        [contrato] = 2
+        [equipo] = 3
+        [equipo_direccion] = 4
+        [equipo_serial] = 5
+        [equipo_telefono] = 6
+        [horometro] = 7
+        [horometroEsperado] = 8
+        [sucursal] = 9
+        [tempario] = 10
+        [tercero_nombrecorto] = 11
+        [zona] = 12
+    End Enum
+
+    Public Enum enu_periodoAlquiler
+        [a_horas] = 1
+        [horas] = 1
+        [hora] = 1
+        [diario] = 2
+        [Día] = 2
+        [Dia] = 2
+        [mes] = 3
+        [mensual] = 3
+        [Quincena] = 4
+        [bimestre] = 5
+        [Año] = 6
+        [MesFijo] = 7
+    End Enum
+
+    Public Enum enu_tabsReporte
+        [fallas] = 1
+        [tiempos] = 2
+        [reportar] = 3
+        [gasto] = 4
+        [instalacion] = 5
+        [nuevoreporte] = 6
+        [regular] = 7
+        [retiro] = 8
+        [suspension] = 9
+        [tecnico] = 10
+        [torre] = 11
+        [variables] = 12
+    End Enum
+
+    Public Enum enu_homeCronograma
+        [cliente] = 1
+        [cntHorometro] = 2
+        [codigoCatalogoEquipo] = 3
+        [contrato] = 4
+        [equipo] = 5
+        [horometroEsperado] = 6
+        [serie] = 7
+        [sucursal] = 8
+        [telefono] = 9
+        [tempario] = 10
+        [ubicacion] = 11
+        [zona] = 12
+    End Enum
+
+    Public Enum enu_estadosAlquiler
+        [Despachado] = 1
+        [Alquilado] = 2
+        [Activo] = 3
+        [Devuelto] = 4
+        [cerrado] = 5
+        [disponible] = 6
+        [Verde] = 7
+        [Amarillo] = 8
+        [Anulado_Verde] = 9
+        [fechafunere] = 10
+        [pendiente] = 11
+    End Enum
+
+    Public Enum enu_claveConfiguracion
+        [minutosConsumidos] = 1
+        [minutosDisponibles] = 2
+        [defaultByMethod] = 3
+        [modulos] = 4
+        [num_empresas] = 5
+        [res_maximoDocumentosMes] = 6
+        [res_MaximoNumeroEquiposConcurrentes] = 7
+        [res_MaximoNumeroMinutosConcurrencia] = 8
+        [res_MaximoNumeroSucursales] = 9
+        [res_MaximoNumeroUsuarios] = 10
+        [res_Modulos_habilitados_por_licencia] = 11
+    End Enum
+
+    Public Enum enu_estadoEquipo
+        [Alquilado] = 1
+        [Reservado] = 2
+        [Disponible] = 3
+        [enBodega] = 4
+        [EnMontaje] = 5
+        [EnSoporte] = 6
+        [equipoEnAlquiler] = 7
+        [equipoEnSoporte] = 8
+        [EquiposNuevosConstruction] = 9
+        [Nuevo] = 10
+        [Prestado] = 11
+    End Enum
+
+    Public Enum enu_opcionesSolicitud
+        [cargo] = 1
+        [contacto] = 2
+        [correo] = 3
+        [Departamento] = 4
+        [direccion] = 5
+        [documento] = 6
+        [fax] = 7
+        [fechaSugerida] = 8
+        [medioSolicitud] = 9
+        [telefono] = 10
+        [zona] = 11
+    End Enum
+
+    Public Enum enu_tipoProgramacion
+        [programado] = 1
+        [reportadas] = 2
+        [no_disponible] = 3
+        [ot] = 4
+        [disponible] = 5
+        [PRO] = 6
+        [Reagendado] = 7
+        [Reporte] = 8
+        [Individual] = 9
+        [trabajoEnSitio] = 10
+    End Enum
+
+    Public Enum enu_tipoTraza
+        [Facturacion] = 11
+        [trazaHorometroAlquiler] = 12
+        [OT_Modificado_reporte] = 13
+        [alquiler] = 14
+        [CreacionEquipo] = 15
+        [Overhall] = 16
+        [ReporteTecnico] = 17
+        [Automatico] = 18
+        [evento] = 19
+        [horometroAction] = 5
+    End Enum
+
+    Public Enum enu_subTipoDocumento
+        [Requisicion_de_compra] = 3
+        [ALQ_Ent_por_devolucionAlquiler] = 12
+        [alquilerEquipo] = 9
+        [CXC] = 13
+        [enu_7_CotizacionComun] = 4
+        [ot] = 2
+        [salida_alquiler] = 14
+        [enu_15_OSPrimario] = 15
+        [Gasto] = 11
+        [OrdenTrabajoExterno] = 16
+    End Enum
+
+    Public Enum enu_programacionHome
+        [cliente] = 1
+        [contacto] = 2
+        [direccion] = 3
+        [equipo] = 4
+        [estado] = 5
+        [ot] = 6
+        [serie] = 7
+        [servicio] = 8
+        [sucursal] = 9
+        [zona] = 10
+    End Enum
+
+    Public Enum enu_tipoTrazabilidad
+        [cambioPuestaOperacion] = 1
+        [Entrada] = 2
+        [EquipoRelacion] = 3
+        [finturno] = 4
+        [horometro] = 5
+        [inicioturno] = 6
+        [instalación] = 7
+        [labordiaria] = 8
+        [subidaALQ] = 9
+        [TRAZABILIDAD_COMPONENTE_DE_EQUIPO] = 10
+    End Enum
+
+    Public Enum enu_camposCMM
+        [catalogo] = 1
+        [EquipoCodigo] = 2
+        [id_familia] = 3
+        [id_marca] = 4
+        [numero_serie] = 5
+        [referenciaModelo] = 6
+        [version] = 7
+        [zona] = 8
+    End Enum
+
+    Public Enum enu_grupo
+        [movequipos] = 1
+        [repuesto] = 2
+        [equipo] = 3
+        [movrepuestos] = 4
+        [tarifas] = 5
+        [adicional] = 6
+        [evento] = 7
+    End Enum
+
+    Public Enum enu_tipoConsulta
+        [ACTUALIZAR] = 1
+        [filtro] = 2
+        [INSERTAR] = 3
+        [NO_Reemplazar_Comillas_Simples] = 4
+        [select] = 5
+        [VISUALIZAR] = 6
+        [Contains] = 7
+    End Enum
+
+    Public Enum enu_tipoCampoReporte
+        [Fecha] = 1
+        [Lista] = 2
+        [Texto] = 3
+        [Bit] = 4
+        [FechaHora] = 5
+        [MultipleSeleccion] = 6
+        [Numero] = 7
+    End Enum
+
+    Public Enum enu_tipoCampo
+        [Fecha] = 1
+        [Atributo] = 2
+        [DropDownList] = 3
+        [Entero] = 4
+        [TextBox] = 5
+        [Decimal2] = 6
+    End Enum
+
+    Public Enum enu_ordenamiento
+        [alfabetico] = 1
+        [cargo] = 2
+        [porAgendamiento] = 3
+        [ordenamientoCicloSemanal] = 4
+        [ordenamientoTempario] = 5
+        [ordenamientoVisita] = 6
+    End Enum
+
+    Public Enum enu_cmm_procedimiento
+        [COMERCIAL] = 1
+        [completo] = 2
+        [e_actualizacion] = 3
+        [EnService] = 4
+        [Equipo] = 5
+        [Notificacion] = 6
+    End Enum
+
+    Public Enum enu_tiposFuncionalidad
+        [FORMAS] = 3
+        [FORMULARIO] = 3
+        [frm] = 3
+        [PESTAÑAS] = 1
+        [SECCION] = 1
+        [tab] = 1
+    End Enum
+
+    Public Enum enu_opcionafiliacionALQ
+        [Opcion2] = 1
+        [Opcion3] = 2
+        [Opcion1] = 3
+        [CRE] = 4
+        [COT] = 5
+    End Enum
+
+    Public Enum enu_ordenDetalle
+        [AutomaticoAscendente] = 1
+        [AutomaticoDescendente] = 2
+        [Manual] = 3
+        [Ninguno] = 4
+        [NoAplicaOrden] = 5
+    End Enum
+
+    Public Enum enu_replicarComentario
+        [comentariosEnDocumento] = 1
+        [comentariosSobreMaterial] = 2
+        [comentariosSobreSolicitud] = 3
+        [ninguno] = 4
+        [todosLosComentarios] = 5
+    End Enum
+
+    Public Enum enu_campoTecnico
+        [ci] = 1
+        [solicita] = 2
+        [tecnico] = 3
+        [ccosto] = 4
+        [fecha] = 5
+    End Enum
+
+    Public Enum enu_calcularMargen
+        [ANTES_DE_IVA] = 1
+        [DESPUES_IVA] = 2
+        [Calcular] = 3
+        [Calcular2] = 4
+        [ninguna] = 5
+    End Enum
+
+    Public Enum enu_filtrosServcio
+        [cliente] = 1
+        [equipo] = 2
+        [fechaHora] = 3
+        [numeroOt] = 4
+        [sucursal] = 5
+    End Enum
+
+    Public Enum enu_replicarItems
+        [xActividadesEjecucion] = 1
+        [xActividadesEjecucionPlanItems] = 2
+        [xActividadesPlan] = 3
+        [xActividadesPlanItemsEjecucion] = 4
+    End Enum
+
+    Public Enum enu_metaDatoCampo
+        [control_Fecha] = 1
+        [control_DropDownList] = 2
+        [control_Logico] = 3
+        [control_TextBox] = 4
+    End Enum
+
+    Public Enum enu_estadosCronogramaEstatico
+        [documentoAbierto] = 1
+        [documentoCerrado] = 2
+        [proyectada] = 3
+        [retraso] = 4
+    End Enum
+
+    Public Enum enu_programacionCalendario
+        [disponibles] = 1
+        [noDisponibles] = 2
+        [programadas] = 3
+        [reportadas] = 4
+    End Enum
+
+    Public Enum enu_tipoTarifa
+        [Hora] = 1
+        [Produccion] = 2
+        [Tarifafunerario] = 3
+        [tarifahora] = 4
+    End Enum
+
+    Public Enum enu_modulo
+        [general] = 1
+        [seguridad] = 2
+        [documentos] = 3
+    End Enum
+
+    Public Enum enu_reportesNumerados
+        [obligatorio] = 1
+        [deshabilitado] = 2
+        [automatico] = 3
+    End Enum
+
+    Public Enum enu_reportes_nativos
+        [repTecnico] = 1
+        [reporte_generacion_cookie] = 2
+        [reporte_directo] = 3
+    End Enum
+
+    Public Enum enu_archivosRecursos
+        [res_metadata] = 1
+        [res_mensajes] = 2
+        [res_etiquetas_doc] = 3
+    End Enum
+
+    Public Enum enu_estadoContrato
+        [_generarEstrategia] = 1
+        [_generarDetalle] = 2
+        [_buscarEquipos] = 3
+    End Enum
+
+    Public Enum enu_documentoTipo
+        [cotizacion] = 4
+        [ordenTrabajo] = 2
+        [solicitud] = 1
+    End Enum
+
+    Public Enum enu_tarifaAlquiler
+        [Eventos] = 1
+        [Contrato] = 2
+        [Equipos] = 3
+    End Enum
+
+    Public Enum enu_diaHabil
+        [Anterior] = 1
+        [Siguiente] = 2
+        [SinEscogencia] = 3
+    End Enum
+
+    Public Enum enu_RSA
+        [d] = 1
+        [e] = 2
+        [m] = 3
+    End Enum
+
+    Public Enum enu_tipoPreliquidacion
+        [Cliente] = 1
+        [Distribuidor] = 2
+        [Otro] = 3
+    End Enum
+
+    Public Enum enu_doc_documento_campos_asignacion
+        [fecha_sugerida] = 1
+        [id_coordinador] = 2
+        [id_departamento_solicitud] = 3
+    End Enum
+
+    Public Enum enu_subTipoCatalogo
+        [Motor] = 1
+        [Repuesto] = 2
+        [taxonomia] = 4
+        [activoFijo] = 3
+    End Enum
+
+    Public Enum enu_vistaContrato
+        [condiciones] = 1
+        [tiempo_de_respuesta] = 2
+        [tipo_de_contrato] = 3
+    End Enum
+
+    Public Enum enu_tipodevolucion
+        [ByAlquiler] = 1
+        [ByComodatoinicial] = 2
+    End Enum
+
+    Public Enum enu_flujo
+        [act] = 1
+        [rep] = 2
+    End Enum
+
+    Public Enum enu_estadoDetalleDocumento
+        [Reservado] = 0
+        [Activo] = 3
+    End Enum
+
+    Public Enum enu_logs
+        [res_etiquetas_seg] = 1
+        [res_mensajes] = 2
+    End Enum
+
+    Public Enum enu_validacionLogica
+        [NO] = 1
+        [SI] = 2
+    End Enum
+
+    Public Enum enu_estadosDocumento
+        [CUR] = 1
+        [NUE] = 2
+    End Enum
+
+    Public Enum enu_tipoControl
+        [motivoobligatorio] = 1
+        [obsevarcionesobligatorio] = 2
+    End Enum
+
+    Public Enum enu_permisosItemDocumento
+        [editarValorUnitario] = 1
+        [Ver] = 2
+    End Enum
+
+    Public Enum enu_sesionOK
+        [sesion_ok] = 1
+        [Fallido] = 2
+    End Enum
+
+    Public Enum enu_usuario
+        [Administrador] = 1
+        [Soporte] = 2
+    End Enum
+
+    Public Enum enu_EstadoAlquiler
+        [Alquilado] = 2
+        [Alquiler] = 2
+    End Enum
+
+    Public Enum enu_estadoRegistro
+        [Inactivo] = 1
+        [Navegacion] = 2
+    End Enum
+
+    Public Enum enu_estrategias
+        [Capacidad] = 1
+        [Hora] = 2
+    End Enum
+
+    Public Enum enu_frecuenciaGeneracion
+        [Mensual] = 1
+        [Semanas] = 2
+    End Enum
+
+    Public Enum enu_funcionalidad
+        [Formulario] = 3
+        [Pestaña] = 1
+    End Enum
+
+    Public Enum enu_guiTipoFuncionalidad
+        [facaControles] = 1
+        [Forms] = 3
+    End Enum
+
+    Public Enum enu_homeCodInventario
+        [cat_catalogo_catalogo_codigo] = 1
+        [cat_catalogo_codigoinventario] = 2
+    End Enum
+
+    Public Enum enu_listaHorario
+        [cruce] = 1
+        [disponibilidad] = 2
+    End Enum
+
+    Public Enum enu_multiempresa
+        [multiempresa] = 1
+        [nombre] = 2
+    End Enum
+
+    Public Enum enu_reporteUrlRedireccion
+        [clasica] = 1
+        [nueva] = 2
+    End Enum
+
+    Public Enum enu_tipoCampoDetalleBloquehome
+        [parametrosBusqueda] = 1
+        [tabla] = 2
+    End Enum
+
+    Public Enum enu_tipoCodigoFuncionalidad
+        [FORMULARIO] = 3
+        [VIEW] = 1
+    End Enum
+
+    Public Enum enu_tipoFalla
+        [causa] = 1
+        [falla] = 2
+    End Enum
+
+    Public Enum enu_tipoTrazabilidadOT
+        [Instalacion] = 7
+        [Traslado] = 21
+    End Enum
+
+    Public Enum enu_tiposFuncionalidades
+        [Tab] = 1
+    End Enum
+
+    Public Enum enu_estadoTercero
+        [activo] = 1
+    End Enum
+
+    Public Enum enu_tipoServicio
+        [OT] = 2
+    End Enum
+
+    Public Enum enu_trazabilidadTipo
+        [cruceEventos] = 20
+    End Enum
+
+    Public Enum enu_archivosAdjuntosAPP
+        [Ninguno] = 1
+    End Enum
+
+    Public Enum enu_camposSolicitud
+        [equipo] = 1
+    End Enum
+
+    Public Enum enu_cat_tipoCatalogo
+        [TEMPARIO] = 4
+    End Enum
+
+    Public Enum enu_empresa
+        [matriz] = 1
+    End Enum
+
+    Public Enum enu_estadoEmov
+        [Cerrado] = 1
+    End Enum
+
+    Public Enum enu_etiquetas_doc
+        [crearOt] = 1
+    End Enum
+
+    Public Enum enu_mensajes
+        [gastoLegalizado] = 1
+    End Enum
+
+    Public Enum enu_tiposDocumento
+        [Informes] = 11
+    End Enum
+
+    Public Enum enu_actualizaDocumentosPadre
+        [Actualizarlos] = 1
+    End Enum
+
+    Public Enum enu_docTipo
+        [cotizacion] = 4
+    End Enum
+
+    Public Enum enu_documento_tipo
+        [ORT] = 2
+    End Enum
+
+    Public Enum enu_equ_equipo_campos
+        [Horometro] = 1
+    End Enum
+
+    Public Enum enu_estadoDetalleAlquiler
+        [activo] = 3
+    End Enum
+
+    Public Enum enu_estrategia
+        [Automatico] = 1
+    End Enum
+
+    Public Enum enu_estrategiaVisita
+        [DiaFijoMes] = 1
+    End Enum
+
+    Public Enum enu_firma
+        [firma_tecnico] = 1
+    End Enum
+
+    Public Enum enu_gui_tipoFuncionalidad
+        [campoTexto] = 7
+    End Enum
+
+    Public Enum enu_json
+        [res_metadata] = 1
+    End Enum
+
+    Public Enum enu_moneda
+        [NoPeso] = 1
+    End Enum
+
+    Public Enum enu_roles
+        [root] = 1
+    End Enum
+
+    Public Enum enu_seg_usuario
+        [usuario] = 1
+    End Enum
+
+    Public Enum enu_subTipoCatalago
+        [Equipo] = 1
+    End Enum
+
+    Public Enum enu_subtipoDocumento_rad
+        [componente] = 1
+    End Enum
+
+    Public Enum enu_tareasProgramacion
+        [programacionOT] = 1
+    End Enum
+
+    Public Enum enu_tipo_documento
+        [vlq] = 1
+    End Enum
+
+    Public Enum enu_tipoCatalogoEquipo
+        [Equipo] = 1
+    End Enum
+
+    Public Enum enu_tipoDocumento_prefijo
+        [Ordentrabajo] = 2
+    End Enum
+
+    Public Enum enu_tipoDocumentoEquipos
+        [PreFactura] = 27
+    End Enum
+
+    Public Enum enu_tipoGasto
+        [otroGasto] = 1
+    End Enum
+
+    Public Enum enu_tipoHistoria
+        [cierreOrdenTrabajo] = 1
+    End Enum
+
+    Public Enum enu_tipoMovimientoALQ
+        [Devolucion] = 1
+    End Enum
+
+    Public Enum enu_tipoServicioOrden
+        [reparacion] = 1
+    End Enum
+
+    Public Enum enu_typeReportService
+        [viewer] = 1
+    End Enum
+
+    Public Enum enu_useType
+        [Administrador] = 1
+    End Enum
+
+    Public Enum enu_usuarioLicencia
+        [activo] = 1
+    End Enum
+
+    Public Enum enu_casoEnvioCorreo
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_dia
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_eventoTipo
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_Fechames
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_frecuencia
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_recordatorio
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_seccionVariable
+        ninguno = 0
+    End Enum
+
+    Public Enum enu_tipoCobro
+        ninguno = 0
+    End Enum
+
