@@ -33,7 +33,9 @@ CREATE TABLE `alq_detalleLiquidacion` (
   `id_itemDocumento` int NULL,
   `saldo` int NULL,
   `detalleLiquidacion_codigo` varchar(255) NULL,
-  `detalleliquidacion` varchar(255) NULL
+  `detalleliquidacion` varchar(255) NULL,
+  `id_itemDocumento_origen` int NULL,
+  `id_evento_catalogo` int NULL
 );
 
 CREATE TABLE `alq_tarifa` (
@@ -1693,7 +1695,8 @@ CREATE TABLE `doc_documentoComentario` (
   `responder` varchar(255) NULL,
   `respuesta` varchar(255) NULL,
   `si` varchar(255) NULL,
-  `tema` varchar(255) NULL
+  `tema` varchar(255) NULL,
+  `id_contratoDetalleVisita` int NULL
 );
 
 CREATE TABLE `doc_estadoTipoDocumento` (
@@ -2663,7 +2666,8 @@ CREATE TABLE `equ_trazabilidad` (
   `id_alquiler` int NULL,
   `id_evento` int NULL,
   `id_prestamo` int NULL,
-  `trazabilidad_codigo` varchar(255) NULL
+  `trazabilidad_codigo` varchar(255) NULL,
+  `id_documento.alquiler` int NULL
 );
 
 CREATE TABLE `gas_detalleGasto` (
@@ -4343,7 +4347,8 @@ CREATE TABLE `_columnas` (
 
 CREATE TABLE `_idae` (
   `k` varchar(200) NOT NULL PRIMARY KEY,
-  `v` text NULL
+  `v` text NULL,
+  `fechamodificacion` datetime NULL
 );
 
 CREATE TABLE `_errores` (
@@ -4621,6 +4626,8 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('alq_detalleLiquidacion', 'saldo', 'int', 4, 0, '', 1, 14, '', 0, 0),
   ('alq_detalleLiquidacion', 'detalleLiquidacion_codigo', 'varchar', 255, 0, '', 1, 15, '', 0, 0),
   ('alq_detalleLiquidacion', 'detalleliquidacion', 'varchar', 255, 0, '', 1, 16, '', 0, 0),
+  ('alq_detalleLiquidacion', 'id_itemDocumento_origen', 'int', 4, 0, '', 1, 17, 'itemDocumento_codigo', 0, 0),
+  ('alq_detalleLiquidacion', 'id_evento_catalogo', 'int', 4, 0, '', 1, 18, 'evento_catalogo_codigo', 0, 0),
   ('alq_tarifa', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('alq_tarifa', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('alq_tarifa', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),
@@ -6014,6 +6021,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('doc_documentoComentario', 'respuesta', 'varchar', 255, 0, '', 1, 39, '', 0, 0),
   ('doc_documentoComentario', 'si', 'varchar', 255, 0, '', 1, 40, '', 0, 0),
   ('doc_documentoComentario', 'tema', 'varchar', 255, 0, '', 1, 41, '', 0, 0),
+  ('doc_documentoComentario', 'id_contratoDetalleVisita', 'int', 4, 0, '', 1, 42, 'contratoDetalleVisita_codigo', 0, 0),
   ('doc_estadoTipoDocumento', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('doc_estadoTipoDocumento', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('doc_estadoTipoDocumento', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),
@@ -6837,6 +6845,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('equ_trazabilidad', 'id_evento', 'int', 4, 0, '', 1, 22, 'evento_codigo', 0, 0),
   ('equ_trazabilidad', 'id_prestamo', 'int', 4, 0, '', 1, 23, 'prestamo_codigo', 0, 0),
   ('equ_trazabilidad', 'trazabilidad_codigo', 'varchar', 255, 0, '', 1, 24, '', 0, 0),
+  ('equ_trazabilidad', 'id_documento.alquiler', 'int', 4, 0, '', 1, 25, 'documento.alquiler_codigo', 0, 0),
   ('gas_detalleGasto', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('gas_detalleGasto', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('gas_detalleGasto', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

@@ -185,6 +185,8 @@ CREATE OR REPLACE VIEW `view_alq_detalleLiquidacion` AS SELECT
   t.`saldo` AS `saldo`,
   t.`detalleLiquidacion_codigo` AS `detalleLiquidacion_codigo`,
   t.`detalleliquidacion` AS `detalleliquidacion`,
+  t.`id_itemDocumento_origen` AS `id_itemDocumento_origen`,
+  t.`id_evento_catalogo` AS `id_evento_catalogo`,
   j1.`id` AS `equ_detalleAlquiler_id`,
   j1.`active` AS `equ_detalleAlquiler_active`,
   j1.`id_equipo` AS `equ_detalleAlquiler_id_equipo`,
@@ -263,6 +265,66 @@ CREATE OR REPLACE VIEW `view_alq_detalleLiquidacion` AS SELECT
   j2.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j2.`valorBase` AS `doc_itemDocumento_valorBase`,
   j2.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j3.`id` AS `doc_itemDocumento_origen_id`,
+  j3.`active` AS `doc_itemDocumento_origen_active`,
+  j3.`id_catalogo` AS `doc_itemDocumento_origen_id_catalogo`,
+  j3.`cantidadPlaneado` AS `doc_itemDocumento_origen_cantidadPlaneado`,
+  j3.`id_documento` AS `doc_itemDocumento_origen_id_documento`,
+  j3.`itemDocumento` AS `doc_itemDocumento_origen_itemDocumento`,
+  j3.`valorUnitarioPlaneado` AS `doc_itemDocumento_origen_valorUnitarioPlaneado`,
+  j3.`id_itemDocumento_superior` AS `doc_itemDocumento_origen_id_itemDocumento_superior`,
+  j3.`id_bodega` AS `doc_itemDocumento_origen_id_bodega`,
+  j3.`porcdto` AS `doc_itemDocumento_origen_porcdto`,
+  j3.`porcentajeFabricante` AS `doc_itemDocumento_origen_porcentajeFabricante`,
+  j3.`porciva` AS `doc_itemDocumento_origen_porciva`,
+  j3.`subtotalPlaneado` AS `doc_itemDocumento_origen_subtotalPlaneado`,
+  j3.`porcentajeCliente` AS `doc_itemDocumento_origen_porcentajeCliente`,
+  j3.`porcentajeDistribuidor` AS `doc_itemDocumento_origen_porcentajeDistribuidor`,
+  j3.`cantidadEjecutado` AS `doc_itemDocumento_origen_cantidadEjecutado`,
+  j3.`totalPlaneado` AS `doc_itemDocumento_origen_totalPlaneado`,
+  j3.`id_itemDocumento` AS `doc_itemDocumento_origen_id_itemDocumento`,
+  j3.`esUrgente` AS `doc_itemDocumento_origen_esUrgente`,
+  j3.`ivaPlaneado` AS `doc_itemDocumento_origen_ivaPlaneado`,
+  j3.`id_centroCosto` AS `doc_itemDocumento_origen_id_centroCosto`,
+  j3.`detalle` AS `doc_itemDocumento_origen_detalle`,
+  j3.`costear` AS `doc_itemDocumento_origen_costear`,
+  j3.`costoPlaneado` AS `doc_itemDocumento_origen_costoPlaneado`,
+  j3.`dtoPlaneado` AS `doc_itemDocumento_origen_dtoPlaneado`,
+  j3.`id_incoterm` AS `doc_itemDocumento_origen_id_incoterm`,
+  j3.`id_listaprecio` AS `doc_itemDocumento_origen_id_listaprecio`,
+  j3.`vencimientoGarantia_ff` AS `doc_itemDocumento_origen_vencimientoGarantia_ff`,
+  j3.`cantAuxiliar` AS `doc_itemDocumento_origen_cantAuxiliar`,
+  j3.`costoEjecutado` AS `doc_itemDocumento_origen_costoEjecutado`,
+  j3.`dtoEjecutado` AS `doc_itemDocumento_origen_dtoEjecutado`,
+  j3.`horasGarantia` AS `doc_itemDocumento_origen_horasGarantia`,
+  j3.`itemDocumento_codigo` AS `doc_itemDocumento_origen_itemDocumento_codigo`,
+  j3.`afectoInventario` AS `doc_itemDocumento_origen_afectoInventario`,
+  j3.`ivaEjecutado` AS `doc_itemDocumento_origen_ivaEjecutado`,
+  j3.`subtotalEjecutado` AS `doc_itemDocumento_origen_subtotalEjecutado`,
+  j3.`totalEjecutado` AS `doc_itemDocumento_origen_totalEjecutado`,
+  j3.`valorUnitarioEjecutado` AS `doc_itemDocumento_origen_valorUnitarioEjecutado`,
+  j3.`doc_itemdocumento_padre` AS `doc_itemDocumento_origen_doc_itemdocumento_padre`,
+  j3.`horasfestivas` AS `doc_itemDocumento_origen_horasfestivas`,
+  j3.`horasnocturnas` AS `doc_itemDocumento_origen_horasnocturnas`,
+  j3.`horasordinales` AS `doc_itemDocumento_origen_horasordinales`,
+  j3.`itemDocumento_superior` AS `doc_itemDocumento_origen_itemDocumento_superior`,
+  j3.`margenPlaneado` AS `doc_itemDocumento_origen_margenPlaneado`,
+  j3.`orden` AS `doc_itemDocumento_origen_orden`,
+  j3.`porcMargen` AS `doc_itemDocumento_origen_porcMargen`,
+  j3.`valorBase` AS `doc_itemDocumento_origen_valorBase`,
+  j3.`id_opcion` AS `doc_itemDocumento_origen_id_opcion`,
+  j4.`id` AS `dis_evento_catalogo_id`,
+  j4.`active` AS `dis_evento_catalogo_active`,
+  j4.`equipoAuxiliar` AS `dis_evento_catalogo_equipoAuxiliar`,
+  j4.`cantidad` AS `dis_evento_catalogo_cantidad`,
+  j4.`valorUnitario` AS `dis_evento_catalogo_valorUnitario`,
+  j4.`observaciones` AS `dis_evento_catalogo_observaciones`,
+  j4.`id_catalogo` AS `dis_evento_catalogo_id_catalogo`,
+  j4.`id_evento` AS `dis_evento_catalogo_id_evento`,
+  j4.`evento_catalogo` AS `dis_evento_catalogo_evento_catalogo`,
+  j4.`id_unidad` AS `dis_evento_catalogo_id_unidad`,
+  j4.`total` AS `dis_evento_catalogo_total`,
+  j4.`evento_catalogo_codigo` AS `dis_evento_catalogo_evento_catalogo_codigo`,
   j1.`id_equipo` AS `id_equipo`,
   j1.`id_documento.alquiler` AS `id_documento.alquiler`,
   j1.`valorMulta` AS `valorMulta`,
@@ -334,10 +396,20 @@ CREATE OR REPLACE VIEW `view_alq_detalleLiquidacion` AS SELECT
   j2.`orden` AS `orden`,
   j2.`porcMargen` AS `porcMargen`,
   j2.`valorBase` AS `valorBase`,
-  j2.`id_opcion` AS `id_opcion`
+  j2.`id_opcion` AS `id_opcion`,
+  j4.`equipoAuxiliar` AS `equipoAuxiliar`,
+  j4.`valorUnitario` AS `valorUnitario`,
+  j4.`observaciones` AS `observaciones`,
+  j4.`id_evento` AS `id_evento`,
+  j4.`evento_catalogo` AS `evento_catalogo`,
+  j4.`id_unidad` AS `id_unidad`,
+  j4.`total` AS `total`,
+  j4.`evento_catalogo_codigo` AS `evento_catalogo_codigo`
 FROM `alq_detalleLiquidacion` t
 LEFT JOIN `equ_detalleAlquiler` j1 ON j1.`id` = t.`id_detalleAlquiler`
-LEFT JOIN `doc_itemDocumento` j2 ON j2.`id` = t.`id_itemDocumento`;
+LEFT JOIN `doc_itemDocumento` j2 ON j2.`id` = t.`id_itemDocumento`
+LEFT JOIN `doc_itemDocumento` j3 ON j3.`id` = t.`id_itemDocumento_origen`
+LEFT JOIN `dis_evento_catalogo` j4 ON j4.`id` = t.`id_evento_catalogo`;
 
 CREATE OR REPLACE VIEW `view_alq_tarifa` AS SELECT
   t.`id` AS `id`,
@@ -17523,6 +17595,7 @@ CREATE OR REPLACE VIEW `view_doc_documentoComentario` AS SELECT
   t.`respuesta` AS `respuesta`,
   t.`si` AS `si`,
   t.`tema` AS `tema`,
+  t.`id_contratoDetalleVisita` AS `id_contratoDetalleVisita`,
   j1.`id` AS `doc_documentoComentario_id`,
   j1.`active` AS `doc_documentoComentario_active`,
   j1.`id_documentoComentario` AS `doc_documentoComentario_id_documentoComentario`,
@@ -17559,6 +17632,7 @@ CREATE OR REPLACE VIEW `view_doc_documentoComentario` AS SELECT
   j1.`respuesta` AS `doc_documentoComentario_respuesta`,
   j1.`si` AS `doc_documentoComentario_si`,
   j1.`tema` AS `doc_documentoComentario_tema`,
+  j1.`id_contratoDetalleVisita` AS `doc_documentoComentario_id_contratoDetalleVisita`,
   j2.`id` AS `seg_usuario_id`,
   j2.`active` AS `seg_usuario_active`,
   j2.`nombre` AS `seg_usuario_nombre`,
@@ -17659,6 +17733,20 @@ CREATE OR REPLACE VIEW `view_doc_documentoComentario` AS SELECT
   j5.`fechaPlaneada_fh` AS `doc_tarea_fechaPlaneada_fh`,
   j5.`id_cargo` AS `doc_tarea_id_cargo`,
   j5.`tarea_codigo` AS `doc_tarea_tarea_codigo`,
+  j6.`id` AS `cnt_contratoDetalleVisita_id`,
+  j6.`active` AS `cnt_contratoDetalleVisita_active`,
+  j6.`dia` AS `cnt_contratoDetalleVisita_dia`,
+  j6.`fecha_ff` AS `cnt_contratoDetalleVisita_fecha_ff`,
+  j6.`estrategia` AS `cnt_contratoDetalleVisita_estrategia`,
+  j6.`frecuencia` AS `cnt_contratoDetalleVisita_frecuencia`,
+  j6.`porTrabajo` AS `cnt_contratoDetalleVisita_porTrabajo`,
+  j6.`cadaN` AS `cnt_contratoDetalleVisita_cadaN`,
+  j6.`aproximarA` AS `cnt_contratoDetalleVisita_aproximarA`,
+  j6.`id_contrato` AS `cnt_contratoDetalleVisita_id_contrato`,
+  j6.`diaHabil` AS `cnt_contratoDetalleVisita_diaHabil`,
+  j6.`incluirMenores` AS `cnt_contratoDetalleVisita_incluirMenores`,
+  j6.`contratodetallevisita` AS `cnt_contratoDetalleVisita_contratodetallevisita`,
+  j6.`contratodetallevisita_codigo` AS `cnt_contratoDetalleVisita_contratodetallevisita_codigo`,
   j2.`nombre` AS `nombre`,
   j2.`id_perfil` AS `id_perfil`,
   j2.`usuario` AS `usuario`,
@@ -17741,13 +17829,26 @@ CREATE OR REPLACE VIEW `view_doc_documentoComentario` AS SELECT
   j5.`porcentajeAvance` AS `porcentajeAvance`,
   j5.`tarea` AS `tarea`,
   j5.`fechaPlaneada_fh` AS `fechaPlaneada_fh`,
-  j5.`tarea_codigo` AS `tarea_codigo`
+  j5.`tarea_codigo` AS `tarea_codigo`,
+  j6.`dia` AS `dia`,
+  j6.`fecha_ff` AS `fecha_ff`,
+  j6.`estrategia` AS `estrategia`,
+  j6.`frecuencia` AS `frecuencia`,
+  j6.`porTrabajo` AS `porTrabajo`,
+  j6.`cadaN` AS `cadaN`,
+  j6.`aproximarA` AS `aproximarA`,
+  j6.`id_contrato` AS `id_contrato`,
+  j6.`diaHabil` AS `diaHabil`,
+  j6.`incluirMenores` AS `incluirMenores`,
+  j6.`contratodetallevisita` AS `contratodetallevisita`,
+  j6.`contratodetallevisita_codigo` AS `contratodetallevisita_codigo`
 FROM `doc_documentoComentario` t
 LEFT JOIN `doc_documentoComentario` j1 ON j1.`id` = t.`id_documentoComentario`
 LEFT JOIN `seg_usuario` j2 ON j2.`id` = t.`id_usuario`
 LEFT JOIN `doc_documento` j3 ON j3.`id` = t.`id_documento`
 LEFT JOIN `ter_contacto` j4 ON j4.`id` = t.`id_contacto`
-LEFT JOIN `doc_tarea` j5 ON j5.`id` = t.`id_tarea`;
+LEFT JOIN `doc_tarea` j5 ON j5.`id` = t.`id_tarea`
+LEFT JOIN `cnt_contratoDetalleVisita` j6 ON j6.`id` = t.`id_contratoDetalleVisita`;
 
 CREATE OR REPLACE VIEW `view_doc_estadoTipoDocumento` AS SELECT
   t.`id` AS `id`,
@@ -23286,6 +23387,7 @@ CREATE OR REPLACE VIEW `view_equ_trazabilidad` AS SELECT
   t.`id_evento` AS `id_evento`,
   t.`id_prestamo` AS `id_prestamo`,
   t.`trazabilidad_codigo` AS `trazabilidad_codigo`,
+  t.`id_documento.alquiler` AS `id_documento.alquiler`,
   j1.`id` AS `equ_equipo_id`,
   j1.`active` AS `equ_equipo_active`,
   j1.`id_catalogo.equipo` AS `equ_equipo_id_catalogo.equipo`,
@@ -23539,6 +23641,94 @@ CREATE OR REPLACE VIEW `view_equ_trazabilidad` AS SELECT
   j12.`id_usuario_entrego` AS `equ_prestamo_id_usuario_entrego`,
   j12.`notas` AS `equ_prestamo_notas`,
   j12.`fechadevolucion_ff` AS `equ_prestamo_fechadevolucion_ff`,
+  j13.`id` AS `doc_documento.alquiler_id`,
+  j13.`active` AS `doc_documento.alquiler_active`,
+  j13.`mesVencido` AS `doc_documento.alquiler_mesVencido`,
+  j13.`fechaFin_ff` AS `doc_documento.alquiler_fechaFin_ff`,
+  j13.`documento.alquiler` AS `doc_documento.alquiler_documento.alquiler`,
+  j13.`observaciones` AS `doc_documento.alquiler_observaciones`,
+  j13.`ejecutaDevolucion` AS `doc_documento.alquiler_ejecutaDevolucion`,
+  j13.`alquiler` AS `doc_documento.alquiler_alquiler`,
+  j13.`codigo` AS `doc_documento.alquiler_codigo`,
+  j13.`fechacompromiso_ff` AS `doc_documento.alquiler_fechacompromiso_ff`,
+  j13.`id_cliente` AS `doc_documento.alquiler_id_cliente`,
+  j13.`prioridad` AS `doc_documento.alquiler_prioridad`,
+  j13.`tipofacturacion` AS `doc_documento.alquiler_tipofacturacion`,
+  j14.`id` AS `doc_documento_alquiler_id`,
+  j14.`active` AS `doc_documento_alquiler_active`,
+  j14.`id_tipoDocumento` AS `doc_documento_alquiler_id_tipoDocumento`,
+  j14.`id_tipoDocumento` AS `doc_documento.alquiler_id_tipoDocumento`,
+  j14.`id_subtipoDocumento` AS `doc_documento_alquiler_id_subtipoDocumento`,
+  j14.`id_subtipoDocumento` AS `doc_documento.alquiler_id_subtipoDocumento`,
+  j14.`id_estadoTipoDocumento` AS `doc_documento_alquiler_id_estadoTipoDocumento`,
+  j14.`id_estadoTipoDocumento` AS `doc_documento.alquiler_id_estadoTipoDocumento`,
+  j14.`id_tercero_cliente` AS `doc_documento_alquiler_id_tercero_cliente`,
+  j14.`id_tercero_cliente` AS `doc_documento.alquiler_id_tercero_cliente`,
+  j14.`id_documento` AS `doc_documento_alquiler_id_documento`,
+  j14.`id_documento` AS `doc_documento.alquiler_id_documento`,
+  j14.`documento_numero` AS `doc_documento_alquiler_documento_numero`,
+  j14.`documento_numero` AS `doc_documento.alquiler_documento_numero`,
+  j14.`prefijo` AS `doc_documento_alquiler_prefijo`,
+  j14.`prefijo` AS `doc_documento.alquiler_prefijo`,
+  j14.`trm` AS `doc_documento_alquiler_trm`,
+  j14.`trm` AS `doc_documento.alquiler_trm`,
+  j14.`id_usuario_enUso` AS `doc_documento_alquiler_id_usuario_enUso`,
+  j14.`id_usuario_enUso` AS `doc_documento.alquiler_id_usuario_enUso`,
+  j14.`id_moneda` AS `doc_documento_alquiler_id_moneda`,
+  j14.`id_moneda` AS `doc_documento.alquiler_id_moneda`,
+  j14.`documento` AS `doc_documento_alquiler_documento`,
+  j14.`documento` AS `doc_documento.alquiler_documento`,
+  j14.`rentabilidad` AS `doc_documento_alquiler_rentabilidad`,
+  j14.`rentabilidad` AS `doc_documento.alquiler_rentabilidad`,
+  j14.`id_tercero_proveedor` AS `doc_documento_alquiler_id_tercero_proveedor`,
+  j14.`id_tercero_proveedor` AS `doc_documento.alquiler_id_tercero_proveedor`,
+  j14.`fechaSugerida_fh` AS `doc_documento_alquiler_fechaSugerida_fh`,
+  j14.`fechaSugerida_fh` AS `doc_documento.alquiler_fechaSugerida_fh`,
+  j14.`costo` AS `doc_documento_alquiler_costo`,
+  j14.`costo` AS `doc_documento.alquiler_costo`,
+  j14.`total` AS `doc_documento_alquiler_total`,
+  j14.`total` AS `doc_documento.alquiler_total`,
+  j14.`subtotal` AS `doc_documento_alquiler_subtotal`,
+  j14.`subtotal` AS `doc_documento.alquiler_subtotal`,
+  j14.`descuento` AS `doc_documento_alquiler_descuento`,
+  j14.`descuento` AS `doc_documento.alquiler_descuento`,
+  j14.`iva` AS `doc_documento_alquiler_iva`,
+  j14.`iva` AS `doc_documento.alquiler_iva`,
+  j14.`totalPlaneado` AS `doc_documento_alquiler_totalPlaneado`,
+  j14.`totalPlaneado` AS `doc_documento.alquiler_totalPlaneado`,
+  j14.`id_prioridadDocumento` AS `doc_documento_alquiler_id_prioridadDocumento`,
+  j14.`id_prioridadDocumento` AS `doc_documento.alquiler_id_prioridadDocumento`,
+  j14.`fecha_fh` AS `doc_documento_alquiler_fecha_fh`,
+  j14.`fecha_fh` AS `doc_documento.alquiler_fecha_fh`,
+  j14.`id_motivoestado` AS `doc_documento_alquiler_id_motivoestado`,
+  j14.`id_motivoestado` AS `doc_documento.alquiler_id_motivoestado`,
+  j14.`documento_codigo` AS `doc_documento_alquiler_documento_codigo`,
+  j14.`documento_codigo` AS `doc_documento.alquiler_documento_codigo`,
+  j14.`ivaPlaneado` AS `doc_documento_alquiler_ivaPlaneado`,
+  j14.`ivaPlaneado` AS `doc_documento.alquiler_ivaPlaneado`,
+  j14.`descuentoPlaneado` AS `doc_documento_alquiler_descuentoPlaneado`,
+  j14.`descuentoPlaneado` AS `doc_documento.alquiler_descuentoPlaneado`,
+  j14.`subtotalPlaneado` AS `doc_documento_alquiler_subtotalPlaneado`,
+  j14.`subtotalPlaneado` AS `doc_documento.alquiler_subtotalPlaneado`,
+  j14.`costoPlaneado` AS `doc_documento_alquiler_costoPlaneado`,
+  j14.`costoPlaneado` AS `doc_documento.alquiler_costoPlaneado`,
+  j14.`id_usuario_asignado` AS `doc_documento_alquiler_id_usuario_asignado`,
+  j14.`id_usuario_asignado` AS `doc_documento.alquiler_id_usuario_asignado`,
+  j14.`fechaCierre_ff` AS `doc_documento_alquiler_fechaCierre_ff`,
+  j14.`fechaCierre_ff` AS `doc_documento.alquiler_fechaCierre_ff`,
+  j14.`fechaLimite_fh` AS `doc_documento_alquiler_fechaLimite_fh`,
+  j14.`fechaLimite_fh` AS `doc_documento.alquiler_fechaLimite_fh`,
+  j14.`alquiler` AS `doc_documento_alquiler_alquiler`,
+  j14.`descuentoejecutado` AS `doc_documento_alquiler_descuentoejecutado`,
+  j14.`descuentoejecutado` AS `doc_documento.alquiler_descuentoejecutado`,
+  j14.`doc_documento_padre` AS `doc_documento_alquiler_doc_documento_padre`,
+  j14.`doc_documento_padre` AS `doc_documento.alquiler_doc_documento_padre`,
+  j14.`generados` AS `doc_documento_alquiler_generados`,
+  j14.`generados` AS `doc_documento.alquiler_generados`,
+  j14.`horometro` AS `doc_documento_alquiler_horometro`,
+  j14.`horometro` AS `doc_documento.alquiler_horometro`,
+  j14.`usuarioAsignado` AS `doc_documento_alquiler_usuarioAsignado`,
+  j14.`usuarioAsignado` AS `doc_documento.alquiler_usuarioAsignado`,
   j1.`id_catalogo.equipo` AS `id_catalogo.equipo`,
   j1.`horometroActual` AS `horometroActual`,
   j1.`equipo` AS `equipo`,
@@ -23698,7 +23888,12 @@ CREATE OR REPLACE VIEW `view_equ_trazabilidad` AS SELECT
   j12.`prestamo` AS `prestamo`,
   j12.`prestamo_codigo` AS `prestamo_codigo`,
   j12.`id_usuario_entrego` AS `id_usuario_entrego`,
-  j12.`fechadevolucion_ff` AS `fechadevolucion_ff`
+  j12.`fechadevolucion_ff` AS `fechadevolucion_ff`,
+  j13.`documento.alquiler` AS `documento.alquiler`,
+  j13.`ejecutaDevolucion` AS `ejecutaDevolucion`,
+  j13.`id_cliente` AS `id_cliente`,
+  j13.`prioridad` AS `prioridad`,
+  j13.`tipofacturacion` AS `tipofacturacion`
 FROM `equ_trazabilidad` t
 LEFT JOIN `equ_equipo` j1 ON j1.`id` = t.`id_equipo`
 LEFT JOIN `ter_sucursal` j2 ON j2.`id` = t.`id_sucursal`
@@ -23711,7 +23906,9 @@ LEFT JOIN `equ_equipo` j8 ON j8.`id` = t.`id_equipo_padre`
 LEFT JOIN `equ_cicloHorometro` j9 ON j9.`id` = t.`id_cicloHorometro`
 LEFT JOIN `equ_alquiler` j10 ON j10.`id` = t.`id_alquiler`
 LEFT JOIN `dis_evento` j11 ON j11.`id` = t.`id_evento`
-LEFT JOIN `equ_prestamo` j12 ON j12.`id` = t.`id_prestamo`;
+LEFT JOIN `equ_prestamo` j12 ON j12.`id` = t.`id_prestamo`
+LEFT JOIN `doc_documento.alquiler` j13 ON j13.`id` = t.`id_documento.alquiler`
+LEFT JOIN `doc_documento` j14 ON j14.`id` = t.`id_documento.alquiler`;
 
 CREATE OR REPLACE VIEW `view_gas_detalleGasto` AS SELECT
   t.`id` AS `id`,
@@ -30330,3 +30527,15 @@ CREATE OR REPLACE VIEW `view_zzu_itemRentaSap` AS SELECT
 FROM `zzu_itemRentaSap` t
 LEFT JOIN `equ_alquiler` j1 ON j1.`id` = t.`id_alquiler`;
 
+-- Alquileres por preliquidar: por alquiler, la fecha más antigua hasta la que están liquidadas sus líneas pendientes
+-- (despachadas o alquiladas, o devueltas después de su última liquidación). Sin liquidación cuenta el inicio de la
+-- facturación o el despacho. La usa el filtro de la liquidación masiva (UltimaFactura < corte).
+CREATE OR REPLACE VIEW `v_alquileresPreliquidar` AS SELECT
+  d.`id_documento.alquiler` AS `idAlquiler`,
+  MIN(COALESCE(d.`fechaUltimaFactura_fh`, d.`fechaInicioFactura_fh`, d.`fechaDespacho_ff`)) AS `UltimaFactura`
+FROM `equ_detalleAlquiler` d
+INNER JOIN `doc_documento` a ON a.`id` = d.`id_documento.alquiler` AND a.`active` = 1
+WHERE d.`active` = 1
+  AND (d.`estadoalquiler` IN (1, 2)
+       OR (d.`estadoalquiler` = 4 AND d.`fechaDevolucion_ff` > COALESCE(d.`fechaUltimaFactura_fh`, d.`fechaInicioFactura_fh`, d.`fechaDespacho_ff`)))
+GROUP BY d.`id_documento.alquiler`;

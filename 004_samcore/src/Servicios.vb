@@ -38,7 +38,7 @@ Public Interface IDiarioTecnico
                                            ByVal p_bol_recordarRecomendaciones As Boolean, ByVal p_bol_recordarCompromisos As Boolean, ByVal p_str_codigo As String, ByVal p_str_numero As String, ByVal p_str_comentario As String,
                                            ByVal p_str_latitud As String, ByVal p_str_longitud As String, ByVal p_str_canal As String, ByVal p_bol_notificar As Boolean) As String
     Function f_cambiarEstado(ByVal p_int_idOt As Integer) As String
-    Function f_str_moverArchivosTextoEnriquecido(ByVal p_obj_reporte As Object) As String
+    Function f_str_moverArchivosTextoEnriquecido(ByVal p_obj_reporte As capadatos.samm_datos.ort_reporteTecnico) As String
 End Interface
 
 Public Interface IFirmas
@@ -50,9 +50,13 @@ Public Interface IFirmas
 End Interface
 
 Public Interface IComentario
-    Function f_str_crearComentario(ByVal p_int_1 As Integer, ByVal p_obj_2 As Object, ByVal p_str_3 As String, ByVal p_str_4 As String, ByVal p_obj_5 As Object, ByVal p_bol_6 As Boolean,
-                                   ByVal p_obj_7 As Object, ByVal p_obj_8 As Object, ByVal p_int_9 As Integer, ByVal p_dat_10 As Date, ByVal p_obj_11 As Object, ByVal p_obj_12 As Object,
-                                   ByVal p_int_13 As Integer, ByVal p_obj_14 As Object, Optional ByVal p_int_15 As Integer = 0, Optional ByVal p_int_16 As Integer = 0) As String
+    Function f_str_crearComentario(ByVal p_int_id As Integer, ByVal p_str_codigo As String, ByVal p_str_comentario As String, ByVal p_str_titulo As String, ByVal p_bol_finalizado As Boolean,
+                                   ByVal p_bol_sinRecordatorio As Boolean, ByVal p_int_idDocumento As Integer, ByVal p_lst_usuarios As List(Of Integer), ByVal p_int_idTarea As Integer,
+                                   ByVal p_dat_fechaRecordar As Date, ByVal p_dat_fecha As Date, ByVal p_dat_fechaOrden As Date, ByVal p_int_idPadre As Integer, ByVal p_int_idContacto As Integer,
+                                   ByVal p_int_relevante As Integer, Optional ByVal p_int_idContratoDetalleVisita As Integer = 0) As String
+    Function f_str_crearComentario(ByVal p_int_id As Integer, ByVal p_bol_activo As Boolean, ByVal p_str_titulo As String, ByVal p_str_codigo As String, ByVal p_str_comentario As String,
+                                   ByVal p_bol_recordar As Boolean, ByVal p_str_documento As String, ByVal p_str_usuario As String, ByVal p_int_idTarea As Integer, ByVal p_dat_fechaRecordar As Date,
+                                   ByVal p_bol_cerrada As Boolean, ByVal p_int_idPadre As Integer, ByVal p_int_idContacto As Integer, ByVal p_str_documentoOrigen As String) As String
 End Interface
 
 Public Interface Isucursal
@@ -170,11 +174,54 @@ Public Class ServiciosPlantillas
         l_dtt.Columns.Remove("valorDefecto")
         Return l_dtt
     End Function
+    ''' <summary>
+    ''' Equipos de la sucursal a los que se puede replicar el valor de un atributo de la lista de chequeo: los de la
+    ''' sucursal cuyo modelo tiene la lista, con el último valor registrado del atributo en esa lista (valor, id de la
+    ''' opción y fecha; vacíos si no tiene).
+    ''' </summary>
     Public Function obtenerAtributosAReplicar(ByVal p_str_idPlantilla As String, ByVal p_str_idAtributo As String, ByVal p_str_idSucursal As String) As DataTable Implements IServiciosPlantillas.obtenerAtributosAReplicar
-        Throw f_exc_noDisponible("obtenerAtributosAReplicar")
+        Return f_dtt_consultar("select e.id id_equipo, e.equipo, e.equipo_serial serial, @atributo id_atributo, " &
+                               "(select ea.equipoAtributo from equ_equipoAtributo ea where ea.active = 1 and ea.id_equipo = e.id and ea.id_atributo = @atributo and ea.id_pruebaCheckList = @plantilla order by ea.fecha_ff desc, ea.id desc limit 1) valor, " &
+                               "(select ea.id_opcionAtributo from equ_equipoAtributo ea where ea.active = 1 and ea.id_equipo = e.id and ea.id_atributo = @atributo and ea.id_pruebaCheckList = @plantilla order by ea.fecha_ff desc, ea.id desc limit 1) id_opcionAtributo, " &
+                               "(select ea.fecha_ff from equ_equipoAtributo ea where ea.active = 1 and ea.id_equipo = e.id and ea.id_atributo = @atributo and ea.id_pruebaCheckList = @plantilla order by ea.fecha_ff desc, ea.id desc limit 1) fecha " &
+                               "from equ_equipo e where e.active = 1 and e.id_sucursal = @sucursal " &
+                               "and exists (select 1 from `cat_catalogo.equipo_pruebaCheckList` m where m.active = 1 and m.`id_catalogo.equipo` = e.`id_catalogo.equipo` and m.id_pruebachecklist = @plantilla) " &
+                               "and exists (select 1 from cat_pruebaCheckList_atributo pa where pa.active = 1 and pa.id_pruebaCheckList = @plantilla and pa.id_atributo = @atributo) order by e.equipo, e.id",
+                               "@plantilla", f_int_valor(p_str_idPlantilla), "@atributo", f_int_valor(p_str_idAtributo), "@sucursal", f_int_valor(p_str_idSucursal))
     End Function
+
+    ''' <summary>
+    ''' Listas de chequeo de los modelos de los equipos de la sucursal, en JSON: arreglo de {id, plantilla, codigo,
+    ''' equipos: [id], atributos: [{id, atributo, tipo, obligatorio, orden, valorDefecto, opciones: [{id, opcion}]}]}.
+    ''' </summary>
     Public Function plantillaLtc(ByVal p_str_idSucursal As String) As String Implements IServiciosPlantillas.plantillaLtc
-        Throw f_exc_noDisponible("plantillaLtc")
+        Dim l_int_sucursal As Integer = f_int_valor(p_str_idSucursal)
+        Dim l_lst_plantillas As New List(Of Dictionary(Of String, Object))
+        For Each l_drw As DataRow In f_dtt_consultar("select distinct p.id, p.pruebaCheckList, p.pruebaCheckList_codigo from cat_pruebaCheckList p " &
+                                                     "inner join `cat_catalogo.equipo_pruebaCheckList` m on m.id_pruebachecklist = p.id and m.active = 1 " &
+                                                     "inner join equ_equipo e on e.`id_catalogo.equipo` = m.`id_catalogo.equipo` and e.active = 1 and e.id_sucursal = @sucursal " &
+                                                     "where p.active = 1 order by p.pruebaCheckList, p.id", "@sucursal", l_int_sucursal).Rows
+            Dim l_int_plantilla As Integer = f_int_valor(l_drw("id"))
+            Dim l_lst_equipos As New List(Of Integer)
+            For Each l_drw_equipo As DataRow In f_dtt_consultar("select e.id from equ_equipo e inner join `cat_catalogo.equipo_pruebaCheckList` m on m.`id_catalogo.equipo` = e.`id_catalogo.equipo` and m.active = 1 " &
+                                                                "where e.active = 1 and e.id_sucursal = @sucursal and m.id_pruebachecklist = @plantilla order by e.id", "@sucursal", l_int_sucursal, "@plantilla", l_int_plantilla).Rows
+                If Not l_lst_equipos.Contains(f_int_valor(l_drw_equipo("id"))) Then l_lst_equipos.Add(f_int_valor(l_drw_equipo("id")))
+            Next
+            Dim l_lst_atributos As New List(Of Dictionary(Of String, Object))
+            For Each l_drw_atributo As DataRow In obtenerPlantilla(l_int_plantilla).Rows
+                Dim l_lst_opciones As New List(Of Dictionary(Of String, Object))
+                For Each l_drw_opcion As DataRow In f_dtt_consultar("select id, opcionAtributo from equ_opcionAtributo where active = 1 and id_atributo = @atributo order by orden, id", "@atributo", f_int_valor(l_drw_atributo("id"))).Rows
+                    l_lst_opciones.Add(New Dictionary(Of String, Object) From {{"id", f_int_valor(l_drw_opcion("id"))}, {"opcion", f_str_valor(l_drw_opcion("opcionAtributo"))}})
+                Next
+                l_lst_atributos.Add(New Dictionary(Of String, Object) From {{"id", f_int_valor(l_drw_atributo("id"))}, {"atributo", f_str_valor(l_drw_atributo("atributo"))},
+                                                                            {"tipo", f_int_valor(l_drw_atributo("tipo"))}, {"obligatorio", f_bol_valor(l_drw_atributo("esObligatorio"))},
+                                                                            {"orden", f_int_valor(l_drw_atributo("orden"))}, {"valorDefecto", f_str_valor(l_drw_atributo("valorDefecto"))},
+                                                                            {"opciones", l_lst_opciones}})
+            Next
+            l_lst_plantillas.Add(New Dictionary(Of String, Object) From {{"id", l_int_plantilla}, {"plantilla", f_str_valor(l_drw("pruebaCheckList"))},
+                                                                         {"codigo", f_str_valor(l_drw("pruebaCheckList_codigo"))}, {"equipos", l_lst_equipos}, {"atributos", l_lst_atributos}})
+        Next
+        Return Newtonsoft.Json.JsonConvert.SerializeObject(l_lst_plantillas)
     End Function
     ''' <summary>Sucursales activas.</summary>
     Public ReadOnly Property sucursales As DataTable Implements IServiciosPlantillas.sucursales
@@ -221,8 +268,18 @@ Public Class Servicios
                                "where p.active = 1 and p.id_usuario = @tecnico and coalesce(p.id_reporteTecnico, 0) = 0 and (@programacion = 0 or p.id = @programacion) " &
                                "order by p.desde_fh", "@tecnico", m_int_tecnico, "@programacion", p_int_idProgramacion)
     End Function
+    ''' <summary>
+    ''' Lista de chequeo de la orden de trabajo: los atributos de las listas ligadas a la orden
+    ''' (doc_documento.ot_pruebaCheckList), en orden, con el valor ya registrado para la orden y su equipo (si hay).
+    ''' </summary>
     Public Function listaChequeo(ByVal p_int_idOt As Integer) As DataTable Implements IServicios.listaChequeo
-        Throw f_exc_noDisponible("listaChequeo")
+        Return f_dtt_consultar("select p.id id_pruebaCheckList, p.pruebaCheckList plantilla, a.id id_atributo, a.atributo, a.id_tipoAtributo tipo, a.esObligatorio, a.id_seccionAtributo idSeccion, pa.orden, pa.valorDefecto, " &
+                               "(select ea.equipoAtributo from equ_equipoAtributo ea where ea.active = 1 and ea.`id_documento.ot` = ol.`id_documento.ot` and ea.id_atributo = a.id and ea.id_pruebaCheckList = p.id order by ea.id desc limit 1) valor, " &
+                               "(select ea.id_opcionAtributo from equ_equipoAtributo ea where ea.active = 1 and ea.`id_documento.ot` = ol.`id_documento.ot` and ea.id_atributo = a.id and ea.id_pruebaCheckList = p.id order by ea.id desc limit 1) id_opcionAtributo, " &
+                               "o.id_equipo from `doc_documento.ot_pruebaCheckList` ol inner join cat_pruebaCheckList p on p.id = ol.id_pruebaCheckList and p.active = 1 " &
+                               "inner join cat_pruebaCheckList_atributo pa on pa.id_pruebaCheckList = p.id and pa.active = 1 inner join cat_atributo a on a.id = pa.id_atributo and a.active = 1 " &
+                               "left join `doc_documento.ot` o on o.id = ol.`id_documento.ot` " &
+                               "where ol.active = 1 and ol.`id_documento.ot` = @ot order by p.id, pa.orden, a.id", "@ot", p_int_idOt)
     End Function
     ''' <summary>Repuestos planeados en la orden de trabajo.</summary>
     Public Function repuestosSugeridos(ByVal p_int_idOt As Integer) As DataTable Implements IServicios.repuestosSugeridos
@@ -424,12 +481,84 @@ Public Class DiarioTecnico
         End Try
     End Function
 
+    ''' <summary>
+    ''' Tras reportar, la orden de trabajo avanza de estado: al estado destino que su subtipo permite desde el estado
+    ''' actual (doc_estadoTipoDocumento_subtipoDocumento), o si el subtipo no define pasos, al siguiente estado de su tipo
+    ''' por orden. Nunca pasa sola a cerrada (CER) ni cancelada (CAN), ni sale de ellas. Queda en el histórico
+    ''' (doc_documento_estadoTipoDocumento). Devuelve el código del estado nuevo, o "" si no cambió.
+    ''' </summary>
     Public Function f_cambiarEstado(ByVal p_int_idOt As Integer) As String Implements IDiarioTecnico.f_cambiarEstado
-        Throw f_exc_noDisponible("f_cambiarEstado")
+        Dim l_dtt_ot As DataTable = f_dtt_consultar("select d.id_subtipoDocumento, d.id_tipoDocumento, d.id_estadoTipoDocumento, e.estadoTipoDocumento_codigo, coalesce(e.orden, 0) orden " &
+                                                    "from doc_documento d left join doc_estadoTipoDocumento e on e.id = d.id_estadoTipoDocumento where d.id = @id and d.active = 1", "@id", p_int_idOt)
+        If l_dtt_ot.Rows.Count = 0 Then Return ""
+        Dim l_drw As DataRow = l_dtt_ot.Rows(0)
+        Dim l_str_actual As String = f_str_valor(l_drw("estadoTipoDocumento_codigo")).ToUpperInvariant()
+        If l_str_actual = "CER" OrElse l_str_actual = "CAN" Then Return ""
+        Dim l_dtt_destino As DataTable = f_dtt_consultar("select e.id, e.estadoTipoDocumento_codigo from doc_estadoTipoDocumento_subtipoDocumento x " &
+                                                         "inner join doc_estadoTipoDocumento e on e.id = x.id_estadotipodocumento and e.active = 1 " &
+                                                         "where x.active = 1 and x.id_subtipodocumento = @subtipo and x.id_estadoTipoDocumento_origen = @actual " &
+                                                         "and upper(coalesce(e.estadoTipoDocumento_codigo, '')) not in ('CER', 'CAN') and e.id <> @actual order by e.orden, e.id",
+                                                         "@subtipo", f_int_valor(l_drw("id_subtipoDocumento")), "@actual", f_int_valor(l_drw("id_estadoTipoDocumento")))
+        If l_dtt_destino.Rows.Count = 0 AndAlso f_int_valor(f_obj_escalar("select count(*) from doc_estadoTipoDocumento_subtipoDocumento where active = 1 and id_subtipodocumento = @subtipo",
+                                                                          "@subtipo", f_int_valor(l_drw("id_subtipoDocumento")))) = 0 Then
+            l_dtt_destino = f_dtt_consultar("select id, estadoTipoDocumento_codigo from doc_estadoTipoDocumento where active = 1 and id_tipoDocumento = @tipo and coalesce(orden, 0) > @orden " &
+                                            "and upper(coalesce(estadoTipoDocumento_codigo, '')) not in ('CER', 'CAN') order by orden, id",
+                                            "@tipo", f_int_valor(l_drw("id_tipoDocumento")), "@orden", f_int_valor(l_drw("orden")))
+        End If
+        If l_dtt_destino.Rows.Count = 0 Then Return ""
+        Dim l_int_estado As Integer = f_int_valor(l_dtt_destino.Rows(0)("id"))
+        f_int_ejecutar("update doc_documento set id_estadoTipoDocumento = @estado, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id",
+                       "@estado", l_int_estado, "@fecha", Now, "@usuario", m_int_usuario, "@id", p_int_idOt)
+        f_int_ejecutar("insert into doc_documento_estadoTipoDocumento (id_documento, id_estadoTipoDocumento, notas, eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                       "values (@id, @estado, @notas, @eid, @uid, 1, @fecha, @fecha, @usuario, @usuario)",
+                       "@id", p_int_idOt, "@estado", l_int_estado, "@notas", "", "@eid", m_str_eid, "@uid", m_str_uid, "@fecha", Now, "@usuario", m_int_usuario)
+        Return f_str_valor(l_dtt_destino.Rows(0)("estadoTipoDocumento_codigo"))
     End Function
 
-    Public Function f_str_moverArchivosTextoEnriquecido(ByVal p_obj_reporte As Object) As String Implements IDiarioTecnico.f_str_moverArchivosTextoEnriquecido
-        Throw f_exc_noDisponible("f_str_moverArchivosTextoEnriquecido")
+    ''' <summary>Carpeta física de los archivos del sitio (archivos/ bajo la raíz de la aplicación).</summary>
+    Friend Shared Function f_str_carpetaArchivos() As String
+        Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "archivos")
+    End Function
+
+    ''' <summary>
+    ''' Los archivos que el texto enriquecido del reporte (trabajos, compromisos, recomendaciones, diagnóstico) enlaza
+    ''' desde la carpeta temporal (.../archivos/temp/archivo) pasan a la carpeta del reporte
+    ''' (archivos/ort_reporteTecnico/id/) y los enlaces del texto se cambian a la nueva ruta. Un enlace a un archivo
+    ''' temporal que ya no existe se deja como está. Devuelve "" o el error.
+    ''' </summary>
+    Public Function f_str_moverArchivosTextoEnriquecido(ByVal p_obj_reporte As capadatos.samm_datos.ort_reporteTecnico) As String Implements IDiarioTecnico.f_str_moverArchivosTextoEnriquecido
+        If p_obj_reporte Is Nothing Then Return ""
+        Try
+            Dim l_str_temporal As String = IO.Path.Combine(f_str_carpetaArchivos(), "temp")
+            Dim l_str_destino As String = IO.Path.Combine(f_str_carpetaArchivos(), "ort_reporteTecnico", CStr(p_obj_reporte.a_int_id))
+            Dim l_rgx As New System.Text.RegularExpressions.Regex("(?<=(src|href)\s*=\s*[""']?)([^""'\s>]*?/)archivos/temp/([^""'\s>/?#]+)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Dim l_fun_mover As Func(Of String, String) =
+                Function(p_str_html As String) As String
+                    If String.IsNullOrEmpty(p_str_html) Then Return p_str_html
+                    Return l_rgx.Replace(p_str_html,
+                        Function(p_obj_m As System.Text.RegularExpressions.Match) As String
+                            Dim l_str_archivo As String = Uri.UnescapeDataString(p_obj_m.Groups(3).Value)
+                            If l_str_archivo.Contains("..") OrElse l_str_archivo.IndexOfAny(IO.Path.GetInvalidFileNameChars()) >= 0 Then Return p_obj_m.Value
+                            Dim l_str_origen As String = IO.Path.Combine(l_str_temporal, l_str_archivo)
+                            Dim l_str_nuevo As String = IO.Path.Combine(l_str_destino, l_str_archivo)
+                            If IO.File.Exists(l_str_origen) Then
+                                IO.Directory.CreateDirectory(l_str_destino)
+                                If IO.File.Exists(l_str_nuevo) Then IO.File.Delete(l_str_nuevo)
+                                IO.File.Move(l_str_origen, l_str_nuevo)
+                            ElseIf Not IO.File.Exists(l_str_nuevo) Then
+                                Return p_obj_m.Value
+                            End If
+                            Return p_obj_m.Groups(2).Value & "archivos/ort_reporteTecnico/" & p_obj_reporte.a_int_id & "/" & p_obj_m.Groups(3).Value
+                        End Function)
+                End Function
+            p_obj_reporte.a_str_trabajos_enriquecido = l_fun_mover(p_obj_reporte.a_str_trabajos_enriquecido)
+            p_obj_reporte.a_str_compromisos_enriquecido = l_fun_mover(p_obj_reporte.a_str_compromisos_enriquecido)
+            p_obj_reporte.a_str_recomendaciones_enriquecido = l_fun_mover(p_obj_reporte.a_str_recomendaciones_enriquecido)
+            p_obj_reporte.a_str_diagnostico_enriquecido = l_fun_mover(p_obj_reporte.a_str_diagnostico_enriquecido)
+            Return ""
+        Catch ex As Exception
+            Return ex.Message
+        End Try
     End Function
 End Class
 
@@ -550,10 +679,15 @@ Public Class Firmas
     End Function
 End Class
 
-''' <summary>Comentarios (seguimientos) de documentos.</summary>
+''' <summary>
+''' Comentarios (seguimientos) de documentos (doc_documentoComentario). Un comentario nuevo deja una fila por cada
+''' usuario al que se envía (0 = sin destinatario), con el usuario que lo escribe como original; uno existente (id)
+''' se actualiza. Sin recordatorio el comentario queda cerrado y sin fecha de recordar.
+''' </summary>
 Public Class Comentario
     Implements IComentario
 
+    Private Shared ReadOnly m_dat_vacia As New Date(1900, 1, 1)
     Private ReadOnly m_int_usuario As Integer
     Private ReadOnly m_str_eid As String
 
@@ -562,10 +696,80 @@ Public Class Comentario
         m_str_eid = p_str_eid
     End Sub
 
-    Public Function f_str_crearComentario(ByVal p_int_1 As Integer, ByVal p_obj_2 As Object, ByVal p_str_3 As String, ByVal p_str_4 As String, ByVal p_obj_5 As Object, ByVal p_bol_6 As Boolean,
-                                          ByVal p_obj_7 As Object, ByVal p_obj_8 As Object, ByVal p_int_9 As Integer, ByVal p_dat_10 As Date, ByVal p_obj_11 As Object, ByVal p_obj_12 As Object,
-                                          ByVal p_int_13 As Integer, ByVal p_obj_14 As Object, Optional ByVal p_int_15 As Integer = 0, Optional ByVal p_int_16 As Integer = 0) As String Implements IComentario.f_str_crearComentario
-        Throw f_exc_noDisponible("f_str_crearComentario")
+    ''' <summary>
+    ''' Crea (p_int_id = 0) o actualiza un comentario. Orden de las páginas de comentarios y conversaciones:
+    ''' código, texto, título (si está vacío se usa el texto), finalizado, sin recordatorio (cerrada), documento,
+    ''' destinatarios, tarea, fecha de recordar, fecha del comentario, fecha de orden (1900 = la del comentario),
+    ''' comentario padre (0 = inicia conversación), contacto, relevante (negativo = no relevante), visita de contrato.
+    ''' Devuelve "" o el motivo por el que no se guardó.
+    ''' </summary>
+    Public Function f_str_crearComentario(ByVal p_int_id As Integer, ByVal p_str_codigo As String, ByVal p_str_comentario As String, ByVal p_str_titulo As String, ByVal p_bol_finalizado As Boolean,
+                                          ByVal p_bol_sinRecordatorio As Boolean, ByVal p_int_idDocumento As Integer, ByVal p_lst_usuarios As List(Of Integer), ByVal p_int_idTarea As Integer,
+                                          ByVal p_dat_fechaRecordar As Date, ByVal p_dat_fecha As Date, ByVal p_dat_fechaOrden As Date, ByVal p_int_idPadre As Integer, ByVal p_int_idContacto As Integer,
+                                          ByVal p_int_relevante As Integer, Optional ByVal p_int_idContratoDetalleVisita As Integer = 0) As String Implements IComentario.f_str_crearComentario
+        Return f_str_guardar(p_int_id, p_str_codigo, p_str_comentario, p_str_titulo, p_bol_finalizado, p_bol_sinRecordatorio, p_int_idDocumento, p_lst_usuarios, p_int_idTarea,
+                             p_dat_fechaRecordar, p_dat_fecha, p_dat_fechaOrden, p_int_idPadre, p_int_idContacto, p_int_relevante, p_int_idContratoDetalleVisita, True)
+    End Function
+
+    Private Function f_str_guardar(ByVal p_int_id As Integer, ByVal p_str_codigo As String, ByVal p_str_comentario As String, ByVal p_str_titulo As String, ByVal p_bol_finalizado As Boolean,
+                                   ByVal p_bol_sinRecordatorio As Boolean, ByVal p_int_idDocumento As Integer, ByVal p_lst_usuarios As List(Of Integer), ByVal p_int_idTarea As Integer,
+                                   ByVal p_dat_fechaRecordar As Date, ByVal p_dat_fecha As Date, ByVal p_dat_fechaOrden As Date, ByVal p_int_idPadre As Integer, ByVal p_int_idContacto As Integer,
+                                   ByVal p_int_relevante As Integer, ByVal p_int_idContratoDetalleVisita As Integer, ByVal p_bol_activo As Boolean) As String
+        Dim l_str_comentario As String = If(p_str_comentario, "").Trim()
+        Dim l_str_titulo As String = If(String.IsNullOrWhiteSpace(p_str_titulo), l_str_comentario, p_str_titulo.Trim())
+        If l_str_comentario = "" AndAlso l_str_titulo = "" Then Return Aplicacion.f_str_textoRecurso("res_mensajes", "camposObligatorios")
+        If Not p_bol_sinRecordatorio AndAlso p_dat_fechaRecordar <= m_dat_vacia Then Return Aplicacion.f_str_textoRecurso("res_mensajes", "fechasInvalidas")
+        Dim l_dat_fecha As Date = If(p_dat_fecha > m_dat_vacia, p_dat_fecha, Now)
+        Dim l_dat_orden As Date = If(p_dat_fechaOrden > m_dat_vacia, p_dat_fechaOrden, l_dat_fecha)
+        Dim l_objV_valores() As Object = {"@codigo", If(p_str_codigo, ""), "@comentario", l_str_comentario, "@titulo", l_str_titulo, "@finalizado", If(p_bol_finalizado, 1, 0),
+                                          "@cerrada", p_bol_sinRecordatorio, "@recordar", Not p_bol_sinRecordatorio, "@documento", p_int_idDocumento, "@tarea", p_int_idTarea,
+                                          "@fechaRecordar", If(p_bol_sinRecordatorio, m_dat_vacia, p_dat_fechaRecordar), "@fechaOriginal", l_dat_fecha, "@fechaOrden", l_dat_orden,
+                                          "@padre", p_int_idPadre, "@contacto", p_int_idContacto, "@relevante", If(p_int_relevante > 0, 1, 0), "@visita", p_int_idContratoDetalleVisita,
+                                          "@eid", m_str_eid, "@activo", p_bol_activo, "@ahora", Now, "@usuarioActual", m_int_usuario}
+        Try
+            If p_int_id > 0 Then
+                f_int_ejecutar("update doc_documentoComentario set documentoComentario_codigo = @codigo, comentario = @comentario, documentoComentario = @titulo, finalizado = @finalizado, " &
+                               "cerrada = @cerrada, recordar = @recordar, fechaRecordar_fh = @fechaRecordar, relevante = @relevante, fechaOrden = @fechaOrden, active = @activo, " &
+                               "fechaModificacion = @ahora, id_usuario_modifico = @usuarioActual where id = @id", l_objV_valores.Concat({"@id", p_int_id}).ToArray())
+                Return ""
+            End If
+            Dim l_lst_usuarios As List(Of Integer) = If(p_lst_usuarios IsNot Nothing AndAlso p_lst_usuarios.Count > 0, p_lst_usuarios.Distinct().ToList(), New List(Of Integer) From {0})
+            For Each l_int_usuario As Integer In l_lst_usuarios
+                f_int_insertar("insert into doc_documentoComentario (documentoComentario_codigo, comentario, documentoComentario, finalizado, cerrada, recordar, id_documento, id_usuario, id_usuarioOriginal, " &
+                               "id_tarea, fechaRecordar_fh, fechaOriginal, fechaOrden, id_documentoComentario, id_contacto, relevante, conRespuesta, id_contratoDetalleVisita, " &
+                               "eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                               "values (@codigo, @comentario, @titulo, @finalizado, @cerrada, @recordar, @documento, @usuario, @usuarioActual, @tarea, @fechaRecordar, @fechaOriginal, @fechaOrden, " &
+                               "@padre, @contacto, @relevante, 0, @visita, @eid, @activo, @ahora, @ahora, @usuarioActual, @usuarioActual)",
+                               l_objV_valores.Concat({"@usuario", l_int_usuario}).ToArray())
+            Next
+            If p_int_idPadre > 0 Then
+                ' La conversación sube con la respuesta más reciente.
+                f_int_ejecutar("update doc_documentoComentario set fechaOrden = @fechaOrden where id = @padre", "@fechaOrden", l_dat_orden, "@padre", p_int_idPadre)
+            End If
+            Return ""
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Comentario que llega del servicio web: documento por su texto prefijo-número (o el de origen si el primero
+    ''' viene vacío), un solo destinatario por id de usuario en texto; p_bol_activo deja el comentario activo o no.
+    ''' Devuelve "" o el motivo.
+    ''' </summary>
+    Public Function f_str_crearComentario(ByVal p_int_id As Integer, ByVal p_bol_activo As Boolean, ByVal p_str_titulo As String, ByVal p_str_codigo As String, ByVal p_str_comentario As String,
+                                          ByVal p_bol_recordar As Boolean, ByVal p_str_documento As String, ByVal p_str_usuario As String, ByVal p_int_idTarea As Integer, ByVal p_dat_fechaRecordar As Date,
+                                          ByVal p_bol_cerrada As Boolean, ByVal p_int_idPadre As Integer, ByVal p_int_idContacto As Integer, ByVal p_str_documentoOrigen As String) As String Implements IComentario.f_str_crearComentario
+        Dim l_str_documento As String = If(String.IsNullOrWhiteSpace(p_str_documento), If(p_str_documentoOrigen, ""), p_str_documento).Trim()
+        Dim l_int_guion As Integer = l_str_documento.LastIndexOf("-"c)
+        Dim l_int_numero As Integer
+        If l_int_guion <= 0 OrElse Not Integer.TryParse(l_str_documento.Substring(l_int_guion + 1), l_int_numero) Then Return Aplicacion.f_str_textoRecurso("res_mensajes", "seleccioneDocumento")
+        Dim l_int_documento As Integer = f_int_valor(f_obj_escalar("select id from doc_documento where active = 1 and prefijo = @prefijo and documento_numero = @numero order by id desc",
+                                                                   "@prefijo", l_str_documento.Substring(0, l_int_guion), "@numero", l_int_numero))
+        If l_int_documento = 0 Then Return Aplicacion.f_str_textoRecurso("res_mensajes", "seleccioneDocumento") & ": " & l_str_documento
+        Dim l_bol_sinRecordatorio As Boolean = p_bol_cerrada OrElse Not p_bol_recordar
+        Return f_str_guardar(p_int_id, p_str_codigo, p_str_comentario, p_str_titulo, False, l_bol_sinRecordatorio, l_int_documento, New List(Of Integer) From {f_int_valor(p_str_usuario)},
+                             p_int_idTarea, p_dat_fechaRecordar, Now, m_dat_vacia, p_int_idPadre, p_int_idContacto, 0, 0, p_bol_activo)
     End Function
 End Class
 

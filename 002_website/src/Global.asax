@@ -1,0 +1,1 @@
+<%@ Application Codebehind="global.asax.vb" Inherits="website.Global_asax" Language="vb" %>

@@ -1,0 +1,11 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/atributos.ascx.vb" Inherits="website.samm_componentes.controles_general_atributos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_modo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grvDatos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_valorDef" runat="server" /> <asp:TextBox ID="txl_valorDef" runat="server" /> <asp:DropDownList ID="drp_valorDef" runat="server" /> <asp:DropDownList ID="drpValor" runat="server" /> <asp:CheckBoxList ID="chb_ValoresDef" runat="server" /> <asp:TextBox ID="txt_ValorNumericoDef" runat="server" /> <asp:TextBox ID="txtDescListDef" runat="server" /> <uc:controles_general_fechaAvanzada ID="fec_valorDef" runat="server" /> <uc:controles_general_fechaAvanzada ID="fecvalor" runat="server" /> <samm:BotonImagen ID="bti_cargar" runat="server" /> <asp:HyperLink ID="hypLink" runat="server"></asp:HyperLink> <asp:TextBox ID="txlValor" runat="server" /> <asp:TextBox ID="txtValor" runat="server" /> <asp:TextBox ID="txtValorNumerico" runat="server" /> <asp:CheckBoxList ID="chbValores" runat="server" /> <samm:BotonImagen ID="bti_cargarTodo" runat="server" /> <asp:Label ID="lbl_unidad" runat="server"></asp:Label> <uc:controles_general_fechaAvanzada ID="fecValor" runat="server" /> <asp:Label ID="lblIdAtributo" runat="server"></asp:Label> <asp:TextBox ID="txtDescList" runat="server" /> <asp:Label ID="lbl_tituloSeccion" runat="server"></asp:Label> <asp:Label ID="lbl_tipoAtributo" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txlvalor" runat="server" /> <div id="tdSeccion" runat="server"></div></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:Label ID="lbl_MensajeObli" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

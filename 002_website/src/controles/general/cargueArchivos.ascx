@@ -1,0 +1,1 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/cargueArchivos.ascx.vb" Inherits="website.samm_controles.cargueArchivos" %>

@@ -1,0 +1,27 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/informacionMovil.ascx.vb" Inherits="website.samm_controles.controles_general_informacionMovil" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr>
+    <td>
+      <table id="tblH" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Image ID="imgH" runat="server" />
+            <asp:Label ID="lblH" runat="server"></asp:Label>
+            <asp:Label ID="lbl_informacionH" runat="server"></asp:Label>
+            <asp:ImageButton ID="button_imagenH" runat="server" />
+            <table id="tblV" runat="server" border="0" cellpadding="2" cellspacing="0">
+              <tr>
+                <td>
+                  <asp:Image ID="imgV" runat="server" />
+                  <asp:Label ID="lblV" runat="server"></asp:Label>
+                  <asp:Label ID="lbl_informacionV" runat="server"></asp:Label>
+                  <asp:ImageButton ID="button_imagen" runat="server" />
+                </td>
+              </tr>
+            </table>
+          </td>
+        </tr>
+      </table>
+    </td>
+  </tr>
+</table>

@@ -1,0 +1,4 @@
+// Mover tablas/ventanas con el ratón: s_moverTabla(e, id) inicia el arrastre del elemento.
+function s_moverTabla(e, id) {
+    if (typeof dragStart === 'function') { dragStart(e, id); }
+}

@@ -1,0 +1,101 @@
+// Funciones generales del cliente que llaman las páginas (globo de ayuda, ventanas nuevas, llamados REST, números).
+
+// Muestra el globo de ayuda (tbl_bocadillo, en controles/general/bocadillo.ascx) junto al puntero con el texto dado.
+function s_mostrarBocadillo(e, texto) {
+    var tbl = document.getElementById('tbl_bocadillo');
+    if (!tbl) { return; }
+    var td = document.getElementById('td_textoBocadillo');
+    if (td) { td.innerHTML = texto; }
+    e = e || window.event;
+    var x = (e && e.pageX) ? e.pageX : 0, y = (e && e.pageY) ? e.pageY : 0;
+    tbl.style.left = (x + 10) + 'px';
+    tbl.style.top = (y + 10) + 'px';
+    tbl.style.display = '';
+    document.onmousedown = ocultar_bocadillo;
+}
+
+// Oculta el globo de ayuda.
+function ocultar_bocadillo() {
+    var tbl = document.getElementById('tbl_bocadillo');
+    if (tbl) { tbl.style.display = 'none'; }
+}
+
+// Oculta el elemento con ese id.
+function ocultar(id) {
+    var el = document.getElementById(id);
+    if (el) { el.style.display = 'none'; }
+}
+
+// Abre el formulario nuevo (forms/general/formNuevo.aspx) de una tabla: t = tipo (imp, col, com, exp, imp2...).
+function popup_ventanaNuevo(tabla, tipo, p1, p2, p3) {
+    var url = '../../forms/general/formNuevo.aspx?nc=' + encodeURIComponent(tabla || '') + '&t=' + encodeURIComponent(tipo || '');
+    if (p1) { url += '&p1=' + encodeURIComponent(p1); }
+    if (p2) { url += '&p2=' + encodeURIComponent(p2); }
+    if (p3) { url += '&p3=' + encodeURIComponent(p3); }
+    window.open(url, '_blank', 'scrollbars=1,resizable=1,width=900,height=600');
+}
+
+// Igual que popup_ventanaNuevo, pero en otro sitio (sitio de reportes).
+function popup_ventanaNuevoExterno(tabla, tipo, sitio) {
+    var url = (sitio || '') + '/forms/general/formNuevo.aspx?nc=' + encodeURIComponent(tabla || '') + '&t=' + encodeURIComponent(tipo || '');
+    window.open(url, '_blank', 'scrollbars=1,resizable=1,width=900,height=600');
+}
+
+// Llamado REST con XMLHttpRequest; devuelve el texto de la respuesta cuando es síncrono.
+function consumirWSRest(url, metodo, datos, asincrono) {
+    var xhr = new XMLHttpRequest();
+    try {
+        xhr.open(metodo || 'GET', url, asincrono === true);
+        xhr.withCredentials = true;
+        if (datos) { xhr.setRequestHeader('Content-Type', 'application/json'); }
+        xhr.send(datos || null);
+        return asincrono === true ? '' : xhr.responseText;
+    } catch (ex) {
+        return '';
+    }
+}
+
+// Solo deja pasar dígitos (y el separador decimal si se permite) en una caja de texto.
+function pulsaNumero(e, id, permiteNegativo, permiteDecimal, separador) {
+    e = e || window.event;
+    var c = e.which || e.keyCode;
+    if (c < 32) { return true; }
+    var ch = String.fromCharCode(c);
+    if (ch >= '0' && ch <= '9') { return true; }
+    if (permiteDecimal !== false && ch === (separador || ',')) { return true; }
+    if (permiteNegativo && ch === '-') { return true; }
+    return false;
+}
+
+// Ventana emergente del servidor (controles/general/popup.ascx): la ubica y la muestra.
+function ubicarPop(idTabla, idVisible, idX, idY, idPanel, ocultarScroll) {
+    var tbl = document.getElementById(idTabla);
+    if (!tbl) { return; }
+    var x = document.getElementById(idX), y = document.getElementById(idY), v = document.getElementById(idVisible);
+    tbl.style.position = 'absolute';
+    tbl.style.display = '';
+    if (x && x.value) { tbl.style.left = x.value; } else { tbl.style.left = '70px'; }
+    if (y && y.value) { tbl.style.top = y.value; } else { tbl.style.top = '120px'; }
+    if (v) { v.value = ''; }
+    if (ocultarScroll === 'True') { document.body.style.overflow = 'hidden'; }
+}
+
+// Cierra la ventana emergente: oculta el fondo y la tabla y marca el estado para el servidor.
+function cerrarPop(idModal, idTabla, idEstado, cerrado) {
+    ocultar(idModal);
+    ocultar(idTabla);
+    var h = document.getElementById(idEstado);
+    if (h) { h.value = 1; }
+    document.body.style.overflow = '';
+    return true;
+}
+
+// Arrastre de una ventana emergente por su barra de título.
+function dragStart(e, id) {
+    var el = document.getElementById(id);
+    if (!el) { return; }
+    e = e || window.event;
+    var dx = e.clientX - el.offsetLeft, dy = e.clientY - el.offsetTop;
+    document.onmousemove = function (ev) { ev = ev || window.event; el.style.left = (ev.clientX - dx) + 'px'; el.style.top = (ev.clientY - dy) + 'px'; };
+    document.onmouseup = function () { document.onmousemove = null; document.onmouseup = null; };
+}

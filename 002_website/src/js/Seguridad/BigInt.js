@@ -1,0 +1,3 @@
+// Enteros grandes para el cifrado RSA del ingreso: usa el BigInt nativo del navegador.
+function biDesdeHex(hex) { return BigInt('0x' + (hex || '0')); }
+function biAHex(n) { return n.toString(16); }

@@ -1,0 +1,102 @@
+Imports System.Net
+Imports Xunit
+
+Namespace sitio_pruebas
+
+    ''' <summary>
+    ''' El sitio en marcha (start.sh --test: copia del sitio con la página de pruebas ticket.aspx) en http://127.0.0.1:8080:
+    ''' arranque, ingreso con la licencia rechazada, mensajes del ingreso, inicio con el menú y salida.
+    ''' </summary>
+    Public Class PruebasSitio
+
+        <Fact>
+        Public Sub RaizSinSesion_LlevaAlIngreso()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_html As String = l_obj.f_str_get("/")
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("name=""txtUsuario""", l_str_html)
+                Assert.Contains("name=""txtContrasenia""", l_str_html)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub IngresoConClaveCorrecta_MuestraElMensajeDeLicenciaYNoDaTicket()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_html As String = l_obj.f_str_ingresar("admin", "admin")
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "licenciaInvalida")))
+                Assert.Equal("", l_obj.f_str_cookieAutenticacion())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub IngresoConClaveIncorrecta_MuestraElMensaje()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_html As String = l_obj.f_str_ingresar("admin", "otra-clave")
+
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "noLogin")))
+                Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "licenciaInvalida")))
+                Assert.Equal("", l_obj.f_str_cookieAutenticacion())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub IngresoSinUsuario_MuestraElMensaje()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_html As String = l_obj.f_str_ingresar("", "admin")
+
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "usuarioVacio")))
+                Assert.Equal("", l_obj.f_str_cookieAutenticacion())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub DetrasDeLaLicencia_ElInicioMuestraElMenuConLasPantallas()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
+
+                Dim l_str_html As String = l_obj.f_str_get("/")
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                ' menú: módulos del árbol de gui_funcionalidad y sus pantallas, que pasan por rdrmnu.aspx
+                Assert.Contains("ul_padre", l_str_html)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "Documentos"))
+                Assert.Contains("rdrmnu.aspx?rdr=/forms/doc/doc_documento_ot.aspx", l_str_html)
+                Assert.Contains("rdrmnu.aspx?rdr=/forms/seg/seg_usuario.aspx", l_str_html)
+                ' bloques del perfil administrador (seg_perfil_bloqueHome), uno por marco, en su orden
+                Dim l_lst_titulos As New List(Of String)
+                For Each l_obj_m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(l_str_html, "_marco_lbl_titulo""[^>]*>([^<(]*)")
+                    l_lst_titulos.Add(WebUtility.HtmlDecode(l_obj_m.Groups(1).Value).Trim())
+                Next
+                Assert.Equal(New String() {"Órdenes de trabajo", "Solicitudes", "Equipos"}, l_lst_titulos.ToArray())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Salir_TerminaLaSesion()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_ticket As String = l_obj.f_str_crearTicket()
+                Assert.StartsWith("ok|1|", l_str_ticket)
+                Dim l_str_idSesion As String = l_str_ticket.Split("|"c)(2)
+                Assert.StartsWith("ok|1", l_obj.f_str_get("/forms/publica/checkSession.aspx?u=x"))
+
+                l_obj.f_str_get("/forms/publica/logout.aspx")
+
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal("Fallido", CStr(ClienteSitio.f_obj_escalar("select sesion from seg_sesion where id = @id", "@id", l_str_idSesion)))
+                Assert.False(l_obj.f_str_get("/forms/publica/checkSession.aspx?u=x").StartsWith("ok|"))
+                l_obj.f_str_get("/forms/general/inicio.aspx")
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
