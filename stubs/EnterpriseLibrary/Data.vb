@@ -175,7 +175,7 @@ Namespace Global.Microsoft.Practices.EnterpriseLibrary.Data
         Private Shared Function f_obj_fabrica(ByVal p_str_proveedor As String) As DbProviderFactory
             Try
                 Return DbProviderFactories.GetFactory(p_str_proveedor)
-            Catch ex As ArgumentException
+            Catch ex As Exception
                 ' El mismo caso: el proveedor registrado en system.data del archivo de configuración del dominio.
                 Dim l_xel As XElement = f_xel_configuracion("system.data/DbProviderFactories", "add", "invariant", p_str_proveedor)
                 Dim l_obj_tipo As Type = If(l_xel Is Nothing, Nothing, Type.GetType(CStr(l_xel.Attribute("type")), False))

@@ -532,12 +532,12 @@ Partial Class controles_general_menuFinal
         End If
 
         'estilos para las etiquetas 
-        lbl_cantidadRecorConR.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadOtsInclumplida.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorVencido.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorTotales.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorSinR.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorConR.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
+        lbl_cantidadRecorConR.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadOtsInclumplida.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorVencido.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorTotales.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorSinR.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorConR.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
     End Sub
 
     Protected Sub btn_help_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles btn_help.Click

@@ -271,10 +271,10 @@ Partial Class controles_samm7_menuM
         If lbl_cantidadRecorSinR.Text <> 0 Then lbl_cantidadRecorSinR.Attributes.Add("onClick", "window.open('../../forms/doc/" & l_str_tabla & ".aspx?id_usuarioOriginal=" & l_int_usuarioActual & "&cerrada=0&fechaRecordar_fh=" & Now() & "');")
         If lbl_cantidadRecorConR.Text <> 0 Then lbl_cantidadRecorConR.Attributes.Add("onClick", "window.open('../../forms/doc/" & l_str_tabla & ".aspx?id_usuarioOriginal=" & l_int_usuarioActual & "&cerrada=0');")
 
-        lbl_cantidadRecorVencido.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorTotales.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorSinR.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
-        lbl_cantidadRecorConR.Attributes.Add("style", "text-decoration: underline; cursor:pointer; cursor: hand;")
+        lbl_cantidadRecorVencido.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorTotales.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorSinR.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
+        lbl_cantidadRecorConR.Attributes.Add("style", "text-decoration: underline; cursor:pointer;")
     End Sub
 
 End Class
