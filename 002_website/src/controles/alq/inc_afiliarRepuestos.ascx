@@ -1,0 +1,25 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/alq_inc_afiliarRepuestos.ascx.vb" Inherits="website.samm_componentes.controles_alq_inc_afiliarRepuestos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_afilacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:DropDownList ID="drp_opcionafiliacion" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
+  <tr><td><asp:Label ID="lbl_numEquipos" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_repuestosEquipo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_repuesto" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_repuesto" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_bodega" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_repuestosAfiliados" runat="server"></asp:Label></td></tr>
+  <tr><td><div id="div_repuestos" runat="server"></div></td></tr>
+  <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_iditem" runat="server"></asp:Label> <asp:Label ID="lbl_documentos" runat="server"></asp:Label> <asp:GridView ID="grv_tarifas" runat="server"></asp:GridView> <uc:controles_busquedaAvanzada ID="bus_tarifas" runat="server" /> <asp:Label ID="lbl_idRepuesto" runat="server"></asp:Label> <asp:Label ID="lbl_serial" runat="server"></asp:Label> <asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label> <asp:Label ID="bus_tipotarifa" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:Label ID="lbl_repuestosSinAlquiler" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaEntrega" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_entrega" runat="server" /></td></tr>
+  <tr><td><div id="div_repuestosSinAlquiler" runat="server"></div></td></tr>
+  <tr><td><asp:GridView ID="grv_repuestonSinalquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_iditem" runat="server"></asp:Label> <asp:Label ID="lbl_documentos" runat="server"></asp:Label> <asp:GridView ID="grv_tarifas" runat="server"></asp:GridView> <uc:controles_busquedaAvanzada ID="bus_tarifas" runat="server" /> <asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idRepuesto" runat="server"></asp:Label> <asp:Label ID="lbl_serial" runat="server"></asp:Label> <asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label> <asp:Label ID="bus_sucursal" runat="server"></asp:Label> <asp:Label ID="bus_tipotarifa" runat="server"></asp:Label> <asp:Label ID="lbl_tarifas" runat="server"></asp:Label> <asp:Label ID="lbl_tipotarifa" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_id_bodega" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
+</table>

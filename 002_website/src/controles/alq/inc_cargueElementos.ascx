@@ -1,0 +1,28 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/alq_inc_cargueElementos.ascx.vb" Inherits="website.samm_componentes.controles_alq_inc_cargueElementos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_titulo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_seleccionarElemento" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_serializados" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:Label ID="Label6" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="label11" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:LinkButton ID="lnkDescargar" runat="server"></asp:LinkButton></td></tr>
+  <tr><td><asp:LinkButton ID="lnkDescargarIds" runat="server"></asp:LinkButton></td></tr>
+  <tr><td><asp:HyperLink ID="hprAyuda" runat="server"></asp:HyperLink></td></tr>
+  <tr><td><asp:Label ID="label12" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_seleccioneArchivo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_tamañoArchivo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lblArchivo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:FileUpload ID="ful_archivo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lblNombreHoja" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txtNombreHoja" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbAceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:Label ID="label3" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_asignarcolumnas" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="gvColumnas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drpColumna" runat="server" /> <asp:Label ID="lbl_col" runat="server"></asp:Label> <asp:Label ID="lbl_col1" runat="server"></asp:Label> <asp:DropDownList ID="drpForanea" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_esPadre" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
+  <tr><td><samm:BotonImagen ID="imbAceptarIniciar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:TextBox ID="txtLog" runat="server" /></td></tr>
+  <tr><td><asp:HyperLink ID="hprLog" runat="server"></asp:HyperLink></td></tr>
+</table>

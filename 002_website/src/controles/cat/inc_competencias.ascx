@@ -1,0 +1,6 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cat_inc_competencias.ascx.vb" Inherits="website.samm_componentes.controles_cat_inc_competencias" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:GridView ID="grd_equipoServicio" runat="server"></asp:GridView></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+</table>

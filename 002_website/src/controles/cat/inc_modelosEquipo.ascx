@@ -1,0 +1,54 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/modelosEquipo.ascx.vb" Inherits="website.samm_componentes.controles_cat_inc_modelosEquipo" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr>
+    <td>
+      <table id="tbl_Equipo" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <samm:BotonImagen ID="btn_aplicarTodaFamilia" runat="server" />
+            <asp:Label ID="lbl" runat="server"></asp:Label>
+            <uc:controles_busquedaAvanzada ID="bus_familia" runat="server" />
+            <table id="tbl_pocosModelos" runat="server" border="0" cellpadding="2" cellspacing="0">
+              <tr>
+                <td>
+                  <asp:Label ID="lbl0" runat="server"></asp:Label>
+                  <asp:GridView ID="grv_modelos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idModelo" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /> <asp:Label ID="lbl_seleccionar" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+                  <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+                  <samm:BotonImagen ID="bti_guardarModelos" runat="server" SkinID="Guardar" />
+                  <table id="tbl_Documentos" runat="server" border="0" cellpadding="2" cellspacing="0">
+                    <tr>
+                      <td>
+                        <table id="Table2" runat="server" border="0" cellpadding="2" cellspacing="0">
+                          <tr>
+                            <td>
+                              <asp:Label ID="lbl_tipo" runat="server"></asp:Label>
+                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_tipoDocumento" runat="server" />
+                              <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
+                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_subtipoDocumento" runat="server" />
+                              <table id="Table3" runat="server" border="0" cellpadding="2" cellspacing="0">
+                                <tr>
+                                  <td>
+                                    <samm:BotonImagen ID="bti_elimiar_subtipodocumentoAtributo" runat="server" />
+                                    <asp:GridView ID="grd_subtipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idSubtipo" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+                                    <samm:BotonImagen ID="bti_guardarSubtipos" runat="server" SkinID="Guardar" />
+                                  </td>
+                                </tr>
+                              </table>
+                            </td>
+                          </tr>
+                        </table>
+                      </td>
+                    </tr>
+                  </table>
+                </td>
+              </tr>
+            </table>
+          </td>
+        </tr>
+      </table>
+    </td>
+  </tr>
+</table>

@@ -1,0 +1,16 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/inc_modelosTempario.ascx.vb" Inherits="website.samm_componentes.controles_cat_inc_modelosTempario" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_familia" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_arbolFamilia" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_modelos" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_modelos" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_configurar" runat="server" /></td></tr>
+  <tr><td><asp:ImageButton ID="btn_importar" runat="server" /></td></tr>
+  <tr><td><uc:controles_grilla ID="grd_modelo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

@@ -1,0 +1,16 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_cat_pop_agruparRepuesto.ascx.vb" Inherits="website.samm_componentes.controles_cat_pop_agruparRepuesto" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegaDestino" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_cantidadConformar" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_cantidadConformar" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_maximo" runat="server"></asp:Label></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" TargetControlID="txt_cantidadConformar" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadConformar"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="gri_repuestos" runat="server"></asp:GridView></td></tr>
+</table>

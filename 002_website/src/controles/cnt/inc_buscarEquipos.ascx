@@ -1,0 +1,46 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cnt_inc_buscarEquipos.ascx.vb" Inherits="website.samm_componentes.controles_cnt_inc_buscarEquipos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_siguiente" runat="server" SkinID="Siguiente" /></td></tr>
+  <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
+  <tr><td><asp:Label ID="lbl_contrato" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_contrato" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_tercero" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_familia" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_familia" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_version" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_version" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_equipo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_serial" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_serial" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_garantia" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:Label ID="lbl_id_estadoEquipo" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_tercero_servicio" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_servicio" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_comprador" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_comprador" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_reporte" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_reporte" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_centroCosto" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_centroCosto" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_buscar" runat="server" SkinID="Buscar" /></td></tr>
+  <tr><td><asp:Panel ID="pnl_grilla" runat="server"></asp:Panel></td></tr>
+  <tr><td><asp:Label ID="lbl_numEquipos" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:DropDownList ID="drpNumeroRegistros" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
+  <tr><td><asp:GridView ID="grd_equipo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+</table>

@@ -1,0 +1,67 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cnt_inc_generarEstrtegia.ascx.vb" Inherits="website.samm_componentes.controles_cnt_inc_generarEstrtegia" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vls" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_inicioVisitasInicial" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaInicial" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaFin" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje0" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CustomValidator ID="cst" runat="server" Display="Dynamic" Text="*"></asp:CustomValidator></td></tr>
+  <tr><td><asp:CheckBox ID="chlP" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:CheckBox ID="chlT" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:CheckBox ID="chlA" runat="server" AutoPostBack="true" /></td></tr>
+  <tr>
+    <td>
+      <table id="tbl_periodo" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Label ID="Label3" runat="server"></asp:Label>
+            <uc:controles_general_fechaAvanzada ID="fec_inicioVisitas" runat="server" />
+            <asp:Label ID="lbl_frecuencia" runat="server"></asp:Label>
+            <asp:DropDownList ID="drp_frecuencia" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_frecuencia" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_frecuencia"></asp:RequiredFieldValidator>
+            <asp:Label ID="lbl_cada" runat="server"></asp:Label>
+            <asp:TextBox ID="txt_cada" runat="server" />
+            <asp:RequiredFieldValidator ID="rfv_cada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cada"></asp:RequiredFieldValidator>
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_cada" runat="server" TargetControlID="txt_cada" />
+            <asp:RangeValidator ID="rgv_cada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cada" Type="String"></asp:RangeValidator>
+            <asp:Label ID="lbl_estrategia" runat="server"></asp:Label>
+            <asp:DropDownList ID="drp_estrategia" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_estrategia" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_estrategia"></asp:RequiredFieldValidator>
+            <asp:Label ID="lbl_dia" runat="server"></asp:Label>
+            <asp:DropDownList ID="drp_dias_1" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_dias_1" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_dias_1"></asp:RequiredFieldValidator>
+            <asp:DropDownList ID="drp_dias_2" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_dias_2" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_dias_2"></asp:RequiredFieldValidator>
+            <asp:Label ID="lbl_diaHabil" runat="server"></asp:Label>
+            <asp:DropDownList ID="drp_diaHabil" runat="server"></asp:DropDownList>
+            <asp:Label ID="lbl_tempario" runat="server"></asp:Label>
+            <asp:CheckBox ID="chk_temparioModelo" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" />
+            <asp:Panel ID="pnlTemparioDias" runat="server"></asp:Panel>
+            <asp:Label ID="lbl_estrategia0" runat="server"></asp:Label>
+            <asp:DropDownList ID="drp_estrategiaTempario" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_estrategiaTempario" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_estrategiaTempario"></asp:RequiredFieldValidator>
+            <asp:Label ID="lbl_diaTempario" runat="server"></asp:Label>
+            <asp:DropDownList ID="drp_dias_3" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_dias_3" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_dias_3"></asp:RequiredFieldValidator>
+            <asp:DropDownList ID="drp_dias_4" runat="server"></asp:DropDownList>
+            <asp:RequiredFieldValidator ID="rfv_dias_4" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_dias_4"></asp:RequiredFieldValidator>
+            <asp:Label ID="lbl_tolerancia" runat="server"></asp:Label>
+            <asp:TextBox ID="txt_tolerancia" runat="server" />
+            <asp:RequiredFieldValidator ID="rfv_tolerancia" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tolerancia"></asp:RequiredFieldValidator>
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tolerancia" runat="server" TargetControlID="txt_tolerancia" />
+          </td>
+        </tr>
+      </table>
+    </td>
+  </tr>
+</table>

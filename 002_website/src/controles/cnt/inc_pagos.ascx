@@ -1,0 +1,10 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/inc_pagos.ascx.vb" Inherits="website.samm_componentes.controles_cnt_inc_pagos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><uc:controles_grilla ID="gri_pagos" runat="server" /></td></tr>
+</table>

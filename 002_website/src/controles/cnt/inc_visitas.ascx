@@ -1,0 +1,26 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cnt_inc_visitas.ascx.vb" Inherits="website.samm_componentes.controles_cnt_inc_visitas" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><asp:CheckBox ID="chk_desafiliados" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_tempario" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fecha_ff" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fecha_ff_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fecha_ff_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_ff" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_ff_bus" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_modo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_modo" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_vista" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grd_visitas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HyperLink ID="lnk_doc" runat="server"></asp:HyperLink> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+</table>

@@ -1,0 +1,11 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cnt_pop_consultar.ascx.vb" Inherits="website.samm_componentes.controles_cnt_pop_consultar" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grv_contratos" runat="server"></asp:GridView></td></tr>
+</table>

@@ -1,0 +1,40 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cnt_pop_crearVisita.ascx.vb" Inherits="website.samm_componentes.controles_cnt_pop_crearVisita" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_mostrarTodo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_ajustarManuales" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_ajustarManuales" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_ajustarManuales" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_ajustarManuales"></asp:RequiredFieldValidator></td></tr>
+  <tr>
+    <td>
+      <table id="tblhorometro" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Label ID="lbl_horometro_h" runat="server"></asp:Label>
+            <asp:TextBox ID="txt_horometro" runat="server" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" />
+            <table id="tblFecha" runat="server" border="0" cellpadding="2" cellspacing="0">
+              <tr>
+                <td>
+                  <asp:Label ID="Label3" runat="server"></asp:Label>
+                  <uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" />
+                  <samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" />
+                  <asp:ValidationSummary ID="vlsFormulario" runat="server" />
+                  <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+                </td>
+              </tr>
+            </table>
+          </td>
+        </tr>
+      </table>
+    </td>
+  </tr>
+</table>

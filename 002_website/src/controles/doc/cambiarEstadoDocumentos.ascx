@@ -1,0 +1,17 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cambiarEstadoDocumentos.ascx.vb" Inherits="website.samm_componentes.controles_doc_cambiarEstadoDocumentos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grd_documentos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:HyperLink ID="hyp_documento" runat="server"></asp:HyperLink></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:Label ID="lbl_numeroREG2" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lblMensajeNoCierra" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_notas" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_notas" runat="server" /></td></tr>
+  <tr><td><asp:CheckBox ID="chk_comentario" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:DropDownList ID="drp_estados" runat="server"></asp:DropDownList></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

@@ -1,0 +1,10 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/gas_detalleGasto.ascx.vb" Inherits="website.samm_componentes.controles_doc_inc_detalleGasto" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:CheckBoxList ID="chbValores" runat="server"></asp:CheckBoxList></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><asp:GridView ID="grd_items" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="adjuntos" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+</table>

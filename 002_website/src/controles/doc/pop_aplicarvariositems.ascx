@@ -1,0 +1,25 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/aplicarvariositems.ascx.vb" Inherits="website.samm_componentes.controles_doc_pop_aplicarvariositems" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lblItemDesdeSeEdita" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_itemdocumento" runat="server" /></td></tr>
+  <tr><td><asp:ImageButton ID="imbEliminar" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_decuento" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_descuento" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_detalle" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_textoAvanzado ID="txt_detalle" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_listaPrecio" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_listaPrecio" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_centroCosto" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_centrocosto" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_incoterm" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_incoterm" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_costear" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

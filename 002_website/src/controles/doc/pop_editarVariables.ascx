@@ -1,0 +1,13 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/doc_pop_editarVariables.ascx.vb" Inherits="website.samm_componentes.controles_doc_pop_editarVariables" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_fecha_filtroDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="ff_fechaFiltroDesde" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fecha_filtroHasta" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="ff_fechaFiltroHasta" runat="server" /></td></tr>
+  <tr><td><asp:ImageButton ID="imbGuardarFiltro" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_titulo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grd_variable" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_vmx" runat="server"></asp:Label> <asp:Label ID="lbl_vmn" runat="server"></asp:Label> <asp:HiddenField ID="hid_id" runat="server" /> <asp:TextBox ID="txt_fecha_ff" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:ImageButton ID="imb_eliminarVariable" runat="server" /> <asp:Label ID="id_variable" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:ImageButton ID="imbGuardar" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

@@ -1,0 +1,18 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_doc_pop_equiposSeriales.ascx.vb" Inherits="website.samm_componentes.controles_doc_pop_equiposSeriales" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pnl_filtros" runat="server"></asp:Panel></td></tr>
+  <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><asp:GridView ID="grv_programacion" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:CheckBox ID="chb_habilitarT" runat="server" /> <asp:Label ID="lblId" runat="server"></asp:Label> <asp:TextBox ID="txt_serial" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

@@ -1,0 +1,11 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/equ_inc_elementos.ascx.vb" Inherits="website.samm_componentes.controles_equ_inc_elementos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:RadioButtonList ID="rbl_filtro" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_crearOT" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_desafiliar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><asp:GridView ID="gri_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+</table>

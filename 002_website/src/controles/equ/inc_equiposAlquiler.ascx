@@ -1,0 +1,12 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/equiposAlquiler.ascx.vb" Inherits="website.samm_componentes.controles_equ_inc_equiposAlquiler" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:RadioButtonList ID="rbl_filtro" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_crearOT" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_desafiliar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><uc:controles_grilla ID="gri_detalle" runat="server" /></td></tr>
+</table>

@@ -1,0 +1,16 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/equ_pop_devolver.ascx.vb" Inherits="website.samm_componentes.controles_equ_pop_devolver" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_fechaPrestamo_ff" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaCompromiso_ff" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grd_horometro" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl2" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+</table>

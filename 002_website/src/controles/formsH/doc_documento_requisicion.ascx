@@ -1,0 +1,152 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/edicionRequisicion.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_requisicion" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaSugerida_fh" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaSugerida_fh" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaCierre_ff" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_costo_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_costo" runat="server" /></td></tr>
+  <tr><td><asp:TextBox ID="txt_costo_bus" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_costo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" /></td></tr>
+  <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_documento" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_documento_requisicion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_documento_requisicion" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_requisicion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_requisicion"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_documento_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_telefonoEntrega" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_telefonoEntrega" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_telefonoEntrega" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_telefonoEntrega"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_direccionEntrega" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_textoAvanzado ID="txt_direccionEntrega" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_asunto" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_asunto" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_asunto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_asunto"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_solicitante" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_solicitante" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_solicitante" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_solicitante"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_observaciones" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_textoAvanzado ID="txt_observaciones" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" /></td></tr>
+  <tr id="Tr1" runat="server">
+    <td>
+      <asp:Label ID="lbl_subtotal" runat="server"></asp:Label>
+      <asp:Label ID="lbl_subtotal_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_subtotal_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_subtotal" runat="server" />
+      <asp:TextBox ID="txt_subtotal_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_subtotal" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
+    </td>
+  </tr>
+  <tr id="Tr2" runat="server">
+    <td>
+      <asp:Label ID="lbl_descuento" runat="server"></asp:Label>
+      <asp:Label ID="lbl_descuento_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_descuento_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_descuento" runat="server" />
+      <asp:TextBox ID="txt_descuento_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" TargetControlID="txt_descuento" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
+      <asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label>
+      <asp:Label ID="lbl_rentabilidad_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_rentabilidad_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_rentabilidad" runat="server" />
+      <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" TargetControlID="txt_rentabilidad" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
+      <asp:Label ID="lbl_trm" runat="server"></asp:Label>
+      <asp:Label ID="lbl_trm_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_trm_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_trm" runat="server" />
+      <asp:TextBox ID="txt_trm_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
+      <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
+      <uc:controles_busquedaAvanzada ID="bus_moneda" runat="server" />
+      <asp:ValidationSummary ID="vlsFormulario" runat="server" />
+      <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+      <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
+      <asp:Panel ID="pan_formulario" runat="server"></asp:Panel>
+      <ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" ImageWidth="16" ImageHeight="16" />
+      <asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label>
+      <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+      <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+      <asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label>
+      <uc:controles_general_fechaAvanzada ID="fec_fecha_fh_bus" runat="server" />
+      <asp:Label ID="lbl_fechaSugerida_fh_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_fechaSugerida_fh_busA" runat="server"></asp:Label>
+      <uc:controles_general_fechaAvanzada ID="fec_fechaSugerida_fh_bus" runat="server" />
+      <asp:Label ID="lbl_fechaCierre_ff_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_fechaCierre_ff_busA" runat="server"></asp:Label>
+      <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" />
+      <asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label>
+      <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh_bus" runat="server" />
+      <asp:Label ID="lbl_clienteBloqueado" runat="server"></asp:Label>
+      <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
+      <asp:Label ID="lbl_iva_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_iva_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_iva_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
+      <asp:Label ID="lbl_total_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_total_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_total_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
+      <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
+      <asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" />
+      <asp:TextBox ID="txt_prefijo" runat="server" />
+      <asp:Label ID="lbl_separador" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_documento_numero" runat="server" />
+      <uc:controles_general_fechaAvanzada ID="fec_fecha_fhCopia" runat="server" />
+      <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
+      <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
+      <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
+      <uc:controles_busquedaAvanzada ID="bus_motivoestado" runat="server" />
+      <asp:Label ID="lbl_iva" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_iva" runat="server" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" TargetControlID="txt_iva" />
+      <asp:Label ID="lbl_total" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_total" runat="server" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" TargetControlID="txt_total" />
+      <asp:Label ID="lbl_costo" runat="server"></asp:Label>
+      <asp:HiddenField ID="hddEstadoFormulario" runat="server" />
+      <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
+    </td>
+  </tr>
+</table>

@@ -1,0 +1,26 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_equ_falla.ascx.vb" Inherits="website.samm_componentes.controles_seg_equ_falla" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_falla" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_falla" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_falla" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_falla"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_falla_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_falla_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_fallaPadre" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_fallaPadre" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_procedimiento" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_textoAvanzado ID="txt_procedimiento" runat="server" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
+</table>

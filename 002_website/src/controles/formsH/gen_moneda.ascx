@@ -1,0 +1,30 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/seg_gen_moneda.ascx.vb" Inherits="website.samm_componentes.controles_seg_gen_moneda" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_moneda" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_moneda" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_moneda" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_moneda"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_moneda_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_moneda_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_abreviatura" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_abreviatura" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_abreviatura" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_abreviatura"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_cambio" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_cambio_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_cambio_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_cambio" runat="server" /></td></tr>
+  <tr><td><asp:TextBox ID="txt_cambio_bus" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_cambio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cambio"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cambio" runat="server" TargetControlID="txt_cambio" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cambio_bus" runat="server" TargetControlID="txt_cambio_bus" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
+</table>

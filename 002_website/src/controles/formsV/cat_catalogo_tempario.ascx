@@ -1,0 +1,111 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/seg_cat_catalogo_tempario.2.ascx.vb" Inherits="website.samm_componentes.controles_seg_cat_catalogo_tempario" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_catalogo_tempario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_catalogo_tempario" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_catalogo_tempario" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_catalogo_tempario"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_codigoInventario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_codigoInventario" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_codigoInventario" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_codigoInventario"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_catalogo_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_catalogo_codigo" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_catalogo_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_catalogo_codigo"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_id_tipoServicio" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_familia" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_subTipoCatalogo" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipoCatalogo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_impuesto" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_impuesto" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_duracionEstimada" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_duracionEstimada_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_duracionEstimada_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_duracionEstimada" runat="server" /></td></tr>
+  <tr><td><asp:TextBox ID="txt_duracionEstimada_bus" runat="server" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" TargetControlID="txt_duracionEstimada" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
+  <tr><td><asp:Label ID="lbl_enTaller" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_enTaller" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_detieneEquipos" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_detieneEquipos" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_detieneEquipos" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_detieneEquipos"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_horasDetencion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_horasDetencion_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_horasDetencion_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_horasDetencion" runat="server" /></td></tr>
+  <tr><td><asp:TextBox ID="txt_horasDetencion_bus" runat="server" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasDetencion" runat="server" TargetControlID="txt_horasDetencion" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasDetencion_bus" runat="server" TargetControlID="txt_horasDetencion_bus" /></td></tr>
+  <tr><td><asp:Label ID="lbl_precioVenta" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_precioVenta_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_precioVenta_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_precioVenta" runat="server" /></td></tr>
+  <tr><td><asp:TextBox ID="txt_precioVenta_bus" runat="server" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" TargetControlID="txt_precioVenta" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" TargetControlID="txt_precioVenta_bus" /></td></tr>
+  <tr id="Tr1" runat="server">
+    <td>
+      <asp:Label ID="lbl_tiempoConsecucion" runat="server"></asp:Label>
+      <asp:Label ID="lbl_tiempoConsecucion_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_tiempoConsecucion_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_tiempoConsecucion" runat="server" />
+      <asp:TextBox ID="txt_tiempoConsecucion_bus" runat="server" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" TargetControlID="txt_tiempoConsecucion" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" TargetControlID="txt_tiempoConsecucion_bus" />
+    </td>
+  </tr>
+  <tr id="Tr2" runat="server">
+    <td>
+      <asp:Label ID="lbl_esNacional" runat="server"></asp:Label>
+      <asp:RadioButtonList ID="rbl_esNacional" runat="server"></asp:RadioButtonList>
+      <asp:RequiredFieldValidator ID="rfv_esNacional" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esNacional"></asp:RequiredFieldValidator>
+      <asp:Label ID="lbl_facturaTodo" runat="server"></asp:Label>
+      <asp:RadioButtonList ID="rbl_facturaTodo" runat="server"></asp:RadioButtonList>
+      <asp:RequiredFieldValidator ID="rfv_facturaTodo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_facturaTodo"></asp:RequiredFieldValidator>
+      <asp:Label ID="lbl_descripcion" runat="server"></asp:Label>
+      <uc:controles_general_textoAvanzado ID="txt_descripcion" runat="server" />
+      <asp:Label ID="lbl_bloquearCostear" runat="server"></asp:Label>
+      <asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"></asp:RadioButtonList>
+      <asp:Label ID="lbl_proyectar" runat="server"></asp:Label>
+      <asp:RadioButtonList ID="rbl_proyectar" runat="server"></asp:RadioButtonList>
+      <asp:RequiredFieldValidator ID="rfv_proyectar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_proyectar"></asp:RequiredFieldValidator>
+      <asp:Label ID="lbl_periodoDias" runat="server"></asp:Label>
+      <asp:Label ID="lbl_periodoDias_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_periodoDias_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_periodoDias" runat="server" />
+      <asp:TextBox ID="txt_periodoDias_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_periodoDias" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_periodoDias"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias" runat="server" TargetControlID="txt_periodoDias" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias_bus" runat="server" TargetControlID="txt_periodoDias_bus" />
+      <asp:Label ID="lbl_periodoHoras" runat="server"></asp:Label>
+      <asp:Label ID="lbl_periodoHoras_busDesde" runat="server"></asp:Label>
+      <asp:Label ID="lbl_periodoHoras_busA" runat="server"></asp:Label>
+      <asp:TextBox ID="txt_periodoHoras" runat="server" />
+      <asp:TextBox ID="txt_periodoHoras_bus" runat="server" />
+      <asp:RequiredFieldValidator ID="rfv_periodoHoras" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_periodoHoras"></asp:RequiredFieldValidator>
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" TargetControlID="txt_periodoHoras" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" TargetControlID="txt_periodoHoras_bus" />
+      <asp:Label ID="lbl_esCiclico" runat="server"></asp:Label>
+      <asp:RadioButtonList ID="rbl_esCiclico" runat="server"></asp:RadioButtonList>
+      <asp:Label ID="lbl_incluirMenores" runat="server"></asp:Label>
+      <asp:RadioButtonList ID="rbl_incluirMenores" runat="server"></asp:RadioButtonList>
+      <asp:Label ID="lbl_modoAjuste" runat="server"></asp:Label>
+      <asp:DropDownList ID="drp_modoAjuste" runat="server"></asp:DropDownList>
+      <asp:ValidationSummary ID="vlsFormulario" runat="server" />
+      <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+      <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
+      <asp:HiddenField ID="hddEstadoFormulario" runat="server" />
+      <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
+    </td>
+  </tr>
+</table>

@@ -1,0 +1,28 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/seg_cat_dimension.ascx.vb" Inherits="website.samm_componentes.controles_seg_cat_dimension" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_dimension" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_dimension" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_dimension" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_dimension"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_dimension_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_dimension_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_aplicaEnX" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnX" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaEnX" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaEnX"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_aplicaEnY" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnY" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaEnY" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaEnY"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_aplicaEnZ" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnZ" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaEnZ" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaEnZ"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
+</table>

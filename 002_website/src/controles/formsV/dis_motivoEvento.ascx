@@ -1,0 +1,28 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_dis_motivoEvento.ascx.vb" Inherits="website.samm_componentes.controles_seg_dis_motivoEvento" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_motivoEvento" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_motivoEvento" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_motivoEvento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_motivoEvento"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_motivoEvento_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_motivoEvento_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_responsableServicio" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_responsableServicio" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_responsableServicio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_responsableServicio"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_VaradaProduccion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_VaradaProduccion" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_VaradaProduccion" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_VaradaProduccion"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_esFalla" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esFalla" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_esFalla" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esFalla"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
+</table>

@@ -1,0 +1,33 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_dis_obra.ascx.vb" Inherits="website.samm_componentes.controles_seg_dis_obra" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_obra" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_obra" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_obra" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_obra"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_obra_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_obra_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaInicial_ff" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaInicial_ff_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaInicial_ff_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaInicial_ff" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaInicial_ff_bus" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaFinal_ff" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaFinal_ff_busDesde" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_fechaFinal_ff_busA" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFinal_ff" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFinal_ff_bus" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
+</table>

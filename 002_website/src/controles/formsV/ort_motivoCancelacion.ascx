@@ -1,0 +1,34 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_ort_motivoCancelacion.ascx.vb" Inherits="website.samm_componentes.controles_seg_ort_motivoCancelacion" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
+  <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
+  <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:Label ID="lbl_motivoCancelacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_motivoCancelacion" runat="server" /></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_motivoCancelacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_motivoCancelacion"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:Label ID="lbl_motivoCancelacion_codigo" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:TextBox ID="txt_motivoCancelacion_codigo" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_responsableServicio" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_responsableServicio" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:Label ID="lbl_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:Label ID="lbl_disponible_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_disponible_tipoProgramacion" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_noDisponible_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_noDisponible_tipoProgramacion" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_otAsignada_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_otAsignada_tipoProgramacion" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_aplazamiento_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_aplazamiento_tipoProgramacion" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_cancelada_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_cancelada_tipoProgramacion" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_reportado_tipoProgramacion" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:CheckBox ID="chk_reportado_tipoProgramacion" runat="server" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
+</table>

@@ -1,0 +1,20 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/inc_contactoEquipo.ascx.vb" Inherits="website.samm_componentes.controles_inc_contactoEquipo" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_tercero" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btnNuevo" runat="server" SkinID="Nuevo" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:GridView ID="grd_contactos_equipo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:CheckBox ID="chk_actualizar" runat="server" /> <asp:Label ID="lbl_id_contacto" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr id="tr_contacto" runat="server">
+    <td>
+      <asp:GridView ID="grv_contacto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_contacto" runat="server"></asp:Label> <asp:CheckBox ID="chk_actualizar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+      <samm:BotonImagen ID="btn_aceptar2" runat="server" SkinID="Aceptar" />
+    </td>
+  </tr>
+</table>

@@ -1,0 +1,31 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/ort_inc_gastos.ascx.vb" Inherits="website.samm_componentes.controles_ort_inc_gastos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr>
+    <td>
+      <table id="tbl_gasto" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Label ID="lbl_gasto" runat="server"></asp:Label>
+            <asp:Label ID="lbl_gastos" runat="server"></asp:Label>
+            <uc:controles_busquedaAvanzada ID="bus_gasto" runat="server" />
+            <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
+            <uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" />
+            <asp:Label ID="lbl_otro" runat="server"></asp:Label>
+            <uc:controles_busquedaAvanzada ID="bus_otro" runat="server" />
+            <samm:BotonImagen ID="bti_aprobar" runat="server" />
+            <asp:GridView ID="grd_detalleGasto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbDetalle" runat="server" /> <asp:ImageButton ID="imbEliminar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_detalle" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            <asp:Label ID="lbl_mensajeGasto" runat="server"></asp:Label>
+            <asp:Label ID="lbl_mensajeGasto2" runat="server"></asp:Label>
+            <asp:UpdatePanel ID="UpdatePanel2" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel>
+            <samm:BotonImagen ID="bti_guardarGasto" runat="server" SkinID="Guardar" />
+            <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+            <uc:controles_general_popup ID="popupInterno1" runat="server" />
+          </td>
+        </tr>
+      </table>
+    </td>
+  </tr>
+</table>

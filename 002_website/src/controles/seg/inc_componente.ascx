@@ -1,0 +1,15 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/inc_componente.ascx.vb" Inherits="website.samm_componentes.controles_seguridad_inc_componente" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Panel ID="pnl_componente" runat="server"></asp:Panel></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_componentes" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_agregar" runat="server" /></td></tr>
+  <tr>
+    <td id="td_grilla" runat="server">
+      <div id="div_grilla" runat="server"></div>
+      <asp:GridView ID="grd_componente" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drp_dimensionX" runat="server" /> <asp:DropDownList ID="drp_dimensionY" runat="server" /> <asp:DropDownList ID="drp_dimensionZ" runat="server" /> <asp:Label ID="lbl_idRegistro" runat="server"></asp:Label> <asp:TextBox ID="txt_posicion" runat="server" /> <asp:Label ID="lbl_dimX" runat="server"></asp:Label> <asp:Label ID="lbl_dimY" runat="server"></asp:Label> <asp:Label ID="lbl_dimZ" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+      <samm:BotonImagen ID="btn_actualizar" runat="server" />
+    </td>
+  </tr>
+</table>

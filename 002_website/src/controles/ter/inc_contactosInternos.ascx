@@ -1,0 +1,26 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_ter_inc_contactosInternos.ascx.vb" Inherits="website.samm_componentes.controles_ter_inc_contactosInternos" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><samm:BotonImagen ID="btn_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" /></td></tr>
+  <tr>
+    <td>
+      <table id="tblNuevoContacto" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Label ID="lbl_nuevoContacto" runat="server"></asp:Label>
+            <uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" />
+            <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+            <uc:controles_grilla ID="grd_contacto" runat="server" />
+            <asp:TreeView ID="trv_sucursales" runat="server"></asp:TreeView>
+            <samm:BotonImagen ID="btn_aceptar" runat="server" SkinID="Aceptar" />
+          </td>
+        </tr>
+      </table>
+    </td>
+  </tr>
+</table>

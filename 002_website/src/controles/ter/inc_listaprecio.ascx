@@ -1,0 +1,7 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/ter_inc_listaprecio.ascx.vb" Inherits="website.samm_componentes.controles_ter_inc_listaprecio" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<table border="0" cellpadding="2" cellspacing="0">
+  <tr><td><asp:Label ID="lbl_listaprecio" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_listaprecio" runat="server" /></td></tr>
+  <tr><td><asp:GridView ID="grd_listaprecio" runat="server"></asp:GridView></td></tr>
+</table>

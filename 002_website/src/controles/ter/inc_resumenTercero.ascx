@@ -1,0 +1,2 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_ter_inc_resumenTercero.vb" Inherits="website.samm_componentes.controles_ter_inc_resumenTercero" %>
+<table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:DataList ID="dtl" runat="server"><ItemTemplate><asp:GridView ID="grd" runat="server"></asp:GridView> <asp:Label ID="lbl" runat="server"></asp:Label></ItemTemplate></asp:DataList></td></tr></table>

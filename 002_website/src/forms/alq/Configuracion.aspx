@@ -1,0 +1,71 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/forms_alq_Configuracion.aspx.vb" Inherits="website.samm_web.forms_alq_Configuracion" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/informacion.ascx" TagPrefix="uc" TagName="controles_general_informacion" %>
+<%@ Register Src="~/controles/generales/tabs.ascx" TagPrefix="uc" TagName="controles_generales_tabs" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<asp:Content ID="cnt_tituloPagina" ContentPlaceHolderID="cph_tituloPagina" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_tituloPagina" runat="server"></asp:Label></td></tr></table>
+</asp:Content>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0">
+    <tr><td><uc:controles_general_informacion ID="inf_alquiler" runat="server" /></td></tr>
+    <tr><td><uc:controles_generales_tabs ID="Tabs" runat="server" /></td></tr>
+    <tr><td><ajaxToolkit:CollapsiblePanelExtender ID="clp_equipo" runat="server" TargetControlID="pnl_equipo" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tequipo" runat="server"></asp:Label></td></tr>
+    <tr><td><img id="imb_extequipo" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
+    <tr><td><asp:Panel ID="pnl_equipo" runat="server"></asp:Panel></td></tr>
+    <tr><td><asp:Label ID="lbl_equipodisponible" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><asp:CheckBox ID="chk_modelocotizado" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tequipobus" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tsucursal" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:DropDownList ID="drp_sucursal" runat="server"></asp:DropDownList></td></tr>
+    <tr><td><asp:Label ID="lbl_tdespachoE" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_fechaAvanzada ID="fechadespachoE" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tdevolucionE" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_fechaAvanzada ID="fechadevolucionE" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_aceptarEquipos" runat="server" SkinID="Aceptar" /></td></tr>
+    <tr><td><asp:Label ID="lbl_mensajeEquipo" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:Label ID="lbl_mensajeTotalEquipos" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:GridView ID="grv_resumenAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:LinkButton ID="hyp_estado" runat="server"></asp:LinkButton> <asp:TextBox ID="txt_cantidadSolicitada" runat="server" /> <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label> <asp:ImageButton ID="imb_eliminar" runat="server" /> <asp:CheckBox ID="chk_ots_equipo" runat="server" /> <asp:Label ID="lbl_identificacion" runat="server"></asp:Label> <asp:ImageButton ID="btn_editarEquipos" runat="server" /> <asp:Label ID="lbl_sucursal" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><ajaxToolkit:CollapsiblePanelExtender ID="clp_repuestos" runat="server" TargetControlID="pnl_repuesto" /></td></tr>
+    <tr><td><asp:Label ID="lbl_trepuesto" runat="server"></asp:Label></td></tr>
+    <tr><td><img id="img_extrepuesto" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
+    <tr><td><asp:Panel ID="pnl_repuesto" runat="server"></asp:Panel></td></tr>
+    <tr><td><asp:Label ID="lbl_existenciaen" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+    <tr><td><asp:CheckBox ID="chk_respuestocotizado" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_trepuestobus" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_repuesto" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tcantidad" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:TextBox ID="txt_cantidad" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tsucursalRepuesto" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:DropDownList ID="drp_sucursalRepuesto" runat="server"></asp:DropDownList></td></tr>
+    <tr><td><asp:Label ID="lbl_tdespacho" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_fechaAvanzada ID="fechadespachoR" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tdevolucion" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_fechaAvanzada ID="fechadevolucionR" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_aceptarRepuesto" runat="server" SkinID="Aceptar" /></td></tr>
+    <tr><td><asp:Label ID="lbl_mensajeRes" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:TextBox ID="txt_cantidadSolicitada" runat="server" /> <asp:ImageButton ID="imb_eliminar" runat="server" /> <asp:TextBox ID="txt_elemento" runat="server" /> <asp:TextBox ID="txt_identificacion" runat="server" /> <asp:Label ID="lbl_cantidadalq" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_aplicarvariositems" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_actualizarRepuesto" runat="server" /></td></tr>
+    <tr><td><ajaxToolkit:CollapsiblePanelExtender ID="clp_adicionales" runat="server" TargetControlID="pnl_adicional" /></td></tr>
+    <tr><td><asp:Label ID="lbl_ttadicional" runat="server"></asp:Label></td></tr>
+    <tr><td><img id="imb_extadicional" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
+    <tr><td><asp:Panel ID="pnl_adicional" runat="server"></asp:Panel></td></tr>
+    <tr><td><asp:Label ID="lbl_tadicional" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_tcantidadAdicional" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:TextBox ID="txt_cantidadAdicional" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_aceptarAdicional" runat="server" SkinID="Aceptar" /></td></tr>
+    <tr><td><asp:GridView ID="grd_adicional" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" /> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><uc:controles_general_popup ID="pop_tarifa" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_popup ID="pop_sucursal" runat="server" /></td></tr>
+  </table>
+</asp:Content>

@@ -1,0 +1,57 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/liquidacionMasiva.aspx.vb" Inherits="website.samm_web.forms_alq_liquidacionMasiva" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<%@ Register Src="~/controles/generales/tabs.ascx" TagPrefix="uc" TagName="controles_generales_tabs" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<asp:Content ID="cnt_tituloPagina" ContentPlaceHolderID="cph_tituloPagina" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_tituloPagina" runat="server"></asp:Label></td></tr></table>
+</asp:Content>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0">
+    <tr><td><uc:controles_general_popup ID="pop_liquidacion" runat="server" /></td></tr>
+    <tr><td><uc:controles_generales_tabs ID="tab_masivo" runat="server" /></td></tr>
+  </table>
+  <asp:MultiView ID="mvie_masivo" runat="server" ActiveViewIndex="0">
+    <asp:View ID="view_busqueda" runat="server">
+      <table border="0" cellpadding="2" cellspacing="0">
+        <tr><td><asp:Label ID="lbl_subtipo" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_numerobus" runat="server"></asp:Label></td></tr>
+        <tr><td><asp:TextBox ID="txt_desdebus" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_hastabus" runat="server"></asp:Label></td></tr>
+        <tr><td><asp:TextBox ID="txt_hastabus" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_cliente" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_cliente" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_estado" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_estado" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_mesVencido" runat="server"></asp:Label></td></tr>
+        <tr><td><asp:DropDownList ID="drp_mesVencido" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:Label ID="lbl_cortebus" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_general_fechaAvanzada ID="fec_cortebus" runat="server" /></td></tr>
+        <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+      </table>
+    </asp:View>
+    <asp:View ID="view_confirmacion" runat="server">
+      <table border="0" cellpadding="2" cellspacing="0">
+        <tr><td><asp:Panel ID="pnl_liquidacion" runat="server"></asp:Panel></td></tr>
+        <tr><td><asp:Label ID="lbl_subtipos" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoLiq" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_fechaFactura" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFactura" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_numfactura" runat="server"></asp:Label></td></tr>
+        <tr><td><asp:TextBox ID="txt_numFactura" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_corte" runat="server"></asp:Label></td></tr>
+        <tr><td><uc:controles_general_fechaAvanzada ID="fec_corte" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_generarPRE" runat="server"></asp:Label></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_generacionPRE" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><samm:BotonImagen ID="btn_liquidar" runat="server" /></td></tr>
+        <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+        <tr><td><asp:GridView ID="grd_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idalquiler" runat="server"></asp:Label> <asp:HyperLink ID="hyp_documento" runat="server"></asp:HyperLink></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+      </table>
+    </asp:View>
+  </asp:MultiView>
+</asp:Content>

@@ -1,0 +1,53 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/cat_detalleTempario.aspx.vb" Inherits="website.samm_web.forms_cat_detalleTempario" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/general/informacion.ascx" TagPrefix="uc" TagName="controles_general_informacion" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0">
+    <tr><td><asp:Label ID="lbTitulo" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_informacion ID="inf_tempario" runat="server" /></td></tr>
+    <tr><td><asp:LinkButton ID="lnkTipoCatalogo" runat="server" OnClick="lnkTipoCatalogo_Click"></asp:LinkButton></td></tr>
+    <tr>
+      <td>
+        <table id="tbl_agregarCatalogo" runat="server" border="0" cellpadding="2" cellspacing="0">
+          <tr>
+            <td>
+              <asp:Label ID="Label3" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" runat="server" />
+              <asp:Label ID="lbl_familia" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_familia" runat="server" />
+              <asp:Label ID="Label4" runat="server"></asp:Label>
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" />
+              <asp:Label ID="Label5" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
+              <asp:Label ID="Label6" runat="server"></asp:Label>
+              <asp:TextBox ID="txtCantidad" runat="server" />
+              <asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtCantidad"></asp:RequiredFieldValidator>
+              <samm:BotonImagen ID="btnAgregar" runat="server" OnClick="btnAgregar_Click" />
+              <samm:BotonImagen ID="btnNuevo" runat="server" SkinID="Nuevo" OnClick="btnNuevo_Click" />
+              <samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" OnClick="btnEliminar_Click" />
+              <samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" OnClick="btn_editar_Click" />
+              <samm:BotonImagen ID="imbCompartir" runat="server" SkinID="Compartir" />
+              <samm:BotonImagen ID="imbImprimir" runat="server" SkinID="Imprimir" />
+              <asp:Label ID="lblMensaje" runat="server"></asp:Label>
+              <asp:Label ID="lbl_pruebaCheckList" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" runat="server" />
+              <asp:GridView ID="grvLista" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:TextBox ID="txtCantidadFabricante" runat="server" /> <asp:TextBox ID="txtOrden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+              <uc:controles_general_popup ID="popup1" runat="server" />
+              <samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" />
+              <asp:Label ID="lbl_procedimientoAlmacenado" runat="server"></asp:Label>
+            </td>
+          </tr>
+        </table>
+      </td>
+    </tr>
+  </table>
+</asp:Content>

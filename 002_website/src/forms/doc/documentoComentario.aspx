@@ -1,0 +1,67 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/documentoComentario.aspx.vb" Inherits="website.forms_doc_documentoComentario" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/calendario.ascx" TagPrefix="uc" TagName="controles_general_calendario" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<asp:Content ID="cnt_tituloPagina" ContentPlaceHolderID="cph_tituloPagina" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_tituloPagina" runat="server"></asp:Label></td></tr></table>
+</asp:Content>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0">
+    <tr><td><uc:controles_general_calendario ID="Calendario4meses1" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_popup ID="popInterno" runat="server" /></td></tr>
+    <tr><td><div id="contenidoBusqueda" runat="server"></div></td></tr>
+    <tr><td><asp:Panel ID="Panel2" runat="server"></asp:Panel></td></tr>
+    <tr>
+      <td>
+        <table id="tbl_busqueda" runat="server" border="0" cellpadding="2" cellspacing="0">
+          <tr>
+            <td>
+              <asp:TextBox ID="txt_prefijo" runat="server" />
+              <asp:Label ID="lbl_separador" runat="server"></asp:Label>
+              <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
+              <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
+              <asp:TextBox ID="txt_documento_numero" runat="server" />
+              <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+              <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
+              <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+              <asp:Label ID="lbl_tipoDocumento" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_tipodocumento" runat="server" />
+              <asp:Label ID="Label3" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+              <asp:Label ID="Label2" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" />
+              <asp:Label ID="Label1" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" />
+              <asp:Label ID="lbl_reporte" runat="server"></asp:Label>
+              <asp:RadioButtonList ID="rbl_cerradas" runat="server"></asp:RadioButtonList>
+              <asp:Label ID="lbl_respuesta" runat="server"></asp:Label>
+              <asp:RadioButtonList ID="rbl_conrespuesta" runat="server"></asp:RadioButtonList>
+              <asp:Label ID="lbl_relevante" runat="server"></asp:Label>
+              <asp:RadioButtonList ID="rbl_relevante" runat="server"></asp:RadioButtonList>
+              <asp:Label ID="Label6" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="BusquedaAvanzada1" runat="server" />
+              <asp:Label ID="lbl_usuario" runat="server"></asp:Label>
+              <uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" />
+              <asp:Label ID="Label5" runat="server"></asp:Label>
+              <uc:controles_general_fechaAvanzada ID="fec_creacionIni" runat="server" />
+              <uc:controles_general_fechaAvanzada ID="fec_creacionFin" runat="server" />
+              <asp:Label ID="Label4" runat="server"></asp:Label>
+              <uc:controles_general_fechaAvanzada ID="fec_fechaInicial" runat="server" />
+              <uc:controles_general_fechaAvanzada ID="fec_fechaFinal" runat="server" />
+              <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
+              <asp:Label ID="lbl_CantidadTotalC" runat="server"></asp:Label>
+              <asp:Label ID="lbl_CantidadTotalC2" runat="server"></asp:Label>
+              <asp:Label ID="lbl_CantidadTotalC3" runat="server"></asp:Label>
+              <asp:Label ID="lbl_CantidadTotalC4" runat="server"></asp:Label>
+              <asp:Label ID="lbl_fechaSel" runat="server"></asp:Label>
+              <asp:GridView ID="grd_seguimientos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idDocumentoComentarioV" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_idDocumentoComentarios" runat="server"></asp:Label> <asp:ImageButton ID="bti_mas" runat="server" /> <div id="div_contenidoGeneral" runat="server"></div> <asp:ImageButton ID="imb_Responder" runat="server" /> <asp:ImageButton ID="imb_detalleContacto" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioNoVencido" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioVencido" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioOtroNoVencido" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioOtroVencido" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioDifVencido" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioDifNoVencido" runat="server" /> <asp:ImageButton ID="imb_detallehistoricos" runat="server" /> <asp:Label ID="lbl_detalle" runat="server"></asp:Label> <asp:ImageButton ID="bti_eliminar" runat="server" /> <asp:ImageButton ID="imb_editar" runat="server" /> <asp:Label ID="adjuntos" runat="server"></asp:Label> <asp:TextBox ID="txt_rapido" runat="server" /> <asp:ImageButton ID="imb_respuestaRapida" runat="server" /> <asp:ImageButton ID="imb_detalleComentarioRespondido" runat="server" /> <asp:Label ID="lbl_chbFinalizar" runat="server"></asp:Label> <asp:CheckBox ID="chb_finalizar" runat="server" /> <asp:ImageButton ID="bti_menos" runat="server" /> <asp:Label ID="lbl_cerrada" runat="server"></asp:Label> <asp:Label ID="lbl_idUsuarioRecordatorio" runat="server"></asp:Label> <asp:Label ID="lbl_fechaRecordar" runat="server"></asp:Label> <asp:Label ID="lbl_idUsuarioOriginal" runat="server"></asp:Label> <asp:Label ID="lbl_contactoNombre" runat="server"></asp:Label> <asp:Label ID="lbl_seg_usuario_nombre" runat="server"></asp:Label> <asp:Label ID="lbl_contactoFechaF" runat="server"></asp:Label> <asp:Label ID="lbl_fechaCreacion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            </td>
+          </tr>
+        </table>
+      </td>
+    </tr>
+  </table>
+</asp:Content>

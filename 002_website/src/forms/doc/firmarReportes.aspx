@@ -1,0 +1,16 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/forms_doc_firmarReportes.aspx.vb" Inherits="website.samm_web.forms_doc_firmarReportes" %>
+<%@ Register Src="~/controles/generales/tabs.ascx" TagPrefix="uc" TagName="controles_generales_tabs" %>
+<%@ Register Src="~/controles/doc/buscarReportes.ascx" TagPrefix="uc" TagName="controles_doc_buscarReportes" %>
+<%@ Register Src="~/controles/doc/firmarReportes.ascx" TagPrefix="uc" TagName="controles_doc_firmarReportes" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<asp:Content ID="cnt_tituloPagina" ContentPlaceHolderID="cph_tituloPagina" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_tituloPagina" runat="server"></asp:Label></td></tr></table>
+</asp:Content>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><uc:controles_generales_tabs ID="tabs" runat="server" /></td></tr></table>
+  <asp:MultiView ID="mvw_modulos" runat="server" ActiveViewIndex="0">
+    <asp:View ID="svw_bus" runat="server"><table border="0" cellpadding="2" cellspacing="0"><tr><td><uc:controles_doc_buscarReportes ID="buscarReportes" runat="server" /></td></tr></table></asp:View>
+    <asp:View ID="svw_cer" runat="server"><table border="0" cellpadding="2" cellspacing="0"><tr><td><uc:controles_doc_firmarReportes ID="busFirmarReportes" runat="server" /></td></tr></table></asp:View>
+  </asp:MultiView>
+  <uc:controles_general_popup ID="pop_temparios" runat="server" />
+</asp:Content>

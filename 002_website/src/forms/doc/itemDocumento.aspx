@@ -1,0 +1,109 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/doc_items.aspx.vb" Inherits="website.samm_web.forms_doc_itemDocumento" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
+<%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/doc/doc_estados.ascx" TagPrefix="uc" TagName="controles_doc_doc_estados" %>
+<%@ Register Src="~/controles/generales/tabs.ascx" TagPrefix="uc" TagName="controles_generales_tabs" %>
+<%@ Register Src="~/controles/general/infItems.ascx" TagPrefix="uc" TagName="infItems" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0">
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_agregaCatalogo" runat="server"></asp:Label></td></tr>
+    <tr id="tr_modeloRecu" runat="server">
+      <td>
+        <asp:Label ID="lbl_modelo" runat="server"></asp:Label>
+        <asp:DropDownList ID="drp_modelos" runat="server" AutoPostBack="true"></asp:DropDownList>
+      </td>
+    </tr>
+    <tr id="tr_tempario" runat="server">
+      <td>
+        <asp:Label ID="lbl_tempario" runat="server"></asp:Label>
+        <uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" />
+      </td>
+    </tr>
+    <tr id="tr_documentos" runat="server">
+      <td>
+        <asp:Label ID="lbl_documento" runat="server"></asp:Label>
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_documento" runat="server" />
+      </td>
+    </tr>
+    <tr id="tr_doc_padre" runat="server">
+      <td>
+        <asp:Label ID="lbl_documento_padre" runat="server"></asp:Label>
+        <samm:BotonImagen ID="bti_documentoPadre" runat="server" />
+        <asp:Label ID="lbl_contrato" runat="server"></asp:Label>
+        <samm:BotonImagen ID="bti_mostrarContrato" runat="server" />
+        <asp:Label ID="lbl_monedaDocumento" runat="server"></asp:Label>
+        <asp:LinkButton ID="lnk_importar" runat="server"></asp:LinkButton>
+        <asp:Panel ID="pnl_seccionOpcion" runat="server"></asp:Panel>
+        <ajaxToolkit:CollapsiblePanelExtender ID="clp_opcion" runat="server" TargetControlID="pnl_opcion" />
+        <asp:Label ID="lbl_indicadorOpcion" runat="server"></asp:Label>
+        <img id="imb_ext_opcion" runat="server" src="~/images/interfaz/spacer.gif" alt="" />
+        <asp:Panel ID="pnl_opcion" runat="server"></asp:Panel>
+        <asp:Label ID="lbl_opcion" runat="server"></asp:Label>
+        <asp:DropDownList ID="drp_opcion" runat="server"></asp:DropDownList>
+        <samm:BotonImagen ID="bti_aplicarOpcion" runat="server" />
+        <asp:Label ID="lbl_agregavigencia" runat="server"></asp:Label>
+        <samm:BotonImagen ID="bti_agregarItem" runat="server" />
+        <samm:BotonImagen ID="bti_editarItem" runat="server" SkinID="Editar" />
+        <samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" />
+        <samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" />
+        <samm:BotonImagen ID="bti_fechasGarantia" runat="server" />
+        <samm:BotonImagen ID="bti_reorden" runat="server" />
+        <samm:BotonImagen ID="bti_recostear" runat="server" />
+        <samm:BotonImagen ID="bti_doc_apptmp" runat="server" />
+        <samm:BotonImagen ID="bti_gas_relacion" runat="server" />
+        <samm:BotonImagen ID="bti_archivos" runat="server" />
+        <samm:BotonImagen ID="bti_disponibles" runat="server" />
+        <samm:BotonImagen ID="bti_calcular" runat="server" />
+        <samm:BotonImagen ID="bti_clasificar" runat="server" />
+        <uc:controles_doc_doc_estados ID="doc_estado" runat="server" />
+        <asp:CheckBox ID="chb_editarTempario" runat="server" AutoPostBack="true" />
+        <asp:CheckBox ID="chb_mostrarUbicacionesExistencia" runat="server" AutoPostBack="true" />
+        <asp:CheckBox ID="chb_mostrarUltimosRepuestos" runat="server" AutoPostBack="true" />
+        <asp:GridView ID="grd_itemDocumento" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_id_itemDoc" runat="server"></asp:Label> <asp:Label ID="bus_centrocosto" runat="server"></asp:Label> <asp:Label ID="bus_incoterm" runat="server"></asp:Label> <asp:CheckBox ID="chb_urgente" runat="server" /> <asp:Label ID="lbl_id_itemDoc_sup" runat="server"></asp:Label> <asp:TextBox ID="txt_item" runat="server" /> <asp:Label ID="lbl_item" runat="server"></asp:Label> <asp:HiddenField ID="hdd_idlistaprecio_ppal" runat="server" /> <asp:TextBox ID="txt_cantidadAuxiliar" runat="server" /> <asp:HiddenField ID="hdd_vlrenLista" runat="server" /> <asp:Label ID="txt_vlrbase" runat="server"></asp:Label> <asp:HiddenField ID="hdd_porcDescuento" runat="server" /> <asp:TextBox ID="txt_valorUnitarioPlaneado" runat="server" /> <asp:TextBox ID="txt_porciva" runat="server" /> <asp:TextBox ID="txt_porcMargen" runat="server" /> <asp:Label ID="lbl_margenPlaneado" runat="server"></asp:Label> <asp:TextBox ID="txt_porcMargen2" runat="server" /> <asp:TextBox ID="txt_porcdto" runat="server" /> <asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label> <asp:Label ID="lbl_itemDoc_padre_cantidad" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidadPlaneado" runat="server" /> <asp:Label ID="lbl_costear" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /> <asp:Label ID="lbl_id_opcion" runat="server"></asp:Label> <asp:Label ID="lbl_codigo" runat="server"></asp:Label> <asp:Label ID="precioVentaItemDocumento1" runat="server"></asp:Label> <asp:Label ID="lbl_idBodega" runat="server"></asp:Label> <samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" /> <asp:Label ID="lbl_TOTdtoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTdtoEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoEjecutado" runat="server"></asp:Label> <asp:ImageButton ID="imbSerial" runat="server" /> <asp:ImageButton ID="bti_genealogia" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <samm:BotonImagen ID="bti_actualizarGrilla" runat="server" />
+        <samm:BotonImagen ID="bti_guardarYVolver" runat="server" SkinID="Guardar" />
+        <asp:ValidationSummary ID="vls" runat="server" />
+        <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+        <uc:controles_generales_tabs ID="Tabs" runat="server" />
+        <asp:Label ID="lbl_familia" runat="server"></asp:Label>
+        <uc:controles_busquedaAvanzada ID="bus_familia" runat="server" />
+        <asp:Label ID="lbl_catalogo" runat="server"></asp:Label>
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" Onseleccionar="bus_catalogo_seleccionar" />
+        <asp:DropDownList ID="drp_tipoCatalogo" runat="server" AutoPostBack="true"></asp:DropDownList>
+      </td>
+    </tr>
+    <tr id="tr_catalogo" runat="server">
+      <td>
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" runat="server" />
+        <asp:Label ID="lbTitulo" runat="server"></asp:Label>
+        <uc:infItems ID="inf_documento" runat="server" />
+        <ajaxToolkit:CollapsiblePanelExtender ID="clp_genealogia_asc" runat="server" TargetControlID="pnl_genealogia_asc" />
+        <asp:Label ID="lbl_genealogia" runat="server"></asp:Label>
+        <img id="imb_ext_genAsc" runat="server" src="~/images/interfaz/spacer.gif" alt="" />
+        <asp:Panel ID="pnl_genealogia_asc" runat="server"></asp:Panel>
+        <asp:Literal ID="ltl_genealogia_asc" runat="server" />
+        <ajaxToolkit:CollapsiblePanelExtender ID="clp_filtro" runat="server" TargetControlID="pnl_genealogia_asc" />
+        <asp:Label ID="lbl_indicador" runat="server"></asp:Label>
+        <img id="imb_ext" runat="server" src="~/images/interfaz/spacer.gif" alt="" />
+        <asp:Panel ID="pnl_filtros" runat="server"></asp:Panel>
+        <asp:Label ID="lbl_tipoCatalogo" runat="server"></asp:Label>
+      </td>
+      <td id="Td1" runat="server">
+        <asp:CheckBox ID="chk_filtraTarifas" runat="server" />
+        <asp:Label ID="lbl_procedimientoAlmacenado" runat="server"></asp:Label>
+        <uc:controles_general_popup ID="pop" runat="server" />
+        <uc:controles_general_fechaAvanzada ID="FechaAvanzada1" runat="server" />
+        <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
+      </td>
+    </tr>
+  </table>
+</asp:Content>

@@ -1,0 +1,37 @@
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/equ_horometros.aspx.vb" Inherits="website.samm_web.forms_equ_horometros" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<%@ Register Src="~/controles/general/calendario.ascx" TagPrefix="uc" TagName="controles_general_calendario" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
+<%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
+<asp:Content ID="cnt_tituloPagina" ContentPlaceHolderID="cph_tituloPagina" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_tituloPagina" runat="server"></asp:Label></td></tr></table>
+</asp:Content>
+<asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <table border="0" cellpadding="2" cellspacing="0">
+    <tr><td><uc:controles_general_bocadillo ID="bocadillo1" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_calendario ID="cal_calendario" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_id_estadoEquipo" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_id_catalogo_equipo" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_id_familia" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_filtro" runat="server" /></td></tr>
+    <tr><td><asp:Label ID="lbl_mensajeFiltro" runat="server"></asp:Label></td></tr>
+    <tr><td><asp:Label ID="lbl_ultimaLectura_hh" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_fechaAvanzada ID="fec_ultimaLectura_fh" runat="server" /></td></tr>
+    <tr><td><asp:HyperLink ID="hyp_importarHorometro" runat="server"></asp:HyperLink></td></tr>
+    <tr><td><asp:GridView ID="grd_horometros" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HyperLink ID="hyp_equipo" runat="server"></asp:HyperLink> <asp:Label ID="lbl_id" runat="server"></asp:Label> <samm:BotonImagen ID="bti_mostrarHorometros" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
+    <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+    <tr><td><uc:controles_general_popup ID="popup1" runat="server" /></td></tr>
+  </table>
+</asp:Content>

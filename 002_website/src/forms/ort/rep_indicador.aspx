@@ -1,0 +1,1 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="~/rep_indicador.aspx.vb" Inherits="website.forms_ort_rep_indicador" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/WebService.asmx.VB" Class="website.elementosParaConsultar" %>

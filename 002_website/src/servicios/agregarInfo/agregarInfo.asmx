@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/agregarInfo.asmx.vb" Class="website.agregarInfo" %>

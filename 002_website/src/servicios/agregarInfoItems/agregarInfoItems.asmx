@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/agregarInfoItems.asmx.vb" Class="website.agregarInfoItems" %>

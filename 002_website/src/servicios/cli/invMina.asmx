@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/wshoja.asmx.vb" Class="website.invMina" %>

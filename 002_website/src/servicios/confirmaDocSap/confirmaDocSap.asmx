@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/confirmaDocSap.asmx.vb" Class="website.confirmaDocSap" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/consultarInfo.asmx.vb" Class="website.consultarInfo" %>

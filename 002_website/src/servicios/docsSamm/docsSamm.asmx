@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/docsSamm.asmx.vb" Class="website.docsSamm" %>

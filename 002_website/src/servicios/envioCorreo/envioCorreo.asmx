@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/envioCorreo.asmx.vb" Class="website.envioCorreo" %>

@@ -1,0 +1,9 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="~/equ_informehv.aspx.vb" Inherits="website.servicios_equ_informehv" %>
+<!DOCTYPE html>
+<html xmlns="http://www.w3.org/1999/xhtml">
+<head runat="server"><title></title></head>
+<body>
+<form id="form1" runat="server">
+</form>
+</body>
+</html>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/infoSamm.asmx.vb" Class="website.infoSamm" %>

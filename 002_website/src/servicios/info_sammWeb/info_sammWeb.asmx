@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/info_sammWeb.asmx.vb" Class="website.info_sammWeb" %>

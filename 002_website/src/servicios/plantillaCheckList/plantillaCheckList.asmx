@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/plantillaCheckList.asmx.vb" Class="website.plantillaCheckList" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/procesosEspecialesIntegracion.vb" Class="website.procesosEspecialesIntegracion" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/registroEnvio.asmx.vb" Class="website.registroEnvio" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/wsmantenimiento.asmx.vb" Class="website.ws_mantenimiento" %>

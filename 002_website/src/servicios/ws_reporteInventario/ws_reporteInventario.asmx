@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/ws_reporteInventario.asmx.vb" Class="website.ws_reporteInventario" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/wsfirma.asmx.vb" Class="website.firma" %>

@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="~/wsreporte.asmx.vb" Class="website.ws_reporte" %>
