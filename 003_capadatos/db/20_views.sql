@@ -26000,10 +26000,12 @@ CREATE OR REPLACE VIEW `view_gui_funcionalidad` AS SELECT
   j2.`tipofuncionalidad` AS `gui_tipoFuncionalidad_tipofuncionalidad`,
   j2.`tipofuncionalidad_codigo` AS `gui_tipoFuncionalidad_tipofuncionalidad_codigo`,
   j2.`tipofuncionalidad` AS `tipofuncionalidad`,
-  j2.`tipofuncionalidad_codigo` AS `tipofuncionalidad_codigo`
+  j2.`tipofuncionalidad_codigo` AS `tipofuncionalidad_codigo`,
+  xp.`nombreControl` AS `gui_funcionalidad_padre_nombreControl`
 FROM `gui_funcionalidad` t
 LEFT JOIN `gui_funcionalidad` j1 ON j1.`id` = t.`id_funcionalidad`
-LEFT JOIN `gui_tipoFuncionalidad` j2 ON j2.`id` = t.`id_tipoFuncionalidad`;
+LEFT JOIN `gui_tipoFuncionalidad` j2 ON j2.`id` = t.`id_tipoFuncionalidad`
+LEFT JOIN `gui_funcionalidad` xp ON xp.`id` = t.`id_funcionalidad`;
 
 CREATE OR REPLACE VIEW `view_gui_textoDefecto` AS SELECT
   t.`id` AS `id`,
@@ -28250,10 +28252,13 @@ CREATE OR REPLACE VIEW `view_seg_perfil_funcionalidad` AS SELECT
   j2.`paraCliente` AS `paraCliente`,
   j2.`paraProveedor` AS `paraProveedor`,
   j2.`perfil_codigo` AS `perfil_codigo`,
-  j2.`descripcion` AS `descripcion`
+  j2.`descripcion` AS `descripcion`,
+  xp.`nombreControl` AS `controlPadre`
 FROM `seg_perfil_funcionalidad` t
 LEFT JOIN `gui_funcionalidad` j1 ON j1.`id` = t.`id_funcionalidad`
-LEFT JOIN `seg_perfil` j2 ON j2.`id` = t.`id_perfil`;
+LEFT JOIN `seg_perfil` j2 ON j2.`id` = t.`id_perfil`
+LEFT JOIN `gui_funcionalidad` xf ON xf.`id` = t.`id_funcionalidad`
+LEFT JOIN `gui_funcionalidad` xp ON xp.`id` = xf.`id_funcionalidad`;
 
 CREATE OR REPLACE VIEW `view_seg_perfil_subtipoDocumento` AS SELECT
   t.`id` AS `id`,

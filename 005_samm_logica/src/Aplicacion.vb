@@ -271,11 +271,37 @@
             Dim l_bytV As Byte() = Convert.FromBase64String(l_str_datos)
             Return System.Drawing.Image.FromStream(New IO.MemoryStream(l_bytV))
         End Function
+        ''' <summary>Archivos de recursos de textos del sitio (App_GlobalResources): los .resx de la cultura por defecto, sin extensión, por nombre.</summary>
         Public Shared Function f_lst_obtenerArchivosRecursos() As System.Collections.IEnumerable
-            Throw New NotImplementedException("f_lst_obtenerArchivosRecursos: no está implementada en esta versión de samm_logica.")
+            Dim l_lst As New List(Of String)
+            Dim l_str_carpeta As String = f_str_carpetaRecursos()
+            If Not IO.Directory.Exists(l_str_carpeta) Then Return l_lst
+            For Each l_str_ruta As String In IO.Directory.GetFiles(l_str_carpeta, "*.resx")
+                Dim l_str_nombre As String = IO.Path.GetFileNameWithoutExtension(l_str_ruta)
+                If Not l_str_nombre.Contains(".") Then l_lst.Add(l_str_nombre)
+            Next
+            l_lst.Sort(StringComparer.OrdinalIgnoreCase)
+            Return l_lst
         End Function
+        ''' <summary>
+        ''' Todos los textos (archivo, llave, valor) de los archivos de recursos del sitio; los archivos que no se pueden leer
+        ''' como resx quedan en la lista de ignorados.
+        ''' </summary>
         Public Shared Function f_obj_obtenerTodosLosTextosRecursos() As samcore.Modelos.Utilitario.ResultadoRecursosArchivo
-            Throw New NotImplementedException("f_obj_obtenerTodosLosTextosRecursos: no está implementada en esta versión de samm_logica.")
+            Dim l_obj As New samcore.Modelos.Utilitario.ResultadoRecursosArchivo()
+            For Each l_str_archivo As String In f_lst_obtenerArchivosRecursos()
+                l_obj.m_int_cantidadArchivos += 1
+                Try
+                    Dim l_xml As XDocument = XDocument.Load(IO.Path.Combine(f_str_carpetaRecursos(), l_str_archivo & ".resx"))
+                    For Each l_xel As XElement In l_xml.Root.Elements("data")
+                        If l_xel.Attribute("type") IsNot Nothing Then Continue For
+                        l_obj.m_lst_recursos.Add(New samcore.Modelos.Utilitario.RecursoArchivo With {.m_str_archivo = l_str_archivo, .m_str_key = CStr(l_xel.Attribute("name")), .m_str_valor = If(CStr(l_xel.Element("value")), "")})
+                    Next
+                Catch ex As Exception
+                    l_obj.m_lst_archivosIgnorados.Add(l_str_archivo)
+                End Try
+            Next
+            Return l_obj
         End Function
         ''' <summary>
         ''' Registros cuyos archivos se muestran con los del registro, como "tabla@id@editable@título@listar": el registro mismo
@@ -320,9 +346,35 @@
                                "@ahora", Now, "@u", p_int_usuario, "@id", p_int_id)
             Next
         End Sub
-        Public Shared Sub s_guardarTextoRecurso(p_str_1 As String, p_str_2 As String, p_str_3 As String, p_str_4 As String, p_int_5 As Integer)
-            Throw New NotImplementedException("s_guardarTextoRecurso: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Guarda el texto de la llave en el archivo de recursos del sitio (lo agrega si la llave no existe). El archivo debe
+        ''' ser uno de los de f_lst_obtenerArchivosRecursos y la llave un identificador (letras, números, _ y .); si no, lanza
+        ''' ArgumentException.
+        ''' </summary>
+        Public Shared Sub s_guardarTextoRecurso(ByVal p_str_archivo As String, ByVal p_str_clave As String, ByVal p_str_valor As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer)
+            Dim l_bol_existe As Boolean = False
+            For Each l_str As String In f_lst_obtenerArchivosRecursos()
+                If String.Equals(l_str, p_str_archivo, StringComparison.OrdinalIgnoreCase) Then l_bol_existe = True : p_str_archivo = l_str
+            Next
+            If Not l_bol_existe Then Throw New ArgumentException("El archivo de recursos no existe: " & p_str_archivo)
+            If String.IsNullOrEmpty(p_str_clave) OrElse Not Text.RegularExpressions.Regex.IsMatch(p_str_clave, "^[A-Za-z_][A-Za-z0-9_.]*$") Then Throw New ArgumentException("La llave no es válida: " & p_str_clave)
+            Dim l_str_ruta As String = IO.Path.Combine(f_str_carpetaRecursos(), p_str_archivo & ".resx")
+            Dim l_xml As XDocument = XDocument.Load(l_str_ruta, LoadOptions.PreserveWhitespace)
+            Dim l_xel As XElement = l_xml.Root.Elements("data").FirstOrDefault(Function(p_xel) String.Equals(CStr(p_xel.Attribute("name")), p_str_clave, StringComparison.OrdinalIgnoreCase))
+            If l_xel Is Nothing Then
+                l_xel = New XElement("data", New XAttribute("name", p_str_clave), New XAttribute(XNamespace.Xml + "space", "preserve"), New XElement("value", ""))
+                l_xml.Root.Add(l_xel)
+            End If
+            If l_xel.Element("value") Is Nothing Then l_xel.Add(New XElement("value", ""))
+            l_xel.Element("value").Value = If(p_str_valor, "")
+            l_xml.Save(l_str_ruta)
         End Sub
+        ' Carpeta App_GlobalResources del sitio (la aplicación web o, fuera de ella, la carpeta de la aplicación).
+        Private Shared Function f_str_carpetaRecursos() As String
+            Dim l_str_raiz As String = System.Web.Hosting.HostingEnvironment.ApplicationPhysicalPath
+            If String.IsNullOrEmpty(l_str_raiz) Then l_str_raiz = AppDomain.CurrentDomain.BaseDirectory
+            Return IO.Path.Combine(l_str_raiz, "App_GlobalResources")
+        End Function
         ' Nombre de columna para una lista de campos (entre corchetes si tiene un punto).
         Private Shared Function f_str_campoSQL(ByVal p_str_columna As String) As String
             If p_str_columna.Contains(".") Then Return "[" & p_str_columna & "]"

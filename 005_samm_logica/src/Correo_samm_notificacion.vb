@@ -53,26 +53,99 @@ Namespace samm_notificacion
         Public Function f_bol_validarEnviodeCorreos() As Boolean
             Return f_str_config(enu_config.correoServidor).Trim() <> ""
         End Function
-        Public Function f_strenviarCorreoAlquileres(p_dtr_1 As DataRow, p_obj_2 As Object, p_str_3 As String, p_int_4 As Integer, p_obj_5 As Object, p_strV_6 As String(), p_obj_7 As Object, p_str_8 As String) As String
-            Throw New NotImplementedException("f_strenviarCorreoAlquileres: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Envía el correo de la regla (fila de gen_envioCorreo) para el objeto: destinatario el correo del objeto en el
+        ''' registro de envío (gen_detalleRegistroEnvio) o la columna email de la fila del objeto en la tabla de la regla, más
+        ''' el correo adicional de la regla; asunto el nombre de la regla y cuerpo su plantilla con [columna] reemplazado por los
+        ''' datos del objeto; con los adjuntos dados. Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_strenviarCorreoAlquileres(ByVal p_dtr_envio As DataRow, ByVal p_obj_idObjeto As Object, ByVal p_str_eid As String, ByVal p_int_registro As Integer, ByVal p_obj_5 As Object, ByVal p_strV_adjuntos As String(), ByVal p_obj_7 As Object, ByVal p_str_8 As String) As String
+            If p_dtr_envio Is Nothing Then Return "Regla de envío no válida"
+            Try
+                Dim l_dtt_datos As New DataTable
+                Dim l_str_tabla As String = f_str_columnaCorreo(p_dtr_envio, "tabla")
+                If l_str_tabla <> "" Then l_dtt_datos = f_dtt_consultar("select * from " & f_str_identificador(l_str_tabla) & " where id = @id", "@id", f_int_valor(p_obj_idObjeto))
+                Dim l_obj_modelo As New CorreoModel()
+                Dim l_str_email As String = f_str_valor(f_obj_escalar("select email from gen_detalleRegistroEnvio where id_registroenvio = @r and idobjeto = @o and active = 1 order by id desc",
+                                                                     "@r", p_int_registro, "@o", f_str_valor(p_obj_idObjeto)))
+                If l_str_email = "" AndAlso l_dtt_datos.Rows.Count > 0 AndAlso l_dtt_datos.Columns.Contains("email") Then l_str_email = f_str_valor(l_dtt_datos.Rows(0)("email"))
+                For Each l_str As String In (l_str_email & "," & f_str_columnaCorreo(p_dtr_envio, "correoAdicional")).Split({","c, ";"c}, StringSplitOptions.RemoveEmptyEntries)
+                    If l_str.Trim() <> "" Then l_obj_modelo.m_strV_destinatarios.Add(l_str.Trim())
+                Next
+                l_obj_modelo.m_msg_mail = New System.Net.Mail.MailMessage()
+                l_obj_modelo.m_msg_mail.Subject = f_str_columnaCorreo(p_dtr_envio, "envioCorreo")
+                l_obj_modelo.m_msg_mail.IsBodyHtml = True
+                l_obj_modelo.m_msg_mail.Body = f_str_reemplazarTextoXDatos(f_str_columnaCorreo(p_dtr_envio, "enviocorreo_plantilla"), l_dtt_datos, "").Replace("'", "")
+                s_adjuntar(l_obj_modelo.m_msg_mail, p_strV_adjuntos)
+                Return f_str_enviarEMail(l_obj_modelo)
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
-        Public Function f_str_actualizarRegistroEnvio(p_int_1 As Integer, p_bol_2 As Boolean, p_int_3 As Integer, p_str_4 As String) As String
-            Throw New NotImplementedException("f_str_actualizarRegistroEnvio: no está implementada en esta versión de samm_logica.")
+        ''' <summary>Marca el registro de envío para reintentar (o no). Devuelve "" o el error.</summary>
+        Public Function f_str_actualizarRegistroEnvio(ByVal p_int_registro As Integer, ByVal p_bol_reintentar As Boolean, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
+            Try
+                f_int_ejecutar("update gen_registroEnvio set reintentar = @r, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id", "@r", p_bol_reintentar, "@ahora", Now, "@u", p_int_usuario, "@id", p_int_registro)
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
-        Public Function f_str_envioCorreoReporteTecnicoFirmado(p_obj_1 As Object, p_str_2 As String, p_str_3 As String, p_int_4 As Integer, p_strV_5 As String(), p_dtt_6 As DataTable) As String
-            Throw New NotImplementedException("f_str_envioCorreoReporteTecnicoFirmado: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Envía el reporte técnico firmado (de la programación dada) a los correos de la tabla (columna email) con los
+        ''' adjuntos dados; asunto con el número del reporte. Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_str_envioCorreoReporteTecnicoFirmado(ByVal p_obj_idProgramacion As Object, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer, ByVal p_strV_adjuntos As String(), ByVal p_dtt_correos As DataTable) As String
+            Dim l_dtt As DataTable = f_dtt_consultar("select r.id, coalesce(r.reporteTecnico_codigo, r.numero, '') as numero, coalesce(r.trabajos, '') as trabajos from ort_programacion p inner join ort_reporteTecnico r on r.id = p.id_reporteTecnico where p.id = @p",
+                                                     "@p", f_int_valor(p_obj_idProgramacion))
+            If l_dtt.Rows.Count = 0 Then Return "Reporte técnico no válido"
+            Return f_str_enviarA(p_dtt_correos, "Reporte técnico " & f_str_valor(l_dtt.Rows(0)("numero")), f_str_valor(l_dtt.Rows(0)("trabajos")), p_strV_adjuntos)
         End Function
-        Public Function f_str_actualizarDetalleRegistroEnvio(p_obj_1 As Object, p_int_2 As Integer, p_str_3 As String, p_bol_4 As Boolean, p_bol_5 As Boolean, p_int_6 As Integer, p_str_7 As String) As String
-            Throw New NotImplementedException("f_str_actualizarDetalleRegistroEnvio: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Guarda en el registro de envío el resultado del correo al objeto: enviado, pendiente de enviar y el mensaje.
+        ''' Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_str_actualizarDetalleRegistroEnvio(ByVal p_obj_idObjeto As Object, ByVal p_int_registro As Integer, ByVal p_str_mensaje As String, ByVal p_bol_enviado As Boolean, ByVal p_bol_enviar As Boolean, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
+            Try
+                f_int_ejecutar("update gen_detalleRegistroEnvio set enviado = @e, enviar = @p, detalleregistroenvio = @m, fechaModificacion = @ahora, id_usuario_modifico = @u where id_registroenvio = @r and idobjeto = @o and active = 1",
+                               "@e", If(p_bol_enviado, "1", "0"), "@p", If(p_bol_enviar, "1", "0"), "@m", If(p_str_mensaje, ""), "@ahora", Now, "@u", p_int_usuario, "@r", p_int_registro, "@o", f_str_valor(p_obj_idObjeto))
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
-        Public Function f_str_enviarRespuestaComentario(p_obj_1 As capadatos.samm_datos.doc_documentoComentario, p_str_2 As String, p_str_3 As String, p_int_4 As Integer, p_dtt_5 As DataTable) As String
-            Throw New NotImplementedException("f_str_enviarRespuestaComentario: no está implementada en esta versión de samm_logica.")
+        ''' <summary>Envía la respuesta del comentario (su texto) a los correos de la tabla (columna email), con el documento en el asunto. Devuelve "" o el error.</summary>
+        Public Function f_str_enviarRespuestaComentario(ByVal p_obj_comentario As capadatos.samm_datos.doc_documentoComentario, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer, ByVal p_dtt_correos As DataTable) As String
+            If p_obj_comentario Is Nothing Then Return "Comentario no válido"
+            Dim l_str_documento As String = f_str_valor(f_obj_escalar("select concat(coalesce(prefijo, ''), '-', coalesce(documento_numero, 0)) from doc_documento where id = @d", "@d", p_obj_comentario.a_int_id_documento))
+            Return f_str_enviarA(p_dtt_correos, "Respuesta a comentario " & l_str_documento, p_obj_comentario.a_str_comentario, Nothing)
         End Function
-        Public Function f_str_envioCorreoDocumentoFirmado(p_int_1 As Integer, p_str_2 As String, p_str_3 As String, p_int_4 As Integer, p_strV_5 As String(), p_dtt_6 As DataTable, p_int_7 As Integer) As String
-            Throw New NotImplementedException("f_str_envioCorreoDocumentoFirmado: no está implementada en esta versión de samm_logica.")
+        ''' <summary>Envía el documento firmado a los correos de la tabla (columna email) con los adjuntos dados; asunto con su número. Devuelve "" o el error.</summary>
+        Public Function f_str_envioCorreoDocumentoFirmado(ByVal p_int_idDocumento As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer, ByVal p_strV_adjuntos As String(), ByVal p_dtt_correos As DataTable, ByVal p_int_subtipo As Integer) As String
+            Dim l_str_documento As String = f_str_valor(f_obj_escalar("select concat(coalesce(prefijo, ''), '-', coalesce(documento_numero, 0)) from doc_documento where id = @d", "@d", p_int_idDocumento))
+            If l_str_documento = "" Then Return "Documento no válido"
+            Return f_str_enviarA(p_dtt_correos, "Documento " & l_str_documento, "", p_strV_adjuntos)
         End Function
-        Public Function f_str_insertarCorreosRegistroEnvio(p_dtt_1 As DataTable, p_int_2 As Integer, p_int_3 As Integer, p_str_4 As String, p_str_5 As String, p_int_6 As Integer) As String
-            Throw New NotImplementedException("f_str_insertarCorreosRegistroEnvio: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Registra en el envío los objetos de la tabla (columnas id y, si la tiene, email), pendientes de enviar; si hay
+        ''' registro superior, solo los que en él quedaron sin enviar. Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_str_insertarCorreosRegistroEnvio(ByVal p_dtt_objetos As DataTable, ByVal p_int_registro As Integer, ByVal p_int_usuario As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String, ByVal p_int_registroSuperior As Integer) As String
+            If p_dtt_objetos Is Nothing OrElse Not p_dtt_objetos.Columns.Contains("id") Then Return "La tabla de la regla no tiene la columna id"
+            Try
+                For Each l_drw As DataRow In p_dtt_objetos.Rows
+                    Dim l_str_id As String = f_str_valor(l_drw("id"))
+                    If p_int_registroSuperior > 0 AndAlso f_int_valor(f_obj_escalar("select count(*) from gen_detalleRegistroEnvio where id_registroenvio = @r and idobjeto = @o and active = 1 and enviado = '1'",
+                                                                                     "@r", p_int_registroSuperior, "@o", l_str_id)) > 0 Then Continue For
+                    f_int_ejecutar("insert into gen_detalleRegistroEnvio (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_registroenvio, idobjeto, email, enviado, enviar)" &
+                                   " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @r, @o, @email, '0', '1')",
+                                   "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@r", p_int_registro, "@o", l_str_id,
+                                   "@email", If(p_dtt_objetos.Columns.Contains("email"), f_str_valor(l_drw("email")), ""))
+                Next
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         ''' <summary>
         ''' Reemplaza en el texto cada [columna] por su valor en los datos: con "*" los valores de todas las filas (distintos,
@@ -95,8 +168,50 @@ Namespace samm_notificacion
             Next
             Return l_str_texto
         End Function
-        Public Function f_str_registrarEnvioCorreo(p_str_1 As String, p_obj_2 As Object, p_bol_3 As Boolean, p_obj_4 As Object, p_int_5 As Integer, p_int_6 As Integer, p_str_7 As String, p_str_8 As String) As String
-            Throw New NotImplementedException("f_str_registrarEnvioCorreo: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Registra un envío de la regla (gen_registroEnvio): mensaje, tabla de la regla, si es reintento, la regla y el
+        ''' registro superior (el que se reintenta). Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_str_registrarEnvioCorreo(ByVal p_str_mensaje As String, ByVal p_obj_tabla As Object, ByVal p_bol_reintentar As Boolean, ByVal p_obj_idEnvio As Object, ByVal p_int_registroSuperior As Integer, ByVal p_int_usuario As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String) As String
+            Try
+                f_int_ejecutar("insert into gen_registroEnvio (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, registroenvio, tabla, reintentar, id_envioCorreo, id_registroenvio, estado)" &
+                               " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @m, @t, @r, @e, @s, 0)",
+                               "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@m", If(p_str_mensaje, ""), "@t", f_str_valor(p_obj_tabla), "@r", p_bol_reintentar,
+                               "@e", f_int_valor(p_obj_idEnvio), "@s", p_int_registroSuperior)
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
+        End Function
+        ' Envía un correo con asunto, cuerpo y adjuntos a los correos de la tabla (columna email, o la primera).
+        Private Function f_str_enviarA(ByVal p_dtt_correos As DataTable, ByVal p_str_asunto As String, ByVal p_str_cuerpo As String, ByVal p_strV_adjuntos As String()) As String
+            Dim l_obj_modelo As New CorreoModel()
+            If p_dtt_correos IsNot Nothing AndAlso p_dtt_correos.Columns.Count > 0 Then
+                Dim l_str_columna As String = If(p_dtt_correos.Columns.Contains("email"), "email", p_dtt_correos.Columns(0).ColumnName)
+                For Each l_drw As DataRow In p_dtt_correos.Rows
+                    Dim l_str As String = f_str_valor(l_drw(l_str_columna)).Trim()
+                    If l_str <> "" AndAlso Not l_obj_modelo.m_strV_destinatarios.Contains(l_str) Then l_obj_modelo.m_strV_destinatarios.Add(l_str)
+                Next
+            End If
+            If l_obj_modelo.m_strV_destinatarios.Count = 0 Then Return "El correo no tiene destinatarios"
+            l_obj_modelo.m_msg_mail = New System.Net.Mail.MailMessage() With {.Subject = p_str_asunto, .Body = If(p_str_cuerpo, ""), .IsBodyHtml = True}
+            Try
+                s_adjuntar(l_obj_modelo.m_msg_mail, p_strV_adjuntos)
+                Return f_str_enviarEMail(l_obj_modelo)
+            Catch ex As Exception
+                Return ex.Message
+            End Try
+        End Function
+        ' Adjunta los archivos existentes de la lista.
+        Private Shared Sub s_adjuntar(ByVal p_msg_mail As System.Net.Mail.MailMessage, ByVal p_strV_adjuntos As String())
+            If p_strV_adjuntos Is Nothing Then Exit Sub
+            For Each l_str As String In p_strV_adjuntos
+                If Not String.IsNullOrEmpty(l_str) AndAlso IO.File.Exists(l_str) Then p_msg_mail.Attachments.Add(New System.Net.Mail.Attachment(l_str))
+            Next
+        End Sub
+        Private Shared Function f_str_columnaCorreo(ByVal p_drw As DataRow, ByVal p_str_columna As String) As String
+            If p_drw Is Nothing OrElse Not p_drw.Table.Columns.Contains(p_str_columna) Then Return ""
+            Return f_str_valor(p_drw(p_str_columna))
         End Function
         Private ReadOnly m_str_sitioWeb As String
         Private ReadOnly m_str_eid As String

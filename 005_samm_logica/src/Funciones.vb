@@ -64,12 +64,53 @@
         Public Function f_dttseg_perfil_subtipoDocumentos(ByVal p_str_filtro As String, Optional ByVal p_obj_orden As Object = Nothing, Optional ByVal p_obj_campos As Object = Nothing, Optional ByVal p_str_eid As String = Nothing) As DataTable
             Return capadatos.samm_datos.seg_perfil_subtipoDocumento.f_dttseg_perfil_subtipoDocumentos(p_str_filtro, f_str_valor(p_obj_orden), f_str_valor(p_obj_campos), If(p_str_eid, ""))
         End Function
-        Public Function f_str_eliminarTurno(p_int_1 As Integer, p_int_2 As Integer, p_str_3 As String, p_int_4 As Integer) As String
-            Throw New NotImplementedException("f_str_eliminarTurno: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Elimina (inactiva) el turno del equipo: sus trazas de inicio y de fin. Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_str_eliminarTurno(ByVal p_int_idInicio As Integer, ByVal p_int_idFin As Integer, ByVal p_str_eid As String, ByVal p_int_usuario As Integer) As String
+            Try
+                f_int_ejecutar("update equ_trazabilidad set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id in (@i, @f) and id_tipoTrazabilidad in (@ti, @tf)",
+                               "@ahora", Now, "@u", p_int_usuario, "@i", p_int_idInicio, "@f", p_int_idFin, "@ti", CInt(enu_tipoTrazabilidad.inicioturno), "@tf", CInt(enu_tipoTrazabilidad.finturno))
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
-        Public Function f_str_guardarTurno(p_int_1 As Integer, p_dat_2 As Date, p_dat_3 As Date, p_dbl_4 As Double, p_dbl_5 As Double, p_str_6 As String, p_int_7 As Integer, p_int_8 As Integer, p_int_9 As Integer, p_str_10 As String) As String
-            Throw New NotImplementedException("f_str_guardarTurno: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Guarda el turno del equipo: la traza de inicio (fecha y horómetro inicial) y la de fin (fecha, horómetro final y
+        ''' notas), creándolas o actualizándolas. El horómetro inicial no puede ser menor que la última lectura del equipo antes
+        ''' del turno (devuelve la llave horometroInvalido). El equipo queda con la lectura final si es la más reciente.
+        ''' Devuelve "" o la llave de res_mensajes / el error.
+        ''' </summary>
+        Public Function f_str_guardarTurno(ByVal p_int_equipo As Integer, ByVal p_dat_inicio As Date, ByVal p_dat_fin As Date, ByVal p_dbl_horometroInicio As Double, ByVal p_dbl_horometroFin As Double, ByVal p_str_notas As String,
+                                           ByVal p_int_idInicio As Integer, ByVal p_int_idFin As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
+            If p_int_equipo <= 0 Then Return "horometroInvalido"
+            If p_dbl_horometroFin < p_dbl_horometroInicio Then Return "horometroMayor"
+            Dim l_obj_anterior As Object = f_obj_escalar("select horometro from equ_trazabilidad where id_equipo = @e and active = 1 and horometro is not null and fecha_ff < @f and id not in (@i, @x) order by fecha_ff desc, id desc",
+                                                         "@e", p_int_equipo, "@f", p_dat_inicio, "@i", p_int_idInicio, "@x", p_int_idFin)
+            If l_obj_anterior IsNot Nothing AndAlso Not IsDBNull(l_obj_anterior) AndAlso p_dbl_horometroInicio < CDbl(l_obj_anterior) Then Return "horometroInvalido"
+            Try
+                Dim l_int_sucursal As Integer = f_int_valor(f_obj_escalar("select id_sucursal from equ_equipo where id = @e", "@e", p_int_equipo))
+                s_guardarTraza(p_int_idInicio, p_int_equipo, l_int_sucursal, enu_tipoTrazabilidad.inicioturno, p_dat_inicio, p_dbl_horometroInicio, "", p_int_usuario, p_str_eid)
+                s_guardarTraza(p_int_idFin, p_int_equipo, l_int_sucursal, enu_tipoTrazabilidad.finturno, p_dat_fin, p_dbl_horometroFin, p_str_notas, p_int_usuario, p_str_eid)
+                f_int_ejecutar("update equ_equipo set horometroActual = @h, ultimaLectura_fh = @f, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @e and (ultimaLectura_fh is null or ultimaLectura_fh <= @f)",
+                               "@h", p_dbl_horometroFin, "@f", p_dat_fin, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo)
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
+        ' Crea (id 0) o actualiza una traza de turno del equipo.
+        Private Sub s_guardarTraza(ByVal p_int_id As Integer, ByVal p_int_equipo As Integer, ByVal p_int_sucursal As Integer, ByVal p_int_tipo As Integer, ByVal p_dat_fecha As Date, ByVal p_dbl_horometro As Double, ByVal p_str_notas As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String)
+            If p_int_id > 0 Then
+                f_int_ejecutar("update equ_trazabilidad set fecha_ff = @f, horometro = @h, trazabilidad = @n, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id",
+                               "@f", p_dat_fecha, "@h", p_dbl_horometro, "@n", If(p_str_notas, ""), "@ahora", Now, "@u", p_int_usuario, "@id", p_int_id)
+            Else
+                f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_sucursal, id_tipoTrazabilidad, fecha_ff, horometro, trazabilidad)" &
+                               " values (@eid, '', 1, @ahora, @ahora, @u, @u, @e, @s, @t, @f, @h, @n)",
+                               "@eid", p_str_eid, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo, "@s", p_int_sucursal, "@t", p_int_tipo, "@f", p_dat_fecha, "@h", p_dbl_horometro, "@n", If(p_str_notas, ""))
+            End If
+        End Sub
         Public Sub s_bus_terceroCliente(p_obj_1 As capadatos.samm_datos.ter_tercero)
             Throw New NotImplementedException("s_bus_terceroCliente: no está implementada en esta versión de samm_logica.")
         End Sub

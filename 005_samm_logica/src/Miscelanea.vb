@@ -92,8 +92,40 @@
         Public Shared Function f_dtt_distinctxcampo(ByVal p_dtt_datos As DataTable, ByVal p_str_campo As String) As DataTable
             Return New DataView(p_dtt_datos).ToTable(True, p_str_campo)
         End Function
-        Public Shared Function f_bln_agregarProgramacionUnitaria(p_obj_1 As Object, p_str_2 As String, p_dat_3 As Date, p_obj_4 As Object, p_str_5 As String, p_str_6 As String, p_int_7 As Integer, p_str_8 As String, p_str_9 As String, p_str_10 As String, p_obj_11 As Object) As Integer
-            Throw New NotImplementedException("f_bln_agregarProgramacionUnitaria: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Agrega una programación del técnico (desde la fecha, con la duración en horas dada como texto) para la OT, con el
+        ''' comentario y el tipo de programación del código dado (si no existe: OT si hay orden, si no programado), y sus
+        ''' actividades ("id@horas|...") como programaciones hijas. Si el técnico ya tiene otra programación que se cruza no
+        ''' agrega nada y devuelve el id de esa programación; si agrega devuelve 0.
+        ''' </summary>
+        Public Shared Function f_bln_agregarProgramacionUnitaria(ByVal p_obj_ot As Object, ByVal p_str_tecnico As String, ByVal p_dat_desde As Date, ByVal p_obj_duracion As Object, ByVal p_str_comentario As String, ByVal p_str_codigoTipo As String,
+                                                                 ByVal p_int_usuario As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String, ByVal p_str_carpetaTemporal As String, ByVal p_obj_actividades As Object) As Integer
+            Dim l_int_ot As Integer = f_int_valor(p_obj_ot)
+            Dim l_int_tecnico As Integer = f_int_valor(p_str_tecnico)
+            Dim l_dbl_horas As Double = 0
+            If p_obj_duracion IsNot Nothing AndAlso IsNumeric(p_obj_duracion) Then l_dbl_horas = CDbl(p_obj_duracion)
+            Dim l_obj_prog As New capadatos.samm_datos.ort_programacion(p_int_usuario)
+            With l_obj_prog
+                .a_int_id_usuario = l_int_tecnico
+                .a_dat_desde_fh = p_dat_desde
+                .a_dbl_duracion = l_dbl_horas
+                .a_int_id_documento_ot = l_int_ot
+                .a_str_comentario = p_str_comentario
+                .a_int_id_tipoProgramacion = f_int_valor(f_obj_escalar("select id from ort_tipoProgramacion where tipoprogramacion_codigo = @c and active = 1 order by id", "@c", If(p_str_codigoTipo, "")))
+                If .a_int_id_tipoProgramacion <= 0 Then .a_int_id_tipoProgramacion = If(l_int_ot > 0, CInt(enu_tipoProgramacion.ot), CInt(enu_tipoProgramacion.programado))
+            End With
+            Dim l_int_cruce As Integer = Programacion.f_int_validarHorario(l_obj_prog, String.Join(",", [Enum].GetValues(GetType(enu_tipoProgramacion)).Cast(Of Integer)()), p_str_eid, False)
+            If l_int_cruce > 0 Then Return l_int_cruce
+            If l_obj_prog.f_strInsertar(p_str_uid, p_str_eid, Nothing) <> "" Then Return 0
+            For Each l_str As String In f_str_valor(p_obj_actividades).Split({"|"c, ","c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim l_strV As String() = l_str.Split("@"c)
+                If Not IsNumeric(l_strV(0)) OrElse CInt(l_strV(0)) <= 0 Then Continue For
+                f_int_ejecutar("insert into ort_programacion (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_programacion, id_usuario, `id_documento.ot`, id_tipoProgramacion, `id_catalogo.actividad`, desde_fh, duracion)" &
+                               " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @p, @t, @ot, @tipo, @a, @d, @h)",
+                               "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@p", l_obj_prog.a_int_id, "@t", l_int_tecnico, "@ot", l_int_ot, "@tipo", l_obj_prog.a_int_id_tipoProgramacion,
+                               "@a", CInt(l_strV(0)), "@d", p_dat_desde, "@h", If(l_strV.Length > 1 AndAlso IsNumeric(l_strV(1)), CDbl(l_strV(1)), 0.0))
+            Next
+            Return 0
         End Function
         ''' <summary>Días de la semana (id 1 = domingo ... 7 = sábado, nombre en la cultura actual) desde el día dado.</summary>
         Public Shared Function f_dtt_diasSemana(ByVal p_int_primerDia As Integer) As DataTable

@@ -111,6 +111,42 @@ Namespace capadatos_pruebas
             Assert.Equal(1, gen_diaFestivo.f_dttgen_diaFestivos("id=" & l_obj.a_int_id & " and fecha_ff<" & Quavavan.f_str_fechaBD_hora(New Date(2031, 7, 20, 0, 0, 1)), "", "", "").Rows.Count)
         End Sub
 
+        <Fact>
+        Public Sub Recordatorios_del_menu_salen_en_cuatro_filas_vencidos_totales_sin_y_con_respuesta()
+            Dim l_int_usuario As Integer = f_int_nuevoId()
+            ' (usuario que recuerda, usuario que preguntó, cerrada, días hasta la fecha de recordar)
+            For Each l_objV As Object() In New Object()() {
+                    New Object() {l_int_usuario, 0, False, -1}, New Object() {l_int_usuario, 0, False, 2}, New Object() {l_int_usuario, 0, True, -1},
+                    New Object() {l_int_usuario + 1, l_int_usuario, False, -1}, New Object() {l_int_usuario + 1, l_int_usuario, False, 2},
+                    New Object() {l_int_usuario + 1, l_int_usuario, True, -1}}
+                Dim l_obj As New doc_documentoComentario(1)
+                l_obj.a_int_id_usuario = CInt(l_objV(0))
+                l_obj.a_int_id_usuarioOriginal = CInt(l_objV(1))
+                l_obj.a_bol_cerrada = CBool(l_objV(2))
+                l_obj.a_dat_fechaRecordar_fh = Now.AddDays(CInt(l_objV(3)))
+                Assert.Equal("", l_obj.f_strInsertar("uid", "01"))
+            Next
+            Dim l_dtt As DataTable = doc_documentoComentario.f_dtt_totalComentarios(l_int_usuario)
+            Assert.Equal(New Object() {1, 2, 1, 2}, l_dtt.AsEnumerable().Select(Function(r) CObj(CInt(r("cantidad")))).ToArray())
+        End Sub
+
+        <Fact>
+        Public Sub Vistas_de_funcionalidades_dan_el_control_de_la_funcionalidad_padre()
+            Dim l_obj_padre As New gui_funcionalidad(1)
+            l_obj_padre.a_str_nombreControl = "doc_documento_ot"
+            Assert.Equal("", l_obj_padre.f_strInsertar("uid", "01"))
+            Dim l_obj_hijo As New gui_funcionalidad(1)
+            l_obj_hijo.a_str_nombreComando = "atributosDocumento"
+            l_obj_hijo.a_int_id_funcionalidad = l_obj_padre.a_int_id
+            Assert.Equal("", l_obj_hijo.f_strInsertar("uid", "01"))
+            Dim l_int_perfil As Integer = f_int_nuevoId()
+            Assert.Equal("", New seg_perfil_funcionalidad(0, 1).f_str_actualizarXperfil(New Integer() {l_obj_padre.a_int_id, l_obj_hijo.a_int_id}, l_int_perfil, "01", "uid"))
+            Dim l_dtt As DataTable = seg_perfil_funcionalidad.f_dttseg_perfil_funcionalidades("id_perfil=" & l_int_perfil, "id_funcionalidad", "id_funcionalidad, controlPadre", "")
+            Assert.True(IsDBNull(l_dtt.Rows(0)("controlPadre")))
+            Assert.Equal("doc_documento_ot", l_dtt.Rows(1)("controlPadre"))
+            Assert.Equal(1, gui_funcionalidad.f_dttgui_funcionalidades("id=" & l_obj_hijo.a_int_id & " and gui_funcionalidad_padre_nombreControl='doc_documento_ot'", "", "id", "").Rows.Count)
+        End Sub
+
     End Class
 
 End Namespace

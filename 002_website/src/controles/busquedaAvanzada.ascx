@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:HiddenField ID="hdi_drpselect" runat="server" /></td></tr>
-  <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" /></td></tr>
+  <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" Value="0" /></td></tr>
   <tr><td><div id="divModal_bus" runat="server"></div></td></tr>
   <tr>
     <td>

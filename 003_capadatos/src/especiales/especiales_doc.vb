@@ -195,9 +195,20 @@ Namespace samm_datos
             Return f_dtt_consultar(str_vista, p_str_filtro, "fechaRecordar_fh desc", "", "")
         End Function
 
-        ''' <summary>Recordatorios vencidos y abiertos del usuario: columna cantidad.</summary>
+        ''' <summary>
+        ''' Recordatorios del usuario en cuatro filas (columna cantidad), en el orden que leen los menús: vencidos, totales,
+        ''' preguntas sin respuesta y preguntas con respuesta. Cada conteo es el de la lista que abre su enlace
+        ''' (documentoComentario.aspx): abiertos del usuario (vencidos: con fecha de recordar pasada) y preguntas abiertas
+        ''' que el usuario hizo a otro usuario (sin respuesta: con fecha de recordar pasada).
+        ''' </summary>
         Public Shared Function f_dtt_totalComentarios(p_int_usuario As Integer) As DataTable
-            Return f_dtt_consultaParametros("SELECT COUNT(*) AS cantidad FROM doc_documentoComentario WHERE active=1 AND cerrada=0 AND recordar=1 AND id_usuario=@p_u AND fechaRecordar_fh<=NOW()", "@p_u", p_int_usuario)
+            Dim l_str_propios As String = " FROM doc_documentoComentario WHERE active=1 AND cerrada=0 AND id_usuario=@p_u"
+            Dim l_str_preguntas As String = " FROM doc_documentoComentario WHERE active=1 AND cerrada=0 AND id_usuarioOriginal=@p_u AND id_usuario<>@p_u AND id_usuario>0"
+            Return f_dtt_consultaParametros("SELECT orden, cantidad FROM (" &
+                                            "SELECT 0 AS orden, COUNT(*) AS cantidad" & l_str_propios & " AND fechaRecordar_fh<@p_ahora UNION ALL " &
+                                            "SELECT 1, COUNT(*)" & l_str_propios & " UNION ALL " &
+                                            "SELECT 2, COUNT(*)" & l_str_preguntas & " AND fechaRecordar_fh<@p_ahora UNION ALL " &
+                                            "SELECT 3, COUNT(*)" & l_str_preguntas & ") r ORDER BY orden", "@p_u", p_int_usuario, "@p_ahora", Now)
         End Function
 
         ''' <summary>Recordatorios agrupados por documento (id, cantidad); con p_bol_pendientes solo los no cerrados.</summary>

@@ -1,7 +1,7 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/busquedaAvanzadaMultiple.ascx.vb" Inherits="website.samm_controles.controles_general_busquedaAvanzadaMultiple" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" /></td></tr>
+  <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" Value="0" /></td></tr>
   <tr><td><asp:TextBox ID="txt_busqueda" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:TextBox ID="txt_buscado" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_busqueda" runat="server" /></td></tr>

@@ -12,22 +12,22 @@
   <tr><td><asp:Label ID="lbl_programacion" runat="server" CssClass="lbl"></asp:Label></td><td><asp:CheckBoxList ID="chb_programacion" runat="server" RepeatDirection="Horizontal" CssClass="rbl"></asp:CheckBoxList></td></tr>
   <tr><td><asp:Label ID="lbl_cronograma" runat="server" CssClass="lbl"></asp:Label></td><td><asp:CheckBoxList ID="chb_cronograma" runat="server" RepeatDirection="Horizontal" CssClass="rbl"></asp:CheckBoxList></td></tr>
   <tr><td><asp:Label ID="lbl_subtiposDEfecto" runat="server" CssClass="lbl"></asp:Label></td></tr>
-  <tr><td><asp:Label ID="lbl_ot" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_ot" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_sol" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_sol" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_oc" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_oc" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_requisicion" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_requisicion" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_entrada" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_entrada" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_salida" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_salida" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_traslado" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_traslado" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_cotizacion" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_cotizacion" runat="server" /></td></tr>
-  <tr><td><asp:Label ID="lbl_alquiler" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_alquiler" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_ot" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_ot" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_sol" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_sol" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_oc" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_oc" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_requisicion" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_requisicion" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_entrada" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_entrada" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_salida" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_salida" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_traslado" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_traslado" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_cotizacion" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_cotizacion" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
+  <tr><td><asp:Label ID="lbl_alquiler" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_alquiler" runat="server" a_str_tabla="doc_subtipoDocumento" /></td></tr>
   <tr><td><asp:CheckBox ID="chbAutoFoco" runat="server" CssClass="chk"></asp:CheckBox></td><td><asp:CheckBox ID="chbEdicion" runat="server" CssClass="chk"></asp:CheckBox></td></tr>
   <tr><td><asp:Label ID="lbl_tituloReporte" runat="server" CssClass="lbl"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_reporteTecnico" runat="server" CssClass="lbl"></asp:Label></td><td><asp:DropDownList ID="drd_Reportetecnico" runat="server" CssClass="drp"></asp:DropDownList></td></tr>
   <tr><td><asp:CheckBox ID="chbIngresarNuevoReporte" runat="server" CssClass="chk"></asp:CheckBox></td></tr>
   <tr><td><asp:Label ID="lbl_cambiarUrlReporte" runat="server" CssClass="lbl"></asp:Label></td><td><asp:RadioButtonList ID="rbl_urlReporte" runat="server" RepeatDirection="Horizontal" CssClass="rbl"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_tituloContrato" runat="server" CssClass="lbl"></asp:Label></td></tr>
-  <tr><td><asp:Label ID="lbl_documentoOt" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_documentoOt" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_documentoOt" runat="server" CssClass="lbl"></asp:Label></td><td><samm:controles_busquedaAvanzada ID="bus_documentoOt" runat="server" a_str_tabla="doc_subtipoDocumento" a_str_filtros="id_tipodocumento=2" /></td></tr>
   <tr><td><asp:Label ID="lbl_consultaVisita" runat="server" CssClass="lbl"></asp:Label></td><td><asp:RadioButtonList ID="rbl_consultaVisita" runat="server" RepeatDirection="Horizontal" CssClass="rbl"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_tituloItemdocumento" runat="server" CssClass="lbl"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_codigoItem" runat="server" CssClass="lbl"></asp:Label></td><td><asp:RadioButtonList ID="rbl_codigoItem" runat="server" RepeatDirection="Horizontal" CssClass="rbl"></asp:RadioButtonList></td></tr>
