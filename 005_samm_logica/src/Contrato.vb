@@ -58,8 +58,30 @@
             Equipo.f_str_actualizarTrazabilidadDocumento(l_obj_ot.a_int_id, l_obj_ot.a_int_id_equipo, l_obj_ot.a_int_id_sucursal, p_str_eid, p_str_uid, p_int_usuario)
             Return New capadatos.samm_datos.doc_documento_ot(l_obj_ot.a_int_id, p_int_usuario)
         End Function
-        Public Shared Sub s_ajustarCronograma(p_obj_1 As Object, p_int_2 As Integer, p_obj_3 As Object, p_obj_4 As Object, p_str_5 As String, p_obj_6 As Object, p_str_7 As String, p_str_8 As String, Optional p_str_9 As String = Nothing, Optional p_str_10 As String = Nothing)
-            Throw New NotImplementedException("s_ajustarCronograma: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Ajusta las fechas de las visitas por trabajo pendientes (sin OT) de la afiliación según el horómetro: cada visita con
+        ''' horómetro objetivo queda en la fecha de la última lectura más (objetivo − lectura) / promedio de horas diarias (no
+        ''' antes de la lectura). Formas: (afiliación, usuario, bool, -1, uid, eid...) con la lectura y el promedio del equipo, o
+        ''' (id de visita, usuario, fecha de lectura, promedio, horómetro, bool, uid, eid...) con los valores dados.
+        ''' </summary>
+        Public Shared Sub s_ajustarCronograma(ByVal p_obj_afiliacion As Object, ByVal p_int_usuario As Integer, ByVal p_obj_3 As Object, ByVal p_obj_4 As Object, ByVal p_str_5 As String, ByVal p_obj_6 As Object, ByVal p_str_7 As String, ByVal p_str_8 As String, Optional ByVal p_str_9 As String = Nothing, Optional ByVal p_str_10 As String = Nothing)
+            Dim l_int_afiliacion As Integer
+            Dim l_dat_lectura As Date, l_dbl_promedio As Double, l_dbl_horometro As Double
+            Dim l_bol_dados As Boolean = TypeOf p_obj_3 Is Date
+            If TypeOf p_obj_afiliacion Is capadatos.samm_datos.cnt_contratoEquipo Then
+                l_int_afiliacion = CType(p_obj_afiliacion, capadatos.samm_datos.cnt_contratoEquipo).a_int_id
+            Else
+                l_int_afiliacion = f_int_valor(f_obj_escalar("select id_contratoEquipo from cnt_visitaFija where id = @v", "@v", f_int_valor(p_obj_afiliacion)))
+            End If
+            Dim l_dtt As DataTable = f_dtt_consultar("select e.ultimaLectura_fh, coalesce(e.promedioHoras, 0) as promedio, coalesce(e.horometroActual, 0) as horometro from cnt_contratoEquipo ce inner join equ_equipo e on e.id = ce.id_equipo where ce.id = @ce", "@ce", l_int_afiliacion)
+            If l_dtt.Rows.Count = 0 Then Exit Sub
+            If l_bol_dados Then
+                l_dat_lectura = CDate(p_obj_3) : l_dbl_promedio = f_dbl_numeroContrato(p_obj_4) : l_dbl_horometro = f_dbl_numeroContrato(p_str_5)
+            Else
+                l_dat_lectura = If(IsDBNull(l_dtt.Rows(0)("ultimaLectura_fh")), Today, CDate(l_dtt.Rows(0)("ultimaLectura_fh")))
+                l_dbl_promedio = CDbl(l_dtt.Rows(0)("promedio")) : l_dbl_horometro = CDbl(l_dtt.Rows(0)("horometro"))
+            End If
+            s_ajustarVisitasPorHorometro(l_int_afiliacion, l_dat_lectura, l_dbl_promedio, l_dbl_horometro, p_int_usuario)
         End Sub
         ''' <summary>
         ''' Crea la solicitud de servicio de la visita con el subtipo dado: equipo, cliente, sucursal y zona, motivo el nombre
@@ -82,8 +104,29 @@
             Equipo.f_str_actualizarTrazabilidadDocumento(l_obj_sol.a_int_id, l_obj_sol.a_int_id_equipo, l_obj_sol.a_int_id_sucursal, p_str_eid, p_str_uid, p_int_usuario)
             Return l_obj_sol
         End Function
-        Public Shared Function f_str_ejecutarCorrimiento(p_bol_1 As Boolean, p_bol_2 As Boolean, p_obj_3 As Object, p_int_4 As Integer, p_dat_5 As Date, p_str_6 As String, p_str_7 As String) As String
-            Throw New NotImplementedException("f_str_ejecutarCorrimiento: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Corre la visita a la fecha dada; con p_bol_mismoDia también las otras visitas pendientes de la afiliación de ese mismo
+        ''' día, y con p_bol_siguientes las visitas pendientes (sin OT) posteriores de la afiliación, los mismos días.
+        ''' Devuelve "" o el error.
+        ''' </summary>
+        Public Shared Function f_str_ejecutarCorrimiento(ByVal p_bol_mismoDia As Boolean, ByVal p_bol_siguientes As Boolean, ByVal p_obj_idVisita As Object, ByVal p_int_usuario As Integer, ByVal p_dat_fecha As Date, ByVal p_str_uid As String, ByVal p_str_eid As String) As String
+            Dim l_dtt As DataTable = f_dtt_consultar("select id_contratoEquipo, fecha_ff from cnt_visitaFija where id = @v", "@v", f_int_valor(p_obj_idVisita))
+            If l_dtt.Rows.Count = 0 OrElse IsDBNull(l_dtt.Rows(0)("fecha_ff")) Then Return "Visita no válida"
+            Dim l_dat_original As Date = CDate(l_dtt.Rows(0)("fecha_ff"))
+            Dim l_int_dias As Integer = CInt((p_dat_fecha.Date - l_dat_original.Date).TotalDays)
+            Dim l_int_afiliacion As Integer = f_int_valor(l_dtt.Rows(0)("id_contratoEquipo"))
+            Try
+                f_int_ejecutar("update cnt_visitaFija set fecha_ff = @f, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @v", "@f", p_dat_fecha.Date, "@ahora", Now, "@u", p_int_usuario, "@v", f_int_valor(p_obj_idVisita))
+                If l_int_dias <> 0 AndAlso (p_bol_mismoDia OrElse p_bol_siguientes) Then
+                    Dim l_str_filtro As String = If(p_bol_mismoDia AndAlso p_bol_siguientes, "fecha_ff >= @desde", If(p_bol_mismoDia, "fecha_ff >= @desde and fecha_ff < @hasta", "fecha_ff >= @hasta"))
+                    f_int_ejecutar("update cnt_visitaFija set fecha_ff = date_add(fecha_ff, interval @d day), fechaModificacion = @ahora, id_usuario_modifico = @u where id_contratoEquipo = @ce and id <> @v and active = 1" &
+                                   " and coalesce(`id_documento.ot`, 0) = 0 and " & l_str_filtro,
+                                   "@d", l_int_dias, "@ahora", Now, "@u", p_int_usuario, "@ce", l_int_afiliacion, "@v", f_int_valor(p_obj_idVisita), "@desde", l_dat_original.Date, "@hasta", l_dat_original.Date.AddDays(1))
+                End If
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         ''' <summary>El contrato tiene visitas con orden de trabajo después de la fecha (no se puede acortar hasta ella).</summary>
         Public Function f_bol_otsContrato(ByVal p_int_idContrato As Integer, ByVal p_dat_fecha As Date, ByVal p_str_eid As String) As Boolean
@@ -109,8 +152,18 @@
             End If
             Return l_dbl_dias
         End Function
-        Public Function f_str_actualizarVisitasEquipo(p_obj_1 As capadatos.samm_datos.equ_equipo, p_int_2 As Integer, p_str_3 As String, p_str_4 As String) As String
-            Throw New NotImplementedException("f_str_actualizarVisitasEquipo: no está implementada en esta versión de samm_logica.")
+        ''' <summary>Ajusta por horómetro (s_ajustarCronograma) las visitas de las afiliaciones activas del equipo. Devuelve "" o el error.</summary>
+        Public Function f_str_actualizarVisitasEquipo(ByVal p_obj_equipo As capadatos.samm_datos.equ_equipo, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
+            If p_obj_equipo Is Nothing OrElse p_obj_equipo.a_int_id <= 0 Then Return ""
+            Try
+                Dim l_dat_lectura As Date = If(p_obj_equipo.a_dat_ultimaLectura_fh.Year > 1900, p_obj_equipo.a_dat_ultimaLectura_fh, Today)
+                For Each l_drw As DataRow In f_dtt_consultar("select id from cnt_contratoEquipo where id_equipo = @e and active = 1", "@e", p_obj_equipo.a_int_id).Rows
+                    s_ajustarVisitasPorHorometro(f_int_valor(l_drw("id")), l_dat_lectura, p_obj_equipo.a_dbl_promedioHoras, p_obj_equipo.a_dbl_horometroActual, p_int_usuario)
+                Next
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         ''' <summary>Desasocia la orden de trabajo de sus visitas de contrato (cancelada la orden, la visita vuelve a quedar sin orden).</summary>
         Public Shared Function f_str_desasociarOTVisitas(ByVal p_int_idOT As Integer, ByVal p_str_eid As String, ByVal p_int_usuario As Integer) As String
@@ -144,11 +197,97 @@
                 Return ex.Message
             End Try
         End Function
-        Public Function f_str_generarVisitas(p_obj_1 As capadatos.samm_datos.cnt_contratoDetalleVisita, p_int_2 As Integer, p_dtt_3 As DataTable, p_dtt_4 As DataTable, p_bol_5 As Boolean, p_int_6 As Integer, p_dat_7 As Date, p_str_8 As String, p_str_9 As String, p_str_10 As String, p_bol_11 As Boolean, p_int_12 As Integer, p_int_13 As Integer, p_bol_14 As Boolean) As String
-            Throw New NotImplementedException("f_str_generarVisitas: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Genera las visitas de la afiliación (cnt_contratoDetalleVisita) para cada equipo de la tabla de promedios (promedio,
+        ''' id_equipo): afilia el equipo al contrato si no lo está (con su promedio de horas diarias) y, por cada tempario del
+        ''' equipo en la tabla de temparios (id, id_equipo, periodoDias, periodoHoras; sin filas, el tempario dado), crea una
+        ''' visita cada periodo (f_dbl_calcularPeriodo: días, o las horas al promedio del equipo; estas visitas son por trabajo y
+        ''' llevan el horómetro esperado) desde la fecha de la afiliación o del contrato hasta el fin del contrato. Las visitas
+        ''' pendientes (sin OT) anteriores de esa afiliación y tempario desde esa fecha se reemplazan. Devuelve "" o el error.
+        ''' </summary>
+        Public Function f_str_generarVisitas(ByVal p_obj_detalle As capadatos.samm_datos.cnt_contratoDetalleVisita, ByVal p_int_tempario As Integer, ByVal p_dtt_promedios As DataTable, ByVal p_dtt_temparios As DataTable, ByVal p_bol_5 As Boolean, ByVal p_int_6 As Integer, ByVal p_dat_7 As Date,
+                                             ByVal p_str_eidTempario As String, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_bol_11 As Boolean, ByVal p_int_usuario As Integer, ByVal p_int_13 As Integer, ByVal p_bol_14 As Boolean) As String
+            If p_obj_detalle Is Nothing OrElse p_obj_detalle.a_int_id <= 0 Then Return "Afiliación no válida"
+            Dim l_dtt_detalle As DataTable = f_dtt_consultar("select d.id_contrato, d.fecha_ff, c.fechaInicio_ff, c.fechaFin_ff from cnt_contratoDetalleVisita d inner join cnt_contrato c on c.id = d.id_contrato where d.id = @d", "@d", p_obj_detalle.a_int_id)
+            If l_dtt_detalle.Rows.Count = 0 Then Return "Afiliación no válida"
+            Dim l_drw_detalle As DataRow = l_dtt_detalle.Rows(0)
+            Dim l_int_contrato As Integer = f_int_valor(l_drw_detalle("id_contrato"))
+            Dim l_dat_inicio As Date = Today
+            For Each l_str As String In {"fecha_ff", "fechaInicio_ff"}
+                If Not IsDBNull(l_drw_detalle(l_str)) AndAlso CDate(l_drw_detalle(l_str)).Year > 1900 Then l_dat_inicio = CDate(l_drw_detalle(l_str)).Date : Exit For
+            Next
+            Dim l_dat_fin As Date = If(Not IsDBNull(l_drw_detalle("fechaFin_ff")) AndAlso CDate(l_drw_detalle("fechaFin_ff")).Year > 1900, CDate(l_drw_detalle("fechaFin_ff")).Date, l_dat_inicio.AddYears(1))
+            If l_dat_fin < l_dat_inicio Then Return "La fecha final del contrato es anterior al inicio de las visitas"
+            Try
+                For Each l_drw_equipo As DataRow In If(p_dtt_promedios, New DataTable).Rows
+                    Dim l_int_equipo As Integer = f_int_valor(l_drw_equipo("id_equipo"))
+                    If l_int_equipo <= 0 Then Continue For
+                    Dim l_dtt_equipo As DataTable = f_dtt_consultar("select coalesce(e.horometroActual, 0) as horometro, coalesce(e.promedioHoras, 0) as promedio, coalesce(m.manejaHorometro, 0) as maneja from equ_equipo e" &
+                                                                    " left join `cat_catalogo.equipo` m on m.id = e.`id_catalogo.equipo` where e.id = @e", "@e", l_int_equipo)
+                    If l_dtt_equipo.Rows.Count = 0 Then Continue For
+                    Dim l_dbl_promedio As Double = If(f_dbl_numeroContrato(l_drw_equipo("promedio")) > 0, f_dbl_numeroContrato(l_drw_equipo("promedio")), CDbl(l_dtt_equipo.Rows(0)("promedio")))
+                    Dim l_int_afiliacion As Integer = f_int_valor(f_obj_escalar("select id from cnt_contratoEquipo where id_contrato = @c and id_equipo = @e and active = 1 order by id", "@c", l_int_contrato, "@e", l_int_equipo))
+                    If l_int_afiliacion <= 0 Then
+                        Dim l_obj_afiliacion As New capadatos.samm_datos.cnt_contratoEquipo(p_int_usuario)
+                        l_obj_afiliacion.a_int_id_contrato = l_int_contrato
+                        l_obj_afiliacion.a_int_id_equipo = l_int_equipo
+                        Dim l_str_error As String = l_obj_afiliacion.f_strInsertar(p_str_uid, p_str_eid, Nothing)
+                        If l_str_error <> "" Then Return l_str_error
+                        l_int_afiliacion = l_obj_afiliacion.a_int_id
+                    End If
+                    f_int_ejecutar("update cnt_contratoEquipo set promedio = @p, id_contratodetallevisita = @d, fechaAfiliacion = coalesce(fechaAfiliacion, @hoy) where id = @id",
+                                   "@p", l_dbl_promedio, "@d", p_obj_detalle.a_int_id, "@hoy", Today, "@id", l_int_afiliacion)
+                    ' Temparios del equipo (o el dado).
+                    Dim l_lst As New List(Of Object())
+                    If p_dtt_temparios IsNot Nothing Then
+                        For Each l_drw As DataRow In p_dtt_temparios.Select("id_equipo = '" & l_int_equipo & "'")
+                            l_lst.Add(New Object() {f_int_valor(l_drw("id")), l_drw("periodoDias"), l_drw("periodoHoras")})
+                        Next
+                    End If
+                    If l_lst.Count = 0 AndAlso p_int_tempario > 0 Then
+                        Dim l_dtt_t As DataTable = f_dtt_consultar("select periodoDias, periodoHoras from `cat_catalogo.tempario` where id = @t", "@t", p_int_tempario)
+                        If l_dtt_t.Rows.Count > 0 Then l_lst.Add(New Object() {p_int_tempario, l_dtt_t.Rows(0)("periodoDias"), l_dtt_t.Rows(0)("periodoHoras")})
+                    End If
+                    For Each l_objV As Object() In l_lst
+                        Dim l_str_tipo As String = ""
+                        Dim l_dbl_dias As Double = f_dbl_calcularPeriodo(l_dtt_equipo.Rows(0)("maneja"), l_objV(1), l_objV(2), l_dbl_promedio, l_str_tipo)
+                        If l_dbl_dias <= 0 Then Continue For
+                        Dim l_bol_porHoras As Boolean = l_str_tipo = "periodohoras"
+                        f_int_ejecutar("update cnt_visitaFija set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id_contratoEquipo = @ce and `id_catalogo.tempario` = @t and active = 1 and coalesce(`id_documento.ot`, 0) = 0 and fecha_ff >= @desde",
+                                       "@ahora", Now, "@u", p_int_usuario, "@ce", l_int_afiliacion, "@t", CInt(l_objV(0)), "@desde", l_dat_inicio)
+                        Dim l_int_k As Integer = 1
+                        Dim l_dat_visita As Date = l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias))
+                        While l_dat_visita <= l_dat_fin
+                            f_int_ejecutar("insert into cnt_visitaFija (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_contratoEquipo, `id_catalogo.tempario`, fecha_ff, id_contratoDetalleVisita, esPorTrabajo, horometro, fechaCreada_ff)" &
+                                           " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @ce, @t, @f, @d, @pt, @h, @hoy)",
+                                           "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@ce", l_int_afiliacion, "@t", CInt(l_objV(0)), "@f", l_dat_visita, "@d", p_obj_detalle.a_int_id,
+                                           "@pt", l_bol_porHoras, "@h", If(l_bol_porHoras, CDbl(l_dtt_equipo.Rows(0)("horometro")) + l_int_k * f_dbl_numeroContrato(l_objV(2)), 0.0), "@hoy", Today)
+                            l_int_k += 1
+                            l_dat_visita = l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias * l_int_k))
+                        End While
+                    Next
+                Next
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
-        Public Shared Sub s_ajustarCronogramaXContrato(p_obj_1 As capadatos.samm_datos.cnt_contrato, p_bol_2 As Boolean, p_int_3 As Integer, p_str_4 As String, p_str_5 As String, p_str_6 As String, p_str_7 As String, p_int_8 As Integer)
-            Throw New NotImplementedException("s_ajustarCronogramaXContrato: no está implementada en esta versión de samm_logica.")
+        ''' <summary>Ajusta por horómetro (s_ajustarCronograma) las visitas de todas las afiliaciones activas del contrato.</summary>
+        Public Shared Sub s_ajustarCronogramaXContrato(ByVal p_obj_contrato As capadatos.samm_datos.cnt_contrato, ByVal p_bol_ajustarManuales As Boolean, ByVal p_int_tipoFecha As Integer, ByVal p_str_eid As String, ByVal p_str_eidTempario As String, ByVal p_str_eidEquipo As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer)
+            If p_obj_contrato Is Nothing OrElse p_obj_contrato.a_int_id <= 0 Then Exit Sub
+            For Each l_drw As DataRow In f_dtt_consultar("select id from cnt_contratoEquipo where id_contrato = @c and active = 1", "@c", p_obj_contrato.a_int_id).Rows
+                s_ajustarCronograma(New capadatos.samm_datos.cnt_contratoEquipo(f_int_valor(l_drw("id")), p_int_usuario), p_int_usuario, p_bol_ajustarManuales, -1, p_str_uid, p_str_eid, p_str_eidTempario, p_str_eidEquipo)
+            Next
+        End Sub
+        ' Visitas por trabajo pendientes de la afiliación con horómetro objetivo: fecha de lectura + (objetivo − lectura) / promedio.
+        Private Shared Sub s_ajustarVisitasPorHorometro(ByVal p_int_afiliacion As Integer, ByVal p_dat_lectura As Date, ByVal p_dbl_promedio As Double, ByVal p_dbl_horometro As Double, ByVal p_int_usuario As Integer)
+            If p_dbl_promedio <= 0 Then Exit Sub
+            For Each l_drw As DataRow In f_dtt_consultar("select id, horometro from cnt_visitaFija where id_contratoEquipo = @ce and active = 1 and coalesce(esPorTrabajo, 0) = 1 and coalesce(`id_documento.ot`, 0) = 0 and coalesce(horometro, 0) > 0",
+                                                         "@ce", p_int_afiliacion).Rows
+                Dim l_dbl_dias As Double = Math.Max((CDbl(l_drw("horometro")) - p_dbl_horometro) / p_dbl_promedio, 0)
+                f_int_ejecutar("update cnt_visitaFija set fecha_ff = @f, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id",
+                               "@f", p_dat_lectura.Date.AddDays(Math.Ceiling(l_dbl_dias)), "@ahora", Now, "@u", p_int_usuario, "@id", f_int_valor(l_drw("id")))
+            Next
         End Sub
         Public Shared Sub s_enviarcorreosVisitas(p_int_1 As Integer, p_str_2 As String)
             Throw New NotImplementedException("s_enviarcorreosVisitas: no está implementada en esta versión de samm_logica.")

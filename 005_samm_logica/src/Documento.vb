@@ -387,11 +387,38 @@
                                              " where f.active = 1 and f.id_subtipoDocumento_origen = @s and (f.id_estadoTipoDocumento_origen = @e or f.id_estadoTipoDocumento_origen = 0) and e.estadoTipoDocumento_codigo = 'CER'",
                                              "@s", p_int_subtipo, "@e", p_int_estado)) > 0
         End Function
-        Public Shared Function f_bol_agregarSugeridosADocumento(p_str_1 As String, p_int_2 As Integer, p_int_3 As Integer, p_str_4 As String, p_str_5 As String) As Boolean
-            Throw New NotImplementedException("f_bol_agregarSugeridosADocumento: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Agrega al documento los elementos sugeridos (ids de doc_pendienteDocumento, "(1,2)" o "1,2"): un ítem por pendiente
+        ''' con su catálogo (nombre, código y precio de venta) y cantidad; el pendiente queda atendido (olvidar). Totaliza el
+        ''' documento. Devuelve True si agregó todos.
+        ''' </summary>
+        Public Shared Function f_bol_agregarSugeridosADocumento(ByVal p_str_elementos As String, ByVal p_int_idDocumento As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As Boolean
+            If p_int_idDocumento <= 0 Then Return False
+            Dim l_bol_ok As Boolean = True
+            For Each l_int_pendiente As Integer In Miscelanea.f_intV_crearLista(If(p_str_elementos, "").Trim("("c, ")"c))
+                Dim l_dtt As DataTable = f_dtt_consultar("select p.id_catalogo, coalesce(p.cantidad, 1) as cantidad, coalesce(c.catalogo, p.pendienteDocumento) as nombre, c.codigoInventario, coalesce(c.precioVenta, 0) as precio" &
+                                                         " from doc_pendienteDocumento p left join cat_catalogo c on c.id = p.id_catalogo where p.id = @p and p.active = 1 and coalesce(p.olvidar, 0) = 0", "@p", l_int_pendiente)
+                If l_dtt.Rows.Count = 0 Then l_bol_ok = False : Continue For
+                Dim l_obj_item As New capadatos.samm_datos.doc_itemDocumento(p_int_usuario)
+                With l_obj_item
+                    .a_int_id_documento = p_int_idDocumento
+                    .a_int_id_catalogo = f_int_valor(l_dtt.Rows(0)("id_catalogo"))
+                    .a_str_itemDocumento = f_str_valor(l_dtt.Rows(0)("nombre"))
+                    .a_str_itemDocumento_codigo = f_str_valor(l_dtt.Rows(0)("codigoInventario"))
+                    .a_dbl_cantidadPlaneado = CDbl(l_dtt.Rows(0)("cantidad"))
+                    .a_dbl_valorUnitarioPlaneado = CDbl(l_dtt.Rows(0)("precio"))
+                End With
+                If f_str_guardarItemDocumento(l_obj_item, True, p_str_uid, p_str_eid, p_int_usuario, False) <> "" Then l_bol_ok = False : Continue For
+                f_int_ejecutar("update doc_pendienteDocumento set olvidar = 1, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @p", "@ahora", Now, "@u", p_int_usuario, "@p", l_int_pendiente)
+            Next
+            Return f_str_totalizarDocumento(p_int_idDocumento, True, p_str_eid, p_int_usuario) = "" AndAlso l_bol_ok
         End Function
-        Public Shared Function f_bol_CreaDocumentoSinEstadoInicial(p_str_1 As String) As Boolean
-            Throw New NotImplementedException("f_bol_CreaDocumentoSinEstadoInicial: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Se pueden crear documentos desde la hoja del equipo (sin documento ni estado de origen) con el código de flujo dado
+        ''' (genSol, genOT): hay un flujo activo (doc_flujoDocumento) con ese código.
+        ''' </summary>
+        Public Shared Function f_bol_CreaDocumentoSinEstadoInicial(ByVal p_str_codigoFlujo As String) As Boolean
+            Return f_int_valor(f_obj_escalar("select count(*) from doc_flujoDocumento where active = 1 and flujoDocumento_codigo = @c", "@c", If(p_str_codigoFlujo, ""))) > 0
         End Function
         ''' <summary>El ítem es de un tempario: su ítem superior es un tempario (en cualquier nivel hacia arriba).</summary>
         Public Shared Function f_bol_perteneceATempario(ByVal p_obj_item As capadatos.samm_datos.doc_itemDocumento, ByVal p_str_eid As String) As Boolean
@@ -867,8 +894,20 @@
         Public Function f_str_actualizarDocumentosDespuesDePreguntar(p_int_1 As Integer, p_str_2 As String, p_str_3 As String, p_int_4 As Integer, p_str_5 As String, p_str_6 As String, p_enu_7 As samm_logica.enu_actualizaDocumentosPadre) As String
             Throw New NotImplementedException("f_str_actualizarDocumentosDespuesDePreguntar: no está implementada en esta versión de samm_logica.")
         End Function
-        Public Shared Function f_str_agregarHistoricoContratos(p_obj_1 As capadatos.samm_datos.doc_documento_solicitud, p_int_2 As Integer, p_str_3 As String, p_str_4 As String, p_int_5 As Integer, p_str_6 As String, p_bol_7 As Boolean) As String
-            Throw New NotImplementedException("f_str_agregarHistoricoContratos: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Deja en el histórico de estados (doc_documento_estadoTipoDocumento) el estado con que se creó la solicitud, con las
+        ''' notas dadas. Devuelve "" o el error.
+        ''' </summary>
+        Public Shared Function f_str_agregarHistoricoContratos(ByVal p_obj_solicitud As capadatos.samm_datos.doc_documento_solicitud, ByVal p_int_estado As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer, ByVal p_str_notas As String, ByVal p_bol_7 As Boolean) As String
+            If p_obj_solicitud Is Nothing OrElse p_obj_solicitud.a_int_id <= 0 OrElse p_int_estado <= 0 Then Return ""
+            Try
+                f_int_ejecutar("insert into doc_documento_estadoTipoDocumento (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_documento, id_estadoTipoDocumento, notas)" &
+                               " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @d, @e, @n)",
+                               "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@d", p_obj_solicitud.a_int_id, "@e", p_int_estado, "@n", If(p_str_notas, ""))
+                Return ""
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         ''' <summary>Cantidad del ítem que aún se puede pedir: la planeada menos la ya pedida en otros documentos (no menos de 0), como texto.</summary>
         Public Shared Function f_str_calcularCantidadSolicitada(ByVal p_int_idDocumento As Integer, ByVal p_int_idItem As Integer, ByVal p_str_eid As String) As String
@@ -879,10 +918,39 @@
             Throw New NotImplementedException("f_str_camposOcultosSolicitud: no está implementada en esta versión de samm_logica.")
         End Function
         Public Shared Function f_str_CrearSolicitudAyuda(p_str_1 As String, p_int_2 As Integer, p_str_3 As String, p_str_4 As String) As String
-            Throw New NotImplementedException("f_str_CrearSolicitudAyuda: no está implementada en esta versión de samm_logica.")
+            Throw New NotImplementedException("f_str_CrearSolicitudAyuda: crea la solicitud en el servicio externo de soporte (appSetting urlSoporte), que no existe en esta instalación.")
         End Function
-        Public Function f_str_ejecutarRepuestos(p_int_1 As Integer, p_dtt_2 As DataTable, p_int_3 As Integer, p_str_4 As String, p_str_5 As String) As String
-            Throw New NotImplementedException("f_str_ejecutarRepuestos: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Registra en la OT los repuestos ejecutados de la tabla (id_catalogo, id_centroCosto, id_bodega, cantidad): suma la
+        ''' cantidad a la ejecutada del ítem del catálogo en la OT o, si no lo tiene, crea el ítem (precio de venta del
+        ''' catálogo, bodega y centro de costo dados) con esa cantidad ejecutada. Totaliza la OT. Devuelve "" o los errores.
+        ''' </summary>
+        Public Function f_str_ejecutarRepuestos(ByVal p_int_idOT As Integer, ByVal p_dtt_repuestos As DataTable, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
+            If p_int_idOT <= 0 OrElse p_dtt_repuestos Is Nothing Then Return ""
+            Dim l_str_errores As String = ""
+            For Each l_drw As DataRow In p_dtt_repuestos.Rows
+                Dim l_int_catalogo As Integer = f_int_valor(l_drw("id_catalogo"))
+                Dim l_dbl_cantidad As Double = f_dbl_numero(l_drw("cantidad"))
+                If l_int_catalogo <= 0 OrElse l_dbl_cantidad <= 0 Then Continue For
+                Dim l_int_item As Integer = f_int_valor(f_obj_escalar("select id from doc_itemDocumento where id_documento = @d and id_catalogo = @c and active = 1 order by id", "@d", p_int_idOT, "@c", l_int_catalogo))
+                Dim l_obj_item As New capadatos.samm_datos.doc_itemDocumento(l_int_item, p_int_usuario)
+                If l_int_item <= 0 Then
+                    Dim l_dtt_cat As DataTable = f_dtt_consultar("select catalogo, codigoInventario, coalesce(precioVenta, 0) as precio from cat_catalogo where id = @c", "@c", l_int_catalogo)
+                    If l_dtt_cat.Rows.Count = 0 Then l_str_errores &= "Catálogo no válido: " & l_int_catalogo & "<br />" : Continue For
+                    l_obj_item.a_int_id_documento = p_int_idOT
+                    l_obj_item.a_int_id_catalogo = l_int_catalogo
+                    l_obj_item.a_str_itemDocumento = f_str_valor(l_dtt_cat.Rows(0)("catalogo"))
+                    l_obj_item.a_str_itemDocumento_codigo = f_str_valor(l_dtt_cat.Rows(0)("codigoInventario"))
+                    l_obj_item.a_dbl_valorUnitarioPlaneado = CDbl(l_dtt_cat.Rows(0)("precio"))
+                    l_obj_item.a_int_id_bodega = f_int_valor(l_drw("id_bodega"))
+                    l_obj_item.a_int_id_centroCosto = f_int_valor(l_drw("id_centroCosto"))
+                End If
+                l_obj_item.a_dbl_cantidadEjecutado += l_dbl_cantidad
+                If l_obj_item.a_dbl_valorUnitarioEjecutado = 0 Then l_obj_item.a_dbl_valorUnitarioEjecutado = l_obj_item.a_dbl_valorUnitarioPlaneado
+                Dim l_str_error As String = f_str_guardarItemDocumento(l_obj_item, True, p_str_uid, p_str_eid, p_int_usuario, False)
+                If l_str_error <> "" Then l_str_errores &= l_str_error & "<br />"
+            Next
+            Return l_str_errores & f_str_totalizarDocumento(p_int_idOT, True, p_str_eid, p_int_usuario)
         End Function
         ''' <summary>Elimina (inactiva) el motivo de cambio de estado (doc_motivoestado). Devuelve "" o el error.</summary>
         Public Shared Function f_str_eliminarMotivoCambioEstado(ByVal p_obj_id As Object, ByVal p_int_usuario As Integer) As String
@@ -1071,7 +1139,7 @@
                            "@ahora", Now, "@u", p_int_usuario, "@nuevo", p_obj_estado.a_int_id, "@modelo", l_int_modelo)
         End Sub
         Public Shared Sub s_precargarInfoFormN()
-            Throw New NotImplementedException("s_precargarInfoFormN: no está implementada en esta versión de samm_logica.")
+            Throw New NotImplementedException("s_precargarInfoFormN: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
         End Sub
         ''' <summary>Aprueba la cotización: la pasa al estado APR con las notas. Devuelve "" o el error.</summary>
         Public Shared Function s_soloaprobarCotizacion(ByVal p_int_idCotizacion As Integer, ByVal p_str_subtipoOT As String, ByVal p_str_notas As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_bol_comentario As Boolean, ByVal p_str_nota As String, ByVal p_strV_adjuntos As String()) As String

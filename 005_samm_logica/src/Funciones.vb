@@ -57,7 +57,7 @@
         End Function
         Public Property MasterPageFile As String
         Public Sub s_cargardatosProveedor()
-            Throw New NotImplementedException("s_cargardatosProveedor: no está implementada en esta versión de samm_logica.")
+            Throw New NotImplementedException("s_cargardatosProveedor: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
         End Sub
         Public Property doc_tipoDocumento As Object
         ''' <summary>Subtipos de documento asignados a perfiles (seg_perfil_subtipoDocumento), como la clase de capadatos.</summary>
@@ -112,10 +112,10 @@
             End If
         End Sub
         Public Sub s_bus_terceroCliente(p_obj_1 As capadatos.samm_datos.ter_tercero)
-            Throw New NotImplementedException("s_bus_terceroCliente: no está implementada en esta versión de samm_logica.")
+            Throw New NotImplementedException("s_bus_terceroCliente: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
         End Sub
         Public Sub s_reportarAtencion(p_int_1 As Integer)
-            Throw New NotImplementedException("s_reportarAtencion: no está implementada en esta versión de samm_logica.")
+            Throw New NotImplementedException("s_reportarAtencion: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
         End Sub
         ''' <summary>Ver Miscelanea.f_str_plural.</summary>
         Public Function f_str_plural(ByVal p_str_palabra As String) As String

@@ -74,9 +74,9 @@
                                    " where s.id_documento = @ot and s.active = 1 and s.id_tipoDocumento = @salida order by s.id, ei.id_equipo",
                                    "@ot", If(p_obj_ot Is Nothing, 0, p_obj_ot.a_int_id), "@entrada", CInt(enu_tipoDocumento.entrada), "@salida", CInt(enu_tipoDocumento.salida))
         End Function
-        ''' <summary>Trazas del equipo de la orden de trabajo registradas con la orden (instalaciones y traslados), la más reciente primero.</summary>
+        ''' <summary>Trazas del equipo de la orden de trabajo registradas con la orden (instalaciones y traslados; no las de fallas), la más reciente primero.</summary>
         Public Shared Function f_dtt_trasladosOT(ByVal p_obj_ot As capadatos.samm_datos.doc_documento_ot) As DataTable
-            Return f_dtt_consultar("select t.*, s.sucursal from equ_trazabilidad t left join ter_sucursal s on s.id = t.id_sucursal where t.id_documento = @d and t.active = 1 and t.id_tipoTrazabilidad <> @rel order by t.fecha_ff desc, t.id desc",
+            Return f_dtt_consultar("select t.*, s.sucursal from equ_trazabilidad t left join ter_sucursal s on s.id = t.id_sucursal where t.id_documento = @d and t.active = 1 and t.id_tipoTrazabilidad <> @rel and coalesce(t.id_evento, 0) = 0 order by t.fecha_ff desc, t.id desc",
                                    "@d", p_obj_ot.a_int_id, "@rel", CInt(enu_tipoTrazabilidad.EquipoRelacion))
         End Function
         ''' <summary>La traza con la lectura de horómetro registrada con la orden de trabajo (la más reciente) o Nothing.</summary>

@@ -71,8 +71,41 @@
                 Return ex.Message
             End Try
         End Function
-        Public Shared Function f_str_duplicarSeccion(p_int_1 As Integer, p_int_2 As Integer, p_obj_3 As Object, p_obj_4 As Object, p_obj_5 As Object) As String
-            Throw New NotImplementedException("f_str_duplicarSeccion: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Duplica la sección en la plantilla: una sección nueva con el mismo nombre, código y orden siguiente, y una copia de cada
+        ''' atributo de la sección que está en la plantilla (con sus opciones), en la plantilla con el mismo orden.
+        ''' Devuelve "ok|id de la sección nueva" o el error.
+        ''' </summary>
+        Public Shared Function f_str_duplicarSeccion(ByVal p_int_checklist As Integer, ByVal p_int_seccion As Integer, ByVal p_obj_uid As Object, ByVal p_obj_eid As Object, ByVal p_obj_usuario As Object) As String
+            Dim l_str_uid As String = f_str_valor(p_obj_uid), l_str_eid As String = f_str_valor(p_obj_eid)
+            Dim l_int_usuario As Integer = f_int_valor(p_obj_usuario)
+            Dim l_obj_origen As New capadatos.samm_datos.cat_seccionAtributo(p_int_seccion, l_int_usuario)
+            If l_obj_origen.a_int_id <= 0 OrElse p_int_checklist <= 0 Then Return "Sección no válida"
+            Try
+                Dim l_obj_nueva As New capadatos.samm_datos.cat_seccionAtributo(l_int_usuario)
+                l_obj_nueva.a_str_seccionAtributo = l_obj_origen.a_str_seccionAtributo
+                l_obj_nueva.a_str_seccionAtributo_codigo = l_obj_origen.a_str_seccionAtributo_codigo
+                l_obj_nueva.a_int_id_usoSeccionAtributo = l_obj_origen.a_int_id_usoSeccionAtributo
+                l_obj_nueva.a_int_orden = l_obj_origen.a_int_orden + 1
+                Dim l_str_error As String = l_obj_nueva.f_strInsertar(l_str_uid, l_str_eid, Nothing)
+                If l_str_error <> "" Then Return l_str_error
+                For Each l_drw As DataRow In f_dtt_consultar("select a.id, pa.orden from cat_pruebaCheckList_atributo pa inner join cat_atributo a on a.id = pa.id_atributo where pa.id_pruebaCheckList = @c and pa.active = 1 and a.active = 1 and a.id_seccionAtributo = @s order by pa.orden, pa.id",
+                                                             "@c", p_int_checklist, "@s", p_int_seccion).Rows
+                    Dim l_obj_atributo As New capadatos.samm_datos.cat_atributo(f_int_valor(l_drw("id")), l_int_usuario)
+                    l_obj_atributo.a_int_id = 0
+                    l_obj_atributo.a_int_id_seccionAtributo = l_obj_nueva.a_int_id
+                    l_str_error = l_obj_atributo.f_strInsertar(l_str_uid, l_str_eid, Nothing)
+                    If l_str_error <> "" Then Return l_str_error
+                    f_int_ejecutar("insert into equ_opcionAtributo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, opcionAtributo, orden, id_atributo, opcionAtributo_codigo)" &
+                                   " select @eid, @uid, 1, @ahora, @ahora, @u, @u, opcionAtributo, orden, @nuevo, opcionAtributo_codigo from equ_opcionAtributo where id_atributo = @a and active = 1 order by orden, id",
+                                   "@eid", l_str_eid, "@uid", l_str_uid, "@ahora", Now, "@u", l_int_usuario, "@nuevo", l_obj_atributo.a_int_id, "@a", f_int_valor(l_drw("id")))
+                    f_int_ejecutar("insert into cat_pruebaCheckList_atributo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_atributo, id_pruebaCheckList, orden) values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @a, @c, @o)",
+                                   "@eid", l_str_eid, "@uid", l_str_uid, "@ahora", Now, "@u", l_int_usuario, "@a", l_obj_atributo.a_int_id, "@c", p_int_checklist, "@o", f_int_valor(l_drw("orden")))
+                Next
+                Return "ok|" & l_obj_nueva.a_int_id
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         Public Shared Function f_str_manipularAtributoOpcionesAtributo(p_bol_1 As Boolean, p_int_2 As Integer, p_int_3 As Integer, p_obj_4 As Object, p_obj_5 As Object, p_obj_6 As Object) As String
             Throw New NotImplementedException("f_str_manipularAtributoOpcionesAtributo: no está implementada en esta versión de samm_logica.")

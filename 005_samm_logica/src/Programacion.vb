@@ -38,14 +38,109 @@
                 Return ex.Message
             End Try
         End Function
-        Public Shared Function f_dtt_generarGrupoProgramacion(p_dat_1 As Date, p_dat_2 As Date, p_dat_3 As Date, p_dat_4 As Date, p_obj_5 As Object, p_str_6 As String, p_obj_7 As System.Array, p_obj_8 As Object, p_str_9 As String, p_str_10 As String, p_str_11 As String, p_str_12 As String, p_int_13 As Integer, p_str_14 As String, p_str_15 As String, p_obj_16 As Object, p_int_17 As Integer, p_dbl_18 As Double) As DataTable
-            Throw New NotImplementedException("f_dtt_generarGrupoProgramacion: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Genera un grupo de programaciones: para cada técnico (ids separados por coma), cada día entre las fechas cuyo día de
+        ''' la semana está en la lista, una semana sí y (periodo − 1) no, a la hora de inicio, con la duración dada (o la de las
+        ''' horas de inicio y fin), del tipo, con el comentario y el texto, en la OT si se da; la primera de cada técnico es la
+        ''' padre y las demás quedan como hijas (id_programacion). Las que se cruzan con otra programación del técnico no se
+        ''' crean: se devuelven como filas (Nombre, Hora de Cruce, Motivo).
+        ''' </summary>
+        Public Shared Function f_dtt_generarGrupoProgramacion(ByVal p_dat_fechaInicio As Date, ByVal p_dat_fechaFin As Date, ByVal p_dat_horaInicio As Date, ByVal p_dat_horaFin As Date, ByVal p_obj_periodo As Object, ByVal p_str_tecnicos As String, ByVal p_objV_dias As System.Array, ByVal p_obj_tipo As Object,
+                                                              ByVal p_str_comentario As String, ByVal p_str_texto As String, ByVal p_str_ot As String, ByVal p_str_carpetaTemporal As String, ByVal p_int_usuario As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String,
+                                                              ByVal p_obj_actividades As Object, ByVal p_int_motivo As Integer, ByVal p_dbl_duracion As Double) As DataTable
+            Dim l_dtt_cruces As New DataTable("cruces")
+            l_dtt_cruces.Columns.Add("Nombre") : l_dtt_cruces.Columns.Add("Hora de Cruce") : l_dtt_cruces.Columns.Add("Motivo")
+            Dim l_dbl_horas As Double = If(p_dbl_duracion > 0, p_dbl_duracion, (p_dat_horaFin - p_dat_horaInicio).TotalHours)
+            If l_dbl_horas <= 0 Then l_dbl_horas += 24
+            Dim l_int_periodo As Integer = Math.Max(f_int_valor(p_obj_periodo), 1)
+            Dim l_lst_dias As New HashSet(Of Integer)
+            If p_objV_dias IsNot Nothing Then
+                For Each l_obj As Object In p_objV_dias
+                    l_lst_dias.Add(CInt(l_obj))
+                Next
+            End If
+            Dim l_int_tipo As Integer = If(f_int_valor(p_obj_tipo) > 0, f_int_valor(p_obj_tipo), CInt(enu_tipoProgramacion.programado))
+            Dim l_int_ot As Integer = f_int_valor(p_str_ot)
+            Dim l_dat_primerLunes As Date = p_dat_fechaInicio.Date.AddDays(-((CInt(p_dat_fechaInicio.DayOfWeek) + 6) Mod 7))
+            For Each l_int_tecnico As Integer In Miscelanea.f_intV_crearLista(p_str_tecnicos)
+                Dim l_int_padre As Integer = 0
+                Dim l_dat_dia As Date = p_dat_fechaInicio.Date
+                While l_dat_dia <= p_dat_fechaFin.Date
+                    Dim l_int_semana As Integer = CInt(Math.Floor((l_dat_dia - l_dat_primerLunes).TotalDays / 7))
+                    If l_lst_dias.Contains(CInt(l_dat_dia.DayOfWeek)) AndAlso l_int_semana Mod l_int_periodo = 0 Then
+                        Dim l_dat_desde As Date = l_dat_dia.AddHours(p_dat_horaInicio.Hour).AddMinutes(p_dat_horaInicio.Minute)
+                        Dim l_int_cruce As Integer = f_int_cruce(l_int_tecnico, l_dat_desde, l_dbl_horas, {0})
+                        If l_int_cruce > 0 Then
+                            f_dtt_programacionesCruzadasMsg(l_int_cruce, l_dtt_cruces)
+                        Else
+                            Dim l_obj_prog As New capadatos.samm_datos.ort_programacion(p_int_usuario)
+                            With l_obj_prog
+                                .a_int_id_usuario = l_int_tecnico
+                                .a_dat_desde_fh = l_dat_desde
+                                .a_dbl_duracion = l_dbl_horas
+                                .a_int_id_documento_ot = l_int_ot
+                                .a_int_id_tipoProgramacion = l_int_tipo
+                                .a_str_comentario = p_str_comentario
+                                .a_str_programacion = p_str_texto
+                                .a_int_id_programacion = l_int_padre
+                            End With
+                            Dim l_str_error As String = l_obj_prog.f_strInsertar(p_str_uid, p_str_eid, Nothing)
+                            If l_str_error <> "" Then Throw New ApplicationException(l_str_error)
+                            If l_int_padre = 0 Then l_int_padre = l_obj_prog.a_int_id
+                        End If
+                    End If
+                    l_dat_dia = l_dat_dia.AddDays(1)
+                End While
+            Next
+            Return l_dtt_cruces
         End Function
-        Public Function f_dtt_infoProgramaciones(p_dat_1 As Date, p_str_2 As String, p_bol_3 As Boolean, p_str_4 As String, p_str_5 As String, p_str_6 As String) As DataTable
-            Throw New NotImplementedException("f_dtt_infoProgramaciones: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Programaciones del día (p_bol_dia) o de la semana (lunes a domingo) de la fecha, de los tipos dados (ids separados por
+        ''' coma), de las OT del filtro (consulta "select id ..." o vacío) y con el filtro de usuarios de la pantalla (columnas
+        ''' T0.id_usuario, seg_usuario_habilitado): datos de la programación, la OT, su equipo, cliente, sucursal, zona y estado.
+        ''' </summary>
+        Public Function f_dtt_infoProgramaciones(ByVal p_dat_fecha As Date, ByVal p_str_eid As String, ByVal p_bol_dia As Boolean, ByVal p_str_tipos As String, ByVal p_str_filtroOTs As String, ByVal p_str_filtroUsuarios As String) As DataTable
+            Dim l_dat_desde As Date = f_dat_inicioRango(p_dat_fecha, p_bol_dia)
+            Dim l_str_sql As String = "select T0.* from (select p.id, p.id_usuario, p.desde_fh, coalesce(p.duracion, 0) as duracion, p.id_tipoProgramacion, p.id_reporteTecnico, coalesce(p.comentario, '') as comentario," &
+                " p.`id_documento.ot`, p.`id_documento.ot` as id_ot, coalesce(u.habilitado, 1) as seg_usuario_habilitado," &
+                " d.prefijo, d.documento_numero, d.documento_codigo, coalesce(est.estadoTipoDocumento, '') as estadoTipoDocumento, coalesce(pr.prioridadDocumento_codigo, '') as prioridadDocumento_codigo," &
+                " coalesce(o.motivoServicio, '') as motivoServicio, coalesce(o.enTaller, 0) as enTaller, coalesce(o.direccionUbicacion, '') as direccionUbicacion, coalesce(o.contacto, '') as contacto," &
+                " coalesce(ts.tipoServicio, '') as tipoServicio, coalesce(e.equipo, '') as equipo, coalesce(e.equipo_serial, '') as equipo_serial, coalesce(e.garantiaCancelada, '') as garantiaCancelada," &
+                " e.vencimientoGarantiaDistribuidor_ff, e.vencimientoGarantiaFabrica_ff, coalesce(t.tercero_nombreCorto, t.tercero, '') as tercero_nombreCorto, coalesce(s.sucursal, '') as sucursal," &
+                " coalesce(z.zona, '') as zona, coalesce(z.tiempoDesplazamiento, 0) as tiempoDesplazamiento," &
+                " case when exists (select 1 from gen_firma f where f.tabla = 'ort_reporteTecnico' and f.idobjeto = p.id_reporteTecnico and f.active = 1 and coalesce(p.id_reporteTecnico, 0) > 0) then 1 else 0 end as firmado" &
+                " from ort_programacion p left join seg_usuario u on u.id = p.id_usuario left join doc_documento d on d.id = p.`id_documento.ot` left join `doc_documento.ot` o on o.id = d.id" &
+                " left join doc_estadoTipoDocumento est on est.id = d.id_estadoTipoDocumento left join doc_prioridadDocumento pr on pr.id = d.id_prioridadDocumento left join gen_tipoServicio ts on ts.id = o.id_tipoServicio" &
+                " left join equ_equipo e on e.id = o.id_equipo left join ter_tercero t on t.id = d.id_tercero_cliente left join ter_sucursal s on s.id = o.id_sucursal left join gen_zona z on z.id = o.id_zona" &
+                " where p.active = 1 and p.desde_fh < @hasta and date_add(p.desde_fh, interval cast(coalesce(p.duracion, 0) * 60 as signed) minute) > @desde" & f_str_filtroTipos(p_str_tipos, "p.") &
+                If(String.IsNullOrWhiteSpace(p_str_filtroOTs), "", " and p.`id_documento.ot` in (" & p_str_filtroOTs & ")") & ") T0 where 1 = 1 " & If(p_str_filtroUsuarios, "") & " order by T0.desde_fh, T0.id_usuario"
+            Return f_dtt_consultar(l_str_sql, "@desde", l_dat_desde, "@hasta", l_dat_desde.AddDays(If(p_bol_dia, 1, 7)))
         End Function
-        Public Function f_dtt_tecnicosPorSemana(p_dat_1 As Date, p_str_2 As String, p_bol_3 As Boolean, p_str_4 As String, p_str_5 As String, p_str_6 As String) As DataTable
-            Throw New NotImplementedException("f_dtt_tecnicosPorSemana: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Técnicos (usuarios de cargo técnico o con programaciones en el rango) con sus programaciones del día o de la semana de
+        ''' los tipos y OT del filtro: id_tecnico, nombre, usuario, cargo, item (id de la programación, vacío si no tiene),
+        ''' desde_fh, duracion, id_tipoProgramacion, id_ot; con el filtro de usuarios de la pantalla (id_usuario, seg_usuario_habilitado).
+        ''' </summary>
+        Public Function f_dtt_tecnicosPorSemana(ByVal p_dat_fecha As Date, ByVal p_str_eid As String, ByVal p_bol_dia As Boolean, ByVal p_str_tipos As String, ByVal p_str_filtroOTs As String, ByVal p_str_filtroUsuarios As String) As DataTable
+            Dim l_dat_desde As Date = f_dat_inicioRango(p_dat_fecha, p_bol_dia)
+            Dim l_str_programaciones As String = "select p.id, p.id_usuario, p.desde_fh, coalesce(p.duracion, 0) as duracion, p.id_tipoProgramacion, p.`id_documento.ot` as id_ot from ort_programacion p" &
+                " where p.active = 1 and p.desde_fh < @hasta and date_add(p.desde_fh, interval cast(coalesce(p.duracion, 0) * 60 as signed) minute) > @desde" & f_str_filtroTipos(p_str_tipos, "p.") &
+                If(String.IsNullOrWhiteSpace(p_str_filtroOTs), "", " and p.`id_documento.ot` in (" & p_str_filtroOTs & ")")
+            Dim l_str_sql As String = "select T0.* from (select u.id as id_tecnico, u.id as id_usuario, coalesce(u.nombre, '') as nombre, coalesce(u.usuario, '') as usuario, coalesce(c.cargo, '') as cargo," &
+                " coalesce(u.habilitado, 1) as seg_usuario_habilitado, q.id as item, q.desde_fh, q.duracion, q.id_tipoProgramacion, q.id_ot" &
+                " from seg_usuario u left join seg_cargo c on c.id = u.id_cargo left join (" & l_str_programaciones & ") q on q.id_usuario = u.id" &
+                " where u.active = 1 and (coalesce(c.esTecnico, 0) = 1 or q.id is not null)) T0 where 1 = 1 " & If(p_str_filtroUsuarios, "") & " order by T0.nombre, T0.id_tecnico, T0.desde_fh"
+            Return f_dtt_consultar(l_str_sql, "@desde", l_dat_desde, "@hasta", l_dat_desde.AddDays(If(p_bol_dia, 1, 7)))
+        End Function
+        ' Inicio del rango: el día de la fecha o el lunes de su semana.
+        Private Shared Function f_dat_inicioRango(ByVal p_dat_fecha As Date, ByVal p_bol_dia As Boolean) As Date
+            If p_bol_dia Then Return p_dat_fecha.Date
+            Return p_dat_fecha.Date.AddDays(-((CInt(p_dat_fecha.DayOfWeek) + 6) Mod 7))
+        End Function
+        ' Filtro de tipos de programación (ids separados por coma); sin ids válidos, ninguno.
+        Private Shared Function f_str_filtroTipos(ByVal p_str_tipos As String, ByVal p_str_alias As String) As String
+            Dim l_intV As Integer() = Miscelanea.f_intV_crearLista(p_str_tipos)
+            Return " and " & p_str_alias & "id_tipoProgramacion in (" & String.Join(",", l_intV.Concat({-1})) & ")"
         End Function
         ''' <summary>
         ''' Da a cada técnico de la tabla (columna id) un peso (columna peso) para la OT: una vez por cada programación activa
@@ -63,8 +158,28 @@
                 l_drw("peso") = If(l_drwV.Length > 0, f_int_valor(l_drwV(0)("cuenta")), 0) + If(l_int_id > 0 AndAlso l_int_id = l_int_asignado, 1, 0)
             Next
         End Sub
-        Public Function f_dtt_agrupadaProgramaciones(p_dtt_1 As DataTable) As DataTable
-            Throw New NotImplementedException("f_dtt_agrupadaProgramaciones: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Una fila por grupo de programaciones (la programación padre, o la que no depende de otra de la tabla), sin repetir
+        ''' técnico y hora de inicio. Devuelve una tabla con las mismas columnas.
+        ''' </summary>
+        Public Function f_dtt_agrupadaProgramaciones(ByVal p_dtt_programaciones As DataTable) As DataTable
+            If p_dtt_programaciones Is Nothing Then Return Nothing
+            Dim l_dtt As DataTable = p_dtt_programaciones.Clone()
+            Dim l_lst_ids As New HashSet(Of Integer)
+            If p_dtt_programaciones.Columns.Contains("id") Then
+                For Each l_drw As DataRow In p_dtt_programaciones.Rows
+                    l_lst_ids.Add(f_int_valor(l_drw("id")))
+                Next
+            End If
+            Dim l_lst_vistos As New HashSet(Of String)
+            For Each l_drw As DataRow In p_dtt_programaciones.Rows
+                Dim l_int_padre As Integer = If(p_dtt_programaciones.Columns.Contains("id_programacion"), f_int_valor(l_drw("id_programacion")), 0)
+                If l_int_padre > 0 AndAlso l_lst_ids.Contains(l_int_padre) Then Continue For
+                Dim l_str_llave As String = If(p_dtt_programaciones.Columns.Contains("id_usuario"), f_str_valor(l_drw("id_usuario")), "") & "|" &
+                                            If(p_dtt_programaciones.Columns.Contains("desde_fh"), f_str_valor(l_drw("desde_fh")), "")
+                If l_lst_vistos.Add(l_str_llave) Then l_dtt.ImportRow(l_drw)
+            Next
+            Return l_dtt
         End Function
         ''' <summary>
         ''' Registra una programación (desde el texto de inicio, con la duración en horas) del técnico en la OT, del tipo y, si
@@ -195,7 +310,34 @@
         Public Shared Function f_str_generarProgramacionMasivaContrato(p_obj_1 As System.Collections.ArrayList, p_str_2 As String, p_dat_3 As Date, p_dat_4 As Date, p_str_5 As String, p_int_6 As Integer, p_obj_7 As List(Of System.DayOfWeek), p_bol_8 As Boolean, p_bol_9 As Boolean, p_str_10 As String, p_str_11 As String) As String
             Throw New NotImplementedException("f_str_generarProgramacionMasivaContrato: no está implementada en esta versión de samm_logica.")
         End Function
-        Public Shared Function f_str_programacionAutomatica(p_int_1 As Integer, p_int_2 As Integer, p_dbl_3 As Double, p_dat_4 As Date, p_dat_5 As Date, p_bol_6 As Boolean, p_bol_7 As Boolean, p_bol_8 As Boolean, p_str_9 As String, p_str_10 As String, p_int_11 As Integer) As String
-            Throw New NotImplementedException("f_str_programacionAutomatica: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Programa la OT para el técnico en el primer hueco libre de la duración dada (en horas, o la duración estimada de la OT
+        ''' si se pide por OT) entre las fechas dadas (hasta la fecha límite de la OT si se pide y es anterior), saltando sus
+        ''' programaciones activas. Devuelve "" si la programó o la llave de res_mensajes cruzaHorarioTecnico si no hay hueco.
+        ''' </summary>
+        Public Shared Function f_str_programacionAutomatica(ByVal p_int_tecnico As Integer, ByVal p_int_ot As Integer, ByVal p_dbl_duracion As Double, ByVal p_dat_desde As Date, ByVal p_dat_hasta As Date, ByVal p_bol_6 As Boolean, ByVal p_bol_duracionPorOT As Boolean, ByVal p_bol_fechaLimitePorOT As Boolean,
+                                                            ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer) As String
+            Dim l_obj_ot As New capadatos.samm_datos.doc_documento_ot(p_int_ot, p_int_usuario)
+            Dim l_dbl_horas As Double = If(p_bol_duracionPorOT AndAlso l_obj_ot.a_dbl_duracionEstimada > 0, l_obj_ot.a_dbl_duracionEstimada, p_dbl_duracion)
+            If p_int_tecnico <= 0 OrElse l_dbl_horas <= 0 Then Return "cruzaHorarioTecnico"
+            Dim l_dat_hasta As Date = p_dat_hasta
+            If p_bol_fechaLimitePorOT AndAlso l_obj_ot.a_dat_fechaLimite_fh.Year > 1900 AndAlso l_obj_ot.a_dat_fechaLimite_fh < l_dat_hasta Then l_dat_hasta = l_obj_ot.a_dat_fechaLimite_fh
+            Dim l_dat_inicio As Date = p_dat_desde
+            For Each l_drw As DataRow In f_dtt_consultar("select desde_fh, date_add(desde_fh, interval cast(coalesce(duracion, 0) * 60 as signed) minute) as hasta from ort_programacion" &
+                                                         " where active = 1 and id_usuario = @t and coalesce(id_motivoCancelacion, 0) = 0 and date_add(desde_fh, interval cast(coalesce(duracion, 0) * 60 as signed) minute) > @desde order by desde_fh",
+                                                         "@t", p_int_tecnico, "@desde", p_dat_desde).Rows
+                If CDate(l_drw("desde_fh")) >= l_dat_inicio.AddHours(l_dbl_horas) Then Exit For
+                If CDate(l_drw("hasta")) > l_dat_inicio Then l_dat_inicio = CDate(l_drw("hasta"))
+            Next
+            If l_dat_inicio.AddHours(l_dbl_horas) > l_dat_hasta Then Return "cruzaHorarioTecnico"
+            Dim l_obj_prog As New capadatos.samm_datos.ort_programacion(p_int_usuario)
+            With l_obj_prog
+                .a_int_id_usuario = p_int_tecnico
+                .a_int_id_documento_ot = p_int_ot
+                .a_dat_desde_fh = l_dat_inicio
+                .a_dbl_duracion = l_dbl_horas
+                .a_int_id_tipoProgramacion = enu_tipoProgramacion.ot
+            End With
+            Return l_obj_prog.f_strInsertar(p_str_uid, p_str_eid, Nothing)
         End Function
     End Class

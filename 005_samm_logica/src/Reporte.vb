@@ -291,8 +291,45 @@
                 Return ex.Message
             End Try
         End Function
-        Public Shared Function f_str_guardarFallas(p_intV_1 As Integer(), p_obj_2 As capadatos.samm_datos.ort_programacion, p_dtt_3 As DataTable) As String
-            Throw New NotImplementedException("f_str_guardarFallas: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Guarda las fallas marcadas del reporte de la programación: cada falla nueva queda como traza de su OT y equipo en el
+        ''' reporte (equ_trazabilidad.id_evento = falla) y en ort_reporteTecnico_falla; las trazas de la tabla dada (id,
+        ''' id_evento) cuya falla ya no está marcada se inactivan. Como espera la pantalla, devuelve "ok" si guardó y "" si no.
+        ''' </summary>
+        Public Shared Function f_str_guardarFallas(ByVal p_intV_fallas As Integer(), ByVal p_obj_programacion As capadatos.samm_datos.ort_programacion, ByVal p_dtt_existentes As DataTable) As String
+            If p_obj_programacion Is Nothing OrElse p_obj_programacion.a_int_id <= 0 Then Return ""
+            Dim l_lst_fallas As New HashSet(Of Integer)(If(p_intV_fallas, New Integer() {}))
+            Dim l_int_r As Integer = p_obj_programacion.a_int_id_reporteTecnico, l_int_ot As Integer = p_obj_programacion.a_int_id_documento_ot
+            Dim l_int_usuario As Integer = p_obj_programacion.a_int_id_usuario
+            Dim l_str_eid As String = p_obj_programacion.f_str_getEid()
+            Try
+                Dim l_int_equipo As Integer = f_int_valor(f_obj_escalar("select id_equipo from `doc_documento.ot` where id = @ot", "@ot", l_int_ot))
+                Dim l_lst_existentes As New HashSet(Of Integer)
+                If p_dtt_existentes IsNot Nothing Then
+                    For Each l_drw As DataRow In p_dtt_existentes.Rows
+                        Dim l_int_falla As Integer = f_int_valor(l_drw("id_evento"))
+                        If l_lst_fallas.Contains(l_int_falla) Then
+                            l_lst_existentes.Add(l_int_falla)
+                        Else
+                            f_int_ejecutar("update equ_trazabilidad set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id", "@ahora", Now, "@u", l_int_usuario, "@id", f_int_valor(l_drw("id")))
+                        End If
+                    Next
+                End If
+                For Each l_int_falla As Integer In l_lst_fallas
+                    If l_lst_existentes.Contains(l_int_falla) Then Continue For
+                    f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_documento, id_reporteTecnico, id_evento, fecha_ff)" &
+                                   " values (@eid, '', 1, @ahora, @ahora, @u, @u, @e, @ot, @r, @f, @fecha)",
+                                   "@eid", l_str_eid, "@ahora", Now, "@u", l_int_usuario, "@e", l_int_equipo, "@ot", l_int_ot, "@r", l_int_r, "@f", l_int_falla, "@fecha", p_obj_programacion.a_dat_desde_fh)
+                Next
+                f_int_ejecutar("update ort_reporteTecnico_falla set active = 0 where id_reportetecnico = @r and active = 1", "@r", l_int_r)
+                For Each l_int_falla As Integer In l_lst_fallas
+                    f_int_ejecutar("insert into ort_reporteTecnico_falla (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_falla, id_reportetecnico) values (@eid, '', 1, @ahora, @ahora, @u, @u, @f, @r)",
+                                   "@eid", l_str_eid, "@ahora", Now, "@u", l_int_usuario, "@f", l_int_falla, "@r", l_int_r)
+                Next
+                Return "ok"
+            Catch ex As Exception
+                Return ""
+            End Try
         End Function
         ''' <summary>
         ''' Quita la actividad de la fila seleccionada de la tabla de tiempos (columna id_catalogoActividad) de la OT de la

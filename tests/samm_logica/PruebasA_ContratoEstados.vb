@@ -65,6 +65,54 @@ Namespace samm_logica_pruebas
             Assert.Equal("", l_obj_primero.f_strActualizar(Nothing))
             Assert.Equal({1, 2, 3, 4}, {l_fun(l_obj_nuevo.a_int_id), l_fun(l_intV(2)), l_fun(l_intV(1)), l_fun(l_intV(3))})
         End Sub
+        <Fact>
+        Public Sub GenerarVisitas_PorDiasOPorHorasYAjustePorHorometro()
+            Dim l_dat_inicio As New Date(2026, 1, 1)
+            Dim l_int_contrato As Integer = f_int_nuevo("insert into cnt_contrato (eid, active, contrato, fechaInicio_ff, fechaFin_ff) values ('01', 1, @n, @i, @f)", "@n", f_str_nombre("c"), "@i", l_dat_inicio, "@f", New Date(2026, 3, 31))
+            Dim l_int_detalle As Integer = f_int_nuevo("insert into cnt_contratoDetalleVisita (eid, active, id_contrato) values ('01', 1, @c)", "@c", l_int_contrato)
+            Dim l_int_modelo As Integer = f_int_nuevo("insert into cat_catalogo (eid, active, catalogo, id_tipoCatalogo) values ('01', 1, 'modelo', 1)")
+            f_int_nuevo("insert into `cat_catalogo.equipo` (id, eid, active, manejaHorometro) values (@id, '01', 1, 1)", "@id", l_int_modelo)
+            Dim l_int_equipo As Integer = f_int_nuevo("insert into equ_equipo (eid, active, equipo, `id_catalogo.equipo`, horometroActual, promedioHoras, ultimaLectura_fh) values ('01', 1, @n, @m, 1000, 8, @f)",
+                                                      "@n", f_str_nombre("eq"), "@m", l_int_modelo, "@f", l_dat_inicio)
+            ' Tempario de 30 días y tempario de 60 días o 250 horas: con 10 h diarias, las horas llegan cada 25 días.
+            Dim l_int_mensual As Integer = f_int_nuevo("insert into cat_catalogo (eid, active, catalogo, id_tipoCatalogo) values ('01', 1, 'revisión mensual', 4)")
+            Dim l_int_horas As Integer = f_int_nuevo("insert into cat_catalogo (eid, active, catalogo, id_tipoCatalogo) values ('01', 1, 'servicio 250 h', 4)")
+            Dim l_dtt_promedios As New DataTable
+            l_dtt_promedios.Columns.Add("promedio", GetType(Double)) : l_dtt_promedios.Columns.Add("id_equipo", GetType(Integer))
+            l_dtt_promedios.Rows.Add(10.0, l_int_equipo)
+            Dim l_dtt_temparios As New DataTable
+            For Each l_str As String In {"id", "id_equipo", "periodoDias", "periodoHoras"}
+                l_dtt_temparios.Columns.Add(l_str)
+            Next
+            l_dtt_temparios.Rows.Add(l_int_mensual, l_int_equipo, 30, 0)
+            l_dtt_temparios.Rows.Add(l_int_horas, l_int_equipo, 60, 250)
+
+            Assert.Equal("", New Contrato().f_str_generarVisitas(New capadatos.samm_datos.cnt_contratoDetalleVisita(l_int_detalle, 1), 0, l_dtt_promedios, l_dtt_temparios, True, -1, Date.MinValue, "01", "01", "", False, 1, 0, False))
+            Dim l_int_afiliacion As Integer = CInt(f_obj_valor("select id from cnt_contratoEquipo where id_contrato = @c and id_equipo = @e and active = 1", "@c", l_int_contrato, "@e", l_int_equipo))
+            Dim l_fun As Func(Of Integer, Date()) = Function(p_int_t) f_dtt_visitas(l_int_afiliacion, p_int_t)
+            ' Mensual: 31/1, 2/3, 1/4 queda fuera (fin 31/3).
+            Assert.Equal({New Date(2026, 1, 31), New Date(2026, 3, 2)}, l_fun(l_int_mensual))
+            ' Por horas: cada 25 días, por trabajo, con el horómetro esperado 1250, 1500, 1750.
+            Assert.Equal({New Date(2026, 1, 26), New Date(2026, 2, 20), New Date(2026, 3, 17)}, l_fun(l_int_horas))
+            Assert.Equal(1500.0, CDbl(f_obj_valor("select horometro from cnt_visitaFija where id_contratoEquipo = @ce and `id_catalogo.tempario` = @t and active = 1 and fecha_ff = @f", "@ce", l_int_afiliacion, "@t", l_int_horas, "@f", New Date(2026, 2, 20))), 6)
+
+            ' Nueva lectura el 10/1: 1200 h con 20 h diarias. La visita de 1250 h pasa al 13/1 (2,5 días), la de 1500 al 25/1.
+            Contrato.s_ajustarCronograma(CInt(f_obj_valor("select min(id) from cnt_visitaFija where id_contratoEquipo = @ce and `id_catalogo.tempario` = @t and active = 1", "@ce", l_int_afiliacion, "@t", l_int_horas)),
+                                         1, New Date(2026, 1, 10), "20", "1200", False, "", "01", "01", "01")
+            Assert.Equal({New Date(2026, 1, 13), New Date(2026, 1, 25), New Date(2026, 2, 7)}, l_fun(l_int_horas))
+            ' Las visitas por días no se tocan.
+            Assert.Equal({New Date(2026, 1, 31), New Date(2026, 3, 2)}, l_fun(l_int_mensual))
+        End Sub
+
+        ' Fechas de las visitas activas de la afiliación y el tempario, en orden.
+        Private Shared Function f_dtt_visitas(ByVal p_int_afiliacion As Integer, ByVal p_int_tempario As Integer) As Date()
+            Dim l_lst As New List(Of Date)
+            Dim l_int_n As Integer = CInt(f_obj_valor("select count(*) from cnt_visitaFija where id_contratoEquipo = @ce and `id_catalogo.tempario` = @t and active = 1", "@ce", p_int_afiliacion, "@t", p_int_tempario))
+            For l_int_i As Integer = 0 To l_int_n - 1
+                l_lst.Add(CDate(f_obj_valor("select fecha_ff from cnt_visitaFija where id_contratoEquipo = @ce and `id_catalogo.tempario` = @t and active = 1 order by fecha_ff limit 1 offset " & l_int_i, "@ce", p_int_afiliacion, "@t", p_int_tempario)))
+            Next
+            Return l_lst.ToArray()
+        End Function
     End Class
 
 End Namespace

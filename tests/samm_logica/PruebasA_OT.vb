@@ -12,6 +12,11 @@ Namespace samm_logica_pruebas
             Return f_int_nuevo("insert into doc_estadoTipoDocumento (eid, active, id_tipoDocumento, estadoTipoDocumento_codigo, estadoTipoDocumento, orden, editaDocumento) values ('01', 1, 2, @c, @c, @o, 1)", "@c", p_str_codigo, "@o", p_int_orden)
         End Function
 
+        ' Código del estado del documento (los estados de las OT son compartidos con otras pruebas: se comparan por código).
+        Private Function f_str_codigoEstado(ByVal p_int_id As Integer) As String
+            Return CStr(f_obj_valor("select e.estadoTipoDocumento_codigo from doc_documento d inner join doc_estadoTipoDocumento e on e.id = d.id_estadoTipoDocumento where d.id = @id", "@id", p_int_id))
+        End Function
+
         <Fact>
         Public Sub CerrarOT_ValidaReglasCierraYCreaPreliquidacion()
             Dim l_int_abierta As Integer = f_int_estadoOT("NUE", 1)
@@ -39,7 +44,7 @@ Namespace samm_logica_pruebas
             f_int_nuevo("update doc_documento set active = 0 where id = @id", "@id", l_int_hijo)
             f_int_nuevo("update ort_programacion set id_motivoCancelacion = 1 where id = @id", "@id", l_int_programacion)
             Assert.Equal("", OT.f_str_cerrarOT(l_obj_ot, 0, False, 0, 0, 1, "01", "01", "01", "01", "", True, Nothing, l_int_subtipoPre))
-            Assert.Equal(l_int_cerrada, CInt(f_obj_valor("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_ot)))
+            Assert.Equal("CER", f_str_codigoEstado(l_int_ot))
             ' La preliquidación: hija de la OT, del cliente de la OT, con la actividad por lo ejecutado (2 x 40).
             Dim l_int_pre As Integer = CInt(f_obj_valor("select id from doc_documento where id_documento = @o and id_subtipoDocumento = @s and active = 1", "@o", l_int_ot, "@s", l_int_subtipoPre))
             Assert.Equal(l_int_cliente, CInt(f_obj_valor("select id_tercero_cliente from doc_documento where id = @id", "@id", l_int_pre)))
@@ -49,7 +54,7 @@ Namespace samm_logica_pruebas
         <Fact>
         Public Sub CierreMasivo_LlevaLoEjecutadoDeCadaOTALaPreliquidacionYLasCierra()
             Dim l_int_abierta As Integer = f_int_estadoOT("NUE", 1)
-            Dim l_int_cerrada As Integer = f_int_estadoOT("CER", 9)
+            f_int_estadoOT("CER", 9)
             Dim l_int_pre As Integer = f_int_nuevo("insert into doc_documento (eid, active, id_tipoDocumento) values ('01', 1, 18)")
             Dim l_int_repuesto As Integer = f_int_nuevo("insert into cat_catalogo (eid, active, catalogo, id_tipoCatalogo) values ('01', 1, 'correa', 2)")
             Dim l_lst As New List(Of Integer)
@@ -65,7 +70,7 @@ Namespace samm_logica_pruebas
             Assert.Equal(1, CInt(f_obj_valor("select count(*) from doc_itemDocumento where id_documento = @d and active = 1", "@d", l_int_pre)))
             Assert.Equal(40.0, CDbl(f_obj_valor("select subtotalPlaneado from doc_documento where id = @d", "@d", l_int_pre)), 6)
             For Each l_int_ot As Integer In l_lst
-                Assert.Equal(l_int_cerrada, CInt(f_obj_valor("select id_estadoTipoDocumento from doc_documento where id = @d", "@d", l_int_ot)))
+                Assert.Equal("CER", f_str_codigoEstado(l_int_ot))
             Next
             Assert.Equal("cierre masivo", CStr(f_obj_valor("select notas from doc_documento_estadoTipoDocumento where id_documento = @d order by id desc", "@d", l_lst(0))))
         End Sub
