@@ -560,4 +560,12 @@ Partial Public Class docsSamm
         Return l_str_columnasInsertar
     End Function
 
+
+    ''' <summary>
+    ''' Inserta las lineas de detalle de un alquiler recien creado; el documento se relee por su id
+    ''' para que las lineas queden con el id asignado al insertar.
+    ''' </summary>
+    Private Function f_str_detalleDocumentoALQ(ByRef p_dtt As DataTable, ByVal p_obj_documento As samm_datos.doc_documento, ByVal p_int_idDocumento As Integer) As String
+        Return f_str_detalleDocumento(p_dtt, New samm_datos.doc_documento(p_int_idDocumento))
+    End Function
 End Class

@@ -32,20 +32,6 @@ Partial Public Class docsSamm
         Return f_str_crearDocumento(p_xml_dsDocSam.OuterXml)
 
     End Function
-    Enum m_enu_tabla
-        usuario
-        doc_documento
-        doc_documento_solicitud
-        doc_documento_ot
-        doc_documento_entrada
-        doc_documento_salida
-        doc_documento_requisicion
-        doc_documento_alquiler
-        doc_documento_cotizacion
-        up_documento_atributo
-        doc_documentoAtributo
-        act_documentoComentario
-    End Enum
 
     Private Function f_str_crearDocumento(xml As String) As String
 

@@ -16,7 +16,7 @@ Partial Public Class forms_doc_documentoComentario
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Calendario4meses1 As Global.controles_general_calendario
+    Protected WithEvents Calendario4meses1 As Global.website.controles_general_calendario
 
     '''<summary>
     '''popInterno control.

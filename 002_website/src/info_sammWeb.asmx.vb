@@ -15,11 +15,11 @@ Public Class info_sammWeb
 
     <WebMethod()> _
     Public Function f_str_pathReporte(ByVal p_int_id As Integer, ByVal p_int_idReporte As Integer, ByVal p_str_eid As String) As String
-        Return samm_web.f_str_pathReporte(p_int_id, p_int_idReporte, p_str_eid)
+        Return samm_web.web.f_str_pathReporte(p_int_id, p_int_idReporte, p_str_eid)
     End Function
     <WebMethod(True)> _
     Public Function f_str_pathReporteDocumento(ByVal p_int_id As Integer, ByVal p_int_idReporte As Integer, ByVal p_str_eid As String) As String
-        Return samm_web.f_str_pathReporte(New samm_datos.doc_documento(p_int_id, 1), p_int_idReporte)
+        Return samm_web.web.f_str_pathReporte(New samm_datos.doc_documento(p_int_id, 1), p_int_idReporte)
     End Function
 
     <WebMethod(True)> _
@@ -65,7 +65,7 @@ Public Class info_sammWeb
                     t_arr_camposValores.Add(t_rc)
                 End If
             Next
-            t_str_resp = "link|" & samm_web.f_str_pathReporte(t_int_idReporte, t_arr_camposValores, p_str_eid)
+            t_str_resp = "link|" & samm_web.web.f_str_pathReporte(t_int_idReporte, t_arr_camposValores, p_str_eid)
         Else
             t_str_resp = "error|No existe el reporte_codigo: " & t_str_codigoReporte
         End If

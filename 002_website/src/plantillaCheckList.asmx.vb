@@ -48,7 +48,7 @@ Public Class plantillaCheckList
         Dim t_str_codigoCheckList As String = t_job_planCkeckList.SelectToken("codigo")
         Dim t_bol_activo As Boolean = t_job_planCkeckList.SelectToken("activo")
 
-        Return samm_logica.PlantillaCheckList.f_str_manipularChecklist(t_str_idCheckList, t_str_active, t_str_nombreCheckList, t_str_codigoCheckList, t_bol_activo, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+        Return samm_logica.PlantillaCheckList.f_str_manipularChecklist(t_str_idCheckList, t_str_active, t_str_nombreCheckList, t_str_codigoCheckList, t_bol_activo, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
     End Function
 
     Private Function f_str_convertirSeccion(Optional p_bol_alterar As Boolean = False) As String
@@ -63,7 +63,7 @@ Public Class plantillaCheckList
         Dim t_str_ordenSeccion As String = t_job_seccionCkeckList.SelectToken("orden")
         Dim t_str_idCheckList As String = t_job_seccionCkeckList.SelectToken("id_pruebaChecklist")
 
-        Return samm_logica.PlantillaCheckList.f_str_manipularSeccion(CInt(t_str_idSeccion), CBool(t_str_active), t_str_nombreSeccion, t_str_codigoSeccion, CInt(t_str_ordenSeccion), t_str_idCheckList, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+        Return samm_logica.PlantillaCheckList.f_str_manipularSeccion(CInt(t_str_idSeccion), CBool(t_str_active), t_str_nombreSeccion, t_str_codigoSeccion, CInt(t_str_ordenSeccion), t_str_idCheckList, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
     End Function
 
     Private Function f_str_convertirAtributo() As String
@@ -136,7 +136,7 @@ Public Class plantillaCheckList
         Dim t_str_resp As String = ""
 
         If (t_job_atributo.SelectToken("automatico") IsNot Nothing AndAlso CBool(t_job_atributo.SelectToken("automatico"))) Then 'Es una seccion automatica
-            Dim t_obj_seccionAtributo As New cat_seccionAtributo(t_dr_atributo("id_seccionAtributo"), samm_web.f_int_usuarioWebService())
+            Dim t_obj_seccionAtributo As New cat_seccionAtributo(t_dr_atributo("id_seccionAtributo"), samm_web.web.f_int_usuarioWebService())
 
             Dim t_arr_atributos() As String = New String() {}
             Select Case t_obj_seccionAtributo.a_str_seccionAtributo_codigo.ToLower
@@ -148,11 +148,11 @@ Public Class plantillaCheckList
             For i = 0 To t_arr_atributos.Length - 1
                 t_dr_atributo("nombre") = t_arr_atributos(i)
                 t_dr_atributo("codigo") = "dfl-" & t_arr_atributos(i)
-                t_str_resp &= samm_logica.PlantillaCheckList.f_str_manipularAtributo(t_dr_atributo, t_dt_opciones, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+                t_str_resp &= samm_logica.PlantillaCheckList.f_str_manipularAtributo(t_dr_atributo, t_dt_opciones, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
             Next
         Else 'Se procede a actualizar los atributos comunes y de usuario
             t_dr_atributo("codigo") = ""
-            t_str_resp = samm_logica.PlantillaCheckList.f_str_manipularAtributo(t_dr_atributo, t_dt_opciones, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+            t_str_resp = samm_logica.PlantillaCheckList.f_str_manipularAtributo(t_dr_atributo, t_dt_opciones, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
         End If
 
         Dim t_job_respuesta As New JObject
@@ -203,7 +203,7 @@ Public Class plantillaCheckList
         End If
 
         If t_int_atributo > 0 Then
-            Return samm_logica.PlantillaCheckList.f_str_manipularOpcionesAtributo(t_str_id_opcionAtributo, t_str_active, t_str_nombre, t_int_orden, t_int_atributo, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+            Return samm_logica.PlantillaCheckList.f_str_manipularOpcionesAtributo(t_str_id_opcionAtributo, t_str_active, t_str_nombre, t_int_orden, t_int_atributo, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
         Else
             Return "noIdentificaAtributo"
         End If
@@ -217,7 +217,7 @@ Public Class plantillaCheckList
         Dim t_int_idAtributo As Integer = t_job_opcion.SelectToken("id_atributo")
         Dim t_int_idOpcionAtributo As Integer = t_job_opcion.SelectToken("id_opcionAtributo")
 
-        Return samm_logica.PlantillaCheckList.f_str_manipularAtributoOpcionesAtributo(t_bol_active, t_int_idAtributo, t_int_idOpcionAtributo, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+        Return samm_logica.PlantillaCheckList.f_str_manipularAtributoOpcionesAtributo(t_bol_active, t_int_idAtributo, t_int_idOpcionAtributo, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
     End Function
 
     Private Function f_str_duplicarPlantilla() As String
@@ -228,7 +228,7 @@ Public Class plantillaCheckList
         Dim t_str_nombre As String = t_job_plantilla.SelectToken("nombre")
         Dim t_str_codigo As String = t_job_plantilla.SelectToken("codigo")
 
-        Return samm_logica.PlantillaCheckList.f_str_duplicarChecklist(t_str_id_plantilla, t_str_nombre, t_str_codigo, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+        Return samm_logica.PlantillaCheckList.f_str_duplicarChecklist(t_str_id_plantilla, t_str_nombre, t_str_codigo, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
     End Function
 
     Private Function f_str_replicarDependientes() As String
@@ -241,7 +241,7 @@ Public Class plantillaCheckList
         Dim t_int_idListaCondicional As Integer = t_job_plantilla.SelectToken("idListaCondicional")
 
         t_str_idsAtributos = t_str_idsAtributos.Substring(0, t_str_idsAtributos.Length - 1) 'quita ultima coma
-        Return samm_logica.PlantillaCheckList.f_str_replicarDependientes(t_int_idChecklist, t_str_idsAtributos, t_int_cantidad, t_int_idListaCondicional, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+        Return samm_logica.PlantillaCheckList.f_str_replicarDependientes(t_int_idChecklist, t_str_idsAtributos, t_int_cantidad, t_int_idListaCondicional, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
     End Function
 
     Private Function f_str_duplicarSeccion() As String
@@ -251,7 +251,7 @@ Public Class plantillaCheckList
         Dim t_int_idChecklist As Integer = t_job_plantilla.SelectToken("idChecklist")
         Dim t_int_idSeccion As Integer = t_job_plantilla.SelectToken("idSec")
 
-        Return samm_logica.PlantillaCheckList.f_str_duplicarSeccion(t_int_idChecklist, t_int_idSeccion, samm_web.f_str_licencia(True), samm_web.f_str_empresaActual(), samm_web.f_int_usuarioWebService())
+        Return samm_logica.PlantillaCheckList.f_str_duplicarSeccion(t_int_idChecklist, t_int_idSeccion, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), samm_web.web.f_int_usuarioWebService())
     End Function
 
 End Class

@@ -24,7 +24,7 @@ Public Class ws_reporteInventario
         Dim _str_resultado As String = ""
         If samm_web.web.f_int_usuarioWebService() > 0 Then
             Dim _int_idSucursal As Integer = _dts_xml.Tables("sucursal").Rows(0)("id")
-            _str_resultado = PlantillaCheckList.f_str_cargarReporteInventario(_dts_xml, f_dts_ordenarTablas(_dts_xml), _int_idSucursal, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, samm_web.web.f_int_usuarioWebService)
+            _str_resultado = samm_logica.PlantillaCheckList.f_str_cargarReporteInventario(_dts_xml, f_dts_ordenarTablas(_dts_xml), _int_idSucursal, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, samm_web.web.f_int_usuarioWebService)
         End If
         samm_web.web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/logs/res_ws_xml_subirReporteInventario_" & Now.ToString("yyyyMMddHHmmss") & ".txt"), p_str_xmlReporteInventario)
         Return _str_resultado
@@ -36,7 +36,7 @@ Public Class ws_reporteInventario
         Dim _str_resultado As String = ""
         If _dts_xml.Tables.Count = 3 Then
             If samm_web.web.f_int_usuarioWebService() > 0 Then
-                _str_resultado = PlantillaCheckList.f_str_cargarImagenEquipo(_dts_xml, samm_web.web.f_str_sitioWeb(), samm_web.web.f_str_empresaActual, samm_web.web.f_str_licencia(True), samm_web.web.f_int_usuarioWebService)
+                _str_resultado = samm_logica.PlantillaCheckList.f_str_cargarImagenEquipo(_dts_xml, samm_web.web.f_str_sitioWeb(), samm_web.web.f_str_empresaActual, samm_web.web.f_str_licencia(True), samm_web.web.f_int_usuarioWebService)
             End If
         Else
             _str_resultado = "XML inconsistente"

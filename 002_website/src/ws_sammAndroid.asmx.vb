@@ -179,11 +179,11 @@ Public Class ws_sammAndroid
         Dim l_str_horometroActual As String = t_dts.Tables("reporte").Rows(0)("horometro")
         Dim l_dat_fechaInicio As Date = t_dts.Tables("programacion").Rows(0)("inicio")
         Dim l_str_error As String = ""
-        If Equipo.f_bol_manejaHorometro(l_equipo.a_int_id_catalogo_equipo) Then
+        If samm_logica.Equipo.f_bol_manejaHorometro(l_equipo.a_int_id_catalogo_equipo) Then
             'convertir el string a double de dbl_horometroActual
             Dim l_dbl_horometro As Double = 0
             If Double.TryParse(l_str_horometroActual, l_dbl_horometro) = True Then
-                If Equipo.f_str_horometroValido(l_dbl_horometro, l_equipo.a_int_id, l_dat_fechaInicio) = "" Then
+                If samm_logica.Equipo.f_str_horometroValido(l_dbl_horometro, l_equipo.a_int_id, l_dat_fechaInicio) = "" Then
                     'Registrar trazabilidad
                     Dim l_trazabilidad As New equ_trazabilidad(t_int_usuario)
                     l_trazabilidad.a_int_id_documento = a_int_ot
@@ -195,11 +195,11 @@ Public Class ws_sammAndroid
                     l_trazabilidad.a_int_id_tercero = l_equipo.a_int_id_tercero
                     l_trazabilidad.a_int_id_sucursal = l_equipo.a_int_id_sucursal
                     l_trazabilidad.a_dat_fecha_ff = l_dat_fechaInicio
-                    If Equipo.f_bln_esUltimoHorometro(l_equipo, l_dbl_horometro) Then
+                    If samm_logica.Equipo.f_bln_esUltimoHorometro(l_equipo, l_dbl_horometro) Then
                         l_equipo.a_dbl_horometroActual = l_str_horometroActual
                         l_equipo.a_dat_ultimaLectura_fh = l_dat_fechaInicio
                     End If
-                    l_str_error = Equipo.f_str_regMovimiento(l_trazabilidad, l_equipo, t_int_usuario, m_str_eid)
+                    l_str_error = samm_logica.Equipo.f_str_regMovimiento(l_trazabilidad, l_equipo, t_int_usuario, m_str_eid)
                 Else
                     l_str_error = "No se guardar horómetro; el valor no es válido"
                 End If
@@ -520,8 +520,8 @@ Public Class ws_sammAndroid
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function fp_str_registrarCoordenadas(ByRef p_dbl_y As String, ByRef p_dbl_x As String, ByRef p_int_id As Integer) As String
-        p_dbl_x = p_dbl_x.Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator)
-        p_dbl_y = p_dbl_y.Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator)
+        p_dbl_x = p_dbl_x.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator)
+        p_dbl_y = p_dbl_y.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator)
         Return FabricaGeolocalizacion.f_str_obtenerGeolocalizacion(m_str_eid, 1).f_str_registrarUbicacion(p_dbl_y, p_dbl_x, "ort_reportetecnico", p_int_id, Now, Nothing)
     End Function
     Private Function f_str_enviarCorreo(ByVal a_int_ot As String, ByVal t_int_usuario As Integer, ByVal t_int_reporte As Integer) As String

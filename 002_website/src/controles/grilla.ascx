@@ -20,7 +20,15 @@
           <td id="td_mensajeGrillaHorizontal" runat="server"><asp:TextBox ID="txt_mensajeGrilla_vistaHorizontal" runat="server" /></td>
           <td id="td_grilla" runat="server">
             <div id="div_grilla" runat="server"></div>
-            <asp:GridView ID="grvLista" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lblId" runat="server"></asp:Label> <asp:Label ID="lblID" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            <%-- Columnas fijas (NUM_COLUMNASDEFECTO = 4): 0 id, 1 seleccionador, 2 prioridad, 3 garantía; las de datos se agregan en código desde la 4 --%>
+            <asp:GridView ID="grvLista" runat="server" AutoGenerateColumns="False" AllowPaging="True" AllowSorting="True" GridLines="None" CellPadding="2" CellSpacing="0">
+              <Columns>
+                <asp:TemplateField HeaderStyle-CssClass="oculto" ItemStyle-CssClass="oculto"><ItemTemplate><asp:Label ID="lblId" runat="server" Text='<%# If(CType(Container.DataItem, System.Data.DataRowView).Row.Table.Columns.Contains("id"), Eval("id"), "0") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+                <asp:TemplateField Visible="False"><ItemTemplate><asp:ImageButton ID="imb_seleccionar" runat="server" CommandName="Select" ImageUrl="~/images/botones/aceptar.png" /></ItemTemplate></asp:TemplateField>
+                <asp:TemplateField><ItemTemplate><asp:Image ID="img_prioridad" runat="server" ImageUrl='<%# "~/images/iconos/" & Eval("ico_prioridad").ToString() & ".gif" %>' ToolTip='<%# Eval("tool_prioridad").ToString() %>' Visible='<%# Eval("ico_prioridad").ToString() <> "spacer" %>' /></ItemTemplate></asp:TemplateField>
+                <asp:TemplateField><ItemTemplate><asp:Image ID="img_garantia" runat="server" ImageUrl="~/images/iconos/garantia.gif" Visible='<%# CBool(Eval("ico_garantia")) %>' /></ItemTemplate></asp:TemplateField>
+              </Columns>
+            </asp:GridView>
             <asp:Label ID="lbl_muchosRegistros" runat="server"></asp:Label>
             <asp:Label ID="td_br" runat="server"></asp:Label>
           </td>

@@ -10,14 +10,14 @@ Partial Public Class controles_seg_doc_documento_ot
     Inherits website.fenvovel_web.formularioASCX
 
     Protected WithEvents chb_ayudaCampo As Global.System.Web.UI.WebControls.CheckBox
-    Protected WithEvents fec_fecha_fhCopia As Global.website.fenvovel_controles.controles_general_fechaAvanzada
-    Protected WithEvents fec_fecha_fh As Global.website.fenvovel_controles.controles_general_fechaAvanzada
-    Protected WithEvents bus_equipo As Global.website.fenvovel_controles.controles_busquedaAvanzada
-    Protected WithEvents eqSols As Global.website.fenvovel_componentes.controles_equ_equ_documentosCurso
+    Protected WithEvents fec_fecha_fhCopia As Global.website.samm_controles.controles_general_fechaAvanzada
+    Protected WithEvents fec_fecha_fh As Global.website.samm_controles.controles_general_fechaAvanzada
+    Protected WithEvents bus_equipo As Global.website.samm_controles.controles_busquedaAvanzada
+    Protected WithEvents eqSols As Global.website.samm_componentes.controles_equ_equ_documentosCurso
     Protected WithEvents lbl_id_sistema As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents bus_sistema As Global.website.fenvovel_controles.controles_busquedaAvanzada
-    Protected WithEvents bus_prioridadDocumento As Global.website.fenvovel_controles.controles_busquedaAvanzada
-    Protected WithEvents fec_fechaLimite_fh As Global.website.fenvovel_controles.controles_general_fechaAvanzada
+    Protected WithEvents bus_sistema As Global.website.samm_controles.controles_busquedaAvanzada
+    Protected WithEvents bus_prioridadDocumento As Global.website.samm_controles.controles_busquedaAvanzada
+    Protected WithEvents fec_fechaLimite_fh As Global.website.samm_controles.controles_general_fechaAvanzada
     Protected WithEvents txt_telefono As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents rfv_telefono As Global.System.Web.UI.WebControls.RequiredFieldValidator
     Protected WithEvents lbl_fax As Global.System.Web.UI.WebControls.Label
@@ -27,11 +27,11 @@ Partial Public Class controles_seg_doc_documento_ot
     Protected WithEvents txt_email As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents rfv_email As Global.System.Web.UI.WebControls.RequiredFieldValidator
     Protected WithEvents lbl_id_tercero_proveedor As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents bus_tercero_proveedor As Global.website.fenvovel_controles.controles_busquedaAvanzada
+    Protected WithEvents bus_tercero_proveedor As Global.website.samm_controles.controles_busquedaAvanzada
     Protected WithEvents lbl_motivoServicio As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents txt_motivoServicio As Global.website.fenvovel_controles.controles_general_textoAvanzado
+    Protected WithEvents txt_motivoServicio As Global.website.samm_controles.controles_general_textoAvanzado
     Protected WithEvents lbl_diagnosticoInicial As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents txt_diagnosticoInicial As Global.website.fenvovel_controles.controles_general_textoAvanzado
+    Protected WithEvents txt_diagnosticoInicial As Global.website.samm_controles.controles_general_textoAvanzado
     Protected WithEvents lbl_duracionEstimada As Global.System.Web.UI.WebControls.Label
     Protected WithEvents lbl_duracionEstimada_busDesde As Global.System.Web.UI.WebControls.Label
     Protected WithEvents lbl_duracionEstimada_busA As Global.System.Web.UI.WebControls.Label
@@ -42,19 +42,19 @@ Partial Public Class controles_seg_doc_documento_ot
     Protected WithEvents txt_reclamacionFabrica As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents rfv_reclamacionFabrica As Global.System.Web.UI.WebControls.RequiredFieldValidator
     Protected WithEvents lbl_id_contrato As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents bus_contrato As Global.website.fenvovel_controles.controles_busquedaAvanzada
+    Protected WithEvents bus_contrato As Global.website.samm_controles.controles_busquedaAvanzada
     Protected WithEvents rfv_id_contrato As Global.System.Web.UI.WebControls.RequiredFieldValidator
     Protected WithEvents lbl_enTaller As Global.System.Web.UI.WebControls.Label
     Protected WithEvents rbl_enTaller As Global.System.Web.UI.WebControls.RadioButtonList
     Protected WithEvents rfv_enTaller As Global.System.Web.UI.WebControls.RequiredFieldValidator
     Protected WithEvents lbl_estados As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents bus_estados As Global.website.fenvovel_controles.controles_busquedaAvanzada
+    Protected WithEvents bus_estados As Global.website.samm_controles.controles_busquedaAvanzada
     Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
     Protected WithEvents lbl_mensaje As Global.System.Web.UI.WebControls.Label
     Protected WithEvents hyp_mensaje As Global.System.Web.UI.WebControls.HyperLink
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.fenvovel_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     ''' <summary>
     ''' Guarda el identificador del contrato seleccionado
@@ -170,7 +170,7 @@ Partial Public Class controles_seg_doc_documento_ot
             End If
 
             'revisando si el equipo necesita tener algun sistema asociado
-            If fenvovel_datos.cat_sistema_catalogo_equipo.f_dttcat_sistema_catalogo_equipos("active=1 AND id_sistema>0 AND [id_catalogo.equipo]=" & objEquipo.a_int_id_catalogo_equipo, "", "id_sistema", web.f_str_empresaActual("cat_sistema")).Rows.Count > 0 Then
+            If fenvovel_datos.cat_sistema_catalogo_equipo.f_dttcat_sistema_catalogo_equipos("active=1 AND id_sistema>0 AND [id_catalogo.equipo]=" & objEquipo.a_int_id_catalogo_equipo, "", "id_sistema", samm_web.web.f_str_empresaActual("cat_sistema")).Rows.Count > 0 Then
                 bus_sistema.a_bln_obligatorio = True
                 bus_sistema.a_str_grupoValidacion = "form"
                 lbl_id_sistema.CssClass = "lblobligatorio"
@@ -194,14 +194,14 @@ Partial Public Class controles_seg_doc_documento_ot
             If objEquipo.a_int_id_estadoEquipo <> 1 And objEquipo.a_int_id <> 0 Then
                 Dim objEstadoEquipo As New fenvovel_datos.equ_estadoEquipo(objEquipo.a_int_id_estadoEquipo, -1)
 
-                eqSols.a_str_infoEquipo = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "estado") & ": " & objEstadoEquipo.a_str_estadoEquipo
+                eqSols.a_str_infoEquipo = samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "estado") & ": " & objEstadoEquipo.a_str_estadoEquipo
 
                 If objEquipo.a_int_id_tercero_comprador <> objEquipo.a_int_id_tercero And objEquipo.a_int_id_tercero_comprador > 0 Then
                     ' The break separates the buyer line from the state line added just above.
-                    eqSols.a_str_infoEquipo &= "<br/>" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_detallealquiler_id_tercero") & " " & web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipo_id_tercero_comprador") & ": " & (New fenvovel_datos.ter_tercero(objEquipo.a_int_id_tercero_comprador, web.f_int_usuarioActual)).a_str_tercero
+                    eqSols.a_str_infoEquipo &= "<br/>" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_detallealquiler_id_tercero") & " " & samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipo_id_tercero_comprador") & ": " & (New fenvovel_datos.ter_tercero(objEquipo.a_int_id_tercero_comprador, samm_web.web.f_int_usuarioActual)).a_str_tercero
                 End If
             ElseIf objEquipo.a_int_id_tercero_comprador <> objEquipo.a_int_id_tercero And objEquipo.a_int_id_tercero_comprador > 0 Then
-                eqSols.a_str_infoEquipo &= web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_detallealquiler_id_tercero") & " " & web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipo_id_tercero_comprador") & ": " & (New fenvovel_datos.ter_tercero(objEquipo.a_int_id_tercero_comprador, web.f_int_usuarioActual)).a_str_tercero
+                eqSols.a_str_infoEquipo &= samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_detallealquiler_id_tercero") & " " & samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipo_id_tercero_comprador") & ": " & (New fenvovel_datos.ter_tercero(objEquipo.a_int_id_tercero_comprador, samm_web.web.f_int_usuarioActual)).a_str_tercero
             Else
                 ' With no state to show and no separate buyer, the info text is cleared.
                 eqSols.a_str_infoEquipo = String.Empty

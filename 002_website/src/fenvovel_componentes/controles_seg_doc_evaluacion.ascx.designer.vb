@@ -125,7 +125,7 @@ Partial Public Class controles_seg_doc_evaluacion
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents bus_subTipodocumento As Global.website.fenvovel_controles.controles_busquedaAvanzada
+    Protected WithEvents bus_subTipodocumento As Global.website.samm_controles.controles_busquedaAvanzada
     
     '''<summary>
     '''Control vlsFormulario.
@@ -161,6 +161,6 @@ Partial Public Class controles_seg_doc_evaluacion
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 End Class
 End Namespace

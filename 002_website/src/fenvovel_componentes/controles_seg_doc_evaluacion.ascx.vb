@@ -2,6 +2,7 @@ Imports System.Data.Common
 Imports capadatos
 Imports fenvovel_logica
 Imports controles
+Imports fenvovel_web = website.samm_web
 
 Namespace fenvovel_componentes
 Partial Class controles_seg_doc_evaluacion

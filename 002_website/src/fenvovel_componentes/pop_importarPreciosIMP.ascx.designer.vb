@@ -182,7 +182,7 @@ Partial Public Class controles_cat_pop_importarPreciosIMP
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents bus_listaPrecio As Global.website.fenvovel_controles.controles_busquedaAvanzada
+    Protected WithEvents bus_listaPrecio As Global.website.samm_controles.controles_busquedaAvanzada
 
     '''<summary>
     '''Control bti_actualizar.

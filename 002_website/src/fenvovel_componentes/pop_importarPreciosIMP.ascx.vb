@@ -1,10 +1,11 @@
 Imports capadatos.fenvovel_datos
+Imports capadatos.samm_datos
 Imports website.fenvovel_web
 Imports System.Web.UI.WebControls
 Imports website.Resources
 Namespace fenvovel_componentes
 Partial Class controles_cat_pop_importarPreciosIMP
-    Inherits website.fenvovel_controles.cargueArchivos
+    Inherits website.samm_controles.cargueArchivos
     Private Property a_str_archivoSeleccionado() As String
         Get
             Return CStr(ViewState("a_str_archivoSeleccionado"))
@@ -15,7 +16,7 @@ Partial Class controles_cat_pop_importarPreciosIMP
     End Property
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The user id in the file name gives each user a separate upload file.
-        m_str_nombreArchivo = Server.MapPath("../../plantillas/temp/") & "importarListaPrecio_" & CStr(web.f_int_usuarioActual) & ".xls"
+        m_str_nombreArchivo = Server.MapPath("../../plantillas/temp/") & "importarListaPrecio_" & CStr(samm_web.web.f_int_usuarioActual) & ".xls"
         m_str_tabla = "cat_listaPrecio"
         If a_str_archivoSeleccionado = "" Then
 
@@ -27,10 +28,10 @@ Partial Class controles_cat_pop_importarPreciosIMP
         End If
     End Sub
     Protected Sub bti_actualizar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles bti_actualizar.Click
-        s_cargarInformacion(web.f_str_empresaActual("cat_listaprecio"))
+        s_cargarInformacion(samm_web.web.f_str_empresaActual("cat_listaprecio"))
     End Sub
     Protected Sub imbAceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbAceptar.Click
-        txtLog.Text = web.f_str_subirArchivo(m_str_nombreArchivo, ful_archivo.PostedFile, "*")
+        txtLog.Text = samm_web.web.f_str_subirArchivo(m_str_nombreArchivo, ful_archivo.PostedFile, "*")
         cargarDrops()
         ' The sheet name is locked only when both the upload and the sheet load reported nothing.
         If txtLog.Text = "" Then
@@ -42,8 +43,8 @@ Partial Class controles_cat_pop_importarPreciosIMP
         ' Right(..., Length - 4) drops the first four characters, so "cat_listaPrecio" gives
         ' "loglistaPrecio_<user>.txt". This path must match the one written in
         ' s_cargarInformacion.
-        hprLog.NavigateUrl = "../../plantillas/temp/log" & Right(m_str_tabla, m_str_tabla.Length - 4) & "_" & CStr(web.f_int_usuarioActual) & ".txt"
-        lbl_hoja.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "nombreHoja")
+        hprLog.NavigateUrl = "../../plantillas/temp/log" & Right(m_str_tabla, m_str_tabla.Length - 4) & "_" & CStr(samm_web.web.f_int_usuarioActual) & ".txt"
+        lbl_hoja.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "nombreHoja")
         txt_hoja.ReadOnly = False
     End Sub
     Private Sub cargarDrops()
@@ -101,10 +102,10 @@ Partial Class controles_cat_pop_importarPreciosIMP
                 s_removerFilasVacias()
                 ' The lookup tables are loaded once before the loop. Each row then narrows them
                 ' with RowFilter.
-                dta_catalogo = New DataView(cat_catalogo.f_dttcat_catalogos("", "", "id,catalogo,catalogo_codigo,codigoInventario", web.f_str_empresaActual("cat_catalogo")))
-                dta_listaPrecio = New DataView(cat_catalogo_listaPrecio.f_dttcat_catalogo_listaPrecios("id_listaPrecio=" & m_int_id_listaPrecio, "", "id,id_catalogo,cat_catalogo_catalogo as catalogo,cat_catalogo_catalogo_codigo as catalogo_codigo,cat_catalogo_codigoInventario as codigoInventario", web.f_str_empresaActual("cat_catalogo_listaPrecio")))
-                dta_impuestos = New DataView(gen_impuesto.f_dttgen_impuestos("", "", "id,impuesto_codigo", web.f_str_empresaActual("gen_impuesto")))
-                dta_unidad = New DataView(gen_unidad.f_dttgen_unidades("", "", "id,unidad_codigo", web.f_str_empresaActual("gen_unidad")))
+                dta_catalogo = New DataView(cat_catalogo.f_dttcat_catalogos("", "", "id,catalogo,catalogo_codigo,codigoInventario", samm_web.web.f_str_empresaActual("cat_catalogo")))
+                dta_listaPrecio = New DataView(cat_catalogo_listaPrecio.f_dttcat_catalogo_listaPrecios("id_listaPrecio=" & m_int_id_listaPrecio, "", "id,id_catalogo,cat_catalogo_catalogo as catalogo,cat_catalogo_catalogo_codigo as catalogo_codigo,cat_catalogo_codigoInventario as codigoInventario", samm_web.web.f_str_empresaActual("cat_catalogo_listaPrecio")))
+                dta_impuestos = New DataView(gen_impuesto.f_dttgen_impuestos("", "", "id,impuesto_codigo", samm_web.web.f_str_empresaActual("gen_impuesto")))
+                dta_unidad = New DataView(gen_unidad.f_dttgen_unidades("", "", "id,unidad_codigo", samm_web.web.f_str_empresaActual("gen_unidad")))
                 For Each m_dtr_item As DataRow In m_dtt_archivo.Rows
                     If f_bol_validarFila(m_dtr_item) Then
                         ' A price list id of 0 means no list was chosen, so the catalogue items
@@ -115,7 +116,7 @@ Partial Class controles_cat_pop_importarPreciosIMP
                             If dta_catalogo.ToTable.Rows.Count > 0 Then
                                 ' When several items share the same codigoInventario, only the
                                 ' first match is updated.
-                                With New cat_catalogo(dta_catalogo.ToTable.Rows(0)("id"), web.f_int_usuarioActual)
+                                With New cat_catalogo(dta_catalogo.ToTable.Rows(0)("id"), samm_web.web.f_int_usuarioActual)
                                     .a_dbl_precioVenta = m_dtr_item(f_int_valorSeleccionadoDRP(drp_precioVenta))
                                     ' f_int_validarImpuesto returns 0 for an unknown code, so the
                                     ' item gets id 0 rather than keeping its previous value. The
@@ -137,14 +138,14 @@ Partial Class controles_cat_pop_importarPreciosIMP
                             ' so a match here is an existing entry in that list.
                             dta_listaPrecio.RowFilter = "codigoInventario='" & f_str_literalFiltro(m_dtr_item(f_int_valorSeleccionadoDRP(drp_catalogo_codigo))) & "'"
                             If dta_listaPrecio.ToTable.Rows.Count > 0 Then
-                                With New cat_catalogo_listaPrecio(dta_listaPrecio.ToTable.Rows(0)("id"), web.f_int_usuarioActual)
+                                With New cat_catalogo_listaPrecio(dta_listaPrecio.ToTable.Rows(0)("id"), samm_web.web.f_int_usuarioActual)
                                     .a_dbl_PrecioVenta = m_dtr_item(f_int_valorSeleccionadoDRP(drp_precioVenta))
                                     txtLog.Text &= .f_strActualizar(Nothing)
                                     a_int_rowsUpdated += 1
                                 End With
                             Else
                                 dta_catalogo.RowFilter = "codigoInventario='" & f_str_literalFiltro(m_dtr_item(f_int_valorSeleccionadoDRP(drp_catalogo_codigo))) & "'"
-                                With New cat_catalogo_listaPrecio(web.f_int_usuarioActual)
+                                With New cat_catalogo_listaPrecio(samm_web.web.f_int_usuarioActual)
                                     .a_dbl_PrecioVenta = m_dtr_item(f_int_valorSeleccionadoDRP(drp_precioVenta))
                                     .a_int_id_listaPrecio = m_int_id_listaPrecio
                                     ' A new price-list entry is inserted only when the catalogue
@@ -152,7 +153,7 @@ Partial Class controles_cat_pop_importarPreciosIMP
                                     ' counted.
                                     If dta_catalogo.ToTable.Rows.Count Then
                                         .a_int_id_catalogo = dta_catalogo.ToTable.Rows(0)("id")
-                                        txtLog.Text &= .f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual("cat_catalogo_listaPrecio"), Nothing)
+                                        txtLog.Text &= .f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual("cat_catalogo_listaPrecio"), Nothing)
                                         a_int_rowsAdded += 1
                                     End If
                                 End With
@@ -163,7 +164,7 @@ Partial Class controles_cat_pop_importarPreciosIMP
                 ' The summary reads, for example, "2 registro(s) insertados", followed by the
                 ' updated and not-found counts and the missing codes.
                 sqlLog = CStr(a_int_rowsAdded) & " registro(s) insertados" & vbCrLf & CStr(a_int_rowsUpdated) & " registro(s) actualizados" & vbCrLf & CStr(m_int_notFounds) & " registro(s) no encontrados" & vbCrLf & "CODIGOS NO ENCONTRADOS" & vbCrLf & a_str_itemsNotFounds & sqlLog
-                txtLog.Text &= web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/temp") & "/log" & Right(m_str_tabla, m_str_tabla.Length - 4) & "_" & CStr(web.f_int_usuarioActual) & ".txt", sqlLog)
+                txtLog.Text &= samm_web.web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/temp") & "/log" & Right(m_str_tabla, m_str_tabla.Length - 4) & "_" & CStr(samm_web.web.f_int_usuarioActual) & ".txt", sqlLog)
                 If txtLog.Text = "" Then
                     ' The success message appears only when no update, insert or file-save call
                     ' wrote any text to the log.

@@ -49,7 +49,7 @@ Partial Class controles_cnt_pop_temparios
 
             ' An empty id list gives an empty table, so the grid binds no rows and the total shows
             ' zero templates.
-            Dim l_str_temparios As String = Equipo.f_str_tempariosXEquipo(Me.a_int_idEquipo, web.f_str_empresaActual("cat_catalogo.tempario"), web.f_int_usuarioActual(), True)
+            Dim l_str_temparios As String = samm_logica.Equipo.f_str_tempariosXEquipo(Me.a_int_idEquipo, web.f_str_empresaActual("cat_catalogo.tempario"), web.f_int_usuarioActual(), True)
             Dim l_dtt_temparios As DataTable
             If l_str_temparios = "" Then
                 l_dtt_temparios = New DataTable
@@ -251,7 +251,7 @@ Partial Class controles_cnt_pop_temparios
         Dim l_dtt_subtipos As DataTable
 
         'Validar  fecha -horometro
-        l_str_resultado = Equipo.f_str_horometroValido(p_dbl_horometro, Me.a_int_idEquipo, p_dat_fecha)
+        l_str_resultado = samm_logica.Equipo.f_str_horometroValido(p_dbl_horometro, Me.a_int_idEquipo, p_dat_fecha)
 
         If l_str_resultado <> "" Then
             f_str_crearOT = l_str_resultado

@@ -46,7 +46,7 @@ Public Class controles_cat_pop_valorListaEquipo
             ' A header written as "a,b" is translated from its first two parts; a header without a
             ' comma is shown as written.
             If col_cabezera.HeaderText.Contains(",") = True Then
-                col_cabezera.HeaderText = f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
+                col_cabezera.HeaderText = samm_web.web.f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
             End If
         Next
 

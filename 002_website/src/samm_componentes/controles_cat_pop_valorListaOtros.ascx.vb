@@ -46,7 +46,7 @@ Public Class controles_cat_pop_valorListaOtros
             ' A header of the form "a,b" is translated from its first two parts; other headers are
             ' left unchanged.
             If col_cabezera.HeaderText.Contains(",") = True Then
-                col_cabezera.HeaderText = f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
+                col_cabezera.HeaderText = samm_web.web.f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
             End If
         Next
 

@@ -45,7 +45,7 @@ Public Class controles_cat_pop_valorListaProductos
             ' "a,b" headers are replaced by the translation of those two parts; headers without a
             ' comma stay as they are.
             If col_cabezera.HeaderText.Contains(",") = True Then
-                col_cabezera.HeaderText = f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
+                col_cabezera.HeaderText = samm_web.web.f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
             End If
         Next
 

@@ -44,7 +44,7 @@ Public Class controles_cat_pop_valorListaTemparios
             ' A header like "a,b" is translated from its two parts; headers without a comma are
             ' kept as written.
             If col_cabezera.HeaderText.Contains(",") = True Then
-                col_cabezera.HeaderText = f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
+                col_cabezera.HeaderText = samm_web.web.f_str_textoRecurso(col_cabezera.HeaderText.Split(",")(0), col_cabezera.HeaderText.Split(",")(1))
             End If
         Next
 

@@ -378,12 +378,12 @@ Partial Class controles_doc_pop_buscarXatributos
                 ' comma from the summary. Both are then joined with "@". For example, "and
                 ' id_equipo in (...) and id_sucursal in(4)" plus ",Branch = North" becomes
                 ' "id_equipo in (...) and id_sucursal in(4)@Branch = North".
-                MyBase.OnAceptar(New Web.UI.WebControls.CommandEventArgs("filtroAvanzado", str_condicion.Substring(4) & "@" & str_texto.Substring(1)))
+                MyBase.OnAceptar(New System.Web.UI.WebControls.CommandEventArgs("filtroAvanzado", str_condicion.Substring(4) & "@" & str_texto.Substring(1)))
             Else
-                MyBase.OnAceptar(New Web.UI.WebControls.CommandEventArgs("filtroAvanzado", str_condicion.Substring(4) & "@" & str_texto))
+                MyBase.OnAceptar(New System.Web.UI.WebControls.CommandEventArgs("filtroAvanzado", str_condicion.Substring(4) & "@" & str_texto))
             End If
         Else
-            MyBase.OnAceptar(New Web.UI.WebControls.CommandEventArgs("filtroAvanzado", ""))
+            MyBase.OnAceptar(New System.Web.UI.WebControls.CommandEventArgs("filtroAvanzado", ""))
         End If
 
     End Sub

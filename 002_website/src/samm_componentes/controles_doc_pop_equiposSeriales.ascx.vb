@@ -50,27 +50,27 @@ Partial Class controles_doc_pop_equiposSeriales
             ' on as id_itemDocumento.
             a_int_id_itemCatalogo = CInt(p_str.Split("|")(0))
 
-            Dim l_eje_itemDocumento As New doc_itemDocumento(a_int_id_itemCatalogo, samm_web.f_int_usuarioActual)
+            Dim l_eje_itemDocumento As New doc_itemDocumento(a_int_id_itemCatalogo, samm_web.web.f_int_usuarioActual)
             a_int_cantidadPlaneada = l_eje_itemDocumento.a_dbl_cantidadPlaneado
 
-            Dim l_eje_documento As New doc_documento_entrada(CInt(p_str.Split("|")(1)), samm_web.f_int_usuarioActual)
+            Dim l_eje_documento As New doc_documento_entrada(CInt(p_str.Split("|")(1)), samm_web.web.f_int_usuarioActual)
             ' The client is preset from the document before the equipment filter is built, so the
             ' first equipment list is already limited to that client.
             bus_tercero_cliente.ValorSeleccionado = l_eje_documento.a_int_id_tercero_cliente
             bus_tercero_cliente.s_enlazar()
-            lbl_id_equipo.Text = samm_web.f_str_textoDesdeArchivoRecurso("res_campoGrilla", "equ_equipo_equipo_serial")
+            lbl_id_equipo.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoGrilla", "equ_equipo_equipo_serial")
             bus_sucursal.s_enlazar()
 
             ' Both loads depend on a_int_id_itemCatalogo, which is set above.
             s_mostrarConsulta()
             s_mostrarConsultaEquipo()
 
-            lbl_sucursal.Text = samm_web.f_str_textoDesdeArchivoRecurso("res_campoGrilla", "dis_obra_id_sucursal")
+            lbl_sucursal.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoGrilla", "dis_obra_id_sucursal")
         End If
     End Sub
 
     Private Sub s_mostrarConsulta()
-        Dim l_dtt_equipoItemDocumento As DataTable = equ_equipo_itemDocumento.f_dttequ_equipo_itemDocumentos("active = 1 and id_itemDocumento = " & a_int_id_itemCatalogo, "", "", samm_web.f_str_empresaActual())
+        Dim l_dtt_equipoItemDocumento As DataTable = equ_equipo_itemDocumento.f_dttequ_equipo_itemDocumentos("active = 1 and id_itemDocumento = " & a_int_id_itemCatalogo, "", "", samm_web.web.f_str_empresaActual())
 
         grv_programacion.DataSource = l_dtt_equipoItemDocumento
         grv_programacion.DataBind()
@@ -97,14 +97,14 @@ Partial Class controles_doc_pop_equiposSeriales
     End Sub
 
     Private Sub s_mostrarConsultaEquipo()
-        Dim l_dtt_equipoItemDocumento As DataTable = equ_equipo_itemDocumento.f_dttequ_equipo_itemDocumentos("active = 1 and id_itemDocumento = " & a_int_id_itemCatalogo, "", "", samm_web.f_str_empresaActual())
+        Dim l_dtt_equipoItemDocumento As DataTable = equ_equipo_itemDocumento.f_dttequ_equipo_itemDocumentos("active = 1 and id_itemDocumento = " & a_int_id_itemCatalogo, "", "", samm_web.web.f_str_empresaActual())
         Dim l_int_equipo As String = ""
 
         If l_dtt_equipoItemDocumento.Rows.Count > 0 Then
             ' The model label comes from the first linked equipment only.
-            Dim l_equ As New equ_equipo(CInt(l_dtt_equipoItemDocumento.Rows(0)("id_equipo")), samm_web.f_int_usuarioActual)
+            Dim l_equ As New equ_equipo(CInt(l_dtt_equipoItemDocumento.Rows(0)("id_equipo")), samm_web.web.f_int_usuarioActual)
             If l_equ.a_int_id_catalogo_equipo > 0 Then
-                Dim l_cat As New cat_catalogo_equipo(l_equ.a_int_id_catalogo_equipo, samm_web.f_int_usuarioActual)
+                Dim l_cat As New cat_catalogo_equipo(l_equ.a_int_id_catalogo_equipo, samm_web.web.f_int_usuarioActual)
                 lbl_modelo.Text = l_cat.a_str_catalogo
             Else
                 lbl_modelo.Text = l_equ.a_str_catalogo_equipo_aux
@@ -134,15 +134,15 @@ Partial Class controles_doc_pop_equiposSeriales
             ' The selection is a comma-separated list of equipment ids. Each positive id is
             ' inserted as a new link, and l_str_respuesta keeps only the last insert's answer.
             For Each l_dbl_equipos As String In bus_equipo.ValorSeleccionado.Split(",")
-                Dim l_eje_equipoItemDocumento As New equ_equipo_itemDocumento(CInt(samm_web.f_str_empresaActual))
+                Dim l_eje_equipoItemDocumento As New equ_equipo_itemDocumento(CInt(samm_web.web.f_str_empresaActual))
                 If a_int_id_itemCatalogo > 0 And CDbl(l_dbl_equipos) > 0 Then
-                    Dim l_equ_equipo As New equ_equipo(CInt(l_dbl_equipos), CInt(samm_web.f_str_empresaActual))
-                    Dim l_doc_itemDocumento As New doc_itemDocumento(a_int_id_itemCatalogo, samm_web.f_int_usuarioActual)
+                    Dim l_equ_equipo As New equ_equipo(CInt(l_dbl_equipos), CInt(samm_web.web.f_str_empresaActual))
+                    Dim l_doc_itemDocumento As New doc_itemDocumento(a_int_id_itemCatalogo, samm_web.web.f_int_usuarioActual)
                     l_eje_equipoItemDocumento.a_int_id_catalogo = l_doc_itemDocumento.a_int_id_catalogo
                     l_eje_equipoItemDocumento.a_int_id_itemDocumento = a_int_id_itemCatalogo
                     l_eje_equipoItemDocumento.a_str_equipo_itemDocumento = l_equ_equipo.a_str_equipo_serial
                     l_eje_equipoItemDocumento.a_int_id_equipo = CInt(l_dbl_equipos)
-                    l_str_respuesta = l_eje_equipoItemDocumento.f_strInsertar(samm_web.f_str_licencia(True), samm_web.f_str_empresaActual, Nothing)
+                    l_str_respuesta = l_eje_equipoItemDocumento.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
                 End If
             Next
             ' The selection is cleared so the same ids are not offered again.
@@ -154,8 +154,8 @@ Partial Class controles_doc_pop_equiposSeriales
         ' The rows are the ones rendered before this click's inserts.
         For Each l_row As GridViewRow In grv_programacion.Rows
             l_int_idEquipoItemDocumento = CInt(CType(l_row.FindControl("lblId"), Label).Text)
-            Dim l_eje_equipoItem As New equ_equipo_itemDocumento(l_int_idEquipoItemDocumento, CInt(samm_web.f_str_empresaActual))
-            Dim l_equ_equipo As New equ_equipo(l_eje_equipoItem.a_int_id_equipo, CInt(samm_web.f_str_empresaActual))
+            Dim l_eje_equipoItem As New equ_equipo_itemDocumento(l_int_idEquipoItemDocumento, CInt(samm_web.web.f_str_empresaActual))
+            Dim l_equ_equipo As New equ_equipo(l_eje_equipoItem.a_int_id_equipo, CInt(samm_web.web.f_str_empresaActual))
             Dim l_str_serial As String = CType(l_row.FindControl("txt_serial"), TextBox).Text
             l_equ_equipo.a_str_equipo_serial = l_str_serial
             l_equ_equipo.f_strActualizar(Nothing)
@@ -177,7 +177,7 @@ Partial Class controles_doc_pop_equiposSeriales
             If CType(l_row.FindControl("chb_habilitar"), CheckBox).Checked = False Then
                 l_int_idEquipoItemDocumento = CInt(CType(l_row.FindControl("lblId"), Label).Text)
 
-                Dim l_eje_equipoItemDocumento As New equ_equipo_itemDocumento(l_int_idEquipoItemDocumento, CInt(samm_web.f_str_empresaActual))
+                Dim l_eje_equipoItemDocumento As New equ_equipo_itemDocumento(l_int_idEquipoItemDocumento, CInt(samm_web.web.f_str_empresaActual))
                 l_eje_equipoItemDocumento.a_bol_active = False
                 l_eje_equipoItemDocumento.f_strActualizar(Nothing)
                 l_eje_equipoItemDocumento.f_strActivar(Nothing)

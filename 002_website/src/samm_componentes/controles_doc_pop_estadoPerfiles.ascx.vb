@@ -34,7 +34,7 @@ Partial Class controles_doc_pop_estadoPerfiles
     End Sub
 
     Private Sub s_enlazarList()
-        Dim l_doc_estados As DataTable = doc_estadoTipoDocumento.f_dttdoc_estadoTipoDocumentos("id_tipoDocumento=" & a_int_idRegistro, "", "id,estadoTipoDocumento as estado", samm_web.f_str_empresaActual("doc_estadoTipoDocumento"))
+        Dim l_doc_estados As DataTable = doc_estadoTipoDocumento.f_dttdoc_estadoTipoDocumentos("id_tipoDocumento=" & a_int_idRegistro, "", "id,estadoTipoDocumento as estado", samm_web.web.f_str_empresaActual("doc_estadoTipoDocumento"))
         cbl_estados.DataSource = l_doc_estados
         cbl_estados.DataBind()
         s_marcarChecks()
@@ -42,7 +42,7 @@ Partial Class controles_doc_pop_estadoPerfiles
 
     Private Sub s_marcarChecks()
         'marcamos los ya seleccionados
-        Dim l_dtt_estadosTDxPerfil As DataTable = doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento=" & a_int_idRegistro & " and id_perfil=" & a_int_idPerfil, "", "id,id_estadoTipoDocumento as id_estado", samm_web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"))
+        Dim l_dtt_estadosTDxPerfil As DataTable = doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento=" & a_int_idRegistro & " and id_perfil=" & a_int_idPerfil, "", "id,id_estadoTipoDocumento as id_estado", samm_web.web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"))
         For Each l_itm As ListItem In cbl_estados.Items
             ' Keeps each state label on one line.
             l_itm.Attributes("style") = "white-space:nowrap;"
@@ -68,7 +68,7 @@ Partial Class controles_doc_pop_estadoPerfiles
         Next
 
         'ahora agregamos los estados de otros tipos de documento del perfil (ya que estos se sobreescriben)
-        Dim l_dtt_estadosTDxPerfilOtros As DataTable = doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento<>" & a_int_idRegistro & " and id_perfil=" & a_int_idPerfil, "", "id,id_estadoTipoDocumento as id_estado", samm_web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"))
+        Dim l_dtt_estadosTDxPerfilOtros As DataTable = doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento<>" & a_int_idRegistro & " and id_perfil=" & a_int_idPerfil, "", "id,id_estadoTipoDocumento as id_estado", samm_web.web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"))
         ' Active states of the profile's other document types are appended, so the array sent
         ' covers every document type of the profile, not only the one shown.
         For Each l_dtw As DataRow In l_dtt_estadosTDxPerfilOtros.Rows
@@ -76,11 +76,11 @@ Partial Class controles_doc_pop_estadoPerfiles
         Next
 
         'se guarda
-        Dim l_eje_estadoPerfil As New doc_estadoTipoDocumento_perfil(samm_web.f_int_usuarioActual)
+        Dim l_eje_estadoPerfil As New doc_estadoTipoDocumento_perfil(samm_web.web.f_int_usuarioActual)
         Dim l_str_resultado As String = ""
         ' The ArrayList holds boxed Integers, so ToArray(GetType(Integer)) is needed to get an
         ' Integer().
-        l_str_resultado = l_eje_estadoPerfil.f_str_actualizarXperfil(CType(l_lis_estadosTDSeleccionados.ToArray(GetType(Integer)), Integer()), a_int_idPerfil, samm_web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"), samm_web.f_str_licencia(True))
+        l_str_resultado = l_eje_estadoPerfil.f_str_actualizarXperfil(CType(l_lis_estadosTDSeleccionados.ToArray(GetType(Integer)), Integer()), a_int_idPerfil, samm_web.web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"), samm_web.web.f_str_licencia(True))
         ' An empty result means the save succeeded. Only then is the message cleared and the host
         ' told "actualizar".
         If l_str_resultado = "" Then

@@ -414,7 +414,7 @@ Partial Class controles_doc_pop_moverEquipo
             lbl_fechUltimalecturaSeleq.Visible = True
             ' The only extra character the filter allows is the current culture's currency decimal
             ' separator. When that is a comma, key presses also go through pulsaNumero.
-            ftb_horometroInstalacion.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator()
+            ftb_horometroInstalacion.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator()
             If ftb_horometroInstalacion.ValidChars = "," Then
                 Me.txt_horometroInstalacion.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
             End If
@@ -451,7 +451,7 @@ Partial Class controles_doc_pop_moverEquipo
             Label4.Visible = True
             txt_horometro.Visible = True
             rfv.Enabled = True
-            ftb_horometro.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator()
+            ftb_horometro.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator()
             If ftb_horometro.ValidChars = "," Then
                 Me.txt_horometro.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
             End If

@@ -64,7 +64,7 @@ Partial Class controles_doc_pop_reporteMasivo
         End If
 
         hyp_descargaZip.Text = f_str_textoDesdeArchivoRecurso("res_controles", "descargar")
-        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "lbliniciarReporte", "urlAPI='" & Configuration.ConfigurationManager.AppSettings("urlAPI") & "';lblAvance='" & lbl_avance.ClientID & "';lnkDescarga='" & hyp_descargaZip.ClientID & "';", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "lbliniciarReporte", "urlAPI='" & System.Configuration.ConfigurationManager.AppSettings("urlAPI") & "';lblAvance='" & lbl_avance.ClientID & "';lnkDescarga='" & hyp_descargaZip.ClientID & "';", True)
 
         If HttpContext.Current.Session("linkReporteZIP") IsNot Nothing Then
             hyp_descargaZip.NavigateUrl = HttpContext.Current.Session("linkReporteZIP").ToString
@@ -103,8 +103,8 @@ Partial Class controles_doc_pop_reporteMasivo
     End Sub
 
     Protected Sub btn_cancelar_Click(sender As Object, e As EventArgs) Handles btn_cancelar.Click
-        Dim l_str_UrlApi As String = Configuration.ConfigurationManager.AppSettings("urlAPI")
-        Dim l_str_token As String = Web.HttpContext.Current.Session("token")
+        Dim l_str_UrlApi As String = System.Configuration.ConfigurationManager.AppSettings("urlAPI")
+        Dim l_str_token As String = System.Web.HttpContext.Current.Session("token")
         lbl_usuario.Text = String.Empty
         hyp_descargaZip.NavigateUrl = String.Empty
         lbl_avance.Text = String.Empty

@@ -95,7 +95,7 @@ Partial Class controles_equ_pop_estadoEquipo
                 dblHorometroactual = Me.txtHorometro.Text
             End If
             ' An empty string returned means the update succeeded.
-            If Equipo.f_str_actualizarHorometro(a_int_idRegistro, , dblHorometroactual, Me.fec_fecha.FechaSeleccionada, web.f_int_usuarioActual, , , , , Me.bus_estadoEquipo.ValorSeleccionado) = "" Then
+            If samm_logica.Equipo.f_str_actualizarHorometro(a_int_idRegistro, , dblHorometroactual, Me.fec_fecha.FechaSeleccionada, web.f_int_usuarioActual, , , , , Me.bus_estadoEquipo.ValorSeleccionado) = "" Then
                 Dim est As New equ_estadoEquipo(Me.bus_estadoEquipo.ValorSeleccionado, -1)
                 ' Deactivation runs only when the box is checked and the new status is inactive.
                 If Me.chb_CrearEquipo.Checked() And Not est.a_bol_activo Then

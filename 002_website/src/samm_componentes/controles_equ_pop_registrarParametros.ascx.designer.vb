@@ -11,7 +11,7 @@ Partial Public Class controles_equ_pop_registrarParametros
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ort_variables1 As Global.website.samm_controles.controles_ort_ort_variables
+    Protected WithEvents ort_variables1 As Global.website.samm_componentes.controles_ort_ort_variables
 
 End Class
 End Namespace

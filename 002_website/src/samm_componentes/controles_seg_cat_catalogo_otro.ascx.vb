@@ -68,8 +68,8 @@ Partial Class controles_seg_cat_catalogo_otro
         lbl_costo.Text = Resources.res_metadata.cat_catalogo_otro_costo
         ' Only the culture's decimal separator is allowed besides digits. When it is a comma,
         ' pulsaNumero also handles key presses.
-        ftb_costo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
-        ftb_costo_bus.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_costo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_costo_bus.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_costo.ValidChars = "," Then
             txt_costo.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
             txt_costo_bus.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
@@ -77,8 +77,8 @@ Partial Class controles_seg_cat_catalogo_otro
         lbl_catalogo_codigo.Text = Resources.res_metadata.cat_catalogo_catalogo_codigo
         lbl_codigoInventario.Text = Resources.res_metadata.cat_catalogo_codigoinventario
         lbl_precioVenta.Text = Resources.res_metadata.cat_catalogo_precioventa
-        ftb_precioVenta.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
-        ftb_precioVenta_bus.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_precioVenta.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_precioVenta_bus.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_precioVenta.ValidChars = "," Then
             txt_precioVenta.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
             txt_precioVenta_bus.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
@@ -89,13 +89,13 @@ Partial Class controles_seg_cat_catalogo_otro
         lbl_id_subTipoCatalogo.Text = Resources.res_metadata.cat_catalogo_id_subtipocatalogo
         lbl_id_unidad.Text = Resources.res_metadata.cat_catalogo_id_unidad
         lbl_id_impuesto.Text = Resources.res_metadata.cat_catalogo_id_impuesto
-        lbl_descripcion.Text = web.f_str_textoDesdeArchivoRecurso("res_metadata", "cat_catalogo_descripcion")
+        lbl_descripcion.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "cat_catalogo_descripcion")
         lbl_bloquearCostear.Text = Resources.res_metadata.cat_catalogo_bloquearcostear
         vlsFormulario.HeaderText = Resources.res_mensajes.camposObligatorios
         'FILTROS DE BUSQUEDA
         bus_subTipoCatalogo.a_str_filtros = "id_tipoCatalogo=" & 6
         'periodoAlquiler
-        lbl_periodoAlquiler.Text = web.f_str_textoDesdeArchivoRecurso("res_metadata", "cat_catalogo_otro_periodoAlquiler")
+        lbl_periodoAlquiler.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "cat_catalogo_otro_periodoAlquiler")
         ' The period is optional until s_seleccionsubtipocatalogo selects subtype 12.
         rfvperiodo.Enabled = False
         lbl_periodoAlquiler.CssClass = "lbl"
@@ -103,13 +103,13 @@ Partial Class controles_seg_cat_catalogo_otro
         ' postbacks. Values 0 to 6 are saved in a_int_periodoAlquiler and matched by the filter,
         ' so they must not be renumbered. 0 is the placeholder.
         If drp_periodoAlquiler.Items.Count = 0 Then
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_controles", "seleccione"), 0))
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "hora"), 1))
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "dia"), 2))
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "mes"), 3))
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "semana"), 4))
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "mesCalendario"), 5))
-            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "unidad"), 6))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_controles", "seleccione"), 0))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "hora"), 1))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "dia"), 2))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "mes"), 3))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "semana"), 4))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "mesCalendario"), 5))
+            drp_periodoAlquiler.Items.Add(New System.Web.UI.WebControls.ListItem(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_cat", "unidad"), 6))
         End If
 
 
@@ -130,7 +130,7 @@ Partial Class controles_seg_cat_catalogo_otro
             txt_catalogo_otro.CssClass = "txt_formulario_blo"
             txt_costo.CssClass = "txt_precio_blo"
             Dim cat_catalogo As cat_catalogo
-            cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, web.f_int_usuarioActual)
+            cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, samm_web.web.f_int_usuarioActual)
             txt_catalogo_codigo.CssClass = "txt_formulario_blo"
             txt_codigoInventario.CssClass = "txt_formulario_blo"
             txt_precioVenta.CssClass = "txt_precio_blo"
@@ -153,7 +153,7 @@ Partial Class controles_seg_cat_catalogo_otro
             txt_catalogo_otro.CssClass = "txt_formulario_bus"
             txt_costo.CssClass = "txt_precio_bus"
             Dim cat_catalogo As cat_catalogo
-            cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, web.f_int_usuarioActual)
+            cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, samm_web.web.f_int_usuarioActual)
             txt_catalogo_codigo.CssClass = "txt_formulario_bus"
             txt_codigoInventario.CssClass = "txt_formulario_bus"
             txt_precioVenta.CssClass = "txt_precio_bus"
@@ -173,7 +173,7 @@ Partial Class controles_seg_cat_catalogo_otro
             txt_catalogo_otro.CssClass = "txt_formulario"
             txt_costo.CssClass = "txt_precio"
             Dim cat_catalogo As cat_catalogo
-            cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, web.f_int_usuarioActual)
+            cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, samm_web.web.f_int_usuarioActual)
             txt_catalogo_codigo.CssClass = "txt_formulario"
             txt_codigoInventario.CssClass = "txt_formulario"
             txt_precioVenta.CssClass = "txt_precio"
@@ -229,7 +229,7 @@ Partial Class controles_seg_cat_catalogo_otro
     Public Sub s_enlazar(p_int_idRegistro As Integer)
         If p_int_idRegistro > 0 Then
             Dim cat_catalogo_otro As cat_catalogo_otro
-            cat_catalogo_otro = New cat_catalogo_otro(p_int_idRegistro, web.f_int_usuarioActual)
+            cat_catalogo_otro = New cat_catalogo_otro(p_int_idRegistro, samm_web.web.f_int_usuarioActual)
             a_int_idRegistroSeleccionado = p_int_idRegistro
             a_str_uid = cat_catalogo_otro.f_str_getUid
             ' Editability is decided by the record uid. When the record is not editable, the
@@ -244,7 +244,7 @@ Partial Class controles_seg_cat_catalogo_otro
             ' symbol and grouping.
             txt_costo.Text = String.Format("{0:C}", cat_catalogo_otro.a_dbl_costo)
             Dim cat_catalogo As cat_catalogo
-            cat_catalogo = New cat_catalogo(p_int_idRegistro, web.f_int_usuarioActual)
+            cat_catalogo = New cat_catalogo(p_int_idRegistro, samm_web.web.f_int_usuarioActual)
             ' From here the catalogue fields come from the loaded cat_catalogo_otro, not from the
             ' object created just above.
             cat_catalogo = cat_catalogo_otro
@@ -324,7 +324,7 @@ Partial Class controles_seg_cat_catalogo_otro
     ''' </summary>
     Public Sub s_guardarFormulario()
         Dim cat_catalogo_otro As cat_catalogo_otro
-        cat_catalogo_otro = New cat_catalogo_otro(a_int_idRegistroSeleccionado, web.f_int_usuarioActual)
+        cat_catalogo_otro = New cat_catalogo_otro(a_int_idRegistroSeleccionado, samm_web.web.f_int_usuarioActual)
 
         ' Asignar valores del formulario a las propiedades del registro de la clase de BD
         Dim resultadoAccion As String = ""
@@ -335,13 +335,13 @@ Partial Class controles_seg_cat_catalogo_otro
             cat_catalogo_otro.a_dbl_costo = CDbl(txt_costo.Text)
         End If
         Dim cat_catalogo As cat_catalogo
-        cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, web.f_int_usuarioActual)
+        cat_catalogo = New cat_catalogo(a_int_idRegistroSeleccionado, samm_web.web.f_int_usuarioActual)
         ' From here the catalogue fields are read and written through the loaded
         ' cat_catalogo_otro, not the object created just above. The writes below must reach the
         ' object that f_strInsertar or f_strActualizar saves.
         cat_catalogo = cat_catalogo_otro
         cat_catalogo.a_str_catalogo_codigo = txt_catalogo_codigo.Text
-        Dim str_error As String = Catalogo.f_str_validarCodigo(txt_codigoInventario.Text, a_int_idRegistroSeleccionado, web.f_str_empresaActual("cat_catalogo"))
+        Dim str_error As String = Catalogo.f_str_validarCodigo(txt_codigoInventario.Text, a_int_idRegistroSeleccionado, samm_web.web.f_str_empresaActual("cat_catalogo"))
         If str_error = "" Then
             cat_catalogo.a_str_codigoInventario = txt_codigoInventario.Text
             lbl_mensaje.Text = ""
@@ -384,12 +384,12 @@ Partial Class controles_seg_cat_catalogo_otro
         ' subtypes other than 12.
         cat_catalogo_otro.a_int_periodoAlquiler = CDbl(drp_periodoAlquiler.SelectedValue)
         If a_int_idRegistroSeleccionado = 0 Then
-            resultadoAccion = cat_catalogo_otro.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
+            resultadoAccion = cat_catalogo_otro.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
             ' On a deferred duplicate, intermediate rows are copied from a_int_idRegistroDuplicar
             ' to the new id. This must run after the insert, because it reads
             ' cat_catalogo.a_int_id.
             If a_enu_estadoFormulario = enu_estadoFormulario.diferido Then
-                Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_catalogo.otro", a_int_idRegistroDuplicar, cat_catalogo.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("cat_catalogo.otro"), web.f_str_licencia(True))
+                Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_catalogo.otro", a_int_idRegistroDuplicar, cat_catalogo.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("cat_catalogo.otro"), samm_web.web.f_str_licencia(True))
             End If
         Else
             resultadoAccion = cat_catalogo_otro.f_strActualizar(Nothing)
@@ -480,13 +480,13 @@ Partial Class controles_seg_cat_catalogo_otro
         bus_subTipoCatalogo.textoBocadillo = Resources.res_campoAyuda.cat_catalogo_id_subtipocatalogo
         bus_unidad.textoBocadillo = Resources.res_campoAyuda.cat_catalogo_id_unidad
         bus_impuesto.textoBocadillo = Resources.res_campoAyuda.cat_catalogo_id_impuesto
-        txt_descripcion.TextoBocadillo = web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_descripcion")
+        txt_descripcion.TextoBocadillo = samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_descripcion")
         rbl_bloquearCostear.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_bloquearcostear & "')"
         rbl_bloquearCostear.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_bloquearcostear & "')"
         rbl_bloquearCostear.Attributes("onmouseover") = "document.onmousedown = null;"
         rbl_bloquearCostear.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
-        drp_periodoAlquiler.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_periodoAlquiler") & "')"
-        drp_periodoAlquiler.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_periodoAlquiler") & "')"
+        drp_periodoAlquiler.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_periodoAlquiler") & "')"
+        drp_periodoAlquiler.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_periodoAlquiler") & "')"
         drp_periodoAlquiler.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         drp_periodoAlquiler.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
     End Sub

@@ -117,12 +117,12 @@ Public Class controles_seg_com_comision_N
     lbl_descuentoMaximo.Text = Resources.res_metadata.com_comision_descuentomaximo
     ' The extender's extra allowed character is the current culture's currency decimal separator.
     ' When that separator is a comma, the box also gets the pulsaNumero keypress handler.
-    ftb_descuentoMaximo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+    ftb_descuentoMaximo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
     If ftb_descuentoMaximo.ValidChars = "," Then
       txt_descuentoMaximo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
     End If
     lbl_descuentoMinimo.Text = Resources.res_metadata.com_comision_descuentominimo
-    ftb_descuentoMinimo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+    ftb_descuentoMinimo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
     If ftb_descuentoMinimo.ValidChars = "," Then
       txt_descuentoMinimo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
     End If
@@ -131,7 +131,7 @@ Public Class controles_seg_com_comision_N
     lbl_costear.Text = Resources.res_metadata.com_comision_costear
     lbl_nivelNegocio.Text = Resources.res_metadata.com_comision_nivelnegocio
     lbl_porc_comision.Text = Resources.res_metadata.com_comision_porc_comision
-    ftb_porc_comision.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+    ftb_porc_comision.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
     If ftb_porc_comision.ValidChars = "," Then
       txt_porc_comision.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
     End If

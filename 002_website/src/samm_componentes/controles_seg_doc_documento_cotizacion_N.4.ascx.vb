@@ -359,5 +359,147 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
 
 #End Region
 
+
+#Region "Eventos de la pagina"
+    ''' <summary>
+    ''' Documento origen de la cotizacion ("src"); se guarda en el ViewState y vale 0 sin origen.
+    ''' </summary>
+    Public Property a_int_idDocumentoGen As Integer
+        Get
+            Return ViewState("a_int_idDocumentoGen")
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("a_int_idDocumentoGen") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Cliente recibido por la URL ("id_tercero" o el dueño de "id_equipo"); 0 sin cliente.
+    ''' </summary>
+    Public Property a_int_idTercero As Integer
+        Get
+            Return ViewState("a_int_idTercero")
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("a_int_idTercero") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Equipo recibido por la URL ("id_equipo"); 0 sin equipo.
+    ''' </summary>
+    Public Property a_int_idEquipo As Integer
+        Get
+            Return ViewState("a_int_idEquipo")
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("a_int_idEquipo") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Los parametros de la URL se leen en Init, antes de que Load prepare el formulario.
+    ''' </summary>
+    Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
+        If Not IsPostBack Then
+            s_parametrosURL()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' En la primera carga registra los scripts de documentos y prepara el formulario de creacion.
+    ''' </summary>
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If Not IsPostBack Then
+            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", "../../js/Documento/Documentos.js?" & Aplicacion.f_str_version)
+            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Envio", "../../js/Documento/EnvioCorreos.js?" & Aplicacion.f_str_version)
+            s_estrategiaDocumento()
+            inicializarControles_Comercial()
+            s_controlesEdicion()
+        End If
+        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "TRMmostrar", "TRMmostrar();", True)
+    End Sub
+
+    Protected Sub chb_ayudaCampo_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chb_ayudaCampo.CheckedChanged
+        If chb_ayudaCampo.Checked Then
+            establecerToolTipAyuda()
+        Else
+            quitarToolTipAyuda()
+        End If
+    End Sub
+#End Region
+
+#Region "Precarga"
+    ''' <summary>
+    ''' Precarga la cotizacion nueva desde el documento origen ("src"): equipo, cliente, sucursal y
+    ''' contacto, la prioridad con el mismo codigo y los subtipos que permite el flujo.
+    ''' </summary>
+    Public Sub s_precargarInfo()
+        Dim a_doc_doc As New doc_documento(a_int_idDocumentoGen, web.f_int_usuarioActual)
+        Select Case a_doc_doc.a_int_id_tipodocumento
+            Case samm_logica.enu_tipoDocumento.solicitud
+                Dim a_doc_ss As New doc_documento_solicitud(a_doc_doc.a_int_id, web.f_int_usuarioActual)
+                bus_equipo.ValorSeleccionado = a_doc_ss.a_int_id_equipo
+                txt_contacto.Text = IIf(a_doc_ss.a_str_solicitante <> "", a_doc_ss.a_str_solicitante, txt_contacto.Text)
+                txt_cargo.Text = IIf(a_doc_ss.a_str_cargo <> "", a_doc_ss.a_str_cargo, txt_cargo.Text)
+                txt_email.Text = IIf(a_doc_ss.a_str_email <> "", a_doc_ss.a_str_email, txt_email.Text)
+                txt_telefono.Text = IIf(a_doc_ss.a_str_telefono <> "", a_doc_ss.a_str_telefono, txt_telefono.Text)
+            Case samm_logica.enu_tipoDocumento.OrdenTrabajo
+                Dim a_doc_ot As New doc_documento_ot(a_doc_doc.a_int_id, web.f_int_usuarioActual)
+                bus_equipo.ValorSeleccionado = a_doc_ot.a_int_id_equipo
+                txt_contacto.Text = IIf(a_doc_ot.a_str_contacto <> "", a_doc_ot.a_str_contacto, txt_contacto.Text)
+                txt_cargo.Text = IIf(a_doc_ot.a_str_cargo <> "", a_doc_ot.a_str_cargo, txt_cargo.Text)
+                txt_email.Text = IIf(a_doc_ot.a_str_email <> "", a_doc_ot.a_str_email, txt_email.Text)
+            Case samm_logica.enu_tipoDocumento.Cotizacion
+                Dim a_doc_cot As New doc_documento_cotizacion(a_doc_doc.a_int_id, web.f_int_usuarioActual)
+                bus_equipo.ValorSeleccionado = a_doc_cot.a_int_id_equipo
+                txt_contacto.Text = IIf(a_doc_cot.a_str_contacto <> "", a_doc_cot.a_str_contacto, txt_contacto.Text)
+                txt_cargo.Text = IIf(a_doc_cot.a_str_cargo <> "", a_doc_cot.a_str_cargo, txt_cargo.Text)
+                txt_email.Text = IIf(a_doc_cot.a_str_email <> "", a_doc_cot.a_str_email, txt_email.Text)
+        End Select
+        ' El cliente y el equipo se procesan con los datos ya elegidos, sin llenar de nuevo el formulario
+        If bus_tercero_cliente.ValorSeleccionado > 0 Then s_bus_tercero(False)
+        If bus_equipo.ValorSeleccionado > 0 Then
+            s_bus_equipo(False)
+            bus_equipo.s_enlazar()
+        End If
+        ' La prioridad se busca por su codigo entre las de cotizacion
+        Dim a_dt_prioridadOrigen As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("prioridadDocumento_codigo='" & Replace(New doc_prioridadDocumento(a_doc_doc.a_int_id_prioridadDocumento, -1).a_str_prioridadDocumento_codigo, "'", "''") & "' and id_tipodocumento=" & CInt(samm_logica.enu_tipoDocumento.Cotizacion), "", "id", web.f_str_empresaActual("doc_prioridadDocumento"))
+        If a_dt_prioridadOrigen.Rows.Count > 0 Then
+            bus_prioridadDocumento.ValorSeleccionado = a_dt_prioridadOrigen.Rows(0).Item("id")
+            bus_prioridadDocumento_seleccionar(Nothing, Nothing)
+        End If
+        ' Con un solo destino en el flujo se preselecciona; con varios se limita la busqueda a ellos
+        Dim a_dt_stDoc_destino As DataTable = doc_flujoDocumento.f_dttdoc_flujoDocumentos("doc_subtipodocumento_destino_id_tipodocumento=" & CInt(samm_logica.enu_tipoDocumento.Cotizacion) & " AND id_subtipoDocumento_origen=" & a_doc_doc.a_int_id_subtipoDocumento & " AND id_estadotipoDocumento_origen=" & a_doc_doc.a_int_id_estadoTipoDocumento, "", "id_subtipodocumento_destino as id_destino", web.f_str_empresaActual("doc_flujodocumento"))
+        If a_dt_stDoc_destino.Rows.Count > 0 Then
+            bus_subtipoDocumento.a_str_filtros = "id in (" & samm_logica.Miscelanea.f_str_campoToComas(a_dt_stDoc_destino, "id_destino", ",") & ")"
+            If a_dt_stDoc_destino.Rows.Count = 1 Then
+                bus_subtipoDocumento.ValorSeleccionado = a_dt_stDoc_destino.Rows(0).Item("id_destino")
+            ElseIf Request.QueryString("st") <> "" Then
+                bus_subtipoDocumento.ValorSeleccionado = Request.QueryString("st")
+            End If
+        Else
+            bus_subtipoDocumento.ValorSeleccionado = f_int_subtipoPredeterminado(samm_logica.enu_tipoDocumento.Cotizacion)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Precarga el cliente y el equipo recibidos por la URL ("id_tercero", "id_equipo") y llena
+    ''' con ellos los controles de la cotizacion nueva.
+    ''' </summary>
+    Public Sub s_precargarInfoFormN()
+        If a_int_idTercero > 0 Then
+            bus_tercero_cliente.ValorSeleccionado = a_int_idTercero
+            s_bus_tercero(True)
+            bus_tercero_cliente.s_enlazar()
+        End If
+        If a_int_idEquipo > 0 Then
+            bus_equipo.ValorSeleccionado = a_int_idEquipo
+            s_bus_equipo(True)
+            bus_equipo.s_enlazar()
+        End If
+        bus_sucursal.s_enlazar()
+    End Sub
+#End Region
 End Class
 End Namespace

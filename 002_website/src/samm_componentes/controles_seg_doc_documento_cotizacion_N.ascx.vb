@@ -51,7 +51,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
     ''' data shown here must be encoded before it is assigned.
     ''' </summary>
     Protected WithEvents lbl_mensaje As System.Web.UI.WebControls.Label
-    Protected WithEvents imbGuardar As website.controles.BotonImagen
+    Protected WithEvents imbGuardar As Global.controles.BotonImagen
     ''' <summary>
     ''' A HyperLink renders a plain anchor that follows its NavigateUrl. No postback, server event
     ''' or validation happens when one of these links is clicked.

@@ -181,7 +181,7 @@ Partial Public Class controles_seg_doc_documento_entrada
         Else
 
             'TraerSerializado
-            Dim p_str_path As String = (Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") + Request.RawUrl.Substring(Request.RawUrl.IndexOf("doc_"), Request.RawUrl.IndexOf(".aspx") - Request.RawUrl.IndexOf("doc_")) & "_" & f_int_usuarioActual() & ".dat")
+            Dim p_str_path As String = (System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") + Request.RawUrl.Substring(Request.RawUrl.IndexOf("doc_"), Request.RawUrl.IndexOf(".aspx") - Request.RawUrl.IndexOf("doc_")) & "_" & f_int_usuarioActual() & ".dat")
 
             ' A draft has no stored source document, so branch and client are unlocked here.
             bus_sucursal.a_bol_deshabilitar = False
@@ -460,7 +460,7 @@ Partial Public Class controles_seg_doc_documento_entrada
                         a_str_argumento = "inc_datosEquipo"
                         a_bln_atributoObligatorio = True
                         Dim p_ser_tempFile As New Serializador
-                        str_mensaje = p_ser_tempFile.f_str_serializar(Web.HttpContext.Current.Server.MapPath("../../archivos/temp/"), Request.RawUrl.Substring(Request.RawUrl.IndexOf("doc_"), Request.RawUrl.IndexOf(".aspx") - Request.RawUrl.IndexOf("doc_")) & "_" & f_int_usuarioActual(), cmpl_cxp_factura)
+                        str_mensaje = p_ser_tempFile.f_str_serializar(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/"), Request.RawUrl.Substring(Request.RawUrl.IndexOf("doc_"), Request.RawUrl.IndexOf(".aspx") - Request.RawUrl.IndexOf("doc_")) & "_" & f_int_usuarioActual(), cmpl_cxp_factura)
                     Else
 
                         a_str_argumento = ""

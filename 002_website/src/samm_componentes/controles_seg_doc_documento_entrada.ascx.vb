@@ -16,7 +16,7 @@ Partial Public Class controles_seg_doc_documento_entrada
     ''' private fields below, which start over on every request.
     ''' </summary>
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
 #Region "variables"
     ''' <summary>

@@ -567,5 +567,186 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
 
 #End Region
 
+
+#Region "Eventos de busquedas"
+    ''' <summary>
+    ''' La fecha de pago sugerida de un documento nuevo es la fecha del documento mas los dias de
+    ''' pago de la forma de pago elegida.
+    ''' </summary>
+    Protected Sub bus_formaPago_seleccionar(sender As Object, e As EventArgs) Handles bus_formaPago.seleccionar
+        If a_int_idRegistroSeleccionado = 0 AndAlso bus_formaPago.ValorSeleccionado > 0 AndAlso fec_fecha_fh.FechaSeleccionada <> Nothing Then
+            Dim oFormaPago As New doc_formaPago(bus_formaPago.ValorSeleccionado, web.f_int_usuarioActual())
+            fec_fechaPago_ff.FechaSeleccionada = DateAdd(DateInterval.Day, oFormaPago.a_int_diasPago, fec_fecha_fh.FechaSeleccionada)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' La fecha limite cuenta desde la fecha del documento, o desde ahora cuando esta vacia.
+    ''' </summary>
+    Protected Sub bus_prioridadDocumento_seleccionar(sender As Object, e As EventArgs) Handles bus_prioridadDocumento.seleccionar
+        fec_fechaLimite_fh.FechaSeleccionada = samm_logica.Documento.f_dat_fechaLimite(bus_prioridadDocumento.ValorSeleccionado, IIf(fec_fecha_fh.FechaSeleccionada <> #1/1/1900# And fec_fecha_fh.FechaSeleccionada <> Nothing, fec_fecha_fh.FechaSeleccionada, Now), New equ_equipo(0))
+    End Sub
+
+    ''' <summary>
+    ''' La direccion y el telefono de entrega de un documento nuevo se toman de la sucursal.
+    ''' </summary>
+    Protected Sub bus_sucursal_seleccionar(sender As Object, e As EventArgs) Handles bus_sucursal.seleccionar
+        If a_int_idRegistroSeleccionado = 0 AndAlso bus_sucursal.ValorSeleccionado > 0 Then
+            Dim oSucursal As New ter_sucursal(bus_sucursal.ValorSeleccionado, -1)
+            txt_direccionEntrega.Texto = oSucursal.a_str_direccion
+            txt_telefonoEntrega.Text = oSucursal.a_str_telefono
+        End If
+    End Sub
+
+    Protected Sub bus_tercero_proveedor_seleccionar(sender As Object, e As EventArgs) Handles bus_tercero_proveedor.seleccionar
+        s_bus_terceroProveedor()
+    End Sub
+#End Region
+
+#Region "Metodos de precarga"
+    ''' <summary>
+    ''' Precarga una orden de compra nueva desde el documento origen ("src"): documento, cliente,
+    ''' sucursal, la prioridad con el mismo codigo y los subtipos que permite el flujo.
+    ''' </summary>
+    Public Sub s_precargarInfo()
+        Dim objDocumento As New capadatos.samm_datos.doc_documento(CInt(Request.QueryString("src")), -1)
+        bus_documento.ValorSeleccionado = objDocumento.a_int_id
+        bus_documento.s_enlazar()
+        If objDocumento.a_int_id_tercero_cliente > 0 Then
+            s_bus_terceroCliente(New ter_tercero(objDocumento.a_int_id_tercero_cliente, -1))
+        End If
+        Select Case objDocumento.a_int_id_tipodocumento
+            Case enu_tipoDocumento.ot
+                bus_sucursal.ValorSeleccionado = New doc_documento_ot(objDocumento.a_int_id, -1).a_int_id_sucursal
+            Case enu_tipoDocumento.solicitud
+                bus_sucursal.ValorSeleccionado = New doc_documento_solicitud(objDocumento.a_int_id, -1).a_int_id_sucursal
+            Case enu_tipoDocumento.requisicion
+                Dim objRequisicion As New doc_documento_requisicion(objDocumento.a_int_id, -1)
+                bus_sucursal.ValorSeleccionado = objRequisicion.a_int_id_sucursal
+                txt_direccionEntrega.Texto = objRequisicion.a_str_direccionEntrega
+                txt_telefonoEntrega.Text = objRequisicion.a_str_telefonoEntrega
+        End Select
+        bus_sucursal.s_enlazar()
+        ' La prioridad se busca por su codigo entre las del tipo orden de compra
+        Dim objPrioridadDocumento As New capadatos.samm_datos.doc_prioridadDocumento(objDocumento.a_int_id_prioridadDocumento, -1)
+        Dim dtt_prioridadPred As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("prioridadDocumento_codigo='" & Replace(objPrioridadDocumento.a_str_prioridadDocumento_codigo, "'", "''") & "' and id_tipodocumento=" & CInt(enu_tipoDocumento.ordenCompra), "", "id", web.f_str_empresaActual("doc_prioridadDocumento"))
+        If dtt_prioridadPred.Rows.Count > 0 Then
+            bus_prioridadDocumento.ValorSeleccionado = dtt_prioridadPred.Rows(0).Item("id")
+            bus_prioridadDocumento_seleccionar(Nothing, Nothing)
+        End If
+        ' Con un solo destino en el flujo se preselecciona; con varios se limita la busqueda a ellos
+        Dim dtt_subtipoDocPred As DataTable = doc_flujoDocumento.f_dttdoc_flujoDocumentos("doc_subtipodocumento_destino_id_tipodocumento=" & CInt(enu_tipoDocumento.ordenCompra) & " AND id_subtipoDocumento_origen=" & objDocumento.a_int_id_subtipoDocumento & " AND id_estadotipoDocumento_origen=" & objDocumento.a_int_id_estadoTipoDocumento, "", "id_subtipodocumento_destino as id_destino", web.f_str_empresaActual("doc_flujodocumento"))
+        If dtt_subtipoDocPred.Rows.Count > 0 Then
+            bus_subtipoDocumento.a_str_filtros = "id in (" & Miscelanea.f_str_campoToComas(dtt_subtipoDocPred, "id_destino", ",") & ")"
+            If dtt_subtipoDocPred.Rows.Count = 1 Then
+                bus_subtipoDocumento.ValorSeleccionado = dtt_subtipoDocPred.Rows(0).Item("id_destino")
+            End If
+        Else
+            bus_subtipoDocumento.ValorSeleccionado = DirectCast(Me.Page, FormularioDocumento).f_int_subtipoPredeterminado(7)
+        End If
+        bus_subtipoDocumento_seleccionar(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Selecciona el cliente y, en un documento nuevo, llena los datos que dependen de el.
+    ''' </summary>
+    Public Sub s_bus_terceroCliente(ByVal p_obj_tercero As ter_tercero)
+        bus_tercero_cliente.ValorSeleccionado = p_obj_tercero.a_int_id
+        bus_tercero_cliente.s_enlazar()
+        bus_sucursal.a_str_filtros = "id_tercero=" & p_obj_tercero.a_int_id
+        If a_int_idRegistroSeleccionado = 0 Then
+            s_llenarcontroles(p_obj_tercero)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Datos de entrega de un documento nuevo tomados del cliente; la sucursal se limita a las
+    ''' del cliente.
+    ''' </summary>
+    Public Sub s_llenarcontroles(ByVal p_obj_tercero As ter_tercero)
+        bus_sucursal.a_str_filtros = "id_tercero=" & p_obj_tercero.a_int_id
+        bus_sucursal.s_enlazar()
+        If txt_direccionEntrega.Texto = "" Then txt_direccionEntrega.Texto = p_obj_tercero.a_str_direccion
+        If txt_telefonoEntrega.Text = "" Then txt_telefonoEntrega.Text = p_obj_tercero.a_str_telefono
+    End Sub
+
+    ''' <summary>
+    ''' Deja la busqueda de contactos en los del proveedor elegido, sin cambiar los contactos ya
+    ''' seleccionados. Los usuarios hijos usan su propio filtro.
+    ''' </summary>
+    Private Sub s_cargardatosProveedor()
+        If Aplicacion.f_bol_usuarioHijo(web.f_int_usuarioActual()) Then
+            s_filtroContacto("")
+        ElseIf bus_tercero_proveedor.ValorSeleccionado > 0 Then
+            busContactos.a_str_parametros = "&ter=" & bus_tercero_proveedor.ValorSeleccionado
+            busContactos.a_str_filtroTemporal = "id_tercero=" & bus_tercero_proveedor.ValorSeleccionado
+            busContactos.s_enlazar()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sin filtro, los contactos se limitan al tercero del usuario autenticado; con filtro se usa
+    ''' el recibido. La busqueda se enlaza de nuevo en ambos casos.
+    ''' </summary>
+    Private Sub s_filtroContacto(Optional ByVal p_str_filtro As String = "")
+        If p_str_filtro = "" Then
+            Dim l_int_idTercero As Integer = samm_logica.Perfil.f_int_terceroAutenticado(web.f_int_usuarioActual(), web.f_str_empresaActual())
+            busContactos.a_str_filtroTemporal = "((seg_usuario_id_perfil in (select id from [seg_perfil] where paraCliente=1 or paraProveedor=1)or id_usuario=0) and id_tercero=" & l_int_idTercero & ") OR (seg_usuario_id_perfil<>3 and id_usuario>0) and id_tercero=" & l_int_idTercero
+        Else
+            busContactos.a_str_filtroTemporal = p_str_filtro
+        End If
+        busContactos.s_enlazar()
+    End Sub
+
+    ''' <summary>
+    ''' Publica las prioridades de orden de compra como el arreglo JavaScript estrategia, una cadena
+    ''' "id|estrategia" por prioridad. Sin prioridades no se registra el script.
+    ''' </summary>
+    Private Sub s_estrategiaDocumento()
+        Dim str_vector As String = ""
+        For Each drw As DataRow In doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & CInt(enu_tipoDocumento.ordenCompra), "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual()).Rows
+            str_vector = str_vector & ",'" & drw.Item("id") & "|" & drw.Item("estrategiaPrioridad") & "'"
+        Next
+        If str_vector <> "" Then
+            str_vector = "[" & str_vector.Remove(0, 1) & "]"
+            Page.ClientScript.RegisterStartupScript(Page.GetType(), "vectorEstrategia", " estrategia = " & str_vector & ";", True)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Pasa a la busqueda de prioridades los controles de fecha y hora para calcular la fecha
+    ''' limite en el navegador; solo hace postback cuando la lista esta oculta.
+    ''' </summary>
+    Private Sub s_habilitarCalculoFechaLimite()
+        bus_prioridadDocumento.a_str_clientIDTxtFechaActual = fec_fecha_fh.ClientIDFecha
+        bus_prioridadDocumento.a_str_clientIDTxtHoraActual = fec_fecha_fh.ClientIDHora
+        bus_prioridadDocumento.a_str_clientIDTxtFechaLimite = fec_fechaLimite_fh.ClientIDFecha
+        bus_prioridadDocumento.a_str_clientIDTxtHoraLimite = fec_fechaLimite_fh.ClientIDHora
+        bus_prioridadDocumento.a_bol_postBack = Not CType(bus_prioridadDocumento.FindControl("drpListado"), DropDownList).Visible
+    End Sub
+
+    ''' <summary>
+    ''' La fecha de cierre se ve al crear; en los demas estados solo cuando tiene una fecha real.
+    ''' </summary>
+    Protected Sub s_esconderCampoFechaCierre()
+        Dim bol_visible As Boolean = (a_int_idRegistroSeleccionado = 0) OrElse (fec_fechaCierre_ff.FechaSeleccionada <> #1/1/1900# And fec_fechaCierre_ff.FechaSeleccionada <> Date.MinValue)
+        lbl_fechaCierre_ff.Visible = bol_visible
+        fec_fechaCierre_ff.Visible = bol_visible
+    End Sub
+
+    ''' <summary>
+    ''' Muestra el codigo y el numero externo del documento solo si la grilla de ordenes de compra
+    ''' tiene configuradas esas columnas.
+    ''' </summary>
+    Private Sub s_establecerParametrosControles()
+        Dim t_dtt_columnas As DataTable = Aplicacion.f_dtt_columnasGrilla("doc_documento.ordenCompra", True, True)
+        Dim bol_codigo As Boolean = New DataView(t_dtt_columnas, "columna = 'doc_documento_ordenCompra_documento_codigo'", "", DataViewRowState.CurrentRows).Count > 0
+        Dim bol_documento As Boolean = New DataView(t_dtt_columnas, "columna = '[documento.ordenCompra]'", "", DataViewRowState.CurrentRows).Count > 0
+        lbl_documento_codigo.Visible = bol_codigo
+        txt_documento_codigo.Visible = bol_codigo
+        lbl_documento_ordenCompra.Visible = bol_documento
+        txt_documento_ordenCompra.Visible = bol_documento
+    End Sub
+#End Region
 End Class
 End Namespace

@@ -145,7 +145,7 @@ Partial Public Class controles_seg_doc_documento_ot
             s_llenarcontroles(l_obj_sucursal)
         Else
             Dim l_obj_documento As New doc_documento(Request.QueryString("src"))
-            If l_obj_documento.a_int_id_tipodocumento = enu_tipoDocumento.Alquiler Then
+            If l_obj_documento.a_int_id_tipodocumento = samm_logica.enu_tipoDocumento.Alquiler Then
                 bus_equipo.s_limpiar()
                 Dim l_obj_documento_alquiler As New capadatos.samm_datos.doc_documento_alquiler(l_obj_documento.a_int_id)
                 bus_equipo.a_str_filtros = "id in (select id_equipo from equ_detalleAlquiler where active = 1 and [id_documento.alquiler] = " & l_obj_documento_alquiler.a_int_id & " and estadoalquiler Between 1 and 2)"
@@ -346,5 +346,59 @@ Partial Public Class controles_seg_doc_documento_ot
         End If
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' Contrato de la visita o del equipo con que se creara la orden; se guarda en el ViewState
+    ''' para que sobreviva los postbacks. Antes de asignarse vale 0.
+    ''' </summary>
+    Private Property m_int_idContrato() As Integer
+        Get
+            Return ViewState("m_int_idContrato")
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("m_int_idContrato") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Carga los datos del equipo elegido. Con p_bol_llenarControles y al insertar se llenan los
+    ''' controles, el contrato, el sistema y la fecha limite desde el equipo.
+    ''' </summary>
+    Public Sub s_bus_equipo(ByVal p_bol_llenarControles As Boolean)
+        If bus_equipo.ValorSeleccionado > 0 Then
+            Dim equ_equipo_DATA As New capadatos.samm_datos.equ_equipo(bus_equipo.ValorSeleccionado, -1)
+            If p_bol_llenarControles And (a_enu_estadoFormulario = enu_estadoFormulario.insertar Or a_enu_estadoFormulario = enu_estadoFormulario.predeterminar) Then
+                bus_prioridadDocumento.s_enlazar()
+                bus_prioridadDocumento.a_int_idEquipoPrioridad = bus_equipo.ValorSeleccionado
+                s_llenarcontroles(equ_equipo_DATA)
+                s_calculaContrato(equ_equipo_DATA)
+                s_filtrarSistema(equ_equipo_DATA)
+                If fec_fecha_fh.FechaSeleccionada <> Nothing Then
+                    fec_fechaLimite_fh.FechaSeleccionada = samm_logica.Documento.f_dat_fechaLimite(bus_prioridadDocumento.ValorSeleccionado, fec_fecha_fh.FechaSeleccionada, equ_equipo_DATA)
+                End If
+            Else
+                If Request.QueryString("src") <> "" AndAlso bus_sistema.ValorSeleccionado = -1 Then
+                    bus_sistema.ValorSeleccionado = equ_equipo_DATA.a_int_id_sistema
+                End If
+                bus_prioridadDocumento.a_int_idEquipoPrioridad = 0
+            End If
+            ' El sistema es obligatorio cuando el catalogo del equipo tiene sistemas configurados
+            Dim dtt_sistemas_equipo As DataTable = cat_sistema_catalogo_equipo.f_dttcat_sistema_catalogo_equipos("active=1 AND id_sistema>0 AND [id_catalogo.equipo]=" & equ_equipo_DATA.a_int_id_catalogo_equipo, "", "id_sistema", web.f_str_empresaActual("cat_sistema"))
+            bus_sistema.a_bln_obligatorio = dtt_sistemas_equipo.Rows.Count > 0
+            If bus_sistema.a_bln_obligatorio Then
+                bus_sistema.a_str_grupoValidacion = "form"
+                lbl_id_sistema.CssClass = "lblobligatorio"
+            Else
+                lbl_id_sistema.CssClass = "lbl"
+            End If
+            bus_sistema.s_enlazar()
+            eqSols.Visible = True
+            eqSols.a_ind_idEquipo = bus_equipo.ValorSeleccionado
+            eqSols.a_ind_idDocumento = a_int_idRegistroSeleccionado
+            eqSols.s_enlazar()
+        Else
+            eqSols.Visible = False
+        End If
+    End Sub
 End Class
 End Namespace

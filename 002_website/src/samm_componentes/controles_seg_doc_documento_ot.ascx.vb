@@ -28,11 +28,6 @@ Partial Public Class controles_seg_doc_documento_ot_N
     Protected WithEvents lnk_imprimir As HyperLink
     Protected WithEvents lnk_editar As HyperLink
 
-    ''' <summary>
-    ''' Contract of the visit that pre-filled the form; it is set only when the URL carries "vst".
-    ''' </summary>
-    Private Property m_int_idContrato As Integer
-
     Private Sub s_parametrosURL()
         ' A scheduled visit ("vst") takes precedence over equipment ("equ"), and only the visit
         ' path switches the form to new mode. Both ids are converted straight to Integer, so a

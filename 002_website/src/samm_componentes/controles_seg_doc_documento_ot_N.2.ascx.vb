@@ -29,7 +29,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
         End Set
     End Property
 
-    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not (IsPostBack) Then
             '27032013 - Se carga dinámicamente el archivo JS de Documentos en el Panel_colectivo para forzar el codigo a actualizarse
             ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", "../../js/Documento/Documentos.js?" & samm_logica.Aplicacion.f_str_version)
@@ -72,7 +72,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
 
     End Sub
 
-    Protected Sub chb_ayudaCampo_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Protected Sub chb_ayudaCampo_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chb_ayudaCampo.CheckedChanged
         If chb_ayudaCampo.Checked Then
             establecerToolTipAyuda()
         Else
@@ -80,7 +80,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
         End If
     End Sub
 
-    Protected Sub bus_tercero_cliente_seleccionar(ByVal sender As Object, ByVal e As EventArgs)
+    Protected Sub bus_tercero_cliente_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_tercero_cliente.seleccionar
         s_bus_tercero(True)
     End Sub
     Public Sub s_bus_equipo(ByVal p_bol_llenarControles As Boolean)
@@ -214,7 +214,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
             s_llenarcontroles(ter_tercero_data)
         End If
     End Sub
-    Protected Sub bus_sucursal_seleccionar(ByVal sender As Object, ByVal e As EventArgs)
+    Protected Sub bus_sucursal_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_sucursal.seleccionar
         s_bus_sucursal(True)
         'Se cargan las taxonomias del equipo de la sucursal tan pronto como se seleccione 
         If a_int_idRegistroSeleccionado = 0 AndAlso bus_equipo.ValorSeleccionado > 0 And (a_enu_estadoFormulario = enu_estadoFormulario.Consultar Or a_enu_estadoFormulario = enu_estadoFormulario.Insertar) Then
@@ -347,6 +347,106 @@ Partial Public Class controles_seg_doc_documento_ot_N
 
     End Sub
 
+    Protected Sub bus_equipo_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_equipo.seleccionar
+        ' Los controles se llenan desde el equipo solo en un documento nuevo
+        s_bus_equipo(a_int_idRegistroSeleccionado = 0)
+        If a_int_idRegistroSeleccionado = 0 AndAlso bus_equipo.ValorSeleccionado > 0 And (a_enu_estadoFormulario = enu_estadoFormulario.Consultar Or a_enu_estadoFormulario = enu_estadoFormulario.Insertar) Then
+            tax_taxonomia.a_int_idEquipo = bus_equipo.ValorSeleccionado
+        End If
+    End Sub
 
+    Protected Sub busContactos_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles busContactos.seleccionar
+        ' Solo el primer contacto de la seleccion llena los datos de contacto de un documento nuevo
+        If busContactos.ValorSeleccionado <> "" And a_int_idRegistroSeleccionado = 0 Then
+            s_llenarcontroles(New ter_contacto(CInt(busContactos.ValorSeleccionado.Split(","c)(0)), -1))
+        End If
+    End Sub
+
+    Protected Sub bus_prioridadDocumento_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_prioridadDocumento.seleccionar
+        ' La fecha limite cuenta desde la fecha del documento, o desde ahora si no hay fecha
+        fec_fechaLimite_fh.FechaSeleccionada = f_dat_fechaLimite(bus_prioridadDocumento.ValorSeleccionado, IIf(fec_fecha_fh.FechaSeleccionada <> #1/1/1900# And fec_fecha_fh.FechaSeleccionada <> Nothing, fec_fecha_fh.FechaSeleccionada, Now), New equ_equipo(bus_equipo.ValorSeleccionado, -1))
+    End Sub
+
+    Protected Sub bus_subtipoDocumento_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_subtipoDocumento.seleccionar
+        ' El prefijo y el filtro de prioridades cambian solo al insertar
+        If a_enu_estadoFormulario = enu_estadoFormulario.Insertar Then
+            CType(Page, samm_web.FormularioDocumento).s_setPrefijo(bus_subtipoDocumento, txt_prefijo, False, False)
+            If bus_subtipoDocumento.ValorSeleccionado > 0 Then
+                Dim l_dtt_prioridadesSubtipoDocumento As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", f_str_empresaActual())
+                If l_dtt_prioridadesSubtipoDocumento.Rows.Count > 0 Then
+                    bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(l_dtt_prioridadesSubtipoDocumento, "id_prioridadDocumento", ",") & " )"
+                End If
+                bus_prioridadDocumento.s_enlazar()
+            End If
+        End If
+    End Sub
+
+    Protected Sub bus_tipoServicio_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_tipoServicio.seleccionar
+        ' El contrato depende del tipo de servicio, por eso se recalcula con el equipo elegido
+        If bus_equipo.ValorSeleccionado > 0 Then
+            s_calculaContrato(New equ_equipo(bus_equipo.ValorSeleccionado, -1))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fecha limite segun la prioridad y las prioridades configuradas para el equipo
+    ''' </summary>
+    Private Function f_dat_fechaLimite(ByVal p_int_idPrioridad As Integer, ByVal p_dat_fecha As Date, ByVal p_obj_equipo As equ_equipo) As Date
+        Return samm_logica.Documento.f_dat_fechaLimite(p_int_idPrioridad, p_dat_fecha, p_obj_equipo)
+    End Function
+
+    ''' <summary>
+    ''' Detecta si el equipo esta en contrato para el tipo de servicio elegido; solo en un
+    ''' formulario nuevo sin registro cargado. m_int_idContrato queda en 0 si nada coincide.
+    ''' </summary>
+    Public Sub s_calculaContrato(ByVal p_obj As equ_equipo)
+        If a_enu_estadoFormulario = enu_estadoFormulario.Insertar And a_int_idRegistroSeleccionado = 0 Then
+            Dim l_dtt_contratoEquipos As DataTable = Nothing
+            m_int_idContrato = 0
+            lbl_estadoFormulario.Text = Resources.res_mensajes.formularioCreacion
+            If equ_equipo.f_bln_enContrato(p_obj, l_dtt_contratoEquipos) Then
+                Dim l_dtv_contratos As DataView = New DataView(l_dtt_contratoEquipos, "cnt_contrato_id_tiposervicio=" & bus_tipoServicio.ValorSeleccionado, "", DataViewRowState.CurrentRows)
+                If l_dtv_contratos.Count > 0 Then
+                    m_int_idContrato = l_dtv_contratos(0).Item("id_contrato")
+                    lbl_estadoFormulario.Text = Resources.res_etiquetas_ort.otEnContrato & "&nbsp;" & "<a target='_blank' class='lnk' href='../../forms/cnt/cnt_contrato.aspx?id=" & m_int_idContrato & "'>" & Resources.res_etiquetas.ver & "</a>"
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Filtros de las busquedas del formulario; algunos filtros posteriores reemplazan a los
+    ''' anteriores, por eso el orden importa.
+    ''' </summary>
+    Public Sub s_inicializarControles()
+        Dim int_terceroActual As Integer = samm_web.web.f_int_terceroAutenticado()
+        bus_subtipoDocumento.a_str_filtros = f_str_obtenerFiltroDocumento(enu_tipoDocumento.ordendetrabajo)
+        bus_subtipoDocumento.s_enlazar()
+        bus_usuario_coordinador.a_str_filtros = "id_cargo in (select id from seg_cargo where esCoordinador=1) and habilitado=1"
+        bus_usuario_coordinador.a_str_campo = "nombre,usuario"
+        bus_usuario_coordinador.s_enlazar()
+        bus_tercero_cliente.a_bln_habilitaEdicion = True
+        bus_sucursal.a_bln_habilitaEdicion = True
+        bus_equipo.a_bln_habilitaEdicion = True
+        bus_prioridadDocumento.a_str_clientIDTxtFechaLimite = fec_fechaLimite_fh.ClientIDFecha
+        bus_tercero_proveedor.a_str_filtros = "esProveedor=1"
+        lbl_taxonomia.Text = f_str_textoDesdeArchivoRecurso("res_metadata", "taxonomia")
+        Dim str_mostrarTaxonomia As String = Aplicacion.f_str_parametroGeneral(enu_config.mostrarTaxonomia.ToString, "ots", f_str_empresaActual)
+        If str_mostrarTaxonomia = "" Or str_mostrarTaxonomia = "0" Then
+            tr_taxonomia.Visible = False
+            bus_equipo.a_str_filtros = ""
+        Else
+            tr_taxonomia.Visible = True
+            bus_equipo.a_str_filtros = "cat_catalogo_equipo_id_subTipoCatalogo=" & CInt(enu_subTipoCatalogo.taxonomia)
+        End If
+        bus_sucursal.a_bol_recursivoTodoelArbol = False
+        bus_tercero_cliente.a_str_filtros = "(esProspecto=1 or esCliente=1)"
+        ' Un usuario ligado a un tercero solo ve ese tercero, sus sucursales y sus equipos
+        If int_terceroActual > 0 Then
+            bus_sucursal.a_str_filtros = "id_tercero=" & int_terceroActual
+            bus_equipo.a_str_filtros = "id_tercero=" & int_terceroActual
+            bus_tercero_cliente.a_str_filtros = "id=" & int_terceroActual
+        End If
+    End Sub
 End Class
 End Namespace

@@ -32,7 +32,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
     ''' as whatever text the client sent and should be parsed before use.
     ''' </summary>
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     ''' <summary>
     ''' This is a plain field, kept in neither view state nor session. It starts as False on every

@@ -255,7 +255,7 @@ Namespace samm_componentes
         End Sub
 
         Public Sub s_llenarcontroles(ByVal p_obj As equ_equipo)
-            Dim int_usuario As Integer = f_int_terceroAutenticado(f_int_usuarioActual, f_str_empresaActual)
+            Dim int_usuario As Integer = samm_logica.Perfil.f_int_terceroAutenticado(f_int_usuarioActual, f_str_empresaActual)
             With p_obj
                 Dim objSubTipoDocumento As New doc_subtipoDocumento(bus_subtipoDocumento.ValorSeleccionado, f_int_usuarioActual)
                 If Not objSubTipoDocumento.a_bol_cargarSolicitante AndAlso .a_str_nombreContacto <> "" Then txt_solicitante.Text = .a_str_nombreContacto
@@ -363,7 +363,7 @@ Namespace samm_componentes
                 busContactos.a_str_parametros = "&ter=" & bus_tercero_cliente.ValorSeleccionado
             End If
             If bus_tercero_cliente.ValorSeleccionado > 0 Then
-                Dim int_tercero As Integer = f_int_terceroAutenticado(f_int_usuarioActual, f_str_empresaActual)
+                Dim int_tercero As Integer = samm_logica.Perfil.f_int_terceroAutenticado(f_int_usuarioActual, f_str_empresaActual)
                 ' Child users get their contact filter from s_filtroContacto instead of the plain
                 ' customer filter, whether or not a customer is selected.
                 If f_bol_usuarioHijo(f_int_usuarioActual) Then

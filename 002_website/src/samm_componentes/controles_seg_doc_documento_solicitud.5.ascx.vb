@@ -60,7 +60,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 s_llenarcontroles(obj_ter_sucursal)
             End If
             '************************************************************************************************Obtener contactos por sucursal
-            Dim dtt_contactossurale As DataTable = ter_contacto_sucursal.f_dttter_contacto_sucursales("id_sucursal=" & bus_sucursal.ValorSeleccionado, "", "id_contacto", web.f_str_empresaActual("ter_contacto"))
+            Dim dtt_contactossurale As DataTable = ter_contacto_sucursal.f_dttter_contacto_sucursales("id_sucursal=" & bus_sucursal.ValorSeleccionado, "", "id_contacto", samm_web.web.f_str_empresaActual("ter_contacto"))
             ' A branch with no contacts leaves the contact filter and selection untouched.
             If dtt_contactossurale.Rows.Count > 0 Then
                 busContactos.a_str_filtroTemporal = "id in (" & f_str_campoToComas(dtt_contactossurale, "id_contacto", ",") & ")"
@@ -83,7 +83,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
         ' The priority is carried over by code, not id. The source priority's code is looked up
         ' among this document type's priorities and the lowest id wins. If nothing matches, the
         ' priority is left as it was.
-        Dim dtt_doc_prioridadDocumento As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("prioridadDocumento_codigo='" & (New doc_prioridadDocumento(obj_doc_documento.a_int_id_prioridadDocumento, -1).a_str_prioridadDocumento_codigo) & "' and id_tipodocumento=" & CType(CType(Page, samm_web.FormularioDocumento).tipoDocumento, Integer), "", "id", web.f_str_empresaActual("doc_prioridadDocumento"))
+        Dim dtt_doc_prioridadDocumento As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("prioridadDocumento_codigo='" & (New doc_prioridadDocumento(obj_doc_documento.a_int_id_prioridadDocumento, -1).a_str_prioridadDocumento_codigo) & "' and id_tipodocumento=" & CType(CType(Page, samm_web.FormularioDocumento).tipoDocumento, Integer), "", "id", samm_web.web.f_str_empresaActual("doc_prioridadDocumento"))
 
         Select Case obj_doc_documento.a_int_id_tipodocumento
             Case enu_tipoDocumento.solicitud
@@ -154,7 +154,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
         ' destination is selected directly. Several destinations only restrict the list, and the
         ' "st" query value or the user's saved preference picks among them. With no flow at all,
         ' subtype 1 is used.
-        Dim dtt_doc_flujoDocumento As DataTable = doc_flujoDocumento.f_dttdoc_flujoDocumentos("doc_subtipodocumento_destino_id_tipodocumento=" & 1 & " AND id_subtipoDocumento_origen=" & obj_doc_documento.a_int_id_subtipoDocumento & " AND id_estadotipoDocumento_origen=" & obj_doc_documento.a_int_id_estadoTipoDocumento, "", "id_subtipodocumento_destino as id_destino", web.f_str_empresaActual("doc_flujodocumento"))
+        Dim dtt_doc_flujoDocumento As DataTable = doc_flujoDocumento.f_dttdoc_flujoDocumentos("doc_subtipodocumento_destino_id_tipodocumento=" & 1 & " AND id_subtipoDocumento_origen=" & obj_doc_documento.a_int_id_subtipoDocumento & " AND id_estadotipoDocumento_origen=" & obj_doc_documento.a_int_id_estadoTipoDocumento, "", "id_subtipodocumento_destino as id_destino", samm_web.web.f_str_empresaActual("doc_flujodocumento"))
         If dtt_doc_flujoDocumento.Rows.Count > 0 Then
             bus_subtipoDocumento.a_str_filtros = "id in (" & f_str_campoToComas(dtt_doc_flujoDocumento, "id_destino", ",") & ")"
             If dtt_doc_flujoDocumento.Rows.Count = 1 Then
@@ -163,7 +163,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 If Request.QueryString("st") <> "" Then
                     bus_subtipoDocumento.ValorSeleccionado = CInt(Request.QueryString("st"))
                 ElseIf Request.QueryString("src") <> "" Then
-                    Dim str_pref_flujoDocumento As String = web.f_str_leerPreferencia(enu_preferencias.pref_flujoDocumento.ToString)
+                    Dim str_pref_flujoDocumento As String = samm_web.web.f_str_leerPreferencia(enu_preferencias.pref_flujoDocumento.ToString)
                     ' The saved preference is applied only if it is one of the allowed
                     ' destinations, so a stale preference leaves the selection empty.
                     If str_pref_flujoDocumento <> "" AndAlso dtt_doc_flujoDocumento.Select("id_destino ='" & str_pref_flujoDocumento & "'").Length > 0 Then
@@ -184,15 +184,15 @@ Partial Public Class controles_seg_doc_documento_solicitud
         bus_tercero_proveedor.ValorSeleccionado = CInt(obj_doc_documento.a_int_id_tercero_proveedor)
         ' For provider users, the provider becomes the first contact's tercero linked to the
         ' current user. This assumes such a contact row exists, because Rows(0) fails otherwise.
-        If web.f_bln_esProveedor Then
+        If samm_web.web.f_bln_esProveedor Then
 
-            bus_tercero_proveedor.ValorSeleccionado = CInt(ter_contacto.f_dttter_contactos("id_usuario=" & web.f_int_usuarioActual, "", "id_tercero", "").Rows(0)(0))
+            bus_tercero_proveedor.ValorSeleccionado = CInt(ter_contacto.f_dttter_contactos("id_usuario=" & samm_web.web.f_int_usuarioActual, "", "id_tercero", "").Rows(0)(0))
         End If
 
 
         ' Contacts are copied from the source document as a comma list, which is empty when it has
         ' none.
-        busContactos.ValorSeleccionado = f_str_campoToComas(doc_documento_contacto.f_dttdoc_documento_contactos("id_documento=" & CInt(Request.QueryString("src")), "", "id_contacto", web.f_str_empresaActual("doc_documento_contacto")), "id_contacto", ",")
+        busContactos.ValorSeleccionado = f_str_campoToComas(doc_documento_contacto.f_dttdoc_documento_contactos("id_documento=" & CInt(Request.QueryString("src")), "", "id_contacto", samm_web.web.f_str_empresaActual("doc_documento_contacto")), "id_contacto", ",")
         busContactos_seleccionar(Nothing, Nothing)
 
 
@@ -250,7 +250,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
     Private Sub s_ocultarSeleccionados()
 
         ' With no CamposSolicitud row for the company, visibility stays as it is.
-        Dim dtt_camposSolicitud As DataTable = gen_config.f_dttgen_configes("modulo = 'param' and eid=" & web.f_str_empresaActual & "and config='CamposSolicitud'", "eid", "valor", web.f_str_empresaActual)
+        Dim dtt_camposSolicitud As DataTable = gen_config.f_dttgen_configes("modulo = 'param' and eid=" & samm_web.web.f_str_empresaActual & "and config='CamposSolicitud'", "eid", "valor", samm_web.web.f_str_empresaActual)
 
         If dtt_camposSolicitud.Rows.Count > 0 Then
 
@@ -415,7 +415,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
     ''' </summary>
     Private Sub s_estrategiaDocumento()
 
-        Dim dtt_doc_PrioridadDocumento As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_tipoDocumento.solicitud, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual)
+        Dim dtt_doc_PrioridadDocumento As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_tipoDocumento.solicitud, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", samm_web.web.f_str_empresaActual)
         Dim str_estrategia As String = ""
         For Each dtr_filaPrioridad As DataRow In dtt_doc_PrioridadDocumento.Rows
             str_estrategia &= ",'" & dtr_filaPrioridad("id") & "|" & dtr_filaPrioridad("estrategiaPrioridad") & "'"
@@ -438,12 +438,12 @@ Partial Public Class controles_seg_doc_documento_solicitud
     ''' </summary>
     Private Function f_int_asignarProveedor(ByVal p_obj_doc_documento_solicitud As doc_documento_solicitud) As doc_documento_solicitud
 
-        Dim int_usuarioActual As Integer = web.f_int_usuarioActual
+        Dim int_usuarioActual As Integer = samm_web.web.f_int_usuarioActual
         Dim obj_doc_documento_solicitud As doc_documento_solicitud = p_obj_doc_documento_solicitud
-        Dim int_asignado As Integer = Perfil.f_int_terceroAutenticado(int_usuarioActual, web.f_str_empresaActual)
+        Dim int_asignado As Integer = Perfil.f_int_terceroAutenticado(int_usuarioActual, samm_web.web.f_str_empresaActual)
 
-        Dim bln_esCliente As Boolean = Perfil.f_bool_esCliente(web.f_str_rolActual, web.f_str_empresaUsuario)
-        Dim bln_esProveedor As Boolean = Perfil.f_bool_esProveedor(web.f_str_rolActual, web.f_str_empresaUsuario)
+        Dim bln_esCliente As Boolean = Perfil.f_bool_esCliente(samm_web.web.f_str_rolActual, samm_web.web.f_str_empresaUsuario)
+        Dim bln_esProveedor As Boolean = Perfil.f_bool_esProveedor(samm_web.web.f_str_rolActual, samm_web.web.f_str_empresaUsuario)
 
 
         If bln_esProveedor And obj_doc_documento_solicitud.a_int_id_equipo = 0 Then

@@ -260,7 +260,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
     Sub s_inicializarControles()
         Dim l_int_idTercero As Integer
         camposRequeridosObligatorios()
-        l_int_idTercero = f_int_terceroAutenticado(f_int_usuarioActual(), f_str_empresaActual())
+        l_int_idTercero = samm_logica.Perfil.f_int_terceroAutenticado(f_int_usuarioActual(), f_str_empresaActual())
         lbl_id_departamentoSolicitud.Text = Resources.res_metadata.doc_documento_solicitud_id_departamentosolicitud
         lbl_id_medioSolicitud.Text = Resources.res_metadata.doc_documento_solicitud_id_mediosolicitud
         lbl_id_equipo.Text = Resources.res_metadata.doc_documento_solicitud_id_equipo

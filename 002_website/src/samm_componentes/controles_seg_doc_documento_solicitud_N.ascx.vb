@@ -1734,7 +1734,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
 
         Dim str_idSubtipoDocumento As String = "-1"
 
-        Dim obj_tipoDocumento As samm_web.FormularioDocumento.enu_tipoDocumento = p_int_tipoDocumento
+        Dim obj_tipoDocumento As enu_tipoDocumento = p_int_tipoDocumento
         Select Case obj_tipoDocumento
             Case 8 'otros documentos 
                 str_idSubtipoDocumento = IIf(web.f_str_leerPreferencia(enu_preferencias.default_otroDoc_doc.ToString) <> "", web.f_str_leerPreferencia(enu_preferencias.default_otroDoc_doc.ToString), "-1")
@@ -1780,17 +1780,17 @@ Partial Class controles_seg_doc_documento_solicitud_N
         Dim dttConfig = samm_datos.gen_config.f_dttgen_configes("modulo = 'param' and config = 'OcultarCamposSolicitud'", "eid", "id, valor", web.f_str_empresaActual)
 
         Dim str_camposOcultar As String
-        For Each htr_row As HtmlTableRow In tbl.Rows
+        For Each htr_row As System.Web.UI.HtmlControls.HtmlTableRow In tbl.Rows
             If dttConfig.Rows.Count > 0 AndAlso dttConfig.Rows(0).Item("valor").ToString <> "" Then
                 Dim arr_vCampCamposObligatorios = dttConfig.Rows(0).Item("valor").ToString.Split(",")
                 For Each str_campo In arr_vCampCamposObligatorios
                     str_camposOcultar = f_str_obtenervalorenumCampos(str_campo)
 
                     If str_camposOcultar = "Fecha" Or str_camposOcultar = "Prioridad" Then
-                        Dim tr As HtmlTableRow = htr_row.FindControl("Flimite")
+                        Dim tr As System.Web.UI.HtmlControls.HtmlTableRow = htr_row.FindControl("Flimite")
                         tr.Visible = False
                     End If
-                    Dim tr1 As HtmlTableRow = htr_row.FindControl(str_camposOcultar)
+                    Dim tr1 As System.Web.UI.HtmlControls.HtmlTableRow = htr_row.FindControl(str_camposOcultar)
                     If Not tr1 Is Nothing Then
                         tr1.Visible = False
                     End If

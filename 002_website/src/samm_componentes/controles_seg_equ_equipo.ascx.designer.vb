@@ -972,6 +972,6 @@ Namespace samm_componentes
         '''Auto-generated field.
         '''To modify move field declaration from designer file to code-behind file.
         '''</remarks>
-        Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+        Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
     End Class
 End Namespace

@@ -96,27 +96,27 @@ Partial Class controles_seg_equ_equipo
         lbl_horasGarantia.Text = Resources.res_metadata.equ_equipo_horasgarantia
         ' The current culture's decimal separator is the extra character allowed in each numeric
         ' box. When it is a comma, the box also gets the pulsaNumero key handler.
-        ftb_horasGarantia.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_horasGarantia.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_horasGarantia.ValidChars = "," Then
             txt_horasGarantia.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
         lbl_ultimaLectura_fh.Text = Resources.res_metadata.equ_equipo_ultimalectura_fh
         lbl_horometroActual.Text = Resources.res_metadata.equ_equipo_horometroactual
-        ftb_horometroActual.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_horometroActual.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_horometroActual.ValidChars = "," Then
             txt_horometroActual.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
         lbl_promedioHoras.Text = Resources.res_metadata.equ_equipo_promediohoras
-        ftb_promedioHoras.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_promedioHoras.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_promedioHoras.ValidChars = "," Then
             txt_promedioHoras.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
         lbl_id_estadoEquipo.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipo_id_estadoequipo")
         lbl_costo.Text = Resources.res_metadata.equ_equipo_costo
-        ftb_costo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_costo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         ' In search the cost box and its upper bound accept the separator. In edit mode
         ' s_cambiarEstadoControles replaces the cost characters with f_str_validarCaracteres.
-        ftb_costo_bus.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_costo_bus.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_costo.ValidChars = "," Then
             txt_costo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
@@ -279,7 +279,7 @@ Partial Class controles_seg_equ_equipo
             btiSerieNumero.Visible = False
             chk_personalizarCMM.Visible = False
             bus_estadoEquipo.a_bol_deshabilitar = False
-            ftb_costo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+            ftb_costo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         End If
         If MyBase.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.EnEdicion _
          Or MyBase.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.EnEdicionDuplicar Then
@@ -1187,7 +1187,7 @@ Partial Class controles_seg_equ_equipo
         ' culture becomes "12.5".
         Dim a_dbl_numero As Double
         Double.TryParse(p_str_numero, a_dbl_numero)
-        Return a_dbl_numero.ToString(Globalization.CultureInfo.InvariantCulture)
+        Return a_dbl_numero.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
 #End Region
 

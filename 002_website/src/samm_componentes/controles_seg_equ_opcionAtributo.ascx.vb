@@ -35,7 +35,7 @@ Public Class controles_seg_equ_opcionAtributo
     Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     ''' <summary>
     ''' Set only by s_enlazar during the current request. Instance fields do not survive postbacks.

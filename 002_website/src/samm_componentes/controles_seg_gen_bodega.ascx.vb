@@ -30,7 +30,7 @@ Public Class controles_seg_gen_bodega
     Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     Private m_bol_registroEditable As Boolean
 

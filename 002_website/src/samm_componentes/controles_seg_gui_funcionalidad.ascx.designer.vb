@@ -408,6 +408,6 @@ Partial Public Class controles_seg_gui_funcionalidad
     '''Campo generado automáticamente.
     '''Modificar la declaración del campo pasándola del archivo de diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 End Class
 End Namespace

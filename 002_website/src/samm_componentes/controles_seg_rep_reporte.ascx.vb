@@ -40,7 +40,7 @@ Public Class controles_seg_rep_reporte
     Protected WithEvents vlsFormulario As Global.System.Web.UI.WebControls.ValidationSummary
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 #End Region
 
 #Region "eventos página"
@@ -79,7 +79,7 @@ Public Class controles_seg_rep_reporte
         lbl_orden.Text = web.f_str_textoDesdeArchivoRecurso("res_metadata", "rep_reporte_orden")
         ' Passes the current culture's currency decimal separator to the client-side key check for
         ' the order field.
-        txt_orden.Attributes.Add("onkeypress", "javascript:return pulsaNumero(event,this.id,true,false,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');")
+        txt_orden.Attributes.Add("onkeypress", "javascript:return pulsaNumero(event,this.id,true,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');")
         vlsFormulario.HeaderText = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "camposObligatorios")
     End Sub
 

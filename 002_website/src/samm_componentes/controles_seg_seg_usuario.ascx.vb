@@ -81,7 +81,7 @@ Public Class controles_seg_seg_usuario
     Protected WithEvents lbl_mansajeError As Global.System.Web.UI.WebControls.Label
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     ''' <summary>
     ''' Set in s_enlazar from the record's uid. It decides whether lookups show ids or only
@@ -143,18 +143,18 @@ Public Class controles_seg_seg_usuario
     End Sub
 
     Public Sub s_inicializarControles()
-        lbl_usuario.Text = f_str_textoRecurso("res_metadata", "seg_usuario_usuario")
-        lbl_usuario_codigo.Text = f_str_textoRecurso("res_metadata", "seg_usuario_usuario_codigo")
-        lbl_id_perfil.Text = f_str_textoRecurso("res_metadata", "seg_usuario_id_perfil")
-        lbl_id_cargo.Text = f_str_textoRecurso("res_metadata", "seg_usuario_id_cargo")
-        lbl_id_grupo.Text = f_str_textoRecurso("res_metadata", "seg_usuario_id_grupo")
-        lbl_id_zona.Text = f_str_textoRecurso("res_metadata", "seg_usuario_id_zona")
-        lbl_nombre.Text = f_str_textoRecurso("res_metadata", "seg_usuario_nombre")
-        lbl_profesion.Text = f_str_textoRecurso("res_metadata", "seg_usuario_profesion")
-        lbl_email.Text = f_str_textoRecurso("res_metadata", "seg_usuario_email")
-        lbl_direccion.Text = f_str_textoRecurso("res_metadata", "seg_usuario_direccion")
-        lbl_telefono.Text = f_str_textoRecurso("res_metadata", "seg_usuario_telefono")
-        lbl_costoHora.Text = f_str_textoRecurso("res_metadata", "seg_usuario_costohora")
+        lbl_usuario.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_usuario")
+        lbl_usuario_codigo.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_usuario_codigo")
+        lbl_id_perfil.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_id_perfil")
+        lbl_id_cargo.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_id_cargo")
+        lbl_id_grupo.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_id_grupo")
+        lbl_id_zona.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_id_zona")
+        lbl_nombre.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_nombre")
+        lbl_profesion.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_profesion")
+        lbl_email.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_email")
+        lbl_direccion.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_direccion")
+        lbl_telefono.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_telefono")
+        lbl_costoHora.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_costohora")
         ' The decimal separator accepted by the filtered boxes comes from the current culture. In
         ' cultures that use a comma, pulsaNumero also handles the key press.
         ftb_costoHora.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
@@ -163,17 +163,17 @@ Public Class controles_seg_seg_usuario
             txt_costoHora.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
             txt_costoHora_bus.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
         End If
-        lbl_porcentajeComision.Text = f_str_textoRecurso("res_metadata", "seg_usuario_porcentajecomision")
+        lbl_porcentajeComision.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_porcentajecomision")
         ftb_porcentajeComision.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_porcentajeComision.ValidChars = "," Then
             txt_porcentajeComision.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
-        lbl_accesoActivo.Text = f_str_textoRecurso("res_metadata", "seg_usuario_accesoactivo")
-        lbl_cambiarClave.Text = f_str_textoRecurso("res_metadata", "seg_usuario_cambiarclave")
-        lbl_aplicaRecargo.Text = f_str_textoRecurso("res_metadata", "seg_usuario_aplicarecargo")
-        lbl_identificacion.Text = f_str_textoRecurso("res_metadata", "seg_usuario_identificacion")
-        lbl_sexo.Text = f_str_textoRecurso("res_metadata", "seg_usuario_sexo")
-        vlsFormulario.HeaderText = f_str_textoRecurso("res_mensajes", "camposObligatorios")
+        lbl_accesoActivo.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_accesoactivo")
+        lbl_cambiarClave.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_cambiarclave")
+        lbl_aplicaRecargo.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_aplicarecargo")
+        lbl_identificacion.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_identificacion")
+        lbl_sexo.Text = samm_web.web.f_str_textoRecurso("res_metadata", "seg_usuario_sexo")
+        vlsFormulario.HeaderText = samm_web.web.f_str_textoRecurso("res_mensajes", "camposObligatorios")
 
         ' Item 0 is "yes" and item 1 is "no". The label texts rely on that order in the lists.
         rbl_habilitado.Items(0).Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "si")
@@ -617,7 +617,7 @@ Public Class controles_seg_seg_usuario
         ' is disabled, unless the record is being duplicated.
         If a_int_idRegistroSeleccionado = 0 AndAlso f_bol_existeLogin() Then
 
-            lbl_mansajeError.Text = f_str_textoRecurso("res_mensajes", "existeLogin")
+            lbl_mansajeError.Text = samm_web.web.f_str_textoRecurso("res_mensajes", "existeLogin")
             Exit Sub
         End If
 
@@ -729,7 +729,7 @@ Public Class controles_seg_seg_usuario
                 ' A write error is raised as an exception rather than shown in the label. The grid
                 ' refresh in imbGuardar_Click does not run in that case.
                 If str_error <> "" Then
-                    Throw New Exception(f_str_textoRecurso("res_mensajes", "errorGuardar") & str_error)
+                    Throw New Exception(samm_web.web.f_str_textoRecurso("res_mensajes", "errorGuardar") & str_error)
                 End If
 
                 'Actualizamos el la key del supeUser o el ultimo usuario del cargo
@@ -869,73 +869,73 @@ Public Class controles_seg_seg_usuario
     Private Sub establecerToolTipAyuda()
         ' Help texts are placed inside a single-quoted script argument, so a text containing an
         ' apostrophe would end the string early.
-        txt_usuario.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario") & "')"
-        txt_usuario.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario") & "')"
+        txt_usuario.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario") & "')"
+        txt_usuario.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario") & "')"
         txt_usuario.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_usuario.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_usuario_codigo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario_codigo") & "')"
-        txt_usuario_codigo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario_codigo") & "')"
+        txt_usuario_codigo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario_codigo") & "')"
+        txt_usuario_codigo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_usuario_codigo") & "')"
         txt_usuario_codigo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_usuario_codigo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        bus_perfil.textoBocadillo = f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_perfil")
-        bus_cargo.textoBocadillo = f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_cargo")
-        bus_grupo.textoBocadillo = f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_grupo")
-        bus_zona.textoBocadillo = f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_zona")
+        bus_perfil.textoBocadillo = samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_perfil")
+        bus_cargo.textoBocadillo = samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_cargo")
+        bus_grupo.textoBocadillo = samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_grupo")
+        bus_zona.textoBocadillo = samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_id_zona")
         bus_jefeUsuario.textoBocadillo = f_str_textoDesdeArchivoRecurso("res_campoAyuda", "seg_usuario_id_usuario")
-        txt_nombre.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_nombre") & "')"
-        txt_nombre.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_nombre") & "')"
+        txt_nombre.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_nombre") & "')"
+        txt_nombre.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_nombre") & "')"
         txt_nombre.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_nombre.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_profesion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_profesion") & "')"
-        txt_profesion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_profesion") & "')"
+        txt_profesion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_profesion") & "')"
+        txt_profesion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_profesion") & "')"
         txt_profesion.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_profesion.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_email.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_email") & "')"
-        txt_email.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_email") & "')"
+        txt_email.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_email") & "')"
+        txt_email.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_email") & "')"
         txt_email.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_email.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_direccion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_direccion") & "')"
-        txt_direccion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_direccion") & "')"
+        txt_direccion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_direccion") & "')"
+        txt_direccion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_direccion") & "')"
         txt_direccion.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_direccion.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_telefono.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_telefono") & "')"
-        txt_telefono.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_telefono") & "')"
+        txt_telefono.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_telefono") & "')"
+        txt_telefono.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_telefono") & "')"
         txt_telefono.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_telefono.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_costoHora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_costohora") & "')"
-        txt_costoHora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_costohora") & "')"
+        txt_costoHora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_costohora") & "')"
+        txt_costoHora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_costohora") & "')"
         txt_costoHora.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         ' This replaces the pulsaNumero key handler that s_inicializarControles set for comma
         ' cultures. quitarToolTipAyuda does not put it back.
         txt_costoHora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        txt_porcentajeComision.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_porcentajecomision") & "')"
-        txt_porcentajeComision.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_porcentajecomision") & "')"
+        txt_porcentajeComision.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_porcentajecomision") & "')"
+        txt_porcentajeComision.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_porcentajecomision") & "')"
         txt_porcentajeComision.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_porcentajeComision.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        rbl_accesoActivo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_accesoactivo") & "')"
-        rbl_accesoActivo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_accesoactivo") & "')"
+        rbl_accesoActivo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_accesoactivo") & "')"
+        rbl_accesoActivo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_accesoactivo") & "')"
         ' Inside a radio list the document mouse-down handler is detached so that clicking an
         ' option keeps the bubble. It is restored when the pointer leaves.
         rbl_accesoActivo.Attributes("onmouseover") = "document.onmousedown = null;"
         rbl_accesoActivo.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
-        rbl_cambiarClave.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_cambiarclave") & "')"
-        rbl_cambiarClave.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_cambiarclave") & "')"
+        rbl_cambiarClave.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_cambiarclave") & "')"
+        rbl_cambiarClave.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_cambiarclave") & "')"
         rbl_cambiarClave.Attributes("onmouseover") = "document.onmousedown = null;"
         rbl_cambiarClave.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
-        rbl_aplicaRecargo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_aplicarecargo") & "')"
-        rbl_aplicaRecargo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_aplicarecargo") & "')"
+        rbl_aplicaRecargo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_aplicarecargo") & "')"
+        rbl_aplicaRecargo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_aplicarecargo") & "')"
         rbl_aplicaRecargo.Attributes("onmouseover") = "document.onmousedown = null;"
         rbl_aplicaRecargo.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
-        rbl_sexo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_sexo") & "')"
-        rbl_sexo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_sexo") & "')"
+        rbl_sexo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_sexo") & "')"
+        rbl_sexo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_sexo") & "')"
         rbl_sexo.Attributes("onmouseover") = "document.onmousedown = null;"
         rbl_sexo.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
         rbl_habilitado.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoDesdeArchivoRecurso("res_campoAyuda", "seg_usuario_habilitado") & "')"
         rbl_habilitado.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoDesdeArchivoRecurso("res_campoAyuda", "seg_usuario_habilitado") & "')"
         rbl_habilitado.Attributes("onmouseover") = "document.onmousedown = null;"
         rbl_habilitado.Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
-        txt_identificacion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_identificacion") & "')"
-        txt_identificacion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & f_str_textoRecurso("res_campoAyuda", "seg_usuario_identificacion") & "')"
+        txt_identificacion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_identificacion") & "')"
+        txt_identificacion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_identificacion") & "')"
         txt_identificacion.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_identificacion.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
     End Sub

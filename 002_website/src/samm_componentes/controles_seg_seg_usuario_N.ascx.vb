@@ -67,7 +67,7 @@ Public Class controles_seg_seg_usuario_N
     Protected WithEvents lbl_mansajeError As Global.System.Web.UI.WebControls.Label
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As Global.System.Web.UI.WebControls.HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     '*****************************************************************************************************************
     '*           DECLARACION DE LAS VARIABLES DE LOS OBJETOS DEL NEGOCIO

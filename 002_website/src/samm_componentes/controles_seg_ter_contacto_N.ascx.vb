@@ -51,7 +51,7 @@ Public Class controles_seg_ter_contacto_N
     Protected WithEvents vlsFormulario As ValidationSummary
     Protected WithEvents imbGuardar As Global.controles.BotonImagen
     Protected WithEvents hddEstadoFormulario As HiddenField
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 #End Region
 
 #Region "Campos"

@@ -201,7 +201,7 @@ Public Class controles_seg_ter_sector_N
             ' again.
             a_int_idRegistroSeleccionado = lyr_ter_sector.a_int_id
             'CerrarPopup
-            CType(Page.Master, MasterPage).s_aplicarScript(Me, "window.close();", False)
+            CType(Page.Master, samm_web.MasterPage).s_aplicarScript(Me, "window.close();", False)
             ' Finaliza la inserción
             s_cambiarEstadoControles()
         End If

@@ -656,6 +656,6 @@ Partial Public Class controles_seg_ter_tercero_N
     '''Campo generado automáticamente.
     '''Modificar la declaración del campo movido del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 End Class
 End Namespace

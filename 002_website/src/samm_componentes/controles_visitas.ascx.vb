@@ -284,7 +284,7 @@ Partial Class controles_visitas
                 ' DateDiff with DateInterval.Weekday counts whole weeks. Visits 10 days apart give
                 ' 1, so this is 2. The loop in f_dtt_acomodarFechas runs 0 To this value and
                 ' builds 3 windows.
-                Dim int_contadorFechas = DateDiff(DateInterval.Weekday, dat_menor, dat_mayor, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
+                Dim int_contadorFechas = DateDiff(DateInterval.Weekday, dat_menor, dat_mayor, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
                 dtt_base2 = f_dtt_acomodarFechas(dat_mayor, dtv, int_contadorFechas, str_columna)
             ElseIf str_tipo = CStr(2) Then
                 dtt_base2 = cnt_visitafija.f_dttcnt_visitaFijas("[id_documento.ot]=0 " & p_str_filtroTab & str_filtofechas, "cnt_contrato_id_tercero", "distinct cnt_contrato_id_tercero as id_cliente", "")

@@ -370,7 +370,7 @@ Public Class controles_ter_pop_crearUsuario
         l_obj_mail.IsBodyHtml = True
 
         l_obj_CorreoModel.m_msg_mail = l_obj_mail
-        l_str_mensajeAEnviar = New samm_logica.samm_notificacion.Correo(f_str_sitioWeb(), f_str_empresaActual()).f_str_enviarEMail(l_obj_CorreoModel,
+        l_str_mensajeAEnviar = New samm_logica.samm_notificacion.Correo(samm_web.web.f_str_sitioWeb(), f_str_empresaActual()).f_str_enviarEMail(l_obj_CorreoModel,
                                                                                         Resources.res_plantillaMail.cuerpo_recordarClave,
                                                                                         New String() {p_obj_usuario.a_str_usuario, p_str_claveEnClaro},
                                                                                         f_int_usuarioActual()

@@ -294,18 +294,18 @@ Partial Class controles_seg_doc_documento_ot
         ' The percentage box accepts the current culture's decimal separator. When that separator
         ' is a comma, the pulsaNumero key handler is attached as well. The same pattern repeats
         ' for the distributor and manufacturer percentages.
-        ftb_porcentajeCliente.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_porcentajeCliente.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_porcentajeCliente.ValidChars = "," Then
             txt_porcentajeCliente.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
         lbl_porcentajeDistribuidor.Text = doc_documento_ot_porcentajedistribuidor
-        ftb_porcentajeDistribuidor.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_porcentajeDistribuidor.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_porcentajeDistribuidor.ValidChars = "," Then
             txt_porcentajeDistribuidor.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
 
         lbl_porcentajeFabricante.Text = doc_documento_ot_porcentajefabricante
-        ftb_porcentajeFabricante.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_porcentajeFabricante.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_porcentajeFabricante.ValidChars = "," Then
             txt_porcentajeFabricante.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If

@@ -41,7 +41,7 @@ Partial Class controles_doc_firmarReportes
 
     Public Overrides Sub s_establecerParametro(ByVal p_str As String)
         Dim urlScriptFirma As String = ResolveClientUrl("~/js/Interfaz/firma.js")
-        ScriptManager.RegisterClientScriptInclude(Page, GetType(Script), "firma", urlScriptFirma)
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "firma", urlScriptFirma)
         ScriptManager.RegisterStartupScript(Page, Page.GetType, "firmarReportes", "firmarReportes();", True)
         ' The client save function writes the drawn signature into hdd_image before the postback,
         ' where f_by_obtenerFirma reads it.

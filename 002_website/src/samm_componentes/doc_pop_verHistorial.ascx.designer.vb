@@ -12,7 +12,7 @@ Partial Public Class controles_doc_pop_verHistorial
     '''Campo generado automáticamente.
     '''Para modificaciones, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     '''<summary>
     '''Control lbl_documento_numero.

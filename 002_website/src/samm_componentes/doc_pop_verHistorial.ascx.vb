@@ -133,7 +133,7 @@ Public Class controles_doc_pop_verHistorial
                 ' The resource text goes inside a single-quoted JavaScript string within the
                 ' attribute.
                 Dim svgDesactivado = $"<svg onmouseover=""s_mostrarBocadillo(event, '{textError}'); document.getElementById('tbl_bocadillo').style.cssText = 'position:fixed; z-index:99999; top:' + event.clientY + 'px; left:' + event.clientX + 'px;';"" onmouseleave='ocultar_bocadillo();' width='14' height='14' viewBox='0 0 24 24' fill='none' xmlns='http://www.w3.org/2000/svg' style='vertical-align: middle; cursor: pointer;'><circle cx='12' cy='12' r='10' stroke='#FF0000' stroke-width='2' fill='none' /><line x1='8' y1='8' x2='16' y2='16' stroke='#FF0000' stroke-width='2' stroke-linecap='round' /><line x1='16' y1='8' x2='8' y2='16' stroke='#FF0000' stroke-width='2' stroke-linecap='round' /></svg>"
-                Dim icono As Web.UI.WebControls.Literal = e.Row.FindControl("lit_svg")
+                Dim icono As System.Web.UI.WebControls.Literal = e.Row.FindControl("lit_svg")
                 icono.Text = svgDesactivado
             End If
 

@@ -441,7 +441,7 @@ Public Class controles_cat_pop_editDetalleTempario
         End If
         ' An empty message counts as success, and only then is the popup closed through OnAceptar.
         If lbl_mensaje.Text = "" Then
-            MyBase.OnAceptar(Me, New Web.UI.WebControls.CommandEventArgs("detalleTempario", a_int_idRegistro))
+            MyBase.OnAceptar(Me, New System.Web.UI.WebControls.CommandEventArgs("detalleTempario", a_int_idRegistro))
         End If
     End Sub
 

@@ -21,6 +21,6 @@ Partial Public Class controles_equ_inc_datosEquipo
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents atri_atributos As Global.controles_general_atributos
+    Protected WithEvents atri_atributos As Global.website.samm_componentes.controles_general_atributos
 End Class
 End Namespace

@@ -3,7 +3,7 @@ Imports samm_logica
 Imports website.samm_web
 Namespace samm_componentes
 Partial Class controles_equ_inc_variablesEquipo
-    Inherits samm_web.Componente
+    Inherits Componente
 
     Public Overrides Sub s_enlazar(ByVal p_id As Integer)
         MyBase.s_enlazar(p_id)

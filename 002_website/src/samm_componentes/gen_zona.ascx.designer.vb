@@ -311,6 +311,6 @@ Namespace samm_componentes
         '''Campo generado automáticamente.
         '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
         '''</remarks>
-        Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+        Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
     End Class
 End Namespace

@@ -8,7 +8,7 @@ Imports capadatos
 
 Namespace samm_componentes
 Partial Class controles_ter_inc_contactosTercero
-    Inherits samm_web.Componente
+    Inherits Componente
 
 #Region "propiedades"
 
@@ -133,7 +133,7 @@ Partial Class controles_ter_inc_contactosTercero
         Dim dtt_contacto As DataTable
         For Each columna As System.Web.UI.WebControls.DataControlField In grv_contacto.Columns
             If columna.HeaderText.Contains(",") Then
-                columna.HeaderText = samm_web.web.f_str_textoDesdeArchivoRecurso(columna.HeaderText.Split(CChar(",")).Item(0), columna.HeaderText.Split(CChar(",")).Item(1))
+                columna.HeaderText = samm_web.web.f_str_textoDesdeArchivoRecurso(columna.HeaderText.Split(CChar(","))(0), columna.HeaderText.Split(CChar(","))(1))
             End If
         Next
 

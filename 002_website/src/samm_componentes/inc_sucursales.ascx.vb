@@ -66,13 +66,13 @@ Partial Class controles_cnt_inc_sucursales
             ' Each row reloads its record from the id in lbl_id, then overwrites both prices
             ' before saving.
             Dim l_cnt_contrato_sucursal As New cnt_contrato_sucursal(CInt(l_lbl_id.Text), l_int_usuario)
-            Dim l_txt_visita As Web.UI.WebControls.TextBox = CType(r_row.FindControl("txt_visita"), Web.UI.WebControls.TextBox)
+            Dim l_txt_visita As System.Web.UI.WebControls.TextBox = CType(r_row.FindControl("txt_visita"), System.Web.UI.WebControls.TextBox)
             ' CDbl parses with the current culture, the same decimal separator the keypress filter
             ' allows. Empty or non-numeric text throws.
             l_cnt_contrato_sucursal.a_dbl_precioVisita = CDbl(l_txt_visita.Text)
-            l_txt_visita = CType(r_row.FindControl("txt_servicio"), Web.UI.WebControls.TextBox)
+            l_txt_visita = CType(r_row.FindControl("txt_servicio"), System.Web.UI.WebControls.TextBox)
             l_cnt_contrato_sucursal.a_dbl_precioServicio = CDbl(l_txt_visita.Text)
-            l_txt_visita = CType(r_row.FindControl("txt_presupuesto"), Web.UI.WebControls.TextBox)
+            l_txt_visita = CType(r_row.FindControl("txt_presupuesto"), System.Web.UI.WebControls.TextBox)
             l_cnt_contrato_sucursal.f_strActualizar(Nothing)
         Next
 
@@ -87,8 +87,8 @@ Partial Class controles_cnt_inc_sucursales
             e.Row.Cells(3).Attributes("OnClick") = Page.ClientScript.GetPostBackClientHyperlink(grd_sucursal, "Select$" & e.Row.RowIndex)
             e.Row.Cells(4).Attributes("OnClick") = Page.ClientScript.GetPostBackClientHyperlink(grd_sucursal, "Select$" & e.Row.RowIndex)
 
-            CType(e.Row.FindControl("txt_visita"), Web.UI.WebControls.TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
-            CType(e.Row.FindControl("txt_servicio"), Web.UI.WebControls.TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+            CType(e.Row.FindControl("txt_visita"), System.Web.UI.WebControls.TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+            CType(e.Row.FindControl("txt_servicio"), System.Web.UI.WebControls.TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
         End If
     End Sub
 

@@ -35,7 +35,7 @@ Partial Public Class controles_ort_inc_tiempos
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Ort_actividades2 As Global.controles_ort_ort_actividades
+    Protected WithEvents Ort_actividades2 As Global.website.samm_componentes.controles_ort_ort_actividades
 
     '''<summary>
     '''Control chb_agregarTiempo.

@@ -165,7 +165,7 @@ Partial Class controles_ort_inc_tiempos
         "document.getElementById('" & rfv_masTiempo.ClientID & "').enabled=false;" & _
         "document.getElementById('" & rfv_masTiempo.ClientID & "').style.display='none'" & _
          "}"
-        txt_masTiempo.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+        txt_masTiempo.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
 
     End Sub
 
@@ -336,7 +336,7 @@ Partial Class controles_ort_inc_tiempos
             Next
         End If
         If e.Row.RowType = DataControlRowType.DataRow Then
-            DirectCast(e.Row.FindControl("txtCantidad"), TextBox).Attributes("onkeypress") = "javascript: return pulsaNumero(event,this.id,false,false,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "');"
+            DirectCast(e.Row.FindControl("txtCantidad"), TextBox).Attributes("onkeypress") = "javascript: return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "');"
         End If
     End Sub
     Protected Sub grvTiempos_RowDeleting(sender As Object, e As GridViewDeleteEventArgs) Handles grvTiempos.RowDeleting

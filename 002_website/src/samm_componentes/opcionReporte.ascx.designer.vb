@@ -119,6 +119,6 @@ Partial Public Class controles_seg_rep_opcionReporte
     '''Campo generado automáticamente.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 End Class
 End Namespace

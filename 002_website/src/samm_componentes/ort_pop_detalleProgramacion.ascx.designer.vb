@@ -644,6 +644,6 @@ Partial Public Class controles_ort_pop_detalleProgramacion
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents bocadillo1 As Global.website.samm_componentes.controles_general_bocadillo
+    Protected WithEvents bocadillo1 As Global.website.controles_general_bocadillo
 End Class
 End Namespace

@@ -137,7 +137,7 @@ Partial Public Class controles_formsV_ort_reporteTecnico
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents ort_actividades As Global.controles_ort_ort_actividades
+    Protected WithEvents ort_actividades As Global.website.samm_componentes.controles_ort_ort_actividades
 
     '''<summary>
     '''Control tr_otsPreventiva.
@@ -299,7 +299,7 @@ Partial Public Class controles_formsV_ort_reporteTecnico
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents ort_gastos As Global.controles_ort_ort_gastos
+    Protected WithEvents ort_gastos As Global.website.samm_componentes.controles_ort_ort_gastos
 
     '''<summary>
     '''Control lbl_reporteNumero.

@@ -9,7 +9,7 @@ Imports Newtonsoft.Json.Linq
 
 Namespace samm_componentes
 Partial Class controles_doc_pop_previsualizacionReporte
-Inherits samm_web.Componente
+Inherits Componente
 
 #Region "Variables"
 

@@ -24,7 +24,7 @@ Partial Public Class controles_seg_cat_dimension_N
     ''' Editing and Duplicating save first and then raise "guardarRegistro". Searching raises
     ''' "ActualizaGrilla" with the built filter. In read-only state the click does nothing.
     ''' </summary>
-    Protected Sub imbGuardar_Click(sender As Object, e As Web.UI.ImageClickEventArgs) Handles imbGuardar.Click
+    Protected Sub imbGuardar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbGuardar.Click
         If a_enu_estadoFormulario = enu_estadoFormulario.Editando _
             Or a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
             s_guardarFormulario()

@@ -138,6 +138,6 @@ Partial Public Class controles_seg_cat_sistema
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 End Class
 End Namespace

@@ -11,7 +11,6 @@ Partial Public Class controles_seg_doc_documento_cotizacion
 
     Protected WithEvents bus_tercero_proveedor As Global.website.samm_controles.controles_busquedaAvanzada
 
-    Public Property a_int_idDocumentoGen As Integer
 
     Private Sub s_controlesEdicion()
 

@@ -287,6 +287,6 @@ Namespace samm_componentes
         '''Campo generado automáticamente.
         '''Modificar la ubicación del campo declarándolo en el archivo de diseñador.
         '''</remarks>
-        Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+        Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
     End Class
 End Namespace

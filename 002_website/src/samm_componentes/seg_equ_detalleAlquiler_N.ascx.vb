@@ -103,17 +103,17 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
         lbl_id_sucursal.Text = Resources.res_metadata.equ_detallealquiler_id_sucursal
         lbl_id_tercero.Text = Resources.res_metadata.equ_detallealquiler_id_tercero
         lbl_ValorHoraStandBy.Text = Resources.res_metadata.equ_detallealquiler_valorhorastandby
-        ftb_ValorHoraStandBy.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_ValorHoraStandBy.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_ValorHoraStandBy.ValidChars = "," Then
             txt_ValorHoraStandBy.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
         lbl_valorPeriodo.Text = Resources.res_metadata.equ_detallealquiler_valorperiodo
-        ftb_valorPeriodo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_valorPeriodo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_valorPeriodo.ValidChars = "," Then
             txt_valorPeriodo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
         lbl_valorMulta.Text = Resources.res_metadata.equ_detallealquiler_valormulta
-        ftb_valorMulta.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        ftb_valorMulta.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         If ftb_valorMulta.ValidChars = "," Then
             txt_valorMulta.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
@@ -177,9 +177,9 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
             fec_fechaDespacho_ff.CssClassHora = "txt_hora_bus"
             fec_fechaDevolucion_ff.CssClass = "txt_fecha_bus"
             fec_fechaDevolucion_ff.CssClassHora = "txt_hora_bus"
-            ftb_valorMulta.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
-            ftb_valorMulta.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
-            ftb_valorPeriodo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+            ftb_valorMulta.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+            ftb_valorMulta.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+            ftb_valorPeriodo.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         End If
 
         If Me.a_enu_estadoFormulario = enu_estadoFormulario.Editar Then
@@ -442,25 +442,25 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
         End If
 
         If txt_ValorHoraStandBy.Text <> "" And IsNumeric(txt_ValorHoraStandBy.Text) Then
-            str_filtro &= " and [ValorHoraStandBy] >= " & CDbl(txt_ValorHoraStandBy.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            str_filtro &= " and [ValorHoraStandBy] >= " & CDbl(txt_ValorHoraStandBy.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         If txt_ValorHoraStandBy_bus.Text <> "" And IsNumeric(txt_ValorHoraStandBy_bus.Text) Then
-            str_filtro &= " and [ValorHoraStandBy] <= " & CDbl(txt_ValorHoraStandBy_bus.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            str_filtro &= " and [ValorHoraStandBy] <= " & CDbl(txt_ValorHoraStandBy_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
         If txt_valorPeriodo.Text <> "" And IsNumeric(txt_valorPeriodo.Text) Then
-            str_filtro &= " and [valorPeriodo] >= " & CDbl(txt_valorPeriodo.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            str_filtro &= " and [valorPeriodo] >= " & CDbl(txt_valorPeriodo.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         If txt_valorPeriodo_bus.Text <> "" And IsNumeric(txt_valorPeriodo_bus.Text) Then
-            str_filtro &= " and [valorPeriodo] <= " & CDbl(txt_valorPeriodo_bus.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            str_filtro &= " and [valorPeriodo] <= " & CDbl(txt_valorPeriodo_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
         If txt_valorMulta.Text <> "" And IsNumeric(txt_valorMulta.Text) Then
-            str_filtro &= " and [valorMulta] >= " & CDbl(txt_valorMulta.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            str_filtro &= " and [valorMulta] >= " & CDbl(txt_valorMulta.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         If txt_valorMulta_bus.Text <> "" And IsNumeric(txt_valorMulta_bus.Text) Then
-            str_filtro &= " and [valorMulta] <= " & CDbl(txt_valorMulta_bus.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            str_filtro &= " and [valorMulta] <= " & CDbl(txt_valorMulta_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         If fec_fechaDespacho_ff.Texto <> "" Then

@@ -307,7 +307,7 @@ Partial Class controles_seg_ter_sucursal
         End If
 
         '''Validación de sucursales permitidas por el usurio en el caso de registros para clientes asociados
-        If Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual) Then
+        If samm_logica.Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual) Then
             ' This replaces the branch filter text that s_filtrarsucursales set. The new filter
             ' covers every active branch linked to the user's contacts, with no single third
             ' party.
@@ -357,13 +357,13 @@ Partial Class controles_seg_ter_sucursal
             '''guardar sublistas/Relacionadas de la sucursal
             If dtt_ter_sucursal.a_int_id > 0 Then
 
-                recurso = New Sucursal().f_str_asignarListasSucursal(dtt_ter_sucursal.a_int_id, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
+                recurso = New samm_logica.Sucursal().f_str_asignarListasSucursal(dtt_ter_sucursal.a_int_id, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
             End If
         Else
             ' When editing, price lists are assigned before the branch is saved. The branch save
             ' then overwrites recurso, so only its reply reaches the error check.
             If dtt_ter_sucursal.a_int_id > 0 Then
-                recurso = New Sucursal().f_str_asignarListasSucursal(dtt_ter_sucursal.a_int_id, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
+                recurso = New samm_logica.Sucursal().f_str_asignarListasSucursal(dtt_ter_sucursal.a_int_id, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
             End If
             ' Editing sends False for paraVenta and paraSoporte and keeps the stored paraAlquiler.
             recurso = t_obj_sucursal.f_str_sucursal(Me.a_int_idRegistroSeleccionado,
@@ -606,7 +606,7 @@ Partial Class controles_seg_ter_sucursal
 
 
     Private Sub s_filtrarsucursales(p_int_tercero As Integer)
-        If Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual) Then
+        If samm_logica.Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual) Then
             Me.s_filtrarSucursalesxTercero(p_int_tercero)
         Else
             ' The branch cannot be its own parent or pick a direct child as parent. For example,

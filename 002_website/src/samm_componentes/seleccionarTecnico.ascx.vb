@@ -4,7 +4,7 @@ Imports capadatos.samm_datos
 Imports website.samm_web
 Namespace samm_componentes
 Partial Class controles_ort_inc_seleccionarTecnico
-    Inherits website.Componente
+    Inherits Componente
 
     Public Property a_str_tecnicos() As String
         Set(ByVal value As String)

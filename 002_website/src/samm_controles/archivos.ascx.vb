@@ -7,7 +7,7 @@ Imports System.Web.UI.WebControls
 Imports System.IO
 Imports website.samm_web
 Imports System.Web
-Imports ICSharpCode.SharpZipLib.Checksums
+Imports ICSharpCode.SharpZipLib.Checksum
 
 Namespace samm_controles
 Partial Class controles_general_archivos

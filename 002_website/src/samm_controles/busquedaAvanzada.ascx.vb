@@ -397,8 +397,8 @@ Public MustInherit Class busquedaAvanzada
         Dim v_int_clienteID As Integer = web.f_int_clienteAutenticado
 
         If Not web.f_bln_esCliente Then
-            If (Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual)) Then
-                v_str_Filtro += Sucursal.f_str_filtroXSucursalesAsociadas(web.f_int_usuarioActual, web.f_str_empresaActual())
+            If (samm_logica.Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual)) Then
+                v_str_Filtro += samm_logica.Sucursal.f_str_filtroXSucursalesAsociadas(web.f_int_usuarioActual, web.f_str_empresaActual())
             End If
         Else
             v_str_Filtro = FabricaUsuario.f_obtenerUsuario.f_str_filtroSucursal("id", True, web.f_int_usuarioActual, v_gen_empresaID, v_int_clienteID)
@@ -409,7 +409,7 @@ Public MustInherit Class busquedaAvanzada
         Dim v_str_Filtro As String = " 1=1 "
         Dim v_int_terceroID As Integer = web.f_int_clienteAutenticado
 
-        If a_str_filtros.ToLower.Contains("escliente") AndAlso (Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual)) Then
+        If a_str_filtros.ToLower.Contains("escliente") AndAlso (samm_logica.Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual)) Then
             v_str_Filtro = Tercero.f_str_filtroXClientesAsociados1(web.f_int_usuarioActual, "id")
         End If
         Return v_str_Filtro
@@ -497,7 +497,7 @@ Public MustInherit Class busquedaAvanzada
                 v_str_columnasGrilla = Aplicacion.f_str_topBusquedas("", web.f_int_numeroRegistrosGrilla) + "id," & p_str_columnasGrilla
             End If
         End If
-        If p_str_tabla = "view_equ_equipo" Then v_str_columnasGrilla = Equipo.f_str_columnasCalculargarantia(v_str_columnasGrilla)
+        If p_str_tabla = "view_equ_equipo" Then v_str_columnasGrilla = samm_logica.Equipo.f_str_columnasCalculargarantia(v_str_columnasGrilla)
         If web.f_bln_empresaActualEsHoja Then v_str_columnasGrilla = v_str_columnasGrilla.Replace("multiempresa,", "")
         Return v_str_columnasGrilla
     End Function

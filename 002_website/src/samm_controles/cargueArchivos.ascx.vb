@@ -843,7 +843,7 @@ Public Class cargueArchivos
 
         For Each fila As DataRow In m_dtt_archivo.Rows
             Dim contieneValor As Boolean = True
-            For Each val In fila.ItemArray
+            For Each val As Object In fila.ItemArray
                 If val IsNot DBNull.Value AndAlso val.ToString <> "" Then
                     contieneValor = False
                     Exit For

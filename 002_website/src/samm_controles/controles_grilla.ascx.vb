@@ -10,7 +10,7 @@ Imports website.samm_web.web
 
 Namespace samm_controles
 Public Class controles_grilla
-    Inherits controles.Grilla
+    Inherits Grilla
 
     Public Property a_bln_nomostrarFechasHora() As Boolean
         Get
@@ -560,7 +560,7 @@ Public Class controles_grilla
 
                                 End If
                             End If
-                            p_palabra = p_palabra.Replace(p_str_condicion.Split("=")(0), f_str_textoRecurso(m_str_nombreRecurso, m_dtt_tabla.TableName, True))
+                            p_palabra = p_palabra.Replace(p_str_condicion.Split("=")(0), samm_web.web.f_str_textoRecurso(m_str_nombreRecurso, m_dtt_tabla.TableName, True))
                             m_str_filtroTraducido += p_palabra
                         Else
                             Dim m_str_nombreRecurso As String = ""
@@ -603,13 +603,13 @@ Public Class controles_grilla
                                 If m_dtt_tabla.Columns.Contains(m_str_nombreRecurso) Then
                                     p_palabra = p_str_condicion.Replace(p_str_condicion.Split("=")(1), m_dtt_tabla.Rows(0).Item(m_str_nombreRecurso).ToString)
                                 End If
-                                p_palabra = p_palabra.Replace(p_str_condicion.Split("=")(0), f_str_textoRecurso(m_str_parametro, m_dtt_tabla.TableName, True))
+                                p_palabra = p_palabra.Replace(p_str_condicion.Split("=")(0), samm_web.web.f_str_textoRecurso(m_str_parametro, m_dtt_tabla.TableName, True))
                                 m_str_filtroTraducido += p_palabra
                             Else
 
                                 Dim m_str_Arraycadena As String() = (New String() {" in "})
                                 If p_str_condicion.Contains(m_str_Arraycadena(0)) Then
-                                    p_palabra = p_palabra.Replace(p_str_condicion.Split(m_str_Arraycadena, StringSplitOptions.RemoveEmptyEntries)(0), f_str_textoRecurso(m_str_parametro, m_dtt_tabla.TableName, True))
+                                    p_palabra = p_palabra.Replace(p_str_condicion.Split(m_str_Arraycadena, StringSplitOptions.RemoveEmptyEntries)(0), samm_web.web.f_str_textoRecurso(m_str_parametro, m_dtt_tabla.TableName, True))
                                     m_str_filtroTraducido += p_palabra
                                 End If
 
@@ -626,7 +626,7 @@ Public Class controles_grilla
                             End If
                         End If
 
-                        m_str_parametro = f_str_textoRecurso(m_str_parametro, m_dtt_tabla.TableName.ToLower.Replace(".", "_"), True)
+                        m_str_parametro = samm_web.web.f_str_textoRecurso(m_str_parametro, m_dtt_tabla.TableName.ToLower.Replace(".", "_"), True)
 
 
                         If Not p_str_condicion.Split("=")(0).Contains("id") Then
@@ -701,7 +701,7 @@ Public Class controles_grilla
 
         If Session("columna_Ordenar") <> Nothing Then
             If Not Session("criterio_Ordenar") Is Nothing Then
-                p_str_nombreColumna = f_str_textoRecurso(Session("columna_Ordenar"), m_dtt_tabla.TableName, True)
+                p_str_nombreColumna = samm_web.web.f_str_textoRecurso(Session("columna_Ordenar"), m_dtt_tabla.TableName, True)
                 If p_str_nombreColumna <> "" And grvLista.Rows.Count > 0 Then
                     txt_mensajeGrilla_vistaHorizontal.Text &= "  {" & p_str_nombreColumna & " " & IIf(Session("criterio_Ordenar") = 1, Resources.res_nombreColumna.ascendente, Resources.res_nombreColumna.descendente) & "}"
                     txt_mensajeGrilla_vistaVertical.Text = txt_mensajeGrilla_vistaHorizontal.Text
@@ -806,7 +806,7 @@ Public Class controles_grilla
     Private Sub crear_boundField(ByVal p_nombre_columna As String, ByVal p_nombre_tabla As String, ByVal p_str_formato As String)
         Dim m_int_contador As Integer = 0
         If Not f_bln_empresaActualEsHoja OrElse Not p_nombre_columna = CType(0, enu_multiempresa).ToString Then
-            Dim m_str_nombreColumna As String = f_str_textoRecurso(p_nombre_columna.ToLower, p_nombre_tabla.ToLower, True)
+            Dim m_str_nombreColumna As String = samm_web.web.f_str_textoRecurso(p_nombre_columna.ToLower, p_nombre_tabla.ToLower, True)
             If Not m_str_nombreColumna = "" Then
                 For Each p_columnaCoincidente As DataControlField In grvLista.Columns
                     If p_columnaCoincidente.HeaderText = m_str_nombreColumna Then

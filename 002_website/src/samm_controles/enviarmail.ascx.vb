@@ -61,7 +61,7 @@ Partial Class controles_general_enviarmail
     End Sub
 
     Public Sub s_inicializarControles()
-        lbl_titulo.Text = forms_general_enviarmail
+        lbl_titulo.Text = Resources.res_tituloPagina.forms_general_enviarmail
 
         With bum_usuarios
             .a_str_campo = "email"

@@ -425,7 +425,7 @@ Partial Public Class controles_general_informacionMovil
             If Not (System.IO.File.Exists(t_str_diskFileSystemLocation & "temp\" & p_str_archivo)) Then
                 System.IO.File.Copy(t_str_fileLocalServer, t_str_diskFileSystemLocation & "temp\" & p_str_archivo)
             End If
-            Return f_str_sitioWeb() & "/images/temp/" & p_str_archivo
+            Return samm_web.web.f_str_sitioWeb() & "/images/temp/" & p_str_archivo
         Else
             Return ""
         End If
@@ -460,7 +460,7 @@ Partial Public Class controles_general_informacionMovil
                 Me.a_int_id_img = t_gen_archivo.a_int_id
                 ' The URL pattern is {id}_{name}. For example, id 42 with "foto.jpg" gives
                 ' ".../archivos/temp/42_foto.jpg".
-                t_str_urlImg = f_str_sitioWeb() & "/archivos/temp/" & t_gen_archivo.a_int_id.ToString & "_" & t_gen_archivo.a_str_archivo
+                t_str_urlImg = samm_web.web.f_str_sitioWeb() & "/archivos/temp/" & t_gen_archivo.a_int_id.ToString & "_" & t_gen_archivo.a_str_archivo
                 s_validarArchivosEnTemporal(t_dtt_arc)
 
                 If Me.a_bool_esPublica Then
@@ -518,7 +518,7 @@ Partial Public Class controles_general_informacionMovil
 
         If t_dtt_arc.Rows.Count > 0 Then
             Dim t_gen_archivo As New gen_archivo(CInt(t_dtt_arc.Rows(0)("id")), -1)
-            t_str_urlImg = f_str_sitioWeb() & "/archivos/temp/" & t_gen_archivo.a_int_id.ToString & "_" & t_gen_archivo.a_str_archivo
+            t_str_urlImg = samm_web.web.f_str_sitioWeb() & "/archivos/temp/" & t_gen_archivo.a_int_id.ToString & "_" & t_gen_archivo.a_str_archivo
             s_validarArchivosEnTemporal(t_dtt_arc)
 
             If Me.a_bool_esPublica Then
@@ -528,7 +528,7 @@ Partial Public Class controles_general_informacionMovil
             t_dtt_arc = gen_archivo.f_dttgen_archivos("tabla='cat_catalogo_equipo' and idObjeto=" & t_equ_equipo.a_int_id_catalogo_equipo & " and esPrincipal=1", "", "id,archivo,descripcion", f_str_empresaActual("gen_archivo"))
             If t_dtt_arc.Rows.Count > 0 Then
                 Dim t_gen_archivo As New gen_archivo(CInt(t_dtt_arc.Rows(0)("id")), -1)
-                t_str_urlImg = f_str_sitioWeb() & "/archivos/temp/" & t_gen_archivo.a_int_id.ToString & "_" & t_gen_archivo.a_str_archivo
+                t_str_urlImg = samm_web.web.f_str_sitioWeb() & "/archivos/temp/" & t_gen_archivo.a_int_id.ToString & "_" & t_gen_archivo.a_str_archivo
                 s_validarArchivosEnTemporal(t_dtt_arc)
 
                 If Me.a_bool_esPublica Then

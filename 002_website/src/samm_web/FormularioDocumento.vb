@@ -57,7 +57,7 @@ Public MustInherit Class FormularioDocumento
     ''' The title comes from the res_etiquetas_doc resource file.
     ''' </summary>
     Public Sub s_mostrarPopPendientes(ByVal p_int_id_documento As Integer)
-        Dim res_doc As Resources.ResourceManager = New Resources.ResourceManager("Resources.res_etiquetas_doc", System.Reflection.Assembly.Load("App_GlobalResources"))
+        Dim res_doc As System.Resources.ResourceManager = New System.Resources.ResourceManager("Resources.res_etiquetas_doc", System.Reflection.Assembly.Load("App_GlobalResources"))
 
         With popup
             .a_str_titulo = res_doc.GetString("elementosPendientes")
@@ -90,7 +90,7 @@ Public MustInherit Class FormularioDocumento
             ' The reason row is added only when a reason id is set. Its resources are loaded only
             ' in that case.
             If p_obj_doc.a_int_id_motivoestado > 0 Then
-                Dim res_meta As Resources.ResourceManager = New Resources.ResourceManager("Resources.res_metadata", System.Reflection.Assembly.Load("App_GlobalResources"))
+                Dim res_meta As System.Resources.ResourceManager = New System.Resources.ResourceManager("Resources.res_metadata", System.Reflection.Assembly.Load("App_GlobalResources"))
                 Dim obj_motivo As New doc_motivoestado(p_obj_doc.a_int_id_motivoestado, f_int_usuarioActual)
 
                 tc_celda.Controls.Add(New LiteralControl("<tr>"))
@@ -132,7 +132,7 @@ Public MustInherit Class FormularioDocumento
             tc_celda.Controls.Add(New LiteralControl("</tr>"))
 
             If p_obj_doc.a_int_id_motivoestado > 0 Then
-                Dim res_meta As Resources.ResourceManager = New Resources.ResourceManager("Resources.res_metadata", System.Reflection.Assembly.Load("App_GlobalResources"))
+                Dim res_meta As System.Resources.ResourceManager = New System.Resources.ResourceManager("Resources.res_metadata", System.Reflection.Assembly.Load("App_GlobalResources"))
                 Dim obj_motivo As New doc_motivoestado(p_obj_doc.a_int_id_motivoestado, f_int_usuarioActual)
 
                 tc_celda.Controls.Add(New LiteralControl("<tr>"))
@@ -213,7 +213,7 @@ Public MustInherit Class FormularioDocumento
         'Se usan los documentos relacionados por llaves para asegurarque no haya filas repetidas cuando se relacionan 2 o más docs contra 1 mismo
         dtt_relacionados.Columns.Add(New System.Data.DataColumn("id_documento", GetType(Integer)))
 
-        Dim res_etiquetas As New Resources.ResourceManager("Resources.res_etiquetas_doc", System.Reflection.Assembly.Load("App_GlobalResources"))
+        Dim res_etiquetas As New System.Resources.ResourceManager("Resources.res_etiquetas_doc", System.Reflection.Assembly.Load("App_GlobalResources"))
         If int_id_doc = Nothing Then 'No tiene ningún documento asociado, existe la opción asociar
             tc_celda = New TableCell
             tr_fila = New TableRow
@@ -353,7 +353,7 @@ Public MustInherit Class FormularioDocumento
         Dim obj_docC As doc_documento_cotizacion
         Dim int_id_docAprobado As Integer
         Dim int_id_doc As Integer
-        Dim res_etiquetas As New Resources.ResourceManager("Resources.res_etiquetas_doc", System.Reflection.Assembly.Load("App_GlobalResources"))
+        Dim res_etiquetas As New System.Resources.ResourceManager("Resources.res_etiquetas_doc", System.Reflection.Assembly.Load("App_GlobalResources"))
 
         ' Here too, 0 means no linked document, and the loop below stops on 0 or on an id already
         ' seen.
@@ -541,9 +541,16 @@ Public MustInherit Class FormularioDocumento
     End Function
 
     ''' <summary>
+    ''' Tipo de documento de la pagina, el mismo que devuelve get_tipoDocumento.
+    ''' </summary>
+    Public Function tipoDocumento() As enu_tipoDocumento
+        Return m_enu_tipoDocumento
+    End Function
+
+    ''' <summary>
     ''' Does nothing unless a subtype above 0 is selected.
     ''' </summary>
-    Public Sub s_setPrefijo(ByVal p_bus_subtipo As samm_controles.busquedaAvanzada, ByVal p_txtPrefijo As TextBox, ByVal p_bln_aplicarFiltroPrefijo As Boolean, ByVal p_bln_enlazar As Boolean)
+    Public Sub s_setPrefijo(ByVal p_bus_subtipo As samm_controles.busquedaAvanzada, ByVal p_txtPrefijo As TextBox, Optional ByVal p_bln_aplicarFiltroPrefijo As Boolean = False, Optional ByVal p_bln_enlazar As Boolean = False)
         If (p_bus_subtipo.ValorSeleccionado > 0) Then
             Dim obj_sub As New doc_subtipoDocumento(p_bus_subtipo.ValorSeleccionado)
             p_txtPrefijo.Text = obj_sub.a_str_prefijo

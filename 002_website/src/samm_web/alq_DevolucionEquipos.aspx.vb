@@ -8,7 +8,7 @@ Imports samcore.Miscelanea
 
 Namespace samm_web
 Partial Class forms_alq_alq_DevolucionEquipos
-    Inherits samm_logica.FormularioASPX
+    Inherits FormularioASPX
 
 #Region "Atributos"
     Private t_obj_devolucionAlquiler As samcore.IDevolucion = FabricaDevolucion.f_obj_obtenerDevolucion()
@@ -98,7 +98,7 @@ Partial Class forms_alq_alq_DevolucionEquipos
         Dim l_dtt_flujosdoc = doc_flujoDocumento.f_dttdoc_flujoDocumentos("id_subtipoDocumento_origen=" & l_doc_documento.a_int_id_subtipoDocumento & " and doc_subtipodocumento_destino_id_tipodocumento=" & 5, "", "", f_str_empresaActual)
 
         If l_dtt_flujosdoc.Rows.Count > 0 Then
-            p_strFiltro &= " id in(" & f_str_campoToComas(l_dtt_flujosdoc, "id_subtipoDocumento_destino") & ")"
+            p_strFiltro &= " id in(" & samm_logica.Miscelanea.f_str_campoToComas(l_dtt_flujosdoc, "id_subtipoDocumento_destino") & ")"
         Else
             ' With no flow configured, "1=0" leaves the subtype search empty, so the return button
             ' stops at the subtype check.
@@ -159,7 +159,7 @@ Partial Class forms_alq_alq_DevolucionEquipos
         ' subtypes of type 5.
         Dim l_dtt_flujosdoc = doc_flujoDocumento.f_dttdoc_flujoDocumentos("id_subtipoDocumento_origen=" & l_doc_documento.a_int_id_subtipoDocumento & " and doc_subtipodocumento_destino_id_tipodocumento=" & 5, "", "", f_str_empresaActual)
         If l_dtt_flujosdoc.Rows.Count > 0 Then
-            p_strFiltro &= " and id in(" & f_str_campoToComas(l_dtt_flujosdoc, "id_subtipoDocumento_destino") & ")"
+            p_strFiltro &= " and id in(" & samm_logica.Miscelanea.f_str_campoToComas(l_dtt_flujosdoc, "id_subtipoDocumento_destino") & ")"
         End If
 
 
@@ -171,8 +171,8 @@ Partial Class forms_alq_alq_DevolucionEquipos
         Dim p_filtrobodega As String = ""
         ' Without warehouses assigned to the user, both filters stay empty strings.
         If l_dtt_usuariobodega.Rows.Count > 0 Then
-            p_filtrobodega = " id in(" & f_str_campoToComas(l_dtt_usuariobodega, "id_bodega") & ")"
-            p_filtrosucursal = " id in(" & f_str_campoToComas(l_dtt_usuariobodega, "gen_bodega_id_sucursal") & ")"
+            p_filtrobodega = " id in(" & samm_logica.Miscelanea.f_str_campoToComas(l_dtt_usuariobodega, "id_bodega") & ")"
+            p_filtrosucursal = " id in(" & samm_logica.Miscelanea.f_str_campoToComas(l_dtt_usuariobodega, "gen_bodega_id_sucursal") & ")"
         End If
 
         lbl_otrosalquileres.Text = samcore.Aplicacion.f_str_textoRecurso("res_etiquetas", "otrosAlquileres")
@@ -225,7 +225,7 @@ Partial Class forms_alq_alq_DevolucionEquipos
 
         Dim l_dtt_flujosdocdes = doc_flujoDocumento.f_dttdoc_flujoDocumentos("id_subtipoDocumento_origen=" & l_doc_documento.a_int_id_subtipoDocumento & " and doc_subtipodocumento_destino_id_tipodocumento=" & 2, "", "", f_str_empresaActual)
         If l_dtt_flujosdocdes.Rows.Count > 0 Then
-            p_strFiltro &= " and id in(" & f_str_campoToComas(l_dtt_flujosdocdes, "id_subtipoDocumento_destino") & ")"
+            p_strFiltro &= " and id in(" & samm_logica.Miscelanea.f_str_campoToComas(l_dtt_flujosdocdes, "id_subtipoDocumento_destino") & ")"
 
         End If
 
@@ -690,7 +690,7 @@ Partial Class forms_alq_alq_DevolucionEquipos
 
                         Dim l_int_equipo As Integer = CInt(CType(l_row.FindControl("lbl_idEquipo"), Label).Text)
 
-                        Dim l_dbl_horometro As Double = If(Equipo.f_obj_ultimaTrazabilidad(l_int_equipo)?.a_dbl_horometro, 0.0)
+                        Dim l_dbl_horometro As Double = If(samm_logica.Equipo.f_obj_ultimaTrazabilidad(l_int_equipo)?.a_dbl_horometro, 0.0)
 
                         l_dtt_equipo.Rows(l_dtt_equipo.Rows.Count - 1)("horometro") = l_dbl_horometro
                     Else
@@ -1221,7 +1221,7 @@ Partial Class forms_alq_alq_DevolucionEquipos
         Dim p_str_horometros As String = ""
 
         For Each l_row As DataRow In p_dtt_equipo.Rows
-            p_str_horometros &= Equipo.f_str_horometroValido(CInt(l_row("horometro")), CInt(CDbl(l_row("id_equipo"))), fec_devolucion.FechaSeleccionada)
+            p_str_horometros &= samm_logica.Equipo.f_str_horometroValido(CInt(l_row("horometro")), CInt(CDbl(l_row("id_equipo"))), fec_devolucion.FechaSeleccionada)
         Next
         Return p_str_horometros
     End Function

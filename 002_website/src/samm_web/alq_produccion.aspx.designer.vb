@@ -206,6 +206,6 @@ Partial Public Class forms_alq_produccion
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents bti_aceptar As Global.website.samm_web.controles.BotonImagen
+    Protected WithEvents bti_aceptar As Global.controles.BotonImagen
 End Class
 End Namespace

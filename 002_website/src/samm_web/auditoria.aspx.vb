@@ -104,7 +104,7 @@ Public Class forms_general_auditoria
 
     Function f_dtt_Consultar(ByVal p_str_filtro As String) As DataTable
 
-        Dim v_str_lista As String = f_str_campoToComas(capadatos.samm_datos.tablas.f_dtt_tablas(TriState.UseDefault), "tabla")
+        Dim v_str_lista As String = samm_logica.Miscelanea.f_str_campoToComas(capadatos.samm_datos.tablas.f_dtt_tablas(TriState.UseDefault), "tabla")
         Dim v_str_filtro As String
 
         Dim v_dtt_sql As DataTable = Nothing
@@ -349,7 +349,7 @@ Public Class forms_general_auditoria
                 lbk_exportar.Visible = False
             End If
             For Each v_grr_fila As GridViewRow In grd_resultados.Rows
-                DirectCast(v_grr_fila.FindControl("img_restaurar"), Web.UI.WebControls.ImageButton).Attributes("onclick") = "javascript:if(!confirm('" & web.f_str_textoDesdeArchivoRecurso("res_mensajes", "deseaContinuar") & "')){return false;};"
+                DirectCast(v_grr_fila.FindControl("img_restaurar"), System.Web.UI.WebControls.ImageButton).Attributes("onclick") = "javascript:if(!confirm('" & web.f_str_textoDesdeArchivoRecurso("res_mensajes", "deseaContinuar") & "')){return false;};"
             Next
 
             grd_resultados.Visible = True

@@ -111,9 +111,9 @@ Public Class forms_cat_detalleTempario
             End If
             ' pulsaNumero gets the current culture's decimal separator so typed values convert on
             ' save. txtOrden passes a different fourth flag than the quantity boxes.
-            CType(e.Row.FindControl("txtCantidad"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
-            CType(e.Row.FindControl("txtCantidadFabricante"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
-            CType(e.Row.FindControl("txtOrden"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,true,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+            CType(e.Row.FindControl("txtCantidad"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+            CType(e.Row.FindControl("txtCantidadFabricante"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+            CType(e.Row.FindControl("txtOrden"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,false,true,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
         End If
     End Sub
 
@@ -248,7 +248,7 @@ Public Class forms_cat_detalleTempario
         'asignando onclick a botones de nevagacion 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('cat_detalleTempario','com');return false;"
         imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('cat_catalogo_tempario','imp',null,null,'&id=" & HttpUtility.JavaScriptStringEncode(Request.QueryString("ct")) & "');return false;"
-        txtCantidad.Attributes("onKeyPress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+        txtCantidad.Attributes("onKeyPress") = "javascript:return pulsaNumero(event,this.id,false,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
         lbl_pruebaCheckList.Text = f_str_textoDesdeArchivoRecurso("res_metadata", "cat_pruebachecklist_pruebachecklist")
         ' Adding is enabled only when ct is present.
         If Request.QueryString("ct") <> "" Then

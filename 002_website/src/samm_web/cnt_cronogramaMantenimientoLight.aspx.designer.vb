@@ -17,7 +17,7 @@ Partial Public Class forms_cnt_cronogramaMantenimientoLight
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents Calendario4meses1 As Global.controles_general_calendario
+    Protected WithEvents Calendario4meses1 As Global.website.controles_general_calendario
 
     '''<summary>
     '''Control popInterno.

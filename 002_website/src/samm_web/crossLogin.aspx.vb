@@ -60,7 +60,7 @@ Partial Class forms_publica_crossLogin
         Dim t_obj_correo As New samm_notificacion.Correo(samm_logica.Aplicacion.f_str_sitioWeb, web.f_str_empresaActual())
         Dim t_dtt_usuarios As DataTable
         Dim t_obj_usuario As seg_usuario
-        Dim t_msg_mail As Mail.MailMessage
+        Dim t_msg_mail As System.Net.Mail.MailMessage
         Dim t_str_clave As String
         Dim t_str_claveCifrada As String
         Dim t_correoModel As CorreoModel
@@ -69,7 +69,7 @@ Partial Class forms_publica_crossLogin
 
         t_dtt_usuarios = seg_usuario.f_dttseg_usuarios("usuario='" & Seguridad.f_str_AsegurarSQL(p_str_usuario, False, enu_tipoConsulta.filtro) & "' AND email='" & Seguridad.f_str_AsegurarSQL(p_str_correo, False, enu_tipoConsulta.filtro) & "'", "", "", "")
         If t_dtt_usuarios.Rows.Count > 0 Then
-            t_msg_mail = New Mail.MailMessage
+            t_msg_mail = New System.Net.Mail.MailMessage
             t_correoModel = New CorreoModel
             t_obj_usuario = New seg_usuario(CInt(t_dtt_usuarios.Rows(0)("id")), 0)
 

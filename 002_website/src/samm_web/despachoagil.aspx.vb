@@ -746,7 +746,7 @@ Partial Class forms_alq_despachoagil
         If Not a_dtt_detalle Is Nothing Then
             Dim row_errorMhor As DataRow() = a_dtt_detalle.Select(" mhor='true' and id_tipocatalogo ='" & enu_tipocatalogo.equipo & "'")
             For Each row_equ As DataRow In row_errorMhor
-                row_equ.Item("detalle") = Equipo.f_str_horometroValido(row_equ.Item("horometro"), row_equ.Item("id_catalogo"), fec_despacho.FechaSeleccionada)
+                row_equ.Item("detalle") = samm_logica.Equipo.f_str_horometroValido(row_equ.Item("horometro"), row_equ.Item("id_catalogo"), fec_despacho.FechaSeleccionada)
             Next
         End If
 

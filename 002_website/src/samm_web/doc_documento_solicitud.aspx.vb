@@ -307,7 +307,7 @@ Partial Class frm_doc_documento_solicitud
                 l_tr_filaPrincipal.Controls.Add(f_tr_estadoDocumentoMovil(m_obj_documento)) 'estado documento
 
 
-                Dim l_lbl_numeroDoc As New Web.UI.WebControls.Label
+                Dim l_lbl_numeroDoc As New System.Web.UI.WebControls.Label
                 Dim l_lbl_etiquetaDocumento As New Label
                 Dim l_lbl_doumentoTracelidad As New Label
 
@@ -367,7 +367,7 @@ Partial Class frm_doc_documento_solicitud
                 l_tr_filaPrincipal.Controls.Add(l_td_columnaP)
 
 
-                Dim l_lbl_tercerocliente As New Web.UI.WebControls.Label
+                Dim l_lbl_tercerocliente As New System.Web.UI.WebControls.Label
 
                 Dim l_lbl_etiquetaObservacion As New Label
 
@@ -407,8 +407,8 @@ Partial Class frm_doc_documento_solicitud
     End Function
 
     Private Sub s_agregarInfoAtributo(ByRef p_td As TableCell, p_documento As capaDatos.samm_datos.doc_documento)
-        Dim l_lbl_atributo As Web.UI.WebControls.Label
-        Dim l_lbl_valor As Web.UI.WebControls.Label
+        Dim l_lbl_atributo As System.Web.UI.WebControls.Label
+        Dim l_lbl_valor As System.Web.UI.WebControls.Label
 
 
         Dim l_dtt_atributo As New DataTable
@@ -417,7 +417,7 @@ Partial Class frm_doc_documento_solicitud
             p_td.Controls.Add(New LiteralControl("<br/>")) 'salto de linea
 
             'etiqueta atributos
-            l_lbl_valor = New Web.UI.WebControls.Label
+            l_lbl_valor = New System.Web.UI.WebControls.Label
             l_lbl_valor.CssClass = "lbl_etiquetaInformacion"
             l_lbl_valor.Text = Resources.res_metadata.equ_equipoatributo_equipoatributo & ": "
             p_td.Controls.Add(l_lbl_valor)
@@ -428,14 +428,14 @@ Partial Class frm_doc_documento_solicitud
 
             If l_row_atributo("documentoAtributo").GetType().ToString() <> "System.DBNull" Or l_row_atributo("id_opcionAtributo").GetType().ToString() <> "System.DBNull" Then
 
-                l_lbl_atributo = New Web.UI.WebControls.Label
+                l_lbl_atributo = New System.Web.UI.WebControls.Label
                 l_lbl_atributo.CssClass = "lbl_etiquetaInformacion"
                 l_lbl_atributo.Text = l_row_atributo("cat_atributo_atributo") & ": "
 
                 p_td.Controls.Add(l_lbl_atributo) 'etiqueta atributo
 
 
-                l_lbl_valor = New Web.UI.WebControls.Label
+                l_lbl_valor = New System.Web.UI.WebControls.Label
                 l_lbl_valor.CssClass = "lbl_textoInformacion"
 
                 If CInt(l_row_atributo("id_opcionAtributo")) > 0 Then
@@ -470,7 +470,7 @@ Partial Class frm_doc_documento_solicitud
                 l_tbl_tablaPrincipal.Controls.Add(f_tr_estadoDocumento(m_obj_documento)) 'estado documento
 
 
-                Dim l_lbl_numeroDoc As New Web.UI.WebControls.Label
+                Dim l_lbl_numeroDoc As New System.Web.UI.WebControls.Label
                 Dim l_lbl_etiquetaDocumento As New Label
                 Dim l_lbl_doumentoTracelidad As New Label
 
@@ -503,7 +503,7 @@ Partial Class frm_doc_documento_solicitud
                 l_td_columna.Controls.Add(l_lbl_numeroDoc) 'valor documento
                 l_td_columna.Controls.Add(New LiteralControl("<br/>")) 'salto de linea
 
-                Dim l_lbl_tercerocliente As New Web.UI.WebControls.Label
+                Dim l_lbl_tercerocliente As New System.Web.UI.WebControls.Label
 
                 Dim l_lbl_etiquetaObservacion As New Label
 

@@ -9,9 +9,6 @@ Namespace samm_web
 Partial Public Class forms_doc_itemDocumento
     Inherits FormularioDocumento
 
-    Private Property a_int_idDocumento As Integer
-    Private Property a_dtt_inventarioCatalogo As System.Data.DataTable
-    Private Property a_obj_documento As doc_documento
 
 
     Public Sub s_seleccionaCatalogo()
@@ -132,7 +129,7 @@ Partial Public Class forms_doc_itemDocumento
 
                                     ' An empty string means the item was saved. Any other value is
                                     ' used as a resource key for the error text.
-                                    i_str_error = f_str_guardarItemDocumento(obj_itemDocumento, True, f_str_licencia(True), f_str_empresaActual("doc_itemdocumento"), f_int_usuarioActual(), True)
+                                    i_str_error = Documento.f_str_guardarItemDocumento(obj_itemDocumento, True, f_str_licencia(True), f_str_empresaActual("doc_itemdocumento"), f_int_usuarioActual(), True)
 
                                 End With
                                 ' Only saved items are collected for the synchroniser and named in
@@ -230,7 +227,7 @@ Partial Public Class forms_doc_itemDocumento
                                 End If
 
 
-                                i_str_error = f_str_guardarItemDocumento(obj_itemDocumento, True, f_str_licencia(True), f_str_empresaActual("doc_itemdocumento"), f_int_usuarioActual(), True)
+                                i_str_error = Documento.f_str_guardarItemDocumento(obj_itemDocumento, True, f_str_licencia(True), f_str_empresaActual("doc_itemdocumento"), f_int_usuarioActual(), True)
 
                             End With
                             If i_str_error = "" Then
@@ -320,7 +317,7 @@ Partial Public Class forms_doc_itemDocumento
                             End If
 
 
-                            i_str_error = f_str_guardarItemDocumento(obj_itemDocumento, True, f_str_licencia(True), f_str_empresaActual("doc_itemdocumento"), f_int_usuarioActual(), True)
+                            i_str_error = Documento.f_str_guardarItemDocumento(obj_itemDocumento, True, f_str_licencia(True), f_str_empresaActual("doc_itemdocumento"), f_int_usuarioActual(), True)
 
                         End With
                         If i_str_error = "" Then

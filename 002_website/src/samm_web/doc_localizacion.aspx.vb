@@ -1069,7 +1069,7 @@ Partial Class forms_doc_localizacion
 #Region "Eventos"
 
 
-    Protected Sub bti_ajustar_Click(sender As Object, e As Web.UI.ImageClickEventArgs) Handles bti_ajustar.Click
+    Protected Sub bti_ajustar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles bti_ajustar.Click
         Dim l_col_columna As DataControlField
         If Me.bus_bodega.ValorSeleccionado > 0 Then
             'traduce edl grid
@@ -1084,7 +1084,7 @@ Partial Class forms_doc_localizacion
         End If
     End Sub
 
-    Protected Sub imbAceptar_Click(sender As Object, e As Web.UI.ImageClickEventArgs) Handles imbAceptar.Click
+    Protected Sub imbAceptar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbAceptar.Click
         Me.s_actualizarDatos()
         Me.s_guardaritemsMasivo()
     End Sub

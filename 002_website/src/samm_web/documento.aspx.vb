@@ -15,15 +15,6 @@ Partial Public Class forms_doc_itemDocumento
 
 
 
-    ''' <summary>
-    ''' These keep the current document, item and stock table between handlers. The document and
-    ''' stock table are rebuilt together after every grid change below.
-    ''' </summary>
-    Private Property a_int_idItem As Integer
-    Private Property a_int_idDocumento As Integer
-    Private Property a_dtt_inventarioCatalogo As DataTable
-
-    Private Property a_obj_documento As doc_documento
 
 #End Region
 

@@ -356,19 +356,6 @@ Namespace samm_web
             Return arr_numeroRepetido.Count
         End Function
 
-        Private Shared Function f_str_listaNumerica(ByVal p_str_lista As String) As String
-            If String.IsNullOrEmpty(p_str_lista) Then
-                Return ""
-            End If
-            Dim lst_valores As New System.Collections.Generic.List(Of String)
-            For Each str_valor As String In p_str_lista.Split(","c)
-                If str_valor.Trim() <> "" Then
-                    lst_valores.Add(Long.Parse(str_valor.Trim(), System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture))
-                End If
-            Next
-            Return String.Join(",", lst_valores)
-        End Function
-
         Protected Sub gri_resultados_trab_Seleccionar(sender As Object, e As System.EventArgs) Handles gri_resultados_trab.Seleccionar
             Dim dtt_detalle As DataTable = ort_programacion.f_dttort_programaciones("id_reporteTecnico=" & gri_resultados_trab.a_int_valorSeleccionado, "", "id_reporteTecnico as id,ort_reporteTecnico_trabajos as trabajos,ort_reporteTecnico_recomendaciones as recomendaciones,ort_reporteTecnico_compromisos as compromisos", "")
 

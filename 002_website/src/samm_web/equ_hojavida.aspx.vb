@@ -7,7 +7,6 @@ Imports System.Web.UI.WebControls
 Namespace samm_web
 Partial Class forms_equ_hojavida
     Inherits FormularioASPX
-    Private a_str_id_parametroValor As String
     Private Property a_str_id_parametro As String
         Get
             If String.IsNullOrEmpty(a_str_id_parametroValor) Then
@@ -23,7 +22,6 @@ Partial Class forms_equ_hojavida
             a_str_id_parametroValor = value
         End Set
     End Property
-    Private Property a_str_tipo_parametro As String
 
     Private Function f_str_listaNumerica(ByVal p_str_lista As String) As String
         Dim a_lst_valores As New List(Of String)
@@ -38,7 +36,6 @@ Partial Class forms_equ_hojavida
         End If
         Return String.Join(",", a_lst_valores)
     End Function
-    Private Property a_int_id_tipoDocumento As Integer
 
     Public Function f_dtt_filtrarDocumentosDoc() As DataTable
         Dim a_dtt_documentos As DataTable

@@ -129,8 +129,8 @@ Partial Class forms_alq_Configuracion
         Dim t_dtt_bodegas As DataTable = gen_bodega_usuario.f_dttgen_bodega_usuarios(t_str_filtrousuarioBodegasql, , , web.f_str_empresaActual)
 
         If t_dtt_bodegas.Rows.Count > 0 Then
-            t_str_filtrousuarioBodega = " id in(" & f_str_campoToComas(t_dtt_bodegas, "id_bodega") & ")"
-            t_str_filtrosucursalbodega = " id in(" & f_str_campoToComas(t_dtt_bodegas, "gen_bodega_id_sucursal") & ")"
+            t_str_filtrousuarioBodega = " id in(" & samm_logica.Miscelanea.f_str_campoToComas(t_dtt_bodegas, "id_bodega") & ")"
+            t_str_filtrosucursalbodega = " id in(" & samm_logica.Miscelanea.f_str_campoToComas(t_dtt_bodegas, "gen_bodega_id_sucursal") & ")"
         End If
 
 

@@ -9,17 +9,6 @@ Namespace samm_web
 Partial Public Class forms_doc_itemDocumento
     Inherits FormularioDocumento
 
-    Private Property a_int_idItem() As Int32
-    Private Property a_int_idDocumento() As Int32
-    Private Property a_dtt_inventarioCatalogo() As DataTable
-    Private Property a_dtt_catalogoTempario() As DataTable
-    Private Property a_obj_documento() As doc_documento
-    Private Property a_obj_moneda() As gen_moneda
-    Private Property a_obj_subtipoDocumento As doc_subtipoDocumento
-    Private Property a_bol_permiteCantidadesNegativas As Boolean
-    Private Property a_bol_permiteDuplicarItem As Boolean
-    Private Property a_bol_editarDetalleTempario As Boolean
-    Private Property m_bln_esPreliquidacion As Boolean
 
     Protected Sub grd_itemDocumento_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles grd_itemDocumento.RowDataBound
         Dim l_str_separadorDecimal As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator

@@ -14,7 +14,6 @@ Partial Public Class forms_doc_itemDocumento
 
 #Region "Propiedades"
 
-    Private Property a_int_idDocumento As Integer
 
 #End Region 'Fin de las propiedades
 

@@ -406,7 +406,7 @@ Partial Class forms_doc_itemDocumento
         ''Para esta pare no se usa un JsonResult del método js_Get sino que se instancia sólo la ruta hacia el API
         Dim baseUrl As String = ""
         Try
-            baseUrl = New Configuration.AppSettingsReader().GetValue("urlAPI", GetType(String)) & "api/syn/sincronizar"
+            baseUrl = New System.Configuration.AppSettingsReader().GetValue("urlAPI", GetType(String)) & "api/syn/sincronizar"
         Catch ex As Exception
             ' A missing or unreadable urlAPI setting also returns True without calling the API.
             Return True

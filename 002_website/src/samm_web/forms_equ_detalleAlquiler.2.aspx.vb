@@ -8,10 +8,6 @@ Namespace samm_web
 Partial Public Class forms_equ_detalleAlquiler
     Inherits FormularioASPX
 
-    Private Property a_int_tercero As Integer
-    Private Property a_int_registro As Integer
-    Private Property a_int_decimalesPrecio As Integer
-    Private Property a_dtt_bocadillo As DataTable
 
 #Region "Metodo Iniciar controles"
 

@@ -10,12 +10,6 @@ Namespace samm_web
 Partial Public Class forms_equ_detalleAlquiler
     Inherits FormularioASPX
 
-    ''' <summary>
-    ''' Document id that every query in the calculation filters on. It must be set before the
-    ''' calculation runs.
-    ''' </summary>
-    Private a_int_registro As Integer
-    Private a_dtt_bocadillo As DataTable
 #Region "Funciones"
 
     ''' <summary>

@@ -49,7 +49,7 @@ Partial Public Class forms_equ_detalleAlquiler
         End If
         ' Only equipment of the current rental is listed. The extra rentals picked in bus_alquiler
         ' only add their item prices at the next lookup.
-        Dim tablaEquipos As DataTable = f_dtt_equiposXfacturar(a_int_registro, samm_logica.web.f_str_empresaActual("doc_documento"))
+        Dim tablaEquipos As DataTable = f_dtt_equiposXfacturar(a_int_registro, web.f_str_empresaActual("doc_documento"))
         For Each equipo As DataRow In tablaEquipos.Rows
 
             ' Header row for the equipment. Its total stays empty;
@@ -465,10 +465,6 @@ Partial Public Class forms_equ_detalleAlquiler
         bus_alquiler.s_enlazar()
     End Sub
 #Region "Propiedades"
-    ''' <summary>
-    ''' Id of the rental document being billed. It also heads the list of rentals used for prices.
-    ''' </summary>
-    Private Property a_int_registro As Integer
 #End Region
 
 End Class

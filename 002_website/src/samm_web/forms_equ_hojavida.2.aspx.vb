@@ -14,7 +14,7 @@ Partial Public Class forms_equ_hojavida
     ''' <summary>
     ''' Returns Nothing until the first load stores the query string value.
     ''' </summary>
-    Private Property a_str_id_parametro As String
+    Private Property a_str_id_parametroValor As String
         Get
             Return ViewState("a_str_id_parametro")
         End Get

@@ -117,7 +117,7 @@ Public Class formularioASCX
 
     Protected Overridable Sub s_cambiarEstadoControles()
         Dim calendario As website.samm_controles.fechaAvanzada
-        Dim numero As Web.UI.WebControls.TextBox
+        Dim numero As System.Web.UI.WebControls.TextBox
 
         If a_enu_estadoFormulario = enu_estadoFormulario.Inactivo Then
             CType(FindControl("lbl_estadoformulario"), Label).Text = website.Resources.res_mensajes.formularioBloqueado
@@ -137,7 +137,7 @@ Public Class formularioASCX
             FindControl("imbGuardar").Visible = a_bln_puedeCrear
             ' A duplicate gets a blank document number and today's date. Both controls are
             ' optional in derived forms.
-            numero = CType(FindControl("txt_documento_numero"), Web.UI.WebControls.TextBox)
+            numero = CType(FindControl("txt_documento_numero"), System.Web.UI.WebControls.TextBox)
             If Not numero Is Nothing Then numero.Text = ""
             calendario = CType(FindControl("fec_fecha_fh"), website.samm_controles.fechaAvanzada)
             If Not calendario Is Nothing Then calendario.FechaSeleccionada = Now()

@@ -398,7 +398,7 @@ Namespace samm_web
 
         Private Sub s_accionBarra(ByVal p_str_comando As String)
 
-            Dim l_str_grupo As String = Request.Url.Segments.Item(Request.Url.Segments.Length - 2).Substring(0, 3)
+            Dim l_str_grupo As String = Request.Url.Segments(Request.Url.Segments.Length - 2).Substring(0, 3)
             Dim l_mgr As New System.Resources.ResourceManager("Resources.res_etiquetas_" & l_str_grupo, Reflection.Assembly.Load("App_GlobalResources"))
             popup.a_str_titulo = l_mgr.GetString(p_str_comando.Split("|")(1))
             popup.a_str_control = l_str_grupo & "/" & p_str_comando.Split("|")(1) & ".ascx"

@@ -78,12 +78,12 @@ Partial Public Class frm_cat_subtipoCatalogo
     End Sub
 
     Protected Sub imbGirar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbGirar.Click
-        Dim cookie As HttpCookie
+        Dim cookie As System.Web.HttpCookie
 
         If web.f_bol_formularioHorizontal Then
-            cookie = New HttpCookie("samm_disposicionPantalla", "1")
+            cookie = New System.Web.HttpCookie("samm_disposicionPantalla", "1")
         Else
-            cookie = New HttpCookie("samm_disposicionPantalla", "0")
+            cookie = New System.Web.HttpCookie("samm_disposicionPantalla", "0")
         End If
 
         cookie.Expires = DateTime.Now.AddYears(100)

@@ -13,7 +13,7 @@ Imports System.Resources
 
 Namespace samm_web
 Partial Class frm_cat_tipoCatalogo
-    Inherits website.FormularioASPX
+    Inherits FormularioASPX
 
 #Region "Variables"
     ' '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

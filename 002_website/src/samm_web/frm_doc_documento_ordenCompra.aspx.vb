@@ -380,9 +380,9 @@ Namespace samm_web
             Dim lvw_secVistas As View
             Dim lstr_nombreControl As String
             Dim lctl_formulariosASCX As Control
-            Dim ltbl_contenedorCTL As Web.UI.WebControls.Table
-            Dim ltbl_fila As Web.UI.WebControls.TableRow
-            Dim ltbl_celda As Web.UI.WebControls.TableCell
+            Dim ltbl_contenedorCTL As System.Web.UI.WebControls.Table
+            Dim ltbl_fila As System.Web.UI.WebControls.TableRow
+            Dim ltbl_celda As System.Web.UI.WebControls.TableCell
             Dim lintcta As Integer = 0
             Dim limg_esquina As Image
 
@@ -399,13 +399,13 @@ Namespace samm_web
                     lvw_secVistas = New View()
                     lvw_secVistas.ID = "svw_" & ldr_grpFuncionalidad("nombreControl")
 
-                    ltbl_contenedorCTL = New Web.UI.WebControls.Table
+                    ltbl_contenedorCTL = New System.Web.UI.WebControls.Table
                     ltbl_contenedorCTL.CellPadding = 0
                     ltbl_contenedorCTL.CellSpacing = 0
                     ltbl_contenedorCTL.Width = New Unit(100, UnitType.Percentage)
                     'Creamos la primer fila con el control correspondiente
-                    ltbl_fila = New Web.UI.WebControls.TableRow
-                    ltbl_celda = New Web.UI.WebControls.TableCell
+                    ltbl_fila = New System.Web.UI.WebControls.TableRow
+                    ltbl_celda = New System.Web.UI.WebControls.TableCell
                     ltbl_celda.ColumnSpan = 3
                     ltbl_celda.CssClass = "tbl_marcoFormulario"
                     If ldr_grpFuncionalidad.Item("nombreControl") <> m_str_tabla Then
@@ -439,9 +439,9 @@ Namespace samm_web
                     ltbl_fila.Controls.Add(ltbl_celda)
                     ltbl_contenedorCTL.Controls.Add(ltbl_fila)
                     'Creamos La Fila Para los esquineros de la tabla de la forma
-                    ltbl_fila = New Web.UI.WebControls.TableRow
+                    ltbl_fila = New System.Web.UI.WebControls.TableRow
                     'Esquinero Inferior Izquierdo
-                    ltbl_celda = New Web.UI.WebControls.TableCell
+                    ltbl_celda = New System.Web.UI.WebControls.TableCell
                     limg_esquina = New Image
                     limg_esquina.ImageUrl = "../../images/interfaz/pieFormIzq.png"
                     ltbl_celda.Controls.Add(limg_esquina)
@@ -450,12 +450,12 @@ Namespace samm_web
                     ltbl_fila.Controls.Add(ltbl_celda)
 
                     'CElda del centro
-                    ltbl_celda = New Web.UI.WebControls.TableCell
+                    ltbl_celda = New System.Web.UI.WebControls.TableCell
                     ltbl_celda.CssClass = "td_pieFormulario"
                     ltbl_fila.Controls.Add(ltbl_celda)
 
                     'Esquinero Inferior Derecho
-                    ltbl_celda = New Web.UI.WebControls.TableCell
+                    ltbl_celda = New System.Web.UI.WebControls.TableCell
                     limg_esquina = New Image
                     limg_esquina.ImageUrl = "../../images/interfaz/pieFormDer.png"
                     ltbl_celda.Controls.Add(limg_esquina)

@@ -169,7 +169,7 @@ Namespace samm_web
                 imbGirar.ImageUrl = "~/images/botones/girarH.gif"
             End If
 
-            imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+            imbAyuda.OnClientClick = "window.open('" & samm_web.web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
             imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 

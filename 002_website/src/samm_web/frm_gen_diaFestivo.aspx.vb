@@ -11,7 +11,7 @@ Imports System.Resources
 
 Namespace samm_web
 Partial Class frm_gen_diaFestivo
-    Inherits website.FormularioASPX
+    Inherits FormularioASPX
 
     Private m_mvw As MultiView
     Private m_obj_formulario As formularioASCX
@@ -47,7 +47,7 @@ Partial Class frm_gen_diaFestivo
     Protected Sub barraHerramientas_AccionBarra(ByVal sender As Object, ByVal e As EventArgs) Handles barraHerramientas.AccionBarra
         s_accionBarra(CType(e, CommandEventArgs).CommandArgument)
     End Sub
-    Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
+    Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.BUSCAR Then
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
@@ -58,13 +58,13 @@ Partial Class frm_gen_diaFestivo
         End If
         s_estadoInicial()
     End Sub
-    Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
+    Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
         s_estadoInicial()
         m_obj_formulario.Focus()
         m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CREAR
         s_llenarInformacion()
     End Sub
-    Protected Sub imbEliminar_Click(ByVal sender As Object, ByVal e As Web.UI.ImageClickEventArgs) Handles imbEliminar.Click
+    Protected Sub imbEliminar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbEliminar.Click
         popupInterno.a_str_titulo = Resources.res_controles.eliminar
         popupInterno.a_str_control = ""
         popupInterno.a_bol_mostrarSAMM = True
@@ -73,7 +73,7 @@ Partial Class frm_gen_diaFestivo
         popupInterno.a_bol_visible = True
         CType(Me.Page.Master.FindControl("upp_barra"), UpdatePanel).Update()
     End Sub
-    Protected Sub imbGirar_Click(ByVal sender As Object, ByVal e As Web.UI.ImageClickEventArgs) Handles imbGirar.Click
+    Protected Sub imbGirar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbGirar.Click
         Dim objCookieDisposicionPantalla As HttpCookie
         If f_bol_formularioHorizontal() Then
             objCookieDisposicionPantalla = New HttpCookie("samm_disposicionPantalla", "1")

@@ -37,7 +37,7 @@ Partial Class frm_rep_categoria
             s_parametrosURL()
             s_enlazarGrilla(sender, Nothing)
             If Request.QueryString("id") <> "" Then
-                s_seleccionarItemGrilla(Me, New Web.UI.WebControls.CommandEventArgs("", Request.QueryString("id")))
+                s_seleccionarItemGrilla(Me, New System.Web.UI.WebControls.CommandEventArgs("", Request.QueryString("id")))
             End If
         End If
     End Sub
@@ -48,7 +48,7 @@ Partial Class frm_rep_categoria
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Modificar Then
-            s_enlazarGrilla(sender, New Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
+            s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Modificar
@@ -376,7 +376,7 @@ Partial Class frm_rep_categoria
                     griPrincipal.a_int_indiceSeleccionado = 0
                 End If
                 griPrincipal.a_int_valorSeleccionado = m_obj_formulario.a_int_idRegistroSeleccionado
-                s_seleccionarItemGrilla(Me, New Web.UI.WebControls.CommandEventArgs("", m_obj_formulario.a_int_idRegistroSeleccionado))
+                s_seleccionarItemGrilla(Me, New System.Web.UI.WebControls.CommandEventArgs("", m_obj_formulario.a_int_idRegistroSeleccionado))
             End If
         Else
             l_str_filtro = griPrincipal.a_str_filtro
@@ -397,7 +397,7 @@ Partial Class frm_rep_categoria
         griPrincipal.s_enlazar(l_dtt_tabla, False)
         If l_dtt_tabla.Rows.Count = 1 And m_obj_formulario.a_enu_estadoFormulario <> enu_estadoFormulario.Crear Then
             griPrincipal.a_int_indiceSeleccionado = 0
-            s_seleccionarItemGrilla(griPrincipal, New Web.UI.WebControls.CommandEventArgs("seleccion", l_dtt_tabla.Rows(0)("id")))
+            s_seleccionarItemGrilla(griPrincipal, New System.Web.UI.WebControls.CommandEventArgs("seleccion", l_dtt_tabla.Rows(0)("id")))
         Else
             s_llenarInformacion()
         End If

@@ -63,7 +63,7 @@ Public Class frm_rep_pbi
         pnl_embed.Visible = False
 
         Dim l_url As String
-        l_url = f_str_parametroGeneral(enu_config.pbi_urlGenerica.ToString(), "general", web.f_str_empresaActual("gen_parametro"))
+        l_url = samm_logica.Aplicacion.f_str_parametroGeneral(enu_config.pbi_urlGenerica.ToString(), "general", web.f_str_empresaActual("gen_parametro"))
         ' A blank or whitespace-only value trims to empty and gets the not-configured message
         ' below.
         l_url = l_url.Trim()

@@ -9,7 +9,7 @@ Imports System.Web.UI.WebControls
 
 Namespace samm_web
 Public Class frm_ter_sucursal
-    Inherits website.FormularioASPX
+    Inherits FormularioASPX
     Protected WithEvents griPrincipal As samm_controles.controles_grilla
     Protected WithEvents Tabs As website.samm_controles.controles_generales_tabs
     Protected WithEvents imbNuevo As controles.BotonImagen

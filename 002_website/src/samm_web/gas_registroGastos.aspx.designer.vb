@@ -21,7 +21,7 @@ Partial Public Class forms_gas_gas_registroGastos
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents calendario As Global.controles_general_calendario
+    Protected WithEvents calendario As Global.website.controles_general_calendario
 
     '''<summary>
     '''Control Panel2.

@@ -7,7 +7,7 @@ Imports website.samm_controles
 
 Namespace samm_web
 Partial Public Class forms_gen_maestros
-    Inherits capadatos.FormularioASPX
+    Inherits FormularioASPX
 
 #Region "Contratos"
     ''' <summary>

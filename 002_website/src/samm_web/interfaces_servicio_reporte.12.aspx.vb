@@ -11,17 +11,6 @@ Namespace samm_web
 Partial Public Class interfaces_servicio_reporte
     Inherits FormularioASPX
 
-    ''' <summary>
-    ''' Each array is indexed by the SelectedIndex of its radio list, so its entries must stay in
-    ''' the same order as that list's items.
-    ''' </summary>
-    Private a_arr_txtDefecto As Array
-    Private a_arr_txtDefectoRec As Array
-    Private a_arr_txtDefectoCom As Array
-    Private a_dtt_catalogoSug As DataTable
-    Private str_selectedAllItem As String
-    Private str_selectedItem As String
-    Private a_dtt_tiempos As DataTable
 
     ''' <summary>
     ''' This rebuilds the selected-activity table from the grid's check boxes. The table's columns

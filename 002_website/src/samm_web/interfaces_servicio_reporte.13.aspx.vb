@@ -9,13 +9,6 @@ Namespace samm_web
 Partial Public Class interfaces_servicio_reporte
     Inherits FormularioASPX
 
-    Private a_bol_esproveedor As Boolean
-
-    Private a_int_cantidadReg As Integer
-    ''' <summary>
-    ''' Pairs of plain text and HTML for the four long fields, filled by s_desglozarTextoLargo.
-    ''' </summary>
-    Private dpl_trabajos, dpl_recomendaciones, dpl_compromisos, dpl_diagnostico As (text As String, html As String)
 
 
 #Region "Sugerencia de catalogos"

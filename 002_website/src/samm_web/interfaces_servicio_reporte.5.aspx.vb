@@ -17,13 +17,6 @@ Partial Public Class interfaces_servicio_reporte
 
 #Region "Variables privadas"
 
-    'Variable privada para guardar el datatable de actividades
-    'Lo anterior es para recordar la estructura y condiciones de las actividades reportadas
-    'para luego serializar los registros y guardarlos en la base de datos
-    Private a_dtt_tareas As DataTable
-    Private a_dtt_actividades As DataTable
-    Private a_str_valores As String
-    Private a_str_valoresIngre As String
 
 #End Region
 

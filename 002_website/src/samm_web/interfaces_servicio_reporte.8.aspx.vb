@@ -147,20 +147,20 @@ Partial Public Class interfaces_servicio_reporte
 
         Dim l_int_txtporDefecto As Integer = enu_config.txtPorDefecto
         If samcore.Aplicacion.f_str_parametroGeneral(l_int_txtporDefecto.ToString(), modulos.ots.ToString(), f_str_empresaActual("gen_parametro")).Trim() = "1" Then
-            txt_trabajos.ValidateRequestMode = Web.UI.ValidateRequestMode.Disabled
-            txt_recomendaciones.ValidateRequestMode = Web.UI.ValidateRequestMode.Disabled
-            txt_compromisos.ValidateRequestMode = Web.UI.ValidateRequestMode.Disabled
-            txt_diagnostico.ValidateRequestMode = Web.UI.ValidateRequestMode.Disabled
+            txt_trabajos.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
+            txt_recomendaciones.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
+            txt_compromisos.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
+            txt_diagnostico.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
             ' Se usan en el JScript para poder asignar el control del ckeditor
             txt_trabajos.CssClass &= " texto-enriquecido "
             txt_recomendaciones.CssClass &= " texto-enriquecido "
             txt_compromisos.CssClass &= " texto-enriquecido "
             txt_diagnostico.CssClass &= " texto-enriquecido "
         Else
-            txt_trabajos.ValidateRequestMode = Web.UI.ValidateRequestMode.Enabled
-            txt_recomendaciones.ValidateRequestMode = Web.UI.ValidateRequestMode.Enabled
-            txt_compromisos.ValidateRequestMode = Web.UI.ValidateRequestMode.Enabled
-            txt_diagnostico.ValidateRequestMode = Web.UI.ValidateRequestMode.Enabled
+            txt_trabajos.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Enabled
+            txt_recomendaciones.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Enabled
+            txt_compromisos.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Enabled
+            txt_diagnostico.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Enabled
         End If
 
         lbl_inicio.InnerText = f_str_textoDesdeArchivoRecurso("res_etiquetas_ort", "inicio")

@@ -39,7 +39,7 @@ Partial Public Class forms_doc_itemDocumento
     ''' The Global prefix with no namespace means this class is looked up from the root namespace,
     ''' so moving it into a namespace breaks this declaration.
     ''' </summary>
-    Protected WithEvents Bocadillo As Global.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 
     ''' <summary>
     ''' A new page instance is built for every request, so these fields start empty on each postback

@@ -15,8 +15,6 @@ Namespace samm_web
 Partial Public Class forms_doc_itemDocumento
     Inherits FormularioDocumento
 
-    Private Property a_int_idDocumento As Integer
-    Private Property a_obj_documento As doc_documento
 
     ''' <summary>
     ''' Retorna el body que debe enviarse a la capa de logica para ejecutar acciones sobre los items en SammApi
@@ -102,7 +100,7 @@ Partial Public Class forms_doc_itemDocumento
 
 
 
-    Protected Sub bti_calcular_Click(sender As Object, e As Web.UI.ImageClickEventArgs) Handles bti_calcular.Click
+    Protected Sub bti_calcular_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles bti_calcular.Click
         s_propiedadesPopup("doc/pop_calcularInventario.ascx", f_str_textoDesdeArchivoRecurso("res_etiquetas", "items"), a_int_idDocumento)
     End Sub
 

@@ -39,7 +39,7 @@ Partial Public Class mas_grillaFormularioHorizontalNoAjax
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents bocadillo1 As Global.website.samm_web.controles_general_bocadillo
+    Protected WithEvents bocadillo1 As Global.website.controles_general_bocadillo
 
     '''<summary>
     '''Control img_menuAnterior.

@@ -52,9 +52,9 @@ Public Class MasterPage
 
     'funcion que devuelve el titulo de la pagina que se esta cargando
     Function f_str_titulo() As String
-        Dim s_rm_etiquetas As New Resources.ResourceManager("Resources.res_etiquetas", System.Reflection.Assembly.Load("App_GlobalResources"))
+        Dim s_rm_etiquetas As New System.Resources.ResourceManager("Resources.res_etiquetas", System.Reflection.Assembly.Load("App_GlobalResources"))
         If Me.Page.Title = "" Then
-            Dim s_rm = New Resources.ResourceManager("Resources.res_tituloPagina", System.Reflection.Assembly.Load("App_GlobalResources"))
+            Dim s_rm = New System.Resources.ResourceManager("Resources.res_tituloPagina", System.Reflection.Assembly.Load("App_GlobalResources"))
             ' Builds a resource key from the request path. For example,
             ' "/forms/ventas/clientes.aspx" gives "forms_clientes", and the fallback key below
             ' gives "forms_ventas_clientes". Paths with fewer than three segments throw here.
@@ -115,7 +115,7 @@ Public Class MasterPage
         ' Builds a separate culture from the UI culture name, because the thread's current one may
         ' be read-only. Only CurrentCulture is replaced, so resource lookups still follow the UI
         ' culture.
-        Dim s_culturaDefault As New Globalization.CultureInfo(Threading.Thread.CurrentThread.CurrentUICulture.Name, True)
+        Dim s_culturaDefault As New System.Globalization.CultureInfo(Threading.Thread.CurrentThread.CurrentUICulture.Name, True)
 
         'DECIMALES
         Dim str_dec_precios As String = f_str_parametroGeneral("decimalesPrecios", "general", web.f_str_empresaActual())

@@ -48,7 +48,7 @@ Partial Public Class master_master_mas_fomularioSinGrillaNoAjax
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents bocadillo1 As Global.website.samm_web.controles_general_bocadillo
+    Protected WithEvents bocadillo1 As Global.website.controles_general_bocadillo
 
     '''<summary>
     '''Control img_menuAnterior.

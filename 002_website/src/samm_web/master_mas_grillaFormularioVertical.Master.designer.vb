@@ -30,7 +30,7 @@ Partial Public Class master_mas_grillaFormularioVertical
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents bocadillo1 As Global.website.samm_web.controles_general_bocadillo
+    Protected WithEvents bocadillo1 As Global.website.controles_general_bocadillo
 
     '''<summary>
     '''Control scm_general.

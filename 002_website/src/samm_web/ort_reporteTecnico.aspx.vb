@@ -1303,7 +1303,7 @@ Partial Public Class frm_ort_reporteTecnico
         ' Carga los mensajes de configuración del sistema
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim idioma As String = Request.Url.Segments(Request.Url.Segments.Length - 2).Substring(0, 3)
-        Dim rme As New Resources.ResourceManager("Resources.res_etiquetas_" & idioma, System.Reflection.Assembly.Load("App_GlobalResources"))
+        Dim rme As New System.Resources.ResourceManager("Resources.res_etiquetas_" & idioma, System.Reflection.Assembly.Load("App_GlobalResources"))
 
         popup.a_str_titulo = rme.GetString(p_str_comando.Split("|")(1))
         popup.a_str_control = idioma & "/" & p_str_comando.Split("|")(1) & ".ascx"

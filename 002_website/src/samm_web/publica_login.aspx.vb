@@ -351,7 +351,7 @@ Partial Class publica_login
 
                 drpEmpresa.Visible = False
 
-                If t_Aplicacion.f_dtt_listadoEmpresas("").Count = 1 Then
+                If t_Aplicacion.f_dtt_listadoEmpresas("").Rows.Count = 1 Then
                     lbl_unaEmpresa.Text = t_Aplicacion.f_dtt_listadoEmpresas("")(0).Item("empresa")
                 Else
                     lbl_unaEmpresa.Text = "$No hay empresas configuradas en esta base de datos"

@@ -29,6 +29,6 @@ Partial Public Class forms_general_ubicacionTecnicos
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Bocadillo As Global.website.samm_web.controles_general_bocadillo
+    Protected WithEvents Bocadillo As Global.website.controles_general_bocadillo
 End Class
 End Namespace

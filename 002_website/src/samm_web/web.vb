@@ -47,6 +47,34 @@ Namespace samm_web
             verde
             rojo
             beige
+            reportada
+            disponible
+        End Enum
+
+        ''' <summary>
+        ''' Campos del formulario de ordenes de trabajo que el parametro "CamposOT" muestra; el
+        ''' parametro guarda la lista de sus valores separados por comas.
+        ''' </summary>
+        Enum enu_campos_oculto
+            cargo = 1
+            contacto = 2
+            contacto_texto = 3
+            coordinador = 4
+            departamento_solicitud = 5
+            diagnostico_inicial = 6
+            direccionUbicacion = 7
+            documento_codigo = 8
+            duracion_estimada = 9
+            email = 10
+            en_taller = 11
+            fax = 12
+            fechaCompromiso = 13
+            fechaSugerida = 14
+            id_sistema = 15
+            id_zona = 16
+            proveedor = 17
+            reclamacion_fabrica = 18
+            telefono = 19
         End Enum
 
         Private t_obj_Usuario As IUsuario = FabricaUsuario.f_obtenerUsuario
@@ -527,7 +555,7 @@ Namespace samm_web
             Return dtt
         End Function
 
-        Public Shared Function f_dtt_archivosXcarpeta(ByVal p_str_carpeta As String, ByVal p_dtt_cotizacion As capadatos.samm_datos.doc_documento_cotizacion) As DataTable
+        Public Shared Function f_dtt_archivosXcarpetaCotizacion(ByVal p_str_carpeta As String, ByVal p_dtt_cotizacion As capadatos.samm_datos.doc_documento_cotizacion) As DataTable
             Dim m_dt_detalleCot As DataTable = capadatos.samm_datos.doc_documento_cotizacion.f_dttdoc_documento_cotizaciones("doc_documento_cotizacion_prefijo ='" & p_dtt_cotizacion.a_str_prefijo & "' and doc_documento_cotizacion_documento_numero= " & p_dtt_cotizacion.a_int_documento_numero(), "", "", f_str_empresaActual)
             Dim dtt As New DataTable
             dtt.Columns.Add("archivo")

@@ -9,11 +9,11 @@
   <tr><td><asp:DropDownList ID="drp_opcionafiliacion" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_numEquipos" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_modelo" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_modelo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipos" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_crearOT" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_equiposAfiliados" runat="server"></asp:Label></td></tr>
   <tr><td><div id="div_equipos" runat="server"></div></td></tr>

@@ -3,7 +3,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_titulo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_seleccionarElemento" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_serializados" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_serializados" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="Label6" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="label11" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>

@@ -4,11 +4,11 @@
 <%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_id_tipoServicio" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario_coordinador" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_departamentoSolicitud" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaSugerida_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaSugerida_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaSugerida_fh_busA" runat="server"></asp:Label></td></tr>

@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_repuesto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_repuestos" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_repuestos" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>

@@ -10,7 +10,7 @@
           <td>
             <samm:BotonImagen ID="btn_aplicarTodaFamilia" runat="server" />
             <asp:Label ID="lbl" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_familia" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" />
             <table id="tbl_pocosModelos" runat="server" border="0" cellpadding="2" cellspacing="0">
               <tr>
                 <td>
@@ -25,9 +25,9 @@
                           <tr>
                             <td>
                               <asp:Label ID="lbl_tipo" runat="server"></asp:Label>
-                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_tipoDocumento" runat="server" />
+                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" />
                               <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
-                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_subtipoDocumento" runat="server" />
+                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
                               <table id="Table3" runat="server" border="0" cellpadding="2" cellspacing="0">
                                 <tr>
                                   <td>

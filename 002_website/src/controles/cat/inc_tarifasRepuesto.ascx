@@ -2,9 +2,9 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_tipoTarifa" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipotarifa" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipotarifa" a_str_tabla="alq_tipotarifa" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_tarifas" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tarifa" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tarifa" a_str_tabla="cat_tarifa" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:GridView ID="grv_tarifas" runat="server"></asp:GridView></td></tr>
 </table>

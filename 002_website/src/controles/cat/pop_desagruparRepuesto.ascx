@@ -3,7 +3,7 @@
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegaDestino" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegaDestino" a_str_tabla="gen_bodega" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadConformar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadConformar" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_maximo" runat="server"></asp:Label></td></tr>

@@ -4,19 +4,19 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lblSistema" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busSistema" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busSistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblTipoCatalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busTipoCatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busTipoCatalogo" a_str_tabla="cat_tipoCatalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblcatalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busCatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busCatalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblPrueba" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="busPrueba" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblTipoDetalleActividad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rblTipoDetalle" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lblCargo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busCargo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busCargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblRepuestoActividad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busRepuesto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busRepuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblCantidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtCantidad" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtCantidad"></asp:RequiredFieldValidator></td></tr>

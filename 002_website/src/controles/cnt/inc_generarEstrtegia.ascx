@@ -45,7 +45,7 @@
             <asp:DropDownList ID="drp_diaHabil" runat="server"></asp:DropDownList>
             <asp:Label ID="lbl_tempario" runat="server"></asp:Label>
             <asp:CheckBox ID="chk_temparioModelo" runat="server" />
-            <uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" />
             <asp:Panel ID="pnlTemparioDias" runat="server"></asp:Panel>
             <asp:Label ID="lbl_estrategia0" runat="server"></asp:Label>
             <asp:DropDownList ID="drp_estrategiaTempario" runat="server"></asp:DropDownList>

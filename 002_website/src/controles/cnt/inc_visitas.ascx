@@ -4,17 +4,17 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_desafiliados" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_tempario" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_ff_busA" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_ff" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_ff_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_modo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_modo" runat="server"></asp:RadioButtonList></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>

@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_repuesto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_repuesto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidad" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidad"></asp:RequiredFieldValidator></td></tr>

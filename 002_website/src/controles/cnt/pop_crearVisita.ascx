@@ -5,13 +5,13 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chb_mostrarTodo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_ajustarManuales" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_ajustarManuales" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_ajustarManuales" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_ajustarManuales" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_ajustarManuales"></asp:RequiredFieldValidator></td></tr>
   <tr>
     <td>

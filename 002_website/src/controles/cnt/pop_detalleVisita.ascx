@@ -62,13 +62,13 @@
                         <asp:RequiredFieldValidator ID="rfv_promedio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_promedio"></asp:RequiredFieldValidator>
                         <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" TargetControlID="txt_promedio" />
                         <asp:Label ID="lbl_ajustarManuales" runat="server"></asp:Label>
-                        <asp:RadioButtonList ID="rbl_ajustarManuales" runat="server"></asp:RadioButtonList>
+                        <asp:RadioButtonList ID="rbl_ajustarManuales" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
                         <samm:BotonImagen ID="bti_ajustarCronograma" runat="server" />
                         <asp:Panel ID="pnl_adiciones" runat="server"></asp:Panel>
                         <asp:Label ID="lbl_tercero_3" runat="server"></asp:Label>
-                        <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" runat="server" />
+                        <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" a_str_tabla="cat_tipoCatalogo" runat="server" />
                         <asp:Label ID="lbl_tercero_4" runat="server"></asp:Label>
-                        <uc:controles_busquedaAvanzada ID="bus_catalogo" runat="server" />
+                        <uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" />
                         <asp:GridView ID="grd_catalogo" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" TargetControlID="txt_precio" /> <asp:TextBox ID="txt_precio" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
                         <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
                         <asp:LinkButton ID="lnk_crearOT" runat="server"></asp:LinkButton>

@@ -6,7 +6,7 @@
   <tr><td><asp:TextBox ID="txt_tiempo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_tiempo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tiempo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_prioridad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridad" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estrategia" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_estrategia" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>

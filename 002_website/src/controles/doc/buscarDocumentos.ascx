@@ -4,11 +4,11 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_subtipo_documento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo_documento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo_documento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:HyperLink ID="hyp_OT" runat="server"></asp:HyperLink></td></tr>
   <tr><td><asp:Label ID="lbl_cerrarCotizacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label></td></tr>
@@ -20,7 +20,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaSugerida_fh" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaSugerida_fh_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estados" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_siguiente" runat="server" SkinID="Siguiente" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_seleccionarTODO" runat="server" /></td></tr>

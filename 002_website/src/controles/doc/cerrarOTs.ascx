@@ -12,17 +12,17 @@
   <tr><td><asp:Label ID="lbl_numeroREG2" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblMensajeNoCierra" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr id="tr_cliente" runat="server">
     <td>
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
     </td>
   </tr>
   <tr id="tr_sucursal" runat="server">
     <td>
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="lbl_notas" runat="server"></asp:Label>
       <asp:TextBox ID="txt_notas" runat="server" />
       <asp:Label ID="lbl_factura" runat="server"></asp:Label>

@@ -19,7 +19,7 @@
   <tr><td><asp:TextBox ID="txt_alquiler_numero_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_alquiler_numero_bus" runat="server" TargetControlID="txt_alquiler_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label></td></tr>
@@ -27,7 +27,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label></td></tr>
@@ -40,7 +40,7 @@
   <tr><td><asp:TextBox ID="txt_alquiler_codigo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_alquiler_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_alquiler_codigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaCompromiso_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaCompromiso_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaCompromiso_ff_busA" runat="server"></asp:Label></td></tr>
@@ -54,16 +54,16 @@
   <tr id="tr_documento" runat="server">
     <td>
       <asp:Label ID="lbl_id_documento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_mesVencido" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_mesVencido" runat="server"></asp:DropDownList>
       <asp:RequiredFieldValidator ID="rfv_mesVencido" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_mesVencido"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_observaciones" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_observaciones" runat="server" />
       <asp:Label ID="lbl_estados" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estados" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuarioAsignado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuarioAsignado" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_men" runat="server"></asp:Label>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>

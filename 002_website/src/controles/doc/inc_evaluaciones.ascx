@@ -5,7 +5,7 @@
 <%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_check" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_evaluacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_evaluacion" a_str_tabla="doc_evaluacion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fecFecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>

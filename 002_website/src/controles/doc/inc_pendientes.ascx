@@ -5,9 +5,9 @@
   <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_modelos" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busCatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busCatalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busTipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busTipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="ValidationSummary1" runat="server" /></td></tr>

@@ -7,7 +7,7 @@
   <tr><td><asp:TextBox ID="txt_itemDocumento" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_itemDocumento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_itemDocumento"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_itemDocumento_superior" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_itemDocumento_superior" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_itemDocumento_superior" a_str_tabla="doc_itemDocumento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
 </table>

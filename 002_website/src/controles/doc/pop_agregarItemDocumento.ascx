@@ -16,23 +16,23 @@
   <tr><td><asp:Label ID="lbl_detalle" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_detalle" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_procedimientoAlmacenado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_resumenrepuesto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_itemDocumento_superior" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_itemDocumento_superior" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_itemDocumento_superior" a_str_tabla="doc_itemDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_costear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_esUrgente" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esUrgente" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esUrgente" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:CheckBox ID="chk_sugerirLoc" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_bodega" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
   <tr><td><asp:GridView ID="grd_localizaciones" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_total" runat="server"></asp:Label> <asp:Label ID="lbl_plan" runat="server"></asp:Label> <asp:Label ID="lbl_planeado" runat="server"></asp:Label> <asp:Label ID="lbl_idLoc" runat="server"></asp:Label> <asp:Label ID="lbl_existencia" runat="server"></asp:Label> <asp:Label ID="lbl_localizacion" runat="server"></asp:Label> <asp:Label ID="lbl_maxima" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_id_incoterm" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_incoterm" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_incoterm" a_str_tabla="doc_incoterm" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_centroCosto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_centroCosto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_centroCosto" a_str_tabla="doc_centroCosto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_vencimientoGarantia_ff" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_vencimientoGarantia_ff" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horasGarantia" runat="server"></asp:Label></td></tr>

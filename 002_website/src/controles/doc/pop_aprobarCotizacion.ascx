@@ -14,18 +14,18 @@
   <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_crearOT" runat="server"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_tipoOt1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoOT" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoOT" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_tipoOt" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_subtipodocumentoOT" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_tipoServicio" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_entaller" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_entaller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_departamento" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_requisicion2" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_tipoRequisicion2" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoRQ2" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoRQ2" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Panel ID="Panel4" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_tipoAlquiler" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_subtipodocumentoALQ" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
@@ -36,12 +36,12 @@
   <tr><td><asp:DropDownList ID="drp_mesVencido" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:CheckBox ID="chb_preliquidacion" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_preliquidacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoPRE" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoPRE" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_validarTarifas" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Panel ID="Panel2" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:CheckBox ID="chb_requisicion" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_tipoRequisicion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoRQ" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipodocumentoRQ" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr>
     <td>
       <table id="Panel3" runat="server" border="0" cellpadding="2" cellspacing="0">

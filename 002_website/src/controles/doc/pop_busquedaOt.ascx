@@ -8,7 +8,7 @@
   <tr><td><asp:Label ID="lblMarca" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="busMarca" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_tecnico" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tecnico" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tecnico" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblAtributos" runat="server"></asp:Label></td></tr>
   <tr><td><asp:GridView ID="grvAtributos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl" runat="server"></asp:Label> <asp:DropDownList ID="drp" runat="server" /> <asp:Label ID="lbl_1" runat="server"></asp:Label> <uc:controles_general_fechaAvanzada ID="fec_desde" runat="server" /> <uc:controles_general_fechaAvanzada ID="fec_hasta" runat="server" /> <asp:TextBox ID="txt_valor_desde" runat="server" /> <asp:TextBox ID="txt_valor_hasta" runat="server" /> <asp:TextBox ID="txt_texto" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>

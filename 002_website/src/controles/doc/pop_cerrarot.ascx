@@ -20,13 +20,13 @@
       <asp:Label ID="lbl_quienPaga" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_quienPaga" runat="server"></asp:DropDownList>
       <div id="popCerrarOTdivOtroTercero" runat="server"></div>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
     </td>
   </tr>
   <tr id="tr_datosPRQdistribuidor" runat="server">
     <td>
       <asp:Label ID="lbl_terceroDistribuidor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente_tipoempresaPropia" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente_tipoempresaPropia" a_str_tabla="ter_tercero" runat="server" />
       <asp:CheckBox ID="chb_agruparCentros" runat="server" />
       <asp:CheckBox ID="chk_generarPreliquidacion" runat="server" />
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />

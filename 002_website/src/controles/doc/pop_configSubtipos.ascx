@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_tipoLectura" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoLectura" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoLectura" a_str_tabla="doc_subtipoLectura" runat="server" /></td></tr>
   <tr><td><asp:GridView ID="grv_Subtipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitarT" runat="server" /> <asp:Label ID="lblIdSub" runat="server"></asp:Label> <asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lbl_SubtipoLectura" runat="server"></asp:Label> <asp:Label ID="lbl_prefijo" runat="server"></asp:Label> <asp:Label ID="lblId" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>

@@ -31,11 +31,11 @@
               <tr>
                 <td>
                   <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
                   <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
                   <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
                   <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
                   <table id="tbl_grilla" runat="server" border="0" cellpadding="2" cellspacing="0">
                     <tr>

@@ -21,7 +21,7 @@
   <tr id="tr_tarea" runat="server">
     <td>
       <asp:Label ID="lbl_tarea" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tarea" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tarea" a_str_tabla="doc_tarea" runat="server" />
       <asp:Label ID="lbl_comentario" runat="server"></asp:Label>
       <asp:TextBox ID="txt_texto" runat="server" />
       <asp:Label ID="lbl_contacto" runat="server"></asp:Label>
@@ -36,7 +36,7 @@
       <asp:HyperLink ID="hyp_historico" runat="server"></asp:HyperLink>
       <asp:Label ID="lbl_aplazado" runat="server"></asp:Label>
       <asp:Label ID="lbl_vecesAplazado" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_recordar" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_recordar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_mostrarBotones" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_recordar"></asp:RequiredFieldValidator>
       <asp:CheckBox ID="chb_relevante" runat="server" />
     </td>

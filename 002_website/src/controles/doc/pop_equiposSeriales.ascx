@@ -6,11 +6,11 @@
   <tr><td><asp:Panel ID="pnl_filtros" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:GridView ID="grv_programacion" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:CheckBox ID="chb_habilitarT" runat="server" /> <asp:Label ID="lblId" runat="server"></asp:Label> <asp:TextBox ID="txt_serial" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>

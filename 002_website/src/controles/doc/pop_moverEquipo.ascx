@@ -13,9 +13,9 @@
   <tr><td><asp:Label ID="Label5" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="tex_motivo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fech_lecuraHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
@@ -25,7 +25,7 @@
   <tr><td><asp:TextBox ID="txt_ubicacion" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_ubicacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_ubicacion"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipos" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipos" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_moverComponentes" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vls" runat="server" /></td></tr>
@@ -33,11 +33,11 @@
   <tr><td><asp:Panel ID="pnl_instalar" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_buscarPor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_terceroInstalacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_terceroInstalacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_terceroInstalacion" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_sucursalInstalacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursalInstalacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursalInstalacion" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipoInstalacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipoInstalacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipoInstalacion" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInstalacion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaInstalacion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_motivoInstalacion" runat="server"></asp:Label></td></tr>

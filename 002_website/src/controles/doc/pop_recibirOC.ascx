@@ -4,7 +4,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_bodegasDif" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_entrada" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_entrada" runat="server" /></td></tr>

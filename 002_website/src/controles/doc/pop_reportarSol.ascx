@@ -23,13 +23,13 @@
     <td>
       <asp:Label ID="lbl_estadosSol" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_estadosSOL" runat="server" />
-      <asp:RadioButtonList ID="rdl_ot" runat="server" AutoPostBack="true"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rdl_ot" runat="server" AutoPostBack="true"><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="3">3</asp:ListItem></asp:RadioButtonList>
     </td>
   </tr>
   <tr id="tr_Ots" runat="server">
     <td>
       <asp:Label ID="lbl_documento_ot" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_ots" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_ots" a_str_tabla="doc_documento.ot" runat="server" />
     </td>
   </tr>
   <tr id="tr_subtipoOt" runat="server">
@@ -41,7 +41,7 @@
   <tr id="tr_tipoServicio" runat="server">
     <td>
       <asp:Label ID="lbl_servicio" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
     </td>
   </tr>
   <tr id="tr_checklist" runat="server">

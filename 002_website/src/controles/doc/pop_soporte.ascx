@@ -10,7 +10,7 @@
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chc_soporte" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>

@@ -1,7 +1,7 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/equ_inc_elementos.ascx.vb" Inherits="website.samm_componentes.controles_equ_inc_elementos" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:RadioButtonList ID="rbl_filtro" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_filtro" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="3">3</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="4">4</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_crearOT" runat="server" /></td></tr>

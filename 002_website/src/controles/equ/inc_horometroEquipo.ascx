@@ -18,7 +18,7 @@
   <tr><td><asp:Label ID="lbl_fecha_busA" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fecFecha_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_ciclo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cicloHorometro" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cicloHorometro" a_str_tabla="equ_cicloHorometro" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lblmensaje" runat="server"></asp:Label></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" /></td></tr>

@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:RadioButtonList ID="rbl_filtro" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_filtro" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_desde" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_desde" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" /></td></tr>

@@ -10,7 +10,7 @@
   <tr><td><asp:Label ID="lbl_montadoEn" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblEquipoPadre" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_ot" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_ot" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_ot" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
   <tr id="tr_horometro" runat="server">
     <td>
       <asp:Label ID="lbl_horometroActual" runat="server"></asp:Label>
@@ -23,9 +23,9 @@
       <asp:TextBox ID="txt_notas" runat="server" />
       <asp:Label ID="lbl_movera" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_tercero" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <asp:Label ID="lbl_montarOtro" runat="server"></asp:Label>

@@ -22,7 +22,7 @@
   <tr><td><asp:Label ID="lbl_telefono" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_telefono" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

@@ -8,8 +8,8 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_modelo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_modelo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_alquiler" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_alquiler" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_alquiler" a_str_tabla="equ_alquiler" runat="server" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_equipos" runat="server" /></td></tr>
 </table>

@@ -5,15 +5,15 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipoMontado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_posicion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_posicion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_posicion" a_str_tabla="cat_posicion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblSistema" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtHorometro" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txtHorometro" /></td></tr>
@@ -27,7 +27,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" TargetControlID="txt_promedio" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_mostrarTodo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_tempario" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_notas" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_notas" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiAgregar" runat="server" /></td></tr>

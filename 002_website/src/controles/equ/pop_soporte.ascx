@@ -9,9 +9,9 @@
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblSucursal" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblTerceroEtiqueta" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busCliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busCliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblSucursalEtiqueta" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busSucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busSucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblFechaTraza" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fecFecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblHorometro" runat="server"></asp:Label></td></tr>

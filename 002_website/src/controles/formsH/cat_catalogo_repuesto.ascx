@@ -19,15 +19,15 @@
   <tr><td><asp:TextBox ID="txt_catalogo_codigo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_catalogo_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_catalogo_codigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_marca" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_marca" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_marca" a_str_tabla="cat_marca" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_familia" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subTipoCatalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipoCatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipoCatalogo" a_str_tabla="cat_subTipoCatalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_impuesto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_impuesto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_impuesto" a_str_tabla="gen_impuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_unidad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_unidad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_unidad" a_str_tabla="gen_unidad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta_busA" runat="server"></asp:Label></td></tr>
@@ -64,15 +64,15 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" TargetControlID="txt_tiempoConsecucion" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" TargetControlID="txt_tiempoConsecucion_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esNacional" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esNacional" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esNacional" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esNacional"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_vigente" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_vigente" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_vigente" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_vigente" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_vigente"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_descripcion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_descripcion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_bloquearCostear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_bloquearCostear" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_bloquearCostear"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -14,9 +14,9 @@
   <tr><td><asp:Label ID="lbl_detalleRepuesto_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_detalleRepuesto_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_repuesto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_repuesto_hijo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto_hijo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto_hijo" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidad_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidad_busA" runat="server"></asp:Label></td></tr>

@@ -14,15 +14,15 @@
   <tr><td><asp:Label ID="lbl_detalleTempario_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_detalleTempario_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_tempario" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_tempario" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_pruebaCheckList" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" a_str_tabla="cat_pruebaCheckList" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_Sistema" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_Sistema" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_Sistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_detalleTempario_padre" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_detalleTempario_padre" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_detalleTempario_padre" a_str_tabla="cat_detalleTempario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadEstandar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadEstandar_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadEstandar_busA" runat="server"></asp:Label></td></tr>

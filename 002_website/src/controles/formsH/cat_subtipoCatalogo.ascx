@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_subtipoCatalogo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_subtipoCatalogo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoCatalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" a_str_tabla="cat_tipoCatalogo" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_tarifaRango_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tarifaRango_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tarifa" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tarifa" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tarifa" a_str_tabla="cat_tarifa" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_rangoInicio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_rangoInicio_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_rangoInicio_busA" runat="server"></asp:Label></td></tr>

@@ -12,7 +12,7 @@
   <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_textoHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_horometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_horometro_busDesde" runat="server"></asp:Label></td></tr>
@@ -48,7 +48,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaHoraEsperada_fh" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaHoraEsperada_fh_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_motivoEvento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoEvento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoEvento" a_str_tabla="dis_motivoEvento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_evento" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_evento" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_evento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_evento"></asp:RequiredFieldValidator></td></tr>
@@ -61,11 +61,11 @@
       <asp:Label ID="lbl_taxonomia" runat="server"></asp:Label>
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
       <asp:Label ID="lbl_afectaProduccion" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_afectaProduccion" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_afectaProduccion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:Label ID="lbl_id_usuario" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_ot" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_ot" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_ot" a_str_tabla="doc_documento.ot" runat="server" />
       <asp:Label ID="lbl_notas" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_notas" runat="server" />
       <asp:Label ID="lbl_tipoEvento" runat="server"></asp:Label>
@@ -79,7 +79,7 @@
       <asp:TextBox ID="txt_observacionesEstadoEvento" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_estatusEvento_fh" runat="server" />
       <asp:Label ID="lbl_sistema" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

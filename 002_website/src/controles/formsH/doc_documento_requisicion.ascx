@@ -8,7 +8,7 @@
 <%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaSugerida_fh" runat="server"></asp:Label></td></tr>
@@ -16,13 +16,13 @@
   <tr><td><asp:Label ID="lbl_fechaCierre_ff" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" /></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_costo_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_costo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_costo_bus" runat="server" /></td></tr>
@@ -30,9 +30,9 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_documento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_requisicion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_requisicion" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_documento_requisicion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_requisicion"></asp:RequiredFieldValidator></td></tr>
@@ -52,7 +52,7 @@
   <tr><td><asp:Label ID="lbl_observaciones" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_observaciones" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_subtotal" runat="server"></asp:Label>
@@ -92,7 +92,7 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_moneda" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_moneda" a_str_tabla="gen_moneda" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
@@ -137,7 +137,7 @@
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_motivoestado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_motivoestado" a_str_tabla="doc_motivoestado" runat="server" />
       <asp:Label ID="lbl_iva" runat="server"></asp:Label>
       <asp:TextBox ID="txt_iva" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" TargetControlID="txt_iva" />

@@ -15,7 +15,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label></td></tr>
@@ -32,14 +32,14 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_clienteBloqueado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_patch" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_horometro" runat="server"></asp:Label>
@@ -52,11 +52,11 @@
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
       <uc:controles_equ_equ_documentosCurso ID="eqOts" runat="server" />
       <asp:Label ID="lbl_id_zona" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_zona" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" />
       <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_UsuarioAsignado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_UsuarioAsignado" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_contacto" runat="server"></asp:Label>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" />
       <asp:Label ID="lbl_solicitante" runat="server"></asp:Label>
       <asp:TextBox ID="txt_solicitante" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_solicitante" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_solicitante"></asp:RequiredFieldValidator>
@@ -75,19 +75,19 @@
       <asp:TextBox ID="txt_email" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_departamentoSolicitud" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" />
       <asp:Label ID="lbl_id_medioSolicitud" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_medioSolicitud" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_medioSolicitud" a_str_tabla="doc_medioSolicitud" runat="server" />
       <asp:Label ID="lbl_notas" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
       <asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label>
       <asp:RequiredFieldValidator ID="rfv_documento_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_codigo"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_notas" runat="server" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
-      <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"></asp:RadioButtonList>
+      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
+      <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:Panel ID="pan_formulario" runat="server"></asp:Panel>
       <ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" />
       <asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label>
@@ -103,7 +103,7 @@
       <asp:TextBox ID="txt_documento_codigo" runat="server" />
       <asp:Label ID="lbl_solucionTelefonica" runat="server"></asp:Label>
       <asp:Label ID="lbl_estados" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estados" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_opcionAtributo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_opcionAtributo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_atributo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_atributo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_atributo" a_str_tabla="cat_atributo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_orden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busA" runat="server"></asp:Label></td></tr>

@@ -16,7 +16,7 @@
   <tr><td><asp:Label ID="lbl_prestamo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_prestamo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario_entrego" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_entrego" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_entrego" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaPrestamo_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaPrestamo_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaPrestamo_ff_busA" runat="server"></asp:Label></td></tr>
@@ -30,7 +30,7 @@
   <tr><td><asp:Label ID="lbl_notas" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_notas" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estados" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="ValidationSummary1" runat="server" /></td></tr>

@@ -19,7 +19,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero" runat="server" TargetControlID="txt_numero" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero_bus" runat="server" TargetControlID="txt_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipogasto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipogasto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipogasto" a_str_tabla="gas_tipoGasto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_gasto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_gasto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_gasto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_gasto"></asp:RequiredFieldValidator></td></tr>
@@ -47,16 +47,16 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias" runat="server" TargetControlID="txt_dias" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias_bus" runat="server" TargetControlID="txt_dias_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_consignado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_consignado" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_consignado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_consignado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_consignado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_concepto" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_concepto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario_aprobo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_aprobo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_aprobo" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario_solicitante" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_solicitante" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_solicitante" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estados" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

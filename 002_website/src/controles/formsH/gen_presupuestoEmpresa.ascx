@@ -19,7 +19,7 @@
   <tr><td><asp:Label ID="lbl_presupuestoEmpresa_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_presupuestoEmpresa_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_empresa" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_empresa" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_empresa" a_str_tabla="gen_empresa" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInicio_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInicio_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInicio_ff_busA" runat="server"></asp:Label></td></tr>

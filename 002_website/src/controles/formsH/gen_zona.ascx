@@ -33,7 +33,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel" runat="server" TargetControlID="txt_nivel" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel_bus" runat="server" TargetControlID="txt_nivel_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

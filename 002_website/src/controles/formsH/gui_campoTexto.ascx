@@ -14,9 +14,9 @@
   <tr><td><asp:Label ID="lbl_campoTexto_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_campoTexto_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_funcionalidad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_funcionalidad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_funcionalidad" a_str_tabla="gui_funcionalidad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esHTML" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esHTML" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esHTML" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esHTML" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esHTML"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

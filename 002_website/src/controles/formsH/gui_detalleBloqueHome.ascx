@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_detalleBloqueHome_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_detalleBloqueHome_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_bloqueHome" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_bloqueHome" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_bloqueHome" a_str_tabla="gui_bloqueHome" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_tipoCampo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tipoCampo_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tipoCampo_busA" runat="server"></asp:Label></td></tr>

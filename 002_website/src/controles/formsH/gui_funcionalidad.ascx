@@ -15,9 +15,9 @@
   <tr><td><asp:Label ID="lbl_funcionalidad_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_funcionalidad_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_funcionalidad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_funcionalidad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_funcionalidad" a_str_tabla="gui_funcionalidad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoFuncionalidad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoFuncionalidad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoFuncionalidad" a_str_tabla="gui_tipoFuncionalidad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_urlImagen" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_urlImagen" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_urlFormulario" runat="server"></asp:Label></td></tr>
@@ -29,7 +29,7 @@
   <tr><td><asp:Label ID="lbl_toolTip" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_toolTip" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esMenu" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esMenu" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esMenu" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esMenu" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esMenu"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_nombreControl" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nombreControl" runat="server" /></td></tr>
@@ -44,7 +44,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esMVC" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rdl_esmvc" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rdl_esmvc" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esmevc" runat="server" Display="Dynamic" Text="*" ControlToValidate="rdl_esmvc"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -14,9 +14,9 @@
   <tr><td><asp:Label ID="lbl_campoReporte_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_campoReporte_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_reporte" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_reporte" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_reporte" a_str_tabla="rep_reporte" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoCampoReporte" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoCampoReporte" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoCampoReporte" a_str_tabla="rep_tipoCampoReporte" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_tabla" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tabla" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_tabla" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tabla"></asp:RequiredFieldValidator></td></tr>

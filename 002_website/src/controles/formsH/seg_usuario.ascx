@@ -15,9 +15,9 @@
   <tr><td><asp:Label ID="lbl_usuario_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_usuario_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_perfil" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_perfil" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_perfil" a_str_tabla="seg_perfil" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_cargo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_esAdmin" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_esTecnico" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_esCoordinador" runat="server" /></td></tr>
@@ -25,9 +25,9 @@
   <tr><td><asp:Label ID="lbl_jefeUsuario" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_jefeUsuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_grupo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_grupo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_grupo" a_str_tabla="seg_grupo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_nombre" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nombre" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_identificacion" runat="server"></asp:Label></td></tr>
@@ -57,17 +57,17 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision" runat="server" TargetControlID="txt_porcentajeComision" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision_bus" runat="server" TargetControlID="txt_porcentajeComision_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_accesoActivo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_cambiarClave" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_cambiarClave" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_cambiarClave" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_aplicaRecargo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_aplicaRecargo" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaRecargo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaRecargo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaRecargo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_sexo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_sexo" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_sexo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_sexo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_sexo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_habilitado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_habilitado" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_habilitado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mansajeError" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

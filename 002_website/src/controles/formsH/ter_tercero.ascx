@@ -11,7 +11,7 @@
   <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_esProspecto" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esProspecto" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esProspecto" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esProspecto" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esProspecto"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_tercero" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tercero" runat="server" /></td></tr>
@@ -26,35 +26,35 @@
   <tr><td><asp:RequiredFieldValidator ID="rfv_tercero_nit" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tercero_nit"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:RegularExpressionValidator ID="rev_nit" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tercero_nit"></asp:RegularExpressionValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_estadoTercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTercero" a_str_tabla="ter_estadoTercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_listaprecios" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_listaprecios" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_listaprecios" a_str_tabla="cat_listaPrecio" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_formaPago" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_formaPago" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_formaPago" a_str_tabla="doc_formaPago" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaEntrega" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_fechaEntrega" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_fechaEntrega"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_fechaEntrega" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_naturalezaTercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_naturalezaTercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_naturalezaTercero" a_str_tabla="ter_naturalezaTercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_sector" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sector" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sector" a_str_tabla="ter_sector" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esCliente" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esCliente" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esCliente" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esCliente" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esCliente"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esProveedor" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esProveedor" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esProveedor" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esProveedor" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esProveedor"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esTransportador" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esTransportador" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esTransportador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esTransportador" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esTransportador"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esFabricante" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esFabricante" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esFabricante" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esFabricante" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esFabricante"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esEmpresaPropia" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esEmpresaPropia" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esEmpresaPropia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esEmpresaPropia" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esEmpresaPropia"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_direccion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_direccion" runat="server" /></td></tr>

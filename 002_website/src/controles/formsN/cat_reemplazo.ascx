@@ -9,9 +9,9 @@
   <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_repuesto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_repuesto_1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto_1" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_repuesto_1" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_supercedidoPrincipal" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chb_supercedidoPrincipal" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -28,11 +28,11 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMinimo" runat="server" TargetControlID="txt_descuentoMinimo" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMinimo_bus" runat="server" TargetControlID="txt_descuentoMinimo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_cargo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subTipoCatalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipoCatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipoCatalogo" a_str_tabla="cat_subTipoCatalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_costear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_costear" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_costear"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_nivelNegocio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_nivelNegocio_busDesde" runat="server"></asp:Label></td></tr>
@@ -51,11 +51,11 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porc_comision" runat="server" TargetControlID="txt_porc_comision" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porc_comision_bus" runat="server" TargetControlID="txt_porc_comision_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_condicion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_condicion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_condicion" a_str_tabla="doc_condicion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_opcionCondicion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_opcionCondicion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_opcionCondicion" a_str_tabla="doc_opcionCondicion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

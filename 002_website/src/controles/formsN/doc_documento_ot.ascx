@@ -20,9 +20,9 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_ot" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_ot" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_documento_ot" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_ot"></asp:RequiredFieldValidator></td></tr>
@@ -62,9 +62,9 @@
   <tr><td><asp:Label ID="lbl_distribuyeCentros" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_distribuyeCentros" runat="server"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_id_motivoCancelacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoCancelacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoCancelacion" a_str_tabla="ort_motivoCancelacion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_contacto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_contacto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_contacto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_contacto"></asp:RequiredFieldValidator></td></tr>
@@ -90,7 +90,7 @@
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label>
@@ -101,20 +101,20 @@
       <uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fecha_fh_bus" runat="server" />
       <asp:Label ID="lbl_id_tipoServicio" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
       <asp:Label ID="lbl_id_departamentoSolicitud" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" />
       <asp:Label ID="lbl_id_usuario_coordinador" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" Onseleccionar="bus_tercero_cliente_seleccionar" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" Onseleccionar="bus_tercero_cliente_seleccionar" />
       <asp:Label ID="lbl_clienteBloqueado" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" Onseleccionar="bus_sucursal_seleccionar" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" Onseleccionar="bus_sucursal_seleccionar" />
       <asp:Label ID="lbl_patch" runat="server"></asp:Label>
       <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
       <asp:Label ID="Label2" runat="server"></asp:Label>
       <asp:Label ID="lbl_horometro" runat="server"></asp:Label>
     </td>
@@ -125,9 +125,9 @@
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
       <uc:controles_equ_equ_documentosCurso ID="eqSols" runat="server" />
       <asp:Label ID="lbl_id_sistema" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
       <asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
       <asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label>
@@ -147,14 +147,14 @@
       <asp:Label ID="lbl_email" runat="server"></asp:Label>
       <asp:TextBox ID="txt_email" runat="server" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_diagnosticoInicial" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_diagnosticoInicial" runat="server" />
       <asp:Label ID="lbl_duracionEstimada" runat="server"></asp:Label>
       <asp:TextBox ID="txt_duracionEstimada" runat="server" />
       <asp:Label ID="lbl_reclamacionFabrica" runat="server"></asp:Label>
       <asp:TextBox ID="txt_reclamacionFabrica" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_contrato" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_contrato" a_str_tabla="cnt_contrato" runat="server" />
       <asp:Label ID="lbl_enTaller" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_enTaller" runat="server"></asp:RadioButtonList>
       <asp:HyperLink ID="lnk_nuevo" runat="server"></asp:HyperLink>
@@ -172,7 +172,7 @@
       <asp:Label ID="lbl_id_contrato" runat="server"></asp:Label>
       <asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_estados" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estados" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

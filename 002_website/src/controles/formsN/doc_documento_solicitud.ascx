@@ -31,7 +31,7 @@
                   <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
                   <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
                   <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
                 </td>
               </tr>
               <tr id="Codigo" runat="server">
@@ -52,7 +52,7 @@
               <tr id="Prioridad" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
                 </td>
               </tr>
               <tr id="FLimite" runat="server">
@@ -81,18 +81,18 @@
               <tr id="cliente" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
                   <asp:Label ID="lbl_clienteBloqueado" runat="server"></asp:Label>
                 </td>
               </tr>
               <tr id="Sucursal" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
                   <asp:Label ID="lbl_patch" runat="server"></asp:Label>
                   <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
                   <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
                   <asp:Label ID="Label2" runat="server"></asp:Label>
                   <asp:Label ID="lbl_horometro2" runat="server"></asp:Label>
                 </td>
@@ -113,15 +113,15 @@
               <tr id="Zona" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_zona" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_zona" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" />
                 </td>
               </tr>
               <tr id="Contactos" runat="server">
                 <td>
                   <asp:Label ID="lbl_contacto" runat="server"></asp:Label>
-                  <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" />
+                  <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" />
                   <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_UsuarioAsignado" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_UsuarioAsignado" a_str_tabla="seg_usuario" runat="server" />
                 </td>
               </tr>
               <tr id="Solicitante" runat="server">
@@ -165,13 +165,13 @@
               <tr id="Departamento" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_departamentoSolicitud" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" />
                 </td>
               </tr>
               <tr id="Medio" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_medioSolicitud" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_medioSolicitud" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_medioSolicitud" a_str_tabla="doc_medioSolicitud" runat="server" />
                   <asp:Label ID="lbl_notas" runat="server"></asp:Label>
                   <uc:controles_general_textoAvanzado ID="txt_notas" runat="server" />
                 </td>
@@ -179,11 +179,11 @@
               <tr id="Proveedor" runat="server">
                 <td>
                   <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
                   <asp:Label ID="lbl_solucionTelefonica" runat="server"></asp:Label>
                   <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"></asp:RadioButtonList>
                   <asp:Label ID="lbl_estados" runat="server"></asp:Label>
-                  <uc:controles_busquedaAvanzada ID="bus_estados" runat="server" />
+                  <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
                   <asp:ValidationSummary ID="vlsFormulario" runat="server" />
                   <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
                   <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -22,7 +22,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_activa" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_activa" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_activa" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_activa" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_activa"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_valor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valor_busDesde" runat="server"></asp:Label></td></tr>
@@ -33,7 +33,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" TargetControlID="txt_valor" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" TargetControlID="txt_valor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_evaluacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_evaluacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_evaluacion" a_str_tabla="doc_evaluacion" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

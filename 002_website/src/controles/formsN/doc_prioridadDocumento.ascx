@@ -22,9 +22,9 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoRespuesta" runat="server" TargetControlID="txt_tiempoRespuesta" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoRespuesta_bus" runat="server" TargetControlID="txt_tiempoRespuesta_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_estrategiaPrioridad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estrategiaPrioridad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estrategiaPrioridad" a_str_tabla="doc_estrategiaPrioridad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_orden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_orden" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

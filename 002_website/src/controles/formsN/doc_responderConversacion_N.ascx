@@ -22,9 +22,9 @@
       <asp:Label ID="lbl_comentario_respuesta" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_comentarioRespuesta" runat="server" />
       <asp:Label ID="lbl_documento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_contacto" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_contacto" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_contacto" a_str_tabla="ter_contacto" runat="server" />
       <asp:Label ID="lbl_recordar" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_recordar" runat="server" AutoPostBack="true"></asp:RadioButtonList>
     </td>

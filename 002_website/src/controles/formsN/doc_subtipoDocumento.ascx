@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_subtipoDocumento_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_subtipoDocumento_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_prefijo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_prefijo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_prefijo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_prefijo"></asp:RequiredFieldValidator></td></tr>

@@ -15,9 +15,9 @@
   <tr><td><asp:Label ID="lbl_tarea_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tarea_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_cargo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaPlaneada_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaPlaneada_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaPlaneada_fh_busA" runat="server"></asp:Label></td></tr>
@@ -32,7 +32,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeAvance" runat="server" TargetControlID="txt_porcentajeAvance" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeAvance_bus" runat="server" TargetControlID="txt_porcentajeAvance_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_documento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

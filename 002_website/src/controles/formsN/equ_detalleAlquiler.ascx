@@ -15,14 +15,14 @@
   <tr><td><asp:Label ID="lbl_detalleAlquiler_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_detalleAlquiler_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><span id="lbl_mensaje" runat="server"></span></td></tr>
   <tr><td><asp:Label ID="lbl_id_alquiler" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_alquiler" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_alquiler" a_str_tabla="equ_alquiler" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaDespacho_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaDespacho_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaDespacho_ff_busA" runat="server"></asp:Label></td></tr>

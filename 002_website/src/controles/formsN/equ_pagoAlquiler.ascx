@@ -15,7 +15,7 @@
   <tr><td><asp:Label ID="lbl_pagoAlquiler_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_pagoAlquiler_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_alquiler" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_alquiler" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_alquiler" a_str_tabla="equ_alquiler" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorPorCobrar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorPorCobrar_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorPorCobrar_busA" runat="server"></asp:Label></td></tr>

@@ -16,10 +16,10 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_ff" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_ff_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_gasto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto" runat="server" /></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto_gasto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto" a_str_tabla="gas_gasto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto_gasto" a_str_tabla="gas_gasto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:HiddenField ID="hid_hidPrecio" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidad_busDesde" runat="server"></asp:Label></td></tr>
@@ -43,7 +43,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" TargetControlID="txt_valor" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" TargetControlID="txt_valor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_ot" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_ot" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_ot" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

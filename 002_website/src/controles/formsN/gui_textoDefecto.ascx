@@ -15,7 +15,7 @@
   <tr><td><asp:Label ID="lbl_textoDefecto_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_textoDefecto_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_campoTexto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_campoTexto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_campoTexto" a_str_tabla="gui_campoTexto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_Texto" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_Texto" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -14,12 +14,12 @@
   <tr><td><asp:Label ID="lbl_atributo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_atributo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_seccionAtributo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_seccionAtributo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_seccionAtributo" a_str_tabla="cat_seccionAtributo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esVariable" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esVariable" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esVariable" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esVariable" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esVariable"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_resaltado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_resaltado" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_resaltado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_resaltado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_resaltado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_valorMinimo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorMinimo_busDesde" runat="server"></asp:Label></td></tr>
@@ -36,15 +36,15 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo" runat="server" TargetControlID="txt_ValorMaximo" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo_bus" runat="server" TargetControlID="txt_ValorMaximo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoAtributo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoAtributo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoAtributo" a_str_tabla="equ_tipoAtributo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_unidad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_unidad" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_unidad" a_str_tabla="gen_unidad" runat="server" /></td></tr>
   <tr id="tr_nombreControl" runat="server">
     <td>
       <asp:Label ID="lbl_nombreControl" runat="server"></asp:Label>
       <asp:TextBox ID="txt_nombreControl" runat="server" />
       <asp:Label ID="lbl_esObligatorio" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esObligatorio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esObligatorio"></asp:RequiredFieldValidator>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

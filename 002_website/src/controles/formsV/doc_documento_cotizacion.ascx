@@ -31,7 +31,7 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" TargetControlID="txt_validez" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" TargetControlID="txt_validez_bus" />
       <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuarioAsignado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuarioAsignado" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_encabezado" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_encabezado" runat="server" />
       <asp:Label ID="lbl_condiciones" runat="server"></asp:Label>
@@ -42,13 +42,13 @@
       <asp:TextBox ID="txt_documento_codigo" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_documento_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_codigo"></asp:RequiredFieldValidator>
       <asp:Label ID="Label1" runat="server"></asp:Label>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" />
     </td>
   </tr>
   <tr id="tr_esAIU" runat="server">
     <td>
       <asp:Label ID="lbl_esAIU" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esAIU" runat="server" AutoPostBack="true"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esAIU" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esAIU" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esAIU"></asp:RequiredFieldValidator>
     </td>
   </tr>
@@ -183,7 +183,7 @@
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
     </td>
   </tr>
   <tr id="tr_version" runat="server">
@@ -213,26 +213,26 @@
       <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" />
       <asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
       <asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh_bus" runat="server" />
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_clienteBloqueado" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
       <uc:controles_equ_equ_documentosCurso ID="eqSols" runat="server" />
       <asp:Label ID="lbl_estadoEquipo" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_usuario_asesor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuario_asesor" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario_asesor" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_id_documento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_documento_cotizacion" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_cotizacion" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_documento_cotizacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_cotizacion"></asp:RequiredFieldValidator>
@@ -249,18 +249,18 @@
       <asp:Label ID="lbl_cot_trm" runat="server"></asp:Label>
       <asp:RequiredFieldValidator ID="rfv_cot_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cot_trm"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_motivoestado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_motivoestado" a_str_tabla="doc_motivoestado" runat="server" />
       <asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
       <asp:HiddenField ID="hddEstadoFormulario" runat="server" />
       <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_moneda" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_moneda" a_str_tabla="gen_moneda" runat="server" />
       <asp:TextBox ID="txt_cot_trm" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
     </td>
   </tr>
 </table>

@@ -19,9 +19,9 @@
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_ff_busA" runat="server"></asp:Label></td></tr>
@@ -33,7 +33,7 @@
   <tr><td><asp:TextBox ID="txt_documento_codigo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_documento_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_codigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_solicitante" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busSolicitante" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busSolicitante" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_dias" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_dias" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rf_dias" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_dias"></asp:RequiredFieldValidator></td></tr>
@@ -44,7 +44,7 @@
   <tr><td><asp:RadioButtonList ID="rbl_consignado" runat="server"></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_consignado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_consignado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_estados" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

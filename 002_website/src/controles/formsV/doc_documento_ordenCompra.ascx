@@ -74,7 +74,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_moneda" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_moneda" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_moneda" a_str_tabla="gen_moneda" runat="server" /></td></tr>
   <tr><td><asp:Button ID="bus_moneda_valor" runat="server" /></td></tr>
   <tr id="td_trm" runat="server">
     <td>
@@ -100,9 +100,9 @@
       <asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh_bus" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="Label1" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaSugerida_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaSugerida_fh_busA" runat="server"></asp:Label>
@@ -114,25 +114,25 @@
       <asp:TextBox ID="txt_telefonoEntrega" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_telefonoEntrega" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_telefonoEntrega"></asp:RequiredFieldValidator>
       <uc:controles_general_textoAvanzado ID="txt_asunto" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_formaPago" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_formaPago" a_str_tabla="doc_formaPago" runat="server" />
       <asp:Label ID="lbl_fechaPago_ff_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaPago_ff_busA" runat="server"></asp:Label>
       <asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" />
       <asp:TextBox ID="txt_prefijo" runat="server" />
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
       <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fecha_fhCopia" runat="server" />
       <asp:Label ID="lbl_fechaCierre_ff" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
       <asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_documento" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
-      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" />
       <asp:Label ID="lbl_fechaSugerida_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_ordenCompra" runat="server"></asp:Label>
       <asp:Label ID="lbl_direccionEntrega" runat="server"></asp:Label>
@@ -146,9 +146,9 @@
       <asp:TextBox ID="txt_cot_trm" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_cot_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cot_trm"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_motivoestado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_motivoestado" a_str_tabla="doc_motivoestado" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -20,9 +20,9 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_ot" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_ot" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_documento_ot" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_ot"></asp:RequiredFieldValidator></td></tr>
@@ -58,15 +58,15 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante" runat="server" TargetControlID="txt_porcentajeFabricante" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante_bus" runat="server" TargetControlID="txt_porcentajeFabricante_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_segunTempario" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_segunTempario" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_segunTempario" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_distribuyeCentros" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_distribuyeCentros" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_distribuyeCentros" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_id_motivoCancelacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoCancelacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoCancelacion" a_str_tabla="ort_motivoCancelacion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busUsuarioAsignado" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busUsuarioAsignado" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_contacto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_contacto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_contacto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_contacto"></asp:RequiredFieldValidator></td></tr>
@@ -138,33 +138,33 @@
       <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
       <asp:TextBox ID="txt_prefijo" runat="server" />
       <asp:TextBox ID="txt_documento_numero" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
       <asp:TextBox ID="txt_documento_codigo" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" a_str_tabla="seg_usuario" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaSugerida_fh" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaCompromiso_fh" runat="server" />
       <asp:TextBox ID="txt_telefono" runat="server" />
       <asp:TextBox ID="txt_fax" runat="server" />
       <asp:TextBox ID="txt_email" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
       <uc:controles_general_textoAvanzado ID="txt_motivoServicio" runat="server" />
       <uc:controles_general_textoAvanzado ID="txt_diagnosticoInicial" runat="server" />
       <asp:TextBox ID="txt_duracionEstimada" runat="server" />
       <asp:TextBox ID="txt_reclamacionFabrica" runat="server" />
-      <uc:controles_busquedaAvanzada ID="bus_contrato" runat="server" />
-      <asp:RadioButtonList ID="rbl_enTaller" runat="server"></asp:RadioButtonList>
-      <uc:controles_busquedaAvanzada ID="bus_estados" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_contrato" a_str_tabla="cnt_contrato" runat="server" />
+      <asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_departamentoSolicitud" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_usuario_coordinador" runat="server"></asp:Label>

@@ -7,9 +7,9 @@
 <%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
 <%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_transportador" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_transportador" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_transportador" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_subtotal" runat="server"></asp:Label></td></tr>
@@ -71,11 +71,11 @@
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_moneda" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_moneda" a_str_tabla="gen_moneda" runat="server" />
       <asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_motivoestado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_motivoestado" a_str_tabla="doc_motivoestado" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
@@ -94,7 +94,7 @@
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
       <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label>
@@ -112,20 +112,20 @@
       <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" />
       <asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
       <asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh_bus" runat="server" />
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="Label1" runat="server"></asp:Label>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" />
       <asp:Label ID="lbl_id_documento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_documento_salida" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_salida" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_documento_salida" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_salida"></asp:RequiredFieldValidator>
@@ -143,7 +143,7 @@
       <asp:TextBox ID="txt_solicitante" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_solicitante" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_solicitante"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_usuario_recibe" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuario_recibe" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario_recibe" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
     </td>
   </tr>

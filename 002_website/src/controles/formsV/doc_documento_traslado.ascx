@@ -19,7 +19,7 @@
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_traslado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_traslado" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_documento_traslado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_traslado"></asp:RequiredFieldValidator></td></tr>
@@ -33,20 +33,20 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha_fh_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaLimite_fh_busA" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr id="tr_documentoPadre" runat="server">
     <td>
       <asp:Label ID="lbl_id_documento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_fechaSugerida_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaSugerida_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaSugerida_fh_busA" runat="server"></asp:Label>
@@ -58,9 +58,9 @@
       <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaCierre_ff_bus" runat="server" />
       <asp:Label ID="lbl_id_bodega_origen" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_bodega_origen" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_bodega_origen" a_str_tabla="gen_bodega" runat="server" />
       <asp:Label ID="lbl_id_bodega_destino" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_bodega_destino" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_bodega_destino" a_str_tabla="gen_bodega" runat="server" />
     </td>
   </tr>
   <tr id="Tr1" runat="server">
@@ -142,13 +142,13 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_moneda" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_moneda" a_str_tabla="gen_moneda" runat="server" />
       <asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_motivoestado" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_motivoestado" a_str_tabla="doc_motivoestado" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -17,7 +17,7 @@
   <tr><td><asp:Label ID="lbl_equipo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imb_arbolModelos" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo" runat="server" /></td></tr>
@@ -25,29 +25,29 @@
   <tr><td><asp:HiddenField ID="hid_nombre" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_personalizarCMM" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_versionEquipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_versionEquipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_versionEquipo" a_str_tabla="cat_versionEquipo" runat="server" /></td></tr>
   <tr id="tr_sistema" runat="server">
     <td>
       <asp:Label ID="lbl_id_sistema" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
     </td>
   </tr>
   <tr id="tr_equipo_padre" runat="server">
     <td>
       <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
       <asp:Label ID="lbl_id_tercero" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="lbl_id_zona" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_zona" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" />
       <asp:Label ID="lbl_ubicacion" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_ubicacion" runat="server" />
       <asp:Label ID="lbl_id_tercero_comprador" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_comprador" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_comprador" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_tercero_servicio" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_servicio" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_servicio" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_nombreContacto" runat="server"></asp:Label>
       <asp:TextBox ID="txt_nombreContacto" runat="server" />
       <asp:Label ID="lbl_telefonoContacto" runat="server"></asp:Label>
@@ -96,9 +96,9 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedioHoras" runat="server" TargetControlID="txt_promedioHoras" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedioHoras_bus" runat="server" TargetControlID="txt_promedioHoras_bus" />
       <asp:Label ID="lbl_id_estadoEquipo" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadoEquipo" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadoEquipo" a_str_tabla="equ_estadoEquipo" runat="server" />
       <asp:Label ID="lbl_id_centroCosto" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_centroCosto" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_centroCosto" a_str_tabla="doc_centroCosto" runat="server" />
       <asp:Label ID="lbl_costo" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busA" runat="server"></asp:Label>

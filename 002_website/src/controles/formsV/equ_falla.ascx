@@ -15,7 +15,7 @@
   <tr><td><asp:Label ID="lbl_falla_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_falla_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_fallaPadre" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_fallaPadre" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_fallaPadre" a_str_tabla="equ_falla" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_procedimiento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_procedimiento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -53,11 +53,11 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategia" runat="server" TargetControlID="txt_estrategia" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategia_bus" runat="server" TargetControlID="txt_estrategia_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_reporte" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_reporte" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_reporte" a_str_tabla="rep_reporte" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_correoAdicional" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_correoAdicional" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_plantillaAdjunto" runat="server"></asp:Label></td></tr>

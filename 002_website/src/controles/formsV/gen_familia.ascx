@@ -16,7 +16,7 @@
   <tr><td><asp:TextBox ID="txt_familia_codigo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_familia_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_familia_codigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_familia" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

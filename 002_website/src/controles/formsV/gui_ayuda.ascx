@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_ayuda_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_ayuda_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_ayuda" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_ayuda" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_ayuda" a_str_tabla="gui_ayuda" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

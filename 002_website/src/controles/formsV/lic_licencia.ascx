@@ -32,9 +32,9 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFin_ff" runat="server" /></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFin_ff_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -16,15 +16,15 @@
   <tr id="tr_ot" runat="server">
     <td>
       <asp:Label ID="lbl_OT" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_OT" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_OT" a_str_tabla="doc_documento.ot" runat="server" />
     </td>
   </tr>
   <tr id="tr_tecnicos" runat="server">
     <td>
       <asp:Label ID="lblTecnicos" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" OnSelectedIndexChanged="rblFiltroTecnicos_SelectedIndexChanged" AutoPostBack="true"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" OnSelectedIndexChanged="rblFiltroTecnicos_SelectedIndexChanged" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem></asp:RadioButtonList>
       <asp:CheckBoxList ID="cbl_tecnicos" runat="server"></asp:CheckBoxList>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" a_str_tabla="seg_usuario" runat="server" />
     </td>
   </tr>
   <tr id="tr_actividades" runat="server">

@@ -15,7 +15,7 @@
   <tr><td><asp:Label ID="lbl_indicador_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_indicador_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_reporte" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_reporte" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_reporte" a_str_tabla="rep_reporte" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_titulo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_titulo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_titulo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_titulo"></asp:RequiredFieldValidator></td></tr>

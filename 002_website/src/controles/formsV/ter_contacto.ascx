@@ -14,13 +14,13 @@
   <tr><td><asp:Label ID="lbl_contacto_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_contacto_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_cargo_contacto" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo_contacto" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo_contacto" a_str_tabla="ter_cargoContacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_contacto_cargo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_contacto_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_telefono" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_telefono" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_telefono" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_telefono"></asp:RequiredFieldValidator></td></tr>
@@ -34,7 +34,7 @@
   <tr><td><asp:Label ID="lbl_telefonoMovil" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_telefonoMovil" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_accesoActivo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_accesoActivo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_accesoActivo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -18,15 +18,15 @@
   <tr><td><asp:Label ID="lbl_codigorecursiva" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_codigorecursiva" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_listaprecios" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_listaprecios" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_listaprecios" a_str_tabla="cat_listaPrecio" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario_asesor" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_asesor" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_asesor" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_usuario_tecnico" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_tecnico" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario_tecnico" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_contacto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_telefono" runat="server"></asp:Label></td></tr>
@@ -42,26 +42,26 @@
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_paraVenta" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_paraVenta" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_paraVenta" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_paraVenta" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraVenta"></asp:RequiredFieldValidator>
     </td>
   </tr>
   <tr id="Tr2" runat="server">
     <td>
       <asp:Label ID="lbl_paraSoporte" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_paraSoporte" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_paraSoporte" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_paraSoporte" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraSoporte"></asp:RequiredFieldValidator>
     </td>
   </tr>
   <tr id="Tr3" runat="server">
     <td>
       <asp:Label ID="lbl_paraAlquiler" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_paraAlquiler" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_paraAlquiler" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_paraAlquiler" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraAlquiler"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_estadoTercero" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadoTercero" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadoTercero" a_str_tabla="ter_estadoTercero" runat="server" />
       <asp:Label ID="lbl_sucursales" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
       <asp:HiddenField ID="hddEstadoFormulario" runat="server" />

@@ -6,19 +6,19 @@
   <tr><td><asp:Image ID="imagenCabecera" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_titulo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rblEnDonde" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rblEnDonde" runat="server"><asp:ListItem Value="cc">cc</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_cont" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_contacto" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_contacto" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr id="tr_contacto" runat="server">
     <td>
       <asp:Label ID="lblContacto" runat="server"></asp:Label>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="bum_contactos" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="bum_contactos" a_str_tabla="ter_contacto" runat="server" />
     </td>
   </tr>
   <tr id="tr_usuario" runat="server">
     <td>
       <asp:Label ID="lblUsuario" runat="server"></asp:Label>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lblPara" runat="server"></asp:Label>
       <asp:TextBox ID="txtPara" runat="server" />
       <asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPara"></asp:RequiredFieldValidator>

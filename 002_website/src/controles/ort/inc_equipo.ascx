@@ -14,9 +14,9 @@
         <tr>
           <td>
             <asp:Label ID="lbl_ot" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="busOts" runat="server" />
+            <uc:controles_busquedaAvanzada ID="busOts" a_str_tabla="doc_documento.ot" runat="server" />
             <asp:Label ID="lbl_equipos" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
             <asp:Label ID="lbl_ots" runat="server"></asp:Label>
             <asp:DropDownList ID="drp_ots" runat="server" AutoPostBack="true"></asp:DropDownList>
           </td>
@@ -30,7 +30,7 @@
         <tr id="tr_nuevaOt" runat="server">
           <td>
             <asp:Label ID="lbl_tiposervicio" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
             <samm:BotonImagen ID="bti_crearOT" runat="server" />
             <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
             <samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" />

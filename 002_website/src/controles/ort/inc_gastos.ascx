@@ -10,11 +10,11 @@
           <td>
             <asp:Label ID="lbl_gasto" runat="server"></asp:Label>
             <asp:Label ID="lbl_gastos" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_gasto" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_gasto" a_str_tabla="gas_gasto" runat="server" />
             <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" />
             <asp:Label ID="lbl_otro" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_otro" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_otro" a_str_tabla="cat_catalogo.otro" runat="server" />
             <samm:BotonImagen ID="bti_aprobar" runat="server" />
             <asp:GridView ID="grd_detalleGasto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbDetalle" runat="server" /> <asp:ImageButton ID="imbEliminar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_detalle" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <asp:Label ID="lbl_mensajeGasto" runat="server"></asp:Label>

@@ -16,9 +16,9 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_reportes0" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_buscarFecha" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><asp:Label ID="lbl_tecnico" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tecnicos" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tecnicos" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_actividad" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_actividades" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_actividades" a_str_tabla="cat_catalogo.actividad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_duracionHorasHombre" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_duracionHorasHombreTexto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_duracionOt" runat="server"></asp:Label></td></tr>

@@ -4,13 +4,13 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estadoEquipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" a_str_tabla="equ_estadoEquipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_atributoOT" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_evento" runat="server"></asp:Label></td></tr>
   <tr><td><asp:HyperLink ID="hyp_evento" runat="server"></asp:HyperLink></td></tr>

@@ -56,9 +56,9 @@
                     <tr id="tr_documento" runat="server">
                       <td>
                         <asp:Label ID="lbl_documento" runat="server"></asp:Label>
-                        <uc:controles_busquedaAvanzada ID="bus_documento" runat="server" />
+                        <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
                         <asp:Label ID="Label3" runat="server"></asp:Label>
-                        <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" runat="server" />
+                        <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" a_str_tabla="seg_usuario" runat="server" />
                         <asp:Label ID="lbl_horarioLaboralNormal" runat="server"></asp:Label>
                         <uc:controles_ort_ort_actividadesProgramadas ID="ort_activida" runat="server" />
                         <asp:Label ID="Label2" runat="server"></asp:Label>

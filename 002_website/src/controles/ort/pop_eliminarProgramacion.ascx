@@ -7,7 +7,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Panel ID="pnl_filtros" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_tecnico" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tecnico" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tecnico" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fecFechaIni" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
@@ -17,9 +17,9 @@
   <tr><td><div id="contenido_grilla" runat="server"></div></td></tr>
   <tr><td><asp:GridView ID="grv_programacion" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitarT" runat="server" /> <asp:Label ID="lblId" runat="server"></asp:Label> <asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_estado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rblTipo" runat="server" OnSelectedIndexChanged="rblTipo_SelectedIndexChanged" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rblTipo" runat="server" OnSelectedIndexChanged="rblTipo_SelectedIndexChanged" AutoPostBack="true"><asp:ListItem Value="cerrado">cerrado</asp:ListItem><asp:ListItem Value="eliminar">eliminar</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_tipoCancelacion" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cancelacion" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cancelacion" a_str_tabla="ort_motivoCancelacion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_comentario" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_comentario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_eliminar" runat="server" SkinID="Eliminar" /></td></tr>

@@ -5,9 +5,9 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busOts" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busOts" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busTecnico" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busTecnico" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtDuracion" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chkDuracionPorOT" runat="server" /></td></tr>

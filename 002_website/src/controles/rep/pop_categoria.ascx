@@ -5,7 +5,7 @@
   <tr><td><asp:Label ID="lbl_reporteCategoria" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_reportecategoria" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_categoria" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_categoria" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_categoria" a_str_tabla="rep_categoria" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
 </table>

@@ -5,7 +5,7 @@
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_activo" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:CheckBoxList ID="cbl_usuarios" runat="server"></asp:CheckBoxList></td></tr>
   <tr><td><samm:BotonImagen ID="btn_guardar" runat="server" SkinID="Guardar" /></td></tr>
 </table>

@@ -5,7 +5,7 @@
   <tr id="tr_bus_usuario" runat="server">
     <td>
       <asp:Label ID="lbl_empresa" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
     </td>
   </tr>
   <tr id="tr_accion" runat="server">

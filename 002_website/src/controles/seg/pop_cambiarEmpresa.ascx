@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_empresa" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_empresa" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_empresa" a_str_tabla="gen_empresa" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>

@@ -13,7 +13,7 @@
         <tr>
           <td>
             <asp:Label ID="lbl_nuevoContacto" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
             <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
             <uc:controles_grilla ID="grd_contacto" runat="server" />
             <asp:TreeView ID="trv_sucursales" runat="server"></asp:TreeView>

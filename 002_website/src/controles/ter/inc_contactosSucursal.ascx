@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_contactos" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_contactos" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_contactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>

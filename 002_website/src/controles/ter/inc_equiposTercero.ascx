@@ -6,15 +6,15 @@
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipo_serial" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo_serial" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_equipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipoPadre" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipoPadre" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_equipoPadre" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_subtipocatalogo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipocatalogo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipocatalogo" a_str_tabla="cat_subTipoCatalogo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_buscar" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>

@@ -2,6 +2,6 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_listaprecio" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_listaprecio" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_listaprecio" a_str_tabla="cat_listaPrecio" runat="server" /></td></tr>
   <tr><td><asp:GridView ID="grd_listaprecio" runat="server"></asp:GridView></td></tr>
 </table>

@@ -19,10 +19,10 @@
     <tr><td><img id="imb_extequipo" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
     <tr><td><asp:Panel ID="pnl_equipo" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_equipodisponible" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:CheckBox ID="chk_modelocotizado" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tequipobus" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tsucursal" runat="server"></asp:Label></td></tr>
     <tr><td><asp:DropDownList ID="drp_sucursal" runat="server"></asp:DropDownList></td></tr>
     <tr><td><asp:Label ID="lbl_tdespachoE" runat="server"></asp:Label></td></tr>
@@ -38,10 +38,10 @@
     <tr><td><img id="img_extrepuesto" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
     <tr><td><asp:Panel ID="pnl_repuesto" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_existenciaen" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
     <tr><td><asp:CheckBox ID="chk_respuestocotizado" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_trepuestobus" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_repuesto" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tcantidad" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_cantidad" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tsucursalRepuesto" runat="server"></asp:Label></td></tr>
@@ -60,7 +60,7 @@
     <tr><td><img id="imb_extadicional" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
     <tr><td><asp:Panel ID="pnl_adicional" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_tadicional" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tcantidadAdicional" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_cantidadAdicional" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="btn_aceptarAdicional" runat="server" SkinID="Aceptar" /></td></tr>

@@ -20,17 +20,17 @@
     <tr><td><asp:Label ID="lbl_tipodev" runat="server"></asp:Label></td></tr>
     <tr><td><asp:DropDownList ID="drp_tipodev" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
     <tr><td><asp:Label ID="lbl_salida" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_fechaDevolucion" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_devolucion" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_sucursalCliente" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_succliente" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_succliente" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_bodegadev" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegadev" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegadev" a_str_tabla="gen_bodega" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_subtipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_observacionesdev" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_textoAvanzado ID="txt_observacionesDev" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="btn_devolver" runat="server" /></td></tr>
@@ -39,18 +39,18 @@
     <tr><td><asp:GridView ID="grv_devequipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_horometro" runat="server"></asp:Label> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /> <asp:TextBox ID="txt_comentario" runat="server" /> <asp:CheckBox ID="chk_danado" runat="server" /> <asp:Label ID="bus_otequipo" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearotEquipo" runat="server" /> <asp:Label ID="bus_otsRtos" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearOtrpsto" runat="server" /> <asp:TextBox ID="txt_horometroDev" runat="server" /> <asp:Label ID="lbl_eqidDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_iditemsal" runat="server"></asp:Label> <asp:CheckBox ID="chk_componente" runat="server" /> <asp:Label ID="bus_equipo" runat="server"></asp:Label> <asp:TextBox ID="txt_devolucion" runat="server" /> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidadrepdanado" runat="server" /> <asp:CheckBox ID="chk_repfaltante" runat="server" /> <asp:TextBox ID="txt_comentariorep" runat="server" /> <asp:TextBox ID="txt_faltantes" runat="server" /> <asp:CheckBox ID="chk_repdanado" runat="server" /> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_candoc" runat="server"></asp:Label> <asp:Label ID="lbl_alquilado" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idpadre" runat="server"></asp:Label> <asp:Label ID="lbl_idequipo" runat="server"></asp:Label> <asp:Label ID="lbl_validacionFechaDevolucion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:CheckBox ID="chk_todosot" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_subtipoDocumento" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tipoServicio" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_departamentoSolicitud" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="pnl_repuestos" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:CheckBox ID="chk_crearotRepuesto" runat="server" AutoPostBack="true" /></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_otrepuesto" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_otrepuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
     <tr><td><asp:GridView ID="grv_devrepuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_comentario" runat="server" /> <asp:CheckBox ID="chk_danado" runat="server" /> <asp:TextBox ID="txt_comentariorep" runat="server" /> <asp:TextBox ID="txt_faltantes" runat="server" /> <asp:TextBox ID="txt_cantidadrepdanado" runat="server" /> <asp:CheckBox ID="chk_repdanado" runat="server" /> <asp:CheckBox ID="chk_repfaltante" runat="server" /> <asp:Label ID="bus_otequipo" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearotEquipo" runat="server" /> <asp:Label ID="bus_otsRtos" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearOtrpsto" runat="server" /> <asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /> <asp:TextBox ID="txt_horometroDev" runat="server" /> <asp:Label ID="lbl_eqidDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_iditemsal" runat="server"></asp:Label> <asp:CheckBox ID="chk_componente" runat="server" /> <asp:Label ID="bus_equipo" runat="server"></asp:Label> <asp:TextBox ID="txt_devolucion" runat="server" /> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_candoc" runat="server"></asp:Label> <asp:Label ID="lbl_alquilado" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:Panel ID="pnl_faltantes" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_bodegaperdidos" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegaPerdidos" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodegaPerdidos" a_str_tabla="gen_bodega" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeperdidos" runat="server"></asp:Label></td></tr>
     <tr><td><asp:GridView ID="grv_faltantes" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_comentario" runat="server" /> <asp:CheckBox ID="chk_danado" runat="server" /> <asp:Label ID="bus_otequipo" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearotEquipo" runat="server" /> <asp:Label ID="bus_otsRtos" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearOtrpsto" runat="server" /> <asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /> <asp:TextBox ID="txt_horometroDev" runat="server" /> <asp:Label ID="lbl_eqidDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_iditemsal" runat="server"></asp:Label> <asp:CheckBox ID="chk_componente" runat="server" /> <asp:Label ID="bus_equipo" runat="server"></asp:Label> <asp:TextBox ID="txt_devolucion" runat="server" /> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidadrepdanado" runat="server" /> <asp:CheckBox ID="chk_repfaltante" runat="server" /> <asp:TextBox ID="txt_comentariorep" runat="server" /> <asp:TextBox ID="txt_faltantes" runat="server" /> <asp:CheckBox ID="chk_repdanado" runat="server" /> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_candoc" runat="server"></asp:Label> <asp:Label ID="lbl_alquilado" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:Panel ID="pnl_adicional" runat="server"></asp:Panel></td></tr>

@@ -17,11 +17,11 @@
     <tr><td><asp:Label ID="lbl_fechadespacho" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_despacho" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_subtipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_observaciones" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_observacionesDesp" runat="server" /></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="rfv_observaciones" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_observacionesDesp"></asp:RequiredFieldValidator></td></tr>
@@ -31,11 +31,11 @@
     <tr><td><asp:GridView ID="grv_equipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_horometro" runat="server"></asp:Label> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /> <asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" /> <asp:Label ID="lbl_idpadre" runat="server"></asp:Label> <asp:CheckBox ID="chk_componente" runat="server" /> <asp:Label ID="bus_equipo" runat="server"></asp:Label> <asp:Label ID="lbl_idequipo" runat="server"></asp:Label> <asp:TextBox ID="txt_horometroActual" runat="server" /> <asp:Label ID="lbl_idDetalleAlquiler" runat="server"></asp:Label> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:Label ID="lbl_idTercero" runat="server"></asp:Label> <asp:HiddenField ID="bloqueadespacho_equipo" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:CheckBox ID="chk_todosot" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_subtipoDocumento" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tipoServicio" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_departamentoSolicitud" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="pnl_repuesto" runat="server"></asp:Panel></td></tr>
     <tr><td><samm:BotonImagen ID="btn_agregarRepuesto" runat="server" /></td></tr>
     <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" /> <asp:TextBox ID="txt_cantidadDespacho" runat="server" /> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:HiddenField ID="bloqueadespacho_repuesto" runat="server" /> <asp:Label ID="lbl_existencias" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>

@@ -13,15 +13,15 @@
     <tr><td><asp:Label ID="lbl_despacho" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_despacho" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_cliente" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_cliente" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_alquiler" runat="server"></asp:Label></td></tr>
     <tr><td><asp:DropDownList ID="drp_alquiler" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
     <tr id="tr_subtipo" runat="server">
       <td>
         <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
-        <uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" />
+        <uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" />
       </td>
     </tr>
     <tr id="tr_vencida" runat="server">
@@ -29,13 +29,13 @@
         <asp:Label ID="lbl_mesVencido" runat="server"></asp:Label>
         <asp:DropDownList ID="drp_mesVencido" runat="server"></asp:DropDownList>
         <asp:Label ID="lbl_bodega" runat="server"></asp:Label>
-        <uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" />
+        <uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" />
         <asp:Label ID="lbl_catalogo" runat="server"></asp:Label>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" />
         <asp:Label ID="lbl_adicional" runat="server"></asp:Label>
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_adicional" runat="server" />
         <asp:Label ID="lbl_equipo" runat="server"></asp:Label>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
         <asp:ValidationSummary ID="vlsFormulario" runat="server" />
         <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
         <asp:GridView ID="grd_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:ImageButton ID="imb_eliminar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>

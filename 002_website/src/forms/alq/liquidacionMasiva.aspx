@@ -17,17 +17,17 @@
     <asp:View ID="view_busqueda" runat="server">
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_subtipo" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_numerobus" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_desdebus" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_hastabus" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_hastabus" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_cliente" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_cliente" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_estado" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_estado" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_estado" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_mesVencido" runat="server"></asp:Label></td></tr>
         <tr><td><asp:DropDownList ID="drp_mesVencido" runat="server"></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_cortebus" runat="server"></asp:Label></td></tr>
@@ -39,7 +39,7 @@
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Panel ID="pnl_liquidacion" runat="server"></asp:Panel></td></tr>
         <tr><td><asp:Label ID="lbl_subtipos" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoLiq" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoLiq" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_fechaFactura" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFactura" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_numfactura" runat="server"></asp:Label></td></tr>

@@ -13,7 +13,7 @@
     <tr><td><uc:controles_generales_tabs ID="Tabs" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_fechasMenu" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_detalleequipo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_evento" runat="server" /></td></tr>

@@ -15,19 +15,19 @@
           <tr>
             <td>
               <asp:Label ID="Label3" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" a_str_tabla="cat_tipoCatalogo" runat="server" />
               <asp:Label ID="lbl_familia" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_familia" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" />
               <asp:Label ID="Label4" runat="server"></asp:Label>
-              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" />
-              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" runat="server" />
-              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" runat="server" />
-              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" runat="server" />
-              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" runat="server" />
-              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" runat="server" />
-              <uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" a_str_tabla="cat_catalogo.actividad" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" a_str_tabla="cat_catalogo.otro" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" a_str_tabla="cat_catalogo.producto" runat="server" />
+              <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" />
               <asp:Label ID="Label5" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
               <asp:Label ID="Label6" runat="server"></asp:Label>
               <asp:TextBox ID="txtCantidad" runat="server" />
               <asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtCantidad"></asp:RequiredFieldValidator>
@@ -39,7 +39,7 @@
               <samm:BotonImagen ID="imbImprimir" runat="server" SkinID="Imprimir" />
               <asp:Label ID="lblMensaje" runat="server"></asp:Label>
               <asp:Label ID="lbl_pruebaCheckList" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" a_str_tabla="cat_pruebaCheckList" runat="server" />
               <asp:GridView ID="grvLista" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:TextBox ID="txtCantidadFabricante" runat="server" /> <asp:TextBox ID="txtOrden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
               <uc:controles_general_popup ID="popup1" runat="server" />
               <samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" />

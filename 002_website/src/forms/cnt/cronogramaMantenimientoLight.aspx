@@ -14,29 +14,29 @@
     <tr><td><uc:controles_general_popup ID="popInterno" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="Panel2" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_contrato0" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipocontrato" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipocontrato" a_str_tabla="cnt_tipoContrato" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tempario" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tempario" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_contrato" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_contrato" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_contrato" a_str_tabla="cnt_contrato" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_zona" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_cliente" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tercero" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_familia" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_familia" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_familia" a_str_tabla="gen_familia" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tercero_equipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tercero_equipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_tercero_equipo" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_modelo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_modelo" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_modelo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_terceroComprador" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_terceroComprador" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_terceroComprador" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_terceroProveedor" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_terceroProveedor" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_terceroProveedor" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_ajustarcronograma" runat="server" /></td></tr>
@@ -88,7 +88,7 @@
                     <asp:Label ID="lbl_comentario" runat="server"></asp:Label>
                     <asp:TextBox ID="txt_comentario" runat="server" />
                     <asp:Label ID="lbl_tecnicos" runat="server"></asp:Label>
-                    <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" runat="server" />
+                    <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" a_str_tabla="seg_usuario" runat="server" />
                     <asp:CheckBox ID="chk_parciales" runat="server" />
                     <asp:CheckBox ID="chk_otsParaTodos" runat="server" />
                     <samm:BotonImagen ID="imb_AceptarPro" runat="server" SkinID="Aceptar" />

@@ -19,7 +19,7 @@
     <tr><td><samm:BotonImagen ID="bti_nuevo_" runat="server" SkinID="Nuevo" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
     <tr><td><asp:HyperLink ID="hyp_verEquipo" runat="server"></asp:HyperLink></td></tr>
     <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
@@ -33,7 +33,7 @@
     <tr><td><asp:Panel ID="pnl_eventosAbiertos" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:GridView ID="grd_eventosAbiertos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_cabeceraEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_horaEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_horaInicioEventoAbierto" runat="server"></asp:Label> <asp:Label ID="fec_fechaHoraFinEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_idEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_fechaInicioEventoAbierto" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:Label ID="lbl_estadoEquipoEventosAbiertos" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipoEventosAbiertos" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipoEventosAbiertos" a_str_tabla="equ_estadoEquipo" runat="server" /></td></tr>
     <tr><td><asp:ValidationSummary ID="vls_eventosAbiertos" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeEventoAbierto" runat="server"></asp:Label></td></tr>
     <tr><td><samm:BotonImagen ID="bti_guardarEventosAbiertos" runat="server" SkinID="Guardar" /></td></tr>
@@ -45,14 +45,14 @@
     <tr><td><asp:CheckBox ID="chb_guardarEvento" runat="server" AutoPostBack="true" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_impresionFalla" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_motivoEvento" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoEvento" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoEvento" a_str_tabla="dis_motivoEvento" runat="server" /></td></tr>
     <tr><td><asp:TextBox ID="txt_motivoEvento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_falla" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_falla" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_falla" a_str_tabla="equ_falla" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_causa" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_causaFalla" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_metodoDeteccion" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_metodoDeteccion" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_metodoDeteccion" a_str_tabla="dis_metodoDeteccion" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_codigo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_codigo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_notas" runat="server"></asp:Label></td></tr>
@@ -74,14 +74,14 @@
     <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /></td></tr>
     <tr><td><asp:HiddenField ID="hdd_horometro" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_usuario" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_estadoEquipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" a_str_tabla="equ_estadoEquipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_ot" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_ot" runat="server" /></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_actividades" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_ot" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_actividades" a_str_tabla="cat_catalogo.actividad" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_estadoEvento" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEvento" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEvento" a_str_tabla="dis_estadoEvento" runat="server" /></td></tr>
     <tr><td><asp:TextBox ID="txt_observacionesEstadoEvento" runat="server" /></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_estadoEvento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tipoEvento" runat="server"></asp:Label></td></tr>
@@ -91,7 +91,7 @@
     <tr><td><asp:RadioButtonList ID="rbl_afectaCliente" runat="server"></asp:RadioButtonList></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="rfv_afectaCliente" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_afectaCliente"></asp:RequiredFieldValidator></td></tr>
     <tr><td><asp:Label ID="lbl_sistema" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeHorometro" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popInterno" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_historicoEstatus" runat="server" OnClick="bti_historicoEstatus_Click" /></td></tr>

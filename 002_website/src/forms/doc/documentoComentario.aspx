@@ -28,13 +28,13 @@
               <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
               <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
               <asp:Label ID="lbl_tipoDocumento" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_tipodocumento" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_tipodocumento" a_str_tabla="doc_tipoDocumento" runat="server" />
               <asp:Label ID="Label3" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
               <asp:Label ID="Label2" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
               <asp:Label ID="Label1" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" />
               <asp:Label ID="lbl_reporte" runat="server"></asp:Label>
               <asp:RadioButtonList ID="rbl_cerradas" runat="server"></asp:RadioButtonList>
               <asp:Label ID="lbl_respuesta" runat="server"></asp:Label>
@@ -44,7 +44,7 @@
               <asp:Label ID="Label6" runat="server"></asp:Label>
               <uc:controles_busquedaAvanzada ID="BusquedaAvanzada1" runat="server" />
               <asp:Label ID="lbl_usuario" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" />
+              <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
               <asp:Label ID="Label5" runat="server"></asp:Label>
               <uc:controles_general_fechaAvanzada ID="fec_creacionIni" runat="server" />
               <uc:controles_general_fechaAvanzada ID="fec_creacionFin" runat="server" />

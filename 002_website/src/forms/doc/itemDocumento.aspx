@@ -11,8 +11,8 @@
 <%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" runat="server" /></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" a_str_tabla="cat_catalogo.producto" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_agregaCatalogo" runat="server"></asp:Label></td></tr>
     <tr id="tr_modeloRecu" runat="server">
       <td>
@@ -23,13 +23,13 @@
     <tr id="tr_tempario" runat="server">
       <td>
         <asp:Label ID="lbl_tempario" runat="server"></asp:Label>
-        <uc:controles_busquedaAvanzada ID="bus_tempario" runat="server" />
+        <uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" />
       </td>
     </tr>
     <tr id="tr_documentos" runat="server">
       <td>
         <asp:Label ID="lbl_documento" runat="server"></asp:Label>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_documento" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       </td>
     </tr>
     <tr id="tr_doc_padre" runat="server">
@@ -73,17 +73,17 @@
         <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
         <uc:controles_generales_tabs ID="Tabs" runat="server" />
         <asp:Label ID="lbl_familia" runat="server"></asp:Label>
-        <uc:controles_busquedaAvanzada ID="bus_familia" runat="server" />
+        <uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" />
         <asp:Label ID="lbl_catalogo" runat="server"></asp:Label>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" runat="server" Onseleccionar="bus_catalogo_seleccionar" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" Onseleccionar="bus_catalogo_seleccionar" />
         <asp:DropDownList ID="drp_tipoCatalogo" runat="server" AutoPostBack="true"></asp:DropDownList>
       </td>
     </tr>
     <tr id="tr_catalogo" runat="server">
       <td>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" runat="server" />
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" runat="server" />
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" a_str_tabla="cat_catalogo.actividad" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" a_str_tabla="cat_catalogo.otro" runat="server" />
         <asp:Label ID="lbTitulo" runat="server"></asp:Label>
         <uc:infItems ID="inf_documento" runat="server" />
         <ajaxToolkit:CollapsiblePanelExtender ID="clp_genealogia_asc" runat="server" TargetControlID="pnl_genealogia_asc" />

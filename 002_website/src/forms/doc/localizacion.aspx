@@ -9,7 +9,7 @@
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><uc:controles_generales_tabs ID="Tabs" runat="server" /></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_ajustar" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:UpdatePanel ID="upd_panel" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel></td></tr>

@@ -11,15 +11,15 @@
     <tr><td><uc:controles_generales_tabs ID="Tabs" runat="server" /></td></tr>
     <tr><td><uc:controles_general_informacion ID="inf_documento" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="Panel2" runat="server"></asp:Panel></td></tr>
-    <tr><td><asp:RadioButtonList ID="rbl_totales" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
-    <tr><td><asp:RadioButtonList ID="rbl_porcentajeOrValor" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+    <tr><td><asp:RadioButtonList ID="rbl_totales" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+    <tr><td><asp:RadioButtonList ID="rbl_porcentajeOrValor" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
     <tr><td><asp:Label ID="lbl_salariominimo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_salariominimo" runat="server" /></td></tr>
     <tr><td><asp:DropDownList ID="drp_columna" runat="server"></asp:DropDownList></td></tr>
     <tr><td><samm:BotonImagen ID="bti_autocompletar" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_centroCosto" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_centroCosto" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_centroCosto" a_str_tabla="doc_centroCosto" runat="server" /></td></tr>
     <tr><td><asp:GridView ID="grd_centroCosto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcentaje" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><samm:BotonImagen ID="bti_guardarCentroCosto" runat="server" SkinID="Guardar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeCentro" runat="server"></asp:Label></td></tr>

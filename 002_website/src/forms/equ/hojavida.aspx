@@ -92,13 +92,13 @@
                       <tr>
                         <td>
                           <asp:Label ID="Label19" runat="server"></asp:Label>
-                          <uc:controles_busquedaAvanzada ID="bus_sistema" runat="server" />
+                          <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
                           <asp:Label ID="Label17" runat="server"></asp:Label>
                           <uc:controles_general_fechaAvanzada ID="fec_fechaIni_comp" runat="server" />
                           <asp:Label ID="Label18" runat="server"></asp:Label>
                           <uc:controles_general_fechaAvanzada ID="fec_fechaFin_comp" runat="server" />
                           <asp:Label ID="Label20" runat="server"></asp:Label>
-                          <uc:controles_general_busquedaAvanzadaMultiple ID="busm_catalogo" runat="server" />
+                          <uc:controles_general_busquedaAvanzadaMultiple ID="busm_catalogo" a_str_tabla="cat_catalogo" runat="server" />
                           <samm:BotonImagen ID="bti_acpetar_comp" runat="server" />
                           <asp:Label ID="Label34" runat="server"></asp:Label>
                           <asp:GridView ID="gri_resultados_comp" runat="server"></asp:GridView>
@@ -116,13 +116,13 @@
                                   <tr>
                                     <td>
                                       <asp:Label ID="lbl_tipodoc" runat="server"></asp:Label>
-                                      <uc:controles_busquedaAvanzada ID="bus_TipoDoc" runat="server" />
+                                      <uc:controles_busquedaAvanzada ID="bus_TipoDoc" a_str_tabla="doc_tipoDocumento" runat="server" />
                                     </td>
                                   </tr>
                                   <tr id="tr_subtipoDoc" runat="server">
                                     <td>
                                       <asp:Label ID="Label28" runat="server"></asp:Label>
-                                      <uc:controles_busquedaAvanzada ID="bus_subtipoDoc" runat="server" />
+                                      <uc:controles_busquedaAvanzada ID="bus_subtipoDoc" a_str_tabla="doc_subtipoDocumento" runat="server" />
                                       <asp:Label ID="lblFecha" runat="server"></asp:Label>
                                       <uc:controles_general_fechaAvanzada ID="fec_FechaIni" runat="server" />
                                       <asp:Label ID="lblfechaFin" runat="server"></asp:Label>
@@ -140,7 +140,7 @@
                                   <tr id="tr_OTs" runat="server">
                                     <td>
                                       <asp:Label ID="Label4" runat="server"></asp:Label>
-                                      <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicio" runat="server" />
+                                      <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
                                       <samm:BotonImagen ID="bti_aceptarDoc" runat="server" SkinID="Aceptar" />
                                       <asp:Label ID="lbl_doc_res" runat="server"></asp:Label>
                                       <asp:GridView ID="gri_resultados_documentos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
@@ -162,7 +162,7 @@
                                             <asp:Label ID="Label7" runat="server"></asp:Label>
                                             <asp:RadioButtonList ID="rdb_estadoTipoDocRep" runat="server"></asp:RadioButtonList>
                                             <asp:Label ID="Label9" runat="server"></asp:Label>
-                                            <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicioRep" runat="server" />
+                                            <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicioRep" a_str_tabla="gen_tipoServicio" runat="server" />
                                             <samm:BotonImagen ID="bti_aceptarRep" runat="server" SkinID="Aceptar" />
                                             <asp:Label ID="lbl_rep_res" runat="server"></asp:Label>
                                             <uc:controles_grilla ID="gri_resultados_rep" runat="server" />
@@ -180,7 +180,7 @@
                                                   <asp:Label ID="Label10" runat="server"></asp:Label>
                                                   <asp:RadioButtonList ID="rdb_estadoTipo_trab" runat="server"></asp:RadioButtonList>
                                                   <asp:Label ID="Label11" runat="server"></asp:Label>
-                                                  <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicio_trab" runat="server" />
+                                                  <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicio_trab" a_str_tabla="gen_tipoServicio" runat="server" />
                                                   <asp:Label ID="Label12" runat="server"></asp:Label>
                                                   <asp:TextBox ID="txb_palabraclave" runat="server" />
                                                   <samm:BotonImagen ID="bti_aceptar_Trab" runat="server" SkinID="Aceptar" />
@@ -195,7 +195,7 @@
                                                 </td>
                                                 <td id="td_detalle_falla" runat="server">
                                                   <uc:controles_grilla ID="gri_detalle_falla" runat="server" />
-                                                  <uc:controles_busquedaAvanzada ID="bus_archivos_tipoDocumento" runat="server" />
+                                                  <uc:controles_busquedaAvanzada ID="bus_archivos_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" />
                                                   <uc:controles_general_fechaAvanzada ID="fec_archivos_fechaDesde" runat="server" />
                                                   <uc:controles_general_fechaAvanzada ID="fec_archivos_fechaHasta" runat="server" />
                                                   <asp:RadioButtonList ID="rdb_archivos_estado" runat="server"></asp:RadioButtonList>

@@ -13,17 +13,17 @@
     <tr><td><uc:controles_general_bocadillo ID="bocadillo1" runat="server" /></td></tr>
     <tr><td><uc:controles_general_calendario ID="cal_calendario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_tercero" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_estadoEquipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipo" a_str_tabla="equ_estadoEquipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_catalogo_equipo" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_familia" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_filtro" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeFiltro" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_ultimaLectura_hh" runat="server"></asp:Label></td></tr>

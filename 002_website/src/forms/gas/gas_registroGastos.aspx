@@ -13,21 +13,21 @@
     <tr><td><uc:controles_general_calendario ID="calendario" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="Panel2" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_gasto" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto" a_str_tabla="gas_gasto" runat="server" /></td></tr>
     <tr><td><asp:HyperLink ID="lnk_gasto" runat="server"></asp:HyperLink></td></tr>
     <tr><td><samm:BotonImagen ID="bti_legalizar_registroGastos" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_error_legalizar" runat="server"></asp:Label></td></tr>
     <tr><td><samm:BotonImagen ID="bti_imprimirReporteGasto" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><asp:HyperLink ID="lnk_importar" runat="server"></asp:HyperLink></td></tr>
     <tr><td><asp:Label ID="lbl_OTs" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_OTs" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_OTs" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fecFecha" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_detalleGasto" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_detalleGasto" runat="server" /></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="rfv_gasto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_detalleGasto"></asp:RequiredFieldValidator></td></tr>
     <tr><td><asp:Label ID="lbl_tipoGasto" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoGasto" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoGasto" a_str_tabla="cat_subTipoCatalogo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_concepto" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_detalle" runat="server"></asp:Label></td></tr>
     <tr><td><asp:GridView ID="grd_gastos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:Label ID="lbl_total" runat="server"></asp:Label> <asp:Label ID="lbl_valorTotal" runat="server"></asp:Label> <asp:Label ID="lbl_idCatalogo" runat="server"></asp:Label> <asp:TextBox ID="txt_detalle" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>

@@ -66,9 +66,9 @@
         <tr><td><asp:TextBox ID="txt_minutosSesion" runat="server" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_minutosSesion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_minutosSesion"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_perfilTecnicoExterno" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_perfilTecnicoExterno" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_perfilTecnicoExterno" a_str_tabla="seg_perfil" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_cargoTecnicoExterno" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_cargoTecnicoExterno" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_cargoTecnicoExterno" a_str_tabla="seg_cargo" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarSeguridad" runat="server" SkinID="Guardar" /></td></tr>
       </table>
     </asp:View>
@@ -156,9 +156,9 @@
         <tr><td><asp:TextBox ID="txt_registrosEnCheckList" runat="server" /></td></tr>
         <tr><td><asp:RegularExpressionValidator ID="validardorchecks" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosEnCheckList"></asp:RegularExpressionValidator></td></tr>
         <tr><td><asp:Label ID="lbl_EquiposPorTercerocomprador" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_EquiposPorTercerocomprador" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_EquiposPorTercerocomprador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_enlazarSugeridosOTOrigen" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_enlazarSugeridosOTOrigen" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_enlazarSugeridosOTOrigen" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_variablesSeccion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_campoVariables" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_motivoCancelacionObligatorio" runat="server"></asp:Label></td></tr>
@@ -192,27 +192,27 @@
         <tr><td><asp:Label ID="lbl_costearValorIngreso" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_costearValorIngreso" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_archivositemsCotizados" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_archivositemsCotizados" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_archivositemsCotizados" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_CotClientesAsociados" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_CotClientesAsociados" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_CotClientesAsociados" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_administrarContactosXJerarquia" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_administrarContactosXJerarquia" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_administrarContactosXJerarquia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_crearDocAtributoObligatorio" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rdb_crearDocAtributoObligatorio" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rdb_crearDocAtributoObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_encabezadoPreliquidacion" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_textoAvanzado ID="txt_encabezadoPreliquidacion" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_validezCOT" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_validezCOT" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_devolverElemento" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rdb_devolverElemento" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rdb_devolverElemento" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_recordatorio" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rdb_recordatorio" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rdb_recordatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_usarSoporteItem" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_usarSoporteItem" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_usarSoporteItem" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_servicioProspecto" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_servicioProspecto" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_servicioProspecto" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_hilosConversacion" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_hilosConversacion" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_hilosConversacion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_calcularMargen" runat="server"></asp:Label></td></tr>
         <tr><td><asp:DropDownList ID="drp_calcularMargen" runat="server"></asp:DropDownList></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarDocumentos" runat="server" SkinID="Guardar" /></td></tr>
@@ -259,7 +259,7 @@
         <tr><td><asp:Label ID="lbl_crearcontactosuc" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBox ID="chk_crearcontactosuc" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_sucursales" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_terceros" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_terceros" a_str_tabla="ter_tercero" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
         <tr><td><asp:GridView ID="grd_sucursales" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarSucursal" runat="server" SkinID="Guardar" /></td></tr>
@@ -328,7 +328,7 @@
         <tr><td><asp:Label ID="lbl_detalleliquidacion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_detalleliquidaicon" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_bodegaperdidos" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_bodegaPerdidos" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_bodegaPerdidos" a_str_tabla="gen_bodega" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="btn_alquiler" runat="server" /></td></tr>
       </table>
     </asp:View>

@@ -8,7 +8,7 @@
     <tr><td><asp:Label ID="titulo" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popupInterno" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_usuario" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
     <tr><td><asp:DropDownList ID="drd_tablas" runat="server"></asp:DropDownList></td></tr>
     <tr><td><asp:Label ID="lblFecha" runat="server"></asp:Label></td></tr>

@@ -9,11 +9,11 @@
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
-    <tr><td><asp:RadioButtonList ID="rblEnDonde" runat="server"></asp:RadioButtonList></td></tr>
+    <tr><td><asp:RadioButtonList ID="rblEnDonde" runat="server"><asp:ListItem Value="cc">cc</asp:ListItem></asp:RadioButtonList></td></tr>
     <tr><td><asp:Label ID="lblContacto" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_contactos" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_contactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lblUsuario" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" a_str_tabla="seg_usuario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lblPara" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txtPara" runat="server" /></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPara"></asp:RequiredFieldValidator></td></tr>
