@@ -44,7 +44,6 @@ Public Class info_sammWeb
             Dim t_ja_campoReporte As JArray = p_job_request("campoReporte")
             Dim t_obj_consulta As New ConsultaBD
             Dim t_str_campoReporte As String
-            Dim t_obj_miscelanea As New Miscelanea
             For Each t_jc As JObject In t_ja_campoReporte
                 t_str_campoReporte = t_jc("campo").ToString
                 t_dv_rep_campoReporte.RowFilter = "campoReporte = '" & Replace(CStr(IIf(t_str_campoReporte.EndsWith("_b"), t_str_campoReporte.Substring(0, t_str_campoReporte.Length - 2), t_str_campoReporte)), "'", "''") & "'"
@@ -53,7 +52,7 @@ Public Class info_sammWeb
                     t_rc.a_str_campoReporte = t_str_campoReporte
                     Dim t_str_valor As String = t_jc("valor").ToString
                     If (t_rc.a_int_id_tipoCampoReporte = 4) Then
-                        Dim t_int_idValor As Integer = t_obj_consulta.f_int_buscarValor(t_obj_miscelanea.fp_nomCampoPrincipal(t_rc.a_str_tabla.Substring(4)), t_str_valor, t_rc.a_str_tabla, True)
+                        Dim t_int_idValor As Integer = t_obj_consulta.f_int_buscarValor(Miscelanea.fp_nomCampoPrincipal(t_rc.a_str_tabla.Substring(4)), t_str_valor, t_rc.a_str_tabla, True)
                         If (t_int_idValor = 0) Then
                             Return "error|No se encontro el valor " & t_str_valor & " para el campo " & t_str_campoReporte
                         ElseIf (t_int_idValor = -1) Then

@@ -25,6 +25,11 @@ Public Enum estadoalquiler
     Historico = 4
 End Enum
 
+''' <summary>Tipos de tarifa de alquiler (alq_tipotarifa.id; alq_tarifa.id_tipotarifa).</summary>
+Public Enum tipotarifa
+    produccion = 2
+End Enum
+
 ''' <summary>Grupo (prefijo numérico de gen_envioCorreo.envioCorreo_codigo) de los envíos de correo por tabla de origen.</summary>
 Public Enum grupo_email
     doc_documento = 4

@@ -87,7 +87,7 @@ Friend Module BaseDatos
 End Module
 
 ''' <summary>Reportes de la aplicación por categoría.</summary>
-Friend Module Reportes
+Public Module Reportes
 
     ''' <summary>Reporte (rep_reporte) asignado a la categoría de reporte con ese nombre (rep_reporte_categoria.reporte_categoria); 0 si no hay.</summary>
     Friend Function f_int_reporteXCategoria(ByVal p_str_categoria As String) As Integer

@@ -1186,6 +1186,11 @@
         [solicitud] = 1
     End Enum
 
+    ''' <summary>Módulos de gen_config (columna modulo); el nombre del miembro es el valor de la columna.</summary>
+    Public Enum modulos
+        [ots] = 1
+    End Enum
+
     Public Enum enu_tarifaAlquiler
         [Eventos] = 1
         [Contrato] = 2

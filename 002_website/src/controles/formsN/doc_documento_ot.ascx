@@ -79,7 +79,7 @@
   <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
   <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>
   <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" OnCheckedChanged="chb_ayudaCampo_CheckedChanged" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensajeNoCrear" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_prefijo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_separador" runat="server"></asp:Label></td></tr>
@@ -107,10 +107,10 @@
       <asp:Label ID="lbl_id_usuario_coordinador" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_usuario_coordinador" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" Onseleccionar="bus_tercero_cliente_seleccionar" />
+      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_clienteBloqueado" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" Onseleccionar="bus_sucursal_seleccionar" />
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="lbl_patch" runat="server"></asp:Label>
       <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
