@@ -25292,9 +25292,12 @@ CREATE OR REPLACE VIEW `view_gen_familia` AS SELECT
   j1.`familia_codigo` AS `gen_familia_familia_codigo`,
   j1.`familia` AS `gen_familia_familia`,
   j1.`id_familia` AS `gen_familia_id_familia`,
-  j1.`gen_familia_padre` AS `gen_familia_gen_familia_padre`
+  j1.`gen_familia_padre` AS `gen_familia_gen_familia_padre`,
+  COALESCE(xp.`familia`, '') AS `gen_familia_padre_familia`,
+  COALESCE(xp.`familia_codigo`, '') AS `gen_familia_padre_familia_codigo`
 FROM `gen_familia` t
-LEFT JOIN `gen_familia` j1 ON j1.`id` = t.`id_familia`;
+LEFT JOIN `gen_familia` j1 ON j1.`id` = t.`id_familia`
+LEFT JOIN `gen_familia` xp ON xp.`id` = t.`id_familia`;
 
 CREATE OR REPLACE VIEW `view_gen_firma` AS SELECT
   t.`id` AS `id`,

@@ -33,6 +33,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimalesPrecios', 'general', '2', 'decimalesPrecios', 'Decimales de los precios'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimalesFloat', 'general', '2', 'decimalesFloat', 'Decimales de las cantidades'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'versionbd', 'general', '1.0', 'versionbd', 'Versión de la base de datos'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'ver_fotos_publicas', 'general', '0', 'ver_fotos_publicas', 'Fotos del panel de información: 0 desde la carpeta de archivos; otro: desde la base de datos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'logotipoClientePrincipal', 'general', '1', 'logotipoClientePrincipal', '0: logos desde la carpeta de archivos; otro: desde la base de datos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'rep_reportePbi', 'general', '', 'rep_reportePbi', 'Dirección del reporte de Power BI (vacío: no hay)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'textoAvisoCookies', 'general', '', 'textoAvisoCookies', 'Archivo con el aviso de cookies del ingreso (vacío: sin aviso)'),
@@ -324,3 +325,12 @@ INSERT INTO `seg_perfil_bloqueHome` (`eid`, `uid`, `active`, `fechaCreacion`, `i
   ('01', '', 1, '2026-01-01 00:00:00', 1, 1, 1, 'BH_OT'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 2, 1, 'BH_SOL'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 3, 1, 'BH_EQU');
+
+-- Tipos de programación fijos (ids 1 a 6): la pantalla de motivos de cancelación y la programación los leen por id.
+INSERT INTO `ort_tipoProgramacion` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoprogramacion`, `tipoprogramacion_codigo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Disponible', 'DIS'),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'No disponible', 'NDI'),
+  (3, '01', '', 1, '2026-01-01 00:00:00', 1, 'OT asignada', 'OTA'),
+  (4, '01', '', 1, '2026-01-01 00:00:00', 1, 'Aplazamiento', 'APL'),
+  (5, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cancelada', 'CAN'),
+  (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Reportado', 'REP');

@@ -9,7 +9,7 @@
   <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_departamento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_departamento" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_departamento" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label></td></tr>
@@ -26,7 +26,7 @@
   <tr><td><asp:Label ID="lbl_estados" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Lbl_subOT" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="Bus_subOT" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="Bus_subOT" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_proveedor" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_proveedor" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label></td></tr>

@@ -47,7 +47,7 @@
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_departamento" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_departamento" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_departamento" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_subtipo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_coordinador" runat="server"></asp:Label></td></tr>

@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_sistema_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_sistema_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_idSistema" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_idSistema" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_idSistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -23,7 +23,7 @@
   <tr><td><asp:CheckBox ID="chk_esCoordinador" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chk_esComercial" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_jefeUsuario" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_jefeUsuario" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_jefeUsuario" a_str_tabla="seg_usuario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_grupo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_grupo" a_str_tabla="seg_grupo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
