@@ -61,7 +61,9 @@ Namespace samm_logica_pruebas
 
             Assert.Equal(l_int_cruce.ToString(), Reporte.f_str_agregarTecnico(l_int_t2.ToString(), l_obj_reporte, 1, "01", ""))
             Assert.Equal("", Reporte.f_str_agregarTecnico(l_int_t3.ToString(), l_obj_reporte, 1, "01", ""))
-            Assert.Equal(2, CInt(f_obj_valor("select count(distinct id_usuario) from ort_programacion where id_reporteTecnico = @r and active = 1", "@r", l_obj_reporte.a_int_id)))
+            ' El que se cruza no queda en el reporte; el libre sí.
+            Assert.Equal(0, CInt(f_obj_valor("select count(*) from ort_programacion where id_reporteTecnico = @r and id_usuario = @t and active = 1", "@r", l_obj_reporte.a_int_id, "@t", l_int_t2)))
+            Assert.True(CInt(f_obj_valor("select count(*) from ort_programacion where id_reporteTecnico = @r and id_usuario = @t and active = 1", "@r", l_obj_reporte.a_int_id, "@t", l_int_t3)) > 0)
             ' Quitar técnicos: no puede quedar sin ninguno.
             Assert.Equal("", Reporte.f_str_quitarTecnico(l_int_t3, l_obj_reporte, 1, "01", ""))
             Assert.NotEqual("", Reporte.f_str_quitarTecnico(l_int_t1, l_obj_reporte, 1, "01", ""))

@@ -5,7 +5,7 @@ Imports capadatos.samm_datos
 Imports samm_logica
 Imports website.samm_web
 Namespace samm_componentes
-Partial Class controles_gas_inc_detalleGasto
+Partial Public Class controles_gas_inc_detalleGasto
     Inherits Componente
 
     ''' <summary>

@@ -4,7 +4,7 @@ Imports website.samm_web
 Imports capadatos
 Imports capadatos.samm_datos
 Namespace samm_componentes
-Partial Class controles_gas_pop_aprobarGasto
+Partial Public Class controles_gas_pop_aprobarGasto
     Inherits Componente
 
     ''' <summary>

@@ -11,7 +11,7 @@ Imports samm_logica
 Imports capadatos
 Imports capadatos.samm_datos
 Namespace samm_componentes
-Partial Class controles_gas_pop_legalizar
+Partial Public Class controles_gas_pop_legalizar
     Inherits Componente
 
     ''' <summary>

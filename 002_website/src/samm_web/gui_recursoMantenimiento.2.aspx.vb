@@ -1,5 +1,5 @@
 Namespace samm_web
-Class frm_gui_recursos
+Public Class frm_gui_recursos
     Inherits System.Web.UI.Page
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
