@@ -136,7 +136,8 @@ Namespace samcore_pruebas
             Dim l_int_tecnico As Integer = f_int_crearUsuario(f_str_unico("tec"), "t", 1)
             Dim l_int_ot As Integer = f_int_crearAlquiler("OT", 801)
             Dim l_int_pendiente As Integer = f_int_insertar("insert into ort_programacion (eid, active, `id_documento.ot`, id_usuario, desde_fh) values ('01', 1, @ot, @tec, @f)", "@ot", l_int_ot, "@tec", l_int_tecnico, "@f", Today)
-            s_ejecutar("insert into ort_programacion (eid, active, `id_documento.ot`, id_usuario, desde_fh, id_reporteTecnico) values ('01', 1, @ot, @tec, @f, 5)", "@ot", l_int_ot, "@tec", l_int_tecnico, "@f", Today)
+            Dim l_int_reporte As Integer = f_int_insertar("insert into ort_reporteTecnico (eid, active) values ('01', 1)")
+            s_ejecutar("insert into ort_programacion (eid, active, `id_documento.ot`, id_usuario, desde_fh, id_reporteTecnico) values ('01', 1, @ot, @tec, @f, @r)", "@ot", l_int_ot, "@tec", l_int_tecnico, "@f", Today, "@r", l_int_reporte)
             s_ejecutar("insert into ort_programacion (eid, active, `id_documento.ot`, id_usuario, desde_fh) values ('01', 1, @ot, 1, @f)", "@ot", l_int_ot, "@f", Today)
 
             Dim l_dtt As DataTable = FServicios.getServicios("01", "", l_int_tecnico).bandejaServicios(0)
