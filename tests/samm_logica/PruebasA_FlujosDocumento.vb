@@ -76,8 +76,8 @@ Namespace samm_logica_pruebas
             ' Entrega parcial: la requisición sigue abierta.
             Assert.Equal(l_int_nuevo, CInt(f_obj_valor("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_rq)))
 
-            ' Forma de los servicios: (rq, tipo, tabla, bodega, usuario, eid, uid); el subtipo sale del flujo. Completa la entrega.
-            Assert.Equal("", Documento.f_str_entregarRQ(l_int_rq, peeEnumContador.requisiciones, f_dtt_lineas("entregar", l_int_item, 1), l_int_bodega, 1, "01", ""))
+            ' Forma de los servicios: (rq, subtipo, tabla, bodega, usuario, eid, uid). Completa la entrega.
+            Assert.Equal("", Documento.f_str_entregarRQ(l_int_rq, l_int_subtipoSalida, f_dtt_lineas("entregar", l_int_item, 1), l_int_bodega, 1, "01", ""))
             Assert.Equal(1.0, f_dbl_valor("select existencia from cat_catalogo_bodega where id_catalogo = @c and id_bodega = @b", "@c", l_int_catalogo, "@b", l_int_bodega), 6)
             Assert.Equal(2, CInt(f_obj_valor("select count(*) from doc_documento where id_documento = @rq", "@rq", l_int_rq)))
             Assert.Equal(l_int_cerrado, CInt(f_obj_valor("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_rq)))
