@@ -96,7 +96,7 @@ fi
 SITIO="$(cd "$SITIO" && pwd)" || exit 1
 # carpetas de datos que el código escribe
 mkdir -p "$SITIO/plantillas/logs" "$SITIO/plantillas/temp" "$SITIO/plantillas/descargas" "$SITIO/plantillas/otros" \
-  "$SITIO/plantillas/cargos" "$SITIO/plantillas/home" "$SITIO/archivos/temp"
+  "$SITIO/plantillas/cargos" "$SITIO/plantillas/home" "$SITIO/plantillas/festivos" "$SITIO/archivos/temp"
 
 # (c) base de datos: esquema + datos semilla
 bash "$RAIZ/stubs/sqlserver/mariadb.sh" start || { echo "MariaDB no arrancó" >&2; exit 1; }
