@@ -18,8 +18,11 @@ INSERT INTO `gui_tipoFuncionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacio
 INSERT INTO `seg_perfil` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `perfil`, `mostrarBotones`, `paraCliente`, `paraProveedor`, `perfil_codigo`, `descripcion`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Administrador', 1, 0, 0, 'ADM', 'Administrador de la instalación');
 
+INSERT INTO `seg_cargo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `cargo`, `esTecnico`, `esAdministrativo`, `esComercial`, `esCoordinador`, `valorHora`, `cargo_codigo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Administrador', 0, 1, 0, 0, 0, 'ADM');
+
 INSERT INTO `seg_usuario` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `nombre`, `id_perfil`, `usuario`, `email`, `id_cargo`, `cambiarClave`, `id_grupo`, `accesoActivo`, `id_usuario`, `id_zona`, `habilitado`, `sexo`, `clave`, `usuario_codigo`, `costoHora`, `porcentajeComision`, `aplicaRecargo`, `identificacion`, `fechaUltimoCambioClave_fh`, `preferencias`) VALUES
-  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Administrador', 1, 'admin', 'admin@localhost', 0, 0, 0, 1, 0, 0, 1, 1, '7C87541FD3F3EF5016E12D411900C87A6046A8E8', 'admin', 0, 0, 0, '1', '2026-01-01 00:00:00', '');
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Administrador', 1, 'admin', 'admin@localhost', 1, 0, 0, 1, 0, 0, 1, 1, '7C87541FD3F3EF5016E12D411900C87A6046A8E8', 'admin', 0, 0, 0, '1', '2026-01-01 00:00:00', '');
 
 -- Parámetros generales (config, modulo) de la empresa 01 que leen el ingreso, los maestros, el encabezado y el menú.
 INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `config`, `modulo`, `valor`, `config_codigo`, `descripcion`) VALUES
@@ -45,7 +48,10 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'cfg_viewStateServidor', 'otros', '0', 'cfg_viewStateServidor', 'Estado de vista en el servidor (0: no)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'cfg_maxRegistrosAutocomplete', 'otros', '20', 'cfg_maxRegistrosAutocomplete', 'Registros máximos del autocompletar'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'corDestino', 'otros', 'soporte@localhost', 'corDestino', 'Destino de los correos de error'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'corInformacion', 'otros', 'samm@localhost', 'corInformacion', 'Remitente de los correos de error');
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'corInformacion', 'otros', 'samm@localhost', 'corInformacion', 'Remitente de los correos de error'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'PermitirServicioProspecto', 'documentos', 'True', 'PermitirServicioProspecto', 'Documentos para prospectos además de clientes (False: solo clientes)'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'reservarEquipoSinDisponibilidad', 'alq', 'False', 'reservarEquipoSinDisponibilidad', 'Reservar equipos alquilados sin disponibilidad'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'defaultHoraOT', 'ots', '08:00', 'defaultHoraOT', 'Hora (HH:mm) de inicio por defecto al programar órdenes de trabajo');
 
 -- gui_funcionalidad: el árbol del menú (esMenu=1, padre id_funcionalidad; id 2 solo para el superadministrador),
 -- una fila por pantalla que el código nombra (tipo 3, nombreControl = página/tabla, url) y la pestaña principal (tipo 1) de cada pantalla de tabla.

@@ -75,7 +75,7 @@
       <asp:RadioButtonList ID="rbl_afectaCliente" runat="server"></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_afectaCliente" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_afectaCliente"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_estatusEvento" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estatusEvento" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estatusEvento" a_str_tabla="dis_estadoEvento" runat="server" />
       <asp:TextBox ID="txt_observacionesEstadoEvento" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_estatusEvento_fh" runat="server" />
       <asp:Label ID="lbl_sistema" runat="server"></asp:Label>

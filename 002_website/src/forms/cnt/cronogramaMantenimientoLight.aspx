@@ -71,7 +71,7 @@
                     <asp:Label ID="lbl_mensajeError" runat="server"></asp:Label>
                     <asp:Panel ID="pnl_programarUsuario" runat="server"></asp:Panel>
                     <asp:Label ID="lbl_tecnicosUsuarios" runat="server"></asp:Label>
-                    <uc:controles_busquedaAvanzada ID="busTecnicosUsuarios" runat="server" />
+                    <uc:controles_busquedaAvanzada ID="busTecnicosUsuarios" a_str_tabla="seg_usuario" runat="server" />
                     <samm:BotonImagen ID="imb_AceptarUsua" runat="server" SkinID="Aceptar" />
                     <asp:Label ID="lbl_mensajeProgramacionUsuario" runat="server"></asp:Label>
                     <asp:Panel ID="pnl_programar" runat="server"></asp:Panel>

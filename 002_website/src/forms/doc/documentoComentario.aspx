@@ -36,11 +36,11 @@
               <asp:Label ID="Label1" runat="server"></asp:Label>
               <uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" />
               <asp:Label ID="lbl_reporte" runat="server"></asp:Label>
-              <asp:RadioButtonList ID="rbl_cerradas" runat="server"></asp:RadioButtonList>
+              <asp:RadioButtonList ID="rbl_cerradas" runat="server"><asp:ListItem Value="0" Text="Abiertas" /><asp:ListItem Value="1" Text="Cerradas" /><asp:ListItem Value="2" Text="Todas" /></asp:RadioButtonList>
               <asp:Label ID="lbl_respuesta" runat="server"></asp:Label>
-              <asp:RadioButtonList ID="rbl_conrespuesta" runat="server"></asp:RadioButtonList>
+              <asp:RadioButtonList ID="rbl_conrespuesta" runat="server"><asp:ListItem Value="0" Text="Sin respuesta" /><asp:ListItem Value="1" Text="Con respuesta" /><asp:ListItem Value="2" Text="Todas" /></asp:RadioButtonList>
               <asp:Label ID="lbl_relevante" runat="server"></asp:Label>
-              <asp:RadioButtonList ID="rbl_relevante" runat="server"></asp:RadioButtonList>
+              <asp:RadioButtonList ID="rbl_relevante" runat="server"><asp:ListItem Value="0" Text="No relevantes" /><asp:ListItem Value="1" Text="Relevantes" /><asp:ListItem Value="2" Text="Todas" /></asp:RadioButtonList>
               <asp:Label ID="Label6" runat="server"></asp:Label>
               <uc:controles_busquedaAvanzada ID="BusquedaAvanzada1" runat="server" />
               <asp:Label ID="lbl_usuario" runat="server"></asp:Label>

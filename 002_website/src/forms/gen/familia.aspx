@@ -7,7 +7,7 @@
 </asp:Content>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
-    <tr><td><uc:controles_gen_inc_familia ID="inc_familia" runat="server" /></td></tr>
+    <tr><td><uc:controles_gen_inc_familia ID="inc_familia" a_str_filtro="1=1" runat="server" /></td></tr>
     <tr><td><uc:controles_generales_tabs ID="tabs" runat="server" OnTab="s_mostrarTab" /></td></tr>
     <tr><td><uc:controles_general_popup ID="popup1" runat="server" /></td></tr>
   </table>
