@@ -3658,7 +3658,8 @@ CREATE TABLE `rep_reporte` (
   `tieneGraficos` tinyint(1) NULL,
   `id_funcionalidad` int NULL,
   `orden` int NULL,
-  `esmvc` tinyint(1) NULL
+  `esmvc` tinyint(1) NULL,
+  `cabecera` varchar(255) NULL
 );
 
 CREATE TABLE `rep_reporte_categoria` (
@@ -7669,6 +7670,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('rep_reporte', 'id_funcionalidad', 'int', 4, 0, '', 1, 13, 'funcionalidad_codigo', 0, 0),
   ('rep_reporte', 'orden', 'int', 4, 0, '', 1, 14, '', 0, 0),
   ('rep_reporte', 'esmvc', 'bit', 1, 0, '', 1, 15, '', 0, 0),
+  ('rep_reporte', 'cabecera', 'varchar', 255, 0, '', 1, 16, '', 0, 0),
   ('rep_reporte_categoria', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('rep_reporte_categoria', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('rep_reporte_categoria', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

@@ -25174,6 +25174,7 @@ CREATE OR REPLACE VIEW `view_gen_envioCorreo` AS SELECT
   j3.`id_funcionalidad` AS `rep_reporte_id_funcionalidad`,
   j3.`orden` AS `rep_reporte_orden`,
   j3.`esmvc` AS `rep_reporte_esmvc`,
+  j3.`cabecera` AS `rep_reporte_cabecera`,
   j4.`id` AS `doc_subtipoDocumento_id`,
   j4.`active` AS `doc_subtipoDocumento_active`,
   j4.`prefijo` AS `doc_subtipoDocumento_prefijo`,
@@ -25238,6 +25239,7 @@ CREATE OR REPLACE VIEW `view_gen_envioCorreo` AS SELECT
   j3.`tieneGraficos` AS `tieneGraficos`,
   j3.`id_funcionalidad` AS `id_funcionalidad`,
   j3.`esmvc` AS `esmvc`,
+  j3.`cabecera` AS `cabecera`,
   j4.`prefijo` AS `prefijo`,
   j4.`cantidadAuxiliar` AS `cantidadAuxiliar`,
   j4.`cargarSolicitante` AS `cargarSolicitante`,
@@ -27738,6 +27740,7 @@ CREATE OR REPLACE VIEW `view_rep_campoReporte` AS SELECT
   j2.`id_funcionalidad` AS `rep_reporte_id_funcionalidad`,
   j2.`orden` AS `rep_reporte_orden`,
   j2.`esmvc` AS `rep_reporte_esmvc`,
+  j2.`cabecera` AS `rep_reporte_cabecera`,
   j1.`tipocamporeporte` AS `tipocamporeporte`,
   j1.`tipocamporeporte_codigo` AS `tipocamporeporte_codigo`,
   j2.`reporte_codigo` AS `reporte_codigo`,
@@ -27747,7 +27750,8 @@ CREATE OR REPLACE VIEW `view_rep_campoReporte` AS SELECT
   j2.`tieneGraficos` AS `tieneGraficos`,
   j2.`id_funcionalidad` AS `id_funcionalidad`,
   j2.`orden` AS `orden`,
-  j2.`esmvc` AS `esmvc`
+  j2.`esmvc` AS `esmvc`,
+  j2.`cabecera` AS `cabecera`
 FROM `rep_campoReporte` t
 LEFT JOIN `rep_tipoCampoReporte` j1 ON j1.`id` = t.`id_tipoCampoReporte`
 LEFT JOIN `rep_reporte` j2 ON j2.`id` = t.`id_reporte`;
@@ -27807,6 +27811,7 @@ CREATE OR REPLACE VIEW `view_rep_indicador` AS SELECT
   j1.`id_funcionalidad` AS `rep_reporte_id_funcionalidad`,
   j1.`orden` AS `rep_reporte_orden`,
   j1.`esmvc` AS `rep_reporte_esmvc`,
+  j1.`cabecera` AS `rep_reporte_cabecera`,
   j1.`reporte_codigo` AS `reporte_codigo`,
   j1.`reporte` AS `reporte`,
   j1.`esFormato` AS `esFormato`,
@@ -27842,6 +27847,7 @@ CREATE OR REPLACE VIEW `view_rep_opcionReporte` AS SELECT
   j1.`id_funcionalidad` AS `rep_reporte_id_funcionalidad`,
   j1.`orden` AS `rep_reporte_orden`,
   j1.`esmvc` AS `rep_reporte_esmvc`,
+  j1.`cabecera` AS `rep_reporte_cabecera`,
   j1.`reporte_codigo` AS `reporte_codigo`,
   j1.`reporte` AS `reporte`,
   j1.`esFormato` AS `esFormato`,
@@ -27849,7 +27855,8 @@ CREATE OR REPLACE VIEW `view_rep_opcionReporte` AS SELECT
   j1.`tieneGraficos` AS `tieneGraficos`,
   j1.`id_funcionalidad` AS `id_funcionalidad`,
   j1.`orden` AS `orden`,
-  j1.`esmvc` AS `esmvc`
+  j1.`esmvc` AS `esmvc`,
+  j1.`cabecera` AS `cabecera`
 FROM `rep_opcionReporte` t
 LEFT JOIN `rep_reporte` j1 ON j1.`id` = t.`id_reporte`;
 
@@ -27876,6 +27883,7 @@ CREATE OR REPLACE VIEW `view_rep_origenDato` AS SELECT
   j1.`id_funcionalidad` AS `rep_reporte_id_funcionalidad`,
   j1.`orden` AS `rep_reporte_orden`,
   j1.`esmvc` AS `rep_reporte_esmvc`,
+  j1.`cabecera` AS `rep_reporte_cabecera`,
   j1.`reporte_codigo` AS `reporte_codigo`,
   j1.`reporte` AS `reporte`,
   j1.`esFormato` AS `esFormato`,
@@ -27883,7 +27891,8 @@ CREATE OR REPLACE VIEW `view_rep_origenDato` AS SELECT
   j1.`tieneGraficos` AS `tieneGraficos`,
   j1.`id_funcionalidad` AS `id_funcionalidad`,
   j1.`orden` AS `orden`,
-  j1.`esmvc` AS `esmvc`
+  j1.`esmvc` AS `esmvc`,
+  j1.`cabecera` AS `cabecera`
 FROM `rep_origenDato` t
 LEFT JOIN `rep_reporte` j1 ON j1.`id` = t.`id_reporte`;
 
@@ -27904,6 +27913,7 @@ CREATE OR REPLACE VIEW `view_rep_reporte` AS SELECT
   t.`id_funcionalidad` AS `id_funcionalidad`,
   t.`orden` AS `orden`,
   t.`esmvc` AS `esmvc`,
+  t.`cabecera` AS `cabecera`,
   j1.`id` AS `gui_funcionalidad_id`,
   j1.`active` AS `gui_funcionalidad_active`,
   j1.`funcionalidad` AS `gui_funcionalidad_funcionalidad`,
@@ -27967,6 +27977,7 @@ CREATE OR REPLACE VIEW `view_rep_reporte_categoria` AS SELECT
   j2.`id_funcionalidad` AS `rep_reporte_id_funcionalidad`,
   j2.`orden` AS `rep_reporte_orden`,
   j2.`esmvc` AS `rep_reporte_esmvc`,
+  j2.`cabecera` AS `rep_reporte_cabecera`,
   j1.`categoria` AS `categoria`,
   j1.`categoria_codigo` AS `categoria_codigo`,
   j1.`rep_categoria_padre` AS `rep_categoria_padre`,
@@ -27977,7 +27988,8 @@ CREATE OR REPLACE VIEW `view_rep_reporte_categoria` AS SELECT
   j2.`tieneGraficos` AS `tieneGraficos`,
   j2.`id_funcionalidad` AS `id_funcionalidad`,
   j2.`orden` AS `orden`,
-  j2.`esmvc` AS `esmvc`
+  j2.`esmvc` AS `esmvc`,
+  j2.`cabecera` AS `cabecera`
 FROM `rep_reporte_categoria` t
 LEFT JOIN `rep_categoria` j1 ON j1.`id` = t.`id_categoria`
 LEFT JOIN `rep_reporte` j2 ON j2.`id` = t.`id_reporte`;

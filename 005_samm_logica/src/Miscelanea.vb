@@ -127,15 +127,14 @@
             Next
             Return 0
         End Function
-        ''' <summary>Días de la semana (id 1 = domingo ... 7 = sábado, nombre en la cultura actual) desde el día dado.</summary>
+        ''' <summary>Días de la semana (dia = DayOfWeek, 0 = domingo; textoDia = nombre en la cultura actual) desde el día dado.</summary>
         Public Shared Function f_dtt_diasSemana(ByVal p_int_primerDia As Integer) As DataTable
             Dim l_dtt As New DataTable
-            l_dtt.Columns.Add("id", GetType(Integer))
-            l_dtt.Columns.Add("dia", GetType(String))
-            Dim l_int_inicio As Integer = If(p_int_primerDia >= 1 AndAlso p_int_primerDia <= 7, p_int_primerDia, 1)
+            l_dtt.Columns.Add("dia", GetType(Integer))
+            l_dtt.Columns.Add("textoDia", GetType(String))
             For l_int_i As Integer = 0 To 6
-                Dim l_int_dia As Integer = ((l_int_inicio - 1 + l_int_i) Mod 7) + 1
-                l_dtt.Rows.Add(l_int_dia, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetDayName(CType(l_int_dia - 1, DayOfWeek)))
+                Dim l_int_dia As Integer = (((p_int_primerDia + l_int_i) Mod 7) + 7) Mod 7
+                l_dtt.Rows.Add(l_int_dia, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetDayName(CType(l_int_dia, DayOfWeek)))
             Next
             Return l_dtt
         End Function

@@ -220,8 +220,8 @@ Namespace samm_datos
         ''' <summary>Comentarios del usuario por documento (comentario, detalle, id_tercero, cantidadComentarios).</summary>
         Public Shared Function f_dtt_recordatoriosXtabla(p_str_filtro As String, p_int_usuario As Integer) As DataTable
             Return f_dtt_consultaParametros("SELECT c.id_documento AS id, MAX(c.comentario) AS comentario, MAX(d.documento) AS detalle, MAX(d.id_tercero_cliente) AS id_tercero, COUNT(*) AS cantidadComentarios " &
-                                            "FROM doc_documentoComentario c INNER JOIN doc_documento d ON d.id=c.id_documento WHERE c.active=1 AND c.id_usuario=@p_u" &
-                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & " GROUP BY c.id_documento", "@p_u", p_int_usuario)
+                                            "FROM (SELECT * FROM view_doc_documentoComentario WHERE active=1 AND id_usuario=@p_u" &
+                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & ") c INNER JOIN doc_documento d ON d.id=c.id_documento GROUP BY c.id_documento", "@p_u", p_int_usuario)
         End Function
 
     End Class
