@@ -7,12 +7,13 @@
 #   bash start.sh --test          copia 002_website/src en .run/site, le agrega la página de pruebas
 #                                 tests/site/ticket.aspx (solo pruebas: el producto no la tiene) y sirve esa copia.
 #   bash start.sh stop            detiene lo que este script arrancó (nginx, fastcgi, MariaDB).
-# Variables: SAMM_SITE=DIR (como --site), SAMM_NO_BUILD=1 (no compila), SAMM_PORT (8080).
+# Variables: SAMM_SITE=DIR (como --site), SAMM_NO_BUILD=1 (no compila), SAMM_PORT (8080), SAMM_FCGI_PORT (9000),
+#            SAMM_DB_PORT (3307, lo lee stubs/sqlserver/mariadb.sh).
 set -u
 RAIZ="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 RUN="$RAIZ/.run"
 PUERTO="${SAMM_PORT:-8080}"
-PUERTO_FCGI=9000
+PUERTO_FCGI="${SAMM_FCGI_PORT:-9000}"
 SITIO="${SAMM_SITE:-$RAIZ/002_website/src}"
 ACCION=start
 PRUEBA=0

@@ -17,7 +17,7 @@ l_dir_datos="$l_dir_run/mariadb"
 l_socket="$l_dir_run/mariadb.sock"
 l_pid="$l_dir_run/mariadb.pid"
 l_log="$l_dir_run/mariadb.log"
-l_puerto=3307
+l_puerto="${SAMM_DB_PORT:-3307}"
 l_usuario_so=$(id -un)
 
 f_cliente() {
