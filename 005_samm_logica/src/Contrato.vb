@@ -289,8 +289,37 @@
                                "@f", p_dat_lectura.Date.AddDays(Math.Ceiling(l_dbl_dias)), "@ahora", Now, "@u", p_int_usuario, "@id", f_int_valor(l_drw("id")))
             Next
         End Sub
-        Public Shared Sub s_enviarcorreosVisitas(p_int_1 As Integer, p_str_2 As String)
-            Throw New NotImplementedException("s_enviarcorreosVisitas: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Avisa por correo (samm_notificacion.Correo, servidor de la empresa) las visitas de contrato pendientes: las visitas
+        ''' activas de la empresa cuya fecha ya llegó (hasta hoy) y que aún no tienen OT, de contratos activos. Cada coordinador
+        ''' del contrato recibe un correo con las suyas (fecha, contrato, equipo y serial); las de contratos sin coordinador con
+        ''' correo van al usuario que pide el envío. Si algún envío falla lanza la excepción con los errores.
+        ''' </summary>
+        Public Shared Sub s_enviarcorreosVisitas(ByVal p_int_usuario As Integer, ByVal p_str_eid As String)
+            Dim l_str_correoUsuario As String = f_str_valor(f_obj_escalar("select email from seg_usuario where id = @u", "@u", p_int_usuario)).Trim()
+            Dim l_dtt As DataTable = f_dtt_consultar("select v.fecha_ff, c.contrato, c.contrato_codigo, e.equipo, e.equipo_serial, coalesce(u.email, '') as correo from cnt_visitaFija v" &
+                " inner join cnt_contratoEquipo ce on ce.id = v.id_contratoEquipo inner join cnt_contrato c on c.id = ce.id_contrato and c.active = 1" &
+                " left join equ_equipo e on e.id = ce.id_equipo left join seg_usuario u on u.id = c.id_usuario_coordinador" &
+                " where v.active = 1 and v.eid = @eid and coalesce(v.`id_documento.ot`, 0) = 0 and v.fecha_ff < @manana order by v.fecha_ff, c.contrato, v.id",
+                "@eid", If(p_str_eid, ""), "@manana", Today.AddDays(1))
+            Dim l_dic As New Dictionary(Of String, Text.StringBuilder)(StringComparer.OrdinalIgnoreCase)
+            For Each l_drw As DataRow In l_dtt.Rows
+                Dim l_str_destino As String = f_str_valor(l_drw("correo")).Trim()
+                If l_str_destino = "" Then l_str_destino = l_str_correoUsuario
+                If l_str_destino = "" Then Continue For
+                If Not l_dic.ContainsKey(l_str_destino) Then l_dic(l_str_destino) = New Text.StringBuilder()
+                l_dic(l_str_destino).AppendLine(CDate(l_drw("fecha_ff")).ToString("yyyy-MM-dd") & " - " & f_str_valor(l_drw("contrato")) & " (" & f_str_valor(l_drw("contrato_codigo")) & ") - " &
+                                                f_str_valor(l_drw("equipo")) & " " & f_str_valor(l_drw("equipo_serial")))
+            Next
+            Dim l_obj_correo As New samm_notificacion.Correo("", p_str_eid)
+            Dim l_lst_errores As New List(Of String)
+            For Each l_kvp As KeyValuePair(Of String, Text.StringBuilder) In l_dic
+                Dim l_obj_modelo As New CorreoModel With {.m_msg_mail = New System.Net.Mail.MailMessage() With {.Subject = "Visitas pendientes sin OT", .Body = "Visitas de contrato pendientes sin OT:" & vbCrLf & l_kvp.Value.ToString()}}
+                l_obj_modelo.m_strV_destinatarios.Add(l_kvp.Key)
+                Dim l_str_error As String = l_obj_correo.f_str_enviarEMail(l_obj_modelo, Nothing, Nothing, p_int_usuario)
+                If l_str_error <> "" Then l_lst_errores.Add(l_kvp.Key & ": " & l_str_error)
+            Next
+            If l_lst_errores.Count > 0 Then Throw New Exception(String.Join("; ", l_lst_errores))
         End Sub
         ''' <summary>Planea la OT con los temparios de sus visitas: agrega a la OT cada tempario con su detalle (Documento.f_str_insertarItemContrato).</summary>
         Public Sub s_planearOT(ByVal p_int_idOT As Integer)

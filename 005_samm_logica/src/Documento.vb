@@ -891,8 +891,26 @@
                 Return ex.Message
             End Try
         End Function
-        Public Function f_str_actualizarDocumentosDespuesDePreguntar(p_int_1 As Integer, p_str_2 As String, p_str_3 As String, p_int_4 As Integer, p_str_5 As String, p_str_6 As String, p_enu_7 As samm_logica.enu_actualizaDocumentosPadre) As String
-            Throw New NotImplementedException("f_str_actualizarDocumentosDespuesDePreguntar: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Tras preguntar al usuario (la ventana del cambio de estado lista los documentos afectados del documento principal),
+        ''' lleva los documentos hijos abiertos del principal (id_documento = principal, ni cancelados ni cerrados) al estado de su
+        ''' propio tipo que tiene el mismo código que el estado actual del principal (por ejemplo, al cancelar la solicitud se
+        ''' cancelan sus OT), con el histórico de estados. Los hijos cuyo tipo no tiene ese estado quedan como están.
+        ''' Devuelve "" o los errores.
+        ''' </summary>
+        Public Function f_str_actualizarDocumentosDespuesDePreguntar(ByVal p_int_idPrincipal As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String, ByVal p_int_usuario As Integer, ByVal p_str_eidConfig As String, ByVal p_str_eidEstado As String, ByVal p_enu_accion As samm_logica.enu_actualizaDocumentosPadre) As String
+            If p_enu_accion <> enu_actualizaDocumentosPadre.Actualizarlos Then Return ""
+            Dim l_str_codigo As String = f_str_valor(f_obj_escalar("select e.estadoTipoDocumento_codigo from doc_documento d inner join doc_estadoTipoDocumento e on e.id = d.id_estadoTipoDocumento where d.id = @d", "@d", p_int_idPrincipal))
+            If l_str_codigo = "" Then Return "Documento no válido"
+            Dim l_str_errores As String = ""
+            For Each l_drw As DataRow In f_dtt_consultar("select d.id, (select n.id from doc_estadoTipoDocumento n where n.active = 1 and n.id_tipoDocumento = d.id_tipoDocumento and n.estadoTipoDocumento_codigo = @c order by n.orden, n.id limit 1) as estado" &
+                                                         " from doc_documento d left join doc_estadoTipoDocumento e on e.id = d.id_estadoTipoDocumento where d.id_documento = @d and d.active = 1 and coalesce(e.estadoTipoDocumento_codigo, '') not in ('CAN', 'CER')",
+                                                         "@c", l_str_codigo, "@d", p_int_idPrincipal).Rows
+                If f_int_valor(l_drw("estado")) <= 0 Then Continue For
+                Dim l_str_error As String = f_str_cambiarEstado(New capadatos.samm_datos.doc_documento(f_int_valor(l_drw("id")), p_int_usuario), f_int_valor(l_drw("estado")), p_str_eid, p_str_uid, p_int_usuario, "", Date.MinValue)
+                If l_str_error <> "" Then l_str_errores &= l_str_error & "<br />"
+            Next
+            Return l_str_errores
         End Function
         ''' <summary>
         ''' Deja en el histórico de estados (doc_documento_estadoTipoDocumento) el estado con que se creó la solicitud, con las
@@ -914,11 +932,74 @@
             Dim l_dbl_planeado As Double = f_dbl_numero(f_obj_escalar("select cantidadPlaneado from doc_itemDocumento where id = @i", "@i", p_int_idItem))
             Return Math.Max(l_dbl_planeado - f_dbl_cantidadSolicitadaItemsHermanos(p_int_idDocumento, p_int_idItem, 0, p_str_eid), 0).ToString()
         End Function
-        Public Shared Function f_str_camposOcultosSolicitud(p_str_1 As String) As String
-            Throw New NotImplementedException("f_str_camposOcultosSolicitud: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Columnas de la solicitud que la empresa oculta, separadas por coma: gen_config (modulo param, config CamposSolicitud)
+        ''' guarda los códigos de enu_opcionesSolicitud de los campos que se muestran; cada código que falta oculta las columnas
+        ''' que quita la pantalla de la solicitud. Sin la configuración no oculta nada ("").
+        ''' </summary>
+        Public Shared Function f_str_camposOcultosSolicitud(ByVal p_str_eid As String) As String
+            Return OT.f_str_columnasOcultas("CamposSolicitud", p_str_eid, New Dictionary(Of Integer, String()) From {
+                {enu_opcionesSolicitud.cargo, {"cargo"}},
+                {enu_opcionesSolicitud.contacto, {"doc_documento_solicitud_ter_tercero_cliente_contacto", "ter_sucursal_contacto", "equ_equipo_nombreContacto"}},
+                {enu_opcionesSolicitud.correo, {"ter_sucursal_Email", "email"}},
+                {enu_opcionesSolicitud.Departamento, {"ort_departamentoSolicitud_departamentoSolicitud_codigo", "ort_departamentoSolicitud_departamentoSolicitud"}},
+                {enu_opcionesSolicitud.direccion, {"ter_sucursal_Direccion", "direccion"}},
+                {enu_opcionesSolicitud.documento, {"doc_documento_solicitud_doc_estadoTipoDocumento_estadoTipoDocumento_codigo", "doc_documento_solicitud_documento_codigo"}},
+                {enu_opcionesSolicitud.fax, {"fax", "ter_sucursal_Fax"}},
+                {enu_opcionesSolicitud.fechaSugerida, {"doc_documento_solicitud_fechaSugerida_fh"}},
+                {enu_opcionesSolicitud.medioSolicitud, {"doc_medioSolicitud_medioSolicitud"}},
+                {enu_opcionesSolicitud.telefono, {"ter_sucursal_telefono", "equ_equipo_telefonoContacto", "telefono"}},
+                {enu_opcionesSolicitud.zona, {"gen_zona_zona_codigo", "gen_zona_zona"}}})
         End Function
-        Public Shared Function f_str_CrearSolicitudAyuda(p_str_1 As String, p_int_2 As Integer, p_str_3 As String, p_str_4 As String) As String
-            Throw New NotImplementedException("f_str_CrearSolicitudAyuda: crea la solicitud en el servicio externo de soporte (appSetting urlSoporte), que no existe en esta instalación.")
+        ''' <summary>
+        ''' Crea la solicitud de ayuda en el servicio de soporte (appSetting urlSoporte: "sitio de soporte[;dirección del
+        ''' servicio]"; sin la segunda parte el servicio es la primera): envía por POST en JSON el texto, el usuario (id, nombre y
+        ''' correo), la empresa y la licencia, y devuelve el JSON que responde el servicio ({"id": solicitud creada,
+        ''' "descripcion": texto}). Si el servicio no responde o no devuelve ese JSON, devuelve {"id": 0, "descripcion": el error},
+        ''' que la pantalla muestra.
+        ''' </summary>
+        Public Shared Function f_str_CrearSolicitudAyuda(ByVal p_str_texto As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
+            Dim l_str_url As String = Configuration.ConfigurationManager.AppSettings("urlSoporte")
+            Dim l_strV_url As String() = If(l_str_url, "").Split(";"c)
+            Dim l_str_servicio As String = If(l_strV_url.Length > 1 AndAlso l_strV_url(1).Trim() <> "", l_strV_url(1), l_strV_url(0)).Trim()
+            If l_str_servicio = "" Then Return f_str_respuestaAyuda("No hay servicio de soporte configurado (urlSoporte)")
+            Dim l_dtt_usuario As DataTable = f_dtt_consultar("select nombre, usuario, email from seg_usuario where id = @u", "@u", p_int_usuario)
+            Dim l_job_solicitud As New Newtonsoft.Json.Linq.JObject From {
+                {"texto", If(p_str_texto, "")}, {"id_usuario", p_int_usuario}, {"empresa", If(p_str_eid, "")}, {"licencia", If(p_str_uid, "")},
+                {"usuario", If(l_dtt_usuario.Rows.Count > 0, f_str_valor(l_dtt_usuario.Rows(0)("usuario")), "")},
+                {"nombre", If(l_dtt_usuario.Rows.Count > 0, f_str_valor(l_dtt_usuario.Rows(0)("nombre")), "")},
+                {"email", If(l_dtt_usuario.Rows.Count > 0, f_str_valor(l_dtt_usuario.Rows(0)("email")), "")}}
+            Try
+                Dim l_req As Net.HttpWebRequest = CType(Net.WebRequest.Create(l_str_servicio), Net.HttpWebRequest)
+                l_req.Method = "POST"
+                l_req.ContentType = "application/json; charset=utf-8"
+                l_req.Timeout = 15000
+                Dim l_bytV As Byte() = Text.Encoding.UTF8.GetBytes(l_job_solicitud.ToString(Newtonsoft.Json.Formatting.None))
+                Using l_stm As IO.Stream = l_req.GetRequestStream()
+                    l_stm.Write(l_bytV, 0, l_bytV.Length)
+                End Using
+                Dim l_str_respuesta As String
+                Using l_res As Net.WebResponse = l_req.GetResponse(), l_lec As New IO.StreamReader(l_res.GetResponseStream(), Text.Encoding.UTF8)
+                    l_str_respuesta = l_lec.ReadToEnd()
+                End Using
+                Dim l_job_respuesta As Newtonsoft.Json.Linq.JObject
+                Try
+                    l_job_respuesta = Newtonsoft.Json.Linq.JObject.Parse(l_str_respuesta)
+                Catch ex As Newtonsoft.Json.JsonException
+                    Return f_str_respuestaAyuda("El servicio de soporte no devolvió una solicitud: " & l_str_respuesta)
+                End Try
+                If l_job_respuesta("id") Is Nothing OrElse Not IsNumeric(l_job_respuesta("id").ToString()) Then Return f_str_respuestaAyuda("El servicio de soporte no devolvió una solicitud: " & l_str_respuesta)
+                If l_job_respuesta("descripcion") Is Nothing Then l_job_respuesta("descripcion") = ""
+                Return l_job_respuesta.ToString(Newtonsoft.Json.Formatting.None)
+            Catch ex As Net.WebException
+                Return f_str_respuestaAyuda("El servicio de soporte no responde (" & l_str_servicio & "): " & ex.Message)
+            Catch ex As Exception
+                Return f_str_respuestaAyuda(ex.Message)
+            End Try
+        End Function
+        ' Respuesta de error de la solicitud de ayuda en el formato del servicio: sin solicitud (id 0) y el error como descripción.
+        Private Shared Function f_str_respuestaAyuda(ByVal p_str_error As String) As String
+            Return New Newtonsoft.Json.Linq.JObject From {{"id", 0}, {"descripcion", p_str_error}}.ToString(Newtonsoft.Json.Formatting.None)
         End Function
         ''' <summary>
         ''' Registra en la OT los repuestos ejecutados de la tabla (id_catalogo, id_centroCosto, id_bodega, cantidad): suma la
@@ -1137,9 +1218,6 @@
                            " select eid, uid, 1, @ahora, @ahora, @u, @u, flujoDocumento, flujoDocumento_codigo, replicarAtributos, restrictivo, @nuevo, id_estadoTipoDocumento_resultado, id_subtipoDocumento_destino," &
                            " id_subtipoDocumento_origen, replicarComentario, replicarItems, replicarItemsActividades from doc_flujoDocumento where active = 1 and id_estadoTipoDocumento_origen = @modelo",
                            "@ahora", Now, "@u", p_int_usuario, "@nuevo", p_obj_estado.a_int_id, "@modelo", l_int_modelo)
-        End Sub
-        Public Shared Sub s_precargarInfoFormN()
-            Throw New NotImplementedException("s_precargarInfoFormN: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
         End Sub
         ''' <summary>Aprueba la cotización: la pasa al estado APR con las notas. Devuelve "" o el error.</summary>
         Public Shared Function s_soloaprobarCotizacion(ByVal p_int_idCotizacion As Integer, ByVal p_str_subtipoOT As String, ByVal p_str_notas As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_bol_comentario As Boolean, ByVal p_str_nota As String, ByVal p_strV_adjuntos As String()) As String

@@ -801,11 +801,14 @@
             End Try
         End Function
         ''' <summary>
-        ''' Columnas del equipo que la empresa oculta en la edición de columnas: la lista separada por coma del parámetro
-        ''' camposOcultos del módulo equ_equipo (gen_config); "" si no tiene.
+        ''' Columnas del equipo que la empresa oculta en la edición de columnas, separadas por coma: gen_config (modulo param,
+        ''' config CamposEquipos, la que guarda la pantalla de parámetros) lista los códigos de los campos que se muestran; cada
+        ''' código que falta oculta las columnas que quita la pantalla del equipo. Sin la configuración no oculta nada ("").
         ''' </summary>
         Public Shared Function f_str_camposOcultos(ByVal p_str_eid As String) As String
-            Return If(Aplicacion.f_str_parametroGeneral("camposOcultos", "equ_equipo", p_str_eid), "")
+            Return OT.f_str_columnasOcultas("CamposEquipos", p_str_eid, New Dictionary(Of Integer, String()) From {
+                {0, {"gen_zona_zona"}}, {1, {"ter_tercero_comprador_tercero"}}, {2, {"ter_tercero_servicio_tercero"}}, {3, {"vencimientoGarantiaFabrica_ff"}},
+                {4, {"horasGarantia"}}, {5, {"costo"}}, {6, {"fechaImportacion_ff"}}, {7, {"nombreContacto"}}, {8, {"telefonoContacto"}}, {9, {"observaciones"}}})
         End Function
         ''' <summary>
         ''' Devuelve herramientas del préstamo a la sucursal: cada fila (id del equipo, fecha, horometro) mueve el equipo con una

@@ -56,9 +56,6 @@
             Return Aplicacion.f_str_parametroGeneral(p_str_config, p_str_modulo, p_str_eid)
         End Function
         Public Property MasterPageFile As String
-        Public Sub s_cargardatosProveedor()
-            Throw New NotImplementedException("s_cargardatosProveedor: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
-        End Sub
         Public Property doc_tipoDocumento As Object
         ''' <summary>Subtipos de documento asignados a perfiles (seg_perfil_subtipoDocumento), como la clase de capadatos.</summary>
         Public Function f_dttseg_perfil_subtipoDocumentos(ByVal p_str_filtro As String, Optional ByVal p_obj_orden As Object = Nothing, Optional ByVal p_obj_campos As Object = Nothing, Optional ByVal p_str_eid As String = Nothing) As DataTable
@@ -111,11 +108,11 @@
                                "@eid", p_str_eid, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo, "@s", p_int_sucursal, "@t", p_int_tipo, "@f", p_dat_fecha, "@h", p_dbl_horometro, "@n", If(p_str_notas, ""))
             End If
         End Sub
-        Public Sub s_bus_terceroCliente(p_obj_1 As capadatos.samm_datos.ter_tercero)
-            Throw New NotImplementedException("s_bus_terceroCliente: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
-        End Sub
         Public Sub s_reportarAtencion(p_int_1 As Integer)
-            Throw New NotImplementedException("s_reportarAtencion: es un procedimiento de la pantalla que lo llama (llena sus controles); samm_logica no tiene esos controles.")
+            ' controles_doc_pop_reportarSol.s_aceptar la llama con una variable local en 0 y luego lee su lbl_mensaje, m_str_MensajeError
+            ' y si la variable quedó con la OT creada: es el procedimiento privado de ese control (lee rdl_ot, bus_subtipoOt, chb_actividades,
+            ' grd_datos, fec_fechaFin...), que el primer commit no trae. Con solo un entero por valor no hay de dónde sacar lo que reporta.
+            Throw New NotImplementedException("s_reportarAtencion: procedimiento privado de controles_doc_pop_reportarSol que falta en el control; desde samm_logica solo recibe un entero en 0 (ByVal) y no puede leer el formulario ni devolver la OT creada.")
         End Sub
         ''' <summary>Ver Miscelanea.f_str_plural.</summary>
         Public Function f_str_plural(ByVal p_str_palabra As String) As String

@@ -85,8 +85,40 @@
             If l_int_id <= 0 Then Return Nothing
             Return New capadatos.samm_datos.equ_trazabilidad(l_int_id, 0)
         End Function
-        Public Shared Function f_str_camposOcultos(p_str_1 As String) As String
-            Throw New NotImplementedException("f_str_camposOcultos: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Columnas de la OT que la empresa oculta, separadas por coma. gen_config (modulo param, config CamposOT) guarda los
+        ''' códigos de enu_gen_config de los campos que se muestran (la pantalla de parámetros los marca); cada código que no está
+        ''' en la lista oculta sus columnas, las mismas que quita la pantalla de la OT. Sin la configuración no oculta nada ("").
+        ''' </summary>
+        Public Shared Function f_str_camposOcultos(ByVal p_str_eid As String) As String
+            Return f_str_columnasOcultas("CamposOT", p_str_eid, New Dictionary(Of Integer, String()) From {
+                {enu_gen_config.Cargo_Ocultar, {"cargo"}},
+                {enu_gen_config.Cod_Zona_Ocultar, {"gen_zona_zona_codigo", "gen_zona_zona"}},
+                {enu_gen_config.Comp_Servicio_Ocultar, {"fechaCompromiso_fh"}},
+                {enu_gen_config.Contacto_Ocultar, {"ter_sucursal_contacto"}},
+                {enu_gen_config.Depto_Ocultar, {"ort_departamentoSolicitud_departamentoSolicitud", "ort_departamentoSolicitud_departamentoSolicitud_codigo"}},
+                {enu_gen_config.Direccion_Ocultar, {"ter_sucursal_Direccion"}},
+                {enu_gen_config.email_Ocultar, {"email", "ter_sucursal_Email"}},
+                {enu_gen_config.EnTaller_Ocultar, {"enTaller"}},
+                {enu_gen_config.estado_Ocultar, {"doc_documento_ot_doc_estadoTipoDocumento_estadoTipoDocumento_codigo"}},
+                {enu_gen_config.Fax_Ocultar, {"fax"}},
+                {enu_gen_config.Fecha_Sugerida_Ocultar, {"doc_documento_ot_fechaSugerida_fh"}},
+                {enu_gen_config.Recla_Fabrica, {"reclamacionFabrica"}},
+                {enu_gen_config.Telefono_Ocultar, {"ter_sucursal_telefono", "telefono"}}})
+        End Function
+        ''' <summary>
+        ''' Columnas ocultas según la configuración de campos visibles (gen_config modulo param): las de cada código que no está
+        ''' en la lista guardada, separadas por coma; "" si la empresa no tiene la configuración.
+        ''' </summary>
+        Friend Shared Function f_str_columnasOcultas(ByVal p_str_config As String, ByVal p_str_eid As String, ByVal p_dic_columnas As Dictionary(Of Integer, String())) As String
+            Dim l_dtt As DataTable = f_dtt_consultar("select valor from gen_config where modulo = 'param' and config = @c and eid = @eid order by id", "@c", p_str_config, "@eid", If(p_str_eid, ""))
+            If l_dtt.Rows.Count = 0 Then Return ""
+            Dim l_lst_visibles As New HashSet(Of String)(f_str_valor(l_dtt.Rows(0)("valor")).Split(","c).Select(Function(p_str) p_str.Trim()))
+            Dim l_lst_ocultas As New List(Of String)
+            For Each l_kvp As KeyValuePair(Of Integer, String()) In p_dic_columnas
+                If Not l_lst_visibles.Contains(l_kvp.Key.ToString()) Then l_lst_ocultas.AddRange(l_kvp.Value)
+            Next
+            Return String.Join(",", l_lst_ocultas)
         End Function
         ''' <summary>
         ''' Cierra la OT: si las reglas bloqueantes lo permiten, la pasa al estado CER de las OT (fecha de cierre hoy) y, si se

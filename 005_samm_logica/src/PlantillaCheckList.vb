@@ -107,8 +107,26 @@
                 Return ex.Message
             End Try
         End Function
-        Public Shared Function f_str_manipularAtributoOpcionesAtributo(p_bol_1 As Boolean, p_int_2 As Integer, p_int_3 As Integer, p_obj_4 As Object, p_obj_5 As Object, p_obj_6 As Object) As String
-            Throw New NotImplementedException("f_str_manipularAtributoOpcionesAtributo: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Marca (active True) o desmarca la opción como valor por defecto del atributo en las plantillas que lo tienen: el
+        ''' valorDefecto de cat_pruebaCheckList_atributo es la lista de ids de opciones marcadas separados por coma, la que lee
+        ''' la consulta de opciones marcadas (ServiciosPlantillas.obtenerAtributoOpcionAtributo_checked). La opción debe ser del
+        ''' atributo. Devuelve "ok|id de la opción" o el error.
+        ''' </summary>
+        Public Shared Function f_str_manipularAtributoOpcionesAtributo(ByVal p_bol_active As Boolean, ByVal p_int_atributo As Integer, ByVal p_int_opcion As Integer, ByVal p_obj_uid As Object, ByVal p_obj_eid As Object, ByVal p_obj_usuario As Object) As String
+            If f_int_valor(f_obj_escalar("select count(*) from equ_opcionAtributo where id = @o and id_atributo = @a", "@o", p_int_opcion, "@a", p_int_atributo)) = 0 Then Return "noIdentificaAtributo"
+            Try
+                For Each l_drw As DataRow In f_dtt_consultar("select id, valorDefecto from cat_pruebaCheckList_atributo where id_atributo = @a and active = 1", "@a", p_int_atributo).Rows
+                    Dim l_lst As List(Of String) = f_str_valor(l_drw("valorDefecto")).Split(","c).Select(Function(p_str) p_str.Trim()).Where(Function(p_str) p_str <> "").ToList()
+                    l_lst.Remove(p_int_opcion.ToString())
+                    If p_bol_active Then l_lst.Add(p_int_opcion.ToString())
+                    f_int_ejecutar("update cat_pruebaCheckList_atributo set valorDefecto = @v, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id",
+                                   "@v", String.Join(",", l_lst), "@ahora", Now, "@u", f_int_valor(p_obj_usuario), "@id", f_int_valor(l_drw("id")))
+                Next
+                Return "ok|" & p_int_opcion
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         ''' <summary>
         ''' Crea (id 0), actualiza o inactiva (active "false") la plantilla de checklist (cat_pruebaCheckList) con su nombre,
@@ -181,13 +199,58 @@
             If p_obj Is Nothing OrElse IsDBNull(p_obj) OrElse Not IsNumeric(p_obj) Then Return 0
             Return CDbl(p_obj)
         End Function
-        Public Shared Function f_str_replicarDependientes(p_int_1 As Integer, p_str_2 As String, p_int_3 As Integer, p_int_4 As Integer, p_obj_5 As Object, p_obj_6 As Object, p_obj_7 As Object) As String
-            Throw New NotImplementedException("f_str_replicarDependientes: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Replica en la plantilla, la cantidad de veces dada, los atributos (ids separados por coma) que dependen de la lista
+        ''' condicional: cada réplica n es una copia de cada atributo (misma sección, tipo y límites, nombre "atributo n", con sus
+        ''' opciones) que se agrega a la plantilla al final, en el orden de los atributos. La lista condicional, si se da, debe
+        ''' ser un atributo de la plantilla. Devuelve "ok|ids de los atributos creados separados por coma" o el error.
+        ''' </summary>
+        Public Shared Function f_str_replicarDependientes(ByVal p_int_checklist As Integer, ByVal p_str_atributos As String, ByVal p_int_cantidad As Integer, ByVal p_int_listaCondicional As Integer, ByVal p_obj_uid As Object, ByVal p_obj_eid As Object, ByVal p_obj_usuario As Object) As String
+            Dim l_str_uid As String = f_str_valor(p_obj_uid), l_str_eid As String = f_str_valor(p_obj_eid)
+            Dim l_int_usuario As Integer = f_int_valor(p_obj_usuario)
+            If p_int_checklist <= 0 OrElse p_int_cantidad <= 0 Then Return "Plantilla o cantidad no válida"
+            Dim l_lst_atributos As New List(Of Integer)
+            For Each l_str As String In If(p_str_atributos, "").Split(","c)
+                If IsNumeric(l_str) AndAlso CInt(l_str) > 0 AndAlso Not l_lst_atributos.Contains(CInt(l_str)) Then l_lst_atributos.Add(CInt(l_str))
+            Next
+            If l_lst_atributos.Count = 0 Then Return "Seleccione los atributos a replicar"
+            If p_int_listaCondicional > 0 AndAlso f_int_valor(f_obj_escalar("select count(*) from cat_pruebaCheckList_atributo where id_pruebaCheckList = @c and id_atributo = @a and active = 1", "@c", p_int_checklist, "@a", p_int_listaCondicional)) = 0 Then
+                Return "La lista condicional no está en la plantilla"
+            End If
+            Try
+                Dim l_int_orden As Integer = f_int_valor(f_obj_escalar("select coalesce(max(orden), 0) from cat_pruebaCheckList_atributo where id_pruebaCheckList = @c and active = 1", "@c", p_int_checklist))
+                Dim l_lst_nuevos As New List(Of String)
+                For l_int_n As Integer = 1 To p_int_cantidad
+                    For Each l_int_atributo As Integer In l_lst_atributos
+                        Dim l_obj_atributo As New capadatos.samm_datos.cat_atributo(l_int_atributo, l_int_usuario)
+                        If l_obj_atributo.a_int_id <= 0 Then Return "Atributo no válido: " & l_int_atributo
+                        l_obj_atributo.a_int_id = 0
+                        l_obj_atributo.a_str_atributo = l_obj_atributo.a_str_atributo & " " & l_int_n
+                        If f_str_valor(l_obj_atributo.a_str_atributo_codigo) <> "" Then l_obj_atributo.a_str_atributo_codigo = l_obj_atributo.a_str_atributo_codigo & "_" & l_int_n
+                        Dim l_str_error As String = l_obj_atributo.f_strInsertar(l_str_uid, l_str_eid, Nothing)
+                        If l_str_error <> "" Then Return l_str_error
+                        f_int_ejecutar("insert into equ_opcionAtributo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, opcionAtributo, orden, id_atributo, opcionAtributo_codigo)" &
+                                       " select @eid, @uid, 1, @ahora, @ahora, @u, @u, opcionAtributo, orden, @nuevo, opcionAtributo_codigo from equ_opcionAtributo where id_atributo = @a and active = 1 order by orden, id",
+                                       "@eid", l_str_eid, "@uid", l_str_uid, "@ahora", Now, "@u", l_int_usuario, "@nuevo", l_obj_atributo.a_int_id, "@a", l_int_atributo)
+                        l_int_orden += 1
+                        f_int_ejecutar("insert into cat_pruebaCheckList_atributo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_atributo, id_pruebaCheckList, orden) values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @a, @c, @o)",
+                                       "@eid", l_str_eid, "@uid", l_str_uid, "@ahora", Now, "@u", l_int_usuario, "@a", l_obj_atributo.a_int_id, "@c", p_int_checklist, "@o", l_int_orden)
+                        l_lst_nuevos.Add(l_obj_atributo.a_int_id.ToString())
+                    Next
+                Next
+                Return "ok|" & String.Join(",", l_lst_nuevos)
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
         Public Shared Function f_str_cargarReporteInventario(ByVal p_dts_reporte As DataSet, ByVal p_obj_ordenado As Object, ByVal p_int_idSucursal As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String, ByVal p_int_usuario As Integer) As String
-            Throw New NotImplementedException("f_str_cargarReporteInventario: no está implementada en esta versión de samm_logica.")
+            ' ws_reporteInventario.f_str_subirReporteInventario solo dice que el XML del móvil trae la tabla sucursal (id) y tablas
+            ' "nombre-consecutivo" con id_seccion (que ordena); no dice qué columnas traen ni dónde se guardan, y nadie lee la respuesta.
+            Throw New NotImplementedException("f_str_cargarReporteInventario: el código no dice las columnas del XML del reporte de inventario del móvil (fuera de sucursal.id e id_seccion) ni dónde se guardan; nadie lee la respuesta.")
         End Function
         Public Shared Function f_str_cargarImagenEquipo(ByVal p_dts_reporte As DataSet, ByVal p_str_sitioWeb As String, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer) As String
-            Throw New NotImplementedException("f_str_cargarImagenEquipo: no está implementada en esta versión de samm_logica.")
+            ' ws_reporteInventario.f_str_subirArchivo solo exige que el XML traiga 3 tablas; ni sus nombres ni sus columnas (equipo,
+            ' archivo, contenido) aparecen en el código, y nadie lee la respuesta.
+            Throw New NotImplementedException("f_str_cargarImagenEquipo: el código solo dice que el XML trae 3 tablas; no dice sus nombres ni columnas (equipo, nombre y contenido del archivo) ni dónde se guarda la imagen; nadie lee la respuesta.")
         End Function
     End Class

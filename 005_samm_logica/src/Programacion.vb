@@ -307,8 +307,104 @@
                                              " and desde_fh < @hasta and date_add(desde_fh, interval cast(coalesce(duracion, 0) * 60 as signed) minute) > @desde order by desde_fh",
                                              "@t", p_int_tecnico, "@hasta", p_dat_desde.AddHours(p_dbl_horas), "@desde", p_dat_desde))
         End Function
-        Public Shared Function f_str_generarProgramacionMasivaContrato(p_obj_1 As System.Collections.ArrayList, p_str_2 As String, p_dat_3 As Date, p_dat_4 As Date, p_str_5 As String, p_int_6 As Integer, p_obj_7 As List(Of System.DayOfWeek), p_bol_8 As Boolean, p_bol_9 As Boolean, p_str_10 As String, p_str_11 As String) As String
-            Throw New NotImplementedException("f_str_generarProgramacionMasivaContrato: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Programa masivamente las OT de las visitas del cronograma ("id de la OT|texto" cada una) para los técnicos (ids
+        ''' separados por coma): cada OT va a un técnico, repartidas en turno, o a todos con p_bol_paraTodos. Cada día entre las
+        ''' fechas cuyo día de la semana está permitido tiene la franja de la hora de inicio a la hora de fin de las fechas; la OT
+        ''' ocupa su duración estimada (o la franja entera si no tiene) en el primer hueco libre del técnico (sin cruzar sus
+        ''' programaciones activas). Con p_bol_parciales la OT se puede partir en varios huecos (las partes quedan como hijas de
+        ''' la primera). Devuelve "ok|" y el XML de un DataSet con una fila por OT y técnico (ot, documento, tecnico, desde,
+        ''' duracion, motivo: "ok", o el motivo por el que no quedó toda programada), o el error.
+        ''' </summary>
+        Public Shared Function f_str_generarProgramacionMasivaContrato(ByVal p_lst_ots As System.Collections.ArrayList, ByVal p_str_tecnicos As String, ByVal p_dat_inicio As Date, ByVal p_dat_fin As Date, ByVal p_str_comentario As String, ByVal p_int_usuario As Integer,
+                                                                       ByVal p_lst_dias As List(Of System.DayOfWeek), ByVal p_bol_parciales As Boolean, ByVal p_bol_paraTodos As Boolean, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
+            Dim l_lst_tecnicos As New List(Of Integer)
+            For Each l_str As String In If(p_str_tecnicos, "").Split(","c)
+                If IsNumeric(l_str) AndAlso CInt(l_str) > 0 AndAlso Not l_lst_tecnicos.Contains(CInt(l_str)) Then l_lst_tecnicos.Add(CInt(l_str))
+            Next
+            If l_lst_tecnicos.Count = 0 Then Return "Seleccione los técnicos"
+            Dim l_tsp_desde As TimeSpan = p_dat_inicio.TimeOfDay, l_tsp_hasta As TimeSpan = p_dat_fin.TimeOfDay
+            If l_tsp_hasta <= l_tsp_desde Then Return "La hora final debe ser mayor que la inicial"
+            Dim l_lst_dias As New List(Of Date)
+            Dim l_dat_dia As Date = p_dat_inicio.Date
+            While l_dat_dia <= p_dat_fin.Date
+                If p_lst_dias Is Nothing OrElse p_lst_dias.Contains(l_dat_dia.DayOfWeek) Then l_lst_dias.Add(l_dat_dia)
+                l_dat_dia = l_dat_dia.AddDays(1)
+            End While
+            Dim l_dtt As New DataTable("programacion")
+            For Each l_str As String In {"ot", "documento", "tecnico", "desde", "duracion", "motivo"}
+                l_dtt.Columns.Add(l_str)
+            Next
+            Try
+                Dim l_int_turno As Integer = 0
+                For Each l_obj As Object In p_lst_ots
+                    Dim l_int_ot As Integer = f_int_valor(f_str_valor(l_obj).Split("|"c)(0))
+                    Dim l_dtt_ot As DataTable = f_dtt_consultar("select d.prefijo, d.documento_numero, o.duracionEstimada from doc_documento d inner join `doc_documento.ot` o on o.id = d.id where d.id = @ot", "@ot", l_int_ot)
+                    If l_dtt_ot.Rows.Count = 0 Then Continue For
+                    Dim l_dbl_horas As Double = f_dbl_horas(l_dtt_ot.Rows(0)("duracionEstimada"))
+                    If l_dbl_horas <= 0 Then l_dbl_horas = (l_tsp_hasta - l_tsp_desde).TotalHours
+                    Dim l_str_documento As String = f_str_valor(l_dtt_ot.Rows(0)("prefijo")) & "-" & f_str_valor(l_dtt_ot.Rows(0)("documento_numero"))
+                    Dim l_lst_para As List(Of Integer) = If(p_bol_paraTodos, l_lst_tecnicos, New List(Of Integer) From {l_lst_tecnicos(l_int_turno Mod l_lst_tecnicos.Count)})
+                    l_int_turno += 1
+                    For Each l_int_tecnico As Integer In l_lst_para
+                        Dim l_dat_primera As Date = Nothing
+                        Dim l_dbl_programadas As Double = f_dbl_programarEnHuecos(l_int_ot, l_int_tecnico, l_dbl_horas, l_lst_dias, l_tsp_desde, l_tsp_hasta, p_bol_parciales, p_str_comentario, p_int_usuario, p_str_eid, p_str_uid, l_dat_primera)
+                        Dim l_str_motivo As String = If(l_dbl_programadas >= l_dbl_horas, "ok", If(l_dbl_programadas > 0, "Programada en parte: " & l_dbl_programadas & " de " & l_dbl_horas & " horas", "El técnico no tiene espacio libre para la OT en las fechas"))
+                        l_dtt.Rows.Add(l_int_ot, l_str_documento, f_str_valor(f_obj_escalar("select coalesce(nombre, usuario) from seg_usuario where id = @t", "@t", l_int_tecnico)),
+                                       If(l_dbl_programadas > 0, l_dat_primera.ToString("yyyy-MM-dd HH:mm"), ""), l_dbl_programadas, l_str_motivo)
+                    Next
+                Next
+            Catch ex As Exception
+                Return ex.Message
+            End Try
+            Dim l_dts As New DataSet("programaciones")
+            l_dts.Tables.Add(l_dtt)
+            Return "ok|" & l_dts.GetXml()
+        End Function
+        ' Programa la OT para el técnico en los huecos libres de las franjas de los días (todo en uno, o en partes si se
+        ' permite); devuelve las horas programadas y deja en p_dat_primera el inicio de la primera parte.
+        Private Shared Function f_dbl_programarEnHuecos(ByVal p_int_ot As Integer, ByVal p_int_tecnico As Integer, ByVal p_dbl_horas As Double, ByVal p_lst_dias As List(Of Date), ByVal p_tsp_desde As TimeSpan, ByVal p_tsp_hasta As TimeSpan,
+                                                    ByVal p_bol_parciales As Boolean, ByVal p_str_comentario As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String, ByRef p_dat_primera As Date) As Double
+            Dim l_dbl_falta As Double = p_dbl_horas
+            Dim l_int_padre As Integer = 0
+            For Each l_dat_dia As Date In p_lst_dias
+                Dim l_dat_cursor As Date = l_dat_dia.Add(p_tsp_desde), l_dat_cierre As Date = l_dat_dia.Add(p_tsp_hasta)
+                Dim l_dtt_ocupado As DataTable = f_dtt_consultar("select desde_fh, date_add(desde_fh, interval cast(coalesce(duracion, 0) * 60 as signed) minute) as hasta from ort_programacion" &
+                                                                 " where active = 1 and id_usuario = @t and coalesce(id_motivoCancelacion, 0) = 0 and desde_fh < @cierre" &
+                                                                 " and date_add(desde_fh, interval cast(coalesce(duracion, 0) * 60 as signed) minute) > @inicio order by desde_fh",
+                                                                 "@t", p_int_tecnico, "@cierre", l_dat_cierre, "@inicio", l_dat_cursor)
+                Dim l_lst_huecos As New List(Of Tuple(Of Date, Date))
+                For Each l_drw As DataRow In l_dtt_ocupado.Rows
+                    If CDate(l_drw("desde_fh")) > l_dat_cursor Then l_lst_huecos.Add(Tuple.Create(l_dat_cursor, CDate(l_drw("desde_fh"))))
+                    If CDate(l_drw("hasta")) > l_dat_cursor Then l_dat_cursor = CDate(l_drw("hasta"))
+                Next
+                If l_dat_cierre > l_dat_cursor Then l_lst_huecos.Add(Tuple.Create(l_dat_cursor, l_dat_cierre))
+                For Each l_tup As Tuple(Of Date, Date) In l_lst_huecos
+                    Dim l_dbl_hueco As Double = (l_tup.Item2 - l_tup.Item1).TotalHours
+                    If l_dbl_hueco <= 0 OrElse (Not p_bol_parciales AndAlso l_dbl_hueco < l_dbl_falta) Then Continue For
+                    Dim l_dbl_parte As Double = Math.Min(l_dbl_hueco, l_dbl_falta)
+                    Dim l_obj_prog As New capadatos.samm_datos.ort_programacion(p_int_usuario)
+                    With l_obj_prog
+                        .a_int_id_usuario = p_int_tecnico
+                        .a_int_id_documento_ot = p_int_ot
+                        .a_dat_desde_fh = l_tup.Item1
+                        .a_dbl_duracion = l_dbl_parte
+                        .a_int_id_tipoProgramacion = enu_tipoProgramacion.ot
+                        .a_int_id_programacion = l_int_padre
+                        .a_str_comentario = If(p_str_comentario, "")
+                    End With
+                    Dim l_str_error As String = l_obj_prog.f_strInsertar(p_str_uid, p_str_eid, Nothing)
+                    If l_str_error <> "" Then Throw New Exception(l_str_error)
+                    If l_int_padre = 0 Then l_int_padre = l_obj_prog.a_int_id : p_dat_primera = l_tup.Item1
+                    l_dbl_falta -= l_dbl_parte
+                    If l_dbl_falta <= 0 Then Return p_dbl_horas
+                Next
+            Next
+            Return p_dbl_horas - l_dbl_falta
+        End Function
+        Private Shared Function f_dbl_horas(ByVal p_obj As Object) As Double
+            If p_obj Is Nothing OrElse IsDBNull(p_obj) OrElse Not IsNumeric(p_obj) Then Return 0
+            Return CDbl(p_obj)
         End Function
         ''' <summary>
         ''' Programa la OT para el técnico en el primer hueco libre de la duración dada (en horas, o la duración estimada de la OT

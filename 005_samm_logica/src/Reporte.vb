@@ -171,8 +171,59 @@
             If p_dat_inicio.AddHours(p_dbl_horas) > Now Then Return "seleccioneFechaMenor"
             Return ""
         End Function
-        Public Shared Function f_dts_guardarFallas(p_dtt_1 As DataTable, p_int_2 As Integer) As DataSet
-            Throw New NotImplementedException("f_dts_guardarFallas: no está implementada en esta versión de samm_logica.")
+        ''' <summary>
+        ''' Guarda las fallas que envía la aplicación móvil (tabla reportefallas: idmob, el reporte técnico en idreportetecnico o
+        ''' idreporte, la falla en idfalla y, si vienen, la OT en idot o iddocumentoot y la fecha en fecha): cada falla queda en el
+        ''' reporte (ort_reporteTecnico_falla) y como traza del equipo de la OT en el reporte (equ_trazabilidad.id_evento), como
+        ''' las guarda la pantalla (f_str_guardarFallas); una falla que el reporte ya tiene no se repite. Devuelve, como las demás
+        ''' subidas, la tabla reportefallas con idmob, idsamm (id en ort_reporteTecnico_falla) y mensaje ("" o el error).
+        ''' </summary>
+        Public Shared Function f_dts_guardarFallas(ByVal p_dtt_fallas As DataTable, ByVal p_int_usuario As Integer) As DataSet
+            Dim l_dts As New DataSet("respuesta")
+            Dim l_dtt As DataTable = l_dts.Tables.Add("reportefallas")
+            l_dtt.Columns.Add("idmob") : l_dtt.Columns.Add("idsamm") : l_dtt.Columns.Add("mensaje")
+            If p_dtt_fallas Is Nothing Then Return l_dts
+            For Each l_drw As DataRow In p_dtt_fallas.Rows
+                Dim l_int_reporte As Integer = f_int_valor(f_obj_primeraColumna(l_drw, "idreportetecnico", "idreporte", "id_reportetecnico"))
+                Dim l_int_falla As Integer = f_int_valor(f_obj_primeraColumna(l_drw, "idfalla", "id_falla"))
+                Dim l_int_idsamm As Integer = 0
+                Dim l_str_mensaje As String = ""
+                Try
+                    Dim l_dtt_reporte As DataTable = f_dtt_consultar("select r.eid, (select min(p.`id_documento.ot`) from ort_programacion p where p.id_reporteTecnico = r.id and p.active = 1) as ot," &
+                                                                     " (select min(p.desde_fh) from ort_programacion p where p.id_reporteTecnico = r.id and p.active = 1) as desde from ort_reporteTecnico r where r.id = @r", "@r", l_int_reporte)
+                    If l_dtt_reporte.Rows.Count = 0 Then
+                        l_str_mensaje = "Reporte técnico no válido"
+                    ElseIf f_int_valor(f_obj_escalar("select count(*) from equ_falla where id = @f", "@f", l_int_falla)) = 0 Then
+                        l_str_mensaje = "Falla no válida"
+                    Else
+                        Dim l_str_eid As String = f_str_valor(l_dtt_reporte.Rows(0)("eid"))
+                        l_int_idsamm = f_int_valor(f_obj_escalar("select id from ort_reporteTecnico_falla where id_reportetecnico = @r and id_falla = @f and active = 1 order by id", "@r", l_int_reporte, "@f", l_int_falla))
+                        If l_int_idsamm = 0 Then
+                            f_int_ejecutar("insert into ort_reporteTecnico_falla (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_falla, id_reportetecnico) values (@eid, '', 1, @ahora, @ahora, @u, @u, @f, @r)",
+                                           "@eid", l_str_eid, "@ahora", Now, "@u", p_int_usuario, "@f", l_int_falla, "@r", l_int_reporte)
+                            l_int_idsamm = f_int_valor(f_obj_escalar("select max(id) from ort_reporteTecnico_falla where id_reportetecnico = @r and id_falla = @f and active = 1", "@r", l_int_reporte, "@f", l_int_falla))
+                            Dim l_int_ot As Integer = f_int_valor(f_obj_primeraColumna(l_drw, "idot", "iddocumentoot"))
+                            If l_int_ot <= 0 Then l_int_ot = f_int_valor(l_dtt_reporte.Rows(0)("ot"))
+                            Dim l_obj_fecha As Object = f_obj_primeraColumna(l_drw, "fecha", "fechaff")
+                            Dim l_dat_fecha As Date = If(IsDate(l_obj_fecha), CDate(l_obj_fecha), If(IsDBNull(l_dtt_reporte.Rows(0)("desde")), Now, CDate(l_dtt_reporte.Rows(0)("desde"))))
+                            f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_documento, id_reporteTecnico, id_evento, fecha_ff)" &
+                                           " values (@eid, '', 1, @ahora, @ahora, @u, @u, (select o.id_equipo from `doc_documento.ot` o where o.id = @ot), @ot, @r, @f, @fecha)",
+                                           "@eid", l_str_eid, "@ahora", Now, "@u", p_int_usuario, "@ot", l_int_ot, "@r", l_int_reporte, "@f", l_int_falla, "@fecha", l_dat_fecha)
+                        End If
+                    End If
+                Catch ex As Exception
+                    l_str_mensaje = ex.Message
+                End Try
+                l_dtt.Rows.Add(f_str_valor(f_obj_primeraColumna(l_drw, "idmob", "id")), If(l_int_idsamm > 0, l_int_idsamm.ToString(), ""), l_str_mensaje)
+            Next
+            Return l_dts
+        End Function
+        ' Valor de la primera de las columnas que trae la fila; Nothing si no trae ninguna.
+        Private Shared Function f_obj_primeraColumna(ByVal p_drw As DataRow, ByVal ParamArray p_strV_columnas() As String) As Object
+            For Each l_str As String In p_strV_columnas
+                If p_drw.Table.Columns.Contains(l_str) Then Return p_drw(l_str)
+            Next
+            Return Nothing
         End Function
         ''' <summary>
         ''' Agrega las actividades (ids separados por coma) a la OT de la programación para cada técnico del reporte en ella, al
