@@ -42,7 +42,7 @@
               <asp:Label ID="lbl_relevante" runat="server"></asp:Label>
               <asp:RadioButtonList ID="rbl_relevante" runat="server"><asp:ListItem Value="0" Text="No relevantes" /><asp:ListItem Value="1" Text="Relevantes" /><asp:ListItem Value="2" Text="Todas" /></asp:RadioButtonList>
               <asp:Label ID="Label6" runat="server"></asp:Label>
-              <uc:controles_busquedaAvanzada ID="BusquedaAvanzada1" runat="server" />
+              <uc:controles_busquedaAvanzada ID="BusquedaAvanzada1" a_str_tabla="seg_usuario" runat="server" />
               <asp:Label ID="lbl_usuario" runat="server"></asp:Label>
               <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
               <asp:Label ID="Label5" runat="server"></asp:Label>
