@@ -75,7 +75,11 @@
         ''' Datos de la vista de una tabla (view_&lt;tabla&gt;): campos, filtro y empresa como en las clases de capadatos.
         ''' El filtro se encierra entre paréntesis; la empresa se filtra antes del filtro.
         ''' </summary>
-        Public Shared Function f_dtt_datosXtabla(ByVal p_str_tabla As Object, ByVal p_str_filtro As Object, ByVal p_str_campos As Object, ByVal p_str_eid As String, Optional ByVal p_str_orden As String = Nothing) As DataTable
+        Public Shared Function f_dtt_datosXtabla(ByVal p_str_tabla As Object, ByVal p_str_filtro As Object, ByVal p_str_campos As Object, ByVal p_str_eid As String) As DataTable
+            Return f_dtt_datosXtabla(p_str_tabla, p_str_filtro, p_str_campos, Nothing, p_str_eid)
+        End Function
+        ''' <summary>Igual, ordenado por p_str_orden (FormularioASPX.f_bol_actualizarHome: tabla, filtro, campos, campo agrupado, empresa).</summary>
+        Public Shared Function f_dtt_datosXtabla(ByVal p_str_tabla As Object, ByVal p_str_filtro As Object, ByVal p_str_campos As Object, ByVal p_str_orden As String, ByVal p_str_eid As String) As DataTable
             Dim l_str_vista As String = "view_" & f_str_identificador(CStr(p_str_tabla).Replace(".", "_"))
             Dim l_str_campos As String = f_str_valor(p_str_campos)
             If l_str_campos.Trim() = "" Then l_str_campos = "*"

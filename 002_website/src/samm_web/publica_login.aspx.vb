@@ -406,6 +406,7 @@ Partial Class publica_login
 
             t_mensaje.Subject = samcore.Aplicacion.f_str_textoRecurso("res_controles", "recordarContrasea")
             t_mensaje.IsBodyHtml = True
+            t_datosMensaje.m_msg_mail = t_mensaje
 
             Dim strClavenueva As String = Seguridad.f_str_GenerarClave(7)
             t_str_clave = t_obj_criptografia.f_str_crearHASH(strClavenueva)

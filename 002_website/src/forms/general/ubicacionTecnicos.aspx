@@ -5,7 +5,11 @@
 </asp:Content>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
-    <tr><td><asp:Repeater ID="rptPeople" runat="server"></asp:Repeater></td></tr>
+    <tr><td><asp:Repeater ID="rptPeople" runat="server">
+      <ItemTemplate>
+        <div class="div_ubicacionTecnico" data-latitud='<%# Convert.ToString(Eval("latitud"), System.Globalization.CultureInfo.InvariantCulture) %>' data-longitud='<%# Convert.ToString(Eval("longitud"), System.Globalization.CultureInfo.InvariantCulture) %>'><%# Server.HtmlEncode(Convert.ToString(Eval("usuario"))) %> <%# Eval("fecha_fh", "{0:yyyy-MM-dd HH:mm}") %> <%# Server.HtmlEncode(Convert.ToString(Eval("georreferencia"))) %></div>
+      </ItemTemplate>
+    </asp:Repeater></td></tr>
     <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
   </table>
 </asp:Content>

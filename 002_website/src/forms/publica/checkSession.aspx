@@ -4,6 +4,7 @@
 <head><title></title></head>
 <body>
 <form id="form1" runat="server">
+<asp:ScriptManager ID="scm_general" runat="server" />
 </form>
 </body>
 </html>

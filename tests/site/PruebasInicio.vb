@@ -1,0 +1,183 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+Namespace sitio_pruebas
+
+    ''' <summary>
+    ''' Inicio y navegación (trabajos B1–B11) contra el sitio en marcha: bloques del perfil, contadores del inicio, menú
+    ''' según los permisos del perfil, redirección del menú con los recientes, cabecera y ubicación de técnicos.
+    ''' </summary>
+    Public Class PruebasInicio
+
+        Private Const c_int_inicio As Integer = 1
+        Private Const c_int_seguridad As Integer = 23
+        Private Const c_int_usuarios As Integer = 231
+
+        ''' <summary>Bloque de inicio propio (gui_bloqueHome) asignado al perfil; devuelve su id.</summary>
+        Private Shared Function f_int_crearBloque(ByVal p_int_perfil As Integer, ByVal p_str_titulo As String, ByVal p_str_control As String, ByVal p_bol_generico As Boolean, ByVal p_int_orden As Integer) As Integer
+            Dim l_obj As New capadatos.samm_datos.gui_bloqueHome(1)
+            l_obj.a_str_bloqueHome = p_str_titulo
+            l_obj.a_str_bloqueHome_codigo = p_str_titulo
+            l_obj.a_str_nombreControl = p_str_control
+            l_obj.a_bol_esGenerico = p_bol_generico
+            l_obj.a_int_orden = p_int_orden
+            l_obj.a_str_colorModulo = "equ"
+            l_obj.a_str_filtro = ""
+            l_obj.a_str_urlBusqueda = "/forms/equ/equ_equipo.aspx"
+            l_obj.a_str_urlNuevo = "#"
+            Assert.Equal("", l_obj.f_strInsertar("", "01"))
+            Return l_obj.a_int_id
+        End Function
+
+        Private Shared Function f_lst_titulosBloques(ByVal p_str_html As String) As List(Of String)
+            Dim l_lst As New List(Of String)
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "_marco_lbl_titulo""[^>]*>([^<(]*)")
+                l_lst.Add(WebUtility.HtmlDecode(l_obj_m.Groups(1).Value).Trim())
+            Next
+            Return l_lst
+        End Function
+
+        ' B1: el inicio muestra los bloques del perfil del usuario (seg_perfil_bloqueHome), genéricos o con su control.
+        <Fact>
+        Public Sub Inicio_MuestraLosBloquesDelPerfil()
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pb"), {c_int_inicio})
+            Dim l_str_generico As String = f_str_nombre("Bloque ")
+            Dim l_str_visitas As String = f_str_nombre("Tecnicos ")
+            Dim l_intV_bloques As Integer() = {f_int_crearBloque(l_int_perfil, l_str_generico, "equ_equipo", True, 1),
+                                               f_int_crearBloque(l_int_perfil, l_str_visitas, "tecnicos", False, 2)}
+            Assert.Equal("", New capadatos.samm_datos.seg_perfil_bloqueHome(1).f_str_actualizarXperfil(l_intV_bloques, l_int_perfil, "01", ""))
+            Dim l_str_usuario As String = f_str_nombre("ib")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal(New String() {l_str_generico, l_str_visitas}, f_lst_titulosBloques(l_str_html).ToArray())
+                ' el genérico usa el control del marco (hm); el otro carga ~/controles/paginainicio/tecnicos.ascx
+                Assert.Contains("_marco_hm_", l_str_html.Substring(0, l_str_html.IndexOf(l_str_visitas)))
+                Assert.Matches("dtlItemsMenu2_ctl00_marco_[^""]*tbl_filtro", l_str_html.Substring(l_str_html.IndexOf(l_str_visitas)))
+            End Using
+        End Sub
+
+        ' B2: el contador del inicio cuenta las filas de la tabla con el filtro.
+        <Fact>
+        Public Sub ContadorDelInicio_CuentaLasFilasDelFiltro()
+            Dim l_str_prefijo As String = f_str_nombre("ic")
+            f_int_crearUsuario(l_str_prefijo & "a", "Clave.17")
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_json As String = "{""p_str_tabla"":""seg_usuario"",""p_str_filtro"":""usuario like '" & l_str_prefijo & "%'""}"
+
+                Assert.Equal("{""d"":""1""}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
+
+                f_int_crearUsuario(l_str_prefijo & "b", "Clave.17")
+                Assert.Equal("{""d"":""2""}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
+            End Using
+        End Sub
+
+        ' B3: la apariencia del inicio (pestaña de preferencias de mi cuenta) guarda las opciones del usuario.
+        <Fact>
+        Public Sub Apariencia_GuardaLasOpcionesDelUsuario()
+            Dim l_str_usuario As String = f_str_nombre("ia")
+            Dim l_int_id As Integer = f_int_crearUsuario(l_str_usuario, "Clave.17")
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/cambiarclave.aspx")
+                l_str_html = l_obj.f_str_post("/forms/general/cambiarclave.aspx", l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$Tabs$lnk_preferencias"}, {"__EVENTARGUMENT", ""}})
+                Assert.Contains("name=""ctl00$cph_general$apariencia1$chbAutoFoco""", l_str_html)
+
+                l_str_html = l_obj.f_str_post("/forms/general/cambiarclave.aspx", l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$apariencia1$chbAutoFoco", "on"}, {"ctl00$cph_general$apariencia1$txt_ancho", "150"},
+                    {"ctl00$cph_general$apariencia1$imbAceptarIniciar.x", "3"}, {"ctl00$cph_general$apariencia1$imbAceptarIniciar.y", "3"}})
+
+                Dim l_str_preferencias As String = f_str_preferencias(l_int_id)
+                Assert.Contains(":preferencia:airef=valor=-1", l_str_preferencias)
+                Assert.Contains(":preferencia:modoEdicion=valor=0", l_str_preferencias)
+                Assert.Contains(":preferencia:ordenamientoCalendario=valor=_150_", l_str_preferencias)
+            End Using
+        End Sub
+
+        ' B4: fuera del administrador, el menú solo trae las pantallas que el perfil tiene en seg_perfil_funcionalidad.
+        <Fact>
+        Public Sub Menu_SoloMuestraLasPantallasDelPerfil()
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pm"), {c_int_inicio, c_int_seguridad, c_int_usuarios})
+            Dim l_str_usuario As String = f_str_nombre("im")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                Assert.Contains("ul_padre", l_str_html)
+                Assert.Contains("rdrmnu.aspx?rdr=/forms/seg/seg_usuario.aspx", l_str_html)
+                Assert.DoesNotContain("rdrmnu.aspx?rdr=/forms/seg/seg_perfil.aspx", l_str_html)
+                Assert.DoesNotContain("rdrmnu.aspx?rdr=/forms/doc/doc_documento_ot.aspx", l_str_html)
+            End Using
+        End Sub
+
+        ' B5: el clic del menú guarda la pantalla entre los recientes del usuario y lleva a ella; una dirección de otro
+        ' servidor lleva al inicio.
+        <Fact>
+        Public Sub RedireccionDelMenu_GuardaElRecienteYSoloVaARutasLocales()
+            Dim l_str_usuario As String = f_str_nombre("ir")
+            Dim l_int_id As Integer = f_int_crearUsuario(l_str_usuario, "Clave.17")
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                l_obj.f_str_get("/servicios/img/rdrmnu.aspx?rdr=/forms/general/cambiarclave.aspx&func=MiCuenta&col=123456")
+
+                Assert.Equal("/forms/general/cambiarclave.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains(":preferencia:samm_menuReciente=valor=MiCuenta,1,#123456,../../forms/general/cambiarclave.aspx," & l_int_id & "|", f_str_preferencias(l_int_id))
+
+                l_obj.f_str_get("/servicios/img/rdrmnu.aspx?rdr=" & Uri.EscapeDataString("//otro.ejemplo/x") & "&func=Otro&col=1")
+                Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                Assert.DoesNotContain("otro.ejemplo", f_str_preferencias(l_int_id))
+            End Using
+        End Sub
+
+        ' B9: la ubicación de técnicos lista la última posición de cada usuario.
+        <Fact>
+        Public Sub UbicacionDeTecnicos_MuestraLaUltimaPosicion()
+            Dim l_str_usuario As String = f_str_nombre("iu")
+            Dim l_int_id As Integer = f_int_crearUsuario(l_str_usuario, "Clave.17")
+            s_ejecutar("insert into geo_ubicacion (eid, active, id_usuario, latitud, longitud, georreferencia, fecha_fh) values ('01', 1, @u, 1.5, 2.5, 'antes', @f)", "@u", l_int_id, "@f", Now.AddHours(-1))
+            s_ejecutar("insert into geo_ubicacion (eid, active, id_usuario, latitud, longitud, georreferencia, fecha_fh) values ('01', 1, @u, 4.61, -74.08, 'ahora', @f)", "@u", l_int_id, "@f", Now)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/ubicacionTecnicos.aspx")
+
+                Assert.Equal("/forms/general/ubicacionTecnicos.aspx", l_obj.f_str_rutaFinal())
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "<div class=""div_ubicacionTecnico""[^>]*>" & l_str_usuario & " [^<]*</div>")
+                Assert.True(l_obj_m.Success)
+                Assert.Contains("data-latitud='4.61' data-longitud='-74.08'", l_obj_m.Value)
+                Assert.Contains("ahora", l_obj_m.Value)
+                Assert.Single(Regex.Matches(l_str_html, ">" & l_str_usuario & " "))
+            End Using
+        End Sub
+
+        ' B10: la cabecera muestra el nombre, el perfil y la empresa del usuario en sesión.
+        <Fact>
+        Public Sub Cabecera_MuestraUsuarioPerfilYEmpresa()
+            Dim l_str_perfil As String = f_str_nombre("Perfil ")
+            Dim l_int_perfil As Integer = f_int_crearPerfil(l_str_perfil, {c_int_inicio})
+            Dim l_str_usuario As String = f_str_nombre("ih")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                Assert.Matches("id=""ctl00_Cabecera1_hpl_usuario""[^>]*>Prueba " & l_str_usuario & "<", l_str_html)
+                Assert.Matches("id=""ctl00_Cabecera1_lblPerfil""[^>]*>" & l_str_perfil & "<", l_str_html)
+                Assert.Matches("id=""ctl00_Cabecera1_lbl_empresa""[^>]*>Empresa 01<", l_str_html)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
