@@ -385,7 +385,7 @@ Partial Public Class docsSamm
         ' Rows(0) throws.
         Dim l_int_id_tipoDocumento As Integer = capadatos.samm_datos.doc_tipoDocumento.f_dttdoc_tipoDocumentos("active = 1 and tipoDocumento_codigo = '" & p_str_tabla & "' ", "", "id", m_str_eid).Rows(0).Item("id")
 
-        Dim l_obj_subtipoDocumento As New samm_datos.doc_subtipoDocumento(p_int_subtipo)
+        Dim l_obj_subtipoDocumento As New samm_datos.doc_subtipoDocumento(p_int_subtipo, 1)
 
         ' Returns an empty string when the subtype belongs to that document type.
         If l_obj_subtipoDocumento.a_int_id_tipoDocumento <> l_int_id_tipoDocumento Then

@@ -9,6 +9,8 @@
         ''' </summary>
         Public Shared Function f_str_textoRecurso(ByVal p_str_columna As String, ByVal p_str_tabla As String, Optional ByVal p_bol_textoGrilla As Boolean = True) As String
             If String.IsNullOrEmpty(p_str_columna) Then Return ""
+            ' (archivo de recursos, llave): f_str_textoRecurso("res_mensajes", "existeArchivo")
+            If p_str_columna.StartsWith("res_") AndAlso Not String.IsNullOrEmpty(p_str_tabla) Then Return samcore.Aplicacion.ModuloAplicacion.f_str_textoRecurso(p_str_columna, p_str_tabla)
             Dim l_str_archivo As String = If(p_bol_textoGrilla, "res_campoGrilla", "res_metadata")
             Dim l_str_tabla As String = If(p_str_tabla, "").Replace(".", "_").ToLower()
             Dim l_str_columna As String = p_str_columna.Replace(".", "_").ToLower()
@@ -106,6 +108,11 @@
                 Dim l_str_tabla As String = f_str_valor(l_drw(0))
                 Dim l_str_t As String = l_str_tabla.Replace(".", "_").ToLower()
                 If l_str_ref = l_str_t OrElse l_str_ref.StartsWith(l_str_t & "_") Then Return l_str_tabla
+            Next
+            ' Nombre sin el prefijo del módulo (id_sucursal -> sucursal -> ter_sucursal)
+            For Each l_drw As DataRow In l_dtt.Rows
+                Dim l_str_t As String = f_str_valor(l_drw(0)).Replace(".", "_").ToLower()
+                If l_str_t.Length > 4 AndAlso l_str_t.Substring(4) = l_str_ref Then Return f_str_valor(l_drw(0))
             Next
             Return p_str_referencia
         End Function
