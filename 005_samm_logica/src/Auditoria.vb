@@ -11,7 +11,12 @@
             Dim l_str_fecha As String = If(p_int_operacion = 0, "t.fechaCreacion", "t.fechaModificacion")
             Dim l_str_usuario As String = If(p_int_operacion = 0, "t.id_usuario_creo", "t.id_usuario_modifico")
             Dim l_str_condicion As String = If(p_int_operacion = 0, "t.fechaCreacion is not null", If(p_int_operacion = 1, "t.active = 1 and t.fechaModificacion is not null", "t.active = 0"))
-            Dim l_str_sql As String = "select * from (select t.*, t.id as id_tabla, " & If(l_str_campo = "", "cast(t.id as char)", "t.`" & l_str_campo & "`") & " as campoPrincipal," &
+            ' Columnas de la tabla sin id: la página agrega su propia columna id desde id_tabla
+            Dim l_str_columnas As String = ""
+            For Each l_drw As DataRow In f_dtt_consultar("select column_name from information_schema.columns where table_schema = database() and table_name = @tabla and column_name <> 'id' order by ordinal_position", "@tabla", l_str_tabla).Rows
+                l_str_columnas &= "t.`" & f_str_valor(l_drw(0)) & "`, "
+            Next
+            Dim l_str_sql As String = "select * from (select " & l_str_columnas & "t.id as id_tabla, " & If(l_str_campo = "", "cast(t.id as char)", "t.`" & l_str_campo & "`") & " as campoPrincipal," &
                 " uc.usuario as usuarioCreo, um.usuario as usuarioModifico, " & l_str_fecha & " as fechac, " & l_str_usuario & " as idusuario," &
                 " cast('' as char(250)) as tipoOperacion, cast('' as char(250)) as tablaconsulta" & If(f_bol_tieneColumna(l_str_tabla, "tabla"), "", ", cast('' as char(250)) as tabla") &
                 " from `" & l_str_tabla & "` t left join seg_usuario uc on uc.id = t.id_usuario_creo left join seg_usuario um on um.id = t.id_usuario_modifico" &

@@ -116,11 +116,11 @@
         <tr><td><asp:Label ID="lbl_cobroActividadHora" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_cobroActividadHora" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionCliente" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionCliente" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionCliente" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionDistribuidor" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionDistribuidor" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionDistribuidor" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionFabricante" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionFabricante" runat="server" /></td></tr>
+        <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionFabricante" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_salariominimo" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_salariominimo" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_peso" runat="server"></asp:Label></td></tr>
@@ -313,9 +313,9 @@
         <tr><td><asp:Label ID="lbl_recordarRecomendaciones" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rad_recordarRecomendaciones" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_formatoSolicitud" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_formatoSol" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_formatoSol" a_str_tabla="rep_reporte" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_formatoOt" runat="server"></asp:Label></td></tr>
-        <tr><td><uc:controles_busquedaAvanzada ID="bus_formatoOt" runat="server" /></td></tr>
+        <tr><td><uc:controles_busquedaAvanzada ID="bus_formatoOt" a_str_tabla="rep_reporte" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarMobile" runat="server" SkinID="Guardar" /></td></tr>
       </table>
     </asp:View>

@@ -1,0 +1,281 @@
+Imports System.Data.Common
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text.RegularExpressions
+Imports Microsoft.Practices.EnterpriseLibrary.Data
+Imports Xunit
+
+Namespace sitio_pruebas
+
+    ''' <summary>
+    ''' Configuración y administración (D) por el sitio en marcha: parámetros generales, festivos, consecutivos,
+    ''' permisos de perfil, llaves de licencia, consola de consultas, auditoría y registro de envíos.
+    ''' </summary>
+    Public Class PruebasConfiguracion
+
+        Private Const GENERAL As String = "ctl00$cph_general$"
+
+        ''' <summary>Ejecuta SQL parametrizado (pares nombre, valor) sobre samm2008 y devuelve el escalar.</summary>
+        Private Shared Function f_obj_sql(ByVal p_str_sql As String, ByVal ParamArray p_objV_pares() As Object) As Object
+            Dim l_obj_bd As Database = DatabaseFactory.CreateDatabase("samm2008")
+            Dim l_obj_comando As DbCommand = l_obj_bd.GetSqlStringCommand(p_str_sql)
+            For l_int_i As Integer = 0 To p_objV_pares.Length - 2 Step 2
+                l_obj_bd.AddInParameter(l_obj_comando, CStr(p_objV_pares(l_int_i)), DbType.String, CStr(p_objV_pares(l_int_i + 1)))
+            Next
+            Return l_obj_bd.ExecuteScalar(l_obj_comando)
+        End Function
+
+        ''' <summary>Fila de gen_config de la empresa 01 (la crea si falta, con descripción vacía).</summary>
+        Private Shared Sub s_asegurarConfig(ByVal p_str_modulo As String, ByVal p_str_config As String)
+            If CInt(f_obj_sql("select count(*) from gen_config where eid = '01' and modulo = @m and config = @c", "@m", p_str_modulo, "@c", p_str_config)) = 0 Then
+                f_obj_sql("insert into gen_config (eid, uid, active, modulo, config, valor, descripcion) values ('01', '', 1, @m, @c, '', '')", "@m", p_str_modulo, "@c", p_str_config)
+            End If
+        End Sub
+
+        ' D1: la pestaña "otros" de los parámetros generales guarda su valor en gen_config.
+        <Fact>
+        Public Sub Parametros_PestanaOtros_GuardaElValorEnGenConfig()
+            ' Filas que la pestaña actualiza (el proxy lo insertaría la página sin descripción: ver informe).
+            s_asegurarConfig("otros", "tiempoejecucion")
+            s_asegurarConfig("otros", "proxy")
+            ' La página lee la descripción de cada parámetro de la empresa como texto: las filas que otras pruebas
+            ' insertan sin descripción (NULL) la harían fallar al abrir (ver informe: gen_config.descripcion).
+            f_obj_sql("update gen_config set descripcion = '' where eid = '01' and descripcion is null")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/gen/maestros.aspx"
+                Dim l_str_valor As String = CStr(New Random().Next(100, 99999))
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal(l_str_ruta, l_obj.f_str_rutaFinal())
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "",
+                    New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$lnk_otros"}, {"__EVENTARGUMENT", ""}})
+                Assert.NotNull(FormularioSitio.f_str_valorCampo(l_str_html, "$txt_tiempoejecucion"))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "btn_guardarOtros",
+                    New Dictionary(Of String, String) From {{GENERAL & "txt_tiempoejecucion", l_str_valor}})
+
+                Assert.Equal(l_str_ruta, l_obj.f_str_rutaFinal())
+                Assert.Equal(l_str_valor, CStr(f_obj_sql("select valor from gen_config where eid = '01' and modulo = 'otros' and config = 'tiempoejecucion'")))
+            End Using
+        End Sub
+
+        ' D4: elegir un día del calendario y aceptar el motivo crea el festivo.
+        <Fact>
+        Public Sub Festivos_ElegirDiaYAceptarMotivo_CreaElFestivo()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/gen/diaFestivo.aspx"
+                Dim l_str_motivo As String = FormularioSitio.f_str_unico("Festivo ")
+                ' Un año lejano (el calendario avanza de a un año) para no tocar los días hábiles de otras pruebas.
+                Dim l_int_anios As Integer = 6
+                Dim l_dtt_dia As Date = New Date(Date.Today.Year + l_int_anios, 3, 1).AddDays(New Random().Next(0, 28))
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                For l_int_i As Integer = 1 To l_int_anios
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "imbSiguiente")
+                Next
+                ' Día del calendario de marzo: su argumento es el número de días desde el 1/1/2000.
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", GENERAL & "cld_marzo"}, {"__EVENTARGUMENT", CStr((l_dtt_dia - New Date(2000, 1, 1)).Days)}})
+                Dim l_str_popup As String = GENERAL & "pop_motivoFestivo$gen/pop_motivoFestivo.ascx$"
+                Assert.NotNull(FormularioSitio.f_str_valorCampo(l_str_html, "pop_motivoFestivo.ascx$txt_motivoFestivo"))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_popup & "bti_aceptar",
+                    New Dictionary(Of String, String) From {{l_str_popup & "txt_motivoFestivo", l_str_motivo}})
+
+                Dim l_obj_fecha As Object = f_obj_sql("select fecha_ff from gen_diaFestivo where active = 1 and diaFestivo = @m", "@m", l_str_motivo)
+                Assert.NotNull(l_obj_fecha)
+                Assert.Equal(l_dtt_dia, CDate(l_obj_fecha).Date)
+            End Using
+        End Sub
+
+        ' D8: el editor de llaves de licencia pide la segunda clave; una clave equivocada no guarda nada.
+        <Fact>
+        Public Sub LlavesLicencia_SegundaClaveEquivocada_NoGuarda()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/sadmin/keys.aspx"
+                Dim l_str_sql As String = "select concat(count(*), ':', coalesce(group_concat(concat(k, '=', v) order by k), '')) from _idae"
+                Dim l_str_antes As String = CStr(f_obj_sql(l_str_sql))
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal(l_str_ruta, l_obj.f_str_rutaFinal())
+                Dim l_obj_valor As Match = Regex.Match(l_str_html, "name=""([^""]*\$txtvalor)""")
+                Assert.True(l_obj_valor.Success, "sin valores de llaves")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "btnGuardar",
+                    New Dictionary(Of String, String) From {{l_obj_valor.Groups(1).Value, "valor-cambiado"}})
+                Dim l_str_popup As String = GENERAL & "popupInterno$sadmin/pop_segundaClave.ascx$"
+                Assert.NotNull(FormularioSitio.f_str_valorCampo(l_str_html, "pop_segundaClave.ascx$txt_clave"))
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_popup & "bti_aceptar",
+                    New Dictionary(Of String, String) From {{l_str_popup & "txt_clave", "clave-equivocada"}})
+
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "contraseñaIncorrecta")))
+                Assert.Equal(l_str_antes, CStr(f_obj_sql(l_str_sql)))
+            End Using
+        End Sub
+
+        ' D9: la consola de consultas muestra el botón de ejecutar al perfil 1 (ejecutar usa SqlClient: ver informe).
+        <Fact>
+        Public Sub ConsolaConsultas_Perfil1_MuestraEjecutar()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Assert.Equal("1", CStr(f_obj_sql("select id_perfil from seg_usuario where usuario = 'admin'")))
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/query.aspx")
+
+                Assert.Equal("/forms/general/query.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("name=""ctl00$cph_general$btnAceptar""", l_str_html)
+                Assert.Contains("name=""ctl00$cph_general$txtComando""", l_str_html)
+            End Using
+        End Sub
+
+        ' D10: la auditoría en modo sesiones activas lista la sesión abierta.
+        <Fact>
+        Public Sub Auditoria_SesionesActivas_ListaLaSesionPropia()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_ticket As String = l_obj.f_str_crearTicket()
+                Assert.StartsWith("ok|", l_str_ticket)
+                Dim l_str_sesion As String = CStr(f_obj_sql("select sesion from seg_sesion where id = @id", "@id", l_str_ticket.Split("|"c)(2)))
+                Dim l_str_ruta As String = "/forms/general/auditoria.aspx"
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.DoesNotContain(l_str_sesion, l_str_html)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {GENERAL & "rdb_tipoBusqueda", "0"}, {"__EVENTTARGET", GENERAL & "rdb_tipoBusqueda$0"}, {"__EVENTARGUMENT", ""}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "bti_aceptar",
+                    New Dictionary(Of String, String) From {{GENERAL & "rdb_tipoBusqueda", "0"}})
+
+                Assert.Equal(l_str_ruta, l_obj.f_str_rutaFinal())
+                Assert.Contains("gri_sesionActiva", l_str_html)
+                Assert.Contains(l_str_sesion, l_str_html)
+            End Using
+        End Sub
+
+        ' D12: el registro de envíos (interfaz nueva) toma sus filas del servicio registroEnvio.asmx.
+        <Fact>
+        Public Sub RegistroEnvios_ServicioDevuelveLaFilaDelRegistro()
+            Dim l_str_correo As String = FormularioSitio.f_str_unico("falta") & "@prueba.local"
+            f_obj_sql("insert into gen_registroEnvio (eid, uid, active, emailfaltante, estado) values ('01', '', 1, @c, 0)", "@c", l_str_correo)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                l_obj.f_str_get("/forms/gen/gen_registroEnvio.aspx")
+                Assert.Equal("/forms/gen/gen_registroEnvio.aspx", l_obj.f_str_rutaFinal())
+
+                Dim l_str_respuesta As String = l_obj.f_str_post("/servicios/registroEnvio/registroEnvio.asmx/consultarBaseDatos", "", New Dictionary(Of String, String) From {
+                    {"p_str_filtro", "emailfaltante = '" & l_str_correo & "'"}, {"p_str_orden", ""}, {"p_str_campos", "id, emailfaltante"},
+                    {"p_str_tabla", "gen_registroEnvio"}, {"p_int_pagina", "0"}, {"p_str_tablaCompleja", ""}})
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Contains("""emailfaltante"":""" & l_str_correo & """", l_str_respuesta)
+            End Using
+        End Sub
+
+        ' K1: el contacto dibuja su firma y da su clave de acceso: queda la firma y el código del contacto.
+        <Fact>
+        Public Sub Firma_ContactoGuardaFirmaYClave()
+            Dim l_str_contacto As String = FormularioSitio.f_str_unico("Contacto ")
+            f_obj_sql("insert into ter_contacto (eid, uid, active, contacto) values ('01', '', 1, @c)", "@c", l_str_contacto)
+            Dim l_str_id As String = CStr(f_obj_sql("select id from ter_contacto where contacto = @c", "@c", l_str_contacto))
+            ' Imagen PNG de un punto, como la envía el lienzo de la página.
+            Dim l_str_imagen As String = "data:image/png;base64,iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg=="
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/general/firma.aspx?con=" & l_str_id
+                Dim l_str_firma As String = GENERAL & "Firma1$"
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {l_str_firma & "hdd_image", l_str_imagen}, {l_str_firma & "txt_contraseña", "clave7"},
+                    {l_str_firma & "txt_confirmarContraseña", "clave7"}, {l_str_firma & "imb_guardarCodigo", "Guardar"}})
+
+                Assert.Equal(1, CInt(f_obj_sql("select count(*) from gen_firma where tabla = 'ter_contacto' and idobjeto = @id and length(archivobinario) > 0", "@id", l_str_id)))
+                Assert.NotEqual("", CStr(f_obj_sql("select coalesce(codigoAcceso, '') from ter_contacto where id = @id", "@id", l_str_id)))
+            End Using
+        End Sub
+
+        ' Servidor SMTP mínimo en 127.0.0.1 (como en PruebasCorreo): atiende una conversación y devuelve lo recibido.
+        Private Shared Function f_str_atenderSmtp(ByVal p_obj_escucha As TcpListener) As String
+            Dim l_obj_recibido As New Text.StringBuilder
+            Using l_obj_cliente As TcpClient = p_obj_escucha.AcceptTcpClient()
+                Dim l_obj_flujo As NetworkStream = l_obj_cliente.GetStream()
+                Dim l_obj_lector As New IO.StreamReader(l_obj_flujo, Text.Encoding.ASCII)
+                Dim l_obj_escritor As New IO.StreamWriter(l_obj_flujo, Text.Encoding.ASCII) With {.AutoFlush = True, .NewLine = vbCrLf}
+                l_obj_escritor.WriteLine("220 prueba")
+                Dim l_bol_datos As Boolean = False
+                Do
+                    Dim l_str_linea As String = l_obj_lector.ReadLine()
+                    If l_str_linea Is Nothing Then Exit Do
+                    l_obj_recibido.AppendLine(l_str_linea)
+                    If l_bol_datos Then
+                        If l_str_linea = "." Then
+                            l_bol_datos = False
+                            l_obj_escritor.WriteLine("250 recibido")
+                        End If
+                    ElseIf l_str_linea.StartsWith("EHLO", StringComparison.OrdinalIgnoreCase) OrElse l_str_linea.StartsWith("HELO", StringComparison.OrdinalIgnoreCase) Then
+                        l_obj_escritor.WriteLine("250 prueba")
+                    ElseIf l_str_linea.StartsWith("DATA", StringComparison.OrdinalIgnoreCase) Then
+                        l_bol_datos = True
+                        l_obj_escritor.WriteLine("354 enviar")
+                    ElseIf l_str_linea.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase) Then
+                        l_obj_escritor.WriteLine("221 fin")
+                        Exit Do
+                    Else
+                        l_obj_escritor.WriteLine("250 ok")
+                    End If
+                Loop
+            End Using
+            Return l_obj_recibido.ToString()
+        End Function
+
+        ' J1: redactar y enviar un correo llega al servidor SMTP de la empresa (gen_config de la empresa 01).
+        <Fact>
+        Public Sub EnviarCorreo_LlegaAlServidorConfigurado()
+            Dim l_obj_escucha As New TcpListener(IPAddress.Loopback, 0)
+            l_obj_escucha.Start()
+            Dim l_str_marca As String = FormularioSitio.f_str_unico("")
+            Try
+                Dim l_int_puerto As Integer = CType(l_obj_escucha.LocalEndpoint, IPEndPoint).Port
+                ' Filas propias del servidor de correo de la empresa 01 (se borran al final).
+                For Each l_par In New Dictionary(Of String, String) From {{"correoServidor", "127.0.0.1"}, {"correoPuerto", CStr(l_int_puerto)}, {"correoRemitente", "samm@prueba.local"}}
+                    f_obj_sql("insert into gen_config (eid, uid, active, modulo, config, valor, descripcion, config_codigo) values ('01', '', 1, 'otros', @c, @v, '', @m)", "@c", l_par.Key, "@v", l_par.Value, "@m", l_str_marca)
+                Next
+                Dim l_tsk_servidor As Task(Of String) = Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    Dim l_str_ruta As String = "/forms/general/enviarMail.aspx"
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "btiAceptar", New Dictionary(Of String, String) From {
+                        {GENERAL & "txtPara", "ana@prueba.local"}, {GENERAL & "txtCC", "luis@prueba.local"},
+                        {GENERAL & "txtAsunto", "Aviso " & l_str_marca}, {GENERAL & "texMensaje$txt_texto", "Cuerpo " & l_str_marca}})
+                End Using
+
+                Assert.True(l_tsk_servidor.Wait(15000), "el correo no llegó al servidor")
+                Dim l_str_recibido As String = l_tsk_servidor.Result
+                Assert.Contains("MAIL FROM:<samm@prueba.local>", l_str_recibido)
+                Assert.Contains("RCPT TO:<ana@prueba.local>", l_str_recibido)
+                Assert.Contains("RCPT TO:<luis@prueba.local>", l_str_recibido)
+                Assert.Contains(l_str_marca, l_str_recibido)
+            Finally
+                l_obj_escucha.Stop()
+                f_obj_sql("delete from gen_config where eid = '01' and modulo = 'otros' and config_codigo = @m", "@m", l_str_marca)
+            End Try
+        End Sub
+
+        ' D3: el árbol de familias muestra las familias de primer nivel de la empresa.
+        <Fact>
+        Public Sub Familias_ArbolMuestraLaFamiliaRaiz()
+            Dim l_str_familia As String = FormularioSitio.f_str_unico("Familia ")
+            f_obj_sql("insert into gen_familia (eid, uid, active, familia, familia_codigo, id_familia) values ('01', '', 1, @f, @f, 0)", "@f", l_str_familia)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/gen/familia.aspx")
+
+                Assert.Equal("/forms/gen/familia.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("inc_familia_trv", l_str_html)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_familia))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

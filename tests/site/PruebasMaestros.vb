@@ -1,0 +1,278 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+Namespace sitio_pruebas
+
+    ''' <summary>
+    ''' Formularios del sitio: los campos que un navegador envía con la página (textos, listas, casillas marcadas)
+    ''' y el clic de los botones de imagen.
+    ''' </summary>
+    Friend Module FormularioSitio
+
+        ''' <summary>Campos de texto, áreas, listas (opción elegida o primera) y casillas marcadas de la página.</summary>
+        Friend Function f_dic_campos(ByVal p_str_html As String) As Dictionary(Of String, String)
+            Dim l_dic As New Dictionary(Of String, String)
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input[^>]*type=""(text|password|checkbox|radio)""[^>]*>", RegexOptions.IgnoreCase)
+                Dim l_str_nombre As String = f_str_atributo(l_obj_m.Value, "name")
+                If l_str_nombre = "" OrElse l_dic.ContainsKey(l_str_nombre) Then Continue For
+                If l_obj_m.Groups(1).Value = "checkbox" OrElse l_obj_m.Groups(1).Value = "radio" Then
+                    If l_obj_m.Value.Contains("checked=""checked""") Then l_dic(l_str_nombre) = If(f_str_atributo(l_obj_m.Value, "value") = "", "on", f_str_atributo(l_obj_m.Value, "value"))
+                Else
+                    l_dic(l_str_nombre) = f_str_atributo(l_obj_m.Value, "value")
+                End If
+            Next
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<textarea[^>]*name=""([^""]*)""[^>]*>([^<]*)</textarea>", RegexOptions.IgnoreCase)
+                l_dic(l_obj_m.Groups(1).Value) = WebUtility.HtmlDecode(l_obj_m.Groups(2).Value)
+            Next
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<select[^>]*name=""([^""]*)""[^>]*>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                Dim l_obj_op As Match = Regex.Match(l_obj_m.Groups(2).Value, "<option[^>]*selected=""selected""[^>]*value=""([^""]*)""")
+                If Not l_obj_op.Success Then l_obj_op = Regex.Match(l_obj_m.Groups(2).Value, "<option[^>]*value=""([^""]*)""")
+                If l_obj_op.Success Then l_dic(l_obj_m.Groups(1).Value) = WebUtility.HtmlDecode(l_obj_op.Groups(1).Value)
+            Next
+            Return l_dic
+        End Function
+
+        ''' <summary>Envía la página como un navegador: sus campos, los indicados encima y el clic del botón de imagen dado.</summary>
+        Friend Function f_str_enviar(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String,
+                                     ByVal p_str_boton As String, Optional ByVal p_dic_campos As Dictionary(Of String, String) = Nothing) As String
+            Dim l_dic As Dictionary(Of String, String) = f_dic_campos(p_str_html)
+            If p_dic_campos IsNot Nothing Then
+                For Each l_par In p_dic_campos
+                    l_dic(l_par.Key) = l_par.Value
+                Next
+            End If
+            If p_str_boton <> "" Then
+                l_dic(p_str_boton & ".x") = "5"
+                l_dic(p_str_boton & ".y") = "5"
+            End If
+            Return p_obj.f_str_post(p_str_ruta, p_str_html, l_dic)
+        End Function
+
+        ''' <summary>Valor del campo de texto de la página cuyo nombre termina en el dado.</summary>
+        Friend Function f_str_valorCampo(ByVal p_str_html As String, ByVal p_str_finNombre As String) As String
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input[^>]*>", RegexOptions.IgnoreCase)
+                If f_str_atributo(l_obj_m.Value, "name").EndsWith(p_str_finNombre) Then Return WebUtility.HtmlDecode(f_str_atributo(l_obj_m.Value, "value"))
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Texto del estado del formulario (lbl_estadoFormulario).</summary>
+        Friend Function f_str_estadoFormulario(ByVal p_str_html As String) As String
+            Dim l_obj_m As Match = Regex.Match(p_str_html, "lbl_estadoFormulario""[^>]*>([^<]*)<", RegexOptions.IgnoreCase)
+            Return If(l_obj_m.Success, WebUtility.HtmlDecode(l_obj_m.Groups(1).Value).Trim(), "")
+        End Function
+
+        Private Function f_str_atributo(ByVal p_str_etiqueta As String, ByVal p_str_atributo As String) As String
+            Dim l_obj_m As Match = Regex.Match(p_str_etiqueta, "\b" & p_str_atributo & "=""([^""]*)""", RegexOptions.IgnoreCase)
+            Return If(l_obj_m.Success, l_obj_m.Groups(1).Value, "")
+        End Function
+
+        ''' <summary>Texto único para los registros que crea una prueba.</summary>
+        Friend Function f_str_unico(ByVal p_str_prefijo As String) As String
+            Return p_str_prefijo & Guid.NewGuid().ToString("N").Substring(0, 10)
+        End Function
+
+    End Module
+
+    ''' <summary>
+    ''' Datos maestros (C): ventana "nuevo" de la interfaz nueva (formNuevo.aspx?nc=), la página genérica de una tabla
+    ''' (cat_marca.aspx: edición, búsqueda, eliminación) y la apertura de las páginas de tablas del apéndice A.
+    ''' </summary>
+    Public Class PruebasMaestros
+
+        Private Const MARCA As String = "/forms/cat/cat_marca.aspx"
+        Private Const BARRA As String = "ctl00$cph_barraHerramientas$"
+        Private Const FORM_MARCA As String = "ctl00$cph_general$cat_marca$"
+
+        ''' <summary>Crea una marca por formNuevo.aspx?nc=cat_marca y devuelve su id.</summary>
+        Private Shared Function f_int_crearMarca(ByVal p_obj As ClienteSitio, ByVal p_str_marca As String, ByVal p_str_codigo As String) As Integer
+            Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=cat_marca"
+            Dim l_str_html As String = p_obj.f_str_get(l_str_ruta)
+            FormularioSitio.f_str_enviar(p_obj, l_str_ruta, l_str_html, FORM_MARCA & "imbGuardar",
+                New Dictionary(Of String, String) From {{FORM_MARCA & "txt_marca", p_str_marca}, {FORM_MARCA & "txt_marca_codigo", p_str_codigo}})
+            Dim l_obj_id As Object = ClienteSitio.f_obj_escalar("select id from cat_marca where marca = @m", "@m", p_str_marca)
+            Return If(l_obj_id Is Nothing OrElse IsDBNull(l_obj_id), 0, CInt(l_obj_id))
+        End Function
+
+        ' C2: la ventana nueva de la tabla guarda el registro.
+        <Fact>
+        Public Sub FormNuevo_MarcaNueva_GuardaElRegistro()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
+
+                Dim l_int_id As Integer = f_int_crearMarca(l_obj, l_str_marca, "C2")
+
+                Assert.True(l_int_id > 0)
+                Assert.Equal("C2", CStr(ClienteSitio.f_obj_escalar("select marca_codigo from cat_marca where marca = @m", "@m", l_str_marca)))
+                Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from cat_marca where active = 1 and marca = @m", "@m", l_str_marca)))
+            End Using
+        End Sub
+
+        ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla.
+        <Fact>
+        Public Sub FormNuevo_Columnas_ListaLasColumnasDeLaTabla()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?t=col&nc=cat_marca")
+
+                Assert.Equal("/forms/general/formNuevo.aspx", l_obj.f_str_rutaFinal())
+                Dim l_str_texto As String = System.Net.WebUtility.HtmlDecode(Regex.Replace(l_str_html.Substring(Math.Max(0, l_str_html.IndexOf("grd_columnas"))), "<[^>]+>", " "))
+                Assert.Contains(" marca_codigo ", l_str_texto)
+                Assert.Contains(" Código de marca ", l_str_texto)
+                Assert.Contains("$grd_columnas$", l_str_html)
+            End Using
+        End Sub
+
+        ' C1: el registro elegido (?id=) queda en edición y guarda el cambio.
+        <Fact>
+        Public Sub TablaMarca_EditarRegistro_GuardaElCambio()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
+                Dim l_int_id As Integer = f_int_crearMarca(l_obj, l_str_marca, "E1")
+                Assert.True(l_int_id > 0)
+                Dim l_str_ruta As String = MARCA & "?id=" & l_int_id
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), FormularioSitio.f_str_estadoFormulario(l_str_html))
+                Assert.Equal(l_str_marca, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_marca"))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, FORM_MARCA & "imbGuardar",
+                    New Dictionary(Of String, String) From {{FORM_MARCA & "txt_marca_codigo", "E2"}})
+
+                Assert.Equal(MARCA, l_obj.f_str_rutaFinal())
+                Assert.Equal("E2", CStr(ClienteSitio.f_obj_escalar("select marca_codigo from cat_marca where id = @id", "@id", l_int_id.ToString())))
+            End Using
+        End Sub
+
+        ' C1: buscar con parte del nombre filtra la tabla; con un único resultado la página lo elige.
+        <Fact>
+        Public Sub TablaMarca_Buscar_EncuentraElRegistro()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
+                Assert.True(f_int_crearMarca(l_obj, l_str_marca, "B1") > 0)
+
+                Dim l_str_html As String = l_obj.f_str_get(MARCA)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, BARRA & "imbBuscar",
+                    New Dictionary(Of String, String) From {{FORM_MARCA & "txt_marca", l_str_marca.Substring(8)}})
+
+                Assert.Equal(MARCA, l_obj.f_str_rutaFinal())
+                Assert.Equal(l_str_marca, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_marca"))
+                Assert.Equal("B1", FormularioSitio.f_str_valorCampo(l_str_html, "$txt_marca_codigo"))
+            End Using
+        End Sub
+
+        ' C1: eliminar pide confirmación y, aceptada, desactiva el registro.
+        <Fact>
+        Public Sub TablaMarca_EliminarConfirmado_DesactivaElRegistro()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
+                Dim l_int_id As Integer = f_int_crearMarca(l_obj, l_str_marca, "D1")
+                Assert.True(l_int_id > 0)
+                Dim l_str_ruta As String = MARCA & "?id=" & l_int_id
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, BARRA & "imbEliminar")
+                Dim l_obj_aceptar As Match = Regex.Match(l_str_html, "<input type=""image"" name=""(ctl00\$cph_barraHerramientas\$popupInterno\$[^""]*)"" src=""[^""]*aceptar")
+                Assert.True(l_obj_aceptar.Success, "sin botón aceptar en la confirmación")
+                Assert.True(CBool(ClienteSitio.f_obj_escalar("select active from cat_marca where id = @id", "@id", l_int_id.ToString())))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_obj_aceptar.Groups(1).Value)
+
+                Assert.False(CBool(ClienteSitio.f_obj_escalar("select active from cat_marca where id = @id", "@id", l_int_id.ToString())))
+            End Using
+        End Sub
+
+        ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
+        Public Shared ReadOnly Property PaginasTabla As IEnumerable(Of Object())
+            Get
+                Return New List(Of Object()) From {
+                    New Object() {"/forms/cat/cat_atributo.aspx"},
+                    New Object() {"/forms/cat/cat_catalogo_actividad.aspx"},
+                    New Object() {"/forms/cat/cat_catalogo_otro.aspx"},
+                    New Object() {"/forms/cat/cat_catalogo_producto.aspx"},
+                    New Object() {"/forms/cat/cat_catalogo_tempario.aspx"},
+                    New Object() {"/forms/cat/cat_dimension.aspx"},
+                    New Object() {"/forms/cat/cat_listaPrecio.aspx"},
+                    New Object() {"/forms/cat/cat_marca.aspx"},
+                    New Object() {"/forms/cat/cat_pruebaCheckList.aspx"},
+                    New Object() {"/forms/cat/cat_reemplazo.aspx"},
+                    New Object() {"/forms/cat/cat_sistema.aspx"},
+                    New Object() {"/forms/cat/cat_subtipoCatalogo.aspx"},
+                    New Object() {"/forms/cat/cat_tarifa.aspx"},
+                    New Object() {"/forms/cat/cat_tipoCatalogo.aspx"},
+                    New Object() {"/forms/cnt/cnt_periodoContrato.aspx"},
+                    New Object() {"/forms/cnt/cnt_tipoContrato.aspx"},
+                    New Object() {"/forms/com/com_comision.aspx"},
+                    New Object() {"/forms/dis/dis_estadoEvento.aspx"},
+                    New Object() {"/forms/dis/dis_motivoEvento.aspx"},
+                    New Object() {"/forms/doc/doc_centroCosto.aspx"},
+                    New Object() {"/forms/doc/doc_condicion.aspx"},
+                    New Object() {"/forms/doc/doc_evaluacion.aspx"},
+                    New Object() {"/forms/doc/doc_flujoDocumento.aspx"},
+                    New Object() {"/forms/doc/doc_formaPago.aspx"},
+                    New Object() {"/forms/doc/doc_incoterm.aspx"},
+                    New Object() {"/forms/doc/doc_medioSolicitud.aspx"},
+                    New Object() {"/forms/doc/doc_opcion.aspx"},
+                    New Object() {"/forms/doc/doc_opcionCondicion.aspx"},
+                    New Object() {"/forms/doc/doc_tipoPendiente.aspx"},
+                    New Object() {"/forms/equ/equ_estadoEquipo.aspx"},
+                    New Object() {"/forms/equ/equ_prestamo.aspx"},
+                    New Object() {"/forms/gen/gen_accesosSamm.aspx"},
+                    New Object() {"/forms/gen/gen_envioCorreo.aspx"},
+                    New Object() {"/forms/gen/gen_familia.aspx"},
+                    New Object() {"/forms/gen/gen_moneda.aspx"},
+                    New Object() {"/forms/gen/gen_tipoArchivo.aspx"},
+                    New Object() {"/forms/gen/gen_unidad.aspx"},
+                    New Object() {"/forms/gen/gen_zona.aspx"},
+                    New Object() {"/forms/gui/gui_ayuda.aspx"},
+                    New Object() {"/forms/gui/gui_bloqueHome.aspx"},
+                    New Object() {"/forms/gui/gui_campoTexto.aspx"},
+                    New Object() {"/forms/gui/gui_detalleBloqueHome.aspx"},
+                    New Object() {"/forms/gui/gui_textoDefecto.aspx"},
+                    New Object() {"/forms/lic/lic_licencia.aspx"},
+                    New Object() {"/forms/lic/lic_parametro.aspx"},
+                    New Object() {"/forms/ort/ort_departamentoSolicitud.aspx"},
+                    New Object() {"/forms/ort/ort_motivoCancelacion.aspx"},
+                    New Object() {"/forms/rep/rep_campoReporte.aspx"},
+                    New Object() {"/forms/rep/rep_categoria.aspx"},
+                    New Object() {"/forms/rep/rep_opcionReporte.aspx"},
+                    New Object() {"/forms/rep/rep_reporte.aspx"},
+                    New Object() {"/forms/seg/seg_cargo.aspx"},
+                    New Object() {"/forms/seg/seg_grupo.aspx"},
+                    New Object() {"/forms/seg/seg_perfil.aspx"},
+                    New Object() {"/forms/seg/seg_usuario.aspx"},
+                    New Object() {"/forms/tax/tax_nivelTax.aspx"},
+                    New Object() {"/forms/ter/ter_cargoContacto.aspx"},
+                    New Object() {"/forms/ter/ter_contacto.aspx"},
+                    New Object() {"/forms/ter/ter_estadoTercero.aspx"},
+                    New Object() {"/forms/ter/ter_naturalezaTercero.aspx"},
+                    New Object() {"/forms/ter/ter_sector.aspx"}
+                }
+            End Get
+        End Property
+
+        ' C1: cada página de tabla abre con su barra (nuevo), la forma de su tabla y el estado del formulario.
+        <Theory>
+        <MemberData(NameOf(PaginasTabla))>
+        Public Sub PaginaTabla_Abre_ConBarraYFormularioDeSuTabla(ByVal p_str_ruta As String)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
+
+                Dim l_str_html As String = l_obj.f_str_get(p_str_ruta)
+
+                Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
+                Assert.Contains("name=""ctl00$cph_barraHerramientas$imbNuevo""", l_str_html)
+                Assert.Contains("id=""ctl00_cph_general_" & l_str_tabla & "_", l_str_html)
+                Assert.NotEqual("", FormularioSitio.f_str_estadoFormulario(l_str_html))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
