@@ -18,8 +18,12 @@ Namespace samm_datos
 
         ''' <summary>SELECT campos FROM origen WHERE filtro (origen puede llevar joins).</summary>
         Public Function f_dtt_tablasQUAVAVAN(p_str_origen As String, p_str_campos As String, p_str_filtro As String) As DataTable
-            Return f_dtt_ejecutarcomando("SELECT " & If(String.IsNullOrWhiteSpace(p_str_campos), "*", p_str_campos) & " FROM " & p_str_origen &
+            Dim l_dtt As DataTable = f_dtt_ejecutarcomando("SELECT " & If(String.IsNullOrWhiteSpace(p_str_campos), "*", p_str_campos) & " FROM " & p_str_origen &
                                          If(String.IsNullOrWhiteSpace(p_str_filtro), "", " WHERE " & p_str_filtro))
+            ' La tabla lleva el nombre de su origen: ws_sammAndroid junta varias en un DataSet ([cat_catalogo.otro] -> cat_catalogo.otro)
+            If l_dtt.DataSet IsNot Nothing Then l_dtt.DataSet.Tables.Remove(l_dtt)
+            l_dtt.TableName = p_str_origen.Trim().Trim("["c, "]"c)
+            Return l_dtt
         End Function
 
         ''' <summary>SELECT campos FROM tabla WHERE filtro, para tablas o vistas nombradas en datos.</summary>
