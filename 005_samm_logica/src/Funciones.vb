@@ -108,12 +108,6 @@
                                "@eid", p_str_eid, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo, "@s", p_int_sucursal, "@t", p_int_tipo, "@f", p_dat_fecha, "@h", p_dbl_horometro, "@n", If(p_str_notas, ""))
             End If
         End Sub
-        Public Sub s_reportarAtencion(p_int_1 As Integer)
-            ' controles_doc_pop_reportarSol.s_aceptar la llama con una variable local en 0 y luego lee su lbl_mensaje, m_str_MensajeError
-            ' y si la variable quedó con la OT creada: es el procedimiento privado de ese control (lee rdl_ot, bus_subtipoOt, chb_actividades,
-            ' grd_datos, fec_fechaFin...), que el primer commit no trae. Con solo un entero por valor no hay de dónde sacar lo que reporta.
-            Throw New NotImplementedException("s_reportarAtencion: procedimiento privado de controles_doc_pop_reportarSol que falta en el control; desde samm_logica solo recibe un entero en 0 (ByVal) y no puede leer el formulario ni devolver la OT creada.")
-        End Sub
         ''' <summary>Ver Miscelanea.f_str_plural.</summary>
         Public Function f_str_plural(ByVal p_str_palabra As String) As String
             Return Miscelanea.f_str_plural(p_str_palabra)

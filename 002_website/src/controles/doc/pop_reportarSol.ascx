@@ -16,14 +16,14 @@
   <tr>
     <td id="td_actividad" runat="server">
       <asp:HyperLink ID="lbl_actividad" runat="server"></asp:HyperLink>
-      <uc:controles_general_busquedaAvanzadaMultiple ID="bus_actividad" runat="server" />
+      <uc:controles_general_busquedaAvanzadaMultiple ID="bus_actividad" a_str_tabla="cat_catalogo.actividad" runat="server" />
     </td>
   </tr>
   <tr id="tr_estadoSol" runat="server">
     <td>
       <asp:Label ID="lbl_estadosSol" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadosSOL" runat="server" />
-      <asp:RadioButtonList ID="rdl_ot" runat="server" AutoPostBack="true"><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="3">3</asp:ListItem></asp:RadioButtonList>
+      <uc:controles_busquedaAvanzada ID="bus_estadosSOL" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
+      <asp:RadioButtonList ID="rdl_ot" runat="server" AutoPostBack="true"></asp:RadioButtonList>
     </td>
   </tr>
   <tr id="tr_Ots" runat="server">
@@ -35,7 +35,7 @@
   <tr id="tr_subtipoOt" runat="server">
     <td>
       <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_subtipoOt" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoOt" a_str_tabla="doc_subtipoDocumento" runat="server" />
     </td>
   </tr>
   <tr id="tr_tipoServicio" runat="server">
@@ -47,16 +47,24 @@
   <tr id="tr_checklist" runat="server">
     <td>
       <asp:Label ID="lbl_prueba" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_checklist" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_checklist" a_str_tabla="cat_pruebaCheckList" runat="server" />
       <asp:GridView ID="grd_datos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txtValor" runat="server" /> <asp:DropDownList ID="drpValor" runat="server" /> <asp:CheckBoxList ID="chbValores" runat="server" /> <asp:TextBox ID="txtValorNumerico" runat="server" /> <div id="tdSeccion" runat="server"></div> <asp:Label ID="lblIdAtributo" runat="server"></asp:Label> <uc:controles_general_fechaAvanzada ID="fecValor" runat="server" /> <asp:TextBox ID="lblID" runat="server" /> <div id="trSeccion" runat="server"></div> <div id="tdIzq" runat="server"></div> <div id="tdDer" runat="server"></div> <asp:Label ID="lbl_atributo" runat="server"></asp:Label> <ajaxToolkit:FilteredTextBoxExtender ID="ftbValorNumerico" runat="server" TargetControlID="txtValorNumerico" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
     </td>
   </tr>
   <tr id="tr_estadocer" runat="server">
     <td>
       <asp:Label ID="lbl_estadocer" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_estadosOT" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_estadosOT" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_cierre" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fechaFin" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
       <asp:HyperLink ID="lnk_firmar" runat="server"></asp:HyperLink>
       <asp:Label ID="lbl_firmar" runat="server"></asp:Label>
