@@ -43,7 +43,7 @@
         [duplicacion] = 4
         [guardado] = 13
         [navegacion] = 14
-        [registro] = 15
+        [registro] = 3
         [duplica] = 4
         [EnEdicionDuplicar] = 4
         [filtro] = 1
@@ -203,9 +203,9 @@
         [ninguno] = 71
         [NoEnlazado] = 72
         [Nuevo_Duplicado] = 4
-        [Original] = 73
+        [Original] = 3
         [parcial] = 74
-        [read] = 75
+        [read] = 5
         [registrandoCopia] = 76
         [registro_duplicado] = 4
         [Replicar] = 77

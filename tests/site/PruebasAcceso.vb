@@ -8,7 +8,7 @@ Imports System.Text.RegularExpressions
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.acceso
 
     ''' <summary>Filas y llamadas propias de las pruebas de acceso e inicio sobre el sitio en marcha.</summary>
     Friend Module AyudaAcceso

@@ -5,7 +5,7 @@ Imports System.Text.RegularExpressions
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.maestros
 
     ''' <summary>
     ''' Configuración y administración (D) por el sitio en marcha: parámetros generales, festivos, consecutivos,

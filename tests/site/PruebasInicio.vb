@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.acceso
 
     ''' <summary>
     ''' Inicio y navegación (trabajos B1–B11) contra el sitio en marcha: bloques del perfil, contadores del inicio, menú

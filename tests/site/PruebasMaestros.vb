@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.maestros
 
     ''' <summary>
     ''' Formularios del sitio: los campos que un navegador envía con la página (textos, listas, casillas marcadas)

@@ -116,6 +116,10 @@
       <asp:TextBox ID="txt_valorU_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU" runat="server" TargetControlID="txt_valorU" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU_bus" runat="server" TargetControlID="txt_valorU_bus" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_subtotal" runat="server"></asp:Label>
       <asp:Label ID="lbl_subtotal_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_subtotal_busA" runat="server"></asp:Label>

@@ -51,6 +51,10 @@
       <asp:Label ID="lbl_taxonomia" runat="server"></asp:Label>
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
       <uc:controles_equ_equ_documentosCurso ID="eqOts" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_id_zona" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" />
       <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>

@@ -1,7 +1,7 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/taxonomia.ascx.vb" Inherits="website.samm_controles.controles_general_taxonomia" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" /></td></tr>
+  <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" Value="0" /></td></tr>
   <tr><td><asp:TextBox ID="txt_taxonomia" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imb_taxonomia" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_taxonomia" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_taxonomia"></asp:RequiredFieldValidator></td></tr>

@@ -9,6 +9,7 @@
 <%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
+<%@ Register Src="~/controles/doc/precioVentaItemDocumento.ascx" TagPrefix="uc" TagName="precioVentaItemDocumento" %>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" a_str_tabla="cat_catalogo.producto" runat="server" /></td></tr>
@@ -66,7 +67,40 @@
         <asp:CheckBox ID="chb_editarTempario" runat="server" AutoPostBack="true" />
         <asp:CheckBox ID="chb_mostrarUbicacionesExistencia" runat="server" AutoPostBack="true" />
         <asp:CheckBox ID="chb_mostrarUltimosRepuestos" runat="server" AutoPostBack="true" />
-        <asp:GridView ID="grd_itemDocumento" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_id_itemDoc" runat="server"></asp:Label> <asp:Label ID="bus_centrocosto" runat="server"></asp:Label> <asp:Label ID="bus_incoterm" runat="server"></asp:Label> <asp:CheckBox ID="chb_urgente" runat="server" /> <asp:Label ID="lbl_id_itemDoc_sup" runat="server"></asp:Label> <asp:TextBox ID="txt_item" runat="server" /> <asp:Label ID="lbl_item" runat="server"></asp:Label> <asp:HiddenField ID="hdd_idlistaprecio_ppal" runat="server" /> <asp:TextBox ID="txt_cantidadAuxiliar" runat="server" /> <asp:HiddenField ID="hdd_vlrenLista" runat="server" /> <asp:Label ID="txt_vlrbase" runat="server"></asp:Label> <asp:HiddenField ID="hdd_porcDescuento" runat="server" /> <asp:TextBox ID="txt_valorUnitarioPlaneado" runat="server" /> <asp:TextBox ID="txt_porciva" runat="server" /> <asp:TextBox ID="txt_porcMargen" runat="server" /> <asp:Label ID="lbl_margenPlaneado" runat="server"></asp:Label> <asp:TextBox ID="txt_porcMargen2" runat="server" /> <asp:TextBox ID="txt_porcdto" runat="server" /> <asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label> <asp:Label ID="lbl_itemDoc_padre_cantidad" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidadPlaneado" runat="server" /> <asp:Label ID="lbl_costear" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /> <asp:Label ID="lbl_id_opcion" runat="server"></asp:Label> <asp:Label ID="lbl_codigo" runat="server"></asp:Label> <asp:Label ID="precioVentaItemDocumento1" runat="server"></asp:Label> <asp:Label ID="lbl_idBodega" runat="server"></asp:Label> <samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" /> <asp:Label ID="lbl_TOTdtoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTdtoEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoEjecutado" runat="server"></asp:Label> <asp:ImageButton ID="imbSerial" runat="server" /> <asp:ImageButton ID="bti_genealogia" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <asp:GridView ID="grd_itemDocumento" runat="server" AutoGenerateColumns="False" ShowFooter="True"><Columns>
+          <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><uc:controles_busquedaAvanzada ID="bus_centrocosto" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><uc:controles_busquedaAvanzada ID="bus_incoterm" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_urgente" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc_sup" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_item" runat="server" /> <asp:Label ID="lbl_item" runat="server"></asp:Label> <asp:Label ID="lbl_codigo" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_idlistaprecio_ppal" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadAuxiliar" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadPlaneado" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_vlrenLista" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="txt_vlrbase" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_porcDescuento" runat="server" /> <asp:TextBox ID="txt_valorUnitarioPlaneado" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porciva" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcMargen" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_margenPlaneado" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcMargen2" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcdto" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_itemDoc_padre_cantidad" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_costear" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_orden" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_opcion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><uc:precioVentaItemDocumento ID="precioVentaItemDocumento1" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idBodega" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:ImageButton ID="bti_genealogia" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate></ItemTemplate><FooterTemplate><asp:Label ID="lbl_TOTdtoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTdtoEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoEjecutado" runat="server"></asp:Label></FooterTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbSerial" runat="server" /></ItemTemplate></asp:TemplateField>
+        </Columns></asp:GridView>
         <samm:BotonImagen ID="bti_actualizarGrilla" runat="server" />
         <samm:BotonImagen ID="bti_guardarYVolver" runat="server" SkinID="Guardar" />
         <asp:ValidationSummary ID="vls" runat="server" />

@@ -1,0 +1,346 @@
+Imports System.Data.Common
+Imports System.Net
+Imports System.Net.Http
+Imports System.Text.RegularExpressions
+Imports Microsoft.Practices.EnterpriseLibrary.Data
+Imports Xunit
+
+Namespace sitio_pruebas.documentos
+
+    ''' <summary>
+    ''' Ayudas de las pruebas de documentos: subtipos y estados propios de cada prueba, envío de formularios como un
+    ''' navegador (campos ocultos y de texto con su valor) y creación de un documento con Nuevo y Guardar.
+    ''' </summary>
+    Friend Module ModDocumentos
+
+        Friend Const BARRA As String = "ctl00$cph_barraHerramientas$"
+
+        ''' <summary>Estados y subtipos creados por la prueba en curso (se inactivan al terminarla).</summary>
+        Friend ReadOnly a_lst_estados As New List(Of Integer)
+        Friend ReadOnly a_lst_subtipos As New List(Of Integer)
+
+        ''' <summary>Consulta escalar con parámetros (@nombre, valor, ...) sobre la base samm2008.</summary>
+        Friend Function f_obj_consultar(ByVal p_str_sql As String, ByVal ParamArray p_objV_pares() As Object) As Object
+            Dim l_obj_bd As Database = DatabaseFactory.CreateDatabase("samm2008")
+            Dim l_obj_comando As DbCommand = l_obj_bd.GetSqlStringCommand(p_str_sql)
+            For l_int_i As Integer = 0 To p_objV_pares.Length - 1 Step 2
+                Dim l_obj_parametro As DbParameter = l_obj_comando.CreateParameter()
+                l_obj_parametro.ParameterName = CStr(p_objV_pares(l_int_i))
+                l_obj_parametro.Value = p_objV_pares(l_int_i + 1)
+                l_obj_comando.Parameters.Add(l_obj_parametro)
+            Next
+            Return l_obj_bd.ExecuteScalar(l_obj_comando)
+        End Function
+
+        Friend Function f_int_consultar(ByVal p_str_sql As String, ByVal ParamArray p_objV_pares() As Object) As Integer
+            Dim l_obj As Object = f_obj_consultar(p_str_sql, p_objV_pares)
+            Return If(l_obj Is Nothing OrElse IsDBNull(l_obj), 0, CInt(l_obj))
+        End Function
+
+        Friend Function f_str_unico() As String
+            Return Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        End Function
+
+        ''' <summary>Estado nuevo del tipo de documento (código único); devuelve su id.</summary>
+        Friend Function f_int_estado(ByVal p_int_tipo As Integer, ByVal p_int_orden As Integer, ByVal p_bol_edita As Boolean) As Integer
+            Dim l_str_codigo As String = "E" & f_str_unico()
+            f_obj_consultar("insert into doc_estadoTipoDocumento (eid, active, id_tipoDocumento, estadoTipoDocumento_codigo, estadoTipoDocumento, orden, editaDocumento, color) values ('01', 1, @t, @c, @c, @o, @e, '00AA00')",
+                            "@t", p_int_tipo, "@c", l_str_codigo, "@o", p_int_orden, "@e", p_bol_edita)
+            Dim l_int_estado As Integer = f_int_consultar("select id from doc_estadoTipoDocumento where estadoTipoDocumento_codigo = @c", "@c", l_str_codigo)
+            a_lst_estados.Add(l_int_estado)
+            Return l_int_estado
+        End Function
+
+        ''' <summary>Subtipo nuevo del tipo (código y prefijo únicos) con los estados dados asignados; devuelve su id.</summary>
+        Friend Function f_int_subtipo(ByVal p_int_tipo As Integer, ByVal p_int_consecutivo As Integer, ByVal ParamArray p_intV_estados() As Integer) As Integer
+            Dim l_str_codigo As String = "S" & f_str_unico()
+            f_obj_consultar("insert into doc_subtipoDocumento (eid, active, id_tipoDocumento, subtipoDocumento, subtipoDocumento_codigo, prefijo, consecutivo) values ('01', 1, @t, @c, @c, @c, @n)",
+                            "@t", p_int_tipo, "@c", l_str_codigo, "@n", p_int_consecutivo)
+            Dim l_int_subtipo As Integer = f_int_consultar("select id from doc_subtipoDocumento where subtipoDocumento_codigo = @c", "@c", l_str_codigo)
+            For Each l_int_estado As Integer In p_intV_estados
+                f_obj_consultar("insert into doc_estadoTipoDocumento_subtipoDocumento (eid, active, id_estadoTipoDocumento, id_subtipoDocumento) values ('01', 1, @e, @s)", "@e", l_int_estado, "@s", l_int_subtipo)
+            Next
+            a_lst_subtipos.Add(l_int_subtipo)
+            Return l_int_subtipo
+        End Function
+
+        ''' <summary>
+        ''' Envía el formulario como un navegador: campos ocultos y de texto con su valor, más los indicados. El cuerpo se
+        ''' codifica aquí (el FormUrlEncodedContent de Mono no admite campos tan largos como el ViewState de estas pantallas).
+        ''' </summary>
+        Friend Function f_str_enviar(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_dic_campos As Dictionary(Of String, String)) As String
+            Dim l_dic As New Dictionary(Of String, String)
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input[^>]*type=""(hidden|text)""[^>]*>", RegexOptions.IgnoreCase)
+                Dim l_obj_nombre As Match = Regex.Match(l_obj_m.Value, "\bname=""([^""]*)""")
+                Dim l_obj_valor As Match = Regex.Match(l_obj_m.Value, "\bvalue=""([^""]*)""")
+                If l_obj_nombre.Success Then l_dic(l_obj_nombre.Groups(1).Value) = If(l_obj_valor.Success, WebUtility.HtmlDecode(l_obj_valor.Groups(1).Value), "")
+            Next
+            For Each l_par In p_dic_campos
+                l_dic(l_par.Key) = l_par.Value
+            Next
+            Dim l_str_cuerpo As New System.Text.StringBuilder()
+            For Each l_par In l_dic
+                If l_str_cuerpo.Length > 0 Then l_str_cuerpo.Append("&")
+                l_str_cuerpo.Append(WebUtility.UrlEncode(l_par.Key)).Append("=").Append(WebUtility.UrlEncode(l_par.Value))
+            Next
+            Dim l_obj_manejador As New HttpClientHandler()
+            l_obj_manejador.CookieContainer = p_obj_cliente.a_obj_cookies
+            Using l_obj_http As New HttpClient(l_obj_manejador)
+                l_obj_http.Timeout = TimeSpan.FromMinutes(3)
+                l_obj_http.DefaultRequestHeaders.TryAddWithoutValidation("User-Agent", "Mozilla/5.0 (X11; Linux x86_64) pruebas-sitio")
+                Dim l_obj_respuesta As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, New StringContent(l_str_cuerpo.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result
+                p_obj_cliente.a_int_estado = CInt(l_obj_respuesta.StatusCode)
+                p_obj_cliente.a_str_urlFinal = l_obj_respuesta.RequestMessage.RequestUri.AbsoluteUri
+                Return l_obj_respuesta.Content.ReadAsStringAsync().Result
+            End Using
+        End Function
+
+        Friend Function f_dic_boton(ByVal p_str_nombre As String) As Dictionary(Of String, String)
+            Return New Dictionary(Of String, String) From {{p_str_nombre & ".x", "5"}, {p_str_nombre & ".y", "5"}}
+        End Function
+
+        ''' <summary>Texto de la etiqueta de servidor cuyo id termina en p_str_id ("" si no está).</summary>
+        Friend Function f_str_etiqueta(ByVal p_str_html As String, ByVal p_str_id As String) As String
+            Dim l_obj_m As Match = Regex.Match(p_str_html, "id=""[^""]*_" & p_str_id & """[^>]*>([^<]*)<")
+            Return If(l_obj_m.Success, WebUtility.HtmlDecode(l_obj_m.Groups(1).Value), "")
+        End Function
+
+        ''' <summary>Valor del campo de texto p_str_campo del formulario de p_str_pagina ("" si no tiene).</summary>
+        Friend Function f_str_valorCampo(ByVal p_str_html As String, ByVal p_str_pagina As String, ByVal p_str_campo As String) As String
+            Dim l_str_nombre As String = "ctl00$cph_general$" & p_str_pagina & "$" & p_str_campo
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input[^>]*>", RegexOptions.IgnoreCase)
+                If l_obj_m.Value.Contains("name=""" & l_str_nombre & """") Then
+                    Dim l_obj_valor As Match = Regex.Match(l_obj_m.Value, "\bvalue=""([^""]*)""")
+                    Return If(l_obj_valor.Success, WebUtility.HtmlDecode(l_obj_valor.Groups(1).Value), "")
+                End If
+            Next
+            Return ""
+        End Function
+
+        ''' <summary>
+        ''' Abre la pantalla del documento, pulsa Nuevo y luego Guardar del formulario con el subtipo y los campos dados
+        ''' (nombres relativos al formulario). Devuelve la página después de guardar.
+        ''' </summary>
+        Friend Function f_str_crearDocumento(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_pagina As String, ByVal p_int_subtipo As Integer, ByVal p_dic_campos As Dictionary(Of String, String)) As String
+            Dim l_str_ruta As String = "/forms/doc/" & p_str_pagina & ".aspx"
+            Dim l_str_form As String = "ctl00$cph_general$" & p_str_pagina & "$"
+            Dim l_str_html As String = p_obj_cliente.f_str_get(l_str_ruta)
+            Assert.Equal(l_str_ruta, p_obj_cliente.f_str_rutaFinal())
+            l_str_html = f_str_enviar(p_obj_cliente, l_str_ruta, l_str_html, f_dic_boton(BARRA & "imbNuevo"))
+            Assert.Contains(l_str_form & "imbGuardar", l_str_html)
+
+            Dim l_dic As Dictionary(Of String, String) = f_dic_boton(l_str_form & "imbGuardar")
+            l_dic(l_str_form & "bus_subtipoDocumento$hdi_drpselect") = CStr(p_int_subtipo)
+            For Each l_par In p_dic_campos
+                l_dic(l_str_form & l_par.Key) = l_par.Value
+            Next
+            l_str_html = f_str_enviar(p_obj_cliente, l_str_ruta, l_str_html, l_dic)
+            Assert.Equal(l_str_ruta, p_obj_cliente.f_str_rutaFinal())
+            Return l_str_html
+        End Function
+
+        ''' <summary>Id del último documento del subtipo (0 si no hay).</summary>
+        Friend Function f_int_documento(ByVal p_int_subtipo As Integer) As Integer
+            Return f_int_consultar("select max(id) from doc_documento where id_subtipoDocumento = @s", "@s", p_int_subtipo)
+        End Function
+
+    End Module
+
+    ''' <summary>
+    ''' Pantallas de documentos (forms/doc/doc_documento_*.aspx, base FormularioDocumento) en el sitio en marcha:
+    ''' crear un documento con Nuevo y Guardar de su formulario, numeración y estado inicial del subtipo, bloqueo por estado.
+    ''' </summary>
+    Public Class PruebasDocumentos
+        Implements IDisposable
+
+        Private Const REQUISICION As Integer = 3
+        Private Const TRASLADO As Integer = 8
+        Private Const ALQUILER As Integer = 9
+        Private Const GASTO As Integer = 11
+
+        ''' <summary>
+        ''' Los buscadores de documento padre y sucursal de estos formularios ordenan por la columna padre y no admiten un
+        ''' padre NULL (busquedaAvanzada.f_dtt_esRecursivo); la capa de datos escribe 0. Las filas que otras pruebas
+        ''' insertan por SQL lo dejan NULL: se igualan a 0, como las escribe el programa. Igual los textos que los buscadores
+        ''' de subtipo y de documento padre muestran (una pantalla con un solo documento lo abre): se igualan a "".
+        ''' </summary>
+        Public Sub New()
+            f_obj_consultar("update doc_documento set id_documento = 0 where id_documento is null")
+            f_obj_consultar("update doc_documento set documento = coalesce(documento, ''), documento_codigo = coalesce(documento_codigo, ''), prefijo = coalesce(prefijo, '') where documento is null or documento_codigo is null or prefijo is null")
+            f_obj_consultar("update ter_sucursal set id_sucursal = 0 where id_sucursal is null")
+            f_obj_consultar("update doc_subtipoDocumento set subtipoDocumento_codigo = '' where subtipoDocumento_codigo is null")
+        End Sub
+
+        ''' <summary>Inactiva los estados y subtipos de la prueba: sus tipos son los reales y otras pruebas los consultan.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            For Each l_int_estado As Integer In a_lst_estados
+                f_obj_consultar("update doc_estadoTipoDocumento set active = 0 where id = @e", "@e", l_int_estado)
+            Next
+            For Each l_int_subtipo As Integer In a_lst_subtipos
+                f_obj_consultar("update doc_subtipoDocumento set active = 0 where id = @s", "@s", l_int_subtipo)
+            Next
+            a_lst_estados.Clear()
+            a_lst_subtipos.Clear()
+        End Sub
+
+        ''' <summary>Comprueba la fila de doc_documento creada: prefijo del subtipo, número, estado inicial.</summary>
+        Private Shared Sub s_verificarDocumento(ByVal p_int_documento As Integer, ByVal p_int_subtipo As Integer, ByVal p_int_numero As Integer, ByVal p_int_estado As Integer)
+            Assert.True(p_int_documento > 0, "no se creó el documento")
+            Assert.Equal(CStr(f_obj_consultar("select prefijo from doc_subtipoDocumento where id = @s", "@s", p_int_subtipo)),
+                         CStr(f_obj_consultar("select prefijo from doc_documento where id = @d", "@d", p_int_documento)))
+            Assert.Equal(p_int_numero, f_int_consultar("select documento_numero from doc_documento where id = @d", "@d", p_int_documento))
+            Assert.Equal(p_int_estado, f_int_consultar("select id_estadoTipoDocumento from doc_documento where id = @d", "@d", p_int_documento))
+        End Sub
+
+        <Fact>
+        Public Sub Requisicion_NuevoYGuardar_CreaLaRequisicionNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
+            Dim l_str_asunto As String = "Repuestos " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_asunto", l_str_asunto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_requisicion", "txt_documento_numero"))
+                Assert.Equal(l_str_asunto, CStr(f_obj_consultar("select asunto from `doc_documento.requisicion` where id = @d", "@d", l_int_doc)))
+                ' la pantalla queda en el documento nuevo, en edición
+                Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Traslado_NuevoYGuardar_CreaElTrasladoNumeradoEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(TRASLADO, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(TRASLADO, 0, l_int_estado)
+            Dim l_str_texto As String = "Traslado " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_traslado", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_documento_traslado", l_str_texto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_traslado", "txt_documento_numero"))
+                Assert.Equal(l_str_texto, CStr(f_obj_consultar("select `documento.traslado` from `doc_documento.traslado` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Gasto_NuevoYGuardar_CreaElDocumentoDeGastoNumeradoEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(GASTO, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(GASTO, 0, l_int_estado)
+            Dim l_str_concepto As String = "Viáticos " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_doc_documento_gasto", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_concepto$txt_texto", l_str_concepto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_doc_documento_gasto", "txt_documento_numero"))
+                Assert.Equal(l_str_concepto, CStr(f_obj_consultar("select concepto from `doc_documento.gasto` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Alquiler_NuevoYGuardar_CreaElContratoDeAlquilerNumeradoEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(ALQUILER, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(ALQUILER, 0, l_int_estado)
+            Dim l_str_observaciones As String = "Alquiler " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_alquiler", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_observaciones$txt_texto", l_str_observaciones}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_alquiler", "txt_alquiler_numero"))
+                Assert.Equal(l_str_observaciones, CStr(f_obj_consultar("select observaciones from `doc_documento.alquiler` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Numeracion_SiguePorSubtipoDesdeSuConsecutivo()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
+            Dim l_int_subtipoA As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
+            Dim l_int_subtipoB As Integer = f_int_subtipo(REQUISICION, 40, l_int_estado)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_lst_numeros As New List(Of Integer)
+                For Each l_int_subtipo As Integer In {l_int_subtipoA, l_int_subtipoB, l_int_subtipoA}
+                    f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                    l_lst_numeros.Add(f_int_consultar("select documento_numero from doc_documento where id = @d", "@d", f_int_documento(l_int_subtipo)))
+                Next
+
+                ' cada subtipo lleva su propio consecutivo; el del subtipo B empieza en el suyo (40)
+                Assert.Equal(New Integer() {1, 40, 2}, l_lst_numeros.ToArray())
+                Assert.Equal(41, f_int_consultar("select consecutivo from doc_subtipoDocumento where id = @s", "@s", l_int_subtipoB))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub EstadoInicial_EsElDeMenorOrdenEntreLosDelSubtipo()
+            Dim l_int_tercero As Integer = f_int_estado(TRASLADO, 7, True)
+            Dim l_int_primero As Integer = f_int_estado(TRASLADO, 2, True)
+            Dim l_int_segundo As Integer = f_int_estado(TRASLADO, 4, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(TRASLADO, 0, l_int_tercero, l_int_segundo, l_int_primero)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_traslado", l_int_subtipo, New Dictionary(Of String, String))
+
+                Assert.Equal(l_int_primero, f_int_consultar("select id_estadoTipoDocumento from doc_documento where id = @d", "@d", f_int_documento(l_int_subtipo)))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub FechaPosteriorAHoy_MuestraFechaInvalidaYNoCreaElDocumento()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
+            Dim l_str_fecha As String = Today.AddDays(30).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String) From {{"fec_fecha_fh$txt_fecha", l_str_fecha}})
+
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "fechaInvalida"), f_str_etiqueta(l_str_html, "lbl_mensaje"))
+                Assert.Equal(0, f_int_documento(l_int_subtipo))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub DocumentoEnEstadoQueNoEdita_NoGuardaCambios()
+            Dim l_int_abierto As Integer = f_int_estado(REQUISICION, 1, True)
+            Dim l_int_cerrado As Integer = f_int_estado(REQUISICION, 9, False)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_abierto, l_int_cerrado)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_asunto", "inicial"}})
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc
+                Dim l_str_form As String = "ctl00$cph_general$doc_documento_requisicion$"
+
+                ' en su estado inicial (edita) el documento abre en edición y guarda el cambio
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("inicial", f_str_valorCampo(l_str_html, "doc_documento_requisicion", "txt_asunto"))
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_requisicion", "txt_documento_numero"))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(l_str_form & "imbGuardar")
+                l_dic(l_str_form & "txt_asunto") = "editado"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                Assert.Equal("editado", CStr(f_obj_consultar("select asunto from `doc_documento.requisicion` where id = @d", "@d", l_int_doc)))
+
+                ' en un estado que no edita, el formulario no queda en edición y guardar no cambia nada
+                f_obj_consultar("update doc_documento set id_estadoTipoDocumento = @e where id = @d", "@e", l_int_cerrado, "@d", l_int_doc)
+                l_str_html = l_obj.f_str_get(l_str_ruta)
+                Assert.NotEqual(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+                l_dic(l_str_form & "txt_asunto") = "cambio bloqueado"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                Assert.Equal("editado", CStr(f_obj_consultar("select asunto from `doc_documento.requisicion` where id = @d", "@d", l_int_doc)))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
