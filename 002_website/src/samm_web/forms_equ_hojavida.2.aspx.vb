@@ -76,7 +76,7 @@ Partial Public Class forms_equ_hojavida
                 Case "e"
                     ' The id must be numeric whenever the type is "e", "s" or "t"; CInt throws on
                     ' an empty or non-numeric value.
-                    m_obj_equipo = New equ_equipo(CInt(a_str_id_parametro))
+                    m_obj_equipo = New equ_equipo(CInt(a_str_id_parametro), -1)
                     ' The profile check runs before the header is built.
                     s_validarPerfilcliente(m_obj_equipo)
                     s_mostrarCabeceraEquipo()

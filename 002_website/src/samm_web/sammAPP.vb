@@ -28,7 +28,7 @@ Public Class AppSamm
             ' The equipment id is loaded from the work order on first read and then cached. If the
             ' lookup gives 0, it is retried on each read.
             If m_idEquipo = 0 AndAlso m_idOT > 0 Then
-                m_idEquipo = (New doc_documento_ot(m_idOT)).a_int_id_equipo
+                m_idEquipo = (New doc_documento_ot(m_idOT, -1)).a_int_id_equipo
             End If
 
             Return m_idEquipo

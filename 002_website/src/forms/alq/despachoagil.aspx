@@ -33,7 +33,7 @@
         <asp:Label ID="lbl_catalogo" runat="server"></asp:Label>
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" />
         <asp:Label ID="lbl_adicional" runat="server"></asp:Label>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_adicional" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_adicional" a_str_tabla="cat_catalogo" runat="server" />
         <asp:Label ID="lbl_equipo" runat="server"></asp:Label>
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
         <asp:ValidationSummary ID="vlsFormulario" runat="server" />

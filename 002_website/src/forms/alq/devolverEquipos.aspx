@@ -2,6 +2,8 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Src="~/controles/general/informacion.ascx" TagPrefix="uc" TagName="controles_general_informacion" %>
 <%@ Register Src="~/controles/generales/tabs.ascx" TagPrefix="uc" TagName="controles_generales_tabs" %>
+<%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
+<%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
 <asp:Content ID="cnt_tituloPagina" ContentPlaceHolderID="cph_tituloPagina" runat="server">
   <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_tituloPagina" runat="server"></asp:Label></td></tr></table>
@@ -15,7 +17,19 @@
     <asp:View ID="vw_equipo" runat="server">
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_equiposAlquiler" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:GridView ID="grv_detalleAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="bus_sucursal" runat="server"></asp:Label> <asp:Label ID="bus_padreALQ" runat="server"></asp:Label> <asp:Label ID="lbl_idpadre" runat="server"></asp:Label> <asp:CheckBox ID="chk_moverComponentes" runat="server" /> <asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="fec_fechaDevolucion" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:CheckBox ID="chk_movercomponentes" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+        <tr><td><asp:GridView ID="grv_detalleAlquiler" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate>
+      <asp:CheckBox ID="chb_seleccionar" runat="server" />
+      <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label>
+      <asp:Label ID="lbl_idEquipo" runat="server" Text='<%# Eval("id_equipo") %>' style="display:none"></asp:Label>
+      <asp:Label ID="lbl_equipo" runat="server" Text='<%# Eval("equipo") %>'></asp:Label>
+      <asp:Label ID="lbl_serial" runat="server" Text='<%# Eval("serial") %>'></asp:Label>
+      <asp:Label ID="lbl_sucursalActual" runat="server" Text='<%# Eval("sucursal") %>'></asp:Label>
+      <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
+      <uc:controles_general_fechaAvanzada ID="fec_fechaDevolucion" runat="server" FechaSeleccionada='<%# Eval("fechaDevolucion") %>' />
+      <asp:TextBox ID="txt_horometro" runat="server" Text='<%# Eval("horometro") %>' Visible='<%# Eval("mHorometro") %>' />
+      <asp:Label ID="lbl_idpadre" runat="server"></asp:Label> <uc:controles_busquedaAvanzada ID="bus_padreALQ" a_str_tabla="equ_equipo" runat="server" />
+      <asp:CheckBox ID="chk_moverComponentes" runat="server" />
+    </ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_crearOT" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
         <tr><td><asp:CheckBox ID="chb_ejecutarAlquiler" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="bti_aceptarEquipos" runat="server" SkinID="Aceptar" /></td></tr>
@@ -27,9 +41,9 @@
         <tr><td><asp:GridView ID="grv_noSerializados" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="bus_bodega" runat="server"></asp:Label> <asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:Label ID="fec_fechaDevolucion" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
         <tr><td><asp:CheckBox ID="chb_ejecutarMovimiento" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="bti_aceptarNoSerializados" runat="server" SkinID="Aceptar" /></td></tr>
-        <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
       </table>
     </asp:View>
   </asp:MultiView>
+  <table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr></table>
   <uc:controles_general_popup ID="pop_temparios" runat="server" />
 </asp:Content>

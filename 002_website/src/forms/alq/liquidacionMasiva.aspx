@@ -50,7 +50,11 @@
         <tr><td><asp:RadioButtonList ID="rbl_generacionPRE" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><samm:BotonImagen ID="btn_liquidar" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:GridView ID="grd_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idalquiler" runat="server"></asp:Label> <asp:HyperLink ID="hyp_documento" runat="server"></asp:HyperLink></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+        <tr><td><asp:GridView ID="grd_detalle" runat="server" AutoGenerateColumns="false" AllowPaging="true" PageSize="50"><Columns>
+      <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" AutoPostBack="true" OnCheckedChanged="s_seleccionarTodas" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' /><asp:Label ID="lbl_idalquiler" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><ItemTemplate><asp:HyperLink ID="hyp_documento" runat="server" Target="_blank" Text='<%# Eval("prefijo") & "-" & Eval("documento_numero") %>'></asp:HyperLink></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="ter_tercero_cliente_tercero" />
+    </Columns></asp:GridView></td></tr>
       </table>
     </asp:View>
   </asp:MultiView>

@@ -28,7 +28,12 @@
     <tr><td><asp:Label ID="lbl_codigo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_codigo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_error" runat="server"></asp:Label></td></tr>
-    <tr><td><asp:GridView ID="grd_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_precio" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_detalle" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><ItemTemplate>
+      <asp:Label ID="lbl_catalogo" runat="server" Text='<%# Eval("catalogo") %>'></asp:Label>
+      <asp:Label ID="lbl_idcatalogo" runat="server" Text='<%# Eval("id_catalogo") %>' style="display:none"></asp:Label>
+      <asp:Label ID="lbl_precio" runat="server" Text='<%# Eval("precio") %>'></asp:Label>
+      <asp:TextBox ID="txt_cantidad" runat="server" Columns="6" />
+    </ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:GridView ID="grd_seleccionado" runat="server"></asp:GridView></td></tr>
     <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   </table>

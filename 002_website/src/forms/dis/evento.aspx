@@ -22,7 +22,7 @@
     <tr><td><uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
     <tr><td><asp:HyperLink ID="hyp_verEquipo" runat="server"></asp:HyperLink></td></tr>
     <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" a_str_prefijo="ff" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_fecha" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_estadoAct" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_estadoActual" runat="server"></asp:Label></td></tr>
@@ -31,7 +31,11 @@
     <tr><td><asp:Label ID="lbl_horometroSig" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_horometroSiguiente" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Panel ID="pnl_eventosAbiertos" runat="server"></asp:Panel></td></tr>
-    <tr><td><asp:GridView ID="grd_eventosAbiertos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_cabeceraEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_horaEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_horaInicioEventoAbierto" runat="server"></asp:Label> <asp:Label ID="fec_fechaHoraFinEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_idEventoAbierto" runat="server"></asp:Label> <asp:Label ID="lbl_fechaInicioEventoAbierto" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_eventosAbiertos" runat="server" AutoGenerateColumns="false"><Columns>
+      <asp:TemplateField><HeaderTemplate><asp:Label ID="lbl_cabeceraEventoAbierto" runat="server"></asp:Label></HeaderTemplate><ItemTemplate><asp:Label ID="lbl_idEventoAbierto" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label><%# Eval("evento") %></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><HeaderTemplate><asp:Label ID="lbl_horaInicioEventoAbierto" runat="server"></asp:Label></HeaderTemplate><ItemTemplate><asp:Label ID="lbl_fechaInicioEventoAbierto" runat="server" Text='<%# Eval("fechaHoraInicio_ff") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><HeaderTemplate><asp:Label ID="lbl_horaEventoAbierto" runat="server"></asp:Label></HeaderTemplate><ItemTemplate><uc:controles_general_fechaAvanzada ID="fec_fechaHoraFinEventoAbierto" a_str_prefijo="hh" runat="server" /></ItemTemplate></asp:TemplateField>
+    </Columns></asp:GridView></td></tr>
     <tr><td><asp:Label ID="lbl_estadoEquipoEventosAbiertos" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoEquipoEventosAbiertos" a_str_tabla="equ_estadoEquipo" runat="server" /></td></tr>
     <tr><td><asp:ValidationSummary ID="vls_eventosAbiertos" runat="server" /></td></tr>
@@ -40,7 +44,16 @@
     <tr><td><uc:controles_cnt_pop_turnos ID="pop_turnos1" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="pnl_eventos" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:LinkButton ID="bti_nuevo" runat="server"></asp:LinkButton></td></tr>
-    <tr><td><asp:GridView ID="grd_evento" runat="server"><Columns><asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_evento" runat="server" AutoGenerateColumns="false"><Columns>
+      <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" CommandName="Delete" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="evento" />
+      <asp:BoundField DataField="dis_motivoEvento_motivoEvento" />
+      <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_notas" runat="server" Text='<%# Eval("notas") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="seg_usuario_nombre" />
+      <asp:BoundField DataField="fechaHoraInicio_hh" DataFormatString="{0:dd/MM/yyyy HH:mm}" />
+      <asp:BoundField DataField="fechaHoraFin_hh" DataFormatString="{0:dd/MM/yyyy HH:mm}" />
+      <asp:BoundField DataField="equ_trazabilidad_horometro" />
+    </Columns></asp:GridView></td></tr>
     <tr><td><asp:Panel ID="Pabnel1" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:CheckBox ID="chb_guardarEvento" runat="server" AutoPostBack="true" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_impresionFalla" runat="server" /></td></tr>
@@ -50,7 +63,7 @@
     <tr><td><asp:Label ID="lbl_falla" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_falla" a_str_tabla="equ_falla" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_causa" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_causaFalla" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_causaFalla" a_str_tabla="equ_falla" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_metodoDeteccion" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_metodoDeteccion" a_str_tabla="dis_metodoDeteccion" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_codigo" runat="server"></asp:Label></td></tr>

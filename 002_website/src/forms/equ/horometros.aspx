@@ -1,5 +1,6 @@
 <%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_web/equ_horometros.aspx.vb" Inherits="website.samm_web.forms_equ_horometros" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
 <%@ Register Src="~/controles/general/calendario.ascx" TagPrefix="uc" TagName="controles_general_calendario" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
@@ -29,7 +30,17 @@
     <tr><td><asp:Label ID="lbl_ultimaLectura_hh" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_ultimaLectura_fh" runat="server" /></td></tr>
     <tr><td><asp:HyperLink ID="hyp_importarHorometro" runat="server"></asp:HyperLink></td></tr>
-    <tr><td><asp:GridView ID="grd_horometros" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HyperLink ID="hyp_equipo" runat="server"></asp:HyperLink> <asp:Label ID="lbl_id" runat="server"></asp:Label> <samm:BotonImagen ID="bti_mostrarHorometros" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_horometros" runat="server" AutoGenerateColumns="false"><Columns>
+      <asp:TemplateField><ItemTemplate><asp:HyperLink ID="hyp_equipo" runat="server" Text='<%# Eval("equipo") %>'></asp:HyperLink> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_mostrarHorometros" runat="server" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Lunes"><ItemTemplate><asp:TextBox ID="txt_lunes" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_lunes" runat="server" TargetControlID="txt_lunes" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Martes"><ItemTemplate><asp:TextBox ID="txt_martes" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_martes" runat="server" TargetControlID="txt_martes" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Miercoles"><ItemTemplate><asp:TextBox ID="txt_miercoles" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_miercoles" runat="server" TargetControlID="txt_miercoles" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Jueves"><ItemTemplate><asp:TextBox ID="txt_jueves" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_jueves" runat="server" TargetControlID="txt_jueves" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Viernes"><ItemTemplate><asp:TextBox ID="txt_viernes" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_viernes" runat="server" TargetControlID="txt_viernes" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Sabado"><ItemTemplate><asp:TextBox ID="txt_sabado" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_sabado" runat="server" TargetControlID="txt_sabado" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Domingo"><ItemTemplate><asp:TextBox ID="txt_domingo" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_domingo" runat="server" TargetControlID="txt_domingo" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
+    </Columns></asp:GridView></td></tr>
     <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popup1" runat="server" /></td></tr>

@@ -1,0 +1,378 @@
+Imports System.Data
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+Namespace sitio_pruebas.alquiler
+
+    ''' <summary>Filas de un alquiler de prueba: cliente con sucursal, equipo despachado con horómetro y una tarifa del documento.</summary>
+    Friend Class AlquilerPrueba
+        Friend a_int_alquiler As Integer
+        Friend a_int_cliente As Integer
+        Friend a_int_sucursal As Integer
+        Friend a_int_equipo As Integer
+        Friend a_int_detalle As Integer
+        Friend a_int_tarifa As Integer
+        Friend a_int_itemTarifa As Integer
+        Friend a_str_equipo As String
+        Friend a_str_sucursal As String
+        Friend a_str_tarifa As String
+
+        ''' <summary>
+        ''' Crea el alquiler (tipo de documento 9, estado que deja editar), su cliente y sucursal, un equipo de un modelo que maneja
+        ''' horómetro, la línea de alquiler del equipo (despachado, sin devolver) y una tarifa de periodo p_int_periodo como ítem
+        ''' del documento (sin la línea si p_bol_conLinea es falso). La sucursal del cliente es de alquiler solo con
+        ''' p_bol_sucursalAlquiler (las búsquedas de sucursales de alquiler pasan de lista a ventana con más de 20). Asegura los tipos de tarifa de enu_tipoTarifa que el sitio lista.
+        ''' </summary>
+        Friend Shared Function f_obj_crear(Optional ByVal p_int_periodo As Integer = 1, Optional ByVal p_bol_conLinea As Boolean = True, Optional ByVal p_bol_sucursalAlquiler As Boolean = False) As AlquilerPrueba
+            Dim l_obj As New AlquilerPrueba()
+            s_retirarSobrantes()
+            s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
+            s_asegurar("alq_tipotarifa", 1, "tipotarifa", "Hora", "tipotarifa_codigo", "1")
+            s_asegurar("alq_tipotarifa", 2, "tipotarifa", "Produccion", "tipotarifa_codigo", "2")
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "editaDocumento", 1, "orden", 1)
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", f_str_unico("Alquiler"), "prefijo", "ALQ", "consecutivo", 1)
+            ' flujo del subtipo del alquiler a un subtipo de orden de trabajo (las OT que crean afiliación y devolución)
+            s_asegurar("doc_tipoDocumento", 2, "tipoDocumento", "Orden de trabajo", "tipoDocumento_codigo", "OT")
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 2, "estadoTipoDocumento", f_str_unico("Abierta"), "editaDocumento", 1, "orden", 1)
+            Dim l_int_subtipoOT As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 2, "subtipoDocumento", f_str_unico("OTAlquiler"), "prefijo", "OT", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a OT", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_subtipoOT)
+            l_obj.a_int_cliente = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClienteAlq"), "esCliente", 1, "id_zona", 0)
+            l_obj.a_str_sucursal = f_str_unico("SucursalAlq")
+            l_obj.a_int_sucursal = f_int_insertar("ter_sucursal", "id_tercero", l_obj.a_int_cliente, "sucursal", l_obj.a_str_sucursal, "sucursal_codigo", l_obj.a_str_sucursal, "paraAlquiler", If(p_bol_sucursalAlquiler, 1, 0), "id_sucursal", 0, "id_zona", 0)
+            l_obj.a_int_alquiler = f_int_insertar("doc_documento", "id_tipoDocumento", 9, "id_subtipoDocumento", l_int_subtipo, "id_estadoTipoDocumento", l_int_estado,
+                                                  "id_tercero_cliente", l_obj.a_int_cliente, "prefijo", "ALQ", "documento_numero", 1, "fecha_fh", Now, "id_documento", 0)
+            s_insertarConId("doc_documento.alquiler", l_obj.a_int_alquiler, "mesVencido", 0, "fechaFin_ff", Now.AddYears(1), "documento.alquiler", f_str_unico("Alquiler"))
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloAlq"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo", "manejaHorometro", 1)
+            l_obj.a_str_equipo = f_str_unico("EquipoAlq")
+            l_obj.a_int_equipo = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", l_obj.a_str_equipo, "equipo_serial", f_str_unico("SER"),
+                                                "id_tercero", l_obj.a_int_cliente, "id_sucursal", l_obj.a_int_sucursal, "horometroActual", 100, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            If p_bol_conLinea Then l_obj.a_int_detalle = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_obj.a_int_equipo, "id_documento.alquiler", l_obj.a_int_alquiler, "id_sucursal", l_obj.a_int_sucursal,
+                                                 "id_catalogo", 0, "esSerializado", 1, "estadoalquiler", 1, "id_tercero", 0, "fechaDespacho_ff", Now.Date.AddDays(-30), "fechaDevolucion_ff", New Date(1900, 1, 1),
+                                                 "fechaInicioFactura_fh", Now.Date.AddDays(-30), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            l_obj.a_str_tarifa = f_str_unico("TarifaAlq")
+            l_obj.a_int_tarifa = f_int_insertar("cat_catalogo", "catalogo", l_obj.a_str_tarifa, "precioVenta", 1000, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.otro", l_obj.a_int_tarifa, "periodoAlquiler", p_int_periodo, "catalogo.otro", l_obj.a_str_tarifa)
+            l_obj.a_int_itemTarifa = f_int_insertar("doc_itemDocumento", "id_documento", l_obj.a_int_alquiler, "id_catalogo", l_obj.a_int_tarifa, "itemdocumento", "Tarifa", "valorunitarioplaneado", 1000)
+            Return l_obj
+        End Function
+
+        ''' <summary>
+        ''' Saca de las listas de búsqueda lo que dejaron corridas anteriores de estas pruebas (sucursales de alquiler y
+        ''' tarifas de periodo con los nombres de prueba): con más de 20 filas la búsqueda avanzada deja de ser lista.
+        ''' </summary>
+        Friend Shared Sub s_retirarSobrantes()
+            s_ejecutar("UPDATE ter_sucursal SET paraAlquiler = 0 WHERE uid = 'prueba' AND (sucursal LIKE 'SucursalAlq-%' OR sucursal LIKE 'Patio-%')")
+            s_ejecutar("UPDATE `cat_catalogo.otro` SET periodoAlquiler = 0 WHERE uid = 'prueba' AND id IN (SELECT id FROM cat_catalogo WHERE catalogo LIKE 'TarifaAlq-%')")
+            s_normalizarPadres()
+        End Sub
+
+        ''' <summary>Fila de id fijo (los valores de una enumeración del programa), creada solo si falta.</summary>
+        Private Shared Sub s_asegurar(ByVal p_str_tabla As String, ByVal p_int_id As Integer, ByVal ParamArray p_objV_campos() As Object)
+            If CInt(f_obj_escalar("SELECT COUNT(*) FROM `" & p_str_tabla & "` WHERE id = @p0", p_int_id)) = 0 Then s_insertarConId(p_str_tabla, p_int_id, p_objV_campos)
+        End Sub
+    End Class
+
+    ''' <summary>Alquileres (G) por HTTP contra el sitio de pruebas, con un alquiler creado por cada prueba.</summary>
+    Public Class PruebasAlquiler
+
+        ''' <summary>
+        ''' G6: en las tarifas del alquiler se elige para la línea del equipo el tipo Hora y la tarifa del documento con 5 horas
+        ''' incluidas, y al aceptar queda la fila de alq_tarifa ligada a la línea y al ítem del documento.
+        ''' </summary>
+        <Fact>
+        Public Sub Tarifas_AsignarTarifaALaLinea_GuardaAlqTarifa()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+
+            f_bol_asignarTarifa(l_obj_alq, "1", "5")
+
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tarifa WHERE active = 1 AND id_detallealquiler = @p0 AND id_itemdocumento = @p1 AND id_tipotarifa = 1",
+                                               l_obj_alq.a_int_detalle, l_obj_alq.a_int_itemTarifa)))
+            Assert.Equal("5", CStr(f_obj_escalar("SELECT horasincluidas FROM alq_tarifa WHERE active = 1 AND id_detallealquiler = @p0", l_obj_alq.a_int_detalle)))
+        End Sub
+
+        ''' <summary>
+        ''' G6, regla: las horas incluidas solo se guardan para tarifa por hora de periodo 1 sobre equipo con horómetro; con una
+        ''' tarifa de otro periodo quedan en 0 aunque se escriban.
+        ''' </summary>
+        <Fact>
+        Public Sub Tarifas_HorasIncluidasSoloConTarifaHoraDePeriodoUno()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(30)
+
+            f_bol_asignarTarifa(l_obj_alq, "1", "5")
+
+            Assert.Equal("0", CStr(f_obj_escalar("SELECT horasincluidas FROM alq_tarifa WHERE active = 1 AND id_detallealquiler = @p0 AND id_itemdocumento = @p1",
+                                                  l_obj_alq.a_int_detalle, l_obj_alq.a_int_itemTarifa)))
+        End Sub
+
+        ''' <summary>G6, error: una tarifa elegida sin tipo de tarifa no se agrega: la página lo avisa y nada se guarda.</summary>
+        <Fact>
+        Public Sub Tarifas_SinTipoDeTarifa_AvisaYNoGuarda()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+
+            Dim l_bol_aviso As Boolean = f_bol_asignarTarifa(l_obj_alq, "", "5")
+
+            Assert.True(l_bol_aviso)
+            Assert.Equal(0, CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tarifa WHERE id_detallealquiler = @p0", l_obj_alq.a_int_detalle)))
+        End Sub
+
+        ''' <summary>
+        ''' G10: en afiliar se elige la sucursal donde está el equipo (opción de afiliación COT), se marca el equipo y se
+        ''' guarda: queda su línea en equ_detalleAlquiler del alquiler, despachada, con la traza de subida al alquiler.
+        ''' </summary>
+        <Fact>
+        Public Sub Afiliar_EquipoDeLaSucursal_CreaLaLineaDelAlquiler()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(1, False, True)
+            Dim l_str_ruta As String = "/forms/alq/afiliar.aspx?alq=" & l_obj_alq.a_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_opcion As String = f_str_nombreControl(l_str_html, "$drp_opcionafiliacion")
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "inc_equipos$bus_sucursal", CStr(l_obj_alq.a_int_sucursal), l_obj_alq.a_str_sucursal,
+                                          f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_opcion, CStr(CInt(samm_logica.enu_opcionafiliacionALQ.COT))}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo), l_obj.a_str_urlFinal)
+
+                Dim l_str_marca As String = f_str_nombreControl(l_str_html, "$ctl02$chb_seleccionar")
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$bti_guardar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {l_str_marca, "on"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.Equal("/forms/alq/afiliar.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_detalleAlquiler WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1",
+                                               l_obj_alq.a_int_equipo, l_obj_alq.a_int_alquiler)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1",
+                                               l_obj_alq.a_int_equipo, l_obj_alq.a_int_alquiler)))
+        End Sub
+
+        ''' <summary>
+        ''' G9: la búsqueda de la liquidación masiva (corte hoy, mes anticipado) lista el alquiler con equipo despachado y sin
+        ''' facturar, con su enlace a la liquidación; uno sin líneas no sale.
+        ''' </summary>
+        <Fact>
+        Public Sub LiquidacionMasiva_BuscarListaLosAlquileresPorLiquidar()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_obj_sinLinea As AlquilerPrueba = AlquilerPrueba.f_obj_crear(1, False)
+            Const RUTA As String = "/forms/alq/liquidacionMasiva.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "fec_cortebus$txt_fecha"), Now.ToString("dd/MM/yyyy")}, {f_str_nombreControl(l_str_html, "$drp_mesVencido"), "0"},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Contains("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler & """", l_str_html)
+                Assert.DoesNotContain("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_sinLinea.a_int_alquiler & """", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
+        ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
+        ''' equipo pasa a la sucursal.
+        ''' </summary>
+        <Fact>
+        Public Sub DevolverEquipos_EquipoAlquilado_QuedaDevuelto()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_int_patio As Integer = f_int_prepararDevolucion(l_obj_alq, Now.Date.AddDays(-1))
+
+            Dim l_str_mensaje As String = f_str_devolver(l_obj_alq, l_int_patio)
+
+            Assert.Equal("", l_str_mensaje)
+            Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.Devuelto), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_obj_alq.a_int_detalle)))
+            Assert.Equal(Now.Date, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_obj_alq.a_int_detalle)).Date)
+            Assert.Equal(l_int_patio, CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo)))
+        End Sub
+
+        ''' <summary>
+        ''' G4, regla: la devolución no puede ser anterior a la fecha fin (compromiso) del alquiler: se avisa con el serial y
+        ''' la línea sigue alquilada.
+        ''' </summary>
+        <Fact>
+        Public Sub DevolverEquipos_AntesDelCompromiso_SeRechaza()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_int_patio As Integer = f_int_prepararDevolucion(l_obj_alq, Now.Date.AddDays(10))
+
+            Dim l_str_mensaje As String = f_str_devolver(l_obj_alq, l_int_patio)
+
+            Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "fechaMenorCompromisoAlquiler"), l_str_mensaje)
+            Assert.Contains(CStr(f_obj_escalar("SELECT equipo_serial FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo)), l_str_mensaje)
+            Assert.Equal(2, CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_obj_alq.a_int_detalle)))
+        End Sub
+
+        ''' <summary>Deja la línea alquilada (estado 2), la fecha fin del alquiler dada y crea la sucursal de alquiler que recibe.</summary>
+        Private Shared Function f_int_prepararDevolucion(ByVal p_obj_alq As AlquilerPrueba, ByVal p_dat_fin As Date) As Integer
+            s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 2 WHERE id = @p0", p_obj_alq.a_int_detalle)
+            s_ejecutar("UPDATE `doc_documento.alquiler` SET fechaFin_ff = @p0 WHERE id = @p1", p_dat_fin, p_obj_alq.a_int_alquiler)
+            Dim l_str_patio As String = f_str_unico("Patio")
+            Return f_int_insertar("ter_sucursal", "id_tercero", 0, "sucursal", l_str_patio, "sucursal_codigo", l_str_patio, "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
+        End Function
+
+        ''' <summary>
+        ''' En devolverEquipos.aspx elige la sucursal que recibe, marca la línea y la ejecución, y acepta. Devuelve el
+        ''' mensaje de la página ("" si no hay).
+        ''' </summary>
+        Private Shared Function f_str_devolver(ByVal p_obj_alq As AlquilerPrueba, ByVal p_int_sucursal As Integer) As String
+            Dim l_str_ruta As String = "/forms/alq/devolverEquipos.aspx?alq=" & p_obj_alq.a_int_alquiler
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, p_obj_alq.a_str_equipo), l_obj.a_str_urlFinal)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$ctl02$bus_sucursal", CStr(p_int_sucursal), CStr(f_obj_escalar("SELECT sucursal FROM ter_sucursal WHERE id = @p0", p_int_sucursal)), f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptarEquipos")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "$chb_ejecutarAlquiler"), "on"},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/alq/devolverEquipos.aspx", l_obj.f_str_rutaFinal())
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "id=""[^""]*_lbl_mensaje""[^>]*>([^<]*)<")
+                Return If(l_obj_m.Success, Net.WebUtility.HtmlDecode(l_obj_m.Groups(1).Value), "")
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' G7: en producción se elige el equipo alquilado con tarifa por eventos, se escriben código, fechas, horómetros y la
+        ''' cantidad del elemento, y al aceptar queda el evento con su elemento y la traza del alquiler, y el horómetro del
+        ''' equipo sube a la lectura final.
+        ''' </summary>
+        <Fact>
+        Public Sub Produccion_RegistrarLectura_CreaElEventoDelAlquiler()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 2 WHERE id = @p0", l_obj_alq.a_int_detalle)
+            If CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tipotarifa WHERE id = 9")) = 0 Then s_insertarConId("alq_tipotarifa", 9, "tipotarifa", "Eventos", "tipotarifa_codigo", "9")
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", 9)
+            Dim l_str_codigo As String = f_str_unico("PROD")
+            Dim l_str_ruta As String = "/forms/alq/produccion.aspx?id=" & l_obj_alq.a_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_equipo", CStr(l_obj_alq.a_int_equipo), l_obj_alq.a_str_equipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$txt_codigo"), l_str_codigo},
+                    {f_str_nombreControl(l_str_html, "fec_evento$txt_fecha"), Now.ToString("dd/MM/yyyy")}, {f_str_nombreControl(l_str_html, "fec_evento$txt_hora"), "00:00"},
+                    {f_str_nombreControl(l_str_html, "fec_evento_fin$txt_fecha"), Now.ToString("dd/MM/yyyy")}, {f_str_nombreControl(l_str_html, "fec_evento_fin$txt_hora"), "00:30"},
+                    {f_str_nombreControl(l_str_html, "$txt_horometro"), "100"}, {f_str_nombreControl(l_str_html, "$txt_horometroFin"), "108"},
+                    {f_str_nombreControl(l_str_html, "$ctl02$txt_cantidad"), "3"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Dim l_int_evento As Integer = CInt(f_obj_escalar("SELECT id FROM dis_evento WHERE codigo = @p0 AND id_equipo = @p1", l_str_codigo, l_obj_alq.a_int_equipo))
+            Assert.Equal(3.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE id_evento = @p0 AND id_catalogo = @p1", l_int_evento, l_obj_alq.a_int_tarifa)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE id_evento = @p0 AND `id_documento.alquiler` = @p1", l_int_evento, l_obj_alq.a_int_alquiler)))
+            Assert.Equal(108.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo)))
+        End Sub
+
+        ''' <summary>
+        ''' G12: el cargue de elementos del alquiler (formNuevo con nc=equ_detalleAlquiler) descarga la plantilla Excel de
+        ''' elementos serializados: sus columnas son las del equipo, sin las de cantidad y bodega de los no serializados.
+        ''' (Leer el archivo subido usa el proveedor OleDb ACE, que no corre aquí.)
+        ''' </summary>
+        <Fact>
+        Public Sub CargueElementos_DescargaLaPlantillaDeSerializados()
+            Const RUTA As String = "/forms/general/formNuevo.aspx?t=com&nc=equ_detalleAlquiler"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_str_enlace As String = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnkDescargar)&#39;").Groups(1).Value
+                Assert.NotEqual("", l_str_enlace)
+                Dim l_dic As Dictionary(Of String, String) = f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_str_enlace}, {"__EVENTARGUMENT", ""}, {f_str_nombreControl(l_str_html, "$rbl_serializados"), "1"}})
+                For Each l_obj_m As Match In Regex.Matches(l_str_html, "<input[^>]*type=""hidden""[^>]*>")
+                    Dim l_str_nombreOculto As String = Regex.Match(l_obj_m.Value, "name=""([^""]*)""").Groups(1).Value
+                    If l_str_nombreOculto <> "" AndAlso Not l_dic.ContainsKey(l_str_nombreOculto) Then
+                        l_dic(l_str_nombreOculto) = Net.WebUtility.HtmlDecode(Regex.Match(l_obj_m.Value, "value=""([^""]*)""").Groups(1).Value)
+                    End If
+                Next
+                Dim l_obj_manejador As New Net.Http.HttpClientHandler() With {.CookieContainer = l_obj.a_obj_cookies, .AllowAutoRedirect = False}
+                Using l_obj_http As New Net.Http.HttpClient(l_obj_manejador)
+                    Dim l_obj_resp As Net.Http.HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & RUTA, New Net.Http.FormUrlEncodedContent(l_dic)).Result
+                    Assert.Equal(Net.HttpStatusCode.OK, l_obj_resp.StatusCode)
+                    Dim l_str_hoja As String = f_str_textoLibro(l_obj_resp.Content.ReadAsByteArrayAsync().Result)
+                    Assert.Contains(">equipo<", l_str_hoja)
+                    Assert.Contains(">fechadespacho_ff<", l_str_hoja)
+                    Assert.DoesNotContain(">cantidadalquilada<", l_str_hoja)
+                End Using
+            End Using
+        End Sub
+
+        ''' <summary>Texto de las partes xml de un libro xlsx (falla si la respuesta no es un xlsx).</summary>
+        Private Shared Function f_str_textoLibro(ByVal p_byt() As Byte) As String
+            Dim l_str As New System.Text.StringBuilder()
+            Using l_obj_zip As New IO.Compression.ZipArchive(New IO.MemoryStream(p_byt), IO.Compression.ZipArchiveMode.Read)
+                For Each l_obj_entrada As IO.Compression.ZipArchiveEntry In l_obj_zip.Entries
+                    If l_obj_entrada.FullName.StartsWith("xl/") Then
+                        Using l_obj_lector As New IO.StreamReader(l_obj_entrada.Open())
+                            l_str.Append(l_obj_lector.ReadToEnd())
+                        End Using
+                    End If
+                Next
+            End Using
+            Return l_str.ToString()
+        End Function
+
+        ''' <summary>
+        ''' G8, regla del periodo a liquidar (la que carga liquidacionAlquiler.aspx): con una factura anterior, el periodo empieza
+        ''' el día siguiente a ella (no en el inicio de facturación) y en mes vencido llega a hoy, ambos días incluidos, a la
+        ''' tarifa diaria del ítem del documento (tarifa de equipos).
+        ''' </summary>
+        <Fact>
+        Public Sub Liquidacion_ConFacturaAnterior_ElPeriodoEmpiezaAlDiaSiguiente()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
+            s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            s_ejecutar("UPDATE equ_detalleAlquiler SET fechaUltimaFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-5), l_obj_alq.a_int_detalle)
+            Dim l_obj_liquidacion As samcore.ILiquidacionAlquiler = samcore.FabricaLiquidacionAlquiler.f_obj_liquidacionAlquiler()
+
+            Dim l_drw As DataRow = l_obj_liquidacion.f_ds_obtenerdatosAlquiler(l_obj_alq.a_int_alquiler).Tables("equipo").Select("id_detalle = " & l_obj_alq.a_int_detalle)(0)
+            Assert.Equal(Today, CDate(l_drw("fechaAFacturar")).Date)
+            Assert.Equal(Today.AddDays(-4), CDate(l_drw("fechaUltimaFactura_fh")).Date)
+            Assert.Equal(5.0, CDbl(l_drw("diascalculo")))
+            Assert.Equal(5000.0, CDbl(l_drw("total")))
+        End Sub
+
+        ''' <summary>
+        ''' G8: la liquidación del alquiler muestra en el grupo de equipos la línea despachada con los días del periodo por
+        ''' liquidar (mes vencido: del inicio de facturación a hoy) y su total a la tarifa diaria.
+        ''' </summary>
+        <Fact>
+        Public Sub Liquidacion_MuestraLaLineaConSusDiasPorLiquidar()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
+            s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                Assert.Equal("/forms/alq/liquidacionAlquiler.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
+                Assert.Matches("grd_equipo_ctl02_lbl_diascalculo"">10<", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' En alq_tarifas.aspx elige para la línea del equipo el tipo (vacío: ninguno), luego la tarifa del documento con las
+        ''' horas dadas, y acepta. Devuelve si al elegir la tarifa la página avisó que falta el tipo.
+        ''' </summary>
+        Private Shared Function f_bol_asignarTarifa(ByVal p_obj_alq As AlquilerPrueba, ByVal p_str_tipo As String, ByVal p_str_horas As String) As Boolean
+            Dim l_str_ruta As String = "/forms/alq/alq_tarifas.aspx?id=" & p_obj_alq.a_int_alquiler
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, p_obj_alq.a_str_equipo), l_obj.a_str_urlFinal)
+
+                If p_str_tipo <> "" Then l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_tipotarifa", p_str_tipo, CStr(f_obj_escalar("SELECT tipotarifa FROM alq_tipotarifa WHERE id = @p0", CInt(p_str_tipo))))
+                Dim l_str_horas As String = f_str_nombreControl(l_str_html, "$txt_horas")
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_tarifas", CStr(p_obj_alq.a_int_tarifa), p_obj_alq.a_str_tarifa, New Dictionary(Of String, String) From {{l_str_horas, p_str_horas}})
+                Dim l_bol_aviso As Boolean = ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "seleccionTipoTarifas"))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_aceptar & ".x", "3"}, {l_str_aceptar & ".y", "3"}})
+                Assert.Equal("/forms/alq/alq_tarifas.aspx", l_obj.f_str_rutaFinal())
+                Return l_bol_aviso
+            End Using
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,417 @@
+Imports System.Data.Common
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Net
+Imports System.Net.Http
+Imports System.Text.RegularExpressions
+Imports System.Xml.Linq
+Imports Microsoft.Practices.EnterpriseLibrary.Data
+Imports Xunit
+
+Namespace sitio_pruebas.alquiler
+
+    ''' <summary>
+    ''' Filas de prueba con SQL parametrizado sobre la base samm2008: insertar (id nuevo), consultar un escalar.
+    ''' Los parámetros van como @p0, @p1... en el orden de los valores.
+    ''' </summary>
+    Friend Module DatosPruebaAlquiler
+
+        ''' <summary>Inserta en la tabla los campos dados (más eid, uid, active y fechas) y devuelve el id nuevo.</summary>
+        Friend Function f_int_insertar(ByVal p_str_tabla As String, ByVal ParamArray p_objV_camposValores() As Object) As Integer
+            Dim l_str_columnas As String = "eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico"
+            Dim l_str_valores As String = "'01', 'prueba', 1, NOW(), NOW(), 1, 1"
+            Dim l_lst_valores As New List(Of Object)
+            For l_int_i As Integer = 0 To p_objV_camposValores.Length - 1 Step 2
+                l_str_columnas &= ", `" & CStr(p_objV_camposValores(l_int_i)) & "`"
+                l_str_valores &= ", @p" & l_lst_valores.Count
+                l_lst_valores.Add(p_objV_camposValores(l_int_i + 1))
+            Next
+            s_ejecutar("INSERT INTO `" & p_str_tabla & "` (" & l_str_columnas & ") VALUES (" & l_str_valores & ")", l_lst_valores.ToArray())
+            Return CInt(f_obj_escalar("SELECT MAX(id) FROM `" & p_str_tabla & "` WHERE uid = 'prueba'"))
+        End Function
+
+        ''' <summary>Inserta con un id dado (tablas hijas que comparten el id del padre).</summary>
+        Friend Sub s_insertarConId(ByVal p_str_tabla As String, ByVal p_int_id As Integer, ByVal ParamArray p_objV_camposValores() As Object)
+            Dim l_lst As New List(Of Object) From {"id", p_int_id}
+            l_lst.AddRange(p_objV_camposValores)
+            f_int_insertar(p_str_tabla, l_lst.ToArray())
+        End Sub
+
+        Friend Sub s_ejecutar(ByVal p_str_sql As String, ByVal ParamArray p_objV_valores() As Object)
+            Using l_obj_cmd As DbCommand = f_obj_comando(p_str_sql, p_objV_valores)
+                f_obj_bd().ExecuteNonQuery(l_obj_cmd)
+            End Using
+        End Sub
+
+        Friend Function f_obj_escalar(ByVal p_str_sql As String, ByVal ParamArray p_objV_valores() As Object) As Object
+            Using l_obj_cmd As DbCommand = f_obj_comando(p_str_sql, p_objV_valores)
+                Return f_obj_bd().ExecuteScalar(l_obj_cmd)
+            End Using
+        End Function
+
+        Private Function f_obj_bd() As Database
+            Return DatabaseFactory.CreateDatabase("samm2008")
+        End Function
+
+        Private Function f_obj_comando(ByVal p_str_sql As String, ByVal p_objV_valores() As Object) As DbCommand
+            Dim l_obj_bd As Database = f_obj_bd()
+            Dim l_obj_cmd As DbCommand = l_obj_bd.GetSqlStringCommand(p_str_sql)
+            For l_int_i As Integer = 0 To p_objV_valores.Length - 1
+                Dim l_obj_parametro As DbParameter = l_obj_cmd.CreateParameter()
+                l_obj_parametro.ParameterName = "@p" & l_int_i
+                l_obj_parametro.Value = If(p_objV_valores(l_int_i), DBNull.Value)
+                l_obj_cmd.Parameters.Add(l_obj_parametro)
+            Next
+            Return l_obj_cmd
+        End Function
+
+        ''' <summary>
+        ''' Padre nulo a 0 en las tablas que las búsquedas avanzadas listan como árbol (busquedaAvanzada.f_dtt_esRecursivo toma
+        ''' el padre de la primera fila como entero y falla con NULL). Las filas que escribe el programa llevan 0; las que otras
+        ''' pruebas insertan a mano pueden llevar NULL.
+        ''' </summary>
+        Friend Sub s_normalizarPadres()
+            For Each l_str_par As String In {"ter_sucursal.id_sucursal", "gen_familia.id_familia", "equ_equipo.id_equipo", "gen_zona.id_zona"}
+                s_ejecutar("UPDATE `" & l_str_par.Split("."c)(0) & "` SET `" & l_str_par.Split("."c)(1) & "` = 0 WHERE `" & l_str_par.Split("."c)(1) & "` IS NULL")
+            Next
+        End Sub
+
+        ''' <summary>Texto único para reconocer las filas de una prueba.</summary>
+        Friend Function f_str_unico(ByVal p_str_prefijo As String) As String
+            Return p_str_prefijo & "-" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        End Function
+
+        ''' <summary>GET con las cookies del cliente; sin seguir redirecciones si p_bol_seguir es falso.</summary>
+        Friend Function f_obj_respuesta(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_ruta As String, ByVal p_bol_seguir As Boolean) As HttpResponseMessage
+            Dim l_obj_manejador As New HttpClientHandler()
+            l_obj_manejador.CookieContainer = p_obj_cliente.a_obj_cookies
+            l_obj_manejador.AllowAutoRedirect = p_bol_seguir
+            Dim l_obj_http As New HttpClient(l_obj_manejador)
+            l_obj_http.DefaultRequestHeaders.TryAddWithoutValidation("User-Agent", "Mozilla/5.0 (X11; Linux x86_64) pruebas-sitio")
+            Return l_obj_http.GetAsync(ClienteSitio.SITIO & p_str_ruta).Result
+        End Function
+
+        ''' <summary>
+        ''' Los campos visibles que un navegador envía con el formulario: cajas de texto con su valor, casillas marcadas y la
+        ''' opción elegida de cada lista (los ocultos los pone ClienteSitio). Los dados en p_dic_cambios se agregan o reemplazan.
+        ''' </summary>
+        Friend Function f_dic_campos(ByVal p_str_html As String, ByVal p_dic_cambios As Dictionary(Of String, String)) As Dictionary(Of String, String)
+            Dim l_dic As New Dictionary(Of String, String)
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input\b[^>]*>", RegexOptions.IgnoreCase)
+                Dim l_str_tipo As String = f_str_atributo(l_obj_m.Value, "type").ToLower()
+                Dim l_str_nombre As String = f_str_atributo(l_obj_m.Value, "name")
+                If l_str_nombre = "" Then Continue For
+                If l_str_tipo = "text" OrElse l_str_tipo = "" Then
+                    l_dic(l_str_nombre) = WebUtility.HtmlDecode(f_str_atributo(l_obj_m.Value, "value"))
+                ElseIf (l_str_tipo = "checkbox" OrElse l_str_tipo = "radio") AndAlso Regex.IsMatch(l_obj_m.Value, "\bchecked\b", RegexOptions.IgnoreCase) Then
+                    l_dic(l_str_nombre) = If(f_str_atributo(l_obj_m.Value, "value") = "", "on", WebUtility.HtmlDecode(f_str_atributo(l_obj_m.Value, "value")))
+                End If
+            Next
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<select\b[^>]*name=""([^""]*)""[^>]*>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                Dim l_obj_op As Match = Regex.Match(l_obj_m.Groups(2).Value, "<option[^>]*selected[^>]*value=""([^""]*)""|<option[^>]*value=""([^""]*)""[^>]*selected", RegexOptions.IgnoreCase)
+                If Not l_obj_op.Success Then l_obj_op = Regex.Match(l_obj_m.Groups(2).Value, "<option[^>]*value=""([^""]*)""()", RegexOptions.IgnoreCase)
+                If l_obj_op.Success Then l_dic(l_obj_m.Groups(1).Value) = WebUtility.HtmlDecode(l_obj_op.Groups(1).Value & l_obj_op.Groups(2).Value)
+            Next
+            For Each l_par In p_dic_cambios
+                l_dic(l_par.Key) = l_par.Value
+            Next
+            Return l_dic
+        End Function
+
+        Private Function f_str_atributo(ByVal p_str_etiqueta As String, ByVal p_str_atributo As String) As String
+            Dim l_obj_m As Match = Regex.Match(p_str_etiqueta, "\b" & p_str_atributo & "=""([^""]*)""", RegexOptions.IgnoreCase)
+            Return If(l_obj_m.Success, l_obj_m.Groups(1).Value, "")
+        End Function
+
+        ''' <summary>Nombre único de un control del formulario que termina en el sufijo dado (p. ej. "bus_tarifas$drpListado").</summary>
+        Friend Function f_str_nombreControl(ByVal p_str_html As String, ByVal p_str_sufijo As String) As String
+            Dim l_obj_m As Match = Regex.Match(p_str_html, "name=""([^""]*" & Regex.Escape(p_str_sufijo) & ")""")
+            Assert.True(l_obj_m.Success, "no está el control " & p_str_sufijo)
+            Return l_obj_m.Groups(1).Value
+        End Function
+
+        ''' <summary>
+        ''' Elige un registro en una búsqueda avanzada: con pocas filas es una lista que hace postback al cambiar (se elige
+        ''' p_str_valor); con más de las que caben en la lista (cfg_maxRegistrosAutocomplete) es una ventana de búsqueda, que
+        ''' elige el registro cuando el texto p_str_texto, en el primer filtro, lo encuentra solo a él.
+        ''' </summary>
+        Friend Function f_str_elegir(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_str_busqueda As String, ByVal p_str_valor As String,
+                                     ByVal p_str_texto As String, Optional ByVal p_dic_otros As Dictionary(Of String, String) = Nothing) As String
+            Dim l_dic As New Dictionary(Of String, String)
+            If p_dic_otros IsNot Nothing Then
+                For Each l_par In p_dic_otros
+                    l_dic(l_par.Key) = l_par.Value
+                Next
+            End If
+            If Regex.IsMatch(p_str_html, "name=""[^""]*" & Regex.Escape(p_str_busqueda & "$drpListado") & """") Then
+                Dim l_str_lista As String = f_str_nombreControl(p_str_html, p_str_busqueda & "$drpListado")
+                l_dic("__EVENTTARGET") = l_str_lista
+                l_dic("__EVENTARGUMENT") = ""
+                l_dic(l_str_lista) = p_str_valor
+            Else
+                ' primer filtro de la ventana de búsqueda (el campo principal de la tabla) y su botón buscar
+                Dim l_str_boton As String = f_str_nombreControl(p_str_html, p_str_busqueda & "$imb_buscar")
+                l_dic(f_str_nombreControl(p_str_html, p_str_busqueda & "$grd_buscar$ctl02$txt_buscar")) = p_str_texto
+                l_dic(l_str_boton & ".x") = "2"
+                l_dic(l_str_boton & ".y") = "2"
+            End If
+            Return f_str_enviar(p_obj, p_str_ruta, p_str_html, l_dic)
+        End Function
+
+        ''' <summary>
+        ''' Como ClienteSitio.f_str_post (campos ocultos de la página más los dados, con las cookies del cliente), con el
+        ''' cuerpo codificado a mano: FormUrlEncodedContent no acepta valores de más de 65519 caracteres y el ViewState de
+        ''' las pantallas con grillas los pasa.
+        ''' </summary>
+        Friend Function f_str_enviar(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_dic_campos As Dictionary(Of String, String)) As String
+            Dim l_sbd As New System.Text.StringBuilder()
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input[^>]*type=""hidden""[^>]*>", RegexOptions.IgnoreCase)
+                Dim l_str_nombre As String = f_str_atributo(l_obj_m.Value, "name")
+                If l_str_nombre <> "" AndAlso Not p_dic_campos.ContainsKey(l_str_nombre) Then
+                    l_sbd.Append(If(l_sbd.Length > 0, "&", "")).Append(WebUtility.UrlEncode(l_str_nombre)).Append("=").Append(WebUtility.UrlEncode(WebUtility.HtmlDecode(f_str_atributo(l_obj_m.Value, "value"))))
+                End If
+            Next
+            For Each l_par In p_dic_campos
+                l_sbd.Append(If(l_sbd.Length > 0, "&", "")).Append(WebUtility.UrlEncode(l_par.Key)).Append("=").Append(WebUtility.UrlEncode(If(l_par.Value, "")))
+            Next
+            Dim l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj.a_obj_cookies, .AllowAutoRedirect = True}
+            Using l_obj_http As New HttpClient(l_obj_manejador)
+                l_obj_http.Timeout = TimeSpan.FromMinutes(3)
+                l_obj_http.DefaultRequestHeaders.TryAddWithoutValidation("User-Agent", "Mozilla/5.0 (X11; Linux x86_64) pruebas-sitio")
+                Dim l_obj_resp As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, New StringContent(l_sbd.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result
+                p_obj.a_int_estado = CInt(l_obj_resp.StatusCode)
+                p_obj.a_str_urlFinal = l_obj_resp.RequestMessage.RequestUri.AbsoluteUri
+                Return l_obj_resp.Content.ReadAsStringAsync().Result
+            End Using
+        End Function
+
+        ''' <summary>Cliente del sitio con la sesión del administrador abierta (ticket.aspx).</summary>
+        Friend Function f_obj_clienteAdmin() As ClienteSitio
+            Dim l_obj As New ClienteSitio()
+            Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+            Return l_obj
+        End Function
+    End Module
+
+    ''' <summary>
+    ''' Equipos, catálogo, contratos (H) e informes y exportaciones (I) por HTTP contra el sitio de pruebas.
+    ''' </summary>
+    Public Class PruebasEquiposReportes
+
+        ''' <summary>I1: la exportación de una tabla filtrada devuelve un libro xlsx con la fila pedida y sin las demás.</summary>
+        <Fact>
+        Public Sub ExportarDatos_DevuelveXlsxConLasFilasDelFiltro()
+            Dim l_str_nombre As String = f_str_unico("TerceroExp")
+            Dim l_str_otro As String = f_str_unico("TerceroOtro")
+            Dim l_int_id As Integer = f_int_insertar("ter_tercero", "tercero", l_str_nombre, "esCliente", 1)
+            f_int_insertar("ter_tercero", "tercero", l_str_otro, "esCliente", 1)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_obj_resp As HttpResponseMessage = f_obj_respuesta(l_obj, "/forms/general/exportarDatos.aspx?tbl=ter_tercero&f=id=" & l_int_id, False)
+
+                Assert.Equal(HttpStatusCode.OK, l_obj_resp.StatusCode)
+                Dim l_byt() As Byte = l_obj_resp.Content.ReadAsByteArrayAsync().Result
+                Dim l_str_hojas As String = f_str_textoXlsx(l_byt)
+                Assert.Contains(l_str_nombre, l_str_hojas)
+                Assert.DoesNotContain(l_str_otro, l_str_hojas)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' I2: exportarReporte redirige al sitio de informes de urlSAMMReportes con la misma ruta y consulta,
+        ''' más ssn (la sesión cifrada). El sitio de informes no está en esta máquina: solo se mira a dónde va.
+        ''' </summary>
+        <Fact>
+        Public Sub ExportarReporte_RedirigeAlSitioDeInformesDeLaConfiguracion()
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_obj_resp As HttpResponseMessage = f_obj_respuesta(l_obj, "/forms/rep/exportarReporte.aspx?r=7&id=12", False)
+
+                Assert.Equal(HttpStatusCode.Redirect, l_obj_resp.StatusCode)
+                Dim l_str_destino As String = l_obj_resp.Headers.Location.ToString()
+                Dim l_str_base As String = f_str_ajuste("urlSAMMReportes").TrimEnd("/"c)
+                Assert.StartsWith(l_str_base & "/forms/rep/exportarReporte.aspx?r=7&id=12&ssn=", l_str_destino)
+                Assert.Matches("ssn=[0-9A-F]{32,}$", l_str_destino)
+            End Using
+        End Sub
+
+        ''' <summary>I3: el visor de indicadores manda al navegador (location.href) al mismo sitio de informes.</summary>
+        <Fact>
+        Public Sub VisorIndicadores_LlevaAlSitioDeInformes()
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/rep/rep_indicador.aspx?r=5")
+
+                Dim l_str_base As String = f_str_ajuste("urlSAMMReportes").TrimEnd("/"c)
+                Assert.Matches("location\.href ='" & Regex.Escape(l_str_base & "/forms/rep/rep_indicador.aspx?r=5&ssn=") & "[0-9A-F]+'", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>H5: un token que no es de ninguna sesión no abre sesión ni lleva al informe: responde equipo, OT y técnico (0).</summary>
+        <Fact>
+        Public Sub InformeHojaVida_TokenDesconocido_NoAbreSesion()
+            Using l_obj As New ClienteSitio()
+                Dim l_str As String = l_obj.f_str_get("/servicios/equ/informehv.aspx?token=" & f_str_unico("nadie") & "&pwd=admin&idot=0")
+
+                Assert.Equal("/servicios/equ/informehv.aspx", l_obj.f_str_rutaFinal())
+                Assert.StartsWith("0,0,0", l_str)
+                Assert.Equal("", l_obj.f_str_cookieAutenticacion())
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' H3: en el calendario de disponibilidad, al elegir el equipo se listan sus eventos del día, y al eliminar uno
+        ''' queda inactivo.
+        ''' </summary>
+        <Fact>
+        Public Sub Evento_ElegirEquipoListaElEventoDelDiaYEliminarloLoInactiva()
+            s_normalizarPadres()
+            Dim l_str_equipo As String = f_str_unico("EquipoDis")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", l_str_equipo, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_str_evento As String = f_str_unico("Parada")
+            Dim l_int_evento As Integer = f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", l_str_evento, "notas", "", "id_motivoEvento", 0,
+                                                         "fechaHoraInicio_ff", Now.Date.AddHours(10), "duracion_hh", Now.Date.AddHours(11))
+            Const RUTA As String = "/forms/dis/evento.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_equipo", CStr(l_int_equipo), l_str_equipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_evento), l_obj.a_str_urlFinal)
+
+                Dim l_str_eliminar As String = f_str_nombreControl(l_str_html, "$bti_eliminar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "2"}, {l_str_eliminar & ".y", "2"}}))
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(0, CInt(f_obj_escalar("SELECT active FROM dis_evento WHERE id = @p0", l_int_evento)))
+        End Sub
+
+        ''' <summary>
+        ''' H3, regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
+        ''' termine (o el otro no tiene fin); uno que empieza justo cuando el otro termina no se cruza.
+        ''' </summary>
+        <Fact>
+        Public Sub Evento_CruceConOtroEventoDelEquipo()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCruce"), "id_equipo", 0)
+            Dim l_dat_dia As Date = Now.Date.AddDays(-3)
+            f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", "existente", "id_motivoEvento", 0, "fechaHoraInicio_ff", l_dat_dia.AddHours(10), "duracion_hh", l_dat_dia.AddHours(12))
+
+            Dim l_obj_nuevo As New capadatos.samm_datos.dis_evento(0, 1)
+            l_obj_nuevo.a_int_id_equipo = l_int_equipo
+            l_obj_nuevo.a_dat_fechaHoraInicio_ff = l_dat_dia.AddHours(11)
+            l_obj_nuevo.a_dat_duracion_hh = l_dat_dia.AddHours(13)
+            Assert.Equal("cruceNoDisponibilidad", samm_logica.Produccion.f_str_CruceEvento(l_obj_nuevo, "01"))
+
+            l_obj_nuevo.a_dat_fechaHoraInicio_ff = l_dat_dia.AddHours(12)
+            Assert.Equal("", samm_logica.Produccion.f_str_CruceEvento(l_obj_nuevo, "01"))
+        End Sub
+
+        ''' <summary>
+        ''' H2: el registro de horómetros filtrado por familia lista el equipo de un modelo con horómetro, y al guardar la
+        ''' lectura del día de hoy queda su traza y la lectura actual del equipo.
+        ''' </summary>
+        <Fact>
+        Public Sub Horometros_GuardarLecturaDelDia_ActualizaElEquipo()
+            s_ejecutar("UPDATE gen_familia SET active = 0 WHERE uid = 'prueba' AND familia LIKE 'FamiliaHor-%'")
+            s_normalizarPadres()
+            Dim l_str_familia As String = f_str_unico("FamiliaHor")
+            Dim l_int_familia As Integer = f_int_insertar("gen_familia", "familia", l_str_familia, "familia_codigo", l_str_familia, "id_familia", 0)
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloHor"), "id_familia", l_int_familia, "id_tipoCatalogo", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo horómetro", "manejaHorometro", 1)
+            Dim l_str_equipo As String = f_str_unico("EquipoHor")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", l_str_equipo, "horometroActual", 100, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Const RUTA As String = "/forms/equ/horometros.aspx"
+            Dim l_str_dia As String = {"domingo", "lunes", "martes", "miercoles", "jueves", "viernes", "sabado"}(Now.DayOfWeek)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_familia", CStr(l_int_familia), l_str_familia, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_filtro As String = f_str_nombreControl(l_str_html, "$bti_filtro")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_filtro & ".x", "2"}, {l_str_filtro & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_equipo), l_obj.a_str_urlFinal)
+
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$bti_guardar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$ctl02$txt_" & l_str_dia), "150"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")))
+            End Using
+
+            Assert.Equal(150.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE active = 1 AND id_equipo = @p0 AND horometro = 150", l_int_equipo)))
+        End Sub
+
+        ''' <summary>
+        ''' I6: la ruta de informe por código (SOAP, info_sammWeb.asmx): un código existente responde "link|" y la ruta; uno que
+        ''' no existe responde el error con el código.
+        ''' </summary>
+        <Fact>
+        Public Sub RutaInforme_PorCodigo_LinkOError()
+            Dim l_str_codigo As String = f_str_unico("RC")
+            f_int_insertar("rep_reporte", "reporte", "Informe SOAP", "reporte_codigo", l_str_codigo)
+
+            Assert.StartsWith("link|", f_str_rutaInforme("{""reporte_codigo"":""" & l_str_codigo & """,""campoReporte"":[]}"))
+            Assert.Equal("error|No existe el reporte_codigo: NOEXISTE-" & l_str_codigo, f_str_rutaInforme("{""reporte_codigo"":""NOEXISTE-" & l_str_codigo & """,""campoReporte"":[]}"))
+        End Sub
+
+        ''' <summary>
+        ''' I6, regla: un campo del informe de tipo 4 (registro de una tabla) busca el valor por el código de la tabla; si no lo
+        ''' encuentra responde el error que nombra valor y campo.
+        ''' </summary>
+        <Fact>
+        Public Sub RutaInforme_CampoDeTablaSinValor_DaError()
+            Dim l_str_codigo As String = f_str_unico("RT")
+            Dim l_int_reporte As Integer = f_int_insertar("rep_reporte", "reporte", "Informe tercero", "reporte_codigo", l_str_codigo)
+            f_int_insertar("rep_campoReporte", "id_reporte", l_int_reporte, "campoReporte", "tercero", "tabla", "ter_tercero", "id_tipoCampoReporte", 4)
+            Dim l_str_nit As String = f_str_unico("T")
+            f_int_insertar("ter_tercero", "tercero", "Tercero informe", "tercero_codigo", l_str_nit)
+
+            Assert.StartsWith("link|", f_str_rutaInforme("{""reporte_codigo"":""" & l_str_codigo & """,""campoReporte"":[{""campo"":""tercero"",""valor"":""" & l_str_nit & """}]}"))
+            Assert.Equal("error|No se encontro el valor X" & l_str_nit & " para el campo tercero",
+                         f_str_rutaInforme("{""reporte_codigo"":""" & l_str_codigo & """,""campoReporte"":[{""campo"":""tercero"",""valor"":""X" & l_str_nit & """}]}"))
+        End Sub
+
+        ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
+        Private Shared Function f_str_rutaInforme(ByVal p_str_json As String) As String
+            Dim l_str_sobre As String = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" &
+                "<f_str_pathReporteGeneral xmlns=""http://tempuri.org/""><p_str_request>" & WebUtility.HtmlEncode(p_str_json) & "</p_str_request>" &
+                "<p_int_idUsuario>1</p_int_idUsuario><p_str_eid>01</p_str_eid></f_str_pathReporteGeneral></soap:Body></soap:Envelope>"
+            Using l_obj_http As New HttpClient()
+                Dim l_obj_contenido As New StringContent(l_str_sobre, System.Text.Encoding.UTF8, "text/xml")
+                l_obj_contenido.Headers.Add("SOAPAction", """http://tempuri.org/f_str_pathReporteGeneral""")
+                Dim l_obj_resp As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & "/servicios/info_sammWeb/info_sammWeb.asmx", l_obj_contenido).Result
+                Assert.Equal(HttpStatusCode.OK, l_obj_resp.StatusCode)
+                Dim l_obj_xml As XDocument = XDocument.Parse(l_obj_resp.Content.ReadAsStringAsync().Result)
+                Return l_obj_xml.Descendants(XName.Get("f_str_pathReporteGeneralResult", "http://tempuri.org/")).Single().Value
+            End Using
+        End Function
+
+        ''' <summary>Valor de appSettings del web.config del sitio de pruebas (.run/site).</summary>
+        Private Shared Function f_str_ajuste(ByVal p_str_llave As String) As String
+            Dim l_obj_dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While l_obj_dir IsNot Nothing AndAlso Not File.Exists(Path.Combine(l_obj_dir.FullName, "samm.slnx"))
+                l_obj_dir = l_obj_dir.Parent
+            End While
+            Dim l_obj_xml As XDocument = XDocument.Load(Path.Combine(l_obj_dir.FullName, ".run", "site", "web.config"))
+            For Each l_obj_add As XElement In l_obj_xml.Root.Element("appSettings").Elements("add")
+                If CStr(l_obj_add.Attribute("key")) = p_str_llave Then Return CStr(l_obj_add.Attribute("value"))
+            Next
+            Return ""
+        End Function
+
+        ''' <summary>Texto de las cadenas compartidas y las hojas de un libro xlsx (falla si no es un zip xlsx).</summary>
+        Private Shared Function f_str_textoXlsx(ByVal p_byt() As Byte) As String
+            Dim l_str As New System.Text.StringBuilder()
+            Using l_obj_zip As New ZipArchive(New MemoryStream(p_byt), ZipArchiveMode.Read)
+                Assert.NotNull(l_obj_zip.GetEntry("[Content_Types].xml"))
+                For Each l_obj_entrada As ZipArchiveEntry In l_obj_zip.Entries
+                    If l_obj_entrada.FullName.StartsWith("xl/") AndAlso l_obj_entrada.FullName.EndsWith(".xml") Then
+                        Using l_obj_lector As New StreamReader(l_obj_entrada.Open())
+                            l_str.Append(l_obj_lector.ReadToEnd())
+                        End Using
+                    End If
+                Next
+            End Using
+            Return l_str.ToString()
+        End Function
+
+    End Class
+
+End Namespace
