@@ -35,7 +35,8 @@ CREATE TABLE `alq_detalleLiquidacion` (
   `detalleLiquidacion_codigo` varchar(255) NULL,
   `detalleliquidacion` varchar(255) NULL,
   `id_itemDocumento_origen` int NULL,
-  `id_evento_catalogo` int NULL
+  `id_evento_catalogo` int NULL,
+  `id_documento_movimiento` int NULL
 );
 
 CREATE TABLE `alq_tarifa` (
@@ -346,7 +347,7 @@ CREATE TABLE `cat_detalleTempario` (
   `id_catalogo.tempario` int NULL,
   `orden` int NULL,
   `id_pruebaCheckList` int NULL,
-  `id_detalleTempario_padre` int NULL,
+  `id_detalleTempario_padre` int NULL DEFAULT 0,
   `detalleTempario` varchar(255) NULL,
   `detalleTempario_codigo` varchar(255) NULL,
   `detalleTempario_padre` varchar(255) NULL
@@ -1223,7 +1224,7 @@ CREATE TABLE `doc_documento` (
   `id_subtipoDocumento` int NULL,
   `id_estadoTipoDocumento` int NULL,
   `id_tercero_cliente` int NULL,
-  `id_documento` int NULL,
+  `id_documento` int NULL DEFAULT 0,
   `documento_numero` int NULL,
   `prefijo` varchar(255) NULL,
   `trm` double NULL,
@@ -1868,7 +1869,7 @@ CREATE TABLE `doc_itemDocumento` (
   `id_documento` int NULL,
   `itemDocumento` varchar(255) NULL,
   `valorUnitarioPlaneado` double NULL,
-  `id_itemDocumento_superior` int NULL,
+  `id_itemDocumento_superior` int NULL DEFAULT 0,
   `id_bodega` int NULL,
   `porcdto` double NULL,
   `porcentajeFabricante` double NULL,
@@ -2347,7 +2348,8 @@ CREATE TABLE `equ_detalleAlquiler` (
   `fechadevolucionesperado_ff` datetime NULL,
   `fechadevoluciont_ff` datetime NULL,
   `horometro` varchar(255) NULL,
-  `id_alquiler` int NULL
+  `id_alquiler` int NULL,
+  `bloquearDespacho` tinyint(1) NOT NULL DEFAULT 0
 );
 
 CREATE TABLE `equ_detallePagoAlquiler` (
@@ -2391,7 +2393,7 @@ CREATE TABLE `equ_equipo` (
   `id_estadoEquipo` int NULL,
   `equipo_serial` varchar(255) NULL,
   `id_zona` int NULL,
-  `id_equipo` int NULL,
+  `id_equipo` int NULL DEFAULT 0,
   `id_tercero_comprador` int NULL,
   `nombreContacto` varchar(255) NULL,
   `telefonoContacto` varchar(255) NULL,
@@ -2490,7 +2492,7 @@ CREATE TABLE `equ_falla` (
   `fechaModificacion` datetime NULL,
   `id_usuario_creo` int NULL,
   `id_usuario_modifico` int NULL,
-  `id_falla` int NULL,
+  `id_falla` int NULL DEFAULT 0,
   `id_tipoFalla` int NULL,
   `falla` varchar(255) NULL,
   `falla_codigo` varchar(255) NULL,
@@ -2829,7 +2831,7 @@ CREATE TABLE `gen_config` (
   `config` varchar(255) NULL,
   `modulo` varchar(255) NULL,
   `config_codigo` varchar(255) NULL,
-  `descripcion` text NULL
+  `descripcion` text NULL DEFAULT ''
 );
 
 CREATE TABLE `gen_configuracionServicio` (
@@ -2892,7 +2894,7 @@ CREATE TABLE `gen_empresa` (
   `id_usuario_creo` int NULL,
   `id_usuario_modifico` int NULL,
   `codigo` varchar(255) NULL,
-  `id_empresa` int NULL,
+  `id_empresa` int NULL DEFAULT 0,
   `empresa` varchar(255) NULL,
   `costoadministrativomes` varchar(255) NULL,
   `empresa_codigo` varchar(255) NULL,
@@ -2944,7 +2946,7 @@ CREATE TABLE `gen_familia` (
   `id_usuario_modifico` int NULL,
   `familia_codigo` varchar(255) NULL,
   `familia` varchar(255) NULL,
-  `id_familia` int NULL,
+  `id_familia` int NULL DEFAULT 0,
   `gen_familia_padre` varchar(255) NULL
 );
 
@@ -3144,7 +3146,7 @@ CREATE TABLE `gen_zona` (
   `id_usuario_modifico` int NULL,
   `zona_codigo` varchar(255) NULL,
   `zona` varchar(255) NULL,
-  `id_zona` int NULL,
+  `id_zona` int NULL DEFAULT 0,
   `codigoExterno` varchar(255) NULL,
   `tiempoDesplazamiento` double NULL,
   `nivel` int NULL,
@@ -3180,7 +3182,7 @@ CREATE TABLE `gui_ayuda` (
   `id_usuario_modifico` int NULL,
   `ayuda_codigo` varchar(255) NULL,
   `ayuda` varchar(255) NULL,
-  `id_ayuda` int NULL,
+  `id_ayuda` int NULL DEFAULT 0,
   `gui_ayuda_padre` varchar(255) NULL
 );
 
@@ -3252,7 +3254,7 @@ CREATE TABLE `gui_funcionalidad` (
   `id_usuario_modifico` int NULL,
   `funcionalidad` varchar(255) NULL,
   `esMenu` tinyint(1) NULL,
-  `id_funcionalidad` int NULL,
+  `id_funcionalidad` int NULL DEFAULT 0,
   `id_tipoFuncionalidad` int NULL,
   `orden` int NULL,
   `funcionalidad_codigo` varchar(255) NULL,
@@ -3418,7 +3420,7 @@ CREATE TABLE `ort_programacion` (
   `duracion` double NULL,
   `id_usuario` int NULL,
   `id_tipoProgramacion` int NULL,
-  `id_programacion` int NULL,
+  `id_programacion` int NULL DEFAULT 0,
   `programacion` varchar(255) NULL,
   `id_catalogo.actividad` int NULL,
   `comentario` text NULL,
@@ -3582,7 +3584,7 @@ CREATE TABLE `rep_categoria` (
   `id_usuario_modifico` int NULL,
   `categoria` varchar(255) NULL,
   `categoria_codigo` varchar(255) NULL,
-  `id_categoria` int NULL,
+  `id_categoria` int NULL DEFAULT 0,
   `rep_categoria_padre` varchar(255) NULL
 );
 
@@ -4176,7 +4178,7 @@ CREATE TABLE `ter_sucursal` (
   `paraAlquiler` tinyint(1) NULL,
   `id_usuario_tecnico` int NULL,
   `paraVenta` tinyint(1) NULL,
-  `id_sucursal` int NULL,
+  `id_sucursal` int NULL DEFAULT 0,
   `id_usuario_asesor` int NULL,
   `id_listaprecio` int NULL,
   `numero_equipos` varchar(255) NULL,
@@ -4629,6 +4631,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('alq_detalleLiquidacion', 'detalleliquidacion', 'varchar', 255, 0, '', 1, 16, '', 0, 0),
   ('alq_detalleLiquidacion', 'id_itemDocumento_origen', 'int', 4, 0, '', 1, 17, 'itemDocumento_codigo', 0, 0),
   ('alq_detalleLiquidacion', 'id_evento_catalogo', 'int', 4, 0, '', 1, 18, 'evento_catalogo_codigo', 0, 0),
+  ('alq_detalleLiquidacion', 'id_documento_movimiento', 'int', 4, 0, '', 1, 19, 'documento_codigo', 0, 0),
   ('alq_tarifa', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('alq_tarifa', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('alq_tarifa', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),
@@ -6578,6 +6581,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('equ_detalleAlquiler', 'fechadevoluciont_ff', 'smalldatetime', 4, 0, '', 1, 33, '', 0, 0),
   ('equ_detalleAlquiler', 'horometro', 'varchar', 255, 0, '', 1, 34, '', 0, 0),
   ('equ_detalleAlquiler', 'id_alquiler', 'int', 4, 0, '', 1, 35, 'alquiler_codigo', 0, 0),
+  ('equ_detalleAlquiler', 'bloquearDespacho', 'bit', 1, 0, '', 1, 36, '', 0, 0),
   ('equ_detallePagoAlquiler', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('equ_detallePagoAlquiler', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('equ_detallePagoAlquiler', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

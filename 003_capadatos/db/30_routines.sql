@@ -69,4 +69,11 @@ BEGIN
   RETURN COALESCE(f_horometroservicio(l_ot), 0);
 END //
 
+-- Fecha desde la que se factura un adicional (catálogo) de un alquiler: el fin de su última liquidación (NULL sin liquidar).
+CREATE FUNCTION `f_dat_fechainicioFacturado`(p_id_alquiler INT, p_id_catalogo INT) RETURNS DATETIME READS SQL DATA
+BEGIN
+  RETURN (SELECT MAX(l.fechaFin_fh) FROM alq_detalleLiquidacion l INNER JOIN doc_itemDocumento i ON i.id = l.id_itemDocumento_origen
+          WHERE i.id_documento = p_id_alquiler AND i.id_catalogo = p_id_catalogo AND i.active = 1 AND l.active = 1);
+END //
+
 DELIMITER ;

@@ -74,7 +74,7 @@ Public Module Reescritor
         If String.IsNullOrEmpty(p_str_sql) Then Return ""
         m_fnc_columnaTexto = p_fnc_columnaTexto
         Try
-            Dim l_lst_tokens As List(Of Nodo) = f_lst_quitarDbo(f_lst_tokens(p_str_sql))
+            Dim l_lst_tokens As List(Of Nodo) = f_lst_nombresLargos(f_lst_quitarDbo(f_lst_tokens(p_str_sql)))
             Dim l_int_pos As Integer = 0
             Dim l_lst As List(Of Nodo) = f_lst_secuencia(l_lst_tokens, l_int_pos, "")
             s_reescribir(l_lst, False)
@@ -197,6 +197,47 @@ Public Module Reescritor
             End If
         End While
         Return l_lst
+    End Function
+
+    ''' <summary>Nombre de columna de vista de más de 64 caracteres como lo guarda MariaDB (que no admite más): sus primeros
+    ''' 55 caracteres, "_" y 8 hex del md5 del nombre en minúsculas. El generador de las vistas (20_views.sql) usa la misma regla.</summary>
+    Friend Function f_str_nombreCorto(ByVal p_str_nombre As String) As String
+        If p_str_nombre.Length <= 64 Then Return p_str_nombre
+        Using l_obj_md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()
+            Dim l_byt() As Byte = l_obj_md5.ComputeHash(Encoding.UTF8.GetBytes(p_str_nombre.ToLowerInvariant()))
+            Return p_str_nombre.Substring(0, 55) & "_" & BitConverter.ToString(l_byt, 0, 4).Replace("-", "").ToLowerInvariant()
+        End Using
+    End Function
+
+    ' Nombres de más de 64 caracteres -> su nombre corto. En la lista de un select, una columna sola (seguida de "," o from)
+    ' conserva su nombre largo como alias, que es el que lee el código.
+    Private Function f_lst_nombresLargos(ByVal p_lst As List(Of Nodo)) As List(Of Nodo)
+        Dim l_stk_select As New Stack(Of Boolean)
+        Dim l_bol_select As Boolean = False
+        For i As Integer = 0 To p_lst.Count - 1
+            Dim t As Nodo = p_lst(i)
+            If t.f_bol_es(enu_tipoNodo.Simbolo, "(") Then
+                l_stk_select.Push(l_bol_select) : l_bol_select = False
+            ElseIf t.f_bol_es(enu_tipoNodo.Simbolo, ")") Then
+                l_bol_select = If(l_stk_select.Count > 0, l_stk_select.Pop(), False)
+            ElseIf t.f_bol_es(enu_tipoNodo.Palabra, "select") Then
+                l_bol_select = True
+            ElseIf t.f_bol_es(enu_tipoNodo.Palabra, "from") Then
+                l_bol_select = False
+            End If
+            Dim l_bol_corchete As Boolean = t.a_int_tipo = enu_tipoNodo.Identificador AndAlso t.a_str_texto.StartsWith("[")
+            If Not (t.a_int_tipo = enu_tipoNodo.Palabra OrElse l_bol_corchete) Then Continue For
+            Dim l_str_largo As String = If(l_bol_corchete, t.a_str_texto.Substring(1, t.a_str_texto.Length - 2), t.a_str_texto)
+            If l_str_largo.Length <= 64 Then Continue For
+            t.a_str_texto = If(l_bol_corchete, "[" & f_str_nombreCorto(l_str_largo) & "]", f_str_nombreCorto(l_str_largo))
+            If l_bol_select Then
+                Dim l_int_sig As Integer = f_int_siguiente(p_lst, i + 1)
+                If l_int_sig < 0 OrElse p_lst(l_int_sig).f_bol_es(enu_tipoNodo.Simbolo, ",") OrElse p_lst(l_int_sig).f_bol_es(enu_tipoNodo.Palabra, "from") Then
+                    t.a_str_texto &= " AS [" & l_str_largo & "]"
+                End If
+            End If
+        Next
+        Return p_lst
     End Function
 
     ' Agrupa por paréntesis y case..end. p_str_fin: ")" dentro de un grupo, "end" dentro de un case, "" arriba.

@@ -219,9 +219,13 @@ Namespace samm_datos
 
         ''' <summary>Comentarios del usuario por documento (comentario, detalle, id_tercero, cantidadComentarios).</summary>
         Public Shared Function f_dtt_recordatoriosXtabla(p_str_filtro As String, p_int_usuario As Integer) As DataTable
-            Return f_dtt_consultaParametros("SELECT c.id_documento AS id, MAX(c.comentario) AS comentario, MAX(d.documento) AS detalle, MAX(d.id_tercero_cliente) AS id_tercero, COUNT(*) AS cantidadComentarios " &
+            ' id_documentoOrden / id_documentoComentario: el orden de la bandeja (documento más reciente; comentario padre, 0 en la raíz,
+            ' que la bandeja muestra); la primera fila es la del documento con más comentarios (la bandeja lee de ella el mayor)
+            Return f_dtt_consultaParametros("SELECT c.id_documento AS id, MAX(c.comentario) AS comentario, MAX(d.documento) AS detalle, MAX(d.id_tercero_cliente) AS id_tercero, COUNT(*) AS cantidadComentarios, " &
+                                            "c.id_documento AS id_documentoOrden, MIN(COALESCE(c.id_documentoComentario, 0)) AS id_documentoComentario " &
                                             "FROM (SELECT * FROM view_doc_documentoComentario WHERE active=1 AND id_usuario=@p_u" &
-                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & ") c INNER JOIN doc_documento d ON d.id=c.id_documento GROUP BY c.id_documento", "@p_u", p_int_usuario)
+                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & ") c INNER JOIN doc_documento d ON d.id=c.id_documento GROUP BY c.id_documento" &
+                                            " ORDER BY COUNT(*) DESC, c.id_documento DESC", "@p_u", p_int_usuario)
         End Function
 
     End Class

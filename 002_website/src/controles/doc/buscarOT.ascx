@@ -38,5 +38,9 @@
   <tr><td><asp:Label ID="lbl_numEquipos" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drpNumeroRegistros" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
-  <tr><td><asp:GridView ID="grd_ot" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_ot" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
+    <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+    <asp:BoundField DataField="prefijo" /><asp:BoundField DataField="numero" /><asp:BoundField DataField="fecha_fh" /><asp:BoundField DataField="tipoServicio" /><asp:BoundField DataField="estadoTipoDocumento" />
+    <asp:BoundField DataField="sucursal" /><asp:BoundField DataField="contrato" /><asp:BoundField DataField="zona" /><asp:BoundField DataField="tercero_cliente" />
+  </Columns></asp:GridView></td></tr>
 </table>

@@ -61,7 +61,7 @@
       <asp:Label ID="lbl_taxonomia" runat="server"></asp:Label>
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
       <asp:Label ID="lbl_afectaProduccion" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_afectaProduccion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_afectaProduccion" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList>
       <asp:Label ID="lbl_id_usuario" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_ot" runat="server"></asp:Label>
