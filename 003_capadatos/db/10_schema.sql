@@ -3720,7 +3720,9 @@ CREATE TABLE `seg_cargo_actividad` (
   `id_usuario_creo` int NULL,
   `id_usuario_modifico` int NULL,
   `cargo_actividad` varchar(255) NULL,
-  `cargo_actividad_codigo` varchar(255) NULL
+  `cargo_actividad_codigo` varchar(255) NULL,
+  `id_cargo` int NULL,
+  `id_catalogo.actividad` int NULL
 );
 
 CREATE TABLE `seg_cargo_envioCorreo` (
@@ -3839,9 +3841,10 @@ CREATE TABLE `seg_registroPeticion` (
   `id_usuario_creo` int NULL,
   `id_usuario_modifico` int NULL,
   `esExitosa` tinyint(1) NULL,
-  `mensajeRespuesta` varchar(255) NULL,
+  `mensajeRespuesta` text NULL,
   `registroPeticion` varchar(255) NULL,
-  `registroPeticion_codigo` varchar(255) NULL
+  `registroPeticion_codigo` varchar(255) NULL,
+  `id_usuario` int NULL
 );
 
 CREATE TABLE `seg_sesion` (
@@ -3882,7 +3885,7 @@ CREATE TABLE `seg_usuario` (
   `id_zona` int NULL,
   `habilitado` tinyint(1) NULL,
   `sexo` tinyint(1) NULL,
-  `preferencias` longblob NULL,
+  `preferencias` longblob NULL DEFAULT '',
   `clave` varchar(255) NULL,
   `profesion` varchar(255) NULL,
   `costoHora` double NULL,
@@ -7722,6 +7725,8 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('seg_cargo_actividad', 'id_usuario_modifico', 'int', 4, 0, '', 0, 7, '', 0, 0),
   ('seg_cargo_actividad', 'cargo_actividad', 'varchar', 255, 0, '', 1, 8, '', 0, 0),
   ('seg_cargo_actividad', 'cargo_actividad_codigo', 'varchar', 255, 0, '', 1, 9, '', 0, 0),
+  ('seg_cargo_actividad', 'id_cargo', 'int', 4, 0, '', 1, 10, 'cargo_codigo', 0, 0),
+  ('seg_cargo_actividad', 'id_catalogo.actividad', 'int', 4, 0, '', 1, 11, 'catalogo.actividad_codigo', 0, 0),
   ('seg_cargo_envioCorreo', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('seg_cargo_envioCorreo', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('seg_cargo_envioCorreo', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),
@@ -7816,9 +7821,10 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('seg_registroPeticion', 'id_usuario_creo', 'int', 4, 0, '', 0, 6, '', 0, 0),
   ('seg_registroPeticion', 'id_usuario_modifico', 'int', 4, 0, '', 0, 7, '', 0, 0),
   ('seg_registroPeticion', 'esExitosa', 'bit', 1, 0, '', 1, 8, '', 0, 0),
-  ('seg_registroPeticion', 'mensajeRespuesta', 'varchar', 255, 0, '', 1, 9, '', 0, 0),
+  ('seg_registroPeticion', 'mensajeRespuesta', 'varchar', 4000, 0, '', 1, 9, '', 0, 0),
   ('seg_registroPeticion', 'registroPeticion', 'varchar', 255, 0, '', 1, 10, '', 0, 0),
   ('seg_registroPeticion', 'registroPeticion_codigo', 'varchar', 255, 0, '', 1, 11, '', 0, 0),
+  ('seg_registroPeticion', 'id_usuario', 'int', 4, 0, '', 1, 12, 'usuario_codigo', 0, 0),
   ('seg_sesion', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('seg_sesion', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('seg_sesion', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

@@ -76,4 +76,20 @@ BEGIN
           WHERE i.id_documento = p_id_alquiler AND i.id_catalogo = p_id_catalogo AND i.active = 1 AND l.active = 1);
 END //
 
+-- Tipo de documento de un documento guardado con su subtipo y sin tipo: el del subtipo (las pantallas y docsSamm
+-- guardan el subtipo; los filtros del sitio leen doc_documento.id_tipoDocumento).
+CREATE TRIGGER `doc_documento_tipo_ins` BEFORE INSERT ON `doc_documento` FOR EACH ROW
+BEGIN
+  IF COALESCE(NEW.id_tipoDocumento, 0) = 0 AND COALESCE(NEW.id_subtipoDocumento, 0) > 0 THEN
+    SET NEW.id_tipoDocumento = (SELECT id_tipoDocumento FROM doc_subtipoDocumento WHERE id = NEW.id_subtipoDocumento);
+  END IF;
+END //
+
+CREATE TRIGGER `doc_documento_tipo_upd` BEFORE UPDATE ON `doc_documento` FOR EACH ROW
+BEGIN
+  IF COALESCE(NEW.id_tipoDocumento, 0) = 0 AND COALESCE(NEW.id_subtipoDocumento, 0) > 0 THEN
+    SET NEW.id_tipoDocumento = (SELECT id_tipoDocumento FROM doc_subtipoDocumento WHERE id = NEW.id_subtipoDocumento);
+  END IF;
+END //
+
 DELIMITER ;

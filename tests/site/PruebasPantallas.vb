@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.pantallas
 
     ''' <summary>
     ''' Las pantallas del menú del inicio: cada una se abre como la abre el usuario, por el enlace del menú

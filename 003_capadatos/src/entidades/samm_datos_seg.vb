@@ -41,7 +41,7 @@ Namespace samm_datos
         Public Property a_int_id_zona As Integer
         Public Property a_bol_habilitado As Boolean
         Public Property a_bol_sexo As Boolean
-        Public Property a_str_preferencias As Byte()
+        Public Property a_str_preferencias As Byte() = New Byte() {}
         Public Property a_str_clave As String
         Public Property a_str_profesion As String
         Public Property a_dbl_costoHora As Double
