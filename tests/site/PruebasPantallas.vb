@@ -20,10 +20,13 @@ Namespace sitio_pruebas.pantallas
     '''   pestañas con los valores de samm_logica.enu_tipoFuncionalidad (Tab/Control/tab = 3, seccion = 1), al revés que la
     '''   semilla y que las demás pantallas de tabla (pantalla 3, pestaña 1): no encuentran su formulario.
     ''' - /forms/equ/equ_campana.aspx, /forms/doc/doc_flujoDocumento.aspx, /forms/gas/gas_gasto.aspx,
-    '''   /forms/doc/doc_documento_requisicion.aspx, /forms/seg/asignarTurnos.aspx, /forms/doc/documentoComentario.aspx: abren en
+    '''   /forms/doc/doc_documento_requisicion.aspx, /forms/doc/doc_documento_cotizacion.aspx, /forms/seg/asignarTurnos.aspx,
+    '''   /forms/doc/documentoComentario.aspx: abren en
     '''   una base nueva, pero abren por su cuenta el registro de la tabla cuando hay uno solo (o pintan las programaciones /
     '''   los comentarios que haya), y las filas que otras pruebas insertan por SQL dejan vacías columnas que esos formularios
     '''   leen: según el orden de las pruebas la pantalla falla por datos ajenos, no por ella.
+    ''' - /forms/ort/ort_reporteTecnico.aspx: con un solo reporte técnico lo abre y su pestaña usa Control.ValidateRequestMode,
+    '''   que el System.Web de Mono 6.8 no tiene.
     ''' Dos pantallas piden configuración que una base nueva no trae; el caso la crea antes de abrirlas:
     ''' - cierreMasivoOT: los estados de OT desde los que un flujo (doc_flujoDocumento) lleva al estado cerrado (CER); sin
     '''   ninguno el filtro de estados queda vacío y buscarOT.f_str_filtro no puede recortarlo.
@@ -139,7 +142,6 @@ Namespace sitio_pruebas.pantallas
         <InlineData("/forms/doc/doc_centroCosto.aspx", "")>
         <InlineData("/forms/doc/doc_condicion.aspx", "")>
         <InlineData("/forms/doc/doc_documento_alquiler.aspx", "")>
-        <InlineData("/forms/doc/doc_documento_cotizacion.aspx", "")>
         <InlineData("/forms/doc/doc_doc_documento_gasto.aspx", "")>
         <InlineData("/forms/doc/doc_documento_ordenCompra.aspx", "")>
         <InlineData("/forms/doc/doc_documento_ot.aspx", "")>
@@ -187,7 +189,6 @@ Namespace sitio_pruebas.pantallas
         <InlineData("/forms/lic/lic_parametro.aspx", "")>
         <InlineData("/forms/ort/ort_departamentoSolicitud.aspx", "")>
         <InlineData("/forms/ort/ort_motivoCancelacion.aspx", "")>
-        <InlineData("/forms/ort/ort_reporteTecnico.aspx", "")>
         <InlineData("/forms/ort/rep_indicador.aspx", "")>
         <InlineData("/forms/rep/rep_campoReporte.aspx", "")>
         <InlineData("/forms/rep/rep_categoria.aspx", "")>
