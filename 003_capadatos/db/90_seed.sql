@@ -52,7 +52,9 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'PermitirServicioProspecto', 'documentos', 'True', 'PermitirServicioProspecto', 'Documentos para prospectos además de clientes (False: solo clientes)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'reservarEquipoSinDisponibilidad', 'alq', 'False', 'reservarEquipoSinDisponibilidad', 'Reservar equipos alquilados sin disponibilidad'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'defaultHoraOT', 'ots', '08:00', 'defaultHoraOT', 'Hora (HH:mm) de inicio por defecto al programar órdenes de trabajo'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'tomaFotoEnBD', 'general', '0', 'tomaFotoEnBD', 'Foto de los registros: 0 desde la carpeta del registro, otro valor desde la base');
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'tomaFotoEnBD', 'general', '0', 'tomaFotoEnBD', 'Foto de los registros: 0 desde la carpeta del registro, otro valor desde la base'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimales', 'general', '2', 'decimales', 'Decimales de cantidades y valores'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'sitioTecnicoRT_defectoSeccionesOT', 'ots', '1', 'sitioTecnicoRT_defectoSeccionesOT', 'Secciones del reporte técnico que la aplicación móvil muestra por defecto (lista separada por comas)');
 
 -- gui_funcionalidad: el árbol del menú (esMenu=1, padre id_funcionalidad; id 2 solo para el superadministrador),
 -- una fila por pantalla que el código nombra (tipo 3, nombreControl = página/tabla, url) y la pestaña principal (tipo 1) de cada pantalla de tabla.
@@ -344,3 +346,16 @@ INSERT INTO `ort_tipoProgramacion` (`id`, `eid`, `uid`, `active`, `fechaCreacion
   (4, '01', '', 1, '2026-01-01 00:00:00', 1, 'Aplazamiento', 'APL'),
   (5, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cancelada', 'CAN'),
   (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Reportado', 'REP');
+
+-- Tipos de documento (ids de samm_logica.enu_tipoDocumento; el código es la tabla del documento, como lo busca docsSamm).
+INSERT INTO `doc_tipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoDocumento`, `tipoDocumento_codigo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Solicitud de servicio', 'doc_documento_solicitud'),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'Orden de trabajo', 'doc_documento_ot'),
+  (3, '01', '', 1, '2026-01-01 00:00:00', 1, 'Requisición', 'doc_documento_requisicion'),
+  (4, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cotización', 'doc_documento_cotizacion'),
+  (5, '01', '', 1, '2026-01-01 00:00:00', 1, 'Entrada', 'doc_documento_entrada'),
+  (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Salida', 'doc_documento_salida'),
+  (7, '01', '', 1, '2026-01-01 00:00:00', 1, 'Orden de compra', 'doc_documento_ordenCompra'),
+  (8, '01', '', 1, '2026-01-01 00:00:00', 1, 'Traslado', 'doc_documento_traslado'),
+  (9, '01', '', 1, '2026-01-01 00:00:00', 1, 'Alquiler', 'doc_documento_alquiler'),
+  (11, '01', '', 1, '2026-01-01 00:00:00', 1, 'Gasto', 'doc_documento_gasto');

@@ -88,6 +88,52 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ''' <summary>Nombre del campo txt_consecutivo de la fila de consecutivos.aspx del subtipo dado.</summary>
+        Private Shared Function f_str_campoConsecutivo(ByVal p_str_html As String, ByVal p_str_subtipo As String) As String
+            Dim l_obj_m As Match = Regex.Match(p_str_html, "name=""([^""]*\$txt_consecutivo)""(?:(?!\$txt_consecutivo).)*?>" & Regex.Escape(p_str_subtipo) & "<", RegexOptions.Singleline)
+            Return If(l_obj_m.Success, l_obj_m.Groups(1).Value, Nothing)
+        End Function
+
+        ' D6: el consecutivo de un subtipo se guarda; uno menor que el de otro subtipo del mismo tipo y prefijo se rechaza.
+        <Fact>
+        Public Sub Consecutivos_CambiarConsecutivo_GuardaYRechazaUnoMenor()
+            Dim l_str_marca As String = FormularioSitio.f_str_unico("")
+            f_obj_sql("insert into doc_tipoDocumento (eid, uid, active, tipoDocumento) values ('01', '', 1, @t)", "@t", "Tipo " & l_str_marca)
+            Dim l_str_tipo As String = CStr(f_obj_sql("select id from doc_tipoDocumento where tipoDocumento = @t", "@t", "Tipo " & l_str_marca))
+            For Each l_par In New Dictionary(Of String, String) From {{"A", "10"}, {"B", "50"}}
+                f_obj_sql("insert into doc_subtipoDocumento (eid, uid, active, subtipoDocumento, prefijo, consecutivo, id_tipoDocumento) values ('01', '', 1, @s, @p, @c, @t)",
+                          "@s", l_par.Key & l_str_marca, "@p", "P" & l_str_marca, "@c", l_par.Value, "@t", l_str_tipo)
+            Next
+            Dim l_str_sql As String = "select consecutivo from doc_subtipoDocumento where subtipoDocumento = @s"
+            ' La página agrupa los subtipos por el nombre de su tipo y falla con un subtipo cuyo tipo no existe (otras pruebas
+            ' crean subtipos con ids de tipo fijos; la semilla no trae doc_tipoDocumento: ver informe): esos tipos se crean.
+            f_obj_sql("insert into doc_tipoDocumento (id, eid, uid, active, tipoDocumento) select distinct s.id_tipoDocumento, '01', '', 1, concat('Tipo ', s.id_tipoDocumento)" &
+                      " from doc_subtipoDocumento s where s.id_tipoDocumento > 0 and not exists (select 1 from doc_tipoDocumento t where t.id = s.id_tipoDocumento)")
+            f_obj_sql("update doc_tipoDocumento set tipoDocumento = concat('Tipo ', id) where tipoDocumento is null")
+            ' Al guardar convierte el consecutivo de cada fila a número: los subtipos sin consecutivo (NULL) de otras pruebas lo
+            ' harían fallar; se les da 0.
+            f_obj_sql("update doc_subtipoDocumento set consecutivo = 0 where consecutivo is null")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/doc/consecutivos.aspx"
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_campo As String = f_str_campoConsecutivo(l_str_html, "A" & l_str_marca)
+                Assert.NotNull(l_str_campo)
+                ' Menor que el 50 del subtipo B (mismo tipo y prefijo): se rechaza con el mensaje.
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "bti_aceptar", New Dictionary(Of String, String) From {{l_str_campo, "20"}})
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "P" & l_str_marca & " - 20"))
+                Assert.Equal(10, CInt(f_obj_sql(l_str_sql, "@s", "A" & l_str_marca)))
+                ' Mayor que todos: se guarda.
+                l_str_html = l_obj.f_str_get(l_str_ruta)
+                l_str_campo = f_str_campoConsecutivo(l_str_html, "A" & l_str_marca)
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "bti_aceptar", New Dictionary(Of String, String) From {{l_str_campo, "60"}})
+
+                Assert.Equal(60, CInt(f_obj_sql(l_str_sql, "@s", "A" & l_str_marca)))
+                Assert.Equal(50, CInt(f_obj_sql(l_str_sql, "@s", "B" & l_str_marca)))
+            End Using
+        End Sub
+
         ' D8: el editor de llaves de licencia pide la segunda clave; una clave equivocada no guarda nada.
         <Fact>
         Public Sub LlavesLicencia_SegundaClaveEquivocada_NoGuarda()
@@ -258,6 +304,52 @@ Namespace sitio_pruebas.maestros
                 l_obj_escucha.Stop()
                 f_obj_sql("delete from gen_config where eid = '01' and modulo = 'otros' and config_codigo = @m", "@m", l_str_marca)
             End Try
+        End Sub
+
+        ' J3: con una regla de correo automático de visitas activa (código 6..., estrategia > 0) cada página abre con el
+        ' guion que lanza el envío de los correos pendientes (iniciarVisitas, que llama al método s_enviaCorreoVisitas).
+        <Fact>
+        Public Sub CorreosAutomaticos_ReglaDeVisitasActiva_LaPaginaLanzaElEnvio()
+            Dim l_str_marca As String = FormularioSitio.f_str_unico("6")
+            f_obj_sql("insert into gen_envioCorreo (eid, uid, active, envioCorreo, envioCorreo_codigo, estrategia) values ('01', '', 1, @m, @m, 1)", "@m", l_str_marca)
+            Try
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/cat/cat_marca.aspx")
+
+                    Assert.Equal("/forms/cat/cat_marca.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Contains("iniciarVisitas();", l_str_html)
+                End Using
+            Finally
+                f_obj_sql("delete from gen_envioCorreo where envioCorreo_codigo = @m", "@m", l_str_marca)
+            End Try
+        End Sub
+
+        ' J4: el servicio de correos de alquiler cuenta los correos que faltan de un registro de envío (pendientes/total).
+        <Fact>
+        Public Sub CorreosAlquiler_CalcularFaltantes_CuentaPendientesSobreTotal()
+            Dim l_str_marca As String = FormularioSitio.f_str_unico("Envio ")
+            f_obj_sql("insert into gen_envioCorreo (eid, uid, active, envioCorreo, cantidadReintento, estrategia) values ('01', '', 1, @m, 3, 1)", "@m", l_str_marca)
+            Dim l_str_envio As String = CStr(f_obj_sql("select id from gen_envioCorreo where envioCorreo = @m", "@m", l_str_marca))
+            f_obj_sql("insert into gen_registroEnvio (eid, uid, active, id_registroEnvio, id_envioCorreo, registroEnvio) values ('01', '', 1, 0, @e, @m)", "@e", l_str_envio, "@m", l_str_marca)
+            Dim l_str_registro As String = CStr(f_obj_sql("select id from gen_registroEnvio where registroEnvio = @m", "@m", l_str_marca))
+            ' Tres destinatarios: dos sin enviar y uno enviado.
+            For Each l_str_enviado As String In {"0", "0", "1"}
+                f_obj_sql("insert into gen_detalleRegistroEnvio (eid, uid, active, id_registroEnvio, email, enviado, enviar) values ('01', '', 1, @r, 'x@prueba.local', @e, 1)", "@r", l_str_registro, "@e", l_str_enviado)
+            Next
+            ' Tabla del cliente: el id del registro primero, id_envioCorreo, y la columna 6 que el servicio quita.
+            Dim l_str_tabla As String = "[{""id"":" & l_str_registro & ",""id_envioCorreo"":" & l_str_envio & ",""a"":1,""b"":2,""c"":3,""d"":4,""quitar"":5}]"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+
+                Dim l_str_respuesta As String = l_obj.f_str_post("/servicios/envioCorreo/envioCorreo.asmx/calcularCorreosFaltantes", "",
+                    New Dictionary(Of String, String) From {{"p_str_tabla", l_str_tabla}})
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Contains("""emailfaltante"":""2/3""", l_str_respuesta)
+                Assert.DoesNotContain("quitar", l_str_respuesta)
+            End Using
         End Sub
 
         ' D3: el árbol de familias muestra las familias de primer nivel de la empresa.

@@ -147,6 +147,24 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: "nuevo" de la barra deja la forma en edición sin registro y guardar crea la fila.
+        <Fact>
+        Public Sub TablaMarca_NuevoYGuardar_CreaElRegistro()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
+
+                Dim l_str_html As String = l_obj.f_str_get(MARCA)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, BARRA & "imbNuevo")
+                Assert.Equal("", FormularioSitio.f_str_valorCampo(l_str_html, "$txt_marca"))
+                FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, FORM_MARCA & "imbGuardar",
+                    New Dictionary(Of String, String) From {{FORM_MARCA & "txt_marca", l_str_marca}, {FORM_MARCA & "txt_marca_codigo", "N1"}})
+
+                Assert.Equal(MARCA, l_obj.f_str_rutaFinal())
+                Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from cat_marca where active = 1 and marca_codigo = 'N1' and marca = @m", "@m", l_str_marca)))
+            End Using
+        End Sub
+
         ' C1: buscar con parte del nombre filtra la tabla; con un único resultado la página lo elige.
         <Fact>
         Public Sub TablaMarca_Buscar_EncuentraElRegistro()
@@ -188,13 +206,19 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
+        ' Fuera: equ_campana, equ_falla, gas_gasto, gen_bodega y ter_sucursal abren en una base nueva pero no con las filas incompletas que
+        ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); cnt_contrato, dis_evento, dis_obra,
+        ' equ_alquiler, equ_equipo, gen_diaFestivo (no hay controles/formsV/gen_diaFestivo.ascx) y gen_tipoServicio (sus
+        ' pestañas se buscan con tipo 3 bajo la fila tipo 3) no abren.
         Public Shared ReadOnly Property PaginasTabla As IEnumerable(Of Object())
             Get
                 Return New List(Of Object()) From {
                     New Object() {"/forms/cat/cat_atributo.aspx"},
                     New Object() {"/forms/cat/cat_catalogo_actividad.aspx"},
+                    New Object() {"/forms/cat/cat_catalogo_equipo.aspx"},
                     New Object() {"/forms/cat/cat_catalogo_otro.aspx"},
                     New Object() {"/forms/cat/cat_catalogo_producto.aspx"},
+                    New Object() {"/forms/cat/cat_catalogo_repuesto.aspx"},
                     New Object() {"/forms/cat/cat_catalogo_tempario.aspx"},
                     New Object() {"/forms/cat/cat_dimension.aspx"},
                     New Object() {"/forms/cat/cat_listaPrecio.aspx"},
@@ -225,6 +249,7 @@ Namespace sitio_pruebas.maestros
                     New Object() {"/forms/gen/gen_accesosSamm.aspx"},
                     New Object() {"/forms/gen/gen_envioCorreo.aspx"},
                     New Object() {"/forms/gen/gen_familia.aspx"},
+                    New Object() {"/forms/gen/gen_impuesto.aspx"},
                     New Object() {"/forms/gen/gen_moneda.aspx"},
                     New Object() {"/forms/gen/gen_tipoArchivo.aspx"},
                     New Object() {"/forms/gen/gen_unidad.aspx"},

@@ -255,11 +255,11 @@ Partial Public Class frm_gen_impuesto : Inherits FormularioASPX
         Dim int_mviPos As Integer = 0
         Dim img_imagen As Image
 
-        dtt_secciones = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & samm_logica.enu_tipoFuncionalidad.seccion & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
+        dtt_secciones = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & samm_logica.enu_tipoFuncionalidad.tab & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
 
         If dtt_secciones.Rows.Count > 0 Then
             int_idFuncionalidad = dtt_secciones.Rows(0).Item("id")
-            dtt_secciones = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & samm_logica.enu_tipoFuncionalidad.tab & " and id_funcionalidad=" & int_idFuncionalidad, "orden", "", "")
+            dtt_secciones = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & samm_logica.enu_tipoFuncionalidad.seccion & " and id_funcionalidad=" & int_idFuncionalidad, "orden", "", "")
             m_mvw = New MultiView
 
             For Each drw_secciones As DataRow In dtt_secciones.Rows

@@ -5,7 +5,7 @@
 <%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_familia" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_arbolFamilia" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_arbolFamilia" a_str_tabla="gen_familia" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_modelos" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_modelos" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>

@@ -1,0 +1,147 @@
+Imports System.Data.Common
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports Microsoft.Practices.EnterpriseLibrary.Data
+Imports Xunit
+
+Namespace sitio_pruebas.maestros
+
+    ''' <summary>
+    ''' Pestañas de las páginas de tablas (C5: gui_funcionalidad tipo 1 bajo la fila tipo 3 de la tabla, 91_pestanas.sql),
+    ''' permisos del perfil (D7: pestaña inc_menu de seg_perfil) y unificación de duplicados (C4: botón unificar de la barra).
+    ''' </summary>
+    Public Class PruebasPestanas
+
+        ''' <summary>Ejecuta SQL parametrizado (pares nombre, valor) sobre samm2008 y devuelve el escalar.</summary>
+        Private Shared Function f_obj_sql(ByVal p_str_sql As String, ByVal ParamArray p_objV_pares() As Object) As Object
+            Dim l_obj_bd As Database = DatabaseFactory.CreateDatabase("samm2008")
+            Dim l_obj_comando As DbCommand = l_obj_bd.GetSqlStringCommand(p_str_sql)
+            For l_int_i As Integer = 0 To p_objV_pares.Length - 2 Step 2
+                l_obj_bd.AddInParameter(l_obj_comando, CStr(p_objV_pares(l_int_i)), DbType.String, CStr(p_objV_pares(l_int_i + 1)))
+            Next
+            Return l_obj_bd.ExecuteScalar(l_obj_comando)
+        End Function
+
+        ''' <summary>Crea una fila activa de la empresa 01 en la tabla (columna de texto dada) y devuelve su id.</summary>
+        ''' Los catálogos (cat_catalogo_x) son una fila de cat_catalogo y otra, del mismo id, de `cat_catalogo.x`.
+        Private Shared Function f_int_crearFila(ByVal p_str_tabla As String, ByVal p_str_columna As String, ByVal p_str_valor As String) As Integer
+            If p_str_tabla.StartsWith("cat_catalogo_") Then
+                Dim l_int_id As Integer = f_int_crearFila("cat_catalogo", p_str_columna, p_str_valor)
+                f_obj_sql("insert into `cat_catalogo." & p_str_tabla.Substring(13) & "` (id, eid, uid, active) values (@id, '01', '', 1)", "@id", CStr(l_int_id))
+                Return l_int_id
+            End If
+            f_obj_sql("insert into `" & p_str_tabla & "` (eid, uid, active, `" & p_str_columna & "`) values ('01', '', 1, @v)", "@v", p_str_valor)
+            Return CInt(f_obj_sql("select max(id) from `" & p_str_tabla & "` where `" & p_str_columna & "` = @v", "@v", p_str_valor))
+        End Function
+
+        ''' <summary>Abre la página de la tabla con el registro y pulsa la pestaña del control; devuelve la página.</summary>
+        Private Shared Function f_str_abrirPestana(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_control As String) As String
+            Dim l_str_html As String = p_obj.f_str_get(p_str_ruta)
+            Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_" & p_str_control & ")&#39;")
+            Assert.True(l_obj_m.Success, "sin la pestaña " & p_str_control)
+            Return FormularioSitio.f_str_enviar(p_obj, p_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                {"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+        End Function
+
+        ''' <summary>Pestañas de 91_pestanas.sql (módulo, tabla, columna de texto de la tabla, control) que abren aquí.</summary>
+        Public Shared ReadOnly Property Pestanas As IEnumerable(Of Object())
+            Get
+                ' Fuera (filas de 91_pestanas.sql que aquí no abren con una fila mínima de la tabla; ver informe):
+                ' seg_usuario inc_usuarioGenerarClave (DBNull a String en s_mostrarTab); cat_catalogo_equipo y
+                ' cat_catalogo_repuesto (la página falla en informacionMovil.s_eligeTabla: "Input string"); cat_catalogo_tempario (abre, pero tras
+                ' las demás pruebas su estado de vista pasa de 64 KB y ClienteSitio no puede enviarlo: FormUrlEncodedContent); cat_listaPrecio inc_excepciones (SQL del control mal formado);
+                ' cat_tarifa (f_dtt_formatoColumnaEstrategia: estrategia nula); ter_contacto inc_sucursalesContactos (contacto sin
+                ' tercero: Nodes(0) fuera de rango); ter_sucursal y gen_bodega (busquedaAvanzada.f_dtt_esRecursivo: DBNull a
+                ' Integer al iniciar); gen_envioCorreo inc_remitenteCorreo (DBNull a Integer en s_mostrarTab).
+                Return New List(Of Object()) From {
+                    New Object() {"seg", "seg_perfil", "perfil", "inc_menu"},
+                    New Object() {"seg", "seg_perfil", "perfil", "inc_estadosPerfil"},
+                    New Object() {"seg", "seg_perfil", "perfil", "inc_bloqueHome"},
+                    New Object() {"seg", "seg_usuario", "nombre", "inc_usuariosBodega"},
+                    New Object() {"seg", "seg_usuario", "nombre", "inc_competencias"},
+                    New Object() {"seg", "seg_cargo", "cargo", "inc_cargoEnvioCorreo"},
+                    New Object() {"seg", "seg_cargo", "cargo", "inc_imagenCargo"},
+                    New Object() {"seg", "seg_grupo", "grupo", "inc_usuariosGrupo"},
+                    New Object() {"cat", "cat_atributo", "atributo", "inc_opciones"},
+                    New Object() {"cat", "cat_catalogo_actividad", "catalogo", "inc_resumenActividad"},
+                    New Object() {"cat", "cat_catalogo_otro", "catalogo", "inc_resumenOtro"},
+                    New Object() {"cat", "cat_catalogo_producto", "catalogo", "inc_resumenProductos"},
+                    New Object() {"cat", "cat_listaPrecio", "listaPrecio", "inc_descuento"},
+                    New Object() {"cat", "cat_pruebaCheckList", "pruebaCheckList", "inc_atributosListas"},
+                    New Object() {"cat", "cat_pruebaCheckList", "pruebaCheckList", "inc_modelosEquipoLista"},
+                    New Object() {"cat", "cat_reemplazo", "reemplazo", "inc_modelosReemplazo"},
+                    New Object() {"lic", "lic_licencia", "licencia", "inc_parametros"}
+                }
+            End Get
+        End Property
+
+        ' C5: cada pestaña de una página de tabla abre su control con el registro elegido, sin la página de error.
+        <Theory>
+        <MemberData(NameOf(Pestanas))>
+        Public Sub Pestana_Abre_SuControlEnLaPaginaDeLaTabla(ByVal p_str_modulo As String, ByVal p_str_tabla As String, ByVal p_str_columna As String, ByVal p_str_control As String)
+            Dim l_int_id As Integer = f_int_crearFila(p_str_tabla, p_str_columna, FormularioSitio.f_str_unico("Pestaña "))
+            ' La página de atributos oculta las opciones salvo a los atributos de lista (tipo 4).
+            If p_str_tabla = "cat_atributo" Then f_obj_sql("update cat_atributo set id_tipoAtributo = 4 where id = @id", "@id", CStr(l_int_id))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/" & p_str_modulo & "/" & p_str_tabla & ".aspx?id=" & l_int_id
+
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, p_str_control)
+
+                Assert.Equal("/forms/" & p_str_modulo & "/" & p_str_tabla & ".aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("id=""ctl00_cph_general_" & p_str_control & "_", l_str_html)
+                Assert.Matches("Tabs_lnk_" & p_str_control & """ class=""[^""]*lnk_tab_seleccionado", l_str_html)
+            End Using
+        End Sub
+
+        ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
+        <Fact>
+        Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
+            Dim l_int_perfil As Integer = f_int_crearFila("seg_perfil", "perfil", FormularioSitio.f_str_unico("Perfil "))
+            Dim l_str_sql As String = "select count(*) from seg_perfil_funcionalidad where active = 1 and id_perfil = @p and id_funcionalidad = 12"
+            Assert.Equal(0, CInt(f_obj_sql(l_str_sql, "@p", CStr(l_int_perfil))))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/seg/seg_perfil.aspx?id=" & l_int_perfil
+
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_menu")
+                ' Nodo raíz del módulo Catálogos (gui_funcionalidad 12): su casilla es <árbol>_cs_<índice del nodo>.
+                Dim l_obj_nodo As Match = Regex.Match(l_str_html, "(ctl00_cph_general_inc_menu_trv_funcionalidad)_(\d+)_txt""[^>]*>Catálogos \(")
+                Assert.True(l_obj_nodo.Success, "sin el nodo Catálogos")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_menu$btn_aceptar", New Dictionary(Of String, String) From {
+                    {l_obj_nodo.Groups(1).Value & "_cs_" & l_obj_nodo.Groups(2).Value, "on"}})
+
+                Assert.Equal(1, CInt(f_obj_sql(l_str_sql, "@p", CStr(l_int_perfil))))
+            End Using
+        End Sub
+
+        ' C4: el botón unificar de la barra (91_pestanas.sql) abre pop_unificarContacto; elegido el destino y aceptado, las
+        ' referencias al contacto duplicado pasan al destino y el duplicado queda inactivo.
+        <Fact>
+        Public Sub Unificar_ContactoDuplicado_PasaSusReferenciasYLoDesactiva()
+            Dim l_str_marca As String = FormularioSitio.f_str_unico("")
+            Dim l_int_origen As Integer = f_int_crearFila("ter_contacto", "contacto", "Duplicado " & l_str_marca)
+            Dim l_int_destino As Integer = f_int_crearFila("ter_contacto", "contacto", "Destino " & l_str_marca)
+            f_obj_sql("insert into ter_contacto_sucursal (eid, uid, active, id_contacto, contacto_sucursal) values ('01', '', 1, @c, @m)", "@c", CStr(l_int_origen), "@m", l_str_marca)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/ter/ter_contacto.aspx?id=" & l_int_origen
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_boton As Match = Regex.Match(l_str_html, "name=""([^""]*\$imb_unificar)""")
+                Assert.True(l_obj_boton.Success, "sin el botón unificar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_obj_boton.Groups(1).Value)
+                Dim l_str_unificar As String = "ctl00$cph_barraHerramientas$popupInterno$ter/pop_unificarContacto.ascx$uni_unificar$"
+                Assert.Contains("name=""" & l_str_unificar & "bus_Destino$drpListado""", l_str_html)
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_unificar & "bti_aceptar", New Dictionary(Of String, String) From {
+                    {l_str_unificar & "bus_Destino$drpListado", CStr(l_int_destino)}, {l_str_unificar & "chb_eliminarOrigen", "on"}})
+
+                Assert.Equal(l_int_destino, CInt(f_obj_sql("select id_contacto from ter_contacto_sucursal where contacto_sucursal = @m", "@m", l_str_marca)))
+                Assert.False(CBool(f_obj_sql("select active from ter_contacto where id = @id", "@id", CStr(l_int_origen))))
+                Assert.True(CBool(f_obj_sql("select active from ter_contacto where id = @id", "@id", CStr(l_int_destino))))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
