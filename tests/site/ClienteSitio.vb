@@ -49,7 +49,9 @@ Namespace sitio_pruebas
             For Each l_par In p_dic_campos
                 l_lst.Add(l_par)
             Next
-            Return f_str_leer(m_obj_http.PostAsync(SITIO & p_str_ruta, New FormUrlEncodedContent(l_lst)).Result)
+            ' El cuerpo se codifica aquí: FormUrlEncodedContent de Mono no admite campos de más de 64 KB (estado de vista grande)
+            Dim l_str_cuerpo As String = String.Join("&", l_lst.Select(Function(p) WebUtility.UrlEncode(p.Key) & "=" & WebUtility.UrlEncode(p.Value)))
+            Return f_str_leer(m_obj_http.PostAsync(SITIO & p_str_ruta, New StringContent(l_str_cuerpo, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result)
         End Function
 
         Private Function f_str_leer(ByVal p_obj_respuesta As HttpResponseMessage) As String
