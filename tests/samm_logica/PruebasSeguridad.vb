@@ -67,10 +67,17 @@ Namespace samm_logica_pruebas
             Dim l_int_perfil As Integer = f_int_perfilConPermiso(l_str_formulario)
             Dim l_int_idFormulario As Integer = CInt(f_obj_valor("select id from gui_funcionalidad where nombreControl = @n and id_tipoFuncionalidad = 3", "@n", l_str_formulario))
 
+            ' dos pestañas (tipo 1) del formulario, una asignada al perfil; el comando asignado "crear" (tipo 5) no es pestaña
+            Dim l_int_pestana As Integer = f_int_nuevo("insert into gui_funcionalidad (eid, active, funcionalidad, id_tipoFuncionalidad, id_funcionalidad, nombreControl, nombreComando, orden)" &
+                " values ('01', 1, 'datos', 1, @padre, 'inc_datos', '', 3)", "@padre", l_int_idFormulario)
+            f_int_nuevo("insert into gui_funcionalidad (eid, active, funcionalidad, id_tipoFuncionalidad, id_funcionalidad, nombreControl, nombreComando, orden)" &
+                " values ('01', 1, 'otros', 1, @padre, 'inc_otros', '', 4)", "@padre", l_int_idFormulario)
+            f_int_nuevo("insert into seg_perfil_funcionalidad (eid, active, id_perfil, id_funcionalidad) values ('01', 1, @perfil, @f)", "@perfil", l_int_perfil, "@f", l_int_pestana)
+
             Dim l_dtt As DataTable = New Seguridad().f_dtt_permisosTAB(l_int_perfil, l_int_idFormulario)
 
             Assert.Equal(1, l_dtt.Rows.Count)
-            Assert.Equal("crear", CStr(l_dtt.Rows(0)("nombreComando")))
+            Assert.Equal("inc_datos", CStr(l_dtt.Rows(0)("nombreControl")))
         End Sub
 
         <Fact>
