@@ -76,6 +76,16 @@ Namespace sitio_pruebas.acceso
             Assert.StartsWith("ok|", p_obj.f_str_get("/forms/publica/ticket.aspx?u=" & Uri.EscapeDataString(p_str_usuario) & "&p=" & Uri.EscapeDataString(p_str_clave)))
         End Sub
 
+        ''' <summary>Llamada a un método de página como la hace ASP.NET AJAX: POST JSON a &lt;página&gt;/&lt;método&gt;.</summary>
+        Friend Function f_str_metodoPagina(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_json As String) As String
+            Dim l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj.a_obj_cookies}
+            Using l_obj_http As New HttpClient(l_obj_manejador)
+                Dim l_obj_contenido As New StringContent(p_str_json, Encoding.UTF8, "application/json")
+                l_obj_contenido.Headers.ContentType.CharSet = "utf-8"
+                Return l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, l_obj_contenido).Result.Content.ReadAsStringAsync().Result
+            End Using
+        End Function
+
         ''' <summary>GET con una cabecera propia (el sitio la ve como variable de servidor HTTP_&lt;nombre&gt;).</summary>
         Friend Function f_str_getConCabecera(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_cabecera As String, ByVal p_str_valor As String) As String
             Dim l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj.a_obj_cookies}

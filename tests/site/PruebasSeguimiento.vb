@@ -5,7 +5,7 @@ Imports System.Text
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.seguimiento
 
     ''' <summary>
     ''' Ayudas de las pruebas de seguimiento y servicio técnico: SQL parametrizado sobre la base de pruebas,
@@ -85,11 +85,61 @@ Namespace sitio_pruebas
                                   "@tipo", p_int_tipo, "@nombre", p_str_nombre, "@orden", p_int_orden)
         End Function
 
+        ''' <summary>OT mínima (doc_documento + doc_documento.ot) en estado 0; devuelve su id.</summary>
+        Friend Function f_int_ot(Optional ByVal p_int_subtipo As Integer = 0, Optional ByVal p_int_estado As Integer = 0) As Integer
+            Dim l_int_id As Integer = f_int_documento(2, p_int_subtipo, p_int_estado)
+            f_obj_sql("insert into `doc_documento.ot`(id, eid, uid, active, distribuyeCentros) values (@id, '01', '', 1, 1)", "@id", l_int_id)
+            Return l_int_id
+        End Function
+
+        ''' <summary>Estado de código dado del tipo (el primero por orden, como lo busca la aplicación); lo crea si no hay.</summary>
+        Friend Function f_int_estadoCodigo(ByVal p_int_tipo As Integer, ByVal p_str_codigo As String) As Integer
+            Dim l_obj_id As Object = f_obj_sql("select id from doc_estadoTipoDocumento where estadoTipoDocumento_codigo = @c and id_tipoDocumento = @t and active = 1 order by orden, id limit 1", "@c", p_str_codigo, "@t", p_int_tipo)
+            If l_obj_id IsNot Nothing AndAlso Not IsDBNull(l_obj_id) Then Return CInt(l_obj_id)
+            Return f_int_insertar("insert into doc_estadoTipoDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, id_tipoDocumento, estadoTipoDocumento, estadoTipoDocumento_codigo, orden, editaDocumento)" &
+                                  " values ('01', '', 1, now(), 1, @t, @c, @c, 90, 1)", "@t", p_int_tipo, "@c", p_str_codigo)
+        End Function
+
+        ''' <summary>Flujo de documentos desde el subtipo y estado dados (0: cualquiera) al estado resultado, que replica ítems y actividades según lo ejecutado; devuelve su id.</summary>
+        Friend Function f_int_flujo(ByVal p_int_subtipoOrigen As Integer, Optional ByVal p_int_estadoResultado As Integer = 0, Optional ByVal p_int_estadoOrigen As Integer = 0) As Integer
+            Return f_int_insertar("insert into doc_flujoDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, flujoDocumento, id_subtipoDocumento_origen, id_estadoTipoDocumento_origen," &
+                                  " id_estadoTipoDocumento_resultado, id_subtipoDocumento_destino, replicarItems, replicarItemsActividades) values ('01', '', 1, now(), 1, 'flujo prueba', @s, @eo, @er, 0, 1, 1)",
+                                  "@s", p_int_subtipoOrigen, "@eo", p_int_estadoOrigen, "@er", p_int_estadoResultado)
+        End Function
+
+        ''' <summary>Ítem del documento sobre un catálogo nuevo del tipo dado (2 = repuesto); devuelve su id.</summary>
+        Friend Function f_int_item(ByVal p_int_documento As Integer, ByVal p_dbl_cantidad As Double, ByVal p_dbl_total As Double, Optional ByVal p_int_tipoCatalogo As Integer = 2) As Integer
+            Dim l_int_catalogo As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo, id_tipoCatalogo)" &
+                                                           " values ('01', '', 1, now(), 1, 'catalogo prueba', @cod, @tipo)", "@cod", "CP" & Guid.NewGuid().ToString("N").Substring(0, 8), "@tipo", p_int_tipoCatalogo)
+            Return f_int_insertar("insert into doc_itemDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, id_documento, id_catalogo, itemDocumento, id_itemDocumento_superior," &
+                                  " cantidadPlaneado, cantidadEjecutado, totalPlaneado, totalEjecutado, porcentajeCliente, porcentajeDistribuidor, porcentajeFabricante)" &
+                                  " values ('01', '', 1, now(), 1, @doc, @cat, 'item prueba', 0, @cant, @cant, @total, @total, 100, 0, 0)",
+                                  "@doc", p_int_documento, "@cat", l_int_catalogo, "@cant", p_dbl_cantidad, "@total", p_dbl_total)
+        End Function
+
+        ''' <summary>Nombre (name) del primer control del html cuyo name termina en el sufijo dado.</summary>
+        Friend Function f_str_nombreControl(ByVal p_str_html As String, ByVal p_str_sufijo As String) As String
+            Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(p_str_html, "name=""([^""]*" & Text.RegularExpressions.Regex.Escape(p_str_sufijo) & ")""")
+            Assert.True(l_obj_m.Success, "no está el control " & p_str_sufijo)
+            Return l_obj_m.Groups(1).Value
+        End Function
+
+        ''' <summary>
+        ''' Las búsquedas en árbol (busquedaAvanzada: equipo, sucursal, zona) leen el superior con CInt. La aplicación escribe 0
+        ''' cuando no hay superior, pero las filas que otras pruebas insertan con SQL lo dejan nulo: se dejan como las escribe la aplicación.
+        ''' </summary>
+        Friend Sub s_superioresSinNulos()
+            For Each l_str_tabla As String In {"equ_equipo|id_equipo", "ter_sucursal|id_sucursal", "gen_zona|id_zona"}
+                f_obj_sql("update " & l_str_tabla.Split("|"c)(0) & " set " & l_str_tabla.Split("|"c)(1) & " = 0 where " & l_str_tabla.Split("|"c)(1) & " is null")
+            Next
+        End Sub
+
     End Module
 
     ''' <summary>
     ''' Seguimiento de documentos en el sitio en marcha: abrir un documento por id, avisos y métodos de página
-    ''' comunes de FormularioASPX (siguiente aviso, fecha límite, solicitante, comentarios).
+    ''' comunes de FormularioASPX (siguiente aviso, fecha límite, solicitante, comentarios), quién paga, incentivos,
+    ''' localizaciones, cierre masivo de documentos y de OTs, y la encuesta pública del cliente.
     ''' </summary>
     Public Class PruebasSeguimiento
 
@@ -139,7 +189,7 @@ Namespace sitio_pruebas
         Public Sub CalcularFecha_ElContratoDelEquipoMandaSobreLaPrioridad()
             Dim l_int_prioridad As Integer = f_int_insertar("insert into doc_prioridadDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, prioridadDocumento, tiempoRespuesta)" &
                                                             " values ('01', '', 1, now(), 1, 'prueba', 5)")
-            Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo) values ('01', '', 1, now(), 1)")
+            Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo) values ('01', '', 1, now(), 1, 0)")
             Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo) values ('01', '', 1, now(), 1)")
             f_int_insertar("insert into cnt_contratoEquipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_contrato, id_equipo) values ('01', '', 1, now(), 1, @c, @e)", "@c", l_int_contrato, "@e", l_int_equipo)
             f_int_insertar("insert into cnt_tiempoRespuesta(eid, uid, active, fechaCreacion, id_usuario_creo, id_contrato, id_prioridadDocumento, tiempoLimite) values ('01', '', 1, now(), 1, @c, @p, 2)",
@@ -160,6 +210,207 @@ Namespace sitio_pruebas
                 Assert.Equal("{""d"":""||""}", f_str_metodoPagina(l_obj, PAGINA & "/s_cargarSolicitante",
                     "{""p_int_idDocumento"":" & l_int_doc & ",""p_int_subtipoDocumento"":" & l_int_sinSolicitante & ",""p_int_idUsuario"":1,""p_str_eid"":""01""}"))
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub QuienPaga_ItemPorItemEnPorcentaje_GuardaElRepartoDelItem()
+            Dim l_int_subtipo As Integer = f_int_subtipo(2)
+            f_int_flujo(l_int_subtipo)
+            Dim l_int_ot As Integer = f_int_ot(l_int_subtipo)
+            Dim l_int_item As Integer = f_int_item(l_int_ot, 1, 1000)
+            Dim l_str_ruta As String = "/forms/doc/quienPaga.aspx?d=" & l_int_ot
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("/forms/doc/quienPaga.aspx", l_obj.f_str_rutaFinal())
+                ' se elige ítem por ítem y porcentaje (cada opción hace su postback)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$rbl_porcentajeOrValor$0"}, {"ctl00$cph_general$rbl_totales", "1"}, {"ctl00$cph_general$rbl_porcentajeOrValor", "1"}})
+                Dim l_str_fila As String = f_str_nombreControl(l_str_html, "$txt_cliente").Replace("$txt_cliente", "$")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$rbl_totales", "1"}, {"ctl00$cph_general$rbl_porcentajeOrValor", "1"},
+                    {l_str_fila & "txt_cliente", "60"}, {l_str_fila & "txt_proveedor", "30"}, {l_str_fila & "txt_otro", "10"}, {l_str_fila & "txt_total", "1000"},
+                    {"ctl00$cph_general$bti_guardarPorcentaje.x", "1"}, {"ctl00$cph_general$bti_guardarPorcentaje.y", "1"}})
+                Assert.Equal("/forms/doc/quienPaga.aspx", l_obj.f_str_rutaFinal())
+            End Using
+            Assert.Equal(60.0, CDbl(f_obj_sql("select porcentajeCliente from doc_itemDocumento where id = @id", "@id", l_int_item)))
+            Assert.Equal(30.0, CDbl(f_obj_sql("select porcentajeDistribuidor from doc_itemDocumento where id = @id", "@id", l_int_item)))
+            Assert.Equal(10.0, CDbl(f_obj_sql("select porcentajeFabricante from doc_itemDocumento where id = @id", "@id", l_int_item)))
+        End Sub
+
+        <Fact>
+        Public Sub QuienPaga_EstadoFueraDelFlujoDeDocumentos_NoDejaGuardar()
+            Dim l_int_ot As Integer = f_int_ot(f_int_subtipo(2))
+            Dim l_int_item As Integer = f_int_item(l_int_ot, 1, 1000)
+            Dim l_str_ruta As String = "/forms/doc/quienPaga.aspx?d=" & l_int_ot
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "estadoNoPermitidoGuardar"), l_str_html)
+                Assert.Matches("name=""ctl00\$cph_general\$bti_guardarPorcentaje""[^>]*aspNetDisabled", l_str_html)
+                Dim l_str_fila As String = f_str_nombreControl(l_str_html, "$txt_cliente").Replace("$txt_cliente", "$")
+                l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$rbl_totales", "1"}, {"ctl00$cph_general$rbl_porcentajeOrValor", "1"},
+                    {l_str_fila & "txt_cliente", "60"}, {l_str_fila & "txt_proveedor", "30"}, {l_str_fila & "txt_otro", "10"}, {l_str_fila & "txt_total", "1000"},
+                    {"ctl00$cph_general$bti_guardarPorcentaje.x", "1"}, {"ctl00$cph_general$bti_guardarPorcentaje.y", "1"}})
+            End Using
+            Assert.Equal(100.0, CDbl(f_obj_sql("select porcentajeCliente from doc_itemDocumento where id = @id", "@id", l_int_item)))
+        End Sub
+
+        <Fact>
+        Public Sub CierreMasivoOT_ListaSoloLasOTsEnEstadosQuePasanACerrada()
+            Dim l_int_cerrada As Integer = f_int_estadoCodigo(2, "CER")
+            Dim l_int_ejecutada As Integer = f_int_estado(2, "ejecutada " & Guid.NewGuid().ToString("N").Substring(0, 6), 55)
+            Dim l_int_abierta As Integer = f_int_estado(2, "abierta " & Guid.NewGuid().ToString("N").Substring(0, 6), 51)
+            f_int_flujo(0, l_int_cerrada, l_int_ejecutada)
+            Dim l_int_otEjecutada As Integer = f_int_ot(0, l_int_ejecutada)
+            Dim l_int_otAbierta As Integer = f_int_ot(0, l_int_abierta)
+            s_superioresSinNulos()
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/doc/cierreMasivoOT.aspx")
+                Assert.Equal("/forms/doc/cierreMasivoOT.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("_lbl_id"">" & l_int_otEjecutada & "<", l_str_html)
+                Assert.DoesNotContain("_lbl_id"">" & l_int_otAbierta & "<", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Cierre masivo (cierreMasivoDocumentos.aspx) de los documentos dados, paso a paso como en el navegador: elegir el
+        ''' subtipo (como lo elige la búsqueda al volver de la ventana de registro nuevo: hdd_id y postback de lnk_nuevoDrp,
+        ''' igual con lista o con grilla), buscar, marcar los documentos, siguiente y aceptar el cierre. Devuelve la última página.
+        ''' </summary>
+        Private Shared Function f_str_cerrarMasivo(ByVal p_obj As ClienteSitio, ByVal p_int_subtipo As Integer, ByVal ParamArray p_intV_documentos As Integer()) As String
+            Const RUTA As String = "/forms/doc/cierreMasivoDocumentos.aspx"
+            Const BUS As String = "ctl00$cph_general$buscarDocumentos1$"
+            Dim l_str_html As String = p_obj.f_str_get(RUTA)
+            l_str_html = p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                {"__EVENTTARGET", BUS & "bus_subtipo_documento$lnk_nuevoDrp"}, {BUS & "bus_subtipo_documento$hdd_id", CStr(p_int_subtipo)}})
+            l_str_html = p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{BUS & "bti_aceptar.x", "1"}, {BUS & "bti_aceptar.y", "1"}})
+            Dim l_dic As New Dictionary(Of String, String) From {{BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}}
+            For Each l_int_doc As Integer In p_intV_documentos
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_doc & "<")
+                Assert.True(l_obj_m.Success, "la búsqueda no lista el documento " & l_int_doc)
+                l_dic(BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar") = "on"
+            Next
+            l_str_html = p_obj.f_str_post(RUTA, l_str_html, l_dic)
+            Return p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                {"ctl00$cph_general$cerrarDocumentos1$txt_notas", "cierre de prueba"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.x", "1"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.y", "1"}})
+        End Function
+
+        <Fact>
+        Public Sub CierreMasivo_CierraLosDocumentosMarcadosSinHijosAbiertos()
+            Dim l_int_subtipo As Integer = f_int_subtipo(1)
+            Dim l_int_cerrada As Integer = f_int_estadoCodigo(1, "CER")
+            Dim l_int_aprobada As Integer = f_int_estado(1, "aprobada " & Guid.NewGuid().ToString("N").Substring(0, 6), 53)
+            f_int_flujo(l_int_subtipo, l_int_cerrada, l_int_aprobada)
+            Dim l_int_doc As Integer = f_int_documento(1, l_int_subtipo, l_int_aprobada)
+            ' el otro documento tiene un documento hijo abierto: no se puede cerrar todavía
+            Dim l_int_conHijo As Integer = f_int_documento(1, l_int_subtipo, l_int_aprobada)
+            Dim l_int_hijo As Integer = f_int_documento(2, f_int_subtipo(2), l_int_aprobada)
+            f_obj_sql("update doc_documento set id_documento = @p where id = @h", "@p", l_int_conHijo, "@h", l_int_hijo)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_cerrarMasivo(l_obj, l_int_subtipo, l_int_doc, l_int_conHijo)
+                Assert.Equal("/forms/doc/cierreMasivoDocumentos.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("cerrarDocumentos1_lbl_mensaje"">" & ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria") & "<", l_str_html)
+            End Using
+            Assert.Equal(l_int_cerrada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
+            Assert.Equal(l_int_aprobada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_conHijo)))
+        End Sub
+
+        ''' <summary>Enlace público de la encuesta como lo arma la aplicación (inc_evaluaciones): d y e cifrados con su criptografía.</summary>
+        Private Shared Function f_str_enlaceEncuesta(ByVal p_int_documento As Integer, ByVal p_int_evaluacion As Integer) As String
+            Dim l_obj_cripto As samcore.ICriptografia = samcore.FabricaCriptografia.f_obj_obtenerCriptografia()
+            Return "/servicios/srv/evaluacion.aspx?d=" & l_obj_cripto.f_str_encriptar(CStr(p_int_documento), "") & "&e=" & l_obj_cripto.f_str_encriptar(CStr(p_int_evaluacion), "")
+        End Function
+
+        <Fact>
+        Public Sub EncuestaPublica_GuardaLaRespuestaDelClienteUnaSolaVez()
+            Dim l_int_ot As Integer = f_int_ot()
+            Dim l_int_evaluacion As Integer = f_int_insertar("insert into doc_evaluacion(eid, uid, active, evaluacion, evaluacion_codigo, activa) values ('01', '', 1, 'encuesta prueba', 'EP', 1)")
+            Dim l_str_pregunta As String = "pregunta " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_pregunta As Integer = f_int_insertar("insert into doc_pregunta(eid, uid, active, activa, id_evaluacion, orden, pregunta) values ('01', '', 1, 1, @e, 1, @p)", "@e", l_int_evaluacion, "@p", l_str_pregunta)
+            f_int_insertar("insert into doc_opcionRespuesta(eid, uid, active, activa, id_pregunta, orden, opcionRespuesta) values ('01', '', 1, 1, @p, 1, 'malo')", "@p", l_int_pregunta)
+            Dim l_int_bueno As Integer = f_int_insertar("insert into doc_opcionRespuesta(eid, uid, active, activa, id_pregunta, orden, opcionRespuesta) values ('01', '', 1, 1, @p, 2, 'bueno')", "@p", l_int_pregunta)
+            Dim l_str_enlace As String = f_str_enlaceEncuesta(l_int_ot, l_int_evaluacion)
+            ' el cliente abre el enlace sin sesión
+            Using l_obj As New ClienteSitio()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_enlace)
+                Assert.Equal("/servicios/srv/evaluacion.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains(l_str_pregunta, l_str_html)
+                Dim l_str_opciones As String = f_str_nombreControl(l_str_html, "$rblOpciones")
+                l_str_html = l_obj.f_str_post(l_str_enlace, l_str_html, New Dictionary(Of String, String) From {
+                    {l_str_opciones, CStr(l_int_bueno)}, {"ctl00$cph_general$evaluacionOT$fecFecha$txt_fecha", Format(Today, "dd/MM/yyyy")}, {"ctl00$cph_general$evaluacionOT$fecFecha$txt_hora", "10:00"},
+                    {"ctl00$cph_general$evaluacionOT$tbox_observaciones$txt_texto", "buen servicio"},
+                    {"ctl00$cph_general$evaluacionOT$btiAceptar.x", "1"}, {"ctl00$cph_general$evaluacionOT$btiAceptar.y", "1"}})
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria"), l_str_html)
+                ' respondida una vez, la encuesta queda cerrada: el botón se deshabilita
+                Assert.Matches("name=""ctl00\$cph_general\$evaluacionOT\$btiAceptar""[^>]*aspNetDisabled", l_str_html)
+            End Using
+            Assert.Equal("buen servicio", CStr(f_obj_sql("select observaciones from doc_documento_evaluacion where id_documento = @d and id_evaluacion = @e", "@d", l_int_ot, "@e", l_int_evaluacion)))
+            Assert.Equal(l_int_bueno, CInt(f_obj_sql("select id_opcionRespuesta from doc_documento_opcionRespuesta where id_documento = @d and id_pregunta = @p", "@d", l_int_ot, "@p", l_int_pregunta)))
+        End Sub
+
+        <Fact>
+        Public Sub EncuestaPublica_EnlaceAlterado_NoMuestraLaEncuesta()
+            Using l_obj As New ClienteSitio()
+                Dim l_str_html As String = l_obj.f_str_get("/servicios/srv/evaluacion.aspx?d=1&e=1")
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "errorUrl"), l_str_html)
+                Assert.DoesNotContain("btiAceptar", l_str_html)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Localizacion_ReparteLaCantidadDelItemEnLasLocalizacionesDeSuBodega()
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_tipoCatalogo As Integer = f_int_insertar("insert into cat_tipoCatalogo(eid, uid, active, tipoCatalogo, afectaInventario) values ('01', '', 1, 'inventario prueba', 1)")
+            Dim l_int_catalogo As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, catalogo, catalogo_codigo, id_tipoCatalogo) values ('01', '', 1, 'tornillo', @c, @t)", "@c", "TOR" & l_str_sufijo, "@t", l_int_tipoCatalogo)
+            Dim l_int_bodega As Integer = f_int_insertar("insert into gen_bodega(eid, uid, active, bodega, usaLocalizacion) values ('01', '', 1, 'bodega prueba', 1)")
+            f_int_insertar("insert into gen_bodega_usuario(eid, uid, active, id_bodega, id_usuario, sugerir) values ('01', '', 1, @b, 1, 1)", "@b", l_int_bodega)
+            Dim l_int_catalogoBodega As Integer = f_int_insertar("insert into cat_catalogo_bodega(eid, uid, active, id_bodega, id_catalogo, existencia, existenciaMaxima) values ('01', '', 1, @b, @c, 0, 100)", "@b", l_int_bodega, "@c", l_int_catalogo)
+            Dim l_int_localizacion As Integer = f_int_insertar("insert into gen_localizacion(eid, uid, active, localizacion, id_catalogo_bodega, existencia, existenciaMaxima) values ('01', '', 1, @l, @cb, 0, 50)", "@l", "LOC-" & l_str_sufijo, "@cb", l_int_catalogoBodega)
+            Dim l_int_doc As Integer = f_int_documento(5, 0, f_int_estado(5, "abierta " & l_str_sufijo, 51))
+            Dim l_int_item As Integer = f_int_insertar("insert into doc_itemDocumento(eid, uid, active, id_documento, id_catalogo, itemDocumento, id_itemDocumento_superior, id_bodega, cantidadPlaneado)" &
+                                                       " values ('01', '', 1, @d, @c, 'tornillo', 0, @b, 4)", "@d", l_int_doc, "@c", l_int_catalogo, "@b", l_int_bodega)
+            Dim l_str_ruta As String = "/forms/doc/localizacion.aspx?d=" & l_int_doc
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("/forms/doc/localizacion.aspx", l_obj.f_str_rutaFinal())
+                ' filas: el ítem, su bodega y la localización de la bodega
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "LOC-" & l_str_sufijo & "</td><td><span id=""[^""]*_(ctl\d+)_lbl_id""")
+                Assert.True(l_obj_m.Success, "no se lista la localización")
+                Const GRILLA As String = "ctl00$cph_general$grd_localizaciones$"
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {GRILLA & "ctl02$txt_cantidad", "4"}, {GRILLA & "ctl03$txt_cantidad", "0"}, {GRILLA & l_obj_m.Groups(1).Value & "$txt_cantidad", "4"},
+                    {"ctl00$cph_general$imbAceptar.x", "1"}, {"ctl00$cph_general$imbAceptar.y", "1"}})
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria"), l_str_html)
+            End Using
+            Assert.Equal(4.0, CDbl(f_obj_sql("select cantidad from gen_localizacion_itemDocumento where active = 1 and id_itemDocumento = @i and id_localizacion = @l", "@i", l_int_item, "@l", l_int_localizacion)))
+        End Sub
+
+        <Fact>
+        Public Sub Incentivos_GuardaLasHorasDeCadaTecnicoSinPasarLaCantidadDelDocumento()
+            Dim l_int_ot As Integer = f_int_ot()
+            Dim l_int_item As Integer = f_int_item(l_int_ot, 10, 1000)
+            Dim l_str_periodo As String = Format(Now, "yyyyMM")
+            Dim l_int_soporte1 As Integer = f_int_insertar("insert into doc_soporteItemDocumento(eid, uid, active, id_itemdocumento, id_usuario, periodo, duracionPlaneada) values ('01', '', 1, @i, 1, @p, -1)", "@i", l_int_item, "@p", l_str_periodo)
+            Dim l_int_soporte2 As Integer = f_int_insertar("insert into doc_soporteItemDocumento(eid, uid, active, id_itemdocumento, id_usuario, periodo, duracionPlaneada) values ('01', '', 1, @i, 1, @p, -1)", "@i", l_int_item, "@p", l_str_periodo)
+            Dim l_str_ruta As String = "/forms/doc/incentivos.aspx?d=" & l_int_ot
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("/forms/doc/incentivos.aspx", l_obj.f_str_rutaFinal())
+                ' abierto el periodo, cada técnico propone su parte de lo planeado (10 / 2)
+                Assert.Contains("value=""5""", l_str_html)
+                Dim l_dic As New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$grvSoporte$ctl02$txtCantidad", "6"}, {"ctl00$cph_general$grvSoporte$ctl03$txtCantidad", "7"},
+                    {"ctl00$cph_general$imbAceptar.x", "1"}, {"ctl00$cph_general$imbAceptar.y", "1"}}
+                ' 6 + 7 pasa las 10 del documento: no se guarda
+                Dim l_str_rechazo As String = l_obj.f_str_post(l_str_ruta, l_str_html, l_dic)
+                Assert.Contains(": 3", l_str_rechazo)
+                Assert.Equal(-1.0, CDbl(f_obj_sql("select duracionPlaneada from doc_soporteItemDocumento where id = @id", "@id", l_int_soporte1)))
+                l_dic("ctl00$cph_general$grvSoporte$ctl02$txtCantidad") = "3"
+                l_dic("ctl00$cph_general$grvSoporte$ctl03$txtCantidad") = "4"
+                l_obj.f_str_post(l_str_ruta, l_str_html, l_dic)
+            End Using
+            Assert.Equal(3.0, CDbl(f_obj_sql("select duracionPlaneada from doc_soporteItemDocumento where id = @id", "@id", l_int_soporte1)))
+            Assert.Equal(4.0, CDbl(f_obj_sql("select duracionPlaneada from doc_soporteItemDocumento where id = @id", "@id", l_int_soporte2)))
         End Sub
 
     End Class

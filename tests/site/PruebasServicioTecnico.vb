@@ -1,10 +1,10 @@
 Imports Xunit
 
-Namespace sitio_pruebas
+Namespace sitio_pruebas.seguimiento
 
     ''' <summary>
     ''' Servicio técnico en el sitio en marcha: mover una programación en la grilla de turnos (EditarProgramacion) con sus
-    ''' reglas de cruce de horario y de motivo de reagendamiento.
+    ''' reglas de cruce de horario y de motivo de reagendamiento; firma masiva de reportes técnicos; diseñador de listas de chequeo.
     ''' </summary>
     Public Class PruebasServicioTecnico
 
@@ -13,8 +13,8 @@ Namespace sitio_pruebas
         ''' <summary>Técnico propio de la prueba (sus programaciones no se cruzan con las de otras pruebas).</summary>
         Private Shared Function f_int_tecnico() As Integer
             Dim l_str_nombre As String = "tecnico " & Guid.NewGuid().ToString("N").Substring(0, 8)
-            Return f_int_insertar("insert into seg_usuario(eid, uid, active, fechaCreacion, id_usuario_creo, nombre, usuario, id_perfil, id_cargo)" &
-                                  " values ('01', '', 1, now(), 1, @n, @n, 1, 1)", "@n", l_str_nombre)
+            Return f_int_insertar("insert into seg_usuario(eid, uid, active, fechaCreacion, id_usuario_creo, nombre, usuario, id_perfil, id_cargo, habilitado)" &
+                                  " values ('01', '', 1, now(), 1, @n, @n, 1, 1, 1)", "@n", l_str_nombre)
         End Function
 
         Private Shared Function f_int_programacion(ByVal p_int_tecnico As Integer, ByVal p_dat_desde As Date, ByVal p_dbl_horas As Double, ByVal p_int_tipo As Integer) As Integer
@@ -66,6 +66,52 @@ Namespace sitio_pruebas
             End Using
             Assert.Equal(New Date(2026, 12, 20, 10, 0, 0), CDate(f_obj_sql("select desde_fh from ort_programacion where id = @id", "@id", l_int_prog)))
             Assert.Equal(0L, CLng(f_obj_sql("select count(*) from ort_programacionHistorico where id_programacion = @id", "@id", l_int_prog)))
+        End Sub
+
+        <Fact>
+        Public Sub FirmarReportes_FirmaTodosLosReportesMarcadosYYaNoLosLista()
+            Const RUTA As String = "/forms/doc/firmarReportes.aspx"
+            Const BUS As String = "ctl00$cph_general$buscarReportes$"
+            Const FIRMAR As String = "ctl00$cph_general$busFirmarReportes$"
+            Dim l_int_tecnico As Integer = f_int_tecnico()
+            Dim l_int_ot As Integer = f_int_ot()
+            Dim l_int_numero As Integer = 900000 + New Random().Next(99999)
+            f_obj_sql("update doc_documento set documento_numero = @n where id = @id", "@n", l_int_numero, "@id", l_int_ot)
+            ' dos visitas del técnico, cada una con su reporte
+            Dim l_intV_reportes(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                l_intV_reportes(l_int_i) = f_int_insertar("insert into ort_reporteTecnico(eid, uid, active, fechaCreacion, reporteTecnico, reporteTecnico_codigo, `id_documento.ot`) values ('01', '', 1, now(), 'reporte prueba', 'RT', @ot)", "@ot", l_int_ot)
+                f_int_insertar("insert into ort_programacion(eid, uid, active, id_usuario, desde_fh, duracion, id_tipoProgramacion, id_reporteTecnico, `id_documento.ot`) values ('01', '', 1, @u, now(), 1, 1, @r, @ot)",
+                               "@u", l_int_tecnico, "@r", l_intV_reportes(l_int_i), "@ot", l_int_ot)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                ' buscar los reportes sin firmar de la OT por su número
+                s_superioresSinNulos()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_dic_buscar As New Dictionary(Of String, String) From {{BUS & "txt_documento_numero", CStr(l_int_numero)}, {BUS & "bti_aceptar.x", "1"}, {BUS & "bti_aceptar.y", "1"}}
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, l_dic_buscar)
+                Dim l_dic_marcar As New Dictionary(Of String, String) From {{BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}}
+                For Each l_int_reporte As Integer In l_intV_reportes
+                    Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id""[^>]*>" & l_int_reporte & "<")
+                    Assert.True(l_obj_m.Success, "la búsqueda no lista el reporte " & l_int_reporte)
+                    l_dic_marcar(BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar") = "on"
+                Next
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, l_dic_marcar)
+                ' la firma dibujada llega como imagen en data URL
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {FIRMAR & "hdd_image", "data:image/png;base64,iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNkYPhfDwAChwGA60e6kgAAAABJRU5ErkJggg=="},
+                    {FIRMAR & "bti_aceptar.x", "1"}, {FIRMAR & "bti_aceptar.y", "1"}})
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "confirmarFirmar"), l_str_html)
+                For Each l_int_reporte As Integer In l_intV_reportes
+                    Assert.Equal(1L, CLng(f_obj_sql("select count(*) from gen_firma where active = 1 and tabla = 'ort_reporteTecnico' and idobjeto = @r", "@r", l_int_reporte)))
+                Next
+                ' firmados, la búsqueda ya no los trae
+                l_str_html = l_obj.f_str_get(RUTA)
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, l_dic_buscar)
+                For Each l_int_reporte As Integer In l_intV_reportes
+                    Assert.DoesNotMatch("grd_ot_ctl\d+_lbl_id""[^>]*>" & l_int_reporte & "<", l_str_html)
+                Next
+            End Using
         End Sub
 
         <Fact>

@@ -152,7 +152,7 @@ Partial Class controles_doc_firmarReportes
         Dim int_reporte As Integer = 0
         Dim firmas As IFirmas = FabricaFirmas.f_obj_obtenerFirma(f_str_empresaActual, f_int_clienteAutenticado)
         ' Signs reports in list order. The loop stops at the first response whose part before "|"
-        ' is not correcto, by pushing the index past the end.
+        ' is not exito (the success answer of f_str_firmarObjeto), by pushing the index past the end.
         While int_reporte < m_str_idReportes.Split(",").Length
             ' Without a captured signature the result stays empty, so the loop ends on its first
             ' pass and nothing is signed.
@@ -160,7 +160,7 @@ Partial Class controles_doc_firmarReportes
                 str_resultado = firmas.f_str_firmarObjeto(m_str_idReportes.Split(",")(int_reporte), "ort_reporteTecnico", "", by_img)
             End If
             If str_resultado.Contains("|") Then
-                If str_resultado.Split("|")(0).Equals(samcore.respuesta.correcto.ToString) Then
+                If str_resultado.Split("|")(0).Equals(samcore.respuesta.exito.ToString) Then
                     int_reporte = int_reporte + 1
                 Else
                     int_reporte = m_str_idReportes.Split(",").Length + 1
@@ -175,7 +175,7 @@ Partial Class controles_doc_firmarReportes
         ' report was signed; otherwise the raw response is shown. In every case the signing area
         ' is hidden and the button disabled.
         If str_resultado.Contains("|") Then
-            If str_resultado.Split("|")(0).Equals(samcore.respuesta.correcto.ToString) Then
+            If str_resultado.Split("|")(0).Equals(samcore.respuesta.exito.ToString) Then
                 tr_worpace.Visible = False
                 bti_aceptar.Enabled = False
                 lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_mensajes", "confirmarFirmar")

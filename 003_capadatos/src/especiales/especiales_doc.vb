@@ -191,8 +191,14 @@ Namespace samm_datos
         End Function
 
         ''' <summary>Recordatorios que cumplen un filtro.</summary>
+        ''' <summary>
+        ''' Hilos de los comentarios dados (documentoComentario.aspx pasa la lista de ids "-1,5,9": los comentarios y sus
+        ''' comentarios padre): los comentarios de la lista y sus respuestas.
+        ''' </summary>
         Public Shared Function f_dtt_recordatoriosXFiltro(p_str_filtro As String) As DataTable
-            Return f_dtt_consultar(str_vista, p_str_filtro, "fechaRecordar_fh desc", "", "")
+            Dim l_str_ids As String = System.Text.RegularExpressions.Regex.Replace(If(p_str_filtro, ""), "[^0-9,\-]", "").Trim(","c)
+            If l_str_ids = "" Then l_str_ids = "-1"
+            Return f_dtt_consultar(str_vista, "id in (" & l_str_ids & ") or id_documentoComentario in (" & l_str_ids & ")", "fechaRecordar_fh desc", "", "")
         End Function
 
         ''' <summary>

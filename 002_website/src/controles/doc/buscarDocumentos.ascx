@@ -26,5 +26,8 @@
   <tr><td><asp:CheckBox ID="chb_seleccionarTODO" runat="server" /></td></tr>
   <tr><td><asp:DropDownList ID="drpnum" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_ot" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_ot" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
+    <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+    <asp:BoundField DataField="prefijo" /><asp:BoundField DataField="documento_numero" /><asp:BoundField DataField="fecha_fh" /><asp:BoundField DataField="documento" />
+  </Columns></asp:GridView></td></tr>
 </table>

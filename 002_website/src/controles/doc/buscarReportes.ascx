@@ -30,5 +30,8 @@
   <tr><td><asp:CheckBox ID="chb_seleccionarTODO" runat="server" /></td></tr>
   <tr><td><asp:DropDownList ID="drpnum" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_ot" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:HyperLink ID="hyp_reporte" runat="server"></asp:HyperLink></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_ot" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
+    <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label><asp:HyperLink ID="hyp_reporte" runat="server" Text='<%# Eval("reporteTecnico_codigo") %>'></asp:HyperLink></ItemTemplate></asp:TemplateField>
+    <asp:BoundField DataField="reporteTecnico" /><asp:BoundField DataField="fechaCreacion" /><asp:BoundField DataField="seg_usuario_nombre" />
+  </Columns></asp:GridView></td></tr>
 </table>

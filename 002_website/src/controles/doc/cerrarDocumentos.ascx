@@ -4,7 +4,10 @@
   <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_documentos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:HyperLink ID="hyp_documento" runat="server"></asp:HyperLink> <asp:Image ID="imbCerrar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_documentos" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
+    <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label><asp:HyperLink ID="hyp_documento" runat="server" Text='<%# Eval("prefijo") & " " & Eval("documento_numero") %>'></asp:HyperLink><asp:Image ID="imbCerrar" runat="server" /></ItemTemplate></asp:TemplateField>
+    <asp:BoundField DataField="fecha_fh" />
+  </Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG2" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblMensajeNoCierra" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_codigo" runat="server"></asp:Label></td></tr>

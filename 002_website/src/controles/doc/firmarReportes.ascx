@@ -5,14 +5,17 @@
   <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_reportes" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HyperLink ID="hyp_reporte" runat="server"></asp:HyperLink> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_reportes" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
+    <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label><asp:HyperLink ID="hyp_reporte" runat="server" Text='<%# Eval("reporteTecnico_codigo") %>'></asp:HyperLink></ItemTemplate></asp:TemplateField>
+    <asp:BoundField DataField="reporteTecnico" /><asp:BoundField DataField="fechaCreacion" />
+  </Columns></asp:GridView></td></tr>
   <tr id="tr_worpace" runat="server">
     <td>
       <asp:Button ID="btn_limpiarfirma" runat="server" />
       <asp:ValidationSummary ID="vls_login" runat="server" />
       <input id="hdd_image" runat="server" type="hidden" />
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
-      <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
     </td>
   </tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

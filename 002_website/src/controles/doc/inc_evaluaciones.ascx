@@ -13,9 +13,13 @@
     <td id="td_personaEncuestada" runat="server">
       <asp:TextBox ID="txtPersonaEncuestada" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_personaEncuestada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPersonaEncuestada"></asp:RequiredFieldValidator>
-      <asp:DataList ID="dtlDatos" runat="server"><ItemTemplate><asp:RadioButtonList ID="rblOpciones" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:DataList>
+    </td>
+  </tr>
+  <tr>
+    <td>
+      <asp:DataList ID="dtlDatos" runat="server"><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label><%# Eval("pregunta") %><asp:RadioButtonList ID="rblOpciones" runat="server" /></ItemTemplate></asp:DataList>
       <asp:Label ID="lbl_observaciones" runat="server"></asp:Label>
-      <uc:controles_general_textoAvanzado ID="tbox_observaciones" runat="server" />
+      <uc:controles_general_textoAvanzado ID="tbox_observaciones" a_int_maxLength="65535" runat="server" />
       <asp:Label ID="lbl_RealizarEncuestaLink" runat="server"></asp:Label>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" />

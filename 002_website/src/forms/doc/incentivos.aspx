@@ -8,7 +8,16 @@
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><uc:controles_generales_tabs ID="Tabs" runat="server" /></td></tr>
-    <tr><td><asp:GridView ID="grvSoporte" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txtCantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grvSoporte" runat="server" AutoGenerateColumns="False" ShowFooter="True"><Columns>
+      <asp:BoundField DataField="codigo" />
+      <asp:BoundField DataField="catalogo" />
+      <asp:BoundField DataField="planeado" />
+      <asp:TemplateField><ItemTemplate><asp:TextBox ID="txtCantidad" runat="server" Text='<%# Eval("planeadoItem") %>' /></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="mes" />
+      <asp:BoundField DataField="tecnico" />
+      <asp:BoundField DataField="nombre" />
+      <asp:BoundField DataField="tiempo" NullDisplayText="0" />
+    </Columns></asp:GridView></td></tr>
     <tr><td><samm:BotonImagen ID="imbAceptar" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popup1" runat="server" /></td></tr>

@@ -13,7 +13,11 @@
     <tr><td><samm:BotonImagen ID="bti_ajustar" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:UpdatePanel ID="upd_panel" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel></td></tr>
-    <tr><td><asp:GridView ID="grd_localizaciones" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_localizaciones" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
+      <asp:BoundField DataField="detalle" />
+      <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label><asp:TextBox ID="txt_cantidad" runat="server" Text='<%# Eval("cantidad") %>' /></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="existencia" /><asp:BoundField DataField="maxima" />
+    </Columns></asp:GridView></td></tr>
     <tr><td><samm:BotonImagen ID="imbAceptar" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popup1" runat="server" /></td></tr>
