@@ -54,6 +54,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'defaultHoraOT', 'ots', '08:00', 'defaultHoraOT', 'Hora (HH:mm) de inicio por defecto al programar órdenes de trabajo'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'tomaFotoEnBD', 'general', '0', 'tomaFotoEnBD', 'Foto de los registros: 0 desde la carpeta del registro, otro valor desde la base'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimales', 'general', '2', 'decimales', 'Decimales de cantidades y valores'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'general', 'general', '2', 'general', 'Decimales de los precios del detalle de alquiler'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'sitioTecnicoRT_defectoSeccionesOT', 'ots', '9,15,16', 'sitioTecnicoRT_defectoSeccionesOT', 'Secciones (enu_seccionesReporte) del reporte técnico que la aplicación móvil muestra por defecto'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'config_Secciones_Reporte_Trabajo', 'ots', '9,15,16,4,17,6,2,8', 'config_Secciones_Reporte_Trabajo', 'Secciones (enu_seccionesReporte) del reporte de trabajo del técnico');
 

@@ -68,7 +68,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>Fila de id fijo (los valores de una enumeración del programa), creada solo si falta.</summary>
-        Private Shared Sub s_asegurar(ByVal p_str_tabla As String, ByVal p_int_id As Integer, ByVal ParamArray p_objV_campos() As Object)
+        Friend Shared Sub s_asegurar(ByVal p_str_tabla As String, ByVal p_int_id As Integer, ByVal ParamArray p_objV_campos() As Object)
             If CInt(f_obj_escalar("SELECT COUNT(*) FROM `" & p_str_tabla & "` WHERE id = @p0", p_int_id)) = 0 Then s_insertarConId(p_str_tabla, p_int_id, p_objV_campos)
         End Sub
     End Class
@@ -350,6 +350,162 @@ Namespace sitio_pruebas.alquiler
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
                 Assert.Matches("grd_equipo_ctl02_lbl_diascalculo"">10<", l_str_html)
             End Using
+        End Sub
+
+        ''' <summary>
+        ''' G2: en el despacho ágil se eligen cliente, sucursal de la obra, "-Nuevo-" alquiler con su subtipo (que fluye a un
+        ''' subtipo de remisión de salida) y el equipo disponible en un patio de alquiler; al guardar quedan el alquiler nuevo
+        ''' del cliente, la línea del equipo despachada, la remisión de salida y el equipo en la sucursal de la obra.
+        ''' </summary>
+        <Fact>
+        Public Sub DespachoAgil_GuardarEquipo_CreaAlquilerYRemision()
+            AlquilerPrueba.s_retirarSobrantes()
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            Dim l_str_subtipo As String = f_str_unico("AlqAgil")
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "AAG", "consecutivo", 1)
+            Dim l_str_salida As String = f_str_unico("SalAgil")
+            Dim l_int_salida As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", l_str_salida, "subtipoDocumento_codigo", l_str_salida, "prefijo", "SAG", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_salida)
+            Dim l_str_cliente As String = f_str_unico("ClienteAgil")
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
+            Dim l_str_obra As String = f_str_unico("ObraAgil")
+            Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_patio As String = f_str_unico("Patio")
+            Dim l_int_patio As Integer = f_int_insertar("ter_sucursal", "id_tercero", 0, "sucursal", l_str_patio, "sucursal_codigo", l_str_patio, "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloAgil"), "id_tipoCatalogo", CInt(samm_logica.enu_tipoCatalogo.EQUIPO), "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo agil", "manejaHorometro", 0)
+            Dim l_str_equipo As String = f_str_unico("EquipoAgil")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", l_str_equipo, "equipo_serial", f_str_unico("SAG"), "id_sucursal", l_int_patio,
+                                                         "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
+            Const RUTA As String = "/forms/alq/despachoagil.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_cliente", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                ' búsqueda múltiple de equipos: con un solo resultado lo elige; si hay más, se filtra por el nombre
+                Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "bus_equipo$imb_buscar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                If Not ClienteSitio.f_bol_contieneTexto(l_str_html, "grd_detalle$ctl02$imb_eliminar") Then
+                    l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {f_str_nombreControl(l_str_html, "bus_equipo$grd_buscar$ctl02$txt_buscar"), l_str_equipo}, {l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                End If
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Dim l_int_alquiler As Integer = CInt(f_obj_escalar("SELECT MAX(id) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_tercero_cliente = @p1", l_int_subtipo, l_int_cliente))
+            Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.despachado), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1", l_int_equipo, l_int_alquiler)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_tercero_cliente = @p1", l_int_salida, l_int_cliente)))
+            Assert.Equal(l_int_obra, CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+        End Sub
+
+        ''' <summary>
+        ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
+        ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
+        ''' remisión de salida del alquiler y la línea despachada con la fecha de hoy.
+        ''' </summary>
+        <Fact>
+        Public Sub DespacharEquipos_EquipoDeLaObra_CreaLaRemisionDeSalida()
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1, "afectaInventario", 1)
+            Dim l_str_subtipo As String = f_str_unico("AlqDesp")
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "ADE", "consecutivo", 1)
+            Dim l_str_salida As String = f_str_unico("SalDesp")
+            Dim l_int_salida As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", l_str_salida, "subtipoDocumento_codigo", l_str_salida, "prefijo", "SDE", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_salida)
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClienteDesp"), "esCliente", 1, "id_estadoTercero", 1, "id_zona", 0)
+            Dim l_str_obra As String = f_str_unico("ObraDesp")
+            Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_bodega As String = f_str_unico("BodegaDesp")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", 0)
+            Dim l_int_alquiler As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 9, "id_subtipoDocumento", l_int_subtipo, "id_estadoTipoDocumento", l_int_estado,
+                                                           "id_tercero_cliente", l_int_cliente, "prefijo", "ADE", "documento_numero", 1, "fecha_fh", Now, "id_documento", 0)
+            s_insertarConId("doc_documento.alquiler", l_int_alquiler, "mesVencido", 1, "fechaFin_ff", Now.AddYears(1), "documento.alquiler", l_str_subtipo)
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloDesp"), "id_tipoCatalogo", 1, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo despacho", "manejaHorometro", 0)
+            Dim l_str_serial As String = f_str_unico("SDE")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoDesp"), "equipo_serial", l_str_serial,
+                                                         "id_sucursal", 0, "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
+            Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_equipo, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", 0,
+                                                          "esSerializado", 1, "estadoalquiler", 1, "id_tercero", l_int_cliente, "fechaDespacho_ff", New Date(1900, 1, 1), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            Dim l_str_ruta As String = "/forms/alq/alq_despachoEquipos.aspx?id=" & l_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial), l_obj.a_str_urlFinal)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_bodega", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_subtipo", CStr(l_int_salida), l_str_salida, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_despachar As String = f_str_nombreControl(l_str_html, "$btn_despachar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grv_equipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "$txt_observacionesDesp"), "Despacho de prueba"},
+                    {l_str_despachar & ".x", "2"}, {l_str_despachar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_salida, l_int_alquiler)))
+            Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDespacho_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+        End Sub
+
+        ''' <summary>
+        ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
+        ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
+        ''' alquiler y la línea devuelta con la fecha de hoy.
+        ''' </summary>
+        <Fact>
+        Public Sub DevolucionEquipos_EquipoAlquilado_CreaLaEntrada()
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 5, "tipoDocumento", "Remisión de entrada", "tipoDocumento_codigo", "ENT")
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 5, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1, "afectaInventario", 1)
+            Dim l_str_subtipo As String = f_str_unico("AlqDev")
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "ADV", "consecutivo", 1)
+            Dim l_str_entrada As String = f_str_unico("EntDev")
+            Dim l_int_entrada As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 5, "subtipoDocumento", l_str_entrada, "subtipoDocumento_codigo", l_str_entrada, "prefijo", "EDV", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a entrada", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_entrada)
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClienteDev"), "esCliente", 1, "id_estadoTercero", 1, "id_zona", 0)
+            Dim l_str_obra As String = f_str_unico("ObraDev")
+            Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_bodega As String = f_str_unico("BodegaDev")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", 0)
+            Dim l_int_alquiler As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 9, "id_subtipoDocumento", l_int_subtipo, "id_estadoTipoDocumento", l_int_estado,
+                                                           "id_tercero_cliente", l_int_cliente, "prefijo", "ADV", "documento_numero", 1, "fecha_fh", Now, "id_documento", 0)
+            s_insertarConId("doc_documento.alquiler", l_int_alquiler, "mesVencido", 1, "fechaFin_ff", Today.AddDays(-1), "documento.alquiler", l_str_subtipo)
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloDev"), "id_tipoCatalogo", 1, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo devolución", "manejaHorometro", 0)
+            Dim l_str_serial As String = f_str_unico("SDV")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoDev"), "equipo_serial", l_str_serial,
+                                                         "id_sucursal", l_int_obra, "id_tercero", l_int_cliente, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
+            Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_equipo, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", 0,
+                                                          "esSerializado", 1, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "detalleAlquiler", "Equipo",
+                                                          "id_tercero", l_int_cliente, "fechaDespacho_ff", Today.AddDays(-10), "fechaDevolucion_ff", New Date(1900, 1, 1),
+                                                          "fechaInicioFactura_fh", Today.AddDays(-10), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            Dim l_str_ruta As String = "/forms/alq/alq_DevolucionEquipos.aspx?id=" & l_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_succliente", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial), l_obj.a_str_urlFinal)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_bodegadev", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_subtipo", CStr(l_int_entrada), l_str_entrada, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_devolver As String = f_str_nombreControl(l_str_html, "$btn_devolver")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$txt_horometroDev"), "0"},
+                    {l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_entrada, l_int_alquiler)))
+            Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.Devuelto), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
+            Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
         End Sub
 
         ''' <summary>

@@ -368,6 +368,197 @@ Namespace sitio_pruebas.alquiler
                          f_str_rutaInforme("{""reporte_codigo"":""" & l_str_codigo & """,""campoReporte"":[{""campo"":""tercero"",""valor"":""X" & l_str_nit & """}]}"))
         End Sub
 
+        ''' <summary>
+        ''' I4: en la definición de informes se busca por nombre (botón buscar, que pasa el formulario a búsqueda, y buscar con
+        ''' el nombre escrito): la grilla lista el informe con ese nombre y no otro. Los informes van sin funcionalidad como los
+        ''' guarda la pantalla (id_funcionalidad 0).
+        ''' </summary>
+        <Fact>
+        Public Sub DefinicionInformes_BuscarPorNombreListaElInforme()
+            Dim l_str_nombre As String = f_str_unico("InformeDef")
+            Dim l_int_informe As Integer = f_int_insertar("rep_reporte", "reporte", l_str_nombre, "reporte_codigo", l_str_nombre, "id_funcionalidad", 0)
+            Dim l_int_otro As Integer = f_int_insertar("rep_reporte", "reporte", f_str_unico("OtroDef"), "reporte_codigo", f_str_unico("OD"), "id_funcionalidad", 0)
+            Const RUTA As String = "/forms/rep/rep_reporte.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "$imbBuscar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, New Dictionary(Of String, String) From {{l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}})
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "rep_reporte$txt_reporte"), l_str_nombre}, {l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+
+                Dim l_lst_ids As New List(Of String)
+                For Each l_obj_m As Match In Regex.Matches(l_str_html, "griPrincipal_grvLista_ctl\d+_lblId"">(\d+)<")
+                    l_lst_ids.Add(l_obj_m.Groups(1).Value)
+                Next
+                Assert.Contains(CStr(l_int_informe), l_lst_ids)
+                Assert.DoesNotContain(CStr(l_int_otro), l_lst_ids)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' H6: el editor del detalle de un tempario lista el ítem del tempario en su grilla; al escribir en su fila la cantidad
+        ''' estándar y el orden y aceptar, quedan guardados en cat_detalleTempario.
+        ''' </summary>
+        <Fact>
+        Public Sub DetalleTempario_GuardarCantidadYOrdenDeLaFila()
+            Dim l_int_tempario As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Tempario"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.tempario", l_int_tempario, "catalogo.tempario", "Tempario")
+            Dim l_str_item As String = f_str_unico("RepuestoTmp")
+            Dim l_int_item As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_item, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalle As Integer = f_int_insertar("cat_detalleTempario", "id_catalogo.tempario", l_int_tempario, "id_catalogo", l_int_item, "detalleTempario", l_str_item,
+                                                          "cantidadEstandar", 1, "cantidadTropicalizada", 0, "orden", 1, "id_Sistema", 0, "id_pruebaCheckList", 0, "id_detalleTempario_padre", 0)
+            Dim l_str_ruta As String = "/forms/cat/detalleTempario.aspx?ct=" & l_int_tempario
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_item), l_obj.a_str_urlFinal)
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$btiAceptar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grvLista$ctl02$txtCantidadFabricante"), "4"}, {f_str_nombreControl(l_str_html, "grvLista$ctl02$txtOrden"), "2"},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/cat/detalleTempario.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(4.0, CDbl(f_obj_escalar("SELECT cantidadEstandar FROM cat_detalleTempario WHERE id = @p0", l_int_detalle)))
+            Assert.Equal(2, CInt(f_obj_escalar("SELECT orden FROM cat_detalleTempario WHERE id = @p0", l_int_detalle)))
+        End Sub
+
+        ''' <summary>
+        ''' H7: en contratos, con el contrato elegido, el botón de la barra que abre la ventana de renovar (fila de gui_funcionalidad
+        ''' del formulario cnt_contrato, que la semilla no trae) pide la fecha fin nueva; al aceptar queda en el contrato.
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_RenovarDesdeLaBarra_CambiaLaFechaFin()
+            Dim l_int_contrato As Integer = f_int_crearContrato()
+
+            Dim l_str_mensaje As String = f_str_renovar(l_int_contrato, Today.AddDays(40))
+
+            Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria"), l_str_mensaje)
+            Assert.Equal(Today.AddDays(40), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE id = @p0", l_int_contrato)).Date)
+        End Sub
+
+        ''' <summary>H7, regla: la fecha fin nueva debe ser futura (y posterior al inicio); con una fecha pasada se avisa y el contrato no cambia.</summary>
+        <Fact>
+        Public Sub Contrato_RenovarConFechaPasada_AvisaYNoCambia()
+            Dim l_int_contrato As Integer = f_int_crearContrato()
+
+            Dim l_str_mensaje As String = f_str_renovar(l_int_contrato, Today.AddDays(-5))
+
+            Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "fechaInvalida"), l_str_mensaje)
+            Assert.Equal(Today.AddDays(10), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE id = @p0", l_int_contrato)).Date)
+        End Sub
+
+        ''' <summary>Contrato de prueba iniciado hace 30 días que termina en 10, con el botón de renovar en la barra de cnt_contrato.</summary>
+        Private Shared Function f_int_crearContrato() As Integer
+            s_asegurarBotonBarra("cnt_contrato", "renovarContrato", "pop_renovarContrato")
+            Return f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "contrato_codigo", f_str_unico("CT"), "id_tercero", 0,
+                                  "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(10))
+        End Function
+
+        ''' <summary>
+        ''' En cnt_contrato.aspx con el contrato elegido, abre la ventana de renovar con el botón de la barra, escribe la fecha fin
+        ''' nueva y acepta. Devuelve el mensaje de la ventana.
+        ''' </summary>
+        Private Shared Function f_str_renovar(ByVal p_int_contrato As Integer, ByVal p_dat_fin As Date) As String
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & p_int_contrato
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "barraHerramientas$imb_renovarContrato")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}})
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "pop_renovarContrato.ascx$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "pop_renovarContrato.ascx$fec_fecha$txt_fecha"), p_dat_fin.ToString("dd/MM/yyyy")},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "pop_renovarContrato\.ascx_lbl_mensaje""[^>]*>([^<]*)<")
+                Return If(l_obj_m.Success, WebUtility.HtmlDecode(l_obj_m.Groups(1).Value), "")
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Botón de la barra de herramientas de un formulario (fila de gui_funcionalidad de tipo funcionalidad bajo el formulario)
+        ''' que abre en la ventana emergente el control dado; se crea solo si falta.
+        ''' </summary>
+        Private Shared Sub s_asegurarBotonBarra(ByVal p_str_formulario As String, ByVal p_str_comando As String, ByVal p_str_control As String)
+            Dim l_int_formulario As Integer = CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = @p0 AND nombreControl = @p1",
+                                                                  CInt(samm_logica.enu_tipoFuncionalidad.Formulario), p_str_formulario))
+            If CInt(f_obj_escalar("SELECT COUNT(*) FROM gui_funcionalidad WHERE id_funcionalidad = @p0 AND nombreComando = @p1", l_int_formulario, p_str_comando)) = 0 Then
+                f_int_insertar("gui_funcionalidad", "funcionalidad", p_str_comando, "esMenu", 0, "id_funcionalidad", l_int_formulario, "id_tipoFuncionalidad", CInt(samm_logica.enu_tipoFuncionalidad.Funcionalidad),
+                               "orden", 1, "funcionalidad_codigo", "", "nombreComando", p_str_comando, "nombreControl", p_str_control, "url", "", "targetUrl", "", "toolTip", "",
+                               "urlFormulario", "", "urlImagen", p_str_comando & ".png", "esMvc", 0)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' H1: en la hoja de vida del equipo (por id), la pestaña de movimientos con un rango de fechas lista los clientes y
+        ''' sucursales por los que pasó el equipo según su trazabilidad.
+        ''' </summary>
+        <Fact>
+        Public Sub HojaVida_MovimientosListaLosClientesDelEquipo()
+            s_normalizarPadres()
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloHV"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo hoja de vida", "manejaHorometro", 1)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoHV"), "horometroActual", 0, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_lst_clientes As New List(Of String)
+            For l_int_i As Integer = 1 To 2
+                Dim l_str_cliente As String = f_str_unico("ClienteHV")
+                Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1)
+                Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", f_str_unico("SucursalHV"), "id_sucursal", 0, "id_zona", 0)
+                f_int_insertar("equ_trazabilidad", "id_equipo", l_int_equipo, "id_tercero", l_int_cliente, "id_sucursal", l_int_sucursal, "fecha_ff", Today.AddDays(-4 + l_int_i),
+                               "horometro", 10 * l_int_i, "trazabilidad", "Traslado", "id_tipoTrazabilidad", 1)
+                l_lst_clientes.Add(l_str_cliente)
+            Next
+            Dim l_str_ruta As String = "/forms/equ/hojavida.aspx?id=" & l_int_equipo & "&t=e&n=4"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptar_mov")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "fec_fechaIni_mov$txt_fecha"), Today.AddDays(-10).ToString("dd/MM/yyyy")},
+                    {f_str_nombreControl(l_str_html, "fec_fechaFin_mov$txt_fecha"), Today.AddDays(1).ToString("dd/MM/yyyy")},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+
+                Assert.Equal("/forms/equ/hojavida.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_lst_clientes(0)))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_lst_clientes(1)))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' H4: en equipos, con el equipo elegido, el enlace del estado (lkb_estadoEquipo, que se arma en la información del
+        ''' equipo) abre la ventana de cambio de estado; al elegir otro estado y aceptar, el equipo queda en ese estado y su
+        ''' traza registra el cambio.
+        ''' </summary>
+        <Fact>
+        Public Sub Equipo_CambiarEstadoDesdeLaVentana_GuardaElEstado()
+            s_normalizarPadres()
+            ' la información del equipo lee de dónde tomar la foto (0: de la carpeta del registro); la semilla no trae el ajuste
+            If CInt(f_obj_escalar("SELECT COUNT(*) FROM gen_config WHERE active = 1 AND config = 'tomaFotoEnBD' AND modulo = 'general'")) = 0 Then
+                f_int_insertar("gen_config", "config", "tomaFotoEnBD", "modulo", "general", "config_codigo", "tomaFotoEnBD", "valor", "0", "descripcion", "Foto del registro: 0 de su carpeta")
+            End If
+            Dim l_int_operativo As Integer = f_int_insertar("equ_estadoEquipo", "estadoEquipo", f_str_unico("Operativo"), "activo", 1, "estadoEquipo_codigo", f_str_unico("OP"))
+            Dim l_int_taller As Integer = f_int_insertar("equ_estadoEquipo", "estadoEquipo", f_str_unico("Taller"), "activo", 1, "estadoEquipo_codigo", f_str_unico("TA"))
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloEst"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo estado", "manejaHorometro", 0)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoEst"), "horometroActual", 0, "id_equipo", 0,
+                                                         "id_estadoEquipo", l_int_operativo, "id_zona", 0)
+            Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", "lkb_estadoEquipo"}, {"__EVENTARGUMENT", ""}})
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_estadoEquipo.ascx$bus_estadoEquipo", CStr(l_int_taller),
+                                          CStr(f_obj_escalar("SELECT estadoEquipo FROM equ_estadoEquipo WHERE id = @p0", l_int_taller)), f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "pop_estadoEquipo.ascx$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Assert.Equal(l_int_taller, CInt(f_obj_escalar("SELECT id_estadoEquipo FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE active = 1 AND id_equipo = @p0", l_int_equipo)))
+        End Sub
+
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
         Private Shared Function f_str_rutaInforme(ByVal p_str_json As String) As String
             Dim l_str_sobre As String = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" &

@@ -25,7 +25,7 @@
             <samm:BotonImagen ID="imb_nuevo" runat="server" SkinID="Nuevo" />
             <asp:Label ID="lbl_cantidad" runat="server"></asp:Label>
             <asp:Label ID="lbl_cantidad2" runat="server"></asp:Label>
-            <asp:GridView ID="grd_busquedaMultiple" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            <asp:GridView ID="grd_busquedaMultiple" runat="server"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <samm:BotonImagen ID="imb_aceptar" runat="server" SkinID="Aceptar" />
             <asp:Label ID="lbl_buscado" runat="server"></asp:Label>
             <table id="tbl_bocadilloBusquedaAvanzadaMultiple" runat="server" border="0" cellpadding="2" cellspacing="0">

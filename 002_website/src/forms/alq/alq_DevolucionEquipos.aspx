@@ -36,7 +36,37 @@
     <tr><td><samm:BotonImagen ID="btn_devolver" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Panel ID="pnl_equipos" runat="server"></asp:Panel></td></tr>
-    <tr><td><asp:GridView ID="grv_devequipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_horometro" runat="server"></asp:Label> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /> <asp:TextBox ID="txt_comentario" runat="server" /> <asp:CheckBox ID="chk_danado" runat="server" /> <asp:Label ID="bus_otequipo" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearotEquipo" runat="server" /> <asp:Label ID="bus_otsRtos" runat="server"></asp:Label> <asp:CheckBox ID="chk_crearOtrpsto" runat="server" /> <asp:TextBox ID="txt_horometroDev" runat="server" /> <asp:Label ID="lbl_eqidDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_iditemsal" runat="server"></asp:Label> <asp:CheckBox ID="chk_componente" runat="server" /> <asp:Label ID="bus_equipo" runat="server"></asp:Label> <asp:TextBox ID="txt_devolucion" runat="server" /> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidadrepdanado" runat="server" /> <asp:CheckBox ID="chk_repfaltante" runat="server" /> <asp:TextBox ID="txt_comentariorep" runat="server" /> <asp:TextBox ID="txt_faltantes" runat="server" /> <asp:CheckBox ID="chk_repdanado" runat="server" /> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_candoc" runat="server"></asp:Label> <asp:Label ID="lbl_alquilado" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idpadre" runat="server"></asp:Label> <asp:Label ID="lbl_idequipo" runat="server"></asp:Label> <asp:Label ID="lbl_validacionFechaDevolucion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><%-- Equipos alquilados por devolver; la última columna (validación de fecha) solo se ve en mes anticipado --%>
+      <asp:GridView ID="grv_devequipos" runat="server" AutoGenerateColumns="False">
+        <Columns>
+          <asp:TemplateField>
+            <HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate>
+            <ItemTemplate>
+              <asp:CheckBox ID="chb_seleccionar" runat="server" />
+              <asp:Label ID="lbl_eqidDetalle" runat="server" CssClass="oculto" Text='<%# Eval("id_eqdetalleAlquiler") %>'></asp:Label>
+              <asp:Label ID="lbl_idEquipo" runat="server" CssClass="oculto" Text='<%# Eval("id_equipo") %>'></asp:Label>
+              <asp:Label ID="lbl_iditemsal" runat="server" CssClass="oculto" Text='<%# If(IsDBNull(Eval("id_itemsal")), "0", Eval("id_itemsal")) %>'></asp:Label>
+              <asp:Label ID="lbl_idpadre" runat="server" CssClass="oculto" Text='<%# If(IsDBNull(Eval("id_equipopadre")), "0", Eval("id_equipopadre")) %>'></asp:Label>
+            </ItemTemplate>
+          </asp:TemplateField>
+          <asp:BoundField DataField="equipo" HeaderText="res_metadata,equ_equipo_equipo" />
+          <asp:BoundField DataField="serial" HeaderText="res_metadata,equ_equipo_equipo_serial" />
+          <asp:BoundField DataField="horometro_salida" HeaderText="res_metadata,equ_equipo_horometroactual" />
+          <asp:TemplateField>
+            <HeaderTemplate><asp:Label ID="lbl_horometro" runat="server"></asp:Label> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /></HeaderTemplate>
+            <ItemTemplate><asp:TextBox ID="txt_horometroDev" runat="server" Text='<%# Eval("horometroDev") %>' /> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /></ItemTemplate>
+          </asp:TemplateField>
+          <asp:TemplateField>
+            <ItemTemplate><asp:CheckBox ID="chk_danado" runat="server" /> <asp:TextBox ID="txt_comentario" runat="server" /></ItemTemplate>
+          </asp:TemplateField>
+          <asp:TemplateField>
+            <ItemTemplate><asp:CheckBox ID="chk_componente" runat="server" /> <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></ItemTemplate>
+          </asp:TemplateField>
+          <asp:TemplateField>
+            <ItemTemplate><asp:Label ID="lbl_validacionFechaDevolucion" runat="server"></asp:Label></ItemTemplate>
+          </asp:TemplateField>
+        </Columns>
+      </asp:GridView></td></tr>
     <tr><td><asp:CheckBox ID="chk_todosot" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_subtipoDocumento" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>

@@ -28,7 +28,33 @@
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Panel ID="pnl_equipo" runat="server"></asp:Panel></td></tr>
     <tr><td><samm:BotonImagen ID="btn_agregarEquipo" runat="server" /></td></tr>
-    <tr><td><asp:GridView ID="grv_equipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_horometro" runat="server"></asp:Label> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /> <asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" /> <asp:Label ID="lbl_idpadre" runat="server"></asp:Label> <asp:CheckBox ID="chk_componente" runat="server" /> <asp:Label ID="bus_equipo" runat="server"></asp:Label> <asp:Label ID="lbl_idequipo" runat="server"></asp:Label> <asp:TextBox ID="txt_horometroActual" runat="server" /> <asp:Label ID="lbl_idDetalleAlquiler" runat="server"></asp:Label> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:Label ID="lbl_idTercero" runat="server"></asp:Label> <asp:HiddenField ID="bloqueadespacho_equipo" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><%-- Equipos por despachar: celda 1 equipo y 2 serial (f_dtt_crearTablaEquipos las lee); ids de la línea en etiquetas --%>
+      <asp:GridView ID="grv_equipos" runat="server" AutoGenerateColumns="False">
+        <Columns>
+          <asp:TemplateField>
+            <HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate>
+            <ItemTemplate>
+              <asp:CheckBox ID="chb_seleccionar" runat="server" />
+              <asp:CheckBox ID="chk_despacharEquipos" runat="server" Visible="false" />
+              <asp:Label ID="lbl_idpadre" runat="server" CssClass="oculto" Text='<%# If(IsDBNull(Eval("id_equipoPadre")), "0", Eval("id_equipoPadre")) %>'></asp:Label>
+              <asp:Label ID="lbl_idequipo" runat="server" CssClass="oculto" Text='<%# Eval("id_equipo") %>'></asp:Label>
+              <asp:Label ID="lbl_idDetalleAlquiler" runat="server" CssClass="oculto" Text='<%# Eval("idDetalleAlquiler") %>'></asp:Label>
+              <asp:Label ID="lbl_idAlquiler" runat="server" CssClass="oculto" Text='<%# Eval("id_Alquiler") %>'></asp:Label>
+              <asp:Label ID="lbl_idTercero" runat="server" CssClass="oculto" Text='<%# Eval("id_tercero") %>'></asp:Label>
+              <asp:HiddenField ID="bloqueadespacho_equipo" runat="server" Value='<%# If(IsDBNull(Eval("bloquearDespacho")), "False", CStr(CBool(Eval("bloquearDespacho")))) %>' />
+            </ItemTemplate>
+          </asp:TemplateField>
+          <asp:BoundField DataField="equipo" HeaderText="res_metadata,equ_equipo_equipo" />
+          <asp:BoundField DataField="serial" HeaderText="res_metadata,equ_equipo_equipo_serial" />
+          <asp:TemplateField>
+            <HeaderTemplate><asp:Label ID="lbl_horometro" runat="server"></asp:Label> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /></HeaderTemplate>
+            <ItemTemplate><asp:TextBox ID="txt_horometroActual" runat="server" Text='<%# Eval("horometroActual") %>' /> <asp:CheckBox ID="chb_omitirHorometro" runat="server" /></ItemTemplate>
+          </asp:TemplateField>
+          <asp:TemplateField>
+            <ItemTemplate><asp:CheckBox ID="chk_componente" runat="server" /> <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></ItemTemplate>
+          </asp:TemplateField>
+        </Columns>
+      </asp:GridView></td></tr>
     <tr><td><asp:CheckBox ID="chk_todosot" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_subtipoDocumento" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>

@@ -38,7 +38,19 @@
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
         <asp:ValidationSummary ID="vlsFormulario" runat="server" />
         <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-        <asp:GridView ID="grd_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:ImageButton ID="imb_eliminar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <%-- Filas del despacho (equipos, repuestos, adicionales): el botón eliminar lleva "id_catalogo|id_tipocatalogo", que s_actualizardetalle y el comando eliminarDET leen --%>
+        <asp:GridView ID="grd_detalle" runat="server" AutoGenerateColumns="False">
+          <Columns>
+            <asp:BoundField DataField="catalogo" HeaderText="res_metadata,cat_catalogo_catalogo" />
+            <asp:BoundField DataField="codigoinventario" HeaderText="res_metadata,cat_catalogo_codigoinventario" />
+            <asp:BoundField DataField="serial" HeaderText="res_metadata,equ_equipo_equipo_serial" />
+            <asp:BoundField DataField="existencia" HeaderText="res_metadata,cat_catalogo_bodega_existencia" />
+            <asp:TemplateField HeaderText="res_metadata,equ_detallealquiler_cantidadalquilada"><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" Text='<%# Eval("cantidad") %>' Visible='<%# CStr(Eval("serial")) = "" %>' /></ItemTemplate></asp:TemplateField>
+            <asp:TemplateField HeaderText="res_metadata,equ_equipo_horometroactual"><ItemTemplate><asp:TextBox ID="txt_horometro" runat="server" Text='<%# Eval("horometro") %>' Visible='<%# CStr(Eval("mhor")).ToLower() = "true" %>' /></ItemTemplate></asp:TemplateField>
+            <asp:BoundField DataField="detalle" />
+            <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" CommandName="eliminarDET" CommandArgument='<%# Eval("id_catalogo") & "|" & Eval("id_tipocatalogo") %>' ImageUrl="~/images/botones/eliminar.png" CausesValidation="false" /></ItemTemplate></asp:TemplateField>
+          </Columns>
+        </asp:GridView>
         <samm:BotonImagen ID="btn_guardar" runat="server" SkinID="Guardar" />
       </td>
     </tr>

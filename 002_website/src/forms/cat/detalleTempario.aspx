@@ -40,7 +40,17 @@
               <asp:Label ID="lblMensaje" runat="server"></asp:Label>
               <asp:Label ID="lbl_pruebaCheckList" runat="server"></asp:Label>
               <uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" a_str_tabla="cat_pruebaCheckList" runat="server" />
-              <asp:GridView ID="grvLista" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:TextBox ID="txtCantidadFabricante" runat="server" /> <asp:TextBox ID="txtOrden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+              <%-- Filas: cabeceras de sistema y tipo (id 0, sin casilla ni cajas), ítems del tempario y soportes de actividad; se elige una fila con el enlace del ítem --%>
+              <asp:GridView ID="grvLista" runat="server" AutoGenerateColumns="False">
+                <Columns>
+                  <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField>
+                  <asp:TemplateField HeaderText="res_metadata,cat_detalletempario_id_catalogo"><ItemTemplate><asp:LinkButton ID="lnk_item" runat="server" CommandName="Select" Text='<%# Eval("item") %>'></asp:LinkButton></ItemTemplate></asp:TemplateField>
+                  <asp:BoundField DataField="unidad" HeaderText="res_etiquetas_cat,unidad" />
+                  <asp:TemplateField HeaderText="res_metadata,cat_detalletempario_cantidadestandar"><ItemTemplate><asp:TextBox ID="txtCantidadFabricante" runat="server" Text='<%# Eval("cantidadestandar") %>' Visible='<%# CInt(Eval("id")) > 0 AndAlso Not CBool(Eval("esSoporte")) %>' /></ItemTemplate></asp:TemplateField>
+                  <asp:TemplateField HeaderText="res_metadata,cat_detalletempario_cantidadtropicalizada"><ItemTemplate><asp:TextBox ID="txtCantidad" runat="server" Text='<%# Eval("cantidadTropicalizada") %>' Visible='<%# CInt(Eval("id")) > 0 %>' /></ItemTemplate></asp:TemplateField>
+                  <asp:TemplateField HeaderText="res_metadata,cat_detalletempario_orden"><ItemTemplate><asp:TextBox ID="txtOrden" runat="server" Text='<%# Eval("orden") %>' Visible='<%# CInt(Eval("id")) > 0 AndAlso Not CBool(Eval("esSoporte")) %>' /></ItemTemplate></asp:TemplateField>
+                </Columns>
+              </asp:GridView>
               <uc:controles_general_popup ID="popup1" runat="server" />
               <samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" />
               <asp:Label ID="lbl_procedimientoAlmacenado" runat="server"></asp:Label>
