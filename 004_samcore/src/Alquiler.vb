@@ -1187,10 +1187,11 @@ Public Class Despacho
         Return String.Join(", ", l_lst)
     End Function
 
-    ''' <summary>El equipo ya está alquilado (despacho total) en este alquiler; las líneas por despachar (estado 1) no cuentan.</summary>
+    ''' <summary>El equipo está despachado o alquilado en este alquiler.</summary>
     Public Function f_bol_equipoalquilado(ByVal p_int_idEquipo As Integer, ByVal p_int_idAlquiler As Integer) As Boolean Implements IDespacho.f_bol_equipoalquilado
-        Return f_int_valor(f_obj_escalar("select count(*) from equ_detalleAlquiler where active = 1 and id_equipo = @equipo and `id_documento.alquiler` = @alquiler and estadoalquiler in (@alquilado)",
-                                         "@equipo", p_int_idEquipo, "@alquiler", p_int_idAlquiler, "@alquilado", CInt(enu_estadoDetalleAlquiler.alquilado))) > 0
+        Return f_int_valor(f_obj_escalar("select count(*) from equ_detalleAlquiler where active = 1 and id_equipo = @equipo and `id_documento.alquiler` = @alquiler and estadoalquiler in (@despachado, @alquilado)",
+                                         "@equipo", p_int_idEquipo, "@alquiler", p_int_idAlquiler, "@despachado", CInt(enu_estadoDetalleAlquiler.despachado),
+                                         "@alquilado", CInt(enu_estadoDetalleAlquiler.alquilado))) > 0
     End Function
 
     ''' <summary>

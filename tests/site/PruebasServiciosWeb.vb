@@ -513,7 +513,7 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub EnvioCorreo_CalculaLosCorreosFaltantesDelRegistro()
-            Dim l_str_codigo As String = "EC-" & f_str_unico()
+            Dim l_str_codigo As String = "9" & (DateTime.Now.Ticks Mod 100000000).ToString()   ' código numérico, como los de las reglas (la página de reglas lo lee como número)
             Dim l_int_regla As Integer = f_int_insertar("gen_envioCorreo", "envioCorreo_codigo",
                                                         "insert into gen_envioCorreo (envioCorreo_codigo, envioCorreo, estrategia, cantidadReintento, eid, active) values (@c, 'Regla prueba', 1, 3, '01', 1)", "@c", l_str_codigo)
             Dim l_int_registro As Integer = f_int_insertar("gen_registroEnvio", "registroenvio_codigo",
