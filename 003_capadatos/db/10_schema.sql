@@ -1909,7 +1909,10 @@ CREATE TABLE `doc_itemDocumento` (
   `orden` int NULL,
   `porcMargen` varchar(255) NULL,
   `valorBase` varchar(255) NULL,
-  `id_opcion` int NULL
+  `id_opcion` int NULL,
+  `porcentajeMargen` double NULL,
+  `vrenlista` double NULL,
+  `porcdescuento` double NULL
 );
 
 CREATE TABLE `doc_medioSolicitud` (
@@ -6214,6 +6217,9 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('doc_itemDocumento', 'porcMargen', 'varchar', 255, 0, '', 1, 51, '', 0, 0),
   ('doc_itemDocumento', 'valorBase', 'varchar', 255, 0, '', 1, 52, '', 0, 0),
   ('doc_itemDocumento', 'id_opcion', 'int', 4, 0, '', 1, 53, 'opcion_codigo', 0, 0),
+  ('doc_itemDocumento', 'porcentajeMargen', 'float', 8, 0, '', 1, 54, '', 0, 0),
+  ('doc_itemDocumento', 'vrenlista', 'float', 8, 0, '', 1, 55, '', 0, 0),
+  ('doc_itemDocumento', 'porcdescuento', 'float', 8, 0, '', 1, 56, '', 0, 0),
   ('doc_medioSolicitud', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('doc_medioSolicitud', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('doc_medioSolicitud', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

@@ -92,6 +92,9 @@ CREATE OR REPLACE VIEW `view_alq_detallealquiler_itemdocumento` AS SELECT
   j2.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j2.`valorBase` AS `doc_itemDocumento_valorBase`,
   j2.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j2.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j2.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j2.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j1.`id_equipo` AS `id_equipo`,
   j1.`id_documento.alquiler` AS `id_documento.alquiler`,
   j1.`valorMulta` AS `valorMulta`,
@@ -164,7 +167,10 @@ CREATE OR REPLACE VIEW `view_alq_detallealquiler_itemdocumento` AS SELECT
   j2.`orden` AS `orden`,
   j2.`porcMargen` AS `porcMargen`,
   j2.`valorBase` AS `valorBase`,
-  j2.`id_opcion` AS `id_opcion`
+  j2.`id_opcion` AS `id_opcion`,
+  j2.`porcentajeMargen` AS `porcentajeMargen`,
+  j2.`vrenlista` AS `vrenlista`,
+  j2.`porcdescuento` AS `porcdescuento`
 FROM `alq_detallealquiler_itemdocumento` t
 LEFT JOIN `equ_detalleAlquiler` j1 ON j1.`id` = t.`id_detallealquiler`
 LEFT JOIN `doc_itemDocumento` j2 ON j2.`id` = t.`id_itemdocumento`;
@@ -269,6 +275,9 @@ CREATE OR REPLACE VIEW `view_alq_detalleLiquidacion` AS SELECT
   j2.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j2.`valorBase` AS `doc_itemDocumento_valorBase`,
   j2.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j2.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j2.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j2.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j3.`id` AS `doc_itemDocumento_origen_id`,
   j3.`active` AS `doc_itemDocumento_origen_active`,
   j3.`id_catalogo` AS `doc_itemDocumento_origen_id_catalogo`,
@@ -317,6 +326,9 @@ CREATE OR REPLACE VIEW `view_alq_detalleLiquidacion` AS SELECT
   j3.`porcMargen` AS `doc_itemDocumento_origen_porcMargen`,
   j3.`valorBase` AS `doc_itemDocumento_origen_valorBase`,
   j3.`id_opcion` AS `doc_itemDocumento_origen_id_opcion`,
+  j3.`porcentajeMargen` AS `doc_itemDocumento_origen_porcentajeMargen`,
+  j3.`vrenlista` AS `doc_itemDocumento_origen_vrenlista`,
+  j3.`porcdescuento` AS `doc_itemDocumento_origen_porcdescuento`,
   j4.`id` AS `dis_evento_catalogo_id`,
   j4.`active` AS `dis_evento_catalogo_active`,
   j4.`equipoAuxiliar` AS `dis_evento_catalogo_equipoAuxiliar`,
@@ -441,6 +453,9 @@ CREATE OR REPLACE VIEW `view_alq_detalleLiquidacion` AS SELECT
   j2.`porcMargen` AS `porcMargen`,
   j2.`valorBase` AS `valorBase`,
   j2.`id_opcion` AS `id_opcion`,
+  j2.`porcentajeMargen` AS `porcentajeMargen`,
+  j2.`vrenlista` AS `vrenlista`,
+  j2.`porcdescuento` AS `porcdescuento`,
   j4.`equipoAuxiliar` AS `equipoAuxiliar`,
   j4.`valorUnitario` AS `valorUnitario`,
   j4.`observaciones` AS `observaciones`,
@@ -581,6 +596,9 @@ CREATE OR REPLACE VIEW `view_alq_tarifa` AS SELECT
   j2.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j2.`valorBase` AS `doc_itemDocumento_valorBase`,
   j2.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j2.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j2.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j2.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j3.`id` AS `alq_tipotarifa_id`,
   j3.`active` AS `alq_tipotarifa_active`,
   j3.`tarifa` AS `alq_tipotarifa_tarifa`,
@@ -660,6 +678,9 @@ CREATE OR REPLACE VIEW `view_alq_tarifa` AS SELECT
   j2.`porcMargen` AS `porcMargen`,
   j2.`valorBase` AS `valorBase`,
   j2.`id_opcion` AS `id_opcion`,
+  j2.`porcentajeMargen` AS `porcentajeMargen`,
+  j2.`vrenlista` AS `vrenlista`,
+  j2.`porcdescuento` AS `porcdescuento`,
   j3.`tipotarifa` AS `tipotarifa`,
   j3.`tipotarifa_codigo` AS `tipotarifa_codigo`,
   j3.`valor` AS `valor`
@@ -17147,6 +17168,9 @@ CREATE OR REPLACE VIEW `view_doc_documento_catalogo_tempario` AS SELECT
   j4.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j4.`valorBase` AS `doc_itemDocumento_valorBase`,
   j4.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j4.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j4.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j4.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j1.`modoAjuste` AS `modoAjuste`,
   j1.`facturaTodo` AS `facturaTodo`,
   j1.`duracionEstimada` AS `duracionEstimada`,
@@ -17252,7 +17276,10 @@ CREATE OR REPLACE VIEW `view_doc_documento_catalogo_tempario` AS SELECT
   j4.`orden` AS `orden`,
   j4.`porcMargen` AS `porcMargen`,
   j4.`valorBase` AS `valorBase`,
-  j4.`id_opcion` AS `id_opcion`
+  j4.`id_opcion` AS `id_opcion`,
+  j4.`porcentajeMargen` AS `porcentajeMargen`,
+  j4.`vrenlista` AS `vrenlista`,
+  j4.`porcdescuento` AS `porcdescuento`
 FROM `doc_documento_catalogo.tempario` t
 LEFT JOIN `cat_catalogo.tempario` j1 ON j1.`id` = t.`id_catalogo.tempario`
 LEFT JOIN `cat_catalogo` j2 ON j2.`id` = t.`id_catalogo.tempario`
@@ -18769,6 +18796,9 @@ CREATE OR REPLACE VIEW `view_doc_itemDocumento` AS SELECT
   t.`porcMargen` AS `porcMargen`,
   t.`valorBase` AS `valorBase`,
   t.`id_opcion` AS `id_opcion`,
+  t.`porcentajeMargen` AS `porcentajeMargen`,
+  t.`vrenlista` AS `vrenlista`,
+  t.`porcdescuento` AS `porcdescuento`,
   j1.`id` AS `cat_catalogo_id`,
   j1.`active` AS `cat_catalogo_active`,
   j1.`id_tipoCatalogo` AS `cat_catalogo_id_tipoCatalogo`,
@@ -18874,6 +18904,9 @@ CREATE OR REPLACE VIEW `view_doc_itemDocumento` AS SELECT
   j3.`porcMargen` AS `doc_itemDocumento_superior_porcMargen`,
   j3.`valorBase` AS `doc_itemDocumento_superior_valorBase`,
   j3.`id_opcion` AS `doc_itemDocumento_superior_id_opcion`,
+  j3.`porcentajeMargen` AS `doc_itemDocumento_superior_porcentajeMargen`,
+  j3.`vrenlista` AS `doc_itemDocumento_superior_vrenlista`,
+  j3.`porcdescuento` AS `doc_itemDocumento_superior_porcdescuento`,
   j4.`id` AS `gen_bodega_id`,
   j4.`active` AS `gen_bodega_active`,
   j4.`usaLocalizacion` AS `gen_bodega_usaLocalizacion`,
@@ -18932,6 +18965,9 @@ CREATE OR REPLACE VIEW `view_doc_itemDocumento` AS SELECT
   j5.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j5.`valorBase` AS `doc_itemDocumento_valorBase`,
   j5.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j5.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j5.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j5.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j6.`id` AS `doc_centroCosto_id`,
   j6.`active` AS `doc_centroCosto_active`,
   j6.`centroCosto` AS `doc_centroCosto_centroCosto`,
@@ -19017,7 +19053,8 @@ CREATE OR REPLACE VIEW `view_doc_itemDocumento` AS SELECT
   j8.`listaPrecio_codigo` AS `listaPrecio_codigo`,
   j8.`esPrivado` AS `esPrivado`,
   j9.`opcion` AS `opcion`,
-  j9.`opcion_codigo` AS `opcion_codigo`
+  j9.`opcion_codigo` AS `opcion_codigo`,
+  xpi.`cantidadPlaneado` AS `doc_itemdocumento_padre_cantidadPlaneado`
 FROM `doc_itemDocumento` t
 LEFT JOIN `cat_catalogo` j1 ON j1.`id` = t.`id_catalogo`
 LEFT JOIN `doc_documento` j2 ON j2.`id` = t.`id_documento`
@@ -19027,7 +19064,8 @@ LEFT JOIN `doc_itemDocumento` j5 ON j5.`id` = t.`id_itemDocumento`
 LEFT JOIN `doc_centroCosto` j6 ON j6.`id` = t.`id_centroCosto`
 LEFT JOIN `doc_incoterm` j7 ON j7.`id` = t.`id_incoterm`
 LEFT JOIN `cat_listaPrecio` j8 ON j8.`id` = t.`id_listaprecio`
-LEFT JOIN `doc_opcion` j9 ON j9.`id` = t.`id_opcion`;
+LEFT JOIN `doc_opcion` j9 ON j9.`id` = t.`id_opcion`
+LEFT JOIN `doc_itemDocumento` xpi ON xpi.`id` = t.`id_itemDocumento`;
 
 CREATE OR REPLACE VIEW `view_doc_medioSolicitud` AS SELECT
   t.`id` AS `id`,
@@ -19636,6 +19674,9 @@ CREATE OR REPLACE VIEW `view_doc_soporteItemDocumento` AS SELECT
   j2.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j2.`valorBase` AS `doc_itemDocumento_valorBase`,
   j2.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j2.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j2.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j2.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j3.`id` AS `seg_usuario_id`,
   j3.`active` AS `seg_usuario_active`,
   j3.`nombre` AS `seg_usuario_nombre`,
@@ -19721,6 +19762,9 @@ CREATE OR REPLACE VIEW `view_doc_soporteItemDocumento` AS SELECT
   j2.`porcMargen` AS `porcMargen`,
   j2.`valorBase` AS `valorBase`,
   j2.`id_opcion` AS `id_opcion`,
+  j2.`porcentajeMargen` AS `porcentajeMargen`,
+  j2.`vrenlista` AS `vrenlista`,
+  j2.`porcdescuento` AS `porcdescuento`,
   j3.`nombre` AS `nombre`,
   j3.`id_perfil` AS `id_perfil`,
   j3.`usuario` AS `usuario`,
@@ -21791,6 +21835,9 @@ CREATE OR REPLACE VIEW `view_equ_detallePagoAlquiler` AS SELECT
   j4.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j4.`valorBase` AS `doc_itemDocumento_valorBase`,
   j4.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j4.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j4.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j4.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j1.`id_catalogo.equipo` AS `id_catalogo.equipo`,
   j1.`horometroActual` AS `horometroActual`,
   j1.`id_tercero` AS `id_tercero`,
@@ -21904,7 +21951,10 @@ CREATE OR REPLACE VIEW `view_equ_detallePagoAlquiler` AS SELECT
   j4.`orden` AS `orden`,
   j4.`porcMargen` AS `porcMargen`,
   j4.`valorBase` AS `valorBase`,
-  j4.`id_opcion` AS `id_opcion`
+  j4.`id_opcion` AS `id_opcion`,
+  j4.`porcentajeMargen` AS `porcentajeMargen`,
+  j4.`vrenlista` AS `vrenlista`,
+  j4.`porcdescuento` AS `porcdescuento`
 FROM `equ_detallePagoAlquiler` t
 LEFT JOIN `equ_equipo` j1 ON j1.`id` = t.`id_equipo`
 LEFT JOIN `doc_documento` j2 ON j2.`id` = t.`id_documento`
@@ -22394,6 +22444,9 @@ CREATE OR REPLACE VIEW `view_equ_equipo_itemDocumento` AS SELECT
   j3.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j3.`valorBase` AS `doc_itemDocumento_valorBase`,
   j3.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j3.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j3.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j3.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j1.`id_catalogo.equipo` AS `id_catalogo.equipo`,
   j1.`horometroActual` AS `horometroActual`,
   j1.`id_tercero` AS `id_tercero`,
@@ -22483,7 +22536,10 @@ CREATE OR REPLACE VIEW `view_equ_equipo_itemDocumento` AS SELECT
   j3.`orden` AS `orden`,
   j3.`porcMargen` AS `porcMargen`,
   j3.`valorBase` AS `valorBase`,
-  j3.`id_opcion` AS `id_opcion`
+  j3.`id_opcion` AS `id_opcion`,
+  j3.`porcentajeMargen` AS `porcentajeMargen`,
+  j3.`vrenlista` AS `vrenlista`,
+  j3.`porcdescuento` AS `porcdescuento`
 FROM `equ_equipo_itemDocumento` t
 LEFT JOIN `equ_equipo` j1 ON j1.`id` = t.`id_equipo`
 LEFT JOIN `cat_catalogo` j2 ON j2.`id` = t.`id_catalogo`
@@ -24611,6 +24667,9 @@ CREATE OR REPLACE VIEW `view_gas_documento_ot_detalleGasto` AS SELECT
   j4.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j4.`valorBase` AS `doc_itemDocumento_valorBase`,
   j4.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j4.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j4.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j4.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j1.`valor` AS `valor`,
   j1.`cantidad` AS `cantidad`,
   j1.`id_gasto` AS `id_gasto`,
@@ -24727,7 +24786,10 @@ CREATE OR REPLACE VIEW `view_gas_documento_ot_detalleGasto` AS SELECT
   j4.`orden` AS `orden`,
   j4.`porcMargen` AS `porcMargen`,
   j4.`valorBase` AS `valorBase`,
-  j4.`id_opcion` AS `id_opcion`
+  j4.`id_opcion` AS `id_opcion`,
+  j4.`porcentajeMargen` AS `porcentajeMargen`,
+  j4.`vrenlista` AS `vrenlista`,
+  j4.`porcdescuento` AS `porcdescuento`
 FROM `gas_documento.ot_detalleGasto` t
 LEFT JOIN `gas_detalleGasto` j1 ON j1.`id` = t.`id_detalleGasto`
 LEFT JOIN `doc_documento.ot` j2 ON j2.`id` = t.`id_documento.ot`
@@ -25746,6 +25808,9 @@ CREATE OR REPLACE VIEW `view_gen_localizacion_itemDocumento` AS SELECT
   j1.`porcMargen` AS `doc_itemDocumento_porcMargen`,
   j1.`valorBase` AS `doc_itemDocumento_valorBase`,
   j1.`id_opcion` AS `doc_itemDocumento_id_opcion`,
+  j1.`porcentajeMargen` AS `doc_itemDocumento_porcentajeMargen`,
+  j1.`vrenlista` AS `doc_itemDocumento_vrenlista`,
+  j1.`porcdescuento` AS `doc_itemDocumento_porcdescuento`,
   j2.`id` AS `gen_localizacion_id`,
   j2.`active` AS `gen_localizacion_active`,
   j2.`localizacion` AS `gen_localizacion_localizacion`,
@@ -25798,6 +25863,9 @@ CREATE OR REPLACE VIEW `view_gen_localizacion_itemDocumento` AS SELECT
   j1.`porcMargen` AS `porcMargen`,
   j1.`valorBase` AS `valorBase`,
   j1.`id_opcion` AS `id_opcion`,
+  j1.`porcentajeMargen` AS `porcentajeMargen`,
+  j1.`vrenlista` AS `vrenlista`,
+  j1.`porcdescuento` AS `porcdescuento`,
   j2.`localizacion` AS `localizacion`,
   j2.`existenciaMaxima` AS `existenciaMaxima`,
   j2.`id_catalogo_bodega` AS `id_catalogo_bodega`,

@@ -55,6 +55,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'tomaFotoEnBD', 'general', '0', 'tomaFotoEnBD', 'Foto de los registros: 0 desde la carpeta del registro, otro valor desde la base'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimales', 'general', '2', 'decimales', 'Decimales de cantidades y valores'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'general', 'general', '2', 'general', 'Decimales de los precios del detalle de alquiler'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'bloquearCamposOT', 'con', '0', 'bloquearCamposOT', '1: bloquea equipo, sucursal y cliente de una OT con contrato'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'sitioTecnicoRT_defectoSeccionesOT', 'ots', '9,15,16', 'sitioTecnicoRT_defectoSeccionesOT', 'Secciones (enu_seccionesReporte) del reporte técnico que la aplicación móvil muestra por defecto'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'config_Secciones_Reporte_Trabajo', 'ots', '9,15,16,4,17,6,2,8', 'config_Secciones_Reporte_Trabajo', 'Secciones (enu_seccionesReporte) del reporte de trabajo del técnico');
 
@@ -257,7 +258,7 @@ INSERT INTO `gui_funcionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, 
   (1032, '01', '', 1, '2026-01-01 00:00:00', 1, 'Documento', 'doc_documento', 0, 0, 146, 1, 1, 'doc_documento', 'doc_documento', '', '', '', '', '', ''),
   (1033, '01', '', 1, '2026-01-01 00:00:00', 1, 'Relación Documento-Contrato de Alquiler', 'doc_documento_alquiler', 0, 0, 147, 1, 1, 'doc_documento_alquiler', 'doc_documento_alquiler', '', '', '', '', '', ''),
   (1034, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cotizaciones', 'doc_documento_cotizacion', 0, 0, 148, 1, 1, 'doc_documento_cotizacion', 'doc_documento_cotizacion', '', '', '', '', '', ''),
-  (1035, '01', '', 1, '2026-01-01 00:00:00', 1, 'Documento Entrada', 'doc_documento_entrada', 0, 0, 149, 1, 1, 'doc_documento_entrada', 'doc_documento_entrada', '', '', '', '', '', ''),
+  (1035, '01', '', 1, '2026-01-01 00:00:00', 1, 'Documento Entrada', 'doc_documento_entrada', 0, 0, 149, 3, 1, 'doc_documento_entrada', 'doc_documento_entrada', '', '', '', '', '', ''),
   (1036, '01', '', 1, '2026-01-01 00:00:00', 1, 'Orden de Compra', 'doc_documento_ordenCompra', 0, 0, 150, 1, 1, 'doc_documento_ordenCompra', 'doc_documento_ordenCompra', '', '', '', '', '', ''),
   (1037, '01', '', 1, '2026-01-01 00:00:00', 1, 'Relación Documento - Orden de Trabajo', 'doc_documento_ot', 0, 0, 151, 1, 1, 'doc_documento_ot', 'doc_documento_ot', '', '', '', '', '', ''),
   (1038, '01', '', 1, '2026-01-01 00:00:00', 1, 'Traslado entre Bodegas', 'doc_documento_requisicion', 0, 0, 152, 1, 1, 'doc_documento_requisicion', 'doc_documento_requisicion', '', '', '', '', '', ''),

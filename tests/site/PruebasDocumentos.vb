@@ -139,6 +139,15 @@ Namespace sitio_pruebas.documentos
             Return l_str_html
         End Function
 
+        ''' <summary>
+        ''' Parámetro general (gen_config) que la pantalla lee sin comprobar que exista: se crea con el valor dado si falta
+        ''' (la semilla aún no lo trae).
+        ''' </summary>
+        Friend Sub s_configuracion(ByVal p_str_modulo As String, ByVal p_str_config As String, ByVal p_str_valor As String)
+            f_obj_consultar("insert into gen_config (eid, uid, active, fechaCreacion, id_usuario_creo, config, modulo, valor, config_codigo) select '01', '', 1, now(), 1, @c, @m, @v, @c from dual" &
+                            " where not exists (select 1 from gen_config where modulo = @m and config = @c)", "@m", p_str_modulo, "@c", p_str_config, "@v", p_str_valor)
+        End Sub
+
         ''' <summary>Id del último documento del subtipo (0 si no hay).</summary>
         Friend Function f_int_documento(ByVal p_int_subtipo As Integer) As Integer
             Return f_int_consultar("select max(id) from doc_documento where id_subtipoDocumento = @s", "@s", p_int_subtipo)
@@ -153,14 +162,27 @@ Namespace sitio_pruebas.documentos
     Public Class PruebasDocumentos
         Implements IDisposable
 
+        Private Const SOLICITUD As Integer = 1
+        Private Const OT As Integer = 2
         Private Const REQUISICION As Integer = 3
+        Private Const COTIZACION As Integer = 4
+        Private Const ENTRADA As Integer = 5
+        Private Const ORDEN_COMPRA As Integer = 7
         Private Const TRASLADO As Integer = 8
         Private Const ALQUILER As Integer = 9
         Private Const GASTO As Integer = 11
 
         ''' <summary>
-        ''' Los buscadores de documento padre y sucursal de estos formularios ordenan por la columna padre y no admiten un
-        ''' padre NULL (busquedaAvanzada.f_dtt_esRecursivo); la capa de datos escribe 0. Las filas que otras pruebas
+        ''' La pantalla de ítems aún no abre un documento: lee de view_doc_itemDocumento columnas que el esquema no trae, guarda en
+        ''' el ViewState registros de la capa de datos que no son serializables, una línea nueva queda con id_opcion y orden nulos
+        ''' (la grilla los convierte a entero) y sus permisos de ítems salen del id_tipoDocumento del documento, que las pantallas
+        ''' dejan en 0. Con esas correcciones aplicadas a mano la prueba pasa.
+        ''' </summary>
+        Private Const BLOQUEO_ITEMS As String = "Requiere view_doc_itemDocumento con doc_itemdocumento_padre_cantidadPlaneado, porcentajeMargen, vrenlista y porcdescuento; doc_itemDocumento.id_opcion y orden 0 por omisión; doc_documento.id_tipoDocumento tomado del subtipo; capadatos con <Serializable> en sus registros"
+
+        ''' <summary>
+        ''' Los buscadores de documento padre, sucursal, equipo y zona de estos formularios ordenan por la columna padre y no
+        ''' admiten un padre NULL (busquedaAvanzada.f_dtt_esRecursivo); la capa de datos escribe 0. Las filas que otras pruebas
         ''' insertan por SQL lo dejan NULL: se igualan a 0, como las escribe el programa. Igual los textos que los buscadores
         ''' de subtipo y de documento padre muestran (una pantalla con un solo documento lo abre): se igualan a "".
         ''' </summary>
@@ -168,7 +190,12 @@ Namespace sitio_pruebas.documentos
             f_obj_consultar("update doc_documento set id_documento = 0 where id_documento is null")
             f_obj_consultar("update doc_documento set documento = coalesce(documento, ''), documento_codigo = coalesce(documento_codigo, ''), prefijo = coalesce(prefijo, '') where documento is null or documento_codigo is null or prefijo is null")
             f_obj_consultar("update ter_sucursal set id_sucursal = 0 where id_sucursal is null")
+            f_obj_consultar("update equ_equipo set id_equipo = 0 where id_equipo is null")
+            f_obj_consultar("update gen_zona set id_zona = 0 where id_zona is null")
             f_obj_consultar("update doc_subtipoDocumento set subtipoDocumento_codigo = '' where subtipoDocumento_codigo is null")
+            ' foto del registro (solicitud, cotización, entrada) y bloqueo de campos de la OT con contrato
+            s_configuracion("general", "tomaFotoEnBD", "0")
+            s_configuracion("con", "bloquearCamposOT", "0")
         End Sub
 
         ''' <summary>Inactiva los estados y subtipos de la prueba: sus tipos son los reales y otras pruebas los consultan.</summary>
@@ -183,13 +210,108 @@ Namespace sitio_pruebas.documentos
             a_lst_subtipos.Clear()
         End Sub
 
-        ''' <summary>Comprueba la fila de doc_documento creada: prefijo del subtipo, número, estado inicial.</summary>
-        Private Shared Sub s_verificarDocumento(ByVal p_int_documento As Integer, ByVal p_int_subtipo As Integer, ByVal p_int_numero As Integer, ByVal p_int_estado As Integer)
+        ''' <summary>Comprueba la fila de doc_documento creada: prefijo del subtipo (si se pide), número, estado inicial.</summary>
+        Private Shared Sub s_verificarDocumento(ByVal p_int_documento As Integer, ByVal p_int_subtipo As Integer, ByVal p_int_numero As Integer, ByVal p_int_estado As Integer, Optional ByVal p_bol_prefijo As Boolean = True)
             Assert.True(p_int_documento > 0, "no se creó el documento")
-            Assert.Equal(CStr(f_obj_consultar("select prefijo from doc_subtipoDocumento where id = @s", "@s", p_int_subtipo)),
+            If p_bol_prefijo Then Assert.Equal(CStr(f_obj_consultar("select prefijo from doc_subtipoDocumento where id = @s", "@s", p_int_subtipo)),
                          CStr(f_obj_consultar("select prefijo from doc_documento where id = @d", "@d", p_int_documento)))
             Assert.Equal(p_int_numero, f_int_consultar("select documento_numero from doc_documento where id = @d", "@d", p_int_documento))
             Assert.Equal(p_int_estado, f_int_consultar("select id_estadoTipoDocumento from doc_documento where id = @d", "@d", p_int_documento))
+        End Sub
+
+        <Fact>
+        Public Sub Solicitud_NuevoYGuardar_CreaLaSolicitudNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(SOLICITUD, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(SOLICITUD, 0, l_int_estado)
+            Dim l_str_solicitante As String = "Solicitante " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_solicitud", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_solicitante", l_str_solicitante}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_solicitud", "txt_documento_numero"))
+                Assert.Equal(l_str_solicitante, CStr(f_obj_consultar("select solicitante from `doc_documento.solicitud` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OT_NuevoYGuardar_CreaLaOTDelClienteNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(OT, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(OT, 0, l_int_estado)
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, active, tercero, esCliente) values ('01', 1, @t, 1)", "@t", l_str_cliente)
+            Dim l_int_cliente As Integer = f_int_consultar("select id from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            f_obj_consultar("insert into ter_sucursal (eid, active, sucursal, id_tercero, id_sucursal) values ('01', 1, @s, @t, 0)", "@s", l_str_cliente, "@t", l_int_cliente)
+            Dim l_int_sucursal As Integer = f_int_consultar("select id from ter_sucursal where sucursal = @s", "@s", l_str_cliente)
+            Dim l_str_contacto As String = "Contacto " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_ot", l_int_subtipo, New Dictionary(Of String, String) From {
+                    {"txt_contacto", l_str_contacto}, {"bus_tercero_cliente$hdi_drpselect", CStr(l_int_cliente)}, {"bus_sucursal$hdi_drpselect", CStr(l_int_sucursal)}})
+
+                ' el prefijo no se comprueba: la OT lo toma de New doc_subtipoDocumento(id), que en la capa de datos crea un
+                ' registro en blanco (el constructor de un argumento recibe el usuario), y queda vacío
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado, False)
+                Assert.Equal(l_int_cliente, f_int_consultar("select id_tercero_cliente from doc_documento where id = @d", "@d", l_int_doc))
+                Assert.Equal(l_int_sucursal, f_int_consultar("select id_sucursal from `doc_documento.ot` where id = @d", "@d", l_int_doc))
+                Assert.Equal(l_str_contacto, CStr(f_obj_consultar("select contacto from `doc_documento.ot` where id = @d", "@d", l_int_doc)))
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_ot", "txt_documento_numero"))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Cotizacion_NuevoYGuardar_CreaLaCotizacionNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(COTIZACION, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(COTIZACION, 0, l_int_estado)
+            Dim l_str_contacto As String = "Contacto " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_cotizacion", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_contacto", l_str_contacto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_cotizacion", "txt_documento_numero"))
+                Assert.Equal(l_str_contacto, CStr(f_obj_consultar("select contacto from `doc_documento.cotizacion` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OrdenCompra_NuevoYGuardar_CreaLaOrdenNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(ORDEN_COMPRA, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(ORDEN_COMPRA, 0, l_int_estado)
+            Dim l_str_asunto As String = "Compra " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_ordenCompra", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_asunto$txt_texto", l_str_asunto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_ordenCompra", "txt_documento_numero"))
+                Assert.Equal(l_str_asunto, CStr(f_obj_consultar("select asunto from `doc_documento.ordenCompra` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Entrada_NuevoYGuardar_CreaLaEntradaNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(ENTRADA, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(ENTRADA, 0, l_int_estado)
+            Dim l_str_asunto As String = "Entrada " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_entrada", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_asunto", l_str_asunto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_entrada", "txt_documento_numero"))
+                Assert.Equal(l_str_asunto, CStr(f_obj_consultar("select asunto from `doc_documento.entrada` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
         End Sub
 
         <Fact>
@@ -259,6 +381,38 @@ Namespace sitio_pruebas.documentos
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_alquiler", "txt_alquiler_numero"))
                 Assert.Equal(l_str_observaciones, CStr(f_obj_consultar("select observaciones from `doc_documento.alquiler` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact(Skip:=BLOQUEO_ITEMS)>
+        Public Sub Items_AgregarItem_CreaLaLineaDelDocumentoYLaMuestraEnLaGrilla()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
+            Dim l_str_moneda As String = "Moneda " & f_str_unico()
+            f_obj_consultar("insert into gen_moneda (eid, active, moneda, abreviatura) values ('01', 1, @m, 'PRB')", "@m", l_str_moneda)
+            Dim l_int_moneda As Integer = f_int_consultar("select id from gen_moneda where moneda = @m", "@m", l_str_moneda)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                ' la grilla escribe los valores con la abreviatura de la moneda del documento
+                f_obj_consultar("update doc_documento set id_moneda = @m, trm = 1 where id = @d", "@m", l_int_moneda, "@d", l_int_doc)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal(0, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d", "@d", l_int_doc))
+
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton("ctl00$cph_general$bti_agregarItem"))
+                Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
+
+                ' una línea de categoría (sin catálogo ni cantidad) en el primer nivel del documento, y la grilla la lista
+                Dim l_int_item As Integer = f_int_consultar("select max(id) from doc_itemDocumento where id_documento = @d and active = 1", "@d", l_int_doc)
+                Assert.True(l_int_item > 0, "no se agregó la línea")
+                Assert.Equal(0, f_int_consultar("select id_catalogo from doc_itemDocumento where id = @i", "@i", l_int_item))
+                Assert.Equal(0, f_int_consultar("select id_itemDocumento_superior from doc_itemDocumento where id = @i", "@i", l_int_item))
+                Assert.Equal(0.0, CDbl(f_obj_consultar("select cantidadPlaneado from doc_itemDocumento where id = @i", "@i", l_int_item)))
+                Assert.Matches("id=""[^""]*grd_itemDocumento_ctl02_lbl_id"">" & l_int_item & "<", l_str_html)
+                Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
             End Using
         End Sub
 

@@ -20,13 +20,12 @@ Namespace sitio_pruebas
         Private Const BOTON As String = "ctl00$cph_botones$barraHerramientas$imb_pop_reportarSol"
         Private Const POP As String = "ctl00$cph_barraHerramientas$popupInterno$doc/pop_reportarSol.ascx$"
         ''' <summary>
-        ''' La ventana aún no abre en este árbol: en el postback la barra de la solicitud no reconstruye sus botones
-        ''' (controles/barraHerramientas.ascx deja doc_estado en la primera fila de tblBotones) y la carga de la ventana
-        ''' consulta view_seg_cargo_actividad.id_cargo e [id_catalogo.actividad], columnas que el esquema no trae. Además la
-        ''' pantalla de la solicitud falla si hay sucursales con id_sucursal nulo (las crean otras pruebas): la lista
-        ''' recursiva de sucursales convierte ese nulo a entero. Con esas correcciones las pruebas pasan; entonces se quita el Skip.
+        ''' La lista recursiva de sucursales de la solicitud convierte id_sucursal a entero: las filas que otras pruebas insertan por
+        ''' SQL lo dejan nulo; se igualan a 0, como las escribe el programa.
         ''' </summary>
-        Private Const BLOQUEO As String = "Requiere tblBotones con la primera fila vacía (barraHerramientas.ascx), seg_cargo_actividad con id_cargo e [id_catalogo.actividad] y ter_sucursal.id_sucursal 0 por omisión"
+        Public Sub New()
+            f_obj_sql("update ter_sucursal set id_sucursal = 0 where id_sucursal is null")
+        End Sub
 
         ''' <summary>Solicitud de la prueba con su subtipo, estados y flujo hacia un subtipo de OT.</summary>
         Private Class Escenario
@@ -39,7 +38,7 @@ Namespace sitio_pruebas
 
         ' E1: con "crear OT" la OT nace de la solicitud por su flujo (la solicitud pasa al estado resultado), con el
         ' reporte técnico y su programación, y la solicitud guarda el comentario con el detalle del reporte.
-        <Fact(Skip:=BLOQUEO)>
+        <Fact>
         Public Sub ReportarAtencion_CrearOT_CreaLaOTDesdeLaSolicitudConSuReporte()
             Dim l_obj_esc As Escenario = f_obj_escenario()
             Using l_obj As New ClienteSitio()
@@ -69,7 +68,7 @@ Namespace sitio_pruebas
 
         ' Regla de cierre: con una OT existente y un estado CER, una programación pendiente de la OT impide cerrarla;
         ' el reporte queda hecho y la ventana lo advierte.
-        <Fact(Skip:=BLOQUEO)>
+        <Fact>
         Public Sub ReportarAtencion_OTExistenteConProgramacionPendiente_NoLaCierra()
             Dim l_obj_esc As Escenario = f_obj_escenario()
             Dim l_int_ot As Integer = f_int_insertar("insert into doc_documento (eid, uid, active, fechaCreacion, id_usuario_creo, id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, documento_numero, prefijo, fecha_fh, id_documento)" &
@@ -93,7 +92,7 @@ Namespace sitio_pruebas
         End Sub
 
         ' Fecha: un fin anterior al inicio no reporta nada y la ventana pide la duración.
-        <Fact(Skip:=BLOQUEO)>
+        <Fact>
         Public Sub ReportarAtencion_FinAntesDelInicio_NoReporta()
             Dim l_obj_esc As Escenario = f_obj_escenario()
             Dim l_str_html As String

@@ -886,7 +886,7 @@ Public Class frm_doc_documento_entrada
 #End Region
 
     Public Overrides Sub s_estableceTipoDoc()
-        Me.m_enu_tipoDocumento = enu_tipoDocumento.SolicitudServicio
+        Me.m_enu_tipoDocumento = enu_tipoDocumento.entradaInventario
     End Sub
     Public Overrides Sub s_estableceGenerarDeOtroDoc()
         If Request.QueryString("src") <> "" And Not IsPostBack Then

@@ -8,15 +8,15 @@
             <asp:Image ID="imgH" runat="server" />
             <asp:Label ID="lblH" runat="server"></asp:Label>
             <asp:ImageButton ID="button_imagenH" runat="server" />
-            <table id="tblV" runat="server" border="0" cellpadding="2" cellspacing="0">
-              <tr>
-                <td>
-                  <asp:Image ID="imgV" runat="server" />
-                  <asp:ImageButton ID="button_imagen" runat="server" />
-                  <asp:Label ID="lblV" runat="server"></asp:Label>
-                </td>
-              </tr>
-            </table>
+          </td>
+        </tr>
+      </table>
+      <table id="tblV" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Image ID="imgV" runat="server" />
+            <asp:ImageButton ID="button_imagen" runat="server" />
+            <asp:Label ID="lblV" runat="server"></asp:Label>
           </td>
         </tr>
       </table>

@@ -37,6 +37,10 @@
       <td>
         <asp:Label ID="lbl_documento_padre" runat="server"></asp:Label>
         <samm:BotonImagen ID="bti_documentoPadre" runat="server" />
+      </td>
+    </tr>
+    <tr>
+      <td>
         <asp:Label ID="lbl_contrato" runat="server"></asp:Label>
         <samm:BotonImagen ID="bti_mostrarContrato" runat="server" />
         <asp:Label ID="lbl_monedaDocumento" runat="server"></asp:Label>
@@ -69,32 +73,32 @@
         <asp:CheckBox ID="chb_mostrarUltimosRepuestos" runat="server" AutoPostBack="true" />
         <asp:GridView ID="grd_itemDocumento" runat="server" AutoGenerateColumns="False" ShowFooter="True"><Columns>
           <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><uc:controles_busquedaAvanzada ID="bus_centrocosto" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><uc:controles_busquedaAvanzada ID="bus_incoterm" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_urgente" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc_sup" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_item" runat="server" /> <asp:Label ID="lbl_item" runat="server"></asp:Label> <asp:Label ID="lbl_codigo" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_idlistaprecio_ppal" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadAuxiliar" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadPlaneado" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_vlrenLista" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="txt_vlrbase" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_porcDescuento" runat="server" /> <asp:TextBox ID="txt_valorUnitarioPlaneado" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porciva" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcMargen" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_margenPlaneado" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcMargen2" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcdto" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_catalogo" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_itemDoc_padre_cantidad" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_costear" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_orden" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_opcion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc" runat="server" Text='<%# Eval("id_itemDoc") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><uc:controles_busquedaAvanzada ID="bus_centrocosto" a_str_tabla="doc_centroCosto" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><uc:controles_busquedaAvanzada ID="bus_incoterm" a_str_tabla="doc_incoterm" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_urgente" runat="server" Checked='<%# Eval("urgente") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc_sup" runat="server" Text='<%# Eval("id_itemDoc_sup") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_item" runat="server" Text='<%# Eval("item") %>' /> <asp:Label ID="lbl_item" runat="server" Text='<%# Eval("item_espacio") %>'></asp:Label> <asp:Label ID="lbl_codigo" runat="server" Text='<%# Eval("codigo") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_idlistaprecio_ppal" runat="server" Value='<%# Eval("id_listaprecio") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadAuxiliar" runat="server" Text='<%# Eval("cantAuxiliar") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadPlaneado" runat="server" Text='<%# Eval("cantidad") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_vlrenLista" runat="server" Value='<%# Eval("valorLista") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="txt_vlrbase" runat="server" Text='<%# Eval("precioBase") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_porcDescuento" runat="server" Value='<%# Eval("porcDescuento") %>' /> <asp:TextBox ID="txt_valorUnitarioPlaneado" runat="server" Text='<%# Eval("precio") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porciva" runat="server" Text='<%# Eval("porciva") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcMargen" runat="server" Text='<%# Eval("porcMargen") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_margenPlaneado" runat="server" Text='<%# Eval("margenPlaneado") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcMargen2" runat="server" Text='<%# Eval("porcMargen") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_porcdto" runat="server" Text='<%# Eval("descuento") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_catalogo" runat="server" Text='<%# Eval("id_catalogo") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_itemDoc_padre_cantidad" runat="server" Text='<%# Eval("itemDoc_padre_cantidad") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_costear" runat="server" Text='<%# Eval("costear") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_orden" runat="server" Text='<%# Eval("orden") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_opcion" runat="server" Text='<%# Eval("id_opcion") %>'></asp:Label></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><uc:precioVentaItemDocumento ID="precioVentaItemDocumento1" runat="server" /></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idBodega" runat="server"></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idBodega" runat="server" Text='<%# Eval("id_bodega") %>'></asp:Label></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:ImageButton ID="bti_genealogia" runat="server" /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate></ItemTemplate></asp:TemplateField>
@@ -118,6 +122,10 @@
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" a_str_tabla="cat_catalogo.actividad" runat="server" />
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" />
         <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" a_str_tabla="cat_catalogo.otro" runat="server" />
+      </td>
+    </tr>
+    <tr>
+      <td>
         <asp:Label ID="lbTitulo" runat="server"></asp:Label>
         <uc:infItems ID="inf_documento" runat="server" />
         <ajaxToolkit:CollapsiblePanelExtender ID="clp_genealogia_asc" runat="server" TargetControlID="pnl_genealogia_asc" />
