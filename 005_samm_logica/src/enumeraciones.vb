@@ -603,7 +603,7 @@
         [Anticipos] = 11
         [gasto] = 11
         [doc_documento] = 12
-        [Documento] = 5
+        [Documento] = 13
         [Acta_de_reemplazos] = 14
         [Actas_de_cartera] = 15
         [contrato] = 16
