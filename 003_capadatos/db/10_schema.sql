@@ -1756,7 +1756,8 @@ CREATE TABLE `doc_estadoTipoDocumento_subtipoDocumento` (
   `id_estadotipodocumento` int NULL,
   `id_subtipodocumento` int NULL,
   `estadoTipoDocumento_subtipoDocumento_codigo` varchar(255) NULL,
-  `id_estadoTipoDocumento_origen` int NULL
+  `id_estadoTipoDocumento_origen` int NULL,
+  `id_estadotipodocumento_destino` int NULL
 );
 
 CREATE TABLE `doc_estrategiaPrioridad` (
@@ -6082,6 +6083,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('doc_estadoTipoDocumento_subtipoDocumento', 'id_subtipodocumento', 'int', 4, 0, '', 1, 12, 'subtipoDocumento_codigo', 0, 0),
   ('doc_estadoTipoDocumento_subtipoDocumento', 'estadoTipoDocumento_subtipoDocumento_codigo', 'varchar', 255, 0, '', 1, 13, '', 0, 0),
   ('doc_estadoTipoDocumento_subtipoDocumento', 'id_estadoTipoDocumento_origen', 'int', 4, 0, '', 1, 14, 'estadoTipoDocumento_codigo', 0, 0),
+  ('doc_estadoTipoDocumento_subtipoDocumento', 'id_estadotipodocumento_destino', 'int', 4, 0, '', 1, 15, 'estadoTipoDocumento_codigo', 0, 0),
   ('doc_estrategiaPrioridad', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('doc_estrategiaPrioridad', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('doc_estrategiaPrioridad', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

@@ -18311,6 +18311,7 @@ CREATE OR REPLACE VIEW `view_doc_estadoTipoDocumento_subtipoDocumento` AS SELECT
   t.`id_subtipodocumento` AS `id_subtipodocumento`,
   t.`estadoTipoDocumento_subtipoDocumento_codigo` AS `estadoTipoDocumento_subtipoDocumento_codigo`,
   t.`id_estadoTipoDocumento_origen` AS `id_estadoTipoDocumento_origen`,
+  t.`id_estadotipodocumento_destino` AS `id_estadotipodocumento_destino`,
   j1.`id` AS `doc_estadoTipoDocumento_id`,
   j1.`active` AS `doc_estadoTipoDocumento_active`,
   j1.`estadoTipoDocumento_codigo` AS `doc_estadoTipoDocumento_estadoTipoDocumento_codigo`,
@@ -18378,6 +18379,23 @@ CREATE OR REPLACE VIEW `view_doc_estadoTipoDocumento_subtipoDocumento` AS SELECT
   j3.`estadoTipoDocumento_origen` AS `doc_estadoTipoDocumento_origen_estadoTipoDocumento_origen`,
   j3.`estadoTipoDocumento_resultado` AS `doc_estadoTipoDocumento_origen_estadoTipoDocumento_resultado`,
   j3.`motivosobligatorio` AS `doc_estadoTipoDocumento_origen_motivosobligatorio`,
+  j4.`id` AS `doc_estadoTipoDocumento_destino_id`,
+  j4.`active` AS `doc_estadoTipoDocumento_destino_active`,
+  j4.`estadoTipoDocumento_codigo` AS `doc_estadoTipoDocumento_destino_estadoTipoDocumento_codigo`,
+  j4.`editaDocumento` AS `doc_estadoTipoDocumento_destino_editaDocumento`,
+  j4.`estadoTipoDocumento` AS `doc_estadoTipoDocumento_destino_estadoTipoDocumento`,
+  j4.`orden` AS `doc_estadoTipoDocumento_destino_orden`,
+  j4.`afectaInventario` AS `doc_estadoTipoDocumento_destino_afectaInventario`,
+  j4.`id_tipoDocumento` AS `doc_estadoTipoDocumento_destino_id_tipoDocumento`,
+  j4.`color` AS `doc_estadoTipoDocumento_destino_color`,
+  j4.`observacionesObligatorio` AS `doc_estadoTipoDocumento_destino_observacionesObligatorio`,
+  j4.`afectaIndicador` AS `doc_estadoTipoDocumento_destino_afectaIndicador`,
+  j4.`motivoObligatorio` AS `doc_estadoTipoDocumento_destino_motivoObligatorio`,
+  j4.`puedeRegresar` AS `doc_estadoTipoDocumento_destino_puedeRegresar`,
+  j4.`descripcion` AS `doc_estadoTipoDocumento_destino_descripcion`,
+  j4.`estadoTipoDocumento_origen` AS `doc_estadoTipoDocumento_destino_estadoTipoDocumento_origen`,
+  j4.`estadoTipoDocumento_resultado` AS `doc_estadoTipoDocumento_destino_estadoTipoDocumento_resultado`,
+  j4.`motivosobligatorio` AS `doc_estadoTipoDocumento_destino_motivosobligatorio`,
   j1.`estadoTipoDocumento_codigo` AS `estadoTipoDocumento_codigo`,
   j1.`editaDocumento` AS `editaDocumento`,
   j1.`estadoTipoDocumento` AS `estadoTipoDocumento`,
@@ -18426,7 +18444,8 @@ CREATE OR REPLACE VIEW `view_doc_estadoTipoDocumento_subtipoDocumento` AS SELECT
 FROM `doc_estadoTipoDocumento_subtipoDocumento` t
 LEFT JOIN `doc_estadoTipoDocumento` j1 ON j1.`id` = t.`id_estadotipodocumento`
 LEFT JOIN `doc_subtipoDocumento` j2 ON j2.`id` = t.`id_subtipodocumento`
-LEFT JOIN `doc_estadoTipoDocumento` j3 ON j3.`id` = t.`id_estadoTipoDocumento_origen`;
+LEFT JOIN `doc_estadoTipoDocumento` j3 ON j3.`id` = t.`id_estadoTipoDocumento_origen`
+LEFT JOIN `doc_estadoTipoDocumento` j4 ON j4.`id` = t.`id_estadotipodocumento_destino`;
 
 CREATE OR REPLACE VIEW `view_doc_estrategiaPrioridad` AS SELECT
   t.`id` AS `id`,

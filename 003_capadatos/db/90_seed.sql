@@ -56,6 +56,8 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimales', 'general', '2', 'decimales', 'Decimales de cantidades y valores'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'general', 'general', '2', 'general', 'Decimales de los precios del detalle de alquiler'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'bloquearCamposOT', 'con', '0', 'bloquearCamposOT', '1: bloquea equipo, sucursal y cliente de una OT con contrato'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'Contratos', 'con', 'True', 'Contratos', 'Módulo de contratos activo'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'devolverElementosOT', 'documentos', '0', 'devolverElementosOT', '1: al cambiar de estado la OT devuelve sus elementos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'sitioTecnicoRT_defectoSeccionesOT', 'ots', '9,15,16', 'sitioTecnicoRT_defectoSeccionesOT', 'Secciones (enu_seccionesReporte) del reporte técnico que la aplicación móvil muestra por defecto'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'config_Secciones_Reporte_Trabajo', 'ots', '9,15,16,4,17,6,2,8', 'config_Secciones_Reporte_Trabajo', 'Secciones (enu_seccionesReporte) del reporte de trabajo del técnico');
 

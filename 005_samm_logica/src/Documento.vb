@@ -177,7 +177,7 @@
         ''' distintos del actual y permitidos al perfil (-1: sin filtrar por perfil), por orden.
         ''' </summary>
         Public Shared Function f_dtt_estadosDocumentoActual(ByVal p_int_idDocumento As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_obj_perfil As Object) As DataTable
-            Dim l_dtt As DataTable = f_dtt_consultar("select e.id, e.estadoTipoDocumento, e.estadoTipoDocumento_codigo, e.estadoTipoDocumento as estado, e.estadoTipoDocumento_codigo as codigo, e.orden, e.color from doc_estadoTipoDocumento e inner join doc_documento d on d.id_tipoDocumento = e.id_tipoDocumento" &
+            Dim l_dtt As DataTable = f_dtt_consultar("select e.id, e.estadoTipoDocumento, e.estadoTipoDocumento_codigo, e.estadoTipoDocumento as estado, e.estadoTipoDocumento_codigo as codigo, e.orden, e.color, e.descripcion, e.afectaInventario, e.observacionesObligatorio, e.motivoObligatorio from doc_estadoTipoDocumento e inner join doc_documento d on d.id_tipoDocumento = e.id_tipoDocumento" &
                 " where d.id = @doc and e.active = 1 and e.id <> coalesce(d.id_estadoTipoDocumento, 0)" &
                 " and (not exists (select 1 from doc_estadoTipoDocumento_subtipoDocumento es where es.id_subtipoDocumento = d.id_subtipoDocumento and es.active = 1)" &
                 " or e.id in (select es.id_estadoTipoDocumento from doc_estadoTipoDocumento_subtipoDocumento es where es.id_subtipoDocumento = d.id_subtipoDocumento and es.active = 1))" &

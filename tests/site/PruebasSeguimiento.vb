@@ -134,12 +134,21 @@ Namespace sitio_pruebas.seguimiento
             Next
         End Sub
 
+        ''' <summary>Parámetro (gen_config) que la aplicación lee sin valor por defecto; se crea con el valor dado si la base no lo tiene.</summary>
+        Friend Sub s_configSiFalta(ByVal p_str_modulo As String, ByVal p_str_config As String, ByVal p_str_valor As String)
+            If CLng(f_obj_sql("select count(*) from gen_config where modulo = @m and config = @c", "@m", p_str_modulo, "@c", p_str_config)) = 0 Then
+                f_obj_sql("insert into gen_config(eid, uid, active, fechaCreacion, id_usuario_creo, config, modulo, valor, config_codigo) values ('01', '', 1, now(), 1, @c, @m, @v, @c)",
+                          "@m", p_str_modulo, "@c", p_str_config, "@v", p_str_valor)
+            End If
+        End Sub
+
     End Module
 
     ''' <summary>
     ''' Seguimiento de documentos en el sitio en marcha: abrir un documento por id, avisos y métodos de página
     ''' comunes de FormularioASPX (siguiente aviso, fecha límite, solicitante, comentarios), quién paga, incentivos,
-    ''' localizaciones, cierre masivo de documentos y de OTs, y la encuesta pública del cliente.
+    ''' localizaciones, cambio de estado de un documento y cambio masivo de estado, cierre masivo de documentos y de OTs,
+    ''' y la encuesta pública del cliente.
     ''' </summary>
     Public Class PruebasSeguimiento
 
@@ -253,6 +262,95 @@ Namespace sitio_pruebas.seguimiento
                     {"ctl00$cph_general$bti_guardarPorcentaje.x", "1"}, {"ctl00$cph_general$bti_guardarPorcentaje.y", "1"}})
             End Using
             Assert.Equal(100.0, CDbl(f_obj_sql("select porcentajeCliente from doc_itemDocumento where id = @id", "@id", l_int_item)))
+        End Sub
+
+        <Fact>
+        Public Sub CambiarEstado_DesdeLaBarraDelDocumento_GuardaElEstadoYSuHistorial()
+            s_configSiFalta("documentos", "devolverElementosOT", "0")
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+            Dim l_int_abierta As Integer = f_int_estado(3, "abierta " & l_str_sufijo, 51)
+            Dim l_int_aprobada As Integer = f_int_estado(3, "aprobada " & l_str_sufijo, 52)
+            Dim l_int_doc As Integer = f_int_documento(3, 0, l_int_abierta)
+            Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc
+            Const POPUP As String = "ctl00$cph_barraHerramientas$popupInterno$doc/pop_cambiarEstado.ascx$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                ' el botón de estados de la barra abre la ventana con los estados a los que puede pasar
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado.x", "1"}, {"ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado.y", "1"}})
+                Assert.Contains("<option value=""" & l_int_aprobada & """>aprobada " & l_str_sufijo & "<", l_str_html)
+                Assert.DoesNotContain("<option value=""" & l_int_abierta & """>", l_str_html)
+                l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {POPUP & "drp_estados", CStr(l_int_aprobada)}, {POPUP & "txt_notas", "aprobada en prueba"}, {POPUP & "bti_aceptar.x", "1"}, {POPUP & "bti_aceptar.y", "1"}})
+            End Using
+            Assert.Equal(l_int_aprobada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
+            Assert.Equal("aprobada en prueba", CStr(f_obj_sql("select notas from doc_documento_estadoTipoDocumento where id_documento = @id and id_estadoTipoDocumento = @e", "@id", l_int_doc, "@e", l_int_aprobada)))
+            ' el documento queda libre para otro usuario
+            Assert.Equal(0, CInt(f_obj_sql("select coalesce(id_usuario_enUso, 0) from doc_documento where id = @id", "@id", l_int_doc)))
+        End Sub
+
+        ''' <summary>
+        ''' Cambio masivo de estado (cambioEstadoMasivoDocumentos.aspx) como en el navegador: elegir el subtipo, buscar, marcar
+        ''' los documentos, siguiente, elegir el estado (debe ofrecerse) y aceptar. Devuelve la última página.
+        ''' </summary>
+        Private Shared Function f_str_cambiarEstadoMasivo(ByVal p_obj As ClienteSitio, ByVal p_int_subtipo As Integer, ByVal p_int_estado As Integer, ByVal ParamArray p_intV_documentos As Integer()) As String
+            Const BUS As String = "ctl00$cph_general$buscarDocumentos1$"
+            Const CAMBIO As String = "ctl00$cph_general$cambiarestadoDocumentos1$"
+            Dim l_str_html As String = p_obj.f_str_get(PAGINA)
+            l_str_html = p_obj.f_str_post(PAGINA, l_str_html, New Dictionary(Of String, String) From {
+                {"__EVENTTARGET", BUS & "bus_subtipo_documento$lnk_nuevoDrp"}, {BUS & "bus_subtipo_documento$hdd_id", CStr(p_int_subtipo)}})
+            l_str_html = p_obj.f_str_post(PAGINA, l_str_html, New Dictionary(Of String, String) From {{BUS & "bti_aceptar.x", "1"}, {BUS & "bti_aceptar.y", "1"}})
+            Dim l_dic As New Dictionary(Of String, String) From {{BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}}
+            For Each l_int_doc As Integer In p_intV_documentos
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_doc & "<")
+                Assert.True(l_obj_m.Success, "la búsqueda no lista el documento " & l_int_doc)
+                l_dic(BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar") = "on"
+            Next
+            l_str_html = p_obj.f_str_post(PAGINA, l_str_html, l_dic)
+            Assert.Contains("<option value=""" & p_int_estado & """>", l_str_html)
+            ' los estados de cierre no se ofrecen en el cambio masivo
+            Assert.DoesNotMatch("<option value=""\d+"">cerrada ", l_str_html)
+            Return p_obj.f_str_post(PAGINA, l_str_html, New Dictionary(Of String, String) From {
+                {CAMBIO & "drp_estados", CStr(p_int_estado)}, {CAMBIO & "txt_notas", "cambio masivo de prueba"}, {CAMBIO & "bti_aceptar.x", "1"}, {CAMBIO & "bti_aceptar.y", "1"}})
+        End Function
+
+        <Fact>
+        Public Sub CambioEstadoMasivo_PasaLosDocumentosMarcadosAlEstadoElegido()
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+            Dim l_int_subtipo As Integer = f_int_subtipo(3)
+            Dim l_int_abierta As Integer = f_int_estado(3, "abierta " & l_str_sufijo, 51)
+            Dim l_int_aprobada As Integer = f_int_estado(3, "aprobada " & l_str_sufijo, 52)
+            f_int_estado(3, "cerrada " & l_str_sufijo, 53)
+            Dim l_int_doc1 As Integer = f_int_documento(3, l_int_subtipo, l_int_abierta)
+            Dim l_int_doc2 As Integer = f_int_documento(3, l_int_subtipo, l_int_abierta)
+            ' el tercero no se marca: queda como estaba
+            Dim l_int_otro As Integer = f_int_documento(3, l_int_subtipo, l_int_abierta)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_cambiarEstadoMasivo(l_obj, l_int_subtipo, l_int_aprobada, l_int_doc1, l_int_doc2)
+                Assert.Contains("cambiarestadoDocumentos1_lbl_mensaje"">" & ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria") & "<", l_str_html)
+            End Using
+            For Each l_int_doc As Integer In {l_int_doc1, l_int_doc2}
+                Assert.Equal(l_int_aprobada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
+                Assert.Equal("cambio masivo de prueba", CStr(f_obj_sql("select notas from doc_documento_estadoTipoDocumento where id_documento = @id and id_estadoTipoDocumento = @e", "@id", l_int_doc, "@e", l_int_aprobada)))
+            Next
+            Assert.Equal(l_int_abierta, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_otro)))
+        End Sub
+
+        <Fact>
+        Public Sub CambioEstadoMasivo_EstadoConEnvioDeCorreo_NoCambiaElDocumento()
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+            Dim l_int_subtipo As Integer = f_int_subtipo(3)
+            Dim l_int_abierta As Integer = f_int_estado(3, "abierta " & l_str_sufijo, 51)
+            ' el estado notificada envía correo al llegar: el cambio masivo no lo hace
+            Dim l_int_notificada As Integer = f_int_estado(3, "notificada " & l_str_sufijo, 52)
+            f_int_insertar("insert into gen_envioCorreo(eid, uid, active, fechaCreacion, id_usuario_creo, envioCorreo, envioCorreo_codigo, id_estadoTipoDocumento, id_subtipoDocumento)" &
+                           " values ('01', '', 1, now(), 1, 'aviso prueba', 'AP', @e, @s)", "@e", l_int_notificada, "@s", l_int_subtipo)
+            Dim l_int_doc As Integer = f_int_documento(3, l_int_subtipo, l_int_abierta)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_cambiarEstadoMasivo(l_obj, l_int_subtipo, l_int_notificada, l_int_doc)
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "flujoCorreo"), l_str_html)
+            End Using
+            Assert.Equal(l_int_abierta, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
         End Sub
 
         <Fact>

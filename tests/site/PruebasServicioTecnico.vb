@@ -4,7 +4,9 @@ Namespace sitio_pruebas.seguimiento
 
     ''' <summary>
     ''' Servicio técnico en el sitio en marcha: mover una programación en la grilla de turnos (EditarProgramacion) con sus
-    ''' reglas de cruce de horario y de motivo de reagendamiento; firma masiva de reportes técnicos; diseñador de listas de chequeo.
+    ''' reglas de cruce de horario y de motivo de reagendamiento; firma masiva de reportes técnicos; diseñador de listas de chequeo;
+    ''' avance y compresión del reporte masivo de OTs; cronograma de mantenimiento de contratos (semana y corrimiento de visitas);
+    ''' asistente del plan de visitas del contrato.
     ''' </summary>
     Public Class PruebasServicioTecnico
 
@@ -111,6 +113,117 @@ Namespace sitio_pruebas.seguimiento
                 For Each l_int_reporte As Integer In l_intV_reportes
                     Assert.DoesNotMatch("grd_ot_ctl\d+_lbl_id""[^>]*>" & l_int_reporte & "<", l_str_html)
                 Next
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReporteMasivo_InformaElAvanceYComprimeLosPdfDeLaPeticionEnCurso()
+            Const PAGINA As String = "/forms/doc/cambioEstadoMasivoDocumentos.aspx/"
+            Const PETICIONES As String = "registroPeticion_codigo = 'reporteMasivo' and active = 1 and esExitosa = 0 and id_usuario = 1"
+            ' los PDF que el proceso de fondo deja en la carpeta de compresión
+            Dim l_str_carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "reporteMasivo_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            IO.Directory.CreateDirectory(l_str_carpeta)
+            IO.File.WriteAllText(IO.Path.Combine(l_str_carpeta, "ot_1.pdf"), "%PDF-1.4")
+            IO.File.WriteAllText(IO.Path.Combine(l_str_carpeta, "ot_2.pdf"), "%PDF-1.4")
+            ' sin otra petición en curso del administrador
+            f_obj_sql("update seg_registroPeticion set active = 0 where " & PETICIONES)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Assert.Equal("{""d"":false}", f_str_metodoPagina(l_obj, PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
+                    Dim l_int_peticion As Integer = f_int_insertar("insert into seg_registroPeticion(eid, uid, active, fechaCreacion, esExitosa, registroPeticion, registroPeticion_codigo, id_usuario, mensajeRespuesta)" &
+                        " values ('01', '', 1, now(), 0, 'reporte masivo', 'reporteMasivo', 1, @xml)", "@xml",
+                        "<NewDataSet><configuracion><parametro>detalleAvance</parametro><valor>2#de#5</valor></configuracion>" &
+                        "<configuracion><parametro>rutaCompresion</parametro><valor>" & l_str_carpeta & "</valor></configuracion></NewDataSet>")
+                    Assert.Equal("{""d"":true}", f_str_metodoPagina(l_obj, PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
+                    Assert.Equal("{""d"":""2 de 5""}", f_str_metodoPagina(l_obj, PAGINA & "f_str_obtenerAvanceReporte", "{}"))
+                    Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(f_str_metodoPagina(l_obj, PAGINA & "f_str_comprimirReporteMasivo", "{}"), "^\{""d"":""\.\./\.\.(/plantillas/temp/OTS\d+\.zip)""\}$")
+                    Assert.True(l_obj_m.Success, "no devuelve el enlace del zip")
+                    ' la petición queda terminada con el enlace de descarga, y el zip tiene los PDF
+                    Assert.True(CBool(f_obj_sql("select esExitosa from seg_registroPeticion where id = @id", "@id", l_int_peticion)))
+                    Assert.Equal("../.." & l_obj_m.Groups(1).Value, CStr(f_obj_sql("select mensajeRespuesta from seg_registroPeticion where id = @id", "@id", l_int_peticion)))
+                    Assert.Equal("{""d"":false}", f_str_metodoPagina(l_obj, PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
+                    Dim l_str_zip As String = l_obj.f_str_get(l_obj_m.Groups(1).Value)
+                    Assert.StartsWith("PK", l_str_zip)
+                    Assert.Contains("ot_1.pdf", l_str_zip)
+                    Assert.Contains("ot_2.pdf", l_str_zip)
+                End Using
+            Finally
+                f_obj_sql("update seg_registroPeticion set active = 0 where " & PETICIONES)
+                IO.Directory.Delete(l_str_carpeta, True)
+            End Try
+        End Sub
+
+        ''' <summary>Contrato nuevo del nombre dado con un equipo y una visita fija (sin OT) en la fecha dada; devuelve el id de la visita.</summary>
+        Private Shared Function f_int_contratoConVisita(ByVal p_str_contrato As String, ByVal p_dat_visita As Date) As Integer
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_tercero As Integer = f_int_insertar("insert into ter_tercero(eid, uid, active, fechaCreacion, id_usuario_creo, tercero, tercero_nombreCorto) values ('01', '', 1, now(), 1, @n, @n)", "@n", "cliente " & l_str_sufijo)
+            Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial) values ('01', '', 1, now(), 1, 0, 'compresor', @s)", "@s", "SER-" & l_str_sufijo)
+            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, id_tercero, fechaInicio_ff, fechaFin_ff)" &
+                                                           " values ('01', '', 1, now(), 1, @c, 'C-1', @t, @desde, @hasta)", "@c", p_str_contrato, "@t", l_int_tercero, "@desde", p_dat_visita.AddYears(-1), "@hasta", p_dat_visita.AddYears(1))
+            Dim l_int_contratoEquipo As Integer = f_int_insertar("insert into cnt_contratoEquipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_contrato, id_equipo) values ('01', '', 1, now(), 1, @c, @e)", "@c", l_int_contrato, "@e", l_int_equipo)
+            Return f_int_insertar("insert into cnt_visitaFija(eid, uid, active, fechaCreacion, id_usuario_creo, fecha_ff, id_contratoEquipo, `id_documento.ot`, `id_catalogo.tempario`, horometro, esPorTrabajo, id_contratoDetalleVisita, visitaFija)" &
+                           " values ('01', '', 1, now(), 1, @f, @ce, 0, 0, 0, 0, 0, 'visita prueba')", "@f", p_dat_visita, "@ce", l_int_contratoEquipo)
+        End Function
+
+        <Fact>
+        Public Sub CronogramaMantenimiento_MuestraLasVisitasDeLaSemanaElegida()
+            Dim l_dat_lunes As New Date(2027, 3, 1)
+            Dim l_str_enSemana As String = "contrato " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_str_fueraDeSemana As String = "contrato " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            f_int_contratoConVisita(l_str_enSemana, l_dat_lunes.AddDays(2))
+            f_int_contratoConVisita(l_str_fueraDeSemana, l_dat_lunes.AddDays(10))
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/cnt/cronogramaMantenimientoLight.aspx?f=" & Format(l_dat_lunes, "yyyyMMdd"))
+                Assert.Equal("/forms/cnt/cronogramaMantenimientoLight.aspx", l_obj.f_str_rutaFinal())
+                ' la celda de la visita en la grilla de la semana: contrato - número, equipo y serial
+                Assert.Contains(">" & l_str_enSemana & " - C-1</span><br/>compresor<br/>", l_str_html)
+                Assert.DoesNotContain(l_str_fueraDeSemana, l_str_html)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub CronogramaMantenimiento_CorrerLaVisitaDelDia_LaMueveYGuardaLaFechaOriginal()
+            Const RUTA As String = "/forms/cnt/cronogramaMantenimientoLight.aspx"
+            Const GENERAL As String = "ctl00$cph_general$"
+            Dim l_int_visita As Integer = f_int_contratoConVisita("contrato " & Guid.NewGuid().ToString("N").Substring(0, 8), Today)
+            Dim l_dat_nueva As Date = Today.AddDays(4)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                ' sin parámetros el cronograma abre el día de hoy con sus visitas
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_visitas_dia_(ctl\d+)_lbl_id"">" & l_int_visita & "<")
+                Assert.True(l_obj_m.Success, "el día no lista la visita")
+                l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {GENERAL & "grd_visitas_dia$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"},
+                    {GENERAL & "fec_fechaOT$txt_fecha", Format(l_dat_nueva, "dd/MM/yyyy")}, {GENERAL & "fec_fechaOT$txt_hora", "08:00"},
+                    {GENERAL & "bti_corrimiento.x", "1"}, {GENERAL & "bti_corrimiento.y", "1"}})
+            End Using
+            Assert.Equal(l_dat_nueva, CDate(f_obj_sql("select fecha_ff from cnt_visitaFija where id = @id", "@id", l_int_visita)).Date)
+            Assert.Equal(Today, CDate(f_obj_sql("select fechaOriginal_ff from cnt_corrimientoVisitaFija where id_visitaFija = @id", "@id", l_int_visita)).Date)
+        End Sub
+
+        <Fact>
+        Public Sub PlanDeVisitasDelContrato_GuardaLaEstrategiaYAfiliaLosEquiposElegidos()
+            s_configSiFalta("con", "Contratos", "True")
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, fechaInicio_ff, fechaFin_ff)" &
+                                                           " values ('01', '', 1, now(), 1, @c, 'W-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", Today.AddYears(-1), "@hasta", Today.AddYears(1))
+            Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial) values ('01', '', 1, now(), 1, 0, 'bomba', @s)", "@s", "SER-" & l_str_sufijo)
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contratoDetalleVisita.aspx?c=" & l_int_contrato
+            Const ESTRATEGIA As String = "ctl00$cph_general$inc_estrategia$"
+            Const BUSCAR As String = "ctl00$cph_general$inc_buscar$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                ' paso 1: visitas por trabajo (la casilla deja marcada también la automática, como en el navegador)
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", ESTRATEGIA & "chlT"}, {ESTRATEGIA & "chlT", "on"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {ESTRATEGIA & "chlT", "on"}, {ESTRATEGIA & "chlA", "on"}, {ESTRATEGIA & "bti_aceptar.x", "1"}, {ESTRATEGIA & "bti_aceptar.y", "1"}})
+                Assert.True(CBool(f_obj_sql("select porTrabajo from cnt_contratoDetalleVisita where id_contrato = @c", "@c", l_int_contrato)))
+                ' paso 2: la búsqueda de equipos lista el equipo; al agregarlo queda en la afiliación
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_equipo_(ctl\d+)_lbl_id"">" & l_int_equipo & "<")
+                Assert.True(l_obj_m.Success, "la búsqueda no lista el equipo")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {BUSCAR & "grd_equipo$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"}, {BUSCAR & "bti_agregar.x", "1"}, {BUSCAR & "bti_agregar.y", "1"}})
+                Assert.Contains("inc_buscar_lbl_numEquipos"">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_cnt", "numEquiposAfiliacion") & ": 1<", l_str_html)
             End Using
         End Sub
 

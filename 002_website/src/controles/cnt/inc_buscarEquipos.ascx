@@ -41,6 +41,6 @@
   <tr><td><asp:Label ID="lbl_numEquipos" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drpNumeroRegistros" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
-  <tr><td><asp:GridView ID="grd_equipo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_equipo" runat="server" AutoGenerateColumns="False"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="equipo" /><asp:BoundField DataField="serial" /><asp:BoundField DataField="tercero" /></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
 </table>

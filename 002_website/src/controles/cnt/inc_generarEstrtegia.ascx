@@ -56,7 +56,7 @@
             <asp:DropDownList ID="drp_dias_4" runat="server"></asp:DropDownList>
             <asp:RequiredFieldValidator ID="rfv_dias_4" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_dias_4"></asp:RequiredFieldValidator>
             <asp:Label ID="lbl_tolerancia" runat="server"></asp:Label>
-            <asp:TextBox ID="txt_tolerancia" runat="server" />
+            <asp:TextBox ID="txt_tolerancia" runat="server" Text="0" />
             <asp:RequiredFieldValidator ID="rfv_tolerancia" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tolerancia"></asp:RequiredFieldValidator>
             <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tolerancia" runat="server" TargetControlID="txt_tolerancia" />
           </td>

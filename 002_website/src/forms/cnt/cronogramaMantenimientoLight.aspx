@@ -45,6 +45,13 @@
     <tr><td><asp:Label ID="lbl_fechaSel" runat="server"></asp:Label></td></tr>
     <tr>
       <td>
+        <asp:GridView ID="grd_visitas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Image ID="img_estilo" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <asp:LinkButton ID="lnkSeleccionarVisita" runat="server"></asp:LinkButton>
+        <asp:HiddenField ID="hddIdVisita" runat="server" />
+      </td>
+    </tr>
+    <tr>
+      <td>
         <table id="tbl_nuevaOT" runat="server" border="0" cellpadding="2" cellspacing="0">
           <tr>
             <td>
@@ -59,10 +66,13 @@
                     <uc:controles_general_fechaAvanzada ID="ff_fechaFiltroHasta" runat="server" />
                     <asp:ImageButton ID="imbGuardarFiltro" runat="server" />
                     <asp:Label ID="lbl_mensajeCrearOT" runat="server"></asp:Label>
-                    <asp:GridView ID="grd_visitas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Image ID="img_estilo" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-                    <asp:GridView ID="grd_visitas_dia" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:HyperLink ID="hyp_ot" runat="server"></asp:HyperLink> <asp:Image ID="img_estilo" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-                    <asp:LinkButton ID="lnkSeleccionarVisita" runat="server"></asp:LinkButton>
-                    <asp:HiddenField ID="hddIdVisita" runat="server" />
+                    <asp:GridView ID="grd_visitas_dia" runat="server" AutoGenerateColumns="False"><Columns>
+                      <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label> <asp:HiddenField ID="hddIdVisita" runat="server" Value='<%# Eval("id") %>' /> <asp:HyperLink ID="hyp_ot" runat="server" NavigateUrl='<%# "../../forms/doc/doc_documento_ot.aspx?id=" & DirectCast(Container.DataItem, System.Data.DataRowView)("id_documento.ot") %>' Text='<%# Eval("prefijo") & " " & Eval("numero") %>'></asp:HyperLink> <asp:Image ID="img_estilo" runat="server" /></ItemTemplate></asp:TemplateField>
+                      <asp:BoundField DataField="tercero_nombrecorto" />
+                      <asp:BoundField DataField="contrato" />
+                      <asp:BoundField DataField="equipo" />
+                      <asp:BoundField DataField="equipo_serial" />
+                    </Columns></asp:GridView>
                     <asp:Panel ID="tbl_fechaOT" runat="server"></asp:Panel>
                     <asp:Label ID="lbl_fechaOT" runat="server"></asp:Label>
                     <uc:controles_general_fechaAvanzada ID="fec_fechaOT" runat="server" />
