@@ -54,6 +54,11 @@ Namespace sitio_pruebas
             Return f_str_leer(m_obj_http.PostAsync(SITIO & p_str_ruta, New StringContent(l_str_cuerpo, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result)
         End Function
 
+        ''' <summary>Llamada a un método de página como la hace ASP.NET AJAX: POST JSON a &lt;página&gt;/&lt;método&gt;; devuelve el JSON {"d":...}.</summary>
+        Friend Function f_str_metodoPagina(ByVal p_str_ruta As String, ByVal p_str_json As String) As String
+            Return f_str_leer(m_obj_http.PostAsync(SITIO & p_str_ruta, New StringContent(p_str_json, Text.Encoding.UTF8, "application/json")).Result)
+        End Function
+
         Private Function f_str_leer(ByVal p_obj_respuesta As HttpResponseMessage) As String
             a_int_estado = CInt(p_obj_respuesta.StatusCode)
             a_str_urlFinal = p_obj_respuesta.RequestMessage.RequestUri.AbsoluteUri

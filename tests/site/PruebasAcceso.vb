@@ -76,16 +76,6 @@ Namespace sitio_pruebas.acceso
             Assert.StartsWith("ok|", p_obj.f_str_get("/forms/publica/ticket.aspx?u=" & Uri.EscapeDataString(p_str_usuario) & "&p=" & Uri.EscapeDataString(p_str_clave)))
         End Sub
 
-        ''' <summary>Llamada a un método de página como la hace ASP.NET AJAX: POST JSON a &lt;página&gt;/&lt;método&gt;.</summary>
-        Friend Function f_str_metodoPagina(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_json As String) As String
-            Dim l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj.a_obj_cookies}
-            Using l_obj_http As New HttpClient(l_obj_manejador)
-                Dim l_obj_contenido As New StringContent(p_str_json, Encoding.UTF8, "application/json")
-                l_obj_contenido.Headers.ContentType.CharSet = "utf-8"
-                Return l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, l_obj_contenido).Result.Content.ReadAsStringAsync().Result
-            End Using
-        End Function
-
         ''' <summary>GET con una cabecera propia (el sitio la ve como variable de servidor HTTP_&lt;nombre&gt;).</summary>
         Friend Function f_str_getConCabecera(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_cabecera As String, ByVal p_str_valor As String) As String
             Dim l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj.a_obj_cookies}
@@ -193,7 +183,7 @@ Namespace sitio_pruebas.acceso
                 Using l_obj As New ClienteSitio()
                     l_obj.f_str_get("/forms/publica/crossLogin.aspx?s=undefined&callback=x")
 
-                    Dim l_str_respuesta As String = f_str_metodoPagina(l_obj, "/forms/publica/crossLogin.aspx/f_str_enviarRecordarContrasena",
+                    Dim l_str_respuesta As String = l_obj.f_str_metodoPagina("/forms/publica/crossLogin.aspx/f_str_enviarRecordarContrasena",
                                                                         "{""p_str_usuario"":""" & l_str_usuario & """,""p_str_correo"":""" & l_str_usuario & "@prueba.local""}")
 
                     Assert.Equal("{""d"":""" & ClienteSitio.f_str_textoRecurso("res_mensajes", "envioCorreo") & """}", l_str_respuesta)
@@ -453,10 +443,10 @@ Namespace sitio_pruebas.acceso
                 s_entrar(l_obj, l_str_usuario, "Clave.17")
                 Dim l_str_json As String = "{""p_str_preferencia"":""samm_disposicionPantalla"",""p_str_valor"":""""}"
 
-                Assert.Equal("{""d"":null}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/s_creaPreferencia", l_str_json))
+                Assert.Equal("{""d"":null}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/s_creaPreferencia", l_str_json))
                 Assert.Contains(":preferencia:samm_disposicionPantalla=valor=0", f_str_preferencias(l_int_id))
 
-                f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/s_creaPreferencia", l_str_json)
+                l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/s_creaPreferencia", l_str_json)
                 Assert.Contains(":preferencia:samm_disposicionPantalla=valor=1", f_str_preferencias(l_int_id))
             End Using
         End Sub
@@ -469,13 +459,13 @@ Namespace sitio_pruebas.acceso
             Dim l_str_json As String = "{""p_str_preferencias"":""pagPrueba;::;estado;::;abierto;::;fecha desc"",""usu"":""" & l_int_id & """}"
             Using l_obj As New ClienteSitio()
                 s_entrar(l_obj, l_str_usuario, "Clave.17")
-                Assert.Equal("{""d"":""fecha desc""}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/s_guardaPreferencia", l_str_json))
+                Assert.Equal("{""d"":""fecha desc""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/s_guardaPreferencia", l_str_json))
                 Assert.Contains(":preferencia:pagPrueba=valor=estado,1,abierto,fecha desc," & l_int_id & "|", f_str_preferencias(l_int_id))
             End Using
             ' La sesión guarda las preferencias que leyó al empezar; la sesión siguiente ve el uso anterior.
             Using l_obj As New ClienteSitio()
                 s_entrar(l_obj, l_str_usuario, "Clave.17")
-                f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/s_guardaPreferencia", l_str_json.Replace("fecha desc", "nombre asc"))
+                l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/s_guardaPreferencia", l_str_json.Replace("fecha desc", "nombre asc"))
                 Assert.Contains(":preferencia:pagPrueba=valor=estado,2,abierto,nombre asc," & l_int_id & "|", f_str_preferencias(l_int_id))
             End Using
         End Sub
@@ -513,7 +503,7 @@ Namespace sitio_pruebas.acceso
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
 
-                Assert.Equal("{""d"":null}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/s_regError", "{""p_str_msg"":""" & l_str_mensaje & """}"))
+                Assert.Equal("{""d"":null}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/s_regError", "{""p_str_msg"":""" & l_str_mensaje & """}"))
             End Using
             Dim l_str_log As String = Path.Combine(f_str_carpetaSitio(), "plantillas", "logs", Now.ToString("yyyyMMdd") & ".txt")
             Assert.Contains("Error: " & l_str_mensaje, File.ReadAllText(l_str_log))

@@ -71,10 +71,10 @@ Namespace sitio_pruebas.acceso
                 l_obj.f_str_crearTicket()
                 Dim l_str_json As String = "{""p_str_tabla"":""seg_usuario"",""p_str_filtro"":""usuario like '" & l_str_prefijo & "%'""}"
 
-                Assert.Equal("{""d"":""1""}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
+                Assert.Equal("{""d"":""1""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
 
                 f_int_crearUsuario(l_str_prefijo & "b", "Clave.17")
-                Assert.Equal("{""d"":""2""}", f_str_metodoPagina(l_obj, "/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
+                Assert.Equal("{""d"":""2""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
             End Using
         End Sub
 

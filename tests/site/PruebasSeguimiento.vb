@@ -37,16 +37,6 @@ Namespace sitio_pruebas.seguimiento
             Return DbType.String
         End Function
 
-        ''' <summary>Llama un método de página (POST JSON) con la sesión del cliente; devuelve el cuerpo ({"d":...}).</summary>
-        Friend Function f_str_metodoPagina(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_json As String) As String
-            Using l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj_cliente.a_obj_cookies}
-                Using l_obj_http As New HttpClient(l_obj_manejador)
-                    Dim l_obj_contenido As New StringContent(p_str_json, Encoding.UTF8, "application/json")
-                    Return l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, l_obj_contenido).Result.Content.ReadAsStringAsync().Result
-                End Using
-            End Using
-        End Function
-
         ''' <summary>Pide la página sin seguir la redirección; devuelve el destino (Location) o "".</summary>
         Friend Function f_str_destinoRedireccion(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_ruta As String) As String
             Using l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj_cliente.a_obj_cookies, .AllowAutoRedirect = False}
@@ -171,14 +161,14 @@ Namespace sitio_pruebas.seguimiento
                                                         " values ('01', '', 1, now(), 1, 1, @doc, 0, 1, @fecha, 'aviso de prueba')", "@doc", l_int_doc, "@fecha", New Date(2000, 1, 1))
             Try
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Assert.Equal("{""d"":""" & l_int_aviso & """}", f_str_metodoPagina(l_obj, PAGINA & "/s_calcularID", "{}"))
+                    Assert.Equal("{""d"":""" & l_int_aviso & """}", l_obj.f_str_metodoPagina(PAGINA & "/s_calcularID", "{}"))
                     ' cerrar la ventana de comentarios y quitar la página de los avisos no cambian el siguiente aviso
-                    Assert.Equal("{""d"":null}", f_str_metodoPagina(l_obj, PAGINA & "/cpComentario", "{""p_str_pagina"":""1""}"))
-                    Assert.Equal("{""d"":null}", f_str_metodoPagina(l_obj, PAGINA & "/s_desactivarPagina", "{""p_int_pagina"":1}"))
-                    Assert.Equal("{""d"":""" & l_int_aviso & """}", f_str_metodoPagina(l_obj, PAGINA & "/s_calcularID", "{}"))
+                    Assert.Equal("{""d"":null}", l_obj.f_str_metodoPagina(PAGINA & "/cpComentario", "{""p_str_pagina"":""1""}"))
+                    Assert.Equal("{""d"":null}", l_obj.f_str_metodoPagina(PAGINA & "/s_desactivarPagina", "{""p_int_pagina"":1}"))
+                    Assert.Equal("{""d"":""" & l_int_aviso & """}", l_obj.f_str_metodoPagina(PAGINA & "/s_calcularID", "{}"))
                     ' el aviso cerrado ya no se devuelve
                     f_obj_sql("update doc_documentoComentario set cerrada = 1 where id = @id", "@id", l_int_aviso)
-                    Assert.NotEqual("{""d"":""" & l_int_aviso & """}", f_str_metodoPagina(l_obj, PAGINA & "/s_calcularID", "{}"))
+                    Assert.NotEqual("{""d"":""" & l_int_aviso & """}", l_obj.f_str_metodoPagina(PAGINA & "/s_calcularID", "{}"))
                 End Using
             Finally
                 f_obj_sql("update doc_documentoComentario set active = 0 where id = @id", "@id", l_int_aviso)
@@ -190,7 +180,7 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_prioridad As Integer = f_int_insertar("insert into doc_prioridadDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, prioridadDocumento, tiempoRespuesta)" &
                                                             " values ('01', '', 1, now(), 1, 'prueba', 5)")
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Assert.Equal("{""d"":""15/12/2026-13:00""}", f_str_metodoPagina(l_obj, PAGINA & "/s_calcularfecha", "{""p_str_fechaEst"":""15/12/2026 08:00-" & l_int_prioridad & "-0""}"))
+                Assert.Equal("{""d"":""15/12/2026-13:00""}", l_obj.f_str_metodoPagina(PAGINA & "/s_calcularfecha", "{""p_str_fechaEst"":""15/12/2026 08:00-" & l_int_prioridad & "-0""}"))
             End Using
         End Sub
 
@@ -204,7 +194,7 @@ Namespace sitio_pruebas.seguimiento
             f_int_insertar("insert into cnt_tiempoRespuesta(eid, uid, active, fechaCreacion, id_usuario_creo, id_contrato, id_prioridadDocumento, tiempoLimite) values ('01', '', 1, now(), 1, @c, @p, 2)",
                            "@c", l_int_contrato, "@p", l_int_prioridad)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Assert.Equal("{""d"":""15/12/2026-10:00""}", f_str_metodoPagina(l_obj, PAGINA & "/s_calcularfecha", "{""p_str_fechaEst"":""15/12/2026 08:00-" & l_int_prioridad & "-" & l_int_equipo & """}"))
+                Assert.Equal("{""d"":""15/12/2026-10:00""}", l_obj.f_str_metodoPagina(PAGINA & "/s_calcularfecha", "{""p_str_fechaEst"":""15/12/2026 08:00-" & l_int_prioridad & "-" & l_int_equipo & """}"))
             End Using
         End Sub
 
@@ -214,9 +204,9 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_sinSolicitante As Integer = f_int_subtipo(1, False)
             Dim l_int_doc As Integer = f_int_documento(1, l_int_conSolicitante)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Assert.Equal("{""d"":""Administrador|Administrador|admin@localhost""}", f_str_metodoPagina(l_obj, PAGINA & "/s_cargarSolicitante",
+                Assert.Equal("{""d"":""Administrador|Administrador|admin@localhost""}", l_obj.f_str_metodoPagina(PAGINA & "/s_cargarSolicitante",
                     "{""p_int_idDocumento"":" & l_int_doc & ",""p_int_subtipoDocumento"":" & l_int_conSolicitante & ",""p_int_idUsuario"":1,""p_str_eid"":""01""}"))
-                Assert.Equal("{""d"":""||""}", f_str_metodoPagina(l_obj, PAGINA & "/s_cargarSolicitante",
+                Assert.Equal("{""d"":""||""}", l_obj.f_str_metodoPagina(PAGINA & "/s_cargarSolicitante",
                     "{""p_int_idDocumento"":" & l_int_doc & ",""p_int_subtipoDocumento"":" & l_int_sinSolicitante & ",""p_int_idUsuario"":1,""p_str_eid"":""01""}"))
             End Using
         End Sub

@@ -35,7 +35,7 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_otro As Integer = f_int_tecnico()
             Dim l_int_prog As Integer = f_int_programacion(l_int_tecnico, New Date(2026, 12, 20, 10, 0, 0), 2, 1)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Assert.Equal("{""d"":""ok""}", f_str_metodoPagina(l_obj, EDITAR, f_str_json(l_int_prog, "19/12/2026 09:00", l_int_otro)))
+                Assert.Equal("{""d"":""ok""}", l_obj.f_str_metodoPagina(EDITAR, f_str_json(l_int_prog, "19/12/2026 09:00", l_int_otro)))
             End Using
             Assert.Equal(New Date(2026, 12, 19, 9, 0, 0), CDate(f_obj_sql("select desde_fh from ort_programacion where id = @id", "@id", l_int_prog)))
             Assert.Equal(l_int_otro, CInt(f_obj_sql("select id_usuario from ort_programacion where id = @id", "@id", l_int_prog)))
@@ -50,10 +50,10 @@ Namespace sitio_pruebas.seguimiento
             ' el técnico no está disponible de 8 a 10 del 19 (tipo 3: no disponible)
             f_int_programacion(l_int_tecnico, New Date(2026, 12, 19, 8, 0, 0), 2, 3)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Dim l_str_respuesta As String = f_str_metodoPagina(l_obj, EDITAR, f_str_json(l_int_prog, "19/12/2026 09:00", l_int_tecnico))
+                Dim l_str_respuesta As String = l_obj.f_str_metodoPagina(EDITAR, f_str_json(l_int_prog, "19/12/2026 09:00", l_int_tecnico))
                 Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "cruzaHorarioTecnico"), l_str_respuesta)
                 ' a las 10 ya no se cruza
-                Assert.Equal("{""d"":""ok""}", f_str_metodoPagina(l_obj, EDITAR, f_str_json(l_int_prog, "19/12/2026 10:00", l_int_tecnico)))
+                Assert.Equal("{""d"":""ok""}", l_obj.f_str_metodoPagina(EDITAR, f_str_json(l_int_prog, "19/12/2026 10:00", l_int_tecnico)))
             End Using
             Assert.Equal(New Date(2026, 12, 19, 10, 0, 0), CDate(f_obj_sql("select desde_fh from ort_programacion where id = @id", "@id", l_int_prog)))
             Assert.Equal(1L, CLng(f_obj_sql("select count(*) from ort_programacionHistorico where id_programacion = @id", "@id", l_int_prog)))
@@ -64,7 +64,7 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_tecnico As Integer = f_int_tecnico()
             Dim l_int_prog As Integer = f_int_programacion(l_int_tecnico, New Date(2026, 12, 20, 10, 0, 0), 2, 1)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Assert.Equal("{""d"":""requiereMotivoReagendamiento""}", f_str_metodoPagina(l_obj, EDITAR, f_str_json(l_int_prog, "21/12/2026 10:00", l_int_tecnico)))
+                Assert.Equal("{""d"":""requiereMotivoReagendamiento""}", l_obj.f_str_metodoPagina(EDITAR, f_str_json(l_int_prog, "21/12/2026 10:00", l_int_tecnico)))
             End Using
             Assert.Equal(New Date(2026, 12, 20, 10, 0, 0), CDate(f_obj_sql("select desde_fh from ort_programacion where id = @id", "@id", l_int_prog)))
             Assert.Equal(0L, CLng(f_obj_sql("select count(*) from ort_programacionHistorico where id_programacion = @id", "@id", l_int_prog)))
@@ -129,19 +129,19 @@ Namespace sitio_pruebas.seguimiento
             f_obj_sql("update seg_registroPeticion set active = 0 where " & PETICIONES)
             Try
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Assert.Equal("{""d"":false}", f_str_metodoPagina(l_obj, PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
+                    Assert.Equal("{""d"":false}", l_obj.f_str_metodoPagina(PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
                     Dim l_int_peticion As Integer = f_int_insertar("insert into seg_registroPeticion(eid, uid, active, fechaCreacion, esExitosa, registroPeticion, registroPeticion_codigo, id_usuario, mensajeRespuesta)" &
                         " values ('01', '', 1, now(), 0, 'reporte masivo', 'reporteMasivo', 1, @xml)", "@xml",
                         "<NewDataSet><configuracion><parametro>detalleAvance</parametro><valor>2#de#5</valor></configuracion>" &
                         "<configuracion><parametro>rutaCompresion</parametro><valor>" & l_str_carpeta & "</valor></configuracion></NewDataSet>")
-                    Assert.Equal("{""d"":true}", f_str_metodoPagina(l_obj, PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
-                    Assert.Equal("{""d"":""2 de 5""}", f_str_metodoPagina(l_obj, PAGINA & "f_str_obtenerAvanceReporte", "{}"))
-                    Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(f_str_metodoPagina(l_obj, PAGINA & "f_str_comprimirReporteMasivo", "{}"), "^\{""d"":""\.\./\.\.(/plantillas/temp/OTS\d+\.zip)""\}$")
+                    Assert.Equal("{""d"":true}", l_obj.f_str_metodoPagina(PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
+                    Assert.Equal("{""d"":""2 de 5""}", l_obj.f_str_metodoPagina(PAGINA & "f_str_obtenerAvanceReporte", "{}"))
+                    Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_obj.f_str_metodoPagina(PAGINA & "f_str_comprimirReporteMasivo", "{}"), "^\{""d"":""\.\./\.\.(/plantillas/temp/OTS\d+\.zip)""\}$")
                     Assert.True(l_obj_m.Success, "no devuelve el enlace del zip")
                     ' la petición queda terminada con el enlace de descarga, y el zip tiene los PDF
                     Assert.True(CBool(f_obj_sql("select esExitosa from seg_registroPeticion where id = @id", "@id", l_int_peticion)))
                     Assert.Equal("../.." & l_obj_m.Groups(1).Value, CStr(f_obj_sql("select mensajeRespuesta from seg_registroPeticion where id = @id", "@id", l_int_peticion)))
-                    Assert.Equal("{""d"":false}", f_str_metodoPagina(l_obj, PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
+                    Assert.Equal("{""d"":false}", l_obj.f_str_metodoPagina(PAGINA & "f_bol_tieneReporteMasivoenProceso", "{}"))
                     Dim l_str_zip As String = l_obj.f_str_get(l_obj_m.Groups(1).Value)
                     Assert.StartsWith("PK", l_str_zip)
                     Assert.Contains("ot_1.pdf", l_str_zip)
