@@ -63,8 +63,8 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
 
 -- gui_funcionalidad: el árbol del menú (esMenu=1, padre id_funcionalidad; id 2 solo para el superadministrador),
 -- una fila por pantalla que el código nombra (tipo 3, nombreControl = página/tabla, url) y la pestaña principal (tipo 1) de cada pantalla de tabla.
--- Fuera del menú (esMenu=0): doc_documento.aspx, que solo lleva a la página del tipo de un documento dado (?id=); doc_documento_salida
--- y ter_tercero, cuya página no está en el código; doc_alquiler, segunda página de doc_documento_alquiler sin formulario propio;
+-- Fuera del menú (esMenu=0): doc_documento.aspx, que solo lleva a la página del tipo de un documento dado (?id=);
+-- doc_documento_salida, cuya página no está en el código; doc_alquiler, segunda página de doc_documento_alquiler sin formulario propio;
 -- afiliar.aspx, que se abre desde un alquiler con ?alq= (su control de equipos lee ese parámetro sin comprobarlo).
 -- Los módulos (id_funcionalidad = 0) llevan su color en nombreControl (menú) y en colorModulo (franja de las páginas).
 INSERT INTO `gui_funcionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`) VALUES
@@ -224,7 +224,7 @@ INSERT INTO `gui_funcionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, 
   (236, '01', '', 1, '2026-01-01 00:00:00', 1, 'Naturaleza del Tercero', 'ter_naturalezaTercero', 1, 0, 13, 3, 4, 'ter', 'ter_naturalezaTercero', '', '/forms/ter/ter_naturalezaTercero.aspx', '', '', '', ''),
   (237, '01', '', 1, '2026-01-01 00:00:00', 1, 'Sector', 'ter_sector', 1, 0, 13, 3, 5, 'ter', 'ter_sector', '', '/forms/ter/ter_sector.aspx', '', '', '', ''),
   (238, '01', '', 1, '2026-01-01 00:00:00', 1, 'Sucursal del Tercero', 'ter_sucursal', 1, 0, 13, 3, 6, 'ter', 'ter_sucursal', '', '/forms/ter/ter_sucursal.aspx', '', '', '', ''),
-  (239, '01', '', 1, '2026-01-01 00:00:00', 1, 'Detalle Tercero', 'ter_tercero', 0, 0, 13, 3, 7, 'ter', 'ter_tercero', '', '/forms/ter/ter_tercero.aspx', '', '', '', ''),
+  (239, '01', '', 1, '2026-01-01 00:00:00', 1, 'Detalle Tercero', 'ter_tercero', 1, 0, 13, 3, 7, 'ter', 'ter_tercero', '', '/forms/ter/ter_tercero.aspx', '', '', '', ''),
   (1000, '01', '', 1, '2026-01-01 00:00:00', 1, 'Devolucion Equipos', 'alq_DevolucionEquipos', 0, 0, 102, 1, 1, 'alq_DevolucionEquipos', 'alq_DevolucionEquipos', '', '', '', '', '', ''),
   (1001, '01', '', 1, '2026-01-01 00:00:00', 1, 'Despacho Equipos', 'alq_despachoEquipos', 0, 0, 103, 1, 1, 'alq_despachoEquipos', 'alq_despachoEquipos', '', '', '', '', '', ''),
   (1002, '01', '', 1, '2026-01-01 00:00:00', 1, 'Tarifas', 'alq_tarifas', 0, 0, 104, 1, 1, 'alq_tarifas', 'alq_tarifas', '', '', '', '', '', ''),

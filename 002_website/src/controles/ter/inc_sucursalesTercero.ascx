@@ -11,7 +11,7 @@
       <asp:Label ID="lbl_sucursal" runat="server"></asp:Label>
       <asp:TextBox ID="txt_sucursal" runat="server" />
       <samm:BotonImagen ID="btn_buscar" runat="server" SkinID="Buscar" />
-      <uc:controles_grilla ID="gri_sucursales" runat="server" />
     </td>
   </tr>
+  <tr><td><uc:controles_grilla ID="gri_sucursales" runat="server" /></td></tr>
 </table>
