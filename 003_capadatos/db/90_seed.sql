@@ -64,7 +64,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
 -- gui_funcionalidad: el árbol del menú (esMenu=1, padre id_funcionalidad; id 2 solo para el superadministrador),
 -- una fila por pantalla que el código nombra (tipo 3, nombreControl = página/tabla, url) y la pestaña principal (tipo 1) de cada pantalla de tabla.
 -- Fuera del menú (esMenu=0): doc_documento.aspx, que solo lleva a la página del tipo de un documento dado (?id=);
--- doc_documento_salida, cuya página no está en el código; doc_alquiler, segunda página de doc_documento_alquiler sin formulario propio;
+-- doc_alquiler, segunda página de doc_documento_alquiler sin formulario propio;
 -- afiliar.aspx, que se abre desde un alquiler con ?alq= (su control de equipos lee ese parámetro sin comprobarlo).
 -- Los módulos (id_funcionalidad = 0) llevan su color en nombreControl (menú) y en colorModulo (franja de las páginas).
 INSERT INTO `gui_funcionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`) VALUES
@@ -138,7 +138,7 @@ INSERT INTO `gui_funcionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, 
   (150, '01', '', 1, '2026-01-01 00:00:00', 1, 'Orden de Compra', 'doc_documento_ordenCompra', 1, 0, 10, 3, 13, 'doc', 'doc_documento_ordenCompra', '', '/forms/doc/doc_documento_ordenCompra.aspx', '', '', '', ''),
   (151, '01', '', 1, '2026-01-01 00:00:00', 1, 'Relación Documento - Orden de Trabajo', 'doc_documento_ot', 1, 0, 10, 3, 14, 'doc', 'doc_documento_ot', '', '/forms/doc/doc_documento_ot.aspx', '', '', '', ''),
   (152, '01', '', 1, '2026-01-01 00:00:00', 1, 'Traslado entre Bodegas', 'doc_documento_requisicion', 1, 0, 10, 3, 15, 'doc', 'doc_documento_requisicion', '', '/forms/doc/doc_documento_requisicion.aspx', '', '', '', ''),
-  (153, '01', '', 1, '2026-01-01 00:00:00', 1, 'Documento Salida', 'doc_documento_salida', 0, 0, 10, 3, 16, 'doc', 'doc_documento_salida', '', '/forms/doc/doc_documento_salida.aspx', '', '', '', ''),
+  (153, '01', '', 1, '2026-01-01 00:00:00', 1, 'Documento Salida', 'doc_documento_salida', 1, 0, 10, 3, 16, 'doc', 'doc_documento_salida', '', '/forms/doc/doc_documento_salida.aspx', '', '', '', ''),
   (154, '01', '', 1, '2026-01-01 00:00:00', 1, 'Solicitudes de Servicios', 'doc_documento_solicitud', 1, 0, 10, 3, 17, 'doc', 'doc_documento_solicitud', '', '/forms/doc/doc_documento_solicitud.aspx', '', '', '', ''),
   (155, '01', '', 1, '2026-01-01 00:00:00', 1, 'Traslado de Entre Bodegas', 'doc_documento_traslado', 1, 0, 10, 3, 18, 'doc', 'doc_documento_traslado', '', '/forms/doc/doc_documento_traslado.aspx', '', '', '', ''),
   (156, '01', '', 1, '2026-01-01 00:00:00', 1, 'Encuesta de Satisfacción', 'doc_evaluacion', 1, 0, 10, 3, 19, 'doc', 'doc_evaluacion', '', '/forms/doc/doc_evaluacion.aspx', '', '', '', ''),
