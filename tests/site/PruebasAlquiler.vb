@@ -397,6 +397,14 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardar")
                 l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+
+                ' el enlace del resultado abre la remisión en la página de salidas
+                Dim l_obj_enlace As Match = Regex.Match(l_str_html, "href='http://[^/']*(/forms/doc/doc_documento_salida\.aspx\?id=(\d+))'")
+                Assert.True(l_obj_enlace.Success, "sin el enlace a la remisión")
+                Dim l_str_paginaSalida As String = l_obj.f_str_get(l_obj_enlace.Groups(1).Value)
+                Assert.Equal("/forms/doc/doc_documento_salida.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal(CStr(f_obj_escalar("SELECT documento_numero FROM doc_documento WHERE id = @p0", CInt(l_obj_enlace.Groups(2).Value))),
+                             Regex.Match(Regex.Match(l_str_paginaSalida, "<input[^>]*name=""ctl00\$cph_general\$doc_documento_salida\$txt_documento_numero""[^>]*>").Value, "value=""([^""]*)""").Groups(1).Value)
             End Using
 
             Dim l_int_alquiler As Integer = CInt(f_obj_escalar("SELECT MAX(id) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_tercero_cliente = @p1", l_int_subtipo, l_int_cliente))

@@ -167,6 +167,7 @@ Namespace sitio_pruebas.documentos
         Private Const REQUISICION As Integer = 3
         Private Const COTIZACION As Integer = 4
         Private Const ENTRADA As Integer = 5
+        Private Const SALIDA As Integer = 6
         Private Const ORDEN_COMPRA As Integer = 7
         Private Const TRASLADO As Integer = 8
         Private Const ALQUILER As Integer = 9
@@ -346,6 +347,23 @@ Namespace sitio_pruebas.documentos
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_traslado", "txt_documento_numero"))
                 Assert.Equal(l_str_texto, CStr(f_obj_consultar("select `documento.traslado` from `doc_documento.traslado` where id = @d", "@d", l_int_doc)))
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Salida_NuevoYGuardar_CreaLaSalidaNumeradaEnSuEstadoInicial()
+            Dim l_int_estado As Integer = f_int_estado(SALIDA, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(SALIDA, 0, l_int_estado)
+            Dim l_str_texto As String = "Salida " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_salida", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_documento_salida", l_str_texto}})
+
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
+                Assert.Equal(SALIDA, f_int_consultar("select id_tipoDocumento from doc_documento where id = @d", "@d", l_int_doc))
+                Assert.Equal(l_str_texto, CStr(f_obj_consultar("select `documento.salida` from `doc_documento.salida` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
             End Using
         End Sub

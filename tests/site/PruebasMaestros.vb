@@ -205,6 +205,78 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        Private Const TERCERO As String = "/forms/ter/ter_tercero.aspx"
+        Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
+
+        ' Terceros: "nuevo" y guardar crean cada tercero con su primera sucursal (código nit-1), que su pestaña Sucursales lista;
+        ' buscar con parte del nombre encuentra los dos.
+        <Fact>
+        Public Sub Tercero_NuevoGuardarYBuscar_CreaYEncuentraLosDos()
+            Dim l_str_nombre As String = FormularioSitio.f_str_unico("Tercero ")
+            Dim l_lst_ids As New List(Of Integer)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = ""
+                For Each l_str_letra As String In {"A", "B"}
+                    l_str_html = l_obj.f_str_get(TERCERO)
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, BARRA & "imbNuevo")
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, FORM_TERCERO & "imbGuardar", New Dictionary(Of String, String) From {
+                        {FORM_TERCERO & "txt_tercero", l_str_nombre & l_str_letra}, {FORM_TERCERO & "txt_tercero_nombreCorto", l_str_letra},
+                        {FORM_TERCERO & "txt_tercero_nit", l_str_nombre.Substring(8) & l_str_letra}, {FORM_TERCERO & "rbl_esProspecto", "0"},
+                        {FORM_TERCERO & "rbl_esCliente", "1"}, {FORM_TERCERO & "rbl_esProveedor", "0"}, {FORM_TERCERO & "rbl_esTransportador", "0"},
+                        {FORM_TERCERO & "rbl_esFabricante", "0"}, {FORM_TERCERO & "rbl_esEmpresaPropia", "0"}})
+                    Assert.Equal(TERCERO, l_obj.f_str_rutaFinal())
+                    Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), FormularioSitio.f_str_estadoFormulario(l_str_html))
+                    Dim l_obj_id As Object = ClienteSitio.f_obj_escalar("select id from ter_tercero where active = 1 and esCliente = 1 and tercero = @t", "@t", l_str_nombre & l_str_letra)
+                    Assert.NotNull(l_obj_id)
+                    l_lst_ids.Add(CInt(l_obj_id))
+                Next
+
+                ' la pestaña Sucursales del último lista la sucursal que se creó con él
+                Dim l_obj_pestana As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_sucursalesTercero)&#39;")
+                Assert.True(l_obj_pestana.Success, "sin la pestaña de sucursales")
+                Dim l_str_sucursales As String = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_obj_pestana.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                Dim l_str_sucursal As String = CStr(ClienteSitio.f_obj_escalar("select id from ter_sucursal where sucursal_codigo = @c", "@c", l_str_nombre.Substring(8) & "B-1"))
+                Assert.Contains("inc_sucursalesTercero_gri_sucursales_grvLista_ctl02_lblId"">" & l_str_sucursal & "<", l_str_sucursales)
+
+                l_str_html = l_obj.f_str_get(TERCERO)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, BARRA & "imbBuscar",
+                    New Dictionary(Of String, String) From {{FORM_TERCERO & "txt_tercero", l_str_nombre.Substring(8)}})
+                Dim l_lst_grilla As List(Of Integer) = Regex.Matches(l_str_html, "griPrincipal_grvLista_ctl\d+_lblId"">(\d+)<").Cast(Of Match)().Select(Function(m) CInt(m.Groups(1).Value)).ToList()
+                l_lst_grilla.Sort()
+                Assert.Equal(l_lst_ids, l_lst_grilla)
+            End Using
+        End Sub
+
+        ' Terceros: en la pestaña Contactos, los contactos marcados toman la dirección del tercero (pop_actualizarContactos
+        ' lee el tercero porque la página es ter_tercero.aspx).
+        <Fact>
+        Public Sub Tercero_ActualizarContactos_LlevaLaDireccionDelTercero()
+            Dim l_str_nombre As String = FormularioSitio.f_str_unico("Tercero ")
+            ClienteSitio.f_obj_escalar("insert into ter_tercero (eid, uid, active, tercero, direccion, id_zona) values ('01', '', 1, @t, 'Calle del tercero', 0)", "@t", l_str_nombre)
+            Dim l_str_id As String = CStr(ClienteSitio.f_obj_escalar("select id from ter_tercero where tercero = @t", "@t", l_str_nombre))
+            ClienteSitio.f_obj_escalar("insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario, direccion) values ('01', '', 1, 'Contacto', @t, 0, 'Otra calle')", "@t", l_str_id)
+            Dim l_str_ruta As String = TERCERO & "?id=" & l_str_id
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_pestana As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_contactosTercero)&#39;")
+                Assert.True(l_obj_pestana.Success, "sin la pestaña de contactos")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_obj_pestana.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_contactosTercero$btn_actuaCont",
+                    New Dictionary(Of String, String) From {{"ctl00$cph_general$inc_contactosTercero$grv_contacto$ctl02$chk_actualizar", "on"}})
+                Dim l_obj_popup As Match = Regex.Match(l_str_html, "name=""(ctl00\$cph_barraHerramientas\$popupInterno\$[^""]*\$)chk_dir""")
+                Assert.True(l_obj_popup.Success, "sin la ventana de actualizar contactos")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_obj_popup.Groups(1).Value & "btn_aceptar",
+                    New Dictionary(Of String, String) From {{l_obj_popup.Groups(1).Value & "chk_dir", "on"}})
+
+                Assert.Equal("Calle del tercero", CStr(ClienteSitio.f_obj_escalar("select direccion from ter_contacto where id_tercero = @t", "@t", l_str_id)))
+            End Using
+        End Sub
+
         ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
         ' Fuera: equ_campana, equ_falla, gas_gasto, gen_bodega y ter_sucursal abren en una base nueva pero no con las filas incompletas que
         ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); cnt_contrato, dis_evento, dis_obra,

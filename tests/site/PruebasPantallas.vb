@@ -145,6 +145,7 @@ Namespace sitio_pruebas.pantallas
         <InlineData("/forms/doc/doc_doc_documento_gasto.aspx", "")>
         <InlineData("/forms/doc/doc_documento_ordenCompra.aspx", "")>
         <InlineData("/forms/doc/doc_documento_ot.aspx", "")>
+        <InlineData("/forms/doc/doc_documento_salida.aspx", "")>
         <InlineData("/forms/doc/doc_documento_solicitud.aspx", "")>
         <InlineData("/forms/doc/doc_documento_traslado.aspx", "")>
         <InlineData("/forms/doc/doc_evaluacion.aspx", "")>
@@ -208,6 +209,7 @@ Namespace sitio_pruebas.pantallas
         <InlineData("/forms/ter/ter_naturalezaTercero.aspx", "")>
         <InlineData("/forms/ter/ter_sector.aspx", "")>
         <InlineData("/forms/ter/ter_sucursal.aspx", "")>
+        <InlineData("/forms/ter/ter_tercero.aspx", "")>
         Public Sub PantallaDelMenu_AbreSuFormulario(ByVal p_str_pagina As String, ByVal p_str_paginaFinal As String)
             Dim l_str_rdr As String = Nothing
             Assert.True(f_dic_menu().TryGetValue(p_str_pagina, l_str_rdr), "el menú no tiene " & p_str_pagina)
