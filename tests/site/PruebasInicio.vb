@@ -178,6 +178,22 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' B6: la ayuda del menú abre la ventana emergente de ayuda de la página (paginaInicio/pop_ayuda.ascx) con el texto escrito.
+        <Fact>
+        Public Sub AyudaDelMenu_AbreLaVentanaDeAyudaConElTexto()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                l_str_html = maestros.FormularioSitio.f_str_enviar(l_obj, "/forms/general/inicio.aspx", l_str_html, "ctl00$menuFinal1$btn_help",
+                    New Dictionary(Of String, String) From {{"ctl00$menuFinal1$txt_ayuda", "bomba de agua"}})
+
+                Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal("bomba de agua", maestros.FormularioSitio.f_str_valorCampo(l_str_html, "pop_ayuda.ascx$txt_descripcion"))
+                Assert.Matches("<textarea[^>]*pop_ayuda\.ascx\$txt_solicitud""[^>]*>\s*bomba de agua</textarea>", l_str_html)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -90,6 +90,14 @@ function cerrarPop(idModal, idTabla, idEstado, cerrado) {
     return true;
 }
 
+// Atajos de teclado de las ventanas emergentes: shortcut.add('esc', función) la llama al pulsar esa tecla.
+var shortcut = {
+    add: function (tecla, fn) {
+        var nombre = tecla.toLowerCase() === 'esc' ? 'escape' : tecla.toLowerCase();
+        document.addEventListener('keydown', function (e) { if ((e.key || '').toLowerCase() === nombre) { fn(e); } });
+    }
+};
+
 // Arrastre de una ventana emergente por su barra de título.
 function dragStart(e, id) {
     var el = document.getElementById(id);
