@@ -194,6 +194,20 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' B11: las imágenes del ingreso y del inicio se sirven desde los recursos en /images/login/samm.aspx?k=.
+        <Fact>
+        Public Sub ImagenesDeRecursos_SeSirvenComoImagen()
+            Using l_obj As New ClienteSitio()
+                For Each l_str_k As String In {"1", "2", "3"}
+                    Dim l_str_imagen As String = l_obj.f_str_get("/images/login/samm.aspx?k=" & l_str_k)
+
+                    Assert.Equal(200, l_obj.a_int_estado)
+                    Assert.NotEqual("", l_str_imagen)
+                    Assert.DoesNotContain("<html", l_str_imagen)
+                Next
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
