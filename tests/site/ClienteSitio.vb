@@ -70,6 +70,17 @@ Namespace sitio_pruebas
             Return If(l_obj_m.Success, l_obj_m.Groups(1).Value, "")
         End Function
 
+        ''' <summary>Los scripts que la página incluye (&lt;script src&gt;, relativos a la página), tal como los sirve el sitio, uno tras otro.</summary>
+        Friend Function f_str_scriptsPagina(ByVal p_str_html As String) As String
+            Dim l_obj_pagina As New Uri(a_str_urlFinal)
+            Dim l_obj_texto As New Text.StringBuilder()
+            For Each l_obj_m As Match In Regex.Matches(p_str_html, "<script[^>]*\ssrc=""([^""]+)""", RegexOptions.IgnoreCase)
+                Dim l_obj_respuesta As HttpResponseMessage = m_obj_http.GetAsync(New Uri(l_obj_pagina, WebUtility.HtmlDecode(l_obj_m.Groups(1).Value))).Result
+                If l_obj_respuesta.IsSuccessStatusCode Then l_obj_texto.AppendLine(l_obj_respuesta.Content.ReadAsStringAsync().Result)
+            Next
+            Return l_obj_texto.ToString()
+        End Function
+
         ''' <summary>Ruta (sin consulta) de la dirección final.</summary>
         Friend Function f_str_rutaFinal() As String
             Return New Uri(a_str_urlFinal).AbsolutePath

@@ -229,6 +229,9 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_firma As String = GENERAL & "Firma1$"
 
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                ' el lienzo donde se dibuja y el script que lo maneja y deja la imagen en hdd_image al guardar
+                Assert.Matches("id=""ctl00_cph_general_Firma1_firmaEscrita""[^>]*>\s*<table[^>]*>\s*<tr><td><canvas class=""lienzoFirma""", l_str_html)
+                Assert.Contains("function save(", l_obj.f_str_scriptsPagina(l_str_html))
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
                     {l_str_firma & "hdd_image", l_str_imagen}, {l_str_firma & "txt_contraseña", "clave7"},
                     {l_str_firma & "txt_confirmarContraseña", "clave7"}, {l_str_firma & "imb_guardarCodigo", "Guardar"}})
