@@ -194,6 +194,26 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' J3: con un envío de correo de visitas configurado, las páginas llaman iniciarVisitas(), que sus scripts definen.
+        <Fact>
+        Public Sub CorreoDeVisitas_LaPaginaDefineLaFuncionQueLlama()
+            Dim l_str_codigo As String = f_str_nombre("6_")
+            s_ejecutar("insert into gen_envioCorreo (eid, uid, active, envioCorreo, envioCorreo_codigo, estrategia) values ('01', '', 1, 'visitas', @c, 1)", "@c", l_str_codigo)
+            Try
+                Using l_obj As New ClienteSitio()
+                    l_obj.f_str_crearTicket()
+
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                    Assert.Contains("iniciarVisitas();", l_str_html)
+                    Assert.Contains("function iniciarVisitas(", l_obj.f_str_scriptsPagina(l_str_html))
+                    Assert.Contains("PageMethods.s_enviaCorreoVisitas(", l_obj.f_str_scriptsPagina(l_str_html))
+                End Using
+            Finally
+                s_ejecutar("update gen_envioCorreo set active = 0, estrategia = 0 where envioCorreo_codigo = @c", "@c", l_str_codigo)
+            End Try
+        End Sub
+
         ' B11: las imágenes del ingreso y del inicio se sirven desde los recursos en /images/login/samm.aspx?k=.
         <Fact>
         Public Sub ImagenesDeRecursos_SeSirvenComoImagen()

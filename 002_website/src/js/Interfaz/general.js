@@ -107,3 +107,13 @@ function dragStart(e, id) {
     document.onmousemove = function (ev) { ev = ev || window.event; el.style.left = (ev.clientX - dx) + 'px'; el.style.top = (ev.clientY - dy) + 'px'; };
     document.onmouseup = function () { document.onmousemove = null; document.onmouseup = null; };
 }
+
+// Correos de las visitas de contrato pendientes (FormularioASPX emite iniciarVisitas() cuando hay un envío de correo de
+// visitas configurado): pide el envío al método de página s_enviaCorreoVisitas una vez al día por navegador.
+function iniciarVisitas() {
+    var hoy = new Date().toISOString().substring(0, 10);
+    if (document.cookie.indexOf('samm_correoVisitas=' + hoy) >= 0) { return; }
+    if (typeof PageMethods === 'undefined' || !PageMethods.s_enviaCorreoVisitas) { return; }
+    document.cookie = 'samm_correoVisitas=' + hoy + '; path=/';
+    PageMethods.s_enviaCorreoVisitas(function () { }, function () { });
+}
