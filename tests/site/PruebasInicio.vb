@@ -194,6 +194,42 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' B2: un bloque que se actualiza solo lleva en cada resultado los datos con que js/Home/ActualizacionDinamica.js pregunta
+        ' a f_bol_actualizarHome (¿cambiaron los grupos?) y a f_str_obtenerCantidadHome (¿cambió la cantidad?).
+        <Fact>
+        Public Sub BloqueQueSeActualiza_LlevaLosDatosDeSusPreguntas()
+            Dim l_str_lugar As String = f_str_nombre("lugar")
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pa"), {c_int_inicio})
+            Dim l_int_bloque As Integer = f_int_crearBloque(l_int_perfil, f_str_nombre("Equipos "), "equ_equipo", True, 1)
+            s_ejecutar("update gui_bloqueHome set actualizacion = 1, filtro = @f where id = @id", "@f", "ubicacion like '" & l_str_lugar & "%'", "@id", l_int_bloque)
+            s_ejecutar("insert into gui_detalleBloqueHome (eid, uid, active, id_bloqueHome, detalleBloqueHome, tipoCampo, tipoBloqueHome, orden, itemsTab, estrategiaFecha) values ('01', '', 1, @b, 'ubicacion', 5, 2, 1, 5, 0)", "@b", l_int_bloque)
+            Assert.Equal("", New capadatos.samm_datos.seg_perfil_bloqueHome(1).f_str_actualizarXperfil({l_int_bloque}, l_int_perfil, "01", ""))
+            For Each l_str_sufijo As String In {"A", "A", "B"}
+                s_ejecutar("insert into equ_equipo (eid, uid, active, equipo, ubicacion) values ('01', '', 1, 'equipo', @u)", "@u", l_str_lugar & l_str_sufijo)
+            Next
+            Dim l_str_usuario As String = f_str_nombre("ia")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                Dim l_col As MatchCollection = Regex.Matches(l_str_html, "<span class=""actHome""[^>]*>")
+                Assert.Equal(2, l_col.Count)
+                Dim l_fnc_dato = Function(p_str_span As String, p_str_dato As String) WebUtility.HtmlDecode(Regex.Match(p_str_span, "data-" & p_str_dato & "=""([^""]*)""").Groups(1).Value)
+                Dim l_str_a As String = l_col.Cast(Of Match)().First(Function(m) m.Value.Contains(l_str_lugar & "A")).Value
+                Assert.Equal("2", l_fnc_dato(l_str_a, "cantidad"))
+                Assert.Equal("{""d"":""2""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome",
+                    "{""p_str_tabla"":""" & l_fnc_dato(l_str_a, "tabla") & """,""p_str_filtro"":""" & l_fnc_dato(l_str_a, "filtro").Replace("""", "\""") & """}"))
+                Dim l_str_grupos As String = "{""p_str_tabla"":""" & l_fnc_dato(l_str_a, "tabla") & """,""p_str_filtro"":""" & l_fnc_dato(l_str_a, "grupo").Replace("""", "\""") &
+                    """,""p_str_campoAgrupar"":""" & l_fnc_dato(l_str_a, "agrupado") & """,""p_str_detalle"":""" & l_fnc_dato(l_str_a, "detalle") & """}"
+                Assert.Equal("{""d"":""False""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_bol_actualizarHome", l_str_grupos))
+                s_ejecutar("insert into equ_equipo (eid, uid, active, equipo, ubicacion) values ('01', '', 1, 'equipo', @u)", "@u", l_str_lugar & "C")
+                Assert.Equal("{""d"":""True""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_bol_actualizarHome", l_str_grupos))
+                Assert.Equal(l_fnc_dato(l_str_a, "btn"), Regex.Match(l_str_html, "id=""([^""]*_lnb_filtro)""").Groups(1).Value)
+            End Using
+        End Sub
+
         ' J3: con un envío de correo de visitas configurado, las páginas llaman iniciarVisitas(), que sus scripts definen.
         <Fact>
         Public Sub CorreoDeVisitas_LaPaginaDefineLaFuncionQueLlama()

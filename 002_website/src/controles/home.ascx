@@ -1,7 +1,9 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/home.ascx.vb" Inherits="website.samm_componentes.controles_home" %>
 <%-- busquedaAvanzada.ascx está en la misma carpeta: se registra aquí (ASP.NET no deja usar desde la misma carpeta un control registrado en web.config) --%>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
-<%-- Bloque genérico de la página de inicio: criterios (grd_buscar), pestañas de campos (tbp) y resultados (grd_link / gráfica / grd_texto). --%>
+<%-- Bloque genérico de la página de inicio: criterios (grd_buscar), pestañas de campos (tbp) y resultados (grd_link / gráfica / grd_texto).
+     Cada resultado lleva en un span (clase actHome si el bloque se actualiza solo) la tabla, los filtros, el campo agrupado, los
+     valores mostrados, su cantidad y el botón que recarga el bloque: js/Home/ActualizacionDinamica.js los revisa. --%>
 <asp:UpdatePanel ID="upn_home" runat="server" UpdateMode="Conditional"><ContentTemplate>
 <table class="tbl_home" border="0" cellpadding="0" cellspacing="0" width="100%">
   <tr>
@@ -47,10 +49,11 @@
           </td>
           <td style="vertical-align:bottom">
             <samm:BotonImagen ID="bti_filtro" runat="server" SkinID="Buscar" CausesValidation="false" />
-            <asp:LinkButton ID="lnb_filtro" runat="server" CausesValidation="false" style="display:none"></asp:LinkButton>
           </td>
         </tr>
       </table>
+      <%-- botón oculto que recarga el bloque (lo pulsa js/Home/ActualizacionDinamica.js); fuera de tbl_filtro, que se oculta sin criterios --%>
+      <asp:LinkButton ID="lnb_filtro" runat="server" CausesValidation="false" style="display:none"></asp:LinkButton>
       <samm:controles_generales_tabs ID="tbp" runat="server" />
       <table border="0" cellpadding="0" cellspacing="0" width="100%">
         <tr id="tr_gri" runat="server">
@@ -60,6 +63,7 @@
                 <asp:TemplateField>
                   <ItemTemplate>
                     <asp:HyperLink ID="lnk" runat="server" NavigateUrl='<%# Eval("link") %>' Text='<%# Eval("texto") %>' CssClass="lnk"></asp:HyperLink>
+                    <span class="<%# Eval("thomeAutomatico") %>" style="display:none" data-tabla="<%# HttpUtility.HtmlAttributeEncode(Eval("tabla") & "") %>" data-filtro="<%# HttpUtility.HtmlAttributeEncode(Eval("filtro") & "") %>" data-grupo="<%# HttpUtility.HtmlAttributeEncode(Eval("filtroGrupo") & "") %>" data-agrupado="<%# HttpUtility.HtmlAttributeEncode(Eval("agrupado") & "") %>" data-detalle="<%# HttpUtility.HtmlAttributeEncode(Eval("tdetalleRegistro") & "") %>" data-cantidad="<%# Eval("cantidad") %>" data-btn="<%# Eval("btnhome") %>"></span>
                   </ItemTemplate>
                 </asp:TemplateField>
                 <asp:BoundField DataField="cantidad" ItemStyle-CssClass="txt_numero" />
@@ -73,7 +77,7 @@
             <asp:GridView ID="grd_texto" runat="server" AutoGenerateColumns="false" ShowHeader="false" GridLines="None">
               <Columns>
                 <asp:TemplateField>
-                  <ItemTemplate><asp:HyperLink ID="lnk" runat="server" NavigateUrl='<%# Eval("link") %>' Text='<%# Eval("texto") %>' CssClass="lnk"></asp:HyperLink></ItemTemplate>
+                  <ItemTemplate><asp:HyperLink ID="lnk" runat="server" NavigateUrl='<%# Eval("link") %>' Text='<%# Eval("texto") %>' CssClass="lnk"></asp:HyperLink><span class="<%# Eval("thomeAutomatico") %>" style="display:none" data-tabla="<%# HttpUtility.HtmlAttributeEncode(Eval("tabla") & "") %>" data-filtro="<%# HttpUtility.HtmlAttributeEncode(Eval("filtro") & "") %>" data-grupo="<%# HttpUtility.HtmlAttributeEncode(Eval("filtroGrupo") & "") %>" data-agrupado="<%# HttpUtility.HtmlAttributeEncode(Eval("agrupado") & "") %>" data-detalle="<%# HttpUtility.HtmlAttributeEncode(Eval("tdetalleRegistro") & "") %>" data-cantidad="<%# Eval("cantidad") %>" data-btn="<%# Eval("btnhome") %>"></span></ItemTemplate>
                 </asp:TemplateField>
               </Columns>
             </asp:GridView>
