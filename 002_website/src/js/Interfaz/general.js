@@ -27,11 +27,12 @@ function ocultar(id) {
 }
 
 // Abre el formulario nuevo (forms/general/formNuevo.aspx) de una tabla: t = tipo (imp, col, com, exp, imp2...).
+// El tipo y el 5.o argumento llegan ya armados como parte de la consulta ('item&d=7', '&id=12&qry=r=3|id=12'): van tal cual.
 function popup_ventanaNuevo(tabla, tipo, p1, p2, p3) {
-    var url = '../../forms/general/formNuevo.aspx?nc=' + encodeURIComponent(tabla || '') + '&t=' + encodeURIComponent(tipo || '');
+    var url = '../../forms/general/formNuevo.aspx?nc=' + encodeURIComponent(tabla || '') + (tipo ? '&t=' + tipo : '');
     if (p1) { url += '&p1=' + encodeURIComponent(p1); }
     if (p2) { url += '&p2=' + encodeURIComponent(p2); }
-    if (p3) { url += '&p3=' + encodeURIComponent(p3); }
+    if (p3) { url += p3; }
     window.open(url, '_blank', 'scrollbars=1,resizable=1,width=900,height=600');
 }
 
