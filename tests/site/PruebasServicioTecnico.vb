@@ -29,6 +29,26 @@ Namespace sitio_pruebas.seguimiento
             Return "{""p_int_idProgramacion"":" & p_int_programacion & ",""p_str_Fecha"":""" & p_str_fecha & """,""p_int_tecnico"":" & p_int_tecnico & "}"
         End Function
 
+        ' F9: el reporte técnico valida el horario propuesto con su método de página f_str_validarHorario, que llama el control de
+        ' duración al cambiarla (f_str_calculaCruceDisp, con el campo de los técnicos): avisa el cruce con otra programación.
+        <Fact>
+        Public Sub ValidarHorarioDelReporte_AvisaElCruceConOtraProgramacion()
+            Dim l_int_tecnico As Integer = f_int_tecnico()
+            f_int_programacion(l_int_tecnico, New Date(2026, 12, 22, 9, 0, 0), 2, 1)
+            Dim l_str_nombre As String = CStr(f_obj_sql("select nombre from seg_usuario where id = @id", "@id", l_int_tecnico))
+            Const RUTA As String = "/forms/ort/ort_reporteTecnico.aspx"
+            Dim l_fnc_json = Function(p_str_hora As String) "{""p_str_ot"":""0"",""p_str_fecha"":""22/12/2026"",""p_str_horaIni"":""" & p_str_hora & """,""p_str_duracion"":""1.5"",""p_str_tecnicos"":""" & l_int_tecnico & """}"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Assert.Matches("onblur=""[^""]*f_str_calculaCruceDisp\(&#39;0&#39;,this.value,[^""]*hdd_tecnicos&#39;\)", l_str_html)
+
+                Dim l_str_respuesta As String = l_obj.f_str_metodoPagina(RUTA & "/f_str_validarHorario", l_fnc_json("10:00"))
+
+                Assert.Contains(l_str_nombre & " - prueba", l_str_respuesta)
+                Assert.Equal("{""d"":""""}", l_obj.f_str_metodoPagina(RUTA & "/f_str_validarHorario", l_fnc_json("14:00")))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub EditarProgramacion_MueveLaProgramacionYGuardaElHistorico()
             Dim l_int_tecnico As Integer = f_int_tecnico()

@@ -136,6 +136,9 @@ Partial Class controles_formsV_ort_reporteTecnico
             ' Hands the slider the client ID of the date control's hour box, so both work on the
             ' same start time.
             slider3.f_obtenerClienid(fecFecha.ClientIDHora, fecFecha)
+            ' Con el campo de los técnicos, el slider valida el horario propuesto (f_str_validarHorario) al cambiar la duración.
+            slider3.a_str_clientIDHDDTec = hdd_tecnicos.ClientID
+            slider3.s_MostrarHoraAmPm(fecFecha.ClientIDHora, fecFecha.ClientIDFecha, fecFecha)
             ' An n parameter makes the host raise the mostrartaburl command before any report is
             ' bound.
             If Request.QueryString("n") <> "" Then

@@ -1507,5 +1507,15 @@ Partial Public Class frm_ort_reporteTecnico
 
 #End Region
 
+    ''' <summary>
+    ''' Método de página de la validación del horario propuesto del reporte (cruces, disponibilidad, fecha de las OT): el
+    ''' control del reporte (ort_reporteTecnico.ascx) la tiene, pero solo las páginas sirven métodos de página. La llama el
+    ''' control de duración (slider) del reporte, f_str_calculaCruceDisp de js/slider/controlslider.js.
+    ''' </summary>
+    <System.Web.Services.WebMethod>
+    Public Shared Function f_str_validarHorario(p_str_ot As String, p_str_fecha As String, p_str_horaIni As String, p_str_duracion As String, p_str_tecnicos As String) As String
+        Return samm_componentes.controles_formsV_ort_reporteTecnico.f_str_validarHorario(p_str_ot, p_str_fecha, p_str_horaIni, p_str_duracion, p_str_tecnicos)
+    End Function
+
 End Class
 End Namespace
