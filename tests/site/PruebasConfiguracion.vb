@@ -241,6 +241,22 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' B6: el cargue de una página de ayuda (formNuevo t=ayu, desde la pantalla de ayudas) abre con la carpeta ayuda/es-CO.
+        <Fact>
+        Public Sub CargarAyuda_AbreElCargueDeLaPagina()
+            Dim l_str_codigo As String = FormularioSitio.f_str_unico("ayuda")
+            f_obj_sql("insert into gui_ayuda (eid, uid, active, ayuda, ayuda_codigo) values ('01', '', 1, @a, @a)", "@a", l_str_codigo)
+            Dim l_str_id As String = CStr(f_obj_sql("select id from gui_ayuda where ayuda_codigo = @a", "@a", l_str_codigo))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?t=ayu&id=" & l_str_id & "&na=" & l_str_codigo)
+
+                Assert.Equal("/forms/general/formNuevo.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches("<input[^>]*type=""file""[^>]*fulNuevoArchivo", l_str_html)
+            End Using
+        End Sub
+
         ' Servidor SMTP mínimo en 127.0.0.1 (como en PruebasCorreo): atiende una conversación y devuelve lo recibido.
         Private Shared Function f_str_atenderSmtp(ByVal p_obj_escucha As TcpListener) As String
             Dim l_obj_recibido As New Text.StringBuilder
