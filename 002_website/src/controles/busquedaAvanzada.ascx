@@ -23,7 +23,7 @@
                   <asp:GridView ID="grd_buscar" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" /> <asp:DropDownList ID="drp_buscar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
                   <samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" />
                   <samm:BotonImagen ID="imb_nuevo" runat="server" SkinID="Nuevo" />
-                  <samm:BotonImagen ID="imb_deseleccionar" runat="server" />
+                  <samm:BotonImagen ID="imb_deseleccionar" runat="server" SkinID="Limpiar" />
                   <uc:controles_grilla ID="grilla" runat="server" />
                   <table id="tbl_arbol" runat="server" border="0" cellpadding="2" cellspacing="0">
                     <tr>
@@ -33,7 +33,7 @@
                         <asp:Label ID="lbl_buscado" runat="server"></asp:Label>
                         <asp:DropDownList ID="drpListado" runat="server" AutoPostBack="true"></asp:DropDownList>
                         <samm:BotonImagen ID="imb_nuevoDRP" runat="server" SkinID="Nuevo" />
-                        <samm:BotonImagen ID="imb_editaDRP" runat="server" />
+                        <samm:BotonImagen ID="imb_editaDRP" runat="server" SkinID="Editar" />
                         <asp:Label ID="lbl" runat="server"></asp:Label>
                         <asp:RequiredFieldValidator ID="rfvListado" runat="server" Display="Dynamic" Text="*" ControlToValidate="drpListado"></asp:RequiredFieldValidator>
                         <asp:DropDownList ID="drp_aux" runat="server"></asp:DropDownList>
@@ -41,9 +41,9 @@
                         <asp:DropDownList ID="drp_auxHora" runat="server"></asp:DropDownList>
                         <asp:TextBox ID="txt_busqueda" runat="server" />
                         <asp:TextBox ID="txt_buscado" runat="server" />
-                        <samm:BotonImagen ID="imb_busqueda" runat="server" />
-                        <samm:BotonImagen ID="imb_busquedaArbol" runat="server" />
-                        <samm:BotonImagen ID="imb_edita" runat="server" />
+                        <samm:BotonImagen ID="imb_busqueda" runat="server" SkinID="Buscar" />
+                        <samm:BotonImagen ID="imb_busquedaArbol" runat="server" SkinID="Buscar" />
+                        <samm:BotonImagen ID="imb_edita" runat="server" SkinID="Editar" />
                         <asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator>
                         <asp:HiddenField ID="hddPosicionScroll" runat="server" />
                         <asp:LinkButton ID="lnk_nuevoDrp" runat="server"></asp:LinkButton>

@@ -43,8 +43,8 @@
       <table id="tbl_paginacion_vistaVertical" runat="server" border="0" cellpadding="2" cellspacing="0">
         <tr>
           <td>
-            <samm:BotonImagen ID="imbOrdenColumnas" runat="server" />
-            <samm:BotonImagen ID="imbImportar" runat="server" />
+            <samm:BotonImagen ID="imbOrdenColumnas" runat="server" SkinID="Columnas" />
+            <samm:BotonImagen ID="imbImportar" runat="server" SkinID="Compartir" />
             <samm:BotonImagen ID="imbExportar" runat="server" SkinID="Exportar" />
             <samm:BotonImagen ID="imbAnterior_vistaVertical" runat="server" SkinID="Anterior" />
             <samm:BotonImagen ID="imbSiguiente_vistaVertical" runat="server" SkinID="Siguiente" />

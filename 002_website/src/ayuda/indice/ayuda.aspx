@@ -13,7 +13,7 @@
     <tr><td><asp:Label ID="lab_formulePregunta" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_ayuda" runat="server" /></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_ayuda"></asp:RequiredFieldValidator></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_agregarPregunta" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_agregarPregunta" runat="server" SkinID="Agregar" /></td></tr>
     <tr><td><asp:TreeView ID="trvIndice" runat="server"></asp:TreeView></td></tr>
     <tr><td><div id="divbuscar" runat="server"></div></td></tr>
     <tr><td><asp:TextBox ID="txt_buscar" runat="server" /></td></tr>

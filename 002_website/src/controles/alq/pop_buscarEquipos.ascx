@@ -3,5 +3,5 @@
 <%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_Equipos" a_str_tabla="equ_equipo" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_busqEquipos" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_busqEquipos" runat="server" SkinID="Buscar" /></td></tr>
 </table>

@@ -15,7 +15,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaSugerida_fh" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_motivoServicio" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_motivoServicio" runat="server" /></td></tr>
-  <tr><td><asp:ImageButton ID="imbGuardar" runat="server" /></td></tr>
+  <tr><td><asp:ImageButton ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje_vacio" runat="server"></asp:Label></td></tr>
 </table>

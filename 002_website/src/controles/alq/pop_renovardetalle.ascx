@@ -4,5 +4,5 @@
   <tr><td><asp:Label ID="lbl_detalle" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_detalle" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
-  <tr><td><samm:BotonImagen ID="imb_renovar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imb_renovar" runat="server" SkinID="Actualizar" /></td></tr>
 </table>

@@ -8,7 +8,7 @@
       <table id="tbl_Equipo" runat="server" border="0" cellpadding="2" cellspacing="0">
         <tr>
           <td>
-            <samm:BotonImagen ID="btn_aplicarTodaFamilia" runat="server" />
+            <samm:BotonImagen ID="btn_aplicarTodaFamilia" runat="server" SkinID="Aplicar" />
             <asp:Label ID="lbl" runat="server"></asp:Label>
             <uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" />
             <table id="tbl_pocosModelos" runat="server" border="0" cellpadding="2" cellspacing="0">
@@ -31,7 +31,7 @@
                               <table id="Table3" runat="server" border="0" cellpadding="2" cellspacing="0">
                                 <tr>
                                   <td>
-                                    <samm:BotonImagen ID="bti_elimiar_subtipodocumentoAtributo" runat="server" />
+                                    <samm:BotonImagen ID="bti_elimiar_subtipodocumentoAtributo" runat="server" SkinID="Eliminar" />
                                     <asp:GridView ID="grd_subtipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idSubtipo" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
                                     <samm:BotonImagen ID="bti_guardarSubtipos" runat="server" SkinID="Guardar" />
                                   </td>

@@ -9,8 +9,8 @@
   <tr><td><asp:Label ID="lbl_modelos" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_modelos" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_configurar" runat="server" /></td></tr>
-  <tr><td><asp:ImageButton ID="btn_importar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_configurar" runat="server" SkinID="Configurar" /></td></tr>
+  <tr><td><asp:ImageButton ID="btn_importar" runat="server" SkinID="Importar" /></td></tr>
   <tr><td><uc:controles_grilla ID="grd_modelo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

@@ -5,7 +5,7 @@
   <tr><td><asp:Label ID="lbl_supercedido" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_nuevo_supercedido" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar_supercedido" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_supercedidos" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_supercede" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_nuevo_supercede" runat="server" SkinID="Nuevo" /></td></tr>

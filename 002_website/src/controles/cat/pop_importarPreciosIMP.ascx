@@ -22,7 +22,7 @@
   <tr><td><asp:DropDownList ID="drp_costear" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_listaPrecio" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_listaPrecio" a_str_tabla="cat_listaPrecio" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:TextBox ID="txtLog" runat="server" /></td></tr>
   <tr><td><asp:HyperLink ID="hprLog" runat="server"></asp:HyperLink></td></tr>
 </table>

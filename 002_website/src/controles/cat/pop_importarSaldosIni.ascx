@@ -23,7 +23,7 @@
   <tr><td><asp:DropDownList ID="drp_localizacion" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_bodega" runat="server"></asp:DropDownList></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:TextBox ID="txtLog" runat="server" /></td></tr>
   <tr><td><asp:HyperLink ID="hprLog" runat="server"></asp:HyperLink></td></tr>
 </table>

@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" SkinID="Anterior" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_siguiente" runat="server" SkinID="Siguiente" /></td></tr>
   <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_contrato" runat="server"></asp:Label></td></tr>
@@ -42,5 +42,5 @@
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drpNumeroRegistros" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
   <tr><td><asp:GridView ID="grd_equipo" runat="server" AutoGenerateColumns="False"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="equipo" /><asp:BoundField DataField="serial" /><asp:BoundField DataField="tercero" /></Columns></asp:GridView></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
 </table>

@@ -11,7 +11,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_busqueda" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_busqueda" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><asp:GridView ID="grd_equipo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HyperLink ID="lnk_visitas" runat="server"></asp:HyperLink> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_visita" runat="server" /> <asp:TextBox ID="txt_servicio" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>

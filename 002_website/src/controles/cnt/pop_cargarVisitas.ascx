@@ -6,7 +6,7 @@
   <tr><td><asp:TextBox ID="txt_hoja" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_hoja_1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_hoja"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_hoja_2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_hoja"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:GridView ID="gvColumnas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drpColumna" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="imbAceptarIniciar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:TextBox ID="txtLog" runat="server" /></td></tr>

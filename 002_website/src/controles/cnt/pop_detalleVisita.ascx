@@ -6,11 +6,11 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:HiddenField ID="hdi_tipocatalogo" runat="server" /></td></tr>
   <tr><td><asp:HyperLink ID="lnk_nuevaOT" runat="server"></asp:HyperLink></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_formatoImpresion" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregarOT" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_formatoImpresion" runat="server" SkinID="Imprimir" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregarOT" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_otrosEquipos" runat="server" /></td></tr>
-  <tr><td><asp:GridView ID="grv_reportes" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HiddenField ID="hid_idReporte" runat="server" /> <asp:HyperLink ID="lnk_reporte" runat="server"></asp:HyperLink> <asp:ImageButton ID="btn_imprimirReporte" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grv_reportes" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HiddenField ID="hid_idReporte" runat="server" /> <asp:HyperLink ID="lnk_reporte" runat="server"></asp:HyperLink> <asp:ImageButton ID="btn_imprimirReporte" runat="server" SkinID="Imprimir" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_equipo_1" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_1" runat="server"></asp:Label></td></tr>
@@ -45,7 +45,7 @@
                   <uc:controles_general_fechaAvanzada ID="fec_fechaOT" runat="server" />
                   <asp:CheckBox ID="chb_corrimiento" runat="server" />
                   <asp:CheckBox ID="chb_corrimientoSiguientesVisitas" runat="server" />
-                  <samm:BotonImagen ID="bti_corrimiento" runat="server" />
+                  <samm:BotonImagen ID="bti_corrimiento" runat="server" SkinID="Aplicar" />
                   <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
                   <asp:Panel ID="pnl_ajustarCronograma" runat="server"></asp:Panel>
                   <table id="tbl_infoHorometro" runat="server" border="0" cellpadding="2" cellspacing="0">
@@ -63,7 +63,7 @@
                         <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" TargetControlID="txt_promedio" />
                         <asp:Label ID="lbl_ajustarManuales" runat="server"></asp:Label>
                         <asp:RadioButtonList ID="rbl_ajustarManuales" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
-                        <samm:BotonImagen ID="bti_ajustarCronograma" runat="server" />
+                        <samm:BotonImagen ID="bti_ajustarCronograma" runat="server" SkinID="Aplicar" />
                         <asp:Panel ID="pnl_adiciones" runat="server"></asp:Panel>
                         <asp:Label ID="lbl_tercero_3" runat="server"></asp:Label>
                         <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" a_str_tabla="cat_tipoCatalogo" runat="server" />

@@ -1,8 +1,8 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/cambiarEstadoDocumentos.ascx.vb" Inherits="website.samm_componentes.controles_doc_cambiarEstadoDocumentos" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" SkinID="Anterior" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
   <tr><td><asp:GridView ID="grd_documentos" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
     <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label><asp:HyperLink ID="hyp_documento" runat="server" Text='<%# Eval("prefijo") & " " & Eval("documento_numero") %>'></asp:HyperLink></ItemTemplate></asp:TemplateField>

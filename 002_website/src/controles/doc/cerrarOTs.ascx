@@ -5,8 +5,8 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:RadioButtonList ID="rdb_tipoOperacion" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" SkinID="Anterior" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
   <tr><td><asp:GridView ID="grd_ot" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_doc" runat="server"></asp:Label> <asp:HyperLink ID="hyp_OT" runat="server"></asp:HyperLink> <asp:Image ID="imbCerrar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG2" runat="server"></asp:Label></td></tr>

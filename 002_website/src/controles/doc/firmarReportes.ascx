@@ -2,8 +2,8 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Literal ID="litScripts" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_atras" runat="server" SkinID="Anterior" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
   <tr><td><asp:GridView ID="grd_reportes" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>
     <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label><asp:HyperLink ID="hyp_reporte" runat="server" Text='<%# Eval("reporteTecnico_codigo") %>'></asp:HyperLink></ItemTemplate></asp:TemplateField>

@@ -13,7 +13,7 @@
   <tr><td><asp:LinkButton ID="lnk_plantilla" runat="server"></asp:LinkButton></td></tr>
   <tr><td><asp:GridView ID="gvColumnas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drpColumna" runat="server" /> <asp:Label ID="lbl_col" runat="server"></asp:Label> <asp:Label ID="lbl_col1" runat="server"></asp:Label> <asp:DropDownList ID="drpForanea" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:RequiredFieldValidator ID="rfiColumna" runat="server" Display="Dynamic" Text="*" ControlToValidate="drpColumna"></asp:RequiredFieldValidator> <asp:Label ID="lbl_esPadre" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:TextBox ID="txtLog" runat="server" /></td></tr>
   <tr><td><asp:HyperLink ID="hprLog" runat="server"></asp:HyperLink></td></tr>
 </table>

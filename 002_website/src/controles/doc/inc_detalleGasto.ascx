@@ -2,9 +2,9 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:CheckBoxList ID="chbValores" runat="server"></asp:CheckBoxList></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:GridView ID="grd_items" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="adjuntos" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

@@ -4,7 +4,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btiOpciones" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btiOpciones" runat="server" SkinID="Configurar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_preguntas" runat="server" /></td></tr>
 </table>

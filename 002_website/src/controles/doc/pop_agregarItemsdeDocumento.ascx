@@ -7,7 +7,7 @@
   <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_explica" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TreeView ID="trv_documentos" runat="server"></asp:TreeView></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregarDocumento" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregarDocumento" runat="server" SkinID="Agregar" /></td></tr>
   <tr>
     <td>
       <table id="tbl_mostrarAyuda" runat="server" border="0" cellpadding="2" cellspacing="0">

@@ -3,5 +3,5 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><div id="div_contratos" runat="server"></div></td></tr>
   <tr><td><asp:TreeView ID="trv_contratos" runat="server"></asp:TreeView></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregarContrato" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregarContrato" runat="server" SkinID="Agregar" /></td></tr>
 </table>

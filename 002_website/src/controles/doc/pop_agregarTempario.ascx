@@ -3,6 +3,6 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><div id="div_trvDetalleTempario" runat="server"></div></td></tr>
   <tr><td><asp:TreeView ID="trv_detalleTempario" runat="server"></asp:TreeView></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregarTempario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregarTempario" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

@@ -5,7 +5,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lblItemDesdeSeEdita" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_itemdocumento" a_str_tabla="doc_itemDocumento" runat="server" /></td></tr>
-  <tr><td><asp:ImageButton ID="imbEliminar" runat="server" /></td></tr>
+  <tr><td><asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><asp:Label ID="lbl_decuento" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_descuento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_detalle" runat="server"></asp:Label></td></tr>

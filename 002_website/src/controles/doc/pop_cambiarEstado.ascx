@@ -87,7 +87,7 @@
           <td>
             <asp:Label ID="lbl_listadoDocumentos" runat="server"></asp:Label>
             <asp:Label ID="lbl_docPrincipal" runat="server"></asp:Label>
-            <samm:BotonImagen ID="bti_actualizar" runat="server" />
+            <samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" />
           </td>
         </tr>
       </table>

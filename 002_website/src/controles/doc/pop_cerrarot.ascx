@@ -33,7 +33,7 @@
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <asp:Label ID="lbl_mensajeInformacion" runat="server"></asp:Label>
       <asp:Label ID="lbl_mensajeTemparioFacturatodo" runat="server"></asp:Label>
-      <samm:BotonImagen ID="btn_mostrardetalle" runat="server" />
+      <samm:BotonImagen ID="btn_mostrardetalle" runat="server" SkinID="Detalle" />
     </td>
   </tr>
 </table>

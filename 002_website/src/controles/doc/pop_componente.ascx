@@ -14,8 +14,8 @@
   <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometro"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_montar" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_desmontar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_montar" runat="server" SkinID="Montar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_desmontar" runat="server" SkinID="Desmontar" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vls" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

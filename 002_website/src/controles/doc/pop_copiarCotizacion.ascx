@@ -45,7 +45,7 @@
                         <asp:CheckBox ID="chb_copiarValores" runat="server" />
                         <asp:CheckBox ID="chb_recalcular" runat="server" />
                         <asp:TreeView ID="trv_documentos" runat="server"></asp:TreeView>
-                        <samm:BotonImagen ID="bti_agregarDocumento" runat="server" />
+                        <samm:BotonImagen ID="bti_agregarDocumento" runat="server" SkinID="Agregar" />
                       </td>
                     </tr>
                   </table>

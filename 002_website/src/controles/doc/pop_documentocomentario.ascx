@@ -4,7 +4,7 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:HiddenField ID="hdd_fecha" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><div id="div_recordatorios" runat="server"></div></td></tr>
   <tr><td><asp:GridView ID="grd_comentario" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:LinkButton ID="lnk_recordatorio" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_anterior" runat="server" SkinID="Anterior" /></td></tr>

@@ -5,9 +5,9 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="ff_fechaFiltroDesde" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fecha_filtroHasta" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="ff_fechaFiltroHasta" runat="server" /></td></tr>
-  <tr><td><asp:ImageButton ID="imbGuardarFiltro" runat="server" /></td></tr>
+  <tr><td><asp:ImageButton ID="imbGuardarFiltro" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:Label ID="lbl_titulo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_variable" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_vmx" runat="server"></asp:Label> <asp:Label ID="lbl_vmn" runat="server"></asp:Label> <asp:HiddenField ID="hid_id" runat="server" /> <asp:TextBox ID="txt_fecha_ff" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:ImageButton ID="imb_eliminarVariable" runat="server" /> <asp:Label ID="id_variable" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
-  <tr><td><asp:ImageButton ID="imbGuardar" runat="server" /></td></tr>
+  <tr><td><asp:GridView ID="grd_variable" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_vmx" runat="server"></asp:Label> <asp:Label ID="lbl_vmn" runat="server"></asp:Label> <asp:HiddenField ID="hid_id" runat="server" /> <asp:TextBox ID="txt_fecha_ff" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:ImageButton ID="imb_eliminarVariable" runat="server" ImageUrl="../../images/iconos/eliminar.gif" AlternateText="Eliminar" ToolTip="Eliminar" /> <asp:Label ID="id_variable" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:ImageButton ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

@@ -17,7 +17,7 @@
   <tr><td><asp:Label ID="lbl_altura" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_alturaValor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_ubicacion" runat="server"></asp:Label></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_ubicacion" runat="server" OnClick="bti_ubicacion_click" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_ubicacion" runat="server" SkinID="Mostrar" OnClick="bti_ubicacion_click" /></td></tr>
   <tr><td><asp:Label ID="lbl_seccionProgramacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_inicio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_inicioValor" runat="server"></asp:Label></td></tr>

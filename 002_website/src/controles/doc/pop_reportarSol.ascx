@@ -71,7 +71,7 @@
       <asp:Label ID="lbl_mensaje_exito" runat="server"></asp:Label>
       <asp:Label ID="lbl_mensajeAdvertencia" runat="server"></asp:Label>
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-      <samm:BotonImagen ID="btn_mostrardetalle" runat="server" />
+      <samm:BotonImagen ID="btn_mostrardetalle" runat="server" SkinID="Detalle" />
     </td>
   </tr>
 </table>

@@ -7,7 +7,7 @@
   <tr><td><asp:Label ID="lbl_avance" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_resultado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:HyperLink ID="hyp_descargaZip" runat="server"></asp:HyperLink></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_ejecutarReporte" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_ejecutarReporte" runat="server" SkinID="Reportes" /></td></tr>
   <tr><td><asp:LinkButton ID="btn_cancelar" runat="server"></asp:LinkButton></td></tr>
   <tr><td><asp:LinkButton ID="btn_cargarGrilla" runat="server"></asp:LinkButton></td></tr>
   <tr><td><asp:Label ID="lbl_grilla" runat="server"></asp:Label></td></tr>

@@ -9,9 +9,9 @@
   <tr><td><asp:Label ID="lbl_herramientas" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_herramientas" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_devolver" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_devolverTodos" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_devolver" runat="server" SkinID="Devolver" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_devolverTodos" runat="server" SkinID="Devolver" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_herramientas" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

@@ -9,9 +9,9 @@
   <tr><td><samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_detallarPago" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_pagar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_detallarPago" runat="server" SkinID="Detalle" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_pagar" runat="server" SkinID="Generar" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_pagos" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

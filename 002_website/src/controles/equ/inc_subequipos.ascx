@@ -2,8 +2,8 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="btiEditar" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_montar" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btiDesmontar" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btiActualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_montar" runat="server" SkinID="Montar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btiDesmontar" runat="server" SkinID="Desmontar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btiActualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:GridView ID="grdEquipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_equipo" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

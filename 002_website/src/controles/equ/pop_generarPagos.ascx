@@ -26,9 +26,9 @@
             <asp:TextBox ID="txt_valorFactura" runat="server" />
             <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorF" runat="server" TargetControlID="txt_valorFactura" />
             <asp:Label ID="lbl_calcularP" runat="server"></asp:Label>
-            <samm:BotonImagen ID="bti_calcularParciales" runat="server" />
+            <samm:BotonImagen ID="bti_calcularParciales" runat="server" SkinID="Calcular" />
             <asp:Label ID="lbl_calcularT" runat="server"></asp:Label>
-            <samm:BotonImagen ID="bti_calcularFactura" runat="server" />
+            <samm:BotonImagen ID="bti_calcularFactura" runat="server" SkinID="Calcular" />
             <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
             <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
           </td>

@@ -16,7 +16,7 @@
   <tr><td><asp:Label ID="lbl_fechaLectura" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_fechaLectura" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_fechaLectura" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_fechaLectura"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:TextBox ID="txtLog" runat="server" /></td></tr>
   <tr><td><asp:HyperLink ID="hprLog" runat="server"></asp:HyperLink></td></tr>
 </table>

@@ -30,5 +30,5 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_notas" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_notas" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btiAgregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btiAgregar" runat="server" SkinID="Agregar" /></td></tr>
 </table>

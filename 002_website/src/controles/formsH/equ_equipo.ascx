@@ -12,13 +12,13 @@
   <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipo_serial" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo_serial" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btiSerieNumero" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btiSerieNumero" runat="server" SkinID="Generar" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_equipo_serial" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_equipo_serial"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_equipo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_catalogo_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="imb_arbolModelos" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imb_arbolModelos" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_equipo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_equipo"></asp:RequiredFieldValidator></td></tr>

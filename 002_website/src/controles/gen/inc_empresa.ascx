@@ -2,7 +2,7 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><samm:BotonImagen ID="btn_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><asp:Label ID="lbl_numEmpresas" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TreeView ID="trv" runat="server"></asp:TreeView></td></tr>

@@ -2,7 +2,7 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="imb_eliminarRemitente" runat="server" SkinID="Eliminar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="imb_archivosRemitente" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imb_archivosRemitente" runat="server" SkinID="Archivos" /></td></tr>
   <tr><td><asp:Label ID="lbl_correoServidor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_correoServidor" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_correoServidor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_correoServidor"></asp:RequiredFieldValidator></td></tr>

@@ -14,9 +14,9 @@
       <asp:Label ID="lbl_tamanoArchivos" runat="server"></asp:Label>
       <asp:Label ID="lbl_doc" runat="server"></asp:Label>
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-      <asp:GridView ID="grvArchivos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drp_id_tipoArchivo" runat="server" /> <asp:HyperLink ID="archivo_link" runat="server"></asp:HyperLink> <asp:TextBox ID="txt_editar_archivo" runat="server" /> <asp:Label ID="lbl_id_db" runat="server"></asp:Label> <asp:TextBox ID="txt_editar" runat="server" /> <asp:ImageButton ID="imbEliminar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Image ID="imbPrincipal" runat="server" /> <asp:Image ID="imbPrincipalLogo" runat="server" /> <asp:Image ID="imbPrincipalCheckLogo" runat="server" /> <asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-      <asp:ImageButton ID="imbGuardar" runat="server" />
-      <asp:ImageButton ID="imbDescargar" runat="server" />
+      <asp:GridView ID="grvArchivos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drp_id_tipoArchivo" runat="server" /> <asp:HyperLink ID="archivo_link" runat="server"></asp:HyperLink> <asp:TextBox ID="txt_editar_archivo" runat="server" /> <asp:Label ID="lbl_id_db" runat="server"></asp:Label> <asp:TextBox ID="txt_editar" runat="server" /> <asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Image ID="imbPrincipal" runat="server" /> <asp:Image ID="imbPrincipalLogo" runat="server" /> <asp:Image ID="imbPrincipalCheckLogo" runat="server" /> <asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+      <asp:ImageButton ID="imbGuardar" runat="server" SkinID="Guardar" />
+      <asp:ImageButton ID="imbDescargar" runat="server" SkinID="Descargar" />
     </td>
   </tr>
 </table>

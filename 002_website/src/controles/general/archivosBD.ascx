@@ -12,7 +12,7 @@
       <asp:Label ID="lbl_tamanoArchivos" runat="server"></asp:Label>
       <asp:Label ID="lbl_doc" runat="server"></asp:Label>
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-      <asp:GridView ID="grvArchivos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_codigo" runat="server"></asp:Label> <asp:ImageButton ID="imbEliminar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Image ID="imbPrincipal" runat="server" /> <asp:Image ID="imbPrincipalLogo" runat="server" /> <asp:Image ID="imbPrincipalCheckLogo" runat="server" /> <asp:DropDownList ID="drp_id_tipoArchivo" runat="server" /> <asp:TextBox ID="txt_descripcion" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+      <asp:GridView ID="grvArchivos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_codigo" runat="server"></asp:Label> <asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Image ID="imbPrincipal" runat="server" /> <asp:Image ID="imbPrincipalLogo" runat="server" /> <asp:Image ID="imbPrincipalCheckLogo" runat="server" /> <asp:DropDownList ID="drp_id_tipoArchivo" runat="server" /> <asp:TextBox ID="txt_descripcion" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
       <samm:BotonImagen ID="bti_guardarDescripcion" runat="server" SkinID="Guardar" />
       <asp:Label ID="lbl_duplicado" runat="server"></asp:Label>
     </td>

@@ -7,7 +7,7 @@
           <td>
             <asp:Image ID="imgH" runat="server" />
             <asp:Label ID="lblH" runat="server"></asp:Label>
-            <asp:ImageButton ID="button_imagenH" runat="server" />
+            <asp:ImageButton ID="button_imagenH" runat="server" SkinID="Mostrar" />
           </td>
         </tr>
       </table>
@@ -15,7 +15,7 @@
         <tr>
           <td>
             <asp:Image ID="imgV" runat="server" />
-            <asp:ImageButton ID="button_imagen" runat="server" />
+            <asp:ImageButton ID="button_imagen" runat="server" SkinID="Mostrar" />
             <asp:Label ID="lblV" runat="server"></asp:Label>
           </td>
         </tr>

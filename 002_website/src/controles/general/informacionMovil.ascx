@@ -8,14 +8,14 @@
             <asp:Image ID="imgH" runat="server" />
             <asp:Label ID="lblH" runat="server"></asp:Label>
             <asp:Label ID="lbl_informacionH" runat="server"></asp:Label>
-            <asp:ImageButton ID="button_imagenH" runat="server" />
+            <asp:ImageButton ID="button_imagenH" runat="server" SkinID="Mostrar" />
             <table id="tblV" runat="server" border="0" cellpadding="2" cellspacing="0">
               <tr>
                 <td>
                   <asp:Image ID="imgV" runat="server" />
                   <asp:Label ID="lblV" runat="server"></asp:Label>
                   <asp:Label ID="lbl_informacionV" runat="server"></asp:Label>
-                  <asp:ImageButton ID="button_imagen" runat="server" />
+                  <asp:ImageButton ID="button_imagen" runat="server" SkinID="Mostrar" />
                 </td>
               </tr>
             </table>

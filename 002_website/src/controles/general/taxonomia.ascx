@@ -3,7 +3,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" Value="0" /></td></tr>
   <tr><td><asp:TextBox ID="txt_taxonomia" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="imb_taxonomia" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imb_taxonomia" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_taxonomia" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_taxonomia"></asp:RequiredFieldValidator></td></tr>
   <tr><td><div id="divModal_bus" runat="server"></div></td></tr>
   <tr>

@@ -5,6 +5,6 @@
   <tr><td><asp:Label ID="lbl_instruccionesMigracion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:FileUpload ID="ful_migracion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estadoMigracion" runat="server"></asp:Label></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_aplicarMigracion" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_aplicarMigracion" runat="server" SkinID="Aplicar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_cancelarMigracion" runat="server" SkinID="Cancelar" /></td></tr>
 </table>

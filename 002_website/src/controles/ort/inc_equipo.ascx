@@ -31,7 +31,7 @@
           <td>
             <asp:Label ID="lbl_tiposervicio" runat="server"></asp:Label>
             <uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
-            <samm:BotonImagen ID="bti_crearOT" runat="server" />
+            <samm:BotonImagen ID="bti_crearOT" runat="server" SkinID="Nuevo" />
             <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
             <samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" />
             <asp:GridView ID="grs_otsEquipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:LinkButton ID="lnk_documento" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView>

@@ -15,8 +15,8 @@
             <uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" />
             <asp:Label ID="lbl_otro" runat="server"></asp:Label>
             <uc:controles_busquedaAvanzada ID="bus_otro" a_str_tabla="cat_catalogo.otro" runat="server" />
-            <samm:BotonImagen ID="bti_aprobar" runat="server" />
-            <asp:GridView ID="grd_detalleGasto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbDetalle" runat="server" /> <asp:ImageButton ID="imbEliminar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_detalle" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            <samm:BotonImagen ID="bti_aprobar" runat="server" SkinID="Aceptar" />
+            <asp:GridView ID="grd_detalleGasto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbDetalle" runat="server" SkinID="Detalle" /> <asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_detalle" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <asp:Label ID="lbl_mensajeGasto" runat="server"></asp:Label>
             <asp:Label ID="lbl_mensajeGasto2" runat="server"></asp:Label>
             <asp:UpdatePanel ID="UpdatePanel2" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel>

@@ -7,7 +7,7 @@
   <tr><td><asp:HyperLink ID="hpl_numOT" runat="server"></asp:HyperLink></td></tr>
   <tr><td><asp:Label ID="lbl_ot" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_ot" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="imb_busquedaOT" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imb_busquedaOT" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_buscarOT" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><uc:controles_general_popup ID="pop" runat="server" /></td></tr>
 </table>

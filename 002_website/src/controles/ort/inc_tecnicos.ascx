@@ -9,7 +9,7 @@
       <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" AutoPostBack="true"></asp:RadioButtonList>
       <asp:CheckBoxList ID="cbl_tecnicos" runat="server" AutoPostBack="true"></asp:CheckBoxList>
       <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" a_str_tabla="seg_usuario" runat="server" />
-      <samm:BotonImagen ID="bti_agregar" runat="server" />
+      <samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" />
       <samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <uc:controles_grilla ID="gri_tecnicos" runat="server" />

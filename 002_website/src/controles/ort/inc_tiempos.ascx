@@ -14,7 +14,7 @@
             <asp:CheckBox ID="chb_agregarTiempo" runat="server" />
             <asp:TextBox ID="txt_masTiempo" runat="server" />
             <asp:RequiredFieldValidator ID="rfv_masTiempo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_masTiempo"></asp:RequiredFieldValidator>
-            <samm:BotonImagen ID="bti_agregarActividad" runat="server" />
+            <samm:BotonImagen ID="bti_agregarActividad" runat="server" SkinID="Agregar" />
             <asp:GridView ID="grvTiempos" runat="server"><Columns><asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_Eliminar" runat="server" SkinID="Eliminar" /> <asp:Label ID="lblID" runat="server"></asp:Label> <asp:TextBox ID="txtCantidad" runat="server" /> <asp:TextBox ID="txtHasta" runat="server" /> <asp:Label ID="lblTempario" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <samm:BotonImagen ID="imbGuardarTiempos" runat="server" SkinID="Guardar" />
             <asp:Label ID="lblMensajeTiempos" runat="server"></asp:Label>

@@ -6,8 +6,8 @@
   <tr><td><samm:BotonImagen ID="btnNuevo" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_informe" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_informe" runat="server" SkinID="Reportes" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_reportes" runat="server" /></td></tr>

@@ -8,6 +8,6 @@
   <tr><td><asp:TreeView ID="trv_items" runat="server"></asp:TreeView></td></tr>
   <tr><td><asp:HiddenField ID="hdd_actividadDefectoID" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_actividadDefecto" runat="server"></asp:Label></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busActividades" a_str_tabla="cat_catalogo.actividad" runat="server" /></td></tr>
 </table>

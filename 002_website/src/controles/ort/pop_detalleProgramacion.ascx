@@ -15,10 +15,10 @@
           <td>
             <samm:BotonImagen ID="imb_editarTodas" runat="server" SkinID="Editar" />
             <asp:HyperLink ID="hyp_VerOt" runat="server"></asp:HyperLink>
-            <samm:BotonImagen ID="imbRepetir" runat="server" />
+            <samm:BotonImagen ID="imbRepetir" runat="server" SkinID="Duplicar" />
             <samm:BotonImagen ID="imbImprimir" runat="server" SkinID="Imprimir" />
-            <samm:BotonImagen ID="imbVerReporte" runat="server" />
-            <asp:ImageButton ID="imb_historico" runat="server" />
+            <samm:BotonImagen ID="imbVerReporte" runat="server" SkinID="Reportes" />
+            <asp:ImageButton ID="imb_historico" runat="server" ImageUrl="../../images/iconos/historico.png" SkinID="Historial" />
             <asp:Label ID="lbl_OT" runat="server"></asp:Label>
             <asp:Image ID="Image1" runat="server" />
             <asp:Label ID="Label5" runat="server"></asp:Label>
@@ -92,7 +92,7 @@
                             </td>
                             <td id="tr_cancelarGrupo" runat="server">
                               <asp:CheckBox ID="chb_eliminaGrupo" runat="server" />
-                              <samm:BotonImagen ID="bti_mostrarGrupo" runat="server" />
+                              <samm:BotonImagen ID="bti_mostrarGrupo" runat="server" SkinID="Mostrar" />
                               <table id="tbl_mostrarGrupo" runat="server" border="0" cellpadding="2" cellspacing="0">
                                 <tr>
                                   <td></td>

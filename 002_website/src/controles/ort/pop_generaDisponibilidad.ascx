@@ -36,7 +36,7 @@
       <asp:Label ID="lbl_motivoReagendamiento" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="busMotivoReagendamiento" runat="server" />
       <samm:BotonImagen ID="imbAceptar" runat="server" SkinID="Aceptar" />
-      <samm:BotonImagen ID="btiQuitar" runat="server" />
+      <samm:BotonImagen ID="btiQuitar" runat="server" SkinID="Eliminar" />
       <asp:Label ID="lblMensaje" runat="server"></asp:Label>
       <asp:GridView ID="grd_cruces" runat="server"></asp:GridView>
     </td>

@@ -2,5 +2,5 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:CheckBoxList ID="cbl_bloquesHome" runat="server"></asp:CheckBoxList></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_acepta" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_acepta" runat="server" SkinID="Aceptar" /></td></tr>
 </table>

@@ -4,12 +4,12 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Panel ID="pnl_componente" runat="server"></asp:Panel></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_componentes" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr>
     <td id="td_grilla" runat="server">
       <div id="div_grilla" runat="server"></div>
       <asp:GridView ID="grd_componente" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drp_dimensionX" runat="server" /> <asp:DropDownList ID="drp_dimensionY" runat="server" /> <asp:DropDownList ID="drp_dimensionZ" runat="server" /> <asp:Label ID="lbl_idRegistro" runat="server"></asp:Label> <asp:TextBox ID="txt_posicion" runat="server" /> <asp:Label ID="lbl_dimX" runat="server"></asp:Label> <asp:Label ID="lbl_dimY" runat="server"></asp:Label> <asp:Label ID="lbl_dimZ" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-      <samm:BotonImagen ID="btn_actualizar" runat="server" />
+      <samm:BotonImagen ID="btn_actualizar" runat="server" SkinID="Actualizar" />
     </td>
   </tr>
 </table>

@@ -2,6 +2,6 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><samm:BotonImagen ID="bti_perfiles" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_perfiles" runat="server" SkinID="Configurar" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_tipoDocumento" runat="server" /></td></tr>
 </table>

@@ -14,6 +14,6 @@
   <tr><td><asp:RequiredFieldValidator ID="rfvConfirmar" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_confirmarContraseña"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsCambio" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_guardar" runat="server" SkinID="Guardar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_contraseñaAleatoria" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_contraseñaAleatoria" runat="server" SkinID="Generar" /></td></tr>
   <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>
 </table>

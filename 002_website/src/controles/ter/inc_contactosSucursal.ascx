@@ -4,12 +4,12 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_contactos" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_contactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_nuevoUsuario" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="btn_actuaCont" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_actuaCont" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:GridView ID="grv_contacto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_actualizar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_idcontacto" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

@@ -4,8 +4,8 @@
 <%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_contactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr><td><uc:controles_grilla ID="gri_contactos" runat="server" /></td></tr>
 </table>

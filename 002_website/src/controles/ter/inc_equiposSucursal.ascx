@@ -4,7 +4,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="bti_nuevo" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:Label ID="lbl_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_equipo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_buscar" runat="server" SkinID="Buscar" /></td></tr>
@@ -15,5 +15,5 @@
   <tr><td><asp:CheckBox ID="chktelefono" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chkcontacto" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chkzona" runat="server" /></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_actualizarInfo" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_actualizarInfo" runat="server" SkinID="Actualizar" /></td></tr>
 </table>

@@ -45,7 +45,7 @@
   </tr>
   <tr id="tr_botAct" runat="server">
     <td>
-      <samm:BotonImagen ID="imb_actualizarLogin" runat="server" />
+      <samm:BotonImagen ID="imb_actualizarLogin" runat="server" SkinID="Actualizar" />
       <asp:Label ID="lblMensajeAct" runat="server"></asp:Label>
     </td>
   </tr>

@@ -32,7 +32,7 @@
     <tr><td><samm:BotonImagen ID="btn_aceptarEquipos" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeEquipo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeTotalEquipos" runat="server"></asp:Label></td></tr>
-    <tr><td><asp:GridView ID="grv_resumenAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:LinkButton ID="hyp_estado" runat="server"></asp:LinkButton> <asp:TextBox ID="txt_cantidadSolicitada" runat="server" /> <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label> <asp:ImageButton ID="imb_eliminar" runat="server" /> <asp:CheckBox ID="chk_ots_equipo" runat="server" /> <asp:Label ID="lbl_identificacion" runat="server"></asp:Label> <asp:ImageButton ID="btn_editarEquipos" runat="server" /> <asp:Label ID="lbl_sucursal" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grv_resumenAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:LinkButton ID="hyp_estado" runat="server"></asp:LinkButton> <asp:TextBox ID="txt_cantidadSolicitada" runat="server" /> <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label> <asp:ImageButton ID="imb_eliminar" runat="server" SkinID="Eliminar" /> <asp:CheckBox ID="chk_ots_equipo" runat="server" /> <asp:Label ID="lbl_identificacion" runat="server"></asp:Label> <asp:ImageButton ID="btn_editarEquipos" runat="server" SkinID="Editar" /> <asp:Label ID="lbl_sucursal" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><ajaxToolkit:CollapsiblePanelExtender ID="clp_repuestos" runat="server" TargetControlID="pnl_repuesto" /></td></tr>
     <tr><td><asp:Label ID="lbl_trepuesto" runat="server"></asp:Label></td></tr>
     <tr><td><img id="img_extrepuesto" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
@@ -52,9 +52,9 @@
     <tr><td><uc:controles_general_fechaAvanzada ID="fechadevolucionR" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="btn_aceptarRepuesto" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeRes" runat="server"></asp:Label></td></tr>
-    <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:TextBox ID="txt_cantidadSolicitada" runat="server" /> <asp:ImageButton ID="imb_eliminar" runat="server" /> <asp:TextBox ID="txt_elemento" runat="server" /> <asp:TextBox ID="txt_identificacion" runat="server" /> <asp:Label ID="lbl_cantidadalq" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_aplicarvariositems" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_actualizarRepuesto" runat="server" /></td></tr>
+    <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:TextBox ID="txt_cantidadSolicitada" runat="server" /> <asp:ImageButton ID="imb_eliminar" runat="server" SkinID="Eliminar" /> <asp:TextBox ID="txt_elemento" runat="server" /> <asp:TextBox ID="txt_identificacion" runat="server" /> <asp:Label ID="lbl_cantidadalq" runat="server"></asp:Label> <asp:Label ID="lbl_iddetalle" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_aplicarvariositems" runat="server" SkinID="Aplicar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_actualizarRepuesto" runat="server" SkinID="Actualizar" /></td></tr>
     <tr><td><ajaxToolkit:CollapsiblePanelExtender ID="clp_adicionales" runat="server" TargetControlID="pnl_adicional" /></td></tr>
     <tr><td><asp:Label ID="lbl_ttadicional" runat="server"></asp:Label></td></tr>
     <tr><td><img id="imb_extadicional" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
@@ -64,7 +64,7 @@
     <tr><td><asp:Label ID="lbl_tcantidadAdicional" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_cantidadAdicional" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="btn_aceptarAdicional" runat="server" SkinID="Aceptar" /></td></tr>
-    <tr><td><asp:GridView ID="grd_adicional" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" /> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_adicional" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" SkinID="Eliminar" /> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><uc:controles_general_popup ID="pop_tarifa" runat="server" /></td></tr>
     <tr><td><uc:controles_general_popup ID="pop_sucursal" runat="server" /></td></tr>
   </table>

@@ -33,7 +33,7 @@
     <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipo" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_observacionesdev" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_textoAvanzado ID="txt_observacionesDev" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_devolver" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_devolver" runat="server" SkinID="Devolver" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Panel ID="pnl_equipos" runat="server"></asp:Panel></td></tr>
     <tr><td><%-- Equipos alquilados por devolver; la última columna (validación de fecha) solo se ve en mes anticipado --%>

@@ -27,7 +27,7 @@
     <tr><td><asp:RequiredFieldValidator ID="rfv_observaciones" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_observacionesDesp"></asp:RequiredFieldValidator></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Panel ID="pnl_equipo" runat="server"></asp:Panel></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_agregarEquipo" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_agregarEquipo" runat="server" SkinID="Agregar" /></td></tr>
     <tr><td><%-- Equipos por despachar: celda 1 equipo y 2 serial (f_dtt_crearTablaEquipos las lee); ids de la línea en etiquetas --%>
       <asp:GridView ID="grv_equipos" runat="server" AutoGenerateColumns="False">
         <Columns>
@@ -63,10 +63,10 @@
     <tr><td><asp:Label ID="lbl_departamentoSolicitud" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="pnl_repuesto" runat="server"></asp:Panel></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_agregarRepuesto" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_agregarRepuesto" runat="server" SkinID="Agregar" /></td></tr>
     <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" /> <asp:TextBox ID="txt_cantidadDespacho" runat="server" /> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:HiddenField ID="bloqueadespacho_repuesto" runat="server" /> <asp:Label ID="lbl_existencias" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:Panel ID="pnl_adicional" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:GridView ID="grv_adicionales" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_despachar" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_despachar" runat="server" SkinID="Enviar" /></td></tr>
   </table>
 </asp:Content>

@@ -9,7 +9,7 @@
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><uc:controles_general_informacion ID="inf_alquiler" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_agregartodos" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_agregartodos" runat="server" SkinID="Agregar" /></td></tr>
     <tr><td><asp:GridView ID="grd_detalles" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><ItemTemplate>
       <asp:Label ID="lbl_iddetalle" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label>
       <asp:Label ID="lbl_detalle" runat="server" Text='<%# Eval("detallealquiler") %>'></asp:Label>

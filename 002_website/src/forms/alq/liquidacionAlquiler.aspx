@@ -22,7 +22,7 @@
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:LinkButton ID="lnk_grupo" runat="server" CommandName='<%# Eval("detalle") %>' Text='<%# Eval("texto") %>'></asp:LinkButton></td>
             <td><asp:Label ID="lbl_valorgrupo" runat="server"></asp:Label></td>
-            <td><samm:BotonImagen ID="btn_detalle" runat="server" /> <samm:BotonImagen ID="btn_detalleSerializado" runat="server" /></td></tr>
+            <td><samm:BotonImagen ID="btn_detalle" runat="server" SkinID="Detalle" /> <samm:BotonImagen ID="btn_detalleSerializado" runat="server" SkinID="Detalle" /></td></tr>
         <tr><td id="td_detalle" runat="server" colspan="3">
         <asp:GridView ID="grd_equipo" runat="server" AutoGenerateColumns="false" OnRowDataBound="grd_detalles_RowDataBound" OnRowCommand="grd_detalles_RowCommand"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate>
           <asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' />
@@ -38,7 +38,7 @@
           <asp:TextBox ID="txt_standBy" runat="server" Columns="4" Text='<%# Eval("standby") %>' /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_standBy" runat="server" TargetControlID="txt_standBy" FilterType="Numbers, Custom" />
           <asp:Label ID="lbl_cantidadAlquilada" runat="server" Text='<%# Eval("cantidad") %>'></asp:Label>
           <asp:Label ID="lbl_diascalculo" runat="server" Text='<%# Eval("diascalculo") %>'></asp:Label> <asp:Label ID="lbl_total" runat="server" Text='<%# Eval("total", "{0:N2}") %>'></asp:Label> <asp:Label ID="lbl_totalfac" runat="server"></asp:Label>
-          <asp:ImageButton ID="imb_detalle" runat="server" /> <samm:BotonImagen ID="bti_calcular" runat="server" CommandName="calcular" />
+          <asp:ImageButton ID="imb_detalle" runat="server" SkinID="Detalle" /> <samm:BotonImagen ID="bti_calcular" runat="server" SkinID="Calcular" CommandName="calcular" />
         </ItemTemplate></asp:TemplateField></Columns></asp:GridView>
         <asp:GridView ID="grd_repuesto" runat="server" AutoGenerateColumns="false" OnRowDataBound="grd_detalles_RowDataBound" OnRowCommand="grd_detalles_RowCommand"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate>
           <asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' />
@@ -51,7 +51,7 @@
           <asp:TextBox ID="txt_cantidad" runat="server" Columns="4" Text='<%# Eval("cantidad") %>' /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" TargetControlID="txt_cantidad" FilterType="Numbers, Custom" />
           <asp:Label ID="lbl_cantidadAlquilada" runat="server" Text='<%# Eval("cantidad") %>'></asp:Label>
           <asp:Label ID="lbl_diascalculo" runat="server" Text='<%# Eval("diascalculo") %>'></asp:Label> <asp:Label ID="lbl_total" runat="server" Text='<%# Eval("total", "{0:N2}") %>'></asp:Label> <asp:Label ID="lbl_totalfac" runat="server"></asp:Label>
-          <asp:ImageButton ID="imb_detalle" runat="server" /> <samm:BotonImagen ID="bti_calcular" runat="server" CommandName="calcular" />
+          <asp:ImageButton ID="imb_detalle" runat="server" SkinID="Detalle" /> <samm:BotonImagen ID="bti_calcular" runat="server" SkinID="Calcular" CommandName="calcular" />
         </ItemTemplate></asp:TemplateField></Columns></asp:GridView>
         <asp:GridView ID="grd_evento" runat="server" AutoGenerateColumns="false" OnRowDataBound="grd_detalles_RowDataBound" OnRowCommand="grd_detalles_RowCommand"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate>
           <asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' />
@@ -71,7 +71,7 @@
           <asp:Label ID="lbl_cantidadplaneado" runat="server" Text='<%# Eval("cantidadplaneado") %>'></asp:Label>
           <asp:TextBox ID="txt_cantidad" runat="server" Columns="4" Text='<%# Eval("cantidad") %>' /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" TargetControlID="txt_cantidad" FilterType="Numbers, Custom" />
           <asp:Label ID="lbl_totalfac" runat="server" Text='<%# Eval("totaleje", "{0:N2}") %>'></asp:Label> <asp:Label ID="lbl_total" runat="server" Text='<%# Eval("total", "{0:N2}") %>'></asp:Label>
-          <asp:TextBox ID="txt_fecha" runat="server" Columns="10" /> <samm:BotonImagen ID="bti_calcular" runat="server" CommandName="calcular" />
+          <asp:TextBox ID="txt_fecha" runat="server" Columns="10" /> <samm:BotonImagen ID="bti_calcular" runat="server" SkinID="Calcular" CommandName="calcular" />
         </ItemTemplate></asp:TemplateField></Columns></asp:GridView>
         </td></tr>
       </table>
@@ -79,7 +79,7 @@
     <tr><td><asp:Label ID="lbl_aplicarfecha" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_aplicarAtodas" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_calcularLiquidacion" runat="server"></asp:Label></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_recalcular" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_recalcular" runat="server" SkinID="Calcular" /></td></tr>
     <tr><td><asp:Panel ID="pnl_liquidacion" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_ttotalALQ" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_totalALQ" runat="server"></asp:Label></td></tr>
@@ -94,7 +94,7 @@
     <tr><td><uc:controles_busquedaAvanzada ID="bus_succliente" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_numfactura" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_numFactura" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="btn_liquidar" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btn_liquidar" runat="server" SkinID="Liquidar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   </table>
 </asp:Content>

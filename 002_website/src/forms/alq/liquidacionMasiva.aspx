@@ -48,7 +48,7 @@
         <tr><td><uc:controles_general_fechaAvanzada ID="fec_corte" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_generarPRE" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_generacionPRE" runat="server"></asp:RadioButtonList></td></tr>
-        <tr><td><samm:BotonImagen ID="btn_liquidar" runat="server" /></td></tr>
+        <tr><td><samm:BotonImagen ID="btn_liquidar" runat="server" SkinID="Liquidar" /></td></tr>
         <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
         <tr><td><asp:GridView ID="grd_detalle" runat="server" AutoGenerateColumns="false" AllowPaging="true" PageSize="50"><Columns>
       <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" AutoPostBack="true" OnCheckedChanged="s_seleccionarTodas" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' /><asp:Label ID="lbl_idalquiler" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField>

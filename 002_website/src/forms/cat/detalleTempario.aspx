@@ -31,7 +31,7 @@
               <asp:Label ID="Label6" runat="server"></asp:Label>
               <asp:TextBox ID="txtCantidad" runat="server" />
               <asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtCantidad"></asp:RequiredFieldValidator>
-              <samm:BotonImagen ID="btnAgregar" runat="server" OnClick="btnAgregar_Click" />
+              <samm:BotonImagen ID="btnAgregar" runat="server" SkinID="Agregar" OnClick="btnAgregar_Click" />
               <samm:BotonImagen ID="btnNuevo" runat="server" SkinID="Nuevo" OnClick="btnNuevo_Click" />
               <samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" OnClick="btnEliminar_Click" />
               <samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" OnClick="btn_editar_Click" />

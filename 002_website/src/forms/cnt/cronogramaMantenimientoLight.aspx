@@ -39,7 +39,7 @@
     <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_terceroProveedor" a_str_tabla="ter_tercero" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_ajustarcronograma" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_ajustarcronograma" runat="server" SkinID="Aplicar" /></td></tr>
     <tr><td><asp:Panel ID="Panel3" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Literal ID="Literal1" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_fechaSel" runat="server"></asp:Label></td></tr>
@@ -64,7 +64,7 @@
                     <uc:controles_general_fechaAvanzada ID="ff_fechaFiltroDesde" runat="server" />
                     <asp:Label ID="lbl_fecha_filtroHasta" runat="server"></asp:Label>
                     <uc:controles_general_fechaAvanzada ID="ff_fechaFiltroHasta" runat="server" />
-                    <asp:ImageButton ID="imbGuardarFiltro" runat="server" />
+                    <asp:ImageButton ID="imbGuardarFiltro" runat="server" SkinID="Guardar" />
                     <asp:Label ID="lbl_mensajeCrearOT" runat="server"></asp:Label>
                     <asp:GridView ID="grd_visitas_dia" runat="server" AutoGenerateColumns="False"><Columns>
                       <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label> <asp:HiddenField ID="hddIdVisita" runat="server" Value='<%# Eval("id") %>' /> <asp:HyperLink ID="hyp_ot" runat="server" NavigateUrl='<%# "../../forms/doc/doc_documento_ot.aspx?id=" & DirectCast(Container.DataItem, System.Data.DataRowView)("id_documento.ot") %>' Text='<%# Eval("prefijo") & " " & Eval("numero") %>'></asp:HyperLink> <asp:Image ID="img_estilo" runat="server" /></ItemTemplate></asp:TemplateField>
@@ -77,7 +77,7 @@
                     <asp:Label ID="lbl_fechaOT" runat="server"></asp:Label>
                     <uc:controles_general_fechaAvanzada ID="fec_fechaOT" runat="server" />
                     <asp:CheckBox ID="chb_corrimientoSiguientesVisitas" runat="server" />
-                    <samm:BotonImagen ID="bti_corrimiento" runat="server" />
+                    <samm:BotonImagen ID="bti_corrimiento" runat="server" SkinID="Aplicar" />
                     <asp:Label ID="lbl_mensajeError" runat="server"></asp:Label>
                     <asp:Panel ID="pnl_programarUsuario" runat="server"></asp:Panel>
                     <asp:Label ID="lbl_tecnicosUsuarios" runat="server"></asp:Label>

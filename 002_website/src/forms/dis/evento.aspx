@@ -23,7 +23,7 @@
     <tr><td><asp:HyperLink ID="hyp_verEquipo" runat="server"></asp:HyperLink></td></tr>
     <tr><td><asp:Label ID="lbl_fecha" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" a_str_prefijo="ff" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_fecha" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_fecha" runat="server" SkinID="Buscar" /></td></tr>
     <tr><td><asp:Label ID="lbl_estadoAct" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_estadoActual" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_horometroAnt" runat="server"></asp:Label></td></tr>
@@ -56,7 +56,7 @@
     </Columns></asp:GridView></td></tr>
     <tr><td><asp:Panel ID="Pabnel1" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:CheckBox ID="chb_guardarEvento" runat="server" AutoPostBack="true" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_impresionFalla" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_impresionFalla" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_motivoEvento" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoEvento" a_str_tabla="dis_motivoEvento" runat="server" /></td></tr>
     <tr><td><asp:TextBox ID="txt_motivoEvento" runat="server" /></td></tr>
@@ -107,7 +107,7 @@
     <tr><td><uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeHorometro" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popInterno" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_historicoEstatus" runat="server" OnClick="bti_historicoEstatus_Click" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_historicoEstatus" runat="server" SkinID="Historial" OnClick="bti_historicoEstatus_Click" /></td></tr>
     <tr><td><asp:GridView ID="grd_catalogo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idObra" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:RangeValidator ID="rnv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidad"></asp:RangeValidator> <asp:TextBox ID="txt_valorUnitario" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorUnitario" runat="server" TargetControlID="txt_valorUnitario" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:CheckBox ID="chb" runat="server" /> <asp:TextBox ID="txt_observaciones" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>

@@ -36,13 +36,13 @@
     <tr id="tr_doc_padre" runat="server">
       <td>
         <asp:Label ID="lbl_documento_padre" runat="server"></asp:Label>
-        <samm:BotonImagen ID="bti_documentoPadre" runat="server" />
+        <samm:BotonImagen ID="bti_documentoPadre" runat="server" SkinID="Agregar" />
       </td>
     </tr>
     <tr>
       <td>
         <asp:Label ID="lbl_contrato" runat="server"></asp:Label>
-        <samm:BotonImagen ID="bti_mostrarContrato" runat="server" />
+        <samm:BotonImagen ID="bti_mostrarContrato" runat="server" SkinID="Mostrar" />
         <asp:Label ID="lbl_monedaDocumento" runat="server"></asp:Label>
         <asp:LinkButton ID="lnk_importar" runat="server"></asp:LinkButton>
         <asp:Panel ID="pnl_seccionOpcion" runat="server"></asp:Panel>
@@ -52,27 +52,27 @@
         <asp:Panel ID="pnl_opcion" runat="server"></asp:Panel>
         <asp:Label ID="lbl_opcion" runat="server"></asp:Label>
         <asp:DropDownList ID="drp_opcion" runat="server"></asp:DropDownList>
-        <samm:BotonImagen ID="bti_aplicarOpcion" runat="server" />
+        <samm:BotonImagen ID="bti_aplicarOpcion" runat="server" SkinID="Aplicar" />
         <asp:Label ID="lbl_agregavigencia" runat="server"></asp:Label>
-        <samm:BotonImagen ID="bti_agregarItem" runat="server" />
+        <samm:BotonImagen ID="bti_agregarItem" runat="server" SkinID="Agregar" />
         <samm:BotonImagen ID="bti_editarItem" runat="server" SkinID="Editar" />
         <samm:BotonImagen ID="bti_imprimir" runat="server" SkinID="Imprimir" />
         <samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" />
-        <samm:BotonImagen ID="bti_fechasGarantia" runat="server" />
-        <samm:BotonImagen ID="bti_reorden" runat="server" />
-        <samm:BotonImagen ID="bti_recostear" runat="server" />
-        <samm:BotonImagen ID="bti_doc_apptmp" runat="server" />
-        <samm:BotonImagen ID="bti_gas_relacion" runat="server" />
-        <samm:BotonImagen ID="bti_archivos" runat="server" />
-        <samm:BotonImagen ID="bti_disponibles" runat="server" />
-        <samm:BotonImagen ID="bti_calcular" runat="server" />
-        <samm:BotonImagen ID="bti_clasificar" runat="server" />
+        <samm:BotonImagen ID="bti_fechasGarantia" runat="server" SkinID="Mostrar" />
+        <samm:BotonImagen ID="bti_reorden" runat="server" SkinID="Mostrar" />
+        <samm:BotonImagen ID="bti_recostear" runat="server" SkinID="Calcular" />
+        <samm:BotonImagen ID="bti_doc_apptmp" runat="server" SkinID="Agregar" />
+        <samm:BotonImagen ID="bti_gas_relacion" runat="server" SkinID="Mostrar" />
+        <samm:BotonImagen ID="bti_archivos" runat="server" SkinID="Archivos" />
+        <samm:BotonImagen ID="bti_disponibles" runat="server" SkinID="Mostrar" />
+        <samm:BotonImagen ID="bti_calcular" runat="server" SkinID="Calcular" />
+        <samm:BotonImagen ID="bti_clasificar" runat="server" SkinID="Configurar" />
         <uc:controles_doc_doc_estados ID="doc_estado" runat="server" />
         <asp:CheckBox ID="chb_editarTempario" runat="server" AutoPostBack="true" />
         <asp:CheckBox ID="chb_mostrarUbicacionesExistencia" runat="server" AutoPostBack="true" />
         <asp:CheckBox ID="chb_mostrarUltimosRepuestos" runat="server" AutoPostBack="true" />
         <asp:GridView ID="grd_itemDocumento" runat="server" AutoGenerateColumns="False" ShowFooter="True"><Columns>
-          <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" SkinID="Historial" /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc" runat="server" Text='<%# Eval("id_itemDoc") %>'></asp:Label></ItemTemplate></asp:TemplateField>
@@ -105,7 +105,7 @@
           <asp:TemplateField><ItemTemplate></ItemTemplate><FooterTemplate><asp:Label ID="lbl_TOTdtoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTdtoEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoEjecutado" runat="server"></asp:Label></FooterTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbSerial" runat="server" /></ItemTemplate></asp:TemplateField>
         </Columns></asp:GridView>
-        <samm:BotonImagen ID="bti_actualizarGrilla" runat="server" />
+        <samm:BotonImagen ID="bti_actualizarGrilla" runat="server" SkinID="Actualizar" />
         <samm:BotonImagen ID="bti_guardarYVolver" runat="server" SkinID="Guardar" />
         <asp:ValidationSummary ID="vls" runat="server" />
         <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>

@@ -10,7 +10,7 @@
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><uc:controles_generales_tabs ID="Tabs" runat="server" /></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_ajustar" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_ajustar" runat="server" SkinID="Aplicar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><asp:UpdatePanel ID="upd_panel" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel></td></tr>
     <tr><td><asp:GridView ID="grd_localizaciones" runat="server" AutoGenerateColumns="False" AllowPaging="True"><Columns>

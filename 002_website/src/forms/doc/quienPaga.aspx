@@ -16,7 +16,7 @@
     <tr><td><asp:Label ID="lbl_salariominimo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_salariominimo" runat="server" /></td></tr>
     <tr><td><asp:DropDownList ID="drp_columna" runat="server"></asp:DropDownList></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_autocompletar" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_autocompletar" runat="server" SkinID="Aplicar" /></td></tr>
     <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_centroCosto" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_centroCosto" a_str_tabla="doc_centroCosto" runat="server" /></td></tr>

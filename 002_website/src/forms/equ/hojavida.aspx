@@ -202,7 +202,7 @@
               <uc:controles_general_fechaAvanzada ID="fec_fechaFin_comp" runat="server" />
               <asp:Label ID="Label20" runat="server"></asp:Label>
               <uc:controles_general_busquedaAvanzadaMultiple ID="busm_catalogo" a_str_tabla="cat_catalogo" runat="server" />
-              <samm:BotonImagen ID="bti_acpetar_comp" runat="server" />
+              <samm:BotonImagen ID="bti_acpetar_comp" runat="server" SkinID="Aceptar" />
               <asp:Label ID="Label34" runat="server"></asp:Label>
               <asp:GridView ID="gri_resultados_comp" runat="server"></asp:GridView>
             </td>
@@ -236,7 +236,7 @@
               <uc:controles_general_fechaAvanzada ID="fec_archivos_fechaHasta" runat="server" />
               <asp:Label ID="lbl_archivos_estado" runat="server"></asp:Label>
               <asp:RadioButtonList ID="rdb_archivos_estado" runat="server"></asp:RadioButtonList>
-              <samm:BotonImagen ID="btn_archivos_aceptar" runat="server" />
+              <samm:BotonImagen ID="btn_archivos_aceptar" runat="server" SkinID="Aceptar" />
               <asp:GridView ID="grd_archivos" runat="server"></asp:GridView>
             </td>
           </tr>

@@ -25,14 +25,14 @@
     <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_familia" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_familia" a_str_tabla="gen_familia" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_filtro" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_filtro" runat="server" SkinID="Buscar" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensajeFiltro" runat="server"></asp:Label></td></tr>
     <tr><td><asp:Label ID="lbl_ultimaLectura_hh" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_ultimaLectura_fh" runat="server" /></td></tr>
     <tr><td><asp:HyperLink ID="hyp_importarHorometro" runat="server"></asp:HyperLink></td></tr>
     <tr><td><asp:GridView ID="grd_horometros" runat="server" AutoGenerateColumns="false"><Columns>
       <asp:TemplateField><ItemTemplate><asp:HyperLink ID="hyp_equipo" runat="server" Text='<%# Eval("equipo") %>'></asp:HyperLink> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField>
-      <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_mostrarHorometros" runat="server" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_mostrarHorometros" runat="server" SkinID="Mostrar" /></ItemTemplate></asp:TemplateField>
       <asp:TemplateField HeaderText="Lunes"><ItemTemplate><asp:TextBox ID="txt_lunes" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_lunes" runat="server" TargetControlID="txt_lunes" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
       <asp:TemplateField HeaderText="Martes"><ItemTemplate><asp:TextBox ID="txt_martes" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_martes" runat="server" TargetControlID="txt_martes" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>
       <asp:TemplateField HeaderText="Miercoles"><ItemTemplate><asp:TextBox ID="txt_miercoles" runat="server" Columns="6" /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_miercoles" runat="server" TargetControlID="txt_miercoles" FilterType="Numbers, Custom" /></ItemTemplate></asp:TemplateField>

@@ -15,7 +15,7 @@
     <tr><td><asp:Label ID="lbl_gasto" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_gasto" a_str_tabla="gas_gasto" runat="server" /></td></tr>
     <tr><td><asp:HyperLink ID="lnk_gasto" runat="server"></asp:HyperLink></td></tr>
-    <tr><td><samm:BotonImagen ID="bti_legalizar_registroGastos" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="bti_legalizar_registroGastos" runat="server" SkinID="Aceptar" /></td></tr>
     <tr><td><asp:Label ID="lbl_error_legalizar" runat="server"></asp:Label></td></tr>
     <tr><td><samm:BotonImagen ID="bti_imprimirReporteGasto" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><asp:HyperLink ID="lnk_importar" runat="server"></asp:HyperLink></td></tr>

@@ -260,7 +260,7 @@
         <tr><td><asp:CheckBox ID="chk_crearcontactosuc" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_sucursales" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_busquedaAvanzada ID="bus_terceros" a_str_tabla="ter_tercero" runat="server" /></td></tr>
-        <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" /></td></tr>
+        <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
         <tr><td><asp:GridView ID="grd_sucursales" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarSucursal" runat="server" SkinID="Guardar" /></td></tr>
       </table>
@@ -329,7 +329,7 @@
         <tr><td><asp:RadioButtonList ID="rbl_detalleliquidaicon" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_bodegaperdidos" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_bodegaPerdidos" a_str_tabla="gen_bodega" runat="server" /></td></tr>
-        <tr><td><samm:BotonImagen ID="btn_alquiler" runat="server" /></td></tr>
+        <tr><td><samm:BotonImagen ID="btn_alquiler" runat="server" SkinID="Guardar" /></td></tr>
       </table>
     </asp:View>
     <asp:View ID="svw_param" runat="server">

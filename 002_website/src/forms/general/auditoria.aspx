@@ -29,11 +29,11 @@
       <td id="td_res" runat="server">
         <asp:Label ID="lbl_res_bus" runat="server"></asp:Label>
         <asp:LinkButton ID="lbk_exportar" runat="server"></asp:LinkButton>
-        <asp:GridView ID="grd_resultados" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="img_restaurar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <asp:GridView ID="grd_resultados" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="img_restaurar" runat="server" SkinID="Restaurar" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
       </td>
       <td id="td_ses" runat="server">
         <asp:Label ID="Label3" runat="server"></asp:Label>
-        <asp:GridView ID="gri_sesionActiva" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="img_restaurar" runat="server" /> <samm:BotonImagen ID="bti_cerrarSesion" runat="server" SkinID="Cerrar" /> <asp:Label ID="lbl_id_sesion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <asp:GridView ID="gri_sesionActiva" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="img_restaurar" runat="server" SkinID="Restaurar" /> <samm:BotonImagen ID="bti_cerrarSesion" runat="server" SkinID="Cerrar" /> <asp:Label ID="lbl_id_sesion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
       </td>
     </tr>
   </table>

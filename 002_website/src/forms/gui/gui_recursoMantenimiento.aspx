@@ -10,8 +10,8 @@
     <tr><td><samm:BotonImagen ID="imbNuevo" runat="server" SkinID="Nuevo" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbEditar" runat="server" SkinID="Editar" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbBuscar" runat="server" SkinID="Buscar" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbActualizar" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbMigrar" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbActualizar" runat="server" SkinID="Actualizar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbMigrar" runat="server" SkinID="Aplicar" /></td></tr>
   </table>
 </asp:Content>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">

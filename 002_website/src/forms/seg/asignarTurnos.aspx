@@ -24,8 +24,8 @@
     <tr><td><ajaxToolkit:SliderExtender ID="SliderExtender1" runat="server" TargetControlID="TextBox1" /></td></tr>
     <tr><td><asp:TextBox ID="TextBox1" runat="server" /></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="FechaAvanzada1" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="btiDisponibilidades" runat="server" OnClick="btiDisponibilidades_Click" /></td></tr>
-    <tr><td><samm:BotonImagen ID="btiProgramacionAutomatica" runat="server" OnClick="btiProgramacionAutomatica_Click" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btiDisponibilidades" runat="server" SkinID="Mostrar" OnClick="btiDisponibilidades_Click" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btiProgramacionAutomatica" runat="server" SkinID="Generar" OnClick="btiProgramacionAutomatica_Click" /></td></tr>
     <tr><td><samm:BotonImagen ID="btiImprimir" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
     <tr><td><asp:Label ID="lbl_horarioLaboralNormal" runat="server"></asp:Label></td></tr>
