@@ -136,6 +136,8 @@ http {
     root $SITIO;
     index default.aspx;
     client_max_body_size 50m;
+    # Mono no nombra el juego de caracteres (web.config responde en utf-8): nginx lo agrega a text/html
+    charset utf-8;
     # fastcgi-mono serviría bin/*.dll y App_Data si nginx no los negara
     location ~* ^/(bin|obj|App_Data|App_Code)(/|\$) { return 404; }
     location ~* \.(vb|vbproj|config|asax|master|ascx|skin|resx)\$ { return 403; }
