@@ -22,6 +22,8 @@ Namespace sitio_pruebas
         ''' <summary>Dirección final de la última respuesta (después de las redirecciones).</summary>
         Friend Property a_str_urlFinal As String = ""
         Friend Property a_int_estado As Integer
+        ''' <summary>Content-Type de la última respuesta, como lo recibe el navegador.</summary>
+        Friend Property a_str_tipoContenido As String = ""
 
         Friend Sub New()
             Dim l_obj_manejador As New HttpClientHandler()
@@ -62,6 +64,7 @@ Namespace sitio_pruebas
         Private Function f_str_leer(ByVal p_obj_respuesta As HttpResponseMessage) As String
             a_int_estado = CInt(p_obj_respuesta.StatusCode)
             a_str_urlFinal = p_obj_respuesta.RequestMessage.RequestUri.AbsoluteUri
+            a_str_tipoContenido = If(p_obj_respuesta.Content.Headers.ContentType Is Nothing, "", p_obj_respuesta.Content.Headers.ContentType.ToString())
             Return p_obj_respuesta.Content.ReadAsStringAsync().Result
         End Function
 

@@ -18,6 +18,9 @@ Namespace sitio_pruebas
                 Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
                 Assert.Contains("name=""txtUsuario""", l_str_html)
                 Assert.Contains("name=""txtContrasenia""", l_str_html)
+                ' la página nombra su juego de caracteres: el navegador lee "Contraseña" sin letras cambiadas
+                Assert.Equal("text/html; charset=utf-8", l_obj.a_str_tipoContenido.ToLowerInvariant())
+                Assert.Contains("Contraseña", l_str_html)
             End Using
         End Sub
 
