@@ -8,7 +8,8 @@
 #                                 tests/site/ticket.aspx (solo pruebas: el producto no la tiene) y sirve esa copia.
 #   bash start.sh stop            detiene lo que este script arrancó (nginx, fastcgi, MariaDB).
 # Variables: SAMM_SITE=DIR (como --site), SAMM_NO_BUILD=1 (no compila), SAMM_PORT (8080), SAMM_FCGI_PORT (9000),
-#            SAMM_DB_PORT (3307, lo lee stubs/sqlserver/mariadb.sh).
+#            SAMM_DB_PORT (3307, lo lee stubs/sqlserver/mariadb.sh). Las direcciones de web.config que llevan el puerto
+#            del sitio (licencias, API, reportes, soporte) siguen a SAMM_PORT por puertos.config, que escribe este script.
 set -u
 RAIZ="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 RUN="$RAIZ/.run"
@@ -98,6 +99,22 @@ SITIO="$(cd "$SITIO" && pwd)" || exit 1
 # carpetas de datos que el código escribe
 mkdir -p "$SITIO/plantillas/logs" "$SITIO/plantillas/temp" "$SITIO/plantillas/descargas" "$SITIO/plantillas/otros" \
   "$SITIO/plantillas/cargos" "$SITIO/plantillas/home" "$SITIO/plantillas/festivos" "$SITIO/archivos/temp"
+
+# direcciones de esta máquina que nombra web.config, en el puerto del sitio: web.config las toma de puertos.config
+# (appSettings file=); la copia de pruebas da además a tests/app.config la del servicio de licencias (.run/pruebas.config)
+s_escribirDirecciones() {
+  local destino="$1"; shift
+  { echo '<?xml version="1.0" encoding="utf-8"?>'
+    echo "<!-- generado por start.sh: direcciones en el puerto $PUERTO -->"
+    echo '<appSettings>'
+    local par
+    for par in "$@"; do echo "  <add key=\"${par%%=*}\" value=\"http://127.0.0.1:$PUERTO/${par#*=}/\" />"; done
+    echo '</appSettings>'
+  } > "$destino"
+}
+s_escribirDirecciones "$SITIO/puertos.config" urlLicencia=licencia urlApiQUAVAVAN=api urlSAMMReportes=reportes \
+  sitioSammReportes=reportes urlSoporte=soporte
+[ "$PRUEBA" = 1 ] && s_escribirDirecciones "$RUN/pruebas.config" urlLicencia=licencia
 
 # (c) base de datos: esquema + datos semilla
 bash "$RAIZ/stubs/sqlserver/mariadb.sh" start || { echo "MariaDB no arrancó" >&2; exit 1; }

@@ -9,13 +9,14 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 Namespace sitio_pruebas
 
     ''' <summary>
-    ''' Navegador mínimo para las pruebas del sitio en marcha (http://127.0.0.1:8080, copia de pruebas de start.sh --test):
+    ''' Navegador mínimo para las pruebas del sitio en marcha (http://127.0.0.1:SAMM_PORT, copia de pruebas de start.sh --test):
     ''' cookies propias, sigue redirecciones y envía formularios ASP.NET con sus campos ocultos.
     ''' </summary>
     Friend Class ClienteSitio
         Implements IDisposable
 
-        Friend Const SITIO As String = "http://127.0.0.1:8080"
+        ''' <summary>El sitio en el puerto en que lo sirve start.sh (SAMM_PORT, 8080 si no está).</summary>
+        Friend Shared ReadOnly SITIO As String = "http://127.0.0.1:" & If(String.IsNullOrEmpty(Environment.GetEnvironmentVariable("SAMM_PORT")), "8080", Environment.GetEnvironmentVariable("SAMM_PORT"))
         Friend ReadOnly a_obj_cookies As New CookieContainer()
         Private ReadOnly m_obj_http As HttpClient
 

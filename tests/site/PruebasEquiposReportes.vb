@@ -580,11 +580,11 @@ Namespace sitio_pruebas.alquiler
             While l_obj_dir IsNot Nothing AndAlso Not File.Exists(Path.Combine(l_obj_dir.FullName, "samm.slnx"))
                 l_obj_dir = l_obj_dir.Parent
             End While
-            Dim l_obj_xml As XDocument = XDocument.Load(Path.Combine(l_obj_dir.FullName, ".run", "site", "web.config"))
-            For Each l_obj_add As XElement In l_obj_xml.Root.Element("appSettings").Elements("add")
-                If CStr(l_obj_add.Attribute("key")) = p_str_llave Then Return CStr(l_obj_add.Attribute("value"))
-            Next
-            Return ""
+            ' como la lee el sitio: web.config con las direcciones del puerto servido (puertos.config de start.sh)
+            Dim l_obj_cfg As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(
+                New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = Path.Combine(l_obj_dir.FullName, ".run", "site", "web.config")}, System.Configuration.ConfigurationUserLevel.None)
+            Dim l_obj_ajuste As System.Configuration.KeyValueConfigurationElement = l_obj_cfg.AppSettings.Settings(p_str_llave)
+            Return If(l_obj_ajuste Is Nothing, "", l_obj_ajuste.Value)
         End Function
 
         ''' <summary>Texto de las cadenas compartidas y las hojas de un libro xlsx (falla si no es un zip xlsx).</summary>

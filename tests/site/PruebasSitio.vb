@@ -4,7 +4,7 @@ Imports Xunit
 Namespace sitio_pruebas
 
     ''' <summary>
-    ''' El sitio en marcha (start.sh --test: copia del sitio con la página de pruebas ticket.aspx) en http://127.0.0.1:8080:
+    ''' El sitio en marcha (start.sh --test: copia del sitio con la página de pruebas ticket.aspx) en http://127.0.0.1:SAMM_PORT:
     ''' arranque, ingreso con la licencia rechazada, mensajes del ingreso, inicio con el menú y salida.
     ''' </summary>
     Public Class PruebasSitio
@@ -34,6 +34,21 @@ Namespace sitio_pruebas
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "licenciaInvalida")))
                 Assert.Equal("", l_obj.f_str_cookieAutenticacion())
             End Using
+        End Sub
+
+        ' El ingreso pregunta al servicio de licencias (y el sitio nombra API, reportes y soporte) en el puerto en que start.sh
+        ' sirve el sitio: web.config toma esas direcciones de puertos.config, que escribe start.sh con SAMM_PORT.
+        <Fact>
+        Public Sub DireccionesDeWebConfig_EnElPuertoDelSitio()
+            Dim l_str_carpeta As String = acceso.AyudaAcceso.f_str_carpetaSitio()
+            Dim l_obj_cfg As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(
+                New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = IO.Path.Combine(l_str_carpeta, "web.config")}, System.Configuration.ConfigurationUserLevel.None)
+
+            Assert.True(IO.File.Exists(IO.Path.Combine(l_str_carpeta, l_obj_cfg.AppSettings.File)), "sin el archivo de direcciones de start.sh")
+            For Each l_str_par As String() In {New String() {"urlLicencia", "licencia"}, New String() {"urlApiQUAVAVAN", "api"}, New String() {"urlSAMMReportes", "reportes"},
+                                               New String() {"sitioSammReportes", "reportes"}, New String() {"urlSoporte", "soporte"}}
+                Assert.Equal(ClienteSitio.SITIO & "/" & l_str_par(1) & "/", l_obj_cfg.AppSettings.Settings(l_str_par(0)).Value)
+            Next
         End Sub
 
         <Fact>
