@@ -3,7 +3,8 @@
 # Uso: bash stubs/sqlserver/mariadb.sh start|stop
 #   start: inicializa el directorio de datos la primera vez (.run/mariadb en la raíz del repositorio), arranca
 #          mariadbd en 127.0.0.1:3307 (sql_mode MSSQL, nombres de tabla en minúsculas, utf8mb4_general_ci) si no
-#          está arrancado, crea el usuario samm/samm, vuelve a crear la base samm y carga functions.sql y luego
+#          está arrancado, crea el usuario samm/samm, vuelve a crear la base samm y la base réplica samm_replica
+#          (DBReplica de web.config; sus tablas las crea 003_capadatos/db) y carga functions.sql y luego
 #          003_capadatos/db/*.sql en orden de nombre.
 #   stop:  detiene el servidor.
 # No instala nada (los paquetes los pone apt).
@@ -57,13 +58,17 @@ s_iniciar() {
         done
         f_vivo || f_fallo "el servidor no respondió (ver $l_log)"
     fi
-    f_cliente <<'SQL' || f_fallo "no se pudo crear la base samm"
+    f_cliente <<'SQL' || f_fallo "no se pudieron crear las bases samm y samm_replica"
 CREATE USER IF NOT EXISTS 'samm'@'%' IDENTIFIED BY 'samm';
 CREATE USER IF NOT EXISTS 'samm'@'localhost' IDENTIFIED BY 'samm';
 GRANT ALL PRIVILEGES ON samm.* TO 'samm'@'%';
 GRANT ALL PRIVILEGES ON samm.* TO 'samm'@'localhost';
+GRANT ALL PRIVILEGES ON samm_replica.* TO 'samm'@'%';
+GRANT ALL PRIVILEGES ON samm_replica.* TO 'samm'@'localhost';
 DROP DATABASE IF EXISTS samm;
 CREATE DATABASE samm CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci;
+DROP DATABASE IF EXISTS samm_replica;
+CREATE DATABASE samm_replica CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci;
 SQL
     local l_archivo
     for l_archivo in "$l_dir_script/functions.sql" "$l_dir_raiz"/003_capadatos/db/*.sql; do

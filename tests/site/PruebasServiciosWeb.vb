@@ -377,6 +377,22 @@ Namespace sitio_pruebas.servicios
                                                                    "p_str_tipoPeticion", "zzz", "p_str_json", "{}"))
         End Sub
 
+        ' ---- WebService.asmx elementosParaConsultar: la base réplica (DBReplica) ----
+
+        <Fact>
+        Public Sub ElementosParaConsultar_DevuelveLosCodigosMarcadosYQuitaLaMarca()
+            Dim l_str_codigo As String = "REP-" & f_str_unico()
+            ' la marca va como parámetro: el texto 'True' lo reescribiría a 1 el proveedor según las columnas que conoce este proceso
+            f_obj_escalar("insert into samm_replica.doc_itemdocumento (eid, active, codigoInventario, Enviar) values ('01', 1, @c, @si), ('01', 1, @o, @no)",
+                          "@c", l_str_codigo, "@o", "NO-" & l_str_codigo, "@si", "True", "@no", "False")
+
+            Dim l_str_respuesta As String = f_str_soap("/servicios/WebService/WebService.asmx", NS_TEMPURI, "consultarElementos")
+
+            Assert.Contains("<codigoInventario>" & l_str_codigo & "</codigoInventario>", l_str_respuesta)
+            Assert.DoesNotContain("NO-" & l_str_codigo, l_str_respuesta)
+            Assert.Equal(0, f_int_contar("select count(*) from samm_replica.doc_itemdocumento where Enviar = @si", "@si", "True"))
+        End Sub
+
         ' ---- L13 wsmantenimiento ----
 
         <Fact>
