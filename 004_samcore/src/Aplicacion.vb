@@ -74,17 +74,30 @@ Namespace Aplicacion
             Return Nothing
         End Function
 
-        ''' <summary>Valor de gen_config (config, módulo, empresa); "" si no existe.</summary>
+        ''' <summary>
+        ''' Valor de gen_config (config, módulo, empresa); "" si no existe. Una empresa que no tiene el parámetro toma el de
+        ''' su empresa padre (gen_empresa.id_empresa: al agregar la primera hija, los datos quedan en el padre), subiendo por
+        ''' el árbol, y si ninguna lo tiene, el de la empresa por defecto.
+        ''' </summary>
         Public Function f_str_parametroGeneral(ByVal p_str_config As String, ByVal p_str_modulo As String, ByVal p_str_eid As String) As String
             Dim l_str_sql As String = "select valor from gen_config where config = @config and modulo = @modulo and active = 1"
             Dim l_dtt As DataTable
             If String.IsNullOrEmpty(p_str_eid) Then
                 l_dtt = f_dtt_consultar(l_str_sql & " order by id", "@config", p_str_config, "@modulo", p_str_modulo)
-            Else
-                l_dtt = f_dtt_consultar(l_str_sql & " and eid = @eid order by id", "@config", p_str_config, "@modulo", p_str_modulo, "@eid", p_str_eid)
+                If l_dtt.Rows.Count = 0 Then Return ""
+                Return f_str_valor(l_dtt.Rows(0)("valor"))
             End If
-            If l_dtt.Rows.Count = 0 Then Return ""
-            Return f_str_valor(l_dtt.Rows(0)("valor"))
+            Dim l_lst_empresas As New List(Of String) From {p_str_eid}
+            Dim l_str_eid As String = p_str_eid
+            Do
+                l_dtt = f_dtt_consultar(l_str_sql & " and eid = @eid order by id", "@config", p_str_config, "@modulo", p_str_modulo, "@eid", l_str_eid)
+                If l_dtt.Rows.Count > 0 Then Return f_str_valor(l_dtt.Rows(0)("valor"))
+                l_dtt = f_dtt_consultar("select p.codigo from gen_empresa e inner join gen_empresa p on p.id = e.id_empresa where e.codigo = @eid and e.active = 1 and p.active = 1", "@eid", l_str_eid)
+                l_str_eid = If(l_dtt.Rows.Count = 0, "", f_str_valor(l_dtt.Rows(0)(0)))
+                If l_str_eid = "" OrElse l_lst_empresas.Contains(l_str_eid) Then l_str_eid = f_str_EmpresaPorDefecto()
+                If l_lst_empresas.Contains(l_str_eid) Then Return ""
+                l_lst_empresas.Add(l_str_eid)
+            Loop
         End Function
 
         ''' <summary>Versión del ensamblado samcore (se usa para versionar scripts).</summary>

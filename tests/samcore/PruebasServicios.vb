@@ -359,6 +359,8 @@ Namespace samcore_pruebas
 
             Assert.Equal("dos", samcore.Aplicacion.f_str_parametroGeneral(l_str_config, "pruebas", "02"))
             Assert.Equal("", samcore.Aplicacion.f_str_parametroGeneral(l_str_config, "otros", "01"))
+            ' una empresa sin el parámetro ni empresa padre toma el de la empresa por defecto (01)
+            Assert.Equal("uno", samcore.Aplicacion.f_str_parametroGeneral(l_str_config, "pruebas", "03"))
         End Sub
 
         <Fact>

@@ -407,7 +407,7 @@ Namespace sitio_pruebas.acceso
         End Sub
 
         ' A12: con una empresa hija, la cabecera ofrece las empresas del usuario y elegir otra la vuelve la empresa de la
-        ' sesión (la lista queda en la elegida al recargar).
+        ' sesión (la lista queda en la elegida al recargar); las páginas que leen parámetros abren con los de la empresa padre.
         <Fact>
         Public Sub CambiarEmpresa_DesdeLaCabecera()
             Dim l_obj_empresa As New capadatos.samm_datos.gen_empresa(1)
@@ -427,6 +427,11 @@ Namespace sitio_pruebas.acceso
                         {"__EVENTTARGET", "ctl00$Cabecera1$drpEmpresa"}, {"__EVENTARGUMENT", ""}, {"ctl00$Cabecera1$drpEmpresa", l_obj_empresa.a_str_codigo}})
 
                     Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Contains("<option selected=""selected"" value=""" & l_obj_empresa.a_str_codigo & """>", l_str_html)
+
+                    ' la hija no tiene parámetros propios: una página que los lee toma los de su empresa padre
+                    l_str_html = l_obj.f_str_get("/forms/cat/cat_marca.aspx")
+                    Assert.Equal("/forms/cat/cat_marca.aspx", l_obj.f_str_rutaFinal())
                     Assert.Contains("<option selected=""selected"" value=""" & l_obj_empresa.a_str_codigo & """>", l_str_html)
                 End Using
             Finally
