@@ -26146,6 +26146,8 @@ CREATE OR REPLACE VIEW `view_geo_ubicacion` AS SELECT
   t.`ubicacion_codigo` AS `ubicacion_codigo`,
   t.`id_usuario` AS `id_usuario`,
   t.`fecha_fh` AS `fecha_fh`,
+  t.`tabla` AS `tabla`,
+  t.`idObjeto` AS `idObjeto`,
   j1.`id` AS `seg_usuario_id`,
   j1.`active` AS `seg_usuario_active`,
   j1.`nombre` AS `seg_usuario_nombre`,

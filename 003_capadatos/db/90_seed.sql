@@ -364,3 +364,11 @@ INSERT INTO `doc_tipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, 
   (8, '01', '', 1, '2026-01-01 00:00:00', 1, 'Traslado', 'doc_documento_traslado'),
   (9, '01', '', 1, '2026-01-01 00:00:00', 1, 'Alquiler', 'doc_documento_alquiler'),
   (11, '01', '', 1, '2026-01-01 00:00:00', 1, 'Gasto', 'doc_documento_gasto');
+
+-- Moneda 1: la que guardan los documentos que el código crea (a_int_id_moneda = 1) y con la que las líneas dan formato a sus valores.
+INSERT INTO `gen_moneda` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `moneda`, `moneda_codigo`, `abreviatura`, `cambio`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Peso colombiano', 'COP', 'COP', 1);
+
+-- Reporte de la hoja de vida del equipo: el detalle del alquiler enlaza cada equipo a este reporte (código equ/HojaVidaEquipo).
+INSERT INTO `rep_reporte` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `reporte_codigo`, `reporte`, `esFormato`, `basica`, `tieneGraficos`, `id_funcionalidad`, `orden`, `esmvc`, `cabecera`) VALUES
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'equ/HojaVidaEquipo', 'Hoja de vida del equipo', 1, 0, 0, 0, 0, 0, '');

@@ -179,7 +179,7 @@ Namespace sitio_pruebas.documentos
         ''' (la grilla los convierte a entero) y sus permisos de ítems salen del id_tipoDocumento del documento, que las pantallas
         ''' dejan en 0. Con esas correcciones aplicadas a mano la prueba pasa.
         ''' </summary>
-        Private Const BLOQUEO_ITEMS As String = "Requiere view_doc_itemDocumento con doc_itemdocumento_padre_cantidadPlaneado, porcentajeMargen, vrenlista y porcdescuento; doc_itemDocumento.id_opcion y orden 0 por omisión; doc_documento.id_tipoDocumento tomado del subtipo; capadatos con <Serializable> en sus registros"
+        Private Const BLOQUEO_ITEMS As String = "Requiere capadatos con <Serializable> en sus registros (el estado de vista de la página guarda un doc_subtipoDocumento)"
 
         ''' <summary>
         ''' Los buscadores de documento padre, sucursal, equipo y zona de estos formularios ordenan por la columna padre y no
@@ -406,15 +406,12 @@ Namespace sitio_pruebas.documentos
         Public Sub Items_AgregarItem_CreaLaLineaDelDocumentoYLaMuestraEnLaGrilla()
             Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
             Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
-            Dim l_str_moneda As String = "Moneda " & f_str_unico()
-            f_obj_consultar("insert into gen_moneda (eid, active, moneda, abreviatura) values ('01', 1, @m, 'PRB')", "@m", l_str_moneda)
-            Dim l_int_moneda As Integer = f_int_consultar("select id from gen_moneda where moneda = @m", "@m", l_str_moneda)
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
                 f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
-                ' la grilla escribe los valores con la abreviatura de la moneda del documento
-                f_obj_consultar("update doc_documento set id_moneda = @m, trm = 1 where id = @d", "@m", l_int_moneda, "@d", l_int_doc)
+                ' la grilla escribe los valores con la abreviatura de la moneda del documento (la 1 de la semilla)
+                f_obj_consultar("update doc_documento set id_moneda = 1, trm = 1 where id = @d", "@d", l_int_doc)
                 Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
@@ -431,6 +428,32 @@ Namespace sitio_pruebas.documentos
                 Assert.Equal(0.0, CDbl(f_obj_consultar("select cantidadPlaneado from doc_itemDocumento where id = @i", "@i", l_int_item)))
                 Assert.Matches("id=""[^""]*grd_itemDocumento_ctl02_lbl_id"">" & l_int_item & "<", l_str_html)
                 Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
+            End Using
+        End Sub
+
+        ' El historial de estados (ventana del control de estados del documento) lista el estado y el enlace al mapa de la
+        ' ubicación registrada con él (geo_ubicacion de la fila del historial: tabla e idObjeto).
+        <Fact>
+        Public Sub Historial_MuestraElEstadoConSuUbicacion()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
+            Const RUTA As String = "/forms/doc/doc_documento_requisicion.aspx"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                ' el cambio al estado inicial, con la ubicación que lo acompañó
+                f_obj_consultar("insert into doc_documento_estadoTipoDocumento (eid, active, fechaCreacion, id_usuario_creo, id_usuario_modifico, id_documento, id_estadoTipoDocumento, notas)" &
+                                " values ('01', 1, now(), 1, 1, @d, @e, 'Creado')", "@d", f_int_documento(l_int_subtipo), "@e", l_int_estado)
+                Dim l_int_historial As Integer = f_int_consultar("select max(id) from doc_documento_estadoTipoDocumento where id_documento = @d", "@d", f_int_documento(l_int_subtipo))
+                f_obj_consultar("insert into geo_ubicacion (eid, active, tabla, idObjeto, latitud, longitud, ubicacion_codigo) values ('01', 1, 'doc_documento_estadoTipoDocumento', @h, 4.5, -74.25, 'OK')", "@h", l_int_historial)
+                Dim l_obj_boton As Match = Regex.Match(l_str_html, "name=""([^""]*\$bti_historial)""")
+                Assert.True(l_obj_boton.Success, "sin el botón del historial")
+
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_boton(l_obj_boton.Groups(1).Value))
+
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Contains("grv_historico", l_str_html)
+                Assert.Contains("https://www.google.com/maps?q=4.5,-74.25", l_str_html)
             End Using
         End Sub
 

@@ -151,6 +151,9 @@ Namespace sitio_pruebas.servicios
             Assert.NotNull(l_obj_id)
             Assert.Equal(CStr(l_obj_id), l_str_respuesta)
             Assert.Equal(1, f_int_contar("select count(*) from `cat_catalogo.otro` where id = @id", "@id", l_obj_id))
+            ' el catálogo creado así sale en la descarga de la aplicación móvil de lo cambiado desde ayer
+            Assert.Contains(l_str_codigo, f_str_soap("/servicios/ws_sammAndroid/ws_sammAndroid.asmx", "http://samm.example/", "f_str_datosGenerales",
+                                                     "p_str_tabla", "cat_catalogo", "p_str_fecha", Now.AddDays(-1).ToString("yyyy-MM-dd"), "p_int_usuario", "1"))
         End Sub
 
         ' ---- L3 agregarInfoItems ----
