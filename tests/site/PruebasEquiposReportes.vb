@@ -426,7 +426,7 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' H7: en contratos, con el contrato elegido, el botón de la barra que abre la ventana de renovar (fila de gui_funcionalidad
-        ''' del formulario cnt_contrato, que la semilla no trae) pide la fecha fin nueva; al aceptar queda en el contrato.
+        ''' del formulario cnt_contrato, 91_pestanas.sql) pide la fecha fin nueva; al aceptar queda en el contrato.
         ''' </summary>
         <Fact>
         Public Sub Contrato_RenovarDesdeLaBarra_CambiaLaFechaFin()
@@ -449,9 +449,8 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today.AddDays(10), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE id = @p0", l_int_contrato)).Date)
         End Sub
 
-        ''' <summary>Contrato de prueba iniciado hace 30 días que termina en 10, con el botón de renovar en la barra de cnt_contrato.</summary>
+        ''' <summary>Contrato de prueba iniciado hace 30 días que termina en 10.</summary>
         Private Shared Function f_int_crearContrato() As Integer
-            s_asegurarBotonBarra("cnt_contrato", "renovarContrato", "pop_renovarContrato")
             Return f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "contrato_codigo", f_str_unico("CT"), "id_tercero", 0,
                                   "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(10))
         End Function
@@ -475,20 +474,6 @@ Namespace sitio_pruebas.alquiler
                 Return If(l_obj_m.Success, WebUtility.HtmlDecode(l_obj_m.Groups(1).Value), "")
             End Using
         End Function
-
-        ''' <summary>
-        ''' Botón de la barra de herramientas de un formulario (fila de gui_funcionalidad de tipo funcionalidad bajo el formulario)
-        ''' que abre en la ventana emergente el control dado; se crea solo si falta.
-        ''' </summary>
-        Private Shared Sub s_asegurarBotonBarra(ByVal p_str_formulario As String, ByVal p_str_comando As String, ByVal p_str_control As String)
-            Dim l_int_formulario As Integer = CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = @p0 AND nombreControl = @p1",
-                                                                  CInt(samm_logica.enu_tipoFuncionalidad.Formulario), p_str_formulario))
-            If CInt(f_obj_escalar("SELECT COUNT(*) FROM gui_funcionalidad WHERE id_funcionalidad = @p0 AND nombreComando = @p1", l_int_formulario, p_str_comando)) = 0 Then
-                f_int_insertar("gui_funcionalidad", "funcionalidad", p_str_comando, "esMenu", 0, "id_funcionalidad", l_int_formulario, "id_tipoFuncionalidad", CInt(samm_logica.enu_tipoFuncionalidad.Funcionalidad),
-                               "orden", 1, "funcionalidad_codigo", "", "nombreComando", p_str_comando, "nombreControl", p_str_control, "url", "", "targetUrl", "", "toolTip", "",
-                               "urlFormulario", "", "urlImagen", p_str_comando & ".png", "esMvc", 0)
-            End If
-        End Sub
 
         ''' <summary>
         ''' H1: en la hoja de vida del equipo (por id), la pestaña de movimientos con un rango de fechas lista los clientes y

@@ -11,9 +11,10 @@ Namespace sitio_pruebas.pantallas
     ''' (/servicios/img/rdrmnu.aspx?rdr=&lt;url&gt;&amp;func=&amp;col=), y muestra su propio formulario, sin acabar en la página de
     ''' error (actualizacion.htm) ni en el ingreso.
     ''' Fuera de la lista, porque no pueden abrir aquí:
-    ''' - /forms/cnt/cnt_contrato.aspx, /forms/equ/equ_alquiler.aspx, /forms/gen/gen_diaFestivo.aspx: la página carga el
-    '''   formulario de su tabla (~/controles/formsV/&lt;tabla&gt;.ascx) y su clase no está en el código (los días festivos se
-    '''   abren en /forms/gen/diaFestivo.aspx, que sí está en la lista).
+    ''' - /forms/cnt/cnt_contrato.aspx: la página carga el formulario de su tabla (~/controles/formsV/&lt;tabla&gt;.ascx) y su
+    '''   clase no está en el código.
+    ''' El menú no ofrece /forms/equ/equ_alquiler.aspx ni /forms/gen/gen_diaFestivo.aspx: su formulario no está en el código (los
+    ''' días festivos se llevan en /forms/gen/diaFestivo.aspx, que sí está en la lista).
     ''' - /forms/gen/empresa.aspx: el tope de empresas sale de la licencia (num_empresas), que el servicio de licencias
     '''   rechaza siempre; la verificación de licencia sigue en vigor.
     ''' - /forms/gen/gen_impuesto.aspx, /forms/gen/gen_tipoServicio.aspx, /forms/doc/doc_documento_entrada.aspx: buscan sus
@@ -228,6 +229,14 @@ Namespace sitio_pruebas.pantallas
                 Dim l_str_nombre As String = p_str_paginaFinal.Substring(p_str_paginaFinal.LastIndexOf("/"c) + 1)
                 Assert.Matches("<form [^>]*action=""(\./)?" & Regex.Escape(l_str_nombre) & "[""?]", l_str_html)
             End Using
+        End Sub
+
+        ' El menú no lleva a pantallas cuyo formulario (~/controles/formsV/<tabla>.ascx) no está en el código.
+        <Theory>
+        <InlineData("/forms/equ/equ_alquiler.aspx")>
+        <InlineData("/forms/gen/gen_diaFestivo.aspx")>
+        Public Sub Menu_NoOfrecePantallasSinFormulario(ByVal p_str_pagina As String)
+            Assert.False(f_dic_menu().ContainsKey(p_str_pagina), "el menú ofrece " & p_str_pagina)
         End Sub
 
     End Class
