@@ -102,15 +102,20 @@ Namespace sitio_pruebas.acceso
             Return Path.Combine(If(l_obj_dir Is Nothing, "", l_obj_dir.FullName), ".run", "site")
         End Function
 
-        ''' <summary>Correo de la empresa 01 hacia el servidor SMTP de la prueba; devuelve la marca (uid) de las filas de gen_config.</summary>
+        ''' <summary>Correo de la empresa 01 hacia el servidor SMTP de la prueba; devuelve la marca (uid) de las filas de gen_config (s_restaurarCorreo).</summary>
         Friend Function f_str_configurarCorreo(ByVal p_obj_escucha As TcpListener) As String
             Dim l_str_marca As String = f_str_nombre("m")
             Dim l_int_puerto As Integer = CType(p_obj_escucha.LocalEndpoint, IPEndPoint).Port
             For Each l_str_par As String() In {New String() {"correoServidor", "127.0.0.1"}, New String() {"correoPuerto", CStr(l_int_puerto)}, New String() {"correoRemitente", "samm@prueba.local"}}
-                s_ejecutar("insert into gen_config (eid, active, modulo, config, valor, uid) values ('01', 1, 'otros', @c, @v, @m)", "@c", l_str_par(0), "@v", l_str_par(1), "@m", l_str_marca)
+                s_ejecutar("update gen_config set valor = @v, uid = @m where eid = '01' and modulo = 'otros' and config = @c", "@c", l_str_par(0), "@v", l_str_par(1), "@m", l_str_marca)
             Next
             Return l_str_marca
         End Function
+
+        ''' <summary>Las filas de correo de la semilla vuelven a su valor (sin servidor, puerto 25).</summary>
+        Friend Sub s_restaurarCorreo(ByVal p_str_marca As String)
+            s_ejecutar("update gen_config set valor = case config when 'correoPuerto' then '25' else '' end, uid = '' where uid = @m", "@m", p_str_marca)
+        End Sub
 
         ''' <summary>Servidor SMTP mínimo en 127.0.0.1: atiende una conversación y devuelve lo que recibió.</summary>
         Friend Function f_str_atenderSmtp(ByVal p_obj_escucha As TcpListener) As String
@@ -197,7 +202,7 @@ Namespace sitio_pruebas.acceso
                 Assert.True(CBool(f_obj_valor("select cambiarClave from seg_usuario where id = @id", "@id", l_int_id)))
             Finally
                 l_obj_escucha.Stop()
-                s_ejecutar("delete from gen_config where uid = @m", "@m", l_str_marca)
+                s_restaurarCorreo(l_str_marca)
             End Try
         End Sub
 
@@ -228,7 +233,7 @@ Namespace sitio_pruebas.acceso
                 Assert.Equal(f_str_hash(l_obj_m.Groups(1).Value), CStr(f_obj_valor("select clave from seg_usuario where id = @id", "@id", l_int_id)))
             Finally
                 l_obj_escucha.Stop()
-                s_ejecutar("delete from gen_config where uid = @m", "@m", l_str_marca)
+                s_restaurarCorreo(l_str_marca)
             End Try
         End Sub
 

@@ -143,6 +143,9 @@ Namespace sitio_pruebas.alquiler
                                                l_obj_alq.a_int_equipo, l_obj_alq.a_int_alquiler)))
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1",
                                                l_obj_alq.a_int_equipo, l_obj_alq.a_int_alquiler)))
+            ' la línea lleva multa 0 (el detalle del alquiler la redondea al listar el equipo)
+            Assert.Equal(0.0, CDbl(f_obj_escalar("SELECT COALESCE(valorMulta, -1) FROM equ_detalleAlquiler WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1",
+                                                 l_obj_alq.a_int_equipo, l_obj_alq.a_int_alquiler)))
         End Sub
 
         ''' <summary>
@@ -330,6 +333,45 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today.AddDays(-4), CDate(l_drw("fechaUltimaFactura_fh")).Date)
             Assert.Equal(5.0, CDbl(l_drw("diascalculo")))
             Assert.Equal(5000.0, CDbl(l_drw("total")))
+        End Sub
+
+        ''' <summary>
+        ''' G8: el detalle del alquiler (detalleAlquiler.aspx) lista el equipo despachado por facturar, con su multa y el enlace al
+        ''' reporte de su hoja de vida (rep_reporte equ/HojaVidaEquipo).
+        ''' </summary>
+        <Fact(Skip:="Pendiente: la grilla del detalle (grd_detalleAlquiler) aún no enlaza sus campos en el marcado: grd_detalleAlquiler_RowDataBound da formato a un valor vacío")>
+        Public Sub DetalleAlquiler_ListaElEquipoConElEnlaceASuHojaDeVida()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/equ/detalleAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                Assert.Equal("/forms/equ/detalleAlquiler.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
+                Assert.Contains("rep_indicador.aspx?r=" & CInt(f_obj_escalar("SELECT id FROM rep_reporte WHERE reporte_codigo = 'equ/HojaVidaEquipo'")) & "&", l_str_html.Replace("&amp;", "&"))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' G8: la liquidación del alquiler ofrece para continuar las preliquidaciones abiertas del alquiler, las de los subtipos
+        ''' que dice ots/IdSubtipoDocumentoAlquiler (en la instalación: los de cotización).
+        ''' </summary>
+        <Fact>
+        Public Sub Liquidacion_OfreceLaPreliquidacionAbiertaDelAlquiler()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 4, "tipoDocumento", "Cotización", "tipoDocumento_codigo", "COT")
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 4, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 4, "subtipoDocumento", f_str_unico("Preliquidacion"), "prefijo", "PRL", "consecutivo", 1)
+            Dim l_int_preliquidacion As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 4, "id_subtipoDocumento", l_int_subtipo, "id_estadoTipoDocumento", l_int_estado,
+                                                                 "id_tercero_cliente", l_obj_alq.a_int_cliente, "prefijo", "PRL", "documento_numero", 1, "fecha_fh", Now, "id_documento", l_obj_alq.a_int_alquiler)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                Assert.Equal("/forms/alq/liquidacionAlquiler.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches("<option value=""" & l_int_preliquidacion & """>PRL-1 ", l_str_html)
+            End Using
         End Sub
 
         ''' <summary>

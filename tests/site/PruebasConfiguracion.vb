@@ -25,19 +25,9 @@ Namespace sitio_pruebas.maestros
             Return l_obj_bd.ExecuteScalar(l_obj_comando)
         End Function
 
-        ''' <summary>Fila de gen_config de la empresa 01 (la crea si falta, con descripción vacía).</summary>
-        Private Shared Sub s_asegurarConfig(ByVal p_str_modulo As String, ByVal p_str_config As String)
-            If CInt(f_obj_sql("select count(*) from gen_config where eid = '01' and modulo = @m and config = @c", "@m", p_str_modulo, "@c", p_str_config)) = 0 Then
-                f_obj_sql("insert into gen_config (eid, uid, active, modulo, config, valor, descripcion) values ('01', '', 1, @m, @c, '', '')", "@m", p_str_modulo, "@c", p_str_config)
-            End If
-        End Sub
-
         ' D1: la pestaña "otros" de los parámetros generales guarda su valor en gen_config.
         <Fact>
         Public Sub Parametros_PestanaOtros_GuardaElValorEnGenConfig()
-            ' Filas que la pestaña actualiza (el proxy lo insertaría la página sin descripción: ver informe).
-            s_asegurarConfig("otros", "tiempoejecucion")
-            s_asegurarConfig("otros", "proxy")
             ' La página lee la descripción de cada parámetro de la empresa como texto: las filas que otras pruebas
             ' insertan sin descripción (NULL) la harían fallar al abrir (ver informe: gen_config.descripcion).
             f_obj_sql("update gen_config set descripcion = '' where eid = '01' and descripcion is null")
@@ -299,9 +289,9 @@ Namespace sitio_pruebas.maestros
             Dim l_str_marca As String = FormularioSitio.f_str_unico("")
             Try
                 Dim l_int_puerto As Integer = CType(l_obj_escucha.LocalEndpoint, IPEndPoint).Port
-                ' Filas propias del servidor de correo de la empresa 01 (se borran al final).
+                ' El servidor de correo de la empresa 01 (filas de la semilla; vuelven a su valor al final).
                 For Each l_par In New Dictionary(Of String, String) From {{"correoServidor", "127.0.0.1"}, {"correoPuerto", CStr(l_int_puerto)}, {"correoRemitente", "samm@prueba.local"}}
-                    f_obj_sql("insert into gen_config (eid, uid, active, modulo, config, valor, descripcion, config_codigo) values ('01', '', 1, 'otros', @c, @v, '', @m)", "@c", l_par.Key, "@v", l_par.Value, "@m", l_str_marca)
+                    f_obj_sql("update gen_config set valor = @v where eid = '01' and modulo = 'otros' and config = @c", "@c", l_par.Key, "@v", l_par.Value)
                 Next
                 Dim l_tsk_servidor As Task(Of String) = Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
                 Using l_obj As New ClienteSitio()
@@ -321,7 +311,7 @@ Namespace sitio_pruebas.maestros
                 Assert.Contains(l_str_marca, l_str_recibido)
             Finally
                 l_obj_escucha.Stop()
-                f_obj_sql("delete from gen_config where eid = '01' and modulo = 'otros' and config_codigo = @m", "@m", l_str_marca)
+                f_obj_sql("update gen_config set valor = case config when 'correoPuerto' then '25' else '' end where eid = '01' and modulo = 'otros' and config in ('correoServidor', 'correoPuerto', 'correoRemitente')")
             End Try
         End Sub
 

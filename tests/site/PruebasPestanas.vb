@@ -49,10 +49,10 @@ Namespace sitio_pruebas.maestros
                 ' Fuera (filas de 91_pestanas.sql que aquí no abren con una fila mínima de la tabla; ver informe):
                 ' seg_usuario inc_usuarioGenerarClave (DBNull a String en s_mostrarTab); cat_catalogo_equipo y
                 ' cat_catalogo_repuesto (la página falla en informacionMovil.s_eligeTabla: "Input string"); cat_catalogo_tempario (abre, pero tras
-                ' las demás pruebas su estado de vista pasa de 64 KB y ClienteSitio no puede enviarlo: FormUrlEncodedContent); cat_listaPrecio inc_excepciones (SQL del control mal formado);
+                ' las demás pruebas su estado de vista pasa de 64 KB y ClienteSitio no puede enviarlo: FormUrlEncodedContent);
                 ' cat_tarifa (f_dtt_formatoColumnaEstrategia: estrategia nula); ter_contacto inc_sucursalesContactos (contacto sin
                 ' tercero: Nodes(0) fuera de rango); ter_sucursal y gen_bodega (busquedaAvanzada.f_dtt_esRecursivo: DBNull a
-                ' Integer al iniciar); gen_envioCorreo inc_remitenteCorreo (DBNull a Integer en s_mostrarTab).
+                ' Integer al iniciar).
                 Return New List(Of Object()) From {
                     New Object() {"seg", "seg_perfil", "perfil", "inc_menu"},
                     New Object() {"seg", "seg_perfil", "perfil", "inc_estadosPerfil"},
@@ -67,6 +67,8 @@ Namespace sitio_pruebas.maestros
                     New Object() {"cat", "cat_catalogo_otro", "catalogo", "inc_resumenOtro"},
                     New Object() {"cat", "cat_catalogo_producto", "catalogo", "inc_resumenProductos"},
                     New Object() {"cat", "cat_listaPrecio", "listaPrecio", "inc_descuento"},
+                    New Object() {"cat", "cat_listaPrecio", "listaPrecio", "inc_excepciones"},
+                    New Object() {"gen", "gen_envioCorreo", "envioCorreo", "inc_remitenteCorreo"},
                     New Object() {"cat", "cat_pruebaCheckList", "pruebaCheckList", "inc_atributosListas"},
                     New Object() {"cat", "cat_pruebaCheckList", "pruebaCheckList", "inc_modelosEquipoLista"},
                     New Object() {"cat", "cat_reemplazo", "reemplazo", "inc_modelosReemplazo"},

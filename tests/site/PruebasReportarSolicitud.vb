@@ -170,7 +170,7 @@ Namespace sitio_pruebas
         ''' <summary>
         ''' Solicitud nueva (estado inicial editable) de un subtipo propio con un flujo hacia un subtipo de OT propio que la
         ''' lleva a "atendida"; el estado inicial de la OT asignado al perfil del administrador. La pantalla además lee la
-        ''' configuración tomaFotoEnBD y el botón pop_reportarSol de su barra: se crean si faltan.
+        ''' configuración tomaFotoEnBD: se crea si falta (el botón pop_reportarSol de su barra viene en 91_pestanas.sql).
         ''' </summary>
         Private Shared Function f_obj_escenario() As Escenario
             Dim l_obj As New Escenario()
@@ -187,10 +187,6 @@ Namespace sitio_pruebas
             f_obj_sql("insert into `doc_documento.solicitud` (id, eid, active) values (@d, '01', 1)", "@d", l_obj.a_int_solicitud)
             f_obj_sql("insert into gen_config (eid, active, modulo, config, valor) select '01', 1, 'general', 'tomaFotoEnBD', '0' from dual" &
                       " where not exists (select 1 from gen_config where config = 'tomaFotoEnBD')")
-            f_obj_sql("insert into gui_funcionalidad (id, eid, active, funcionalidad, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, url, targetUrl, urlFormulario, urlImagen, funcionalidad_codigo)" &
-                      " select max(g.id) + 1, '01', 1, 'Reportar atención', f.id, 2, 1, 'pop_reportarSol', 'pop_reportarSol', '', '', '', 'doc_reportar.png', ''" &
-                      " from gui_funcionalidad g, gui_funcionalidad f where f.id_tipoFuncionalidad = 3 and f.nombreControl = 'doc_documento_solicitud'" &
-                      " and not exists (select 1 from gui_funcionalidad b where b.id_funcionalidad = f.id and b.nombreComando = 'pop_reportarSol') group by f.id")
             Return l_obj
         End Function
 

@@ -360,6 +360,30 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
+        ' Cierre masivo de OT, segundo paso: con la OT marcada, siguiente abre el cierre, que busca el subtipo del documento
+        ' que crea entre los configurados (ots/Doc_SubTipo_Doc).
+        <Fact>
+        Public Sub CierreMasivoOT_Siguiente_AbreElCierreDeLasOTsMarcadas()
+            Const RUTA As String = "/forms/doc/cierreMasivoOT.aspx"
+            Const BUS As String = "ctl00$cph_general$buscarOT1$"
+            Dim l_int_cerrada As Integer = f_int_estadoCodigo(2, "CER")
+            Dim l_int_ejecutada As Integer = f_int_estado(2, "ejecutada " & Guid.NewGuid().ToString("N").Substring(0, 6), 55)
+            f_int_flujo(0, l_int_cerrada, l_int_ejecutada)
+            Dim l_int_ot As Integer = f_int_ot(0, l_int_ejecutada)
+            s_superioresSinNulos()
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_ot & "<")
+                Assert.True(l_obj_m.Success, "la búsqueda no lista la OT " & l_int_ot)
+
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"}, {BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}})
+
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Contains("cerrarOTs1_bus_subtipoDocumento", l_str_html)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' Cierre masivo (cierreMasivoDocumentos.aspx) de los documentos dados, paso a paso como en el navegador: elegir el
         ''' subtipo (como lo elige la búsqueda al volver de la ventana de registro nuevo: hdd_id y postback de lnk_nuevoDrp,
