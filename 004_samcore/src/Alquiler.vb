@@ -117,11 +117,10 @@ Friend Module ModuloAlquiler
     ''' </summary>
     Friend Function f_int_crearDocumento(ByVal p_int_subtipo As Integer, ByVal p_int_origen As Integer, ByVal p_dat_fecha As Date, ByVal p_str_observaciones As String,
                                          ByVal p_str_tablaSubtipo As String, ByVal p_int_sucursal As Integer, ByVal p_objV_comun() As Object) As Integer
-        Dim l_dtt_subtipo As DataTable = f_dtt_consultar("select id_tipoDocumento, prefijo, coalesce(consecutivo, 0) consecutivo from doc_subtipoDocumento where id = @id and active = 1", "@id", p_int_subtipo)
+        Dim l_dtt_subtipo As DataTable = f_dtt_consultar("select id_tipoDocumento, prefijo from doc_subtipoDocumento where id = @id and active = 1", "@id", p_int_subtipo)
         If l_dtt_subtipo.Rows.Count = 0 Then Return 0
         Dim l_int_tipo As Integer = f_int_valor(l_dtt_subtipo.Rows(0)("id_tipoDocumento"))
-        Dim l_int_numero As Integer = f_int_valor(l_dtt_subtipo.Rows(0)("consecutivo")) + 1
-        f_int_ejecutar("update doc_subtipoDocumento set consecutivo = @numero where id = @id", "@numero", l_int_numero, "@id", p_int_subtipo)
+        Dim l_int_numero As Integer = capadatos.samm_datos.doc_documento.f_int_siguienteNumero(p_int_subtipo)
         Dim l_int_estado As Integer = f_int_valor(f_obj_escalar("select id from doc_estadoTipoDocumento where active = 1 and id_tipoDocumento = @tipo order by orden, id", "@tipo", l_int_tipo))
         Dim l_int_cliente As Integer = f_int_valor(f_obj_escalar("select id_tercero_cliente from doc_documento where id = @id", "@id", p_int_origen))
         Dim l_int_id As Integer = f_int_insertar("insert into doc_documento (id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, id_tercero_cliente, prefijo, documento_numero, fecha_fh, documento, id_documento, " &
@@ -857,11 +856,10 @@ Public Class LiquidacionAlquiler
     ''' </summary>
     Private Shared Function f_int_crearLiquidacion(ByVal p_int_idAlquiler As Integer, ByVal p_int_idSubtipo As Integer, ByVal p_str_numFactura As String, ByVal p_dat_fechaFactura As Date,
                                                    ByVal p_int_idSucursal As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As Integer
-        Dim l_dtt_subtipo As DataTable = f_dtt_consultar("select id_tipoDocumento, prefijo, coalesce(consecutivo, 0) consecutivo from doc_subtipoDocumento where id = @id and active = 1", "@id", p_int_idSubtipo)
+        Dim l_dtt_subtipo As DataTable = f_dtt_consultar("select id_tipoDocumento, prefijo from doc_subtipoDocumento where id = @id and active = 1", "@id", p_int_idSubtipo)
         If l_dtt_subtipo.Rows.Count = 0 Then Return 0
         Dim l_int_tipo As Integer = f_int_valor(l_dtt_subtipo.Rows(0)("id_tipoDocumento"))
-        Dim l_int_numero As Integer = f_int_valor(l_dtt_subtipo.Rows(0)("consecutivo")) + 1
-        f_int_ejecutar("update doc_subtipoDocumento set consecutivo = @numero where id = @id", "@numero", l_int_numero, "@id", p_int_idSubtipo)
+        Dim l_int_numero As Integer = capadatos.samm_datos.doc_documento.f_int_siguienteNumero(p_int_idSubtipo)
         Dim l_int_estado As Integer = f_int_valor(f_obj_escalar("select id from doc_estadoTipoDocumento where active = 1 and id_tipoDocumento = @tipo order by orden, id", "@tipo", l_int_tipo))
         Dim l_int_cliente As Integer = f_int_valor(f_obj_escalar("select id_tercero_cliente from doc_documento where id = @id", "@id", p_int_idAlquiler))
         Dim l_int_id As Integer = f_int_insertar("insert into doc_documento (id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, id_tercero_cliente, prefijo, documento_numero, documento_codigo, fecha_fh, id_documento, " &

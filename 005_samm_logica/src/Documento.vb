@@ -1396,14 +1396,9 @@
                                    " order by coalesce(f.id_estadoTipoDocumento_origen, 0) desc, f.id",
                                    "@origen", p_int_subtipoOrigen, "@estado", p_int_estadoOrigen, "@destino", p_int_subtipoDestino, "@tipo", p_int_tipoDestino)
         End Function
-        ' Siguiente número del subtipo: su consecutivo (el próximo a usar), nunca menor que el mayor número usado + 1; el
-        ' consecutivo queda en el siguiente.
+        ' Siguiente número del subtipo (el de la capa de datos, que también numera al insertar).
         Private Shared Function f_int_siguienteNumero(ByVal p_int_subtipo As Integer) As Integer
-            Dim l_int_consecutivo As Integer = f_int_valor(f_obj_escalar("select consecutivo from doc_subtipoDocumento where id = @s", "@s", p_int_subtipo))
-            Dim l_int_maximo As Integer = f_int_valor(f_obj_escalar("select max(documento_numero) from doc_documento where id_subtipoDocumento = @s", "@s", p_int_subtipo))
-            Dim l_int_numero As Integer = Math.Max(Math.Max(l_int_consecutivo, l_int_maximo + 1), 1)
-            f_int_ejecutar("update doc_subtipoDocumento set consecutivo = @c where id = @s", "@c", l_int_numero + 1, "@s", p_int_subtipo)
-            Return l_int_numero
+            Return capadatos.samm_datos.doc_documento.f_int_siguienteNumero(p_int_subtipo)
         End Function
         ' Inserta el documento nuevo (objeto de la clase de su tipo ya llenado con lo propio) del subtipo, hijo del documento
         ' padre dado (si lo hay, del que toma cliente, proveedor, moneda, trm y prioridad), con número, prefijo, fecha y estado

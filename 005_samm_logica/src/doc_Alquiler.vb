@@ -33,10 +33,9 @@
         ''' </summary>
         Friend Shared Function f_int_crearDocumento(ByVal p_int_subtipo As Integer, ByVal p_int_padre As Integer, ByVal p_int_cliente As Integer, ByVal p_obj_fechaSugerida As Object, ByVal p_obj_fechaCierre As Object,
                                                     ByVal p_int_prioridad As Integer, ByVal p_str_documento As String, ByVal p_str_tabla As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As Integer
-            Dim l_dtt_subtipo As DataTable = f_dtt_consultar("select id_tipoDocumento, prefijo, coalesce(consecutivo, 0) as consecutivo from doc_subtipoDocumento where id = @id and active = 1", "@id", p_int_subtipo)
+            Dim l_dtt_subtipo As DataTable = f_dtt_consultar("select id_tipoDocumento, prefijo from doc_subtipoDocumento where id = @id and active = 1", "@id", p_int_subtipo)
             If l_dtt_subtipo.Rows.Count = 0 Then Return 0
-            Dim l_int_numero As Integer = f_int_valor(l_dtt_subtipo.Rows(0)("consecutivo")) + 1
-            f_int_ejecutar("update doc_subtipoDocumento set consecutivo = @n where id = @id", "@n", l_int_numero, "@id", p_int_subtipo)
+            Dim l_int_numero As Integer = capadatos.samm_datos.doc_documento.f_int_siguienteNumero(p_int_subtipo)
             Dim l_int_id As Integer = Equipo.f_int_insertar("insert into doc_documento (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_tipoDocumento, id_subtipoDocumento," &
                 " id_estadoTipoDocumento, id_tercero_cliente, id_documento, documento_numero, prefijo, documento, fecha_fh, fechaSugerida_fh, fechaCierre_ff, id_prioridadDocumento)" &
                 " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @tipo, @subtipo, @estado, @cliente, @padre, @n, @prefijo, @doc, @ahora, @sugerida, @cierre, @prioridad)",

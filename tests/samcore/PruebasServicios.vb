@@ -251,7 +251,8 @@ Namespace samcore_pruebas
             Dim l_obj As IDespacho = FabricaDespacho.f_obj_despacho()
             Dim l_str As String = l_obj.f_str_realizarDespacho(l_dtt_equipos, l_dtt_repuestos, New DataTable, 3, Today, l_int_alquiler, "obs", l_int_subtipo, 1, "01")
             Assert.StartsWith("ok|", l_str)
-            Assert.Equal("DES-11", l_str.Split("|"c)(2))
+            ' el consecutivo del subtipo es el número siguiente
+            Assert.Equal("DES-10", l_str.Split("|"c)(2))
             Dim l_int_salida As Integer = CInt(l_str.Split("|"c)(1))
             Assert.True(l_obj.f_bol_equipoalquilado(l_int_equipo, l_int_alquiler))
             Assert.Equal(2, CInt(f_obj_escalar("select count(*) from alq_detallealquiler_itemdocumento x inner join doc_itemDocumento i on i.id = x.id_itemdocumento where i.id_documento = @s", "@s", l_int_salida)))

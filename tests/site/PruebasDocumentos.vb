@@ -278,6 +278,15 @@ Namespace sitio_pruebas.documentos
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_cotizacion", "txt_documento_numero"))
                 Assert.Equal(l_str_contacto, CStr(f_obj_consultar("select contacto from `doc_documento.cotizacion` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+
+                ' Nuevo desde la cotización guardada deja el número vacío: la siguiente recibe el 2
+                Const RUTA As String = "/forms/doc/doc_documento_cotizacion.aspx", FORM As String = "ctl00$cph_general$doc_documento_cotizacion$"
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_boton(BARRA & "imbNuevo"))
+                Assert.Equal("", f_str_valorCampo(l_str_html, "doc_documento_cotizacion", "txt_documento_numero"))
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(FORM & "imbGuardar")
+                l_dic(FORM & "bus_subtipoDocumento$hdi_drpselect") = CStr(l_int_subtipo)
+                f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+                s_verificarDocumento(f_int_documento(l_int_subtipo), l_int_subtipo, 2, l_int_estado)
             End Using
         End Sub
 

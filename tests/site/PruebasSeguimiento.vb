@@ -382,6 +382,33 @@ Namespace sitio_pruebas.seguimiento
             Return p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
                 {"ctl00$cph_general$cerrarDocumentos1$txt_notas", "cierre de prueba"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.x", "1"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.y", "1"}})
         End Function
+        <Fact>
+        Public Sub CierreMasivoOT_Preliquidacion_LlevaElSiguienteNumeroDeSuSubtipo()
+            Dim l_int_cerrada As Integer = f_int_estadoCodigo(2, "CER")
+            Dim l_int_ejecutada As Integer = f_int_estado(2, "ejecutada " & Guid.NewGuid().ToString("N").Substring(0, 6), 55)
+            f_int_flujo(0, l_int_cerrada, l_int_ejecutada)
+            Dim l_int_ot As Integer = f_int_ot(0, l_int_ejecutada)
+            ' subtipo de la preliquidación (cotización) que la pantalla ofrece (gen_config ots/Doc_SubTipo_Doc), consecutivo 7
+            f_int_estado(4, "abierta " & Guid.NewGuid().ToString("N").Substring(0, 6), 1)
+            Dim l_int_subtipo As Integer = f_int_subtipo(4)
+            f_obj_sql("update doc_subtipoDocumento set consecutivo = 7 where id = @s", "@s", l_int_subtipo)
+            s_configSiFalta("ots", "Doc_SubTipo_Doc", "0")
+            f_obj_sql("update gen_config set valor = @s where modulo = 'ots' and config = 'Doc_SubTipo_Doc'", "@s", CStr(l_int_subtipo))
+            s_superioresSinNulos()
+            Const RUTA As String = "/forms/doc/cierreMasivoOT.aspx", BUS As String = "ctl00$cph_general$buscarOT1$", CER As String = "ctl00$cph_general$cerrarOTs1$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_ot & "<")
+                Assert.True(l_obj_m.Success, "la búsqueda no lista la OT")
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"}, {BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}})
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {CER & "bus_subtipoDocumento$hdi_drpselect", CStr(l_int_subtipo)}, {CER & "txt_notas", "cierre de prueba"}, {CER & "bti_aceptar.x", "1"}, {CER & "bti_aceptar.y", "1"}})
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+            End Using
+            Assert.Equal(7, CInt(f_obj_sql("select documento_numero from doc_documento where id_subtipoDocumento = @s", "@s", l_int_subtipo)))
+        End Sub
+
 
         <Fact>
         Public Sub CierreMasivo_CierraLosDocumentosMarcadosSinHijosAbiertos()

@@ -226,7 +226,8 @@ Namespace sitio_pruebas.servicios
             Dim l_strV_respuesta() As String = f_str_soap("/servicios/docsSamm/docsSamm.asmx", "http://integracion.example/intgr", "f_str_documentos", "p_str_dsDocSam", l_str_xml).Split("|"c)
 
             Assert.Equal("OK", l_strV_respuesta(0))
-            Assert.StartsWith(l_str_prefijo & "-", l_strV_respuesta(1))
+            ' el primer documento del subtipo recibe el número 1 (el siguiente de su subtipo)
+            Assert.Equal(l_str_prefijo & "-1", l_strV_respuesta(1))
             Dim l_int_id As Integer = CInt(l_strV_respuesta(2))
             Assert.Equal(1, f_int_contar("select count(*) from doc_documento where id = @id and prefijo = @p and id_tercero_cliente = @t and id_subtipoDocumento = @s and id_estadoTipoDocumento = @e and active = 1",
                                          "@id", l_int_id, "@p", l_str_prefijo, "@t", l_int_tercero, "@s", l_int_subtipo, "@e", l_int_estadoNuevo))

@@ -191,6 +191,11 @@ Partial Public Class controles_seg_doc_documento_cotizacion
         End If
     End Sub
 
+    ''' <summary>Nuevo deja el número vacío: el guardado lo toma del formulario y, vacío, el documento recibe el siguiente de su subtipo.</summary>
+    Public Overrides Sub s_limpiarControles()
+        txt_documento_numero.Text = ""
+    End Sub
+
 #End Region
 End Class
 End Namespace

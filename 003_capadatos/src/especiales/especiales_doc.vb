@@ -19,6 +19,24 @@ Namespace samm_datos
             Gasto = 11
         End Enum
 
+        ''' <summary>Un documento nuevo sin número toma el siguiente de su subtipo.</summary>
+        Protected Overrides Sub s_antesDeInsertar(p_trx As DbTransaction)
+            If a_int_documento_numero <= 0 AndAlso a_int_id_subtipoDocumento > 0 Then a_int_documento_numero = f_int_siguienteNumero(a_int_id_subtipoDocumento, p_trx)
+        End Sub
+
+        ''' <summary>
+        ''' Siguiente número del subtipo: su consecutivo (el próximo a usar), nunca menor que el mayor número usado + 1; el
+        ''' consecutivo queda en el siguiente.
+        ''' </summary>
+        Public Shared Function f_int_siguienteNumero(p_int_subtipo As Integer, Optional p_trx As DbTransaction = Nothing) As Integer
+            Dim l_obj_consecutivo As Object = f_obj_escalar("SELECT consecutivo FROM doc_subtipoDocumento WHERE id=@p_id", p_int_subtipo)
+            Dim l_obj_maximo As Object = f_obj_escalar("SELECT MAX(documento_numero) FROM doc_documento WHERE id_subtipoDocumento=@p_id", p_int_subtipo)
+            Dim l_int_numero As Integer = Math.Max(Math.Max(If(IsDBNull(l_obj_consecutivo) OrElse l_obj_consecutivo Is Nothing, 0, CInt(l_obj_consecutivo)),
+                                                            If(IsDBNull(l_obj_maximo) OrElse l_obj_maximo Is Nothing, 0, CInt(l_obj_maximo)) + 1), 1)
+            f_int_ejecutarParametros(p_trx, "UPDATE doc_subtipoDocumento SET consecutivo=@p_c WHERE id=@p_id", "@p_c", l_int_numero + 1, "@p_id", p_int_subtipo)
+            Return l_int_numero
+        End Function
+
         ''' <summary>Documentos descendientes (por id_documento, en todos los niveles) de un documento: columna id.</summary>
         Public Shared Function f_dtt_documentoshijos(p_int_id As Integer) As DataTable
             Dim l_dtt As DataTable = f_dtt_consultaParametros("SELECT id FROM doc_documento WHERE id_documento=@p_id AND active=1", "@p_id", p_int_id)

@@ -290,6 +290,7 @@ Namespace samm_datos
             Return f_str_enTransaccion(p_trx,
                 Function(l_trx As DbTransaction) As String
                     Dim l_int_id As Integer = 0
+                    s_antesDeInsertar(l_trx)
                     For Each l_typ As Type In f_lst_niveles()
                         Dim l_str_cols As String = "", l_str_vals As String = "", l_str_asig As String = ""
                         Dim l_lst As List(Of Object) = f_objV_valoresNivel(l_typ, l_str_cols, l_str_vals, l_str_asig)
@@ -315,6 +316,10 @@ Namespace samm_datos
                     Return ""
                 End Function)
         End Function
+
+        ''' <summary>Lo que la clase completa en el registro antes de insertarlo (en la transacción del insert).</summary>
+        Protected Overridable Sub s_antesDeInsertar(p_trx As DbTransaction)
+        End Sub
 
         ''' <summary>Guarda los valores del objeto en su fila (todos los niveles). Devuelve "" o el error.</summary>
         Public Function f_strActualizar(Optional p_trx As DbTransaction = Nothing) As String

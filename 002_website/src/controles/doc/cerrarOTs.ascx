@@ -8,7 +8,7 @@
   <tr><td><samm:BotonImagen ID="bti_atras" runat="server" SkinID="Anterior" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_ot" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_doc" runat="server"></asp:Label> <asp:HyperLink ID="hyp_OT" runat="server"></asp:HyperLink> <asp:Image ID="imbCerrar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_ot" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label> <asp:Label ID="lbl_doc" runat="server"></asp:Label> <asp:HyperLink ID="hyp_OT" runat="server"></asp:HyperLink> <asp:Image ID="imbCerrar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_numeroREG2" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblMensajeNoCierra" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
