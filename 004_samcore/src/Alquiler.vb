@@ -102,15 +102,20 @@ Public NotInheritable Class FabricaEquipo
     End Function
 End Class
 
-''' <summary>Estados de equ_detalleAlquiler.estadoalquiler que usan estos servicios.</summary>
+''' <summary>
+''' Estados de equ_detalleAlquiler.estadoalquiler que usan estos servicios, los que leen las pantallas: el despacho ofrece
+''' las líneas reservadas (1); las devoluciones, las despachadas (2, código 'Alquilado'); la devolución las deja en 4.
+''' </summary>
 Friend Enum enu_estadoDetalleAlquiler
-    reservado = 0
-    despachado = 1
+    reservado = 1
+    despachado = 2
     alquilado = 2
     devuelto = 4
 End Enum
 
 Friend Module ModuloAlquiler
+    ''' <summary>Códigos de la línea (detalleAlquiler_codigo) despachada y devuelta, los que filtran las devoluciones.</summary>
+    Friend Const c_str_codigoAlquilado As String = "Alquilado", c_str_codigoDevuelto As String = "Devuelto"
     ''' <summary>
     ''' Documento nuevo del subtipo (siguiente consecutivo del subtipo, primer estado de su tipo, cliente del documento de
     ''' origen) con su fila en la tabla del subtipo (p. ej. doc_documento.salida). Devuelve el id, 0 si no hay subtipo.
@@ -188,10 +193,13 @@ Public Class ConfiguracionAlquiler
                                "@despachado", CInt(enu_estadoDetalleAlquiler.despachado), "@alquilado", CInt(enu_estadoDetalleAlquiler.alquilado))
     End Function
 
-    ''' <summary>Liquidaciones registradas de las líneas del alquiler.</summary>
+    ''' <summary>
+    ''' Liquidaciones registradas de las líneas del alquiler, con el equipo y el catálogo de la línea y el valor liquidado
+    ''' (total del ítem de la liquidación), que la configuración suma por equipo y por repuesto.
+    ''' </summary>
     Public Function f_dtt_obtenerValorLiquidado(ByVal p_int_idAlquiler As Integer) As DataTable Implements IConfiguracion.f_dtt_obtenerValorLiquidado
-        Return f_dtt_consultar("select l.* from alq_detalleLiquidacion l inner join equ_detalleAlquiler d on d.id = l.id_detalleAlquiler " &
-                               "where l.active = 1 and d.`id_documento.alquiler` = @alquiler order by l.fechaInicio_fh", "@alquiler", p_int_idAlquiler)
+        Return f_dtt_consultar("select l.*, d.id_equipo, d.id_catalogo, coalesce(i.totalPlaneado, 0) valor from alq_detalleLiquidacion l inner join equ_detalleAlquiler d on d.id = l.id_detalleAlquiler " &
+                               "left join doc_itemDocumento i on i.id = l.id_itemDocumento where l.active = 1 and d.`id_documento.alquiler` = @alquiler order by l.fechaInicio_fh", "@alquiler", p_int_idAlquiler)
     End Function
 
     ''' <summary>Líneas del alquiler que no tienen tarifa.</summary>
@@ -1265,9 +1273,9 @@ Public Class Despacho
                 Dim l_int_item As Integer = f_int_crearItem(l_int_salida, f_int_valor(l_dtt_equipo.Rows(0)("catalogo")),
                                                             (f_str_valor(l_dtt_equipo.Rows(0)("equipo")) & " " & f_str_valor(l_dtt_equipo.Rows(0)("equipo_serial"))).Trim(), 1, 0, l_objV_comun)
                 s_ligarDetalle(f_int_valor(l_drw("id_detalleAlquiler")), l_int_item, l_objV_comun)
-                f_int_ejecutar("update equ_detalleAlquiler set id_equipo = @equipo, estadoalquiler = @estado, fechaDespacho_ff = @despacho, id_sucursal = @sucursal, id_tercero = @cliente, horometro = @horometro, " &
+                f_int_ejecutar("update equ_detalleAlquiler set id_equipo = @equipo, estadoalquiler = @estado, detalleAlquiler_codigo = @codigo, fechaDespacho_ff = @despacho, id_sucursal = @sucursal, id_tercero = @cliente, horometro = @horometro, " &
                                "fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
-                               l_objV_comun.Concat({"@equipo", l_int_equipo, "@estado", CInt(enu_estadoDetalleAlquiler.despachado), "@despacho", l_dat_despacho, "@sucursal", f_int_valor(l_drw("sucursal")),
+                               l_objV_comun.Concat({"@equipo", l_int_equipo, "@estado", CInt(enu_estadoDetalleAlquiler.despachado), "@codigo", c_str_codigoAlquilado, "@despacho", l_dat_despacho, "@sucursal", f_int_valor(l_drw("sucursal")),
                                                     "@cliente", l_int_cliente, "@horometro", f_str_valor(l_drw("horometroActual")), "@id", f_int_valor(l_drw("id_detalleAlquiler"))}).ToArray())
             Next
             For Each l_drw As DataRow In l_dtt_repuestos.Rows
@@ -1275,9 +1283,9 @@ Public Class Despacho
                 If l_dbl_cantidad <= 0 Then Continue For
                 Dim l_int_item As Integer = f_int_crearItem(l_int_salida, f_int_valor(l_drw("id_catalogo")), f_str_valor(l_drw("repuesto")), l_dbl_cantidad, 0, l_objV_comun)
                 s_ligarDetalle(f_int_valor(l_drw("id_detalleAlquiler")), l_int_item, l_objV_comun)
-                f_int_ejecutar("update equ_detalleAlquiler set cantidadalquilada = coalesce(cantidadalquilada, 0) + @cantidad, estadoalquiler = @estado, fechaDespacho_ff = coalesce(fechaDespacho_ff, @despacho), " &
+                f_int_ejecutar("update equ_detalleAlquiler set cantidadalquilada = coalesce(cantidadalquilada, 0) + @cantidad, estadoalquiler = @estado, detalleAlquiler_codigo = @codigo, fechaDespacho_ff = coalesce(fechaDespacho_ff, @despacho), " &
                                "fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
-                               l_objV_comun.Concat({"@cantidad", l_dbl_cantidad, "@estado", CInt(enu_estadoDetalleAlquiler.despachado), "@despacho", p_dat_fecha, "@id", f_int_valor(l_drw("id_detalleAlquiler"))}).ToArray())
+                               l_objV_comun.Concat({"@cantidad", l_dbl_cantidad, "@estado", CInt(enu_estadoDetalleAlquiler.despachado), "@codigo", c_str_codigoAlquilado, "@despacho", p_dat_fecha, "@id", f_int_valor(l_drw("id_detalleAlquiler"))}).ToArray())
             Next
             For Each l_drw As DataRow In l_dtt_adicionales.Rows
                 Dim l_int_catalogo As Integer = f_int_valor(l_drw("id_catalogo"))
@@ -1400,8 +1408,8 @@ Public Class Devolucion
                 Dim l_int_item As Integer = f_int_crearItem(l_int_entrada, f_int_valor(l_dtt_equipo.Rows(0)("catalogo")),
                                                             (f_str_valor(l_dtt_equipo.Rows(0)("equipo")) & " " & f_str_valor(l_dtt_equipo.Rows(0)("equipo_serial"))).Trim(), 1, 0, l_objV_comun)
                 s_ligarDetalle(l_int_detalle, l_int_item, l_objV_comun)
-                f_int_ejecutar("update equ_detalleAlquiler set estadoalquiler = @estado, fechaDevolucion_ff = @devolucion, fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
-                               l_objV_comun.Concat({"@estado", CInt(enu_estadoDetalleAlquiler.devuelto), "@devolucion", l_dat_devolucion, "@id", l_int_detalle}).ToArray())
+                f_int_ejecutar("update equ_detalleAlquiler set estadoalquiler = @estado, detalleAlquiler_codigo = @codigo, fechaDevolucion_ff = @devolucion, fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
+                               l_objV_comun.Concat({"@estado", CInt(enu_estadoDetalleAlquiler.devuelto), "@codigo", c_str_codigoDevuelto, "@devolucion", l_dat_devolucion, "@id", l_int_detalle}).ToArray())
                 Dim l_int_sucursal As Integer = f_int_valor(l_drw("id_sucursal"))
                 Dim l_dbl_horometro As Double = f_dbl_valor(l_drw("horometro"))
                 f_int_ejecutar("update equ_equipo set id_sucursal = case when @sucursal > 0 then @sucursal else id_sucursal end, " &
@@ -1432,9 +1440,10 @@ Public Class Devolucion
                 ' Lo faltante también cierra la cantidad alquilada (no vuelve a bodega).
                 f_int_ejecutar("update equ_detalleAlquiler set cantidaddevuelta = coalesce(cantidaddevuelta, 0) + @devuelto, " &
                                "estadoalquiler = case when coalesce(cantidaddevuelta, 0) + @devuelto >= coalesce(cantidadalquilada, 0) then @estado else estadoalquiler end, " &
+                               "detalleAlquiler_codigo = case when coalesce(cantidaddevuelta, 0) + @devuelto >= coalesce(cantidadalquilada, 0) then @codigo else detalleAlquiler_codigo end, " &
                                "fechaDevolucion_ff = case when coalesce(cantidaddevuelta, 0) + @devuelto >= coalesce(cantidadalquilada, 0) then @fecha else fechaDevolucion_ff end, " &
                                "fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
-                               l_objV_comun.Concat({"@devuelto", l_dbl_cantidad + l_dbl_falta, "@estado", CInt(enu_estadoDetalleAlquiler.devuelto), "@fecha", p_dat_fecha, "@id", l_int_detalle}).ToArray())
+                               l_objV_comun.Concat({"@devuelto", l_dbl_cantidad + l_dbl_falta, "@estado", CInt(enu_estadoDetalleAlquiler.devuelto), "@codigo", c_str_codigoDevuelto, "@fecha", p_dat_fecha, "@id", l_int_detalle}).ToArray())
             Next
             For Each l_drw As DataRow In l_dtt_adicionales.Rows
                 Dim l_int_catalogo As Integer = f_int_valor(l_drw("id_catalogo"))
@@ -1453,10 +1462,10 @@ Public Class Devolucion
     ''' </summary>
     Public Function f_str_devolverElementos(ByVal p_int_idDocumento As Integer, ByVal p_int_idAlquiler As Integer, ByVal p_dat_fecha As Date, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String Implements IDevolucion.f_str_devolverElementos
         Try
-            f_int_ejecutar("update equ_detalleAlquiler set estadoalquiler = @devuelto, fechaDevolucion_ff = @fecha, fechaModificacion = @ahora, id_usuario_modifico = @usuario " &
+            f_int_ejecutar("update equ_detalleAlquiler set estadoalquiler = @devuelto, detalleAlquiler_codigo = @codigo, fechaDevolucion_ff = @fecha, fechaModificacion = @ahora, id_usuario_modifico = @usuario " &
                            "where active = 1 and `id_documento.alquiler` = @alquiler and id in (select x.id_detallealquiler from alq_detallealquiler_itemdocumento x " &
                            "inner join doc_itemDocumento i on i.id = x.id_itemdocumento where x.active = 1 and i.id_documento = @documento)",
-                           "@devuelto", CInt(enu_estadoDetalleAlquiler.devuelto), "@fecha", p_dat_fecha, "@ahora", Now, "@usuario", p_int_usuario,
+                           "@devuelto", CInt(enu_estadoDetalleAlquiler.devuelto), "@codigo", c_str_codigoDevuelto, "@fecha", p_dat_fecha, "@ahora", Now, "@usuario", p_int_usuario,
                            "@alquiler", p_int_idAlquiler, "@documento", p_int_idDocumento)
             Return ""
         Catch ex As Exception

@@ -20,7 +20,7 @@ End Enum
 
 ''' <summary>Estados de un elemento alquilado (equ_detalleAlquiler.estadoalquiler).</summary>
 Public Enum estadoalquiler
-    Despachado = 1
+    Despachado = 2
     totaldespachado = 2
     Historico = 4
 End Enum

@@ -378,12 +378,12 @@
         End Function
         ''' <summary>
         ''' Estado (color) del equipo en el alquiler, según su detalle de alquiler activo más reciente: Verde si aún no se
-        ''' despacha (reservado o activo), Amarillo si está despachado o alquilado, Anulado_Verde si ya se devolvió o cerró.
+        ''' despacha (reservado), Amarillo si está despachado (alquilado), Anulado_Verde si ya se devolvió o cerró.
         ''' </summary>
         Public Shared Function f_enu_estadoAlquilerEquipo(ByVal p_int_idEquipo As Integer, ByVal p_int_idAlquiler As Integer) As Object
             Dim l_obj As Object = f_obj_escalar("select estadoalquiler from equ_detalleAlquiler where active = 1 and id_equipo = @e and `id_documento.alquiler` = @a order by id desc", "@e", p_int_idEquipo, "@a", p_int_idAlquiler)
             Select Case f_int_valor(l_obj)
-                Case enu_estadosAlquiler.Despachado, enu_estadosAlquiler.Alquilado
+                Case enu_estadosAlquiler.Alquilado
                     Return enu_estadosAlquiler.Amarillo
                 Case enu_estadosAlquiler.Devuelto, enu_estadosAlquiler.cerrado
                     Return enu_estadosAlquiler.Anulado_Verde

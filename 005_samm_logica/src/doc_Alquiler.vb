@@ -5,7 +5,7 @@
         End Enum
         ''' <summary>Estados de un detalle de alquiler (equ_detalleAlquiler.estadoalquiler).</summary>
         Public Enum enum_equ_estadoalquiler
-            Reservado = 0
+            Reservado = 1
             Alquilado = 2
             Devuelto = 4
             ReservaPerdida = 13
@@ -54,7 +54,7 @@
         Public Function f_int_obtenerAlquilerActualEquipo(ByVal p_int_idEquipo As Integer) As Integer
             If p_int_idEquipo <= 0 Then Return 0
             Return f_int_valor(f_obj_escalar("select `id_documento.alquiler` from equ_detalleAlquiler where active = 1 and id_equipo = @e and estadoalquiler in (@d, @a, @c) order by id desc",
-                                             "@e", p_int_idEquipo, "@d", CInt(enu_estadosAlquiler.Despachado), "@a", CInt(enu_estadosAlquiler.Alquilado), "@c", CInt(enu_estadosAlquiler.Activo)))
+                                             "@e", p_int_idEquipo, "@d", CInt(enu_estadosAlquiler.Alquilado), "@a", CInt(enu_estadosAlquiler.Alquilado), "@c", CInt(enu_estadosAlquiler.Activo)))
         End Function
         ''' <summary>El mensaje dado (con salto de línea) si la fecha final es anterior a la inicial; "" si el rango es válido.</summary>
         Public Shared Function f_compararFechasInicioFin(ByVal p_obj_inicio As Object, ByVal p_dat_fin As Date, ByVal p_str_mensaje As String) As String
@@ -200,7 +200,7 @@
                         f_int_ejecutar("update equ_detalleAlquiler set estadoalquiler = @est, detalleAlquiler_codigo = @cod, fechaDespacho_ff = @f, fechaInicioFactura_fh = @fi, id_sucursal = @s, id_tercero = @t, horometro = @h," &
                                        " fechacompromisodevolucion_ff = coalesce(@comp, fechacompromisodevolucion_ff), valorPeriodo = coalesce(@v, valorPeriodo), ValorHoraStandBy = coalesce(@vs, ValorHoraStandBy)," &
                                        " fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id",
-                                       "@est", CInt(enu_estadosAlquiler.Despachado), "@cod", enu_estadosAlquiler.Despachado.ToString(), "@f", l_dat_fecha,
+                                       "@est", CInt(enu_estadosAlquiler.Alquilado), "@cod", enu_estadosAlquiler.Alquilado.ToString(), "@f", l_dat_fecha,
                                        "@fi", If(IsDate(l_obj_inicioFactura) AndAlso CDate(l_obj_inicioFactura).Year > 1900, CDate(l_obj_inicioFactura), l_dat_fecha), "@s", l_int_sucursal, "@t", l_int_cliente,
                                        "@h", l_dbl_horometro.ToString(Globalization.CultureInfo.InvariantCulture), "@comp", If(IsDate(f_obj_columna(l_drw, "fechaCompDev")), f_obj_columna(l_drw, "fechaCompDev"), DBNull.Value),
                                        "@v", If(Miscelanea.EsNumero(f_obj_columna(l_drw, "valor")), f_obj_columna(l_drw, "valor"), DBNull.Value),
@@ -499,7 +499,7 @@
                 f_int_ejecutar("insert into cnt_contratoEquipo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_contrato, id_equipo, fechaAfiliacion, fecha_ff)" &
                                " select distinct @eid, @uid, 1, @ahora, @ahora, @u, @u, @c, id_equipo, @ahora, fechaDespacho_ff from equ_detalleAlquiler where active = 1 and `id_documento.alquiler` = @a and id_equipo > 0 and estadoalquiler in (@d, @al)",
                                "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@c", p_int_idContrato, "@a", p_int_idAlquiler,
-                               "@d", CInt(enu_estadosAlquiler.Despachado), "@al", CInt(enu_estadosAlquiler.Alquilado))
+                               "@d", CInt(enu_estadosAlquiler.Alquilado), "@al", CInt(enu_estadosAlquiler.Alquilado))
                 Return ""
             Catch ex As Exception
                 Return ex.Message
@@ -544,7 +544,7 @@
                 Dim l_int_detalle As Integer = f_int_valor(l_drw("id"))
                 If l_int_detalle <= 0 Then
                     l_int_detalle = f_int_valor(f_obj_escalar("select id from equ_detalleAlquiler where active = 1 and id_equipo = @e and `id_documento.alquiler` = @a and estadoalquiler in (@d, @al) order by id desc",
-                                                              "@e", l_int_equipo, "@a", p_obj_alquiler.a_int_id, "@d", CInt(enu_estadosAlquiler.Despachado), "@al", CInt(enu_estadosAlquiler.Alquilado)))
+                                                              "@e", l_int_equipo, "@a", p_obj_alquiler.a_int_id, "@d", CInt(enu_estadosAlquiler.Alquilado), "@al", CInt(enu_estadosAlquiler.Alquilado)))
                 End If
                 Dim l_str_error As String = ""
                 Dim l_obj_despacho As Object = f_obj_escalar("select fechaDespacho_ff from equ_detalleAlquiler where id = @id", "@id", l_int_detalle)
@@ -644,7 +644,7 @@
                     Dim l_int_filas As Integer = f_int_ejecutar("update equ_detalleAlquiler set fechadevolucionesperado_ff = @f, fechacompromisodevolucion_ff = @f, fechaModificacion = @ahora, id_usuario_modifico = @u" &
                                                                 " where active = 1 and `id_documento.alquiler` = @a and ((@id > 0 and id = @id) or (@id <= 0 and id_equipo = @e and estadoalquiler in (@d, @al)))",
                                                                 "@f", l_dat_fecha, "@ahora", Now, "@u", p_int_usuario, "@a", p_obj_alquiler.a_int_id, "@id", f_int_valor(l_drw("id")), "@e", l_int_equipo,
-                                                                "@d", CInt(enu_estadosAlquiler.Despachado), "@al", CInt(enu_estadosAlquiler.Alquilado))
+                                                                "@d", CInt(enu_estadosAlquiler.Alquilado), "@al", CInt(enu_estadosAlquiler.Alquilado))
                     If l_int_filas = 0 Then l_sbd.Append(samcore.Aplicacion.ModuloAplicacion.f_str_textoRecurso("res_mensajes", "equipoAlqDevuelto") & " - " & l_int_equipo & "<br />")
                 Catch ex As Exception
                     l_sbd.Append(ex.Message & "<br />")

@@ -20,7 +20,7 @@ Namespace samcore_pruebas
             Dim l_int_equipo As Integer = f_int_crearEquipo(0, Today)
             Dim l_int_alquilerA As Integer = f_int_crearAlquiler("ALQ", 501)
             Dim l_int_alquilerB As Integer = f_int_crearAlquiler("ALQ", 502)
-            s_ejecutar("insert into equ_detalleAlquiler (eid, active, `id_documento.alquiler`, id_equipo, estadoalquiler, fechaDespacho_ff) values ('01', 1, @alquiler, @equipo, 1, @fecha)",
+            s_ejecutar("insert into equ_detalleAlquiler (eid, active, `id_documento.alquiler`, id_equipo, estadoalquiler, fechaDespacho_ff) values ('01', 1, @alquiler, @equipo, 2, @fecha)",
                        "@alquiler", l_int_alquilerA, "@equipo", l_int_equipo, "@fecha", Today.AddDays(-3))
 
             Dim l_obj_despacho As IDespacho = FabricaDespacho.f_obj_despacho()

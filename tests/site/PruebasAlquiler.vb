@@ -48,7 +48,7 @@ Namespace sitio_pruebas.alquiler
             l_obj.a_int_equipo = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", l_obj.a_str_equipo, "equipo_serial", f_str_unico("SER"),
                                                 "id_tercero", l_obj.a_int_cliente, "id_sucursal", l_obj.a_int_sucursal, "horometroActual", 100, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
             If p_bol_conLinea Then l_obj.a_int_detalle = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_obj.a_int_equipo, "id_documento.alquiler", l_obj.a_int_alquiler, "id_sucursal", l_obj.a_int_sucursal,
-                                                 "id_catalogo", 0, "esSerializado", 1, "estadoalquiler", 1, "id_tercero", 0, "fechaDespacho_ff", Now.Date.AddDays(-30), "fechaDevolucion_ff", New Date(1900, 1, 1),
+                                                 "id_catalogo", 0, "esSerializado", 1, "estadoalquiler", 2, "detalleAlquiler_codigo", "Alquilado", "id_tercero", 0, "fechaDespacho_ff", Now.Date.AddDays(-30), "fechaDevolucion_ff", New Date(1900, 1, 1),
                                                  "fechaInicioFactura_fh", Now.Date.AddDays(-30), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
             l_obj.a_str_tarifa = f_str_unico("TarifaAlq")
             l_obj.a_int_tarifa = f_int_insertar("cat_catalogo", "catalogo", l_obj.a_str_tarifa, "precioVenta", 1000, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
@@ -165,6 +165,26 @@ Namespace sitio_pruebas.alquiler
                 Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
                 Assert.Contains("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler & """", l_str_html)
                 Assert.DoesNotContain("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_sinLinea.a_int_alquiler & """", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' G5: la configuración del alquiler lista la línea del equipo con lo ya liquidado de ella (total del ítem de su
+        ''' liquidación), que suma por equipo.
+        ''' </summary>
+        <Fact>
+        Public Sub Configuracion_MuestraLoLiquidadoDelEquipo()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            s_ejecutar("UPDATE doc_itemDocumento SET active = 0 WHERE id = @p0", l_obj_alq.a_int_itemTarifa)
+            Dim l_int_liquidacion As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 4, "prefijo", "LIQ", "documento_numero", 1, "id_documento", l_obj_alq.a_int_alquiler, "fecha_fh", Now)
+            Dim l_int_item As Integer = f_int_insertar("doc_itemDocumento", "id_documento", l_int_liquidacion, "id_catalogo", l_obj_alq.a_int_tarifa, "itemdocumento", "Liquidado", "totalPlaneado", 3700)
+            f_int_insertar("alq_detalleLiquidacion", "id_detalleAlquiler", l_obj_alq.a_int_detalle, "id_itemDocumento", l_int_item, "fechaInicio_fh", Today.AddDays(-30), "fechaFin_fh", Today, "dias", 30, "cantidad", 1)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                Assert.Equal("/forms/alq/Configuracion.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches(">" & l_obj_alq.a_int_equipo & "<[^\n]*>3700<", l_str_html)
             End Using
         End Sub
 
@@ -408,7 +428,9 @@ Namespace sitio_pruebas.alquiler
             End Using
 
             Dim l_int_alquiler As Integer = CInt(f_obj_escalar("SELECT MAX(id) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_tercero_cliente = @p1", l_int_subtipo, l_int_cliente))
-            Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.despachado), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1", l_int_equipo, l_int_alquiler)))
+            ' el alquiler nuevo lleva el número siguiente de su subtipo; la línea queda alquilada, como la listan las devoluciones
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT documento_numero FROM doc_documento WHERE id = @p0", l_int_alquiler)))
+            Assert.Equal("2|Alquilado", CStr(f_obj_escalar("SELECT CONCAT(estadoalquiler, '|', detalleAlquiler_codigo) FROM equ_detalleAlquiler WHERE active = 1 AND id_equipo = @p0 AND `id_documento.alquiler` = @p1", l_int_equipo, l_int_alquiler)))
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_tercero_cliente = @p1", l_int_salida, l_int_cliente)))
             Assert.Equal(l_int_obra, CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_int_equipo)))
         End Sub
@@ -418,7 +440,7 @@ Namespace sitio_pruebas.alquiler
         ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
         ''' remisión de salida del alquiler y la línea despachada con la fecha de hoy.
         ''' </summary>
-        <Fact(Skip:="Pendiente: la pantalla ofrece para despachar líneas en estado 1, que el despacho de samcore (f_bol_equipoalquilado, PruebasServicios) cuenta como ya despachadas; y con más de 20 subtipos la búsqueda de subtipo pide su ventana de búsqueda, que la prueba aún no maneja")>
+        <Fact>
         Public Sub DespacharEquipos_EquipoDeLaObra_CreaLaRemisionDeSalida()
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
@@ -461,6 +483,8 @@ Namespace sitio_pruebas.alquiler
 
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_salida, l_int_alquiler)))
             Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDespacho_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+            ' la línea reservada (1) queda despachada como la buscan las devoluciones
+            Assert.Equal("2|Alquilado", CStr(f_obj_escalar("SELECT CONCAT(estadoalquiler, '|', detalleAlquiler_codigo) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
         End Sub
 
         ''' <summary>
@@ -468,7 +492,7 @@ Namespace sitio_pruebas.alquiler
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
         ''' alquiler y la línea devuelta con la fecha de hoy.
         ''' </summary>
-        <Fact(Skip:="Pendiente: con más de 20 subtipos de alquiler (los que dejan otras pruebas) la búsqueda de subtipo pide su ventana de búsqueda, que la prueba aún no maneja")>
+        <Fact>
         Public Sub DevolucionEquipos_EquipoAlquilado_CreaLaEntrada()
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 5, "tipoDocumento", "Remisión de entrada", "tipoDocumento_codigo", "ENT")
@@ -509,6 +533,10 @@ Namespace sitio_pruebas.alquiler
                     {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$txt_horometroDev"), "0"},
                     {l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+                ' la línea devuelta ya no se ofrece para otra devolución
+                l_str_html = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_succliente", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial))
             End Using
 
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_entrada, l_int_alquiler)))
