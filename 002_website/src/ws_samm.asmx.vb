@@ -270,7 +270,7 @@ Public Class ws_samm
                         mStrparamEnViewQuavavan = mDvLicParam.Item(0)("valor")
                     End If
 
-                    mReturn = mStrValorQuavavan = mStrparamEnViewQuavavan
+                    mReturn = mReturn And mStrValorQuavavan = mStrparamEnViewQuavavan
                     mStrResultadoDeCompararValoresDeConfigQuavavanEnView &= "<tr><td>" & pid.ToString & " </td><td>" & mStrValorQuavavan & "</td><td>" & mStrparamEnViewQuavavan & "</td></tr>"
 
                 End If

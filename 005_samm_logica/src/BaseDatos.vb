@@ -25,6 +25,7 @@ Friend Module BaseDatos
 
     Private Function f_obj_tipo(ByVal p_obj_valor As Object) As DbType
         If p_obj_valor Is Nothing OrElse TypeOf p_obj_valor Is DBNull Then Return DbType.String
+        If TypeOf p_obj_valor Is Byte() Then Return DbType.Binary
         Select Case Type.GetTypeCode(p_obj_valor.GetType())
             Case TypeCode.Int16, TypeCode.Int32, TypeCode.Byte : Return DbType.Int32
             Case TypeCode.Int64 : Return DbType.Int64

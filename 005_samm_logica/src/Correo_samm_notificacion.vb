@@ -75,7 +75,9 @@ Namespace samm_notificacion
                 l_obj_modelo.m_msg_mail = New System.Net.Mail.MailMessage()
                 l_obj_modelo.m_msg_mail.Subject = f_str_columnaCorreo(p_dtr_envio, "envioCorreo")
                 l_obj_modelo.m_msg_mail.IsBodyHtml = True
-                l_obj_modelo.m_msg_mail.Body = f_str_reemplazarTextoXDatos(f_str_columnaCorreo(p_dtr_envio, "enviocorreo_plantilla"), l_dtt_datos, "").Replace("'", "")
+                ' La pantalla de la regla guarda la plantilla en el código, tras el caso: "7_plantilla".
+                Dim l_str_codigo As String = f_str_columnaCorreo(p_dtr_envio, "envioCorreo_codigo")
+                l_obj_modelo.m_msg_mail.Body = f_str_reemplazarTextoXDatos(l_str_codigo.Substring(l_str_codigo.IndexOf("_") + 1), l_dtt_datos, "").Replace("'", "")
                 s_adjuntar(l_obj_modelo.m_msg_mail, p_strV_adjuntos)
                 Return f_str_enviarEMail(l_obj_modelo)
             Catch ex As Exception

@@ -1296,7 +1296,8 @@
                 Return samcore.Aplicacion.ModuloAplicacion.f_str_textoRecurso("res_mensajes", "permisoInvalido")
             End If
             If f_bol_valor(l_dtt_estado.Rows(0)("observacionesObligatorio")) AndAlso String.IsNullOrWhiteSpace(p_str_notas) Then
-                Return samcore.Aplicacion.ModuloAplicacion.f_str_textoRecurso("res_mensajes", "observacionObligatorio")
+                ' La clave del texto: la ventana del cambio de estado la reconoce y muestra su texto.
+                Return "observacionObligatorio"
             End If
             Try
                 Dim l_bol_cierra As Boolean = String.Equals(f_str_valor(l_dtt_estado.Rows(0)("estadoTipoDocumento_codigo")), "CER", StringComparison.OrdinalIgnoreCase)

@@ -243,14 +243,66 @@
                 Return ex.Message
             End Try
         End Function
+        ''' <summary>
+        ''' Guarda el reporte de inventario que el móvil hace en la sucursal con una plantilla de inventario (samm_checkdest): una
+        ''' tabla por sección respondida, llamada "código de la sección-consecutivo" y recorrida en el orden dado (sección y
+        ''' consecutivo), con una fila por respuesta (id_seccion, id_atributo, valor y, si los hay, id_opcionAtributo e
+        ''' id_equipo). La sección SUC (la automática de la sucursal, atributos "dfl-campo") actualiza los datos de la sucursal;
+        ''' la sección EQU deja cada respuesta como valor del atributo del equipo (equ_equipoAtributo) en la fecha.
+        ''' Devuelve "ok|respuestas guardadas" o el error.
+        ''' </summary>
         Public Shared Function f_str_cargarReporteInventario(ByVal p_dts_reporte As DataSet, ByVal p_obj_ordenado As Object, ByVal p_int_idSucursal As Integer, ByVal p_str_uid As String, ByVal p_str_eid As String, ByVal p_int_usuario As Integer) As String
-            ' ws_reporteInventario.f_str_subirReporteInventario solo dice que el XML del móvil trae la tabla sucursal (id) y tablas
-            ' "nombre-consecutivo" con id_seccion (que ordena); no dice qué columnas traen ni dónde se guardan, y nadie lee la respuesta.
-            Throw New NotImplementedException("f_str_cargarReporteInventario: el código no dice las columnas del XML del reporte de inventario del móvil (fuera de sucursal.id e id_seccion) ni dónde se guardan; nadie lee la respuesta.")
+            Dim l_dic_camposSucursal As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
+                {"sucursal", "sucursal"}, {"codigo", "sucursal_codigo"}, {"telefono", "telefono"}, {"contacto", "contacto"}, {"direccion", "direccion"}, {"fax", "fax"}, {"email", "email"}}
+            Dim l_int_guardadas As Integer = 0
+            Try
+                For Each l_str_tabla As String In CType(p_obj_ordenado, String())
+                    Dim l_dtt As DataTable = p_dts_reporte.Tables(l_str_tabla)
+                    If l_dtt Is Nothing OrElse Not l_str_tabla.Contains("-") OrElse Not l_dtt.Columns.Contains("id_atributo") Then Continue For
+                    Dim l_str_seccion As String = f_str_valor(f_obj_escalar("select seccionAtributo_codigo from cat_seccionAtributo where id = @s", "@s", f_int_valor(l_dtt.Rows(0)("id_seccion")))).Split("-"c)(0).ToUpper()
+                    For Each l_drw As DataRow In l_dtt.Rows
+                        Dim l_int_atributo As Integer = f_int_valor(l_drw("id_atributo"))
+                        Dim l_str_valor As String = If(l_dtt.Columns.Contains("valor"), f_str_valor(l_drw("valor")), "")
+                        If l_str_seccion = "SUC" Then
+                            Dim l_str_codigo As String = f_str_valor(f_obj_escalar("select atributo_codigo from cat_atributo where id = @a", "@a", l_int_atributo))
+                            If Not l_str_codigo.StartsWith("dfl-") OrElse Not l_dic_camposSucursal.ContainsKey(l_str_codigo.Substring(4)) Then Continue For
+                            f_int_ejecutar("update ter_sucursal set " & l_dic_camposSucursal(l_str_codigo.Substring(4)) & " = @v, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @s",
+                                           "@v", l_str_valor, "@ahora", Now, "@u", p_int_usuario, "@s", p_int_idSucursal)
+                        ElseIf l_str_seccion = "EQU" AndAlso l_dtt.Columns.Contains("id_equipo") AndAlso f_int_valor(l_drw("id_equipo")) > 0 Then
+                            f_int_ejecutar("insert into equ_equipoAtributo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_atributo, equipoAtributo, id_opcionAtributo, fecha_ff)" &
+                                           " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @e, @a, @v, @o, @ahora)", "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario,
+                                           "@e", f_int_valor(l_drw("id_equipo")), "@a", l_int_atributo, "@v", l_str_valor, "@o", If(l_dtt.Columns.Contains("id_opcionAtributo"), f_int_valor(l_drw("id_opcionAtributo")), 0))
+                        Else
+                            Continue For
+                        End If
+                        l_int_guardadas += 1
+                    Next
+                Next
+                Return "ok|" & l_int_guardadas
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
+        ''' <summary>
+        ''' Guarda la foto que el móvil toma de un equipo en el inventario, como la imagen del reporte técnico
+        ''' (ws_sammAndroid.f_str_imagen): la segunda tabla trae el id del equipo (y en "consecutivo" la ruta del archivo en el
+        ''' móvil, de la que se toma el nombre), la tercera el contenido en base64. Queda como archivo del equipo (gen_archivo),
+        ''' su imagen principal si aún no tiene. Devuelve "OK|id del archivo|dirección de la imagen" o el error.
+        ''' </summary>
         Public Shared Function f_str_cargarImagenEquipo(ByVal p_dts_reporte As DataSet, ByVal p_str_sitioWeb As String, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer) As String
-            ' ws_reporteInventario.f_str_subirArchivo solo exige que el XML traiga 3 tablas; ni sus nombres ni sus columnas (equipo,
-            ' archivo, contenido) aparecen en el código, y nadie lee la respuesta.
-            Throw New NotImplementedException("f_str_cargarImagenEquipo: el código solo dice que el XML trae 3 tablas; no dice sus nombres ni columnas (equipo, nombre y contenido del archivo) ni dónde se guarda la imagen; nadie lee la respuesta.")
+            Try
+                Dim l_int_equipo As Integer = f_int_valor(p_dts_reporte.Tables(1).Rows(0)(0))
+                If f_int_valor(f_obj_escalar("select count(*) from equ_equipo where id = @e", "@e", l_int_equipo)) = 0 Then Return "Equipo no válido: " & l_int_equipo
+                Dim l_str_archivo As String = "mob" & Now.ToString("yyyyMMddHHmmssfff") & ".png"
+                If p_dts_reporte.Tables(1).Columns.Contains("consecutivo") Then l_str_archivo = IO.Path.GetFileName(f_str_valor(p_dts_reporte.Tables(1).Rows(0)("consecutivo")))
+                Dim l_bytV_contenido As Byte() = Convert.FromBase64String(f_str_valor(p_dts_reporte.Tables(2).Rows(0)(0)))
+                Dim l_bol_principal As Boolean = f_int_valor(f_obj_escalar("select count(*) from gen_archivo where active = 1 and tabla = 'equ_equipo' and idObjeto = @e and esPrincipal = 1", "@e", l_int_equipo)) = 0
+                Dim l_int_id As Integer = Equipo.f_int_insertar("insert into gen_archivo (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, archivo, archivoBinario, tabla, idObjeto, esPrincipal, descripcion)" &
+                                                                " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @archivo, @contenido, 'equ_equipo', @e, @principal, 'mob')", "@eid", p_str_eid, "@uid", p_str_uid,
+                                                                "@ahora", Now, "@u", p_int_usuario, "@archivo", l_str_archivo, "@contenido", l_bytV_contenido, "@e", l_int_equipo, "@principal", l_bol_principal)
+                Return "OK|" & l_int_id & "|" & p_str_sitioWeb & "/archivos/temp/" & l_int_id & "_" & l_str_archivo
+            Catch ex As Exception
+                Return ex.Message
+            End Try
         End Function
     End Class

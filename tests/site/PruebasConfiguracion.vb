@@ -345,6 +345,43 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ' J4: el envío de los correos de alquiler (regla 7, plantilla guardada en el código de la regla como la deja su
+        ' pantalla) manda a cada fila de la tabla de la regla el correo con la plantilla llena con los datos de la fila.
+        <Fact>
+        Public Sub CorreosAlquiler_Enviar_ElCuerpoEsLaPlantillaConLosDatos()
+            Dim l_obj_escucha As New TcpListener(IPAddress.Loopback, 0)
+            l_obj_escucha.Start()
+            Dim l_str_marca As String = FormularioSitio.f_str_unico("")
+            f_obj_sql("create table if not exists prueba_correoAlquiler (id int, email varchar(100), obra varchar(100))")
+            f_obj_sql("delete from prueba_correoAlquiler")
+            f_obj_sql("insert into prueba_correoAlquiler values (1, 'obra@prueba.local', @o)", "@o", "Torre " & l_str_marca)
+            ' solo la regla de la prueba (el envío toma también las reglas inactivas) y sin envíos anteriores por retomar
+            f_obj_sql("delete from gen_envioCorreo where tabla = 'prueba_correoAlquiler'")
+            f_obj_sql("update gen_registroEnvio set active = 0")
+            ' el envío programado entra con el usuario de código enviocorreo
+            f_obj_sql("insert into seg_usuario (eid, active, usuario, usuario_codigo, clave) select '01', 1, 'enviocorreo', 'enviocorreo', '' from dual where not exists (select 1 from seg_usuario where usuario_codigo = 'enviocorreo')")
+            f_obj_sql("insert into gen_envioCorreo (eid, uid, active, envioCorreo, envioCorreo_codigo, estrategia, tabla, id_reporte, cantidadMensajes, tiempo_por_mensajes, cantidadReintento)" &
+                      " values ('01', '', 1, 'Vence su alquiler', '7_Obra [obra]: su alquiler vence', 1, 'prueba_correoAlquiler', 0, 50, 1, 0)")
+            Try
+                For Each l_par In New Dictionary(Of String, String) From {{"correoServidor", "127.0.0.1"}, {"correoPuerto", CStr(CType(l_obj_escucha.LocalEndpoint, IPEndPoint).Port)}, {"correoRemitente", "samm@prueba.local"}}
+                    f_obj_sql("insert into gen_config (eid, uid, active, modulo, config, valor, descripcion, config_codigo) values ('01', '', 1, 'otros', @c, @v, '', @m)", "@c", l_par.Key, "@v", l_par.Value, "@m", l_str_marca)
+                Next
+                Dim l_tsk_servidor As Task(Of String) = Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    l_obj.f_str_post("/servicios/envioCorreo/envioCorreo.asmx/enviarCorreoAlquileres", "", New Dictionary(Of String, String) From {{"p_str_tipoPeticion", "2"}})
+                End Using
+
+                Assert.True(l_tsk_servidor.Wait(15000), "el correo no llegó al servidor")
+                Assert.Contains("RCPT TO:<obra@prueba.local>", l_tsk_servidor.Result)
+                Assert.Contains("Obra Torre " & l_str_marca & ": su alquiler vence", l_tsk_servidor.Result)
+            Finally
+                l_obj_escucha.Stop()
+                f_obj_sql("delete from gen_envioCorreo where tabla = 'prueba_correoAlquiler'")
+                f_obj_sql("delete from gen_config where eid = '01' and modulo = 'otros' and config_codigo = @m", "@m", l_str_marca)
+            End Try
+        End Sub
+
         ' J4: el servicio de correos de alquiler cuenta los correos que faltan de un registro de envío (pendientes/total).
         <Fact>
         Public Sub CorreosAlquiler_CalcularFaltantes_CuentaPendientesSobreTotal()

@@ -132,6 +132,12 @@ Namespace sitio_pruebas.acceso
 
                 Assert.Equal("/forms/general/cambiarclave.aspx", l_obj.f_str_rutaFinal())
                 Assert.Contains(":preferencia:samm_menuReciente=valor=MiCuenta,1,#123456,../../forms/general/cambiarclave.aspx," & l_int_id & "|", f_str_preferencias(l_int_id))
+                ' un segundo clic suma su pantalla a la primera, y el menú de la sesión ya muestra ambas
+                l_obj.f_str_get("/servicios/img/rdrmnu.aspx?rdr=/forms/cat/cat_marca.aspx&func=MisMarcas&col=654321")
+                Assert.Contains("MiCuenta,1,#123456", f_str_preferencias(l_int_id))
+                Assert.Contains("MisMarcas,1,#654321", f_str_preferencias(l_int_id))
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "MiCuenta") AndAlso ClienteSitio.f_bol_contieneTexto(l_str_html, "MisMarcas"))
 
                 l_obj.f_str_get("/servicios/img/rdrmnu.aspx?rdr=" & Uri.EscapeDataString("//otro.ejemplo/x") & "&func=Otro&col=1")
                 Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())

@@ -279,6 +279,28 @@ Namespace sitio_pruebas.seguimiento
             Assert.Equal(0, CInt(f_obj_sql("select coalesce(id_usuario_enUso, 0) from doc_documento where id = @id", "@id", l_int_doc)))
         End Sub
 
+        <Fact>
+        Public Sub CambiarEstado_ObservacionObligatoriaSinNotas_AvisaYNoCambia()
+            s_configSiFalta("documentos", "devolverElementosOT", "0")
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+            Dim l_int_abierta As Integer = f_int_estado(3, "abierta " & l_str_sufijo, 51)
+            Dim l_int_anulada As Integer = f_int_estado(3, "anulada " & l_str_sufijo, 52)
+            f_obj_sql("update doc_estadoTipoDocumento set observacionesObligatorio = 1 where id = @e", "@e", l_int_anulada)
+            Dim l_int_doc As Integer = f_int_documento(3, 0, l_int_abierta)
+            Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc
+            Const POPUP As String = "ctl00$cph_barraHerramientas$popupInterno$doc/pop_cambiarEstado.ascx$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado.x", "1"}, {"ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado.y", "1"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {POPUP & "drp_estados", CStr(l_int_anulada)}, {POPUP & "txt_notas", ""}, {POPUP & "bti_aceptar.x", "1"}, {POPUP & "bti_aceptar.y", "1"}})
+                Assert.Equal("/forms/doc/doc_documento_requisicion.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "observacionObligatorio")))
+            End Using
+            Assert.Equal(l_int_abierta, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
+        End Sub
+
         ''' <summary>
         ''' Cambio masivo de estado (cambioEstadoMasivoDocumentos.aspx) como en el navegador: elegir el subtipo, buscar, marcar
         ''' los documentos, siguiente, elegir el estado (debe ofrecerse) y aceptar. Devuelve la última página.
@@ -360,28 +382,6 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ''' <summary>
-        ''' Cierre masivo (cierreMasivoDocumentos.aspx) de los documentos dados, paso a paso como en el navegador: elegir el
-        ''' subtipo (como lo elige la búsqueda al volver de la ventana de registro nuevo: hdd_id y postback de lnk_nuevoDrp,
-        ''' igual con lista o con grilla), buscar, marcar los documentos, siguiente y aceptar el cierre. Devuelve la última página.
-        ''' </summary>
-        Private Shared Function f_str_cerrarMasivo(ByVal p_obj As ClienteSitio, ByVal p_int_subtipo As Integer, ByVal ParamArray p_intV_documentos As Integer()) As String
-            Const RUTA As String = "/forms/doc/cierreMasivoDocumentos.aspx"
-            Const BUS As String = "ctl00$cph_general$buscarDocumentos1$"
-            Dim l_str_html As String = p_obj.f_str_get(RUTA)
-            l_str_html = p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
-                {"__EVENTTARGET", BUS & "bus_subtipo_documento$lnk_nuevoDrp"}, {BUS & "bus_subtipo_documento$hdd_id", CStr(p_int_subtipo)}})
-            l_str_html = p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{BUS & "bti_aceptar.x", "1"}, {BUS & "bti_aceptar.y", "1"}})
-            Dim l_dic As New Dictionary(Of String, String) From {{BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}}
-            For Each l_int_doc As Integer In p_intV_documentos
-                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_doc & "<")
-                Assert.True(l_obj_m.Success, "la búsqueda no lista el documento " & l_int_doc)
-                l_dic(BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar") = "on"
-            Next
-            l_str_html = p_obj.f_str_post(RUTA, l_str_html, l_dic)
-            Return p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
-                {"ctl00$cph_general$cerrarDocumentos1$txt_notas", "cierre de prueba"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.x", "1"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.y", "1"}})
-        End Function
         <Fact>
         Public Sub CierreMasivoOT_Preliquidacion_LlevaElSiguienteNumeroDeSuSubtipo()
             Dim l_int_cerrada As Integer = f_int_estadoCodigo(2, "CER")
@@ -409,6 +409,28 @@ Namespace sitio_pruebas.seguimiento
             Assert.Equal(7, CInt(f_obj_sql("select documento_numero from doc_documento where id_subtipoDocumento = @s", "@s", l_int_subtipo)))
         End Sub
 
+        ''' <summary>
+        ''' Cierre masivo (cierreMasivoDocumentos.aspx) de los documentos dados, paso a paso como en el navegador: elegir el
+        ''' subtipo (como lo elige la búsqueda al volver de la ventana de registro nuevo: hdd_id y postback de lnk_nuevoDrp,
+        ''' igual con lista o con grilla), buscar, marcar los documentos, siguiente y aceptar el cierre. Devuelve la última página.
+        ''' </summary>
+        Private Shared Function f_str_cerrarMasivo(ByVal p_obj As ClienteSitio, ByVal p_int_subtipo As Integer, ByVal ParamArray p_intV_documentos As Integer()) As String
+            Const RUTA As String = "/forms/doc/cierreMasivoDocumentos.aspx"
+            Const BUS As String = "ctl00$cph_general$buscarDocumentos1$"
+            Dim l_str_html As String = p_obj.f_str_get(RUTA)
+            l_str_html = p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                {"__EVENTTARGET", BUS & "bus_subtipo_documento$lnk_nuevoDrp"}, {BUS & "bus_subtipo_documento$hdd_id", CStr(p_int_subtipo)}})
+            l_str_html = p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{BUS & "bti_aceptar.x", "1"}, {BUS & "bti_aceptar.y", "1"}})
+            Dim l_dic As New Dictionary(Of String, String) From {{BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}}
+            For Each l_int_doc As Integer In p_intV_documentos
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_doc & "<")
+                Assert.True(l_obj_m.Success, "la búsqueda no lista el documento " & l_int_doc)
+                l_dic(BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar") = "on"
+            Next
+            l_str_html = p_obj.f_str_post(RUTA, l_str_html, l_dic)
+            Return p_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                {"ctl00$cph_general$cerrarDocumentos1$txt_notas", "cierre de prueba"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.x", "1"}, {"ctl00$cph_general$cerrarDocumentos1$bti_aceptar.y", "1"}})
+        End Function
 
         <Fact>
         Public Sub CierreMasivo_CierraLosDocumentosMarcadosSinHijosAbiertos()

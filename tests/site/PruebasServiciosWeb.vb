@@ -464,6 +464,53 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("http://www.vendor.example/posv/version.aspx?v=4.5", f_str_soap(l_str_ruta, NS_TEMPURI, "f_str_linkDetalleVersion", "p_str_version", "4.5.1"))
         End Sub
 
+        <Fact>
+        Public Sub WsSamm_EvaluarLicencia_UnParametroDistintoLaRechaza()
+            Dim l_str_serial As String = "S-" & f_str_unico()
+            Dim l_int_licencia As Integer = f_int_insertar("lic_licencia", "serial", "insert into lic_licencia (serial, eid, active) values (@s, '01', 1)", "@s", l_str_serial)
+            ' la licencia del serial: tope de 10 equipos y el módulo ALQ
+            For Each l_par In {({"serial", l_str_serial}), ({"res_MaximoNumeroEquiposConcurrentes", "10"}), ({"res_Modulos_habilitados_por_licencia", "ALQ"})}
+                Dim l_int_parametro As Integer = f_int_insertar("lic_parametro", "parametro_codigo", "insert into lic_parametro (parametro_codigo, parametro, eid, active) values (@c, @c, '01', 1)", "@c", l_par(0))
+                f_obj_escalar("insert into lic_licencia_parametro (valor, id_licencia, id_parametro, eid, active) values (@v, @l, @p, '01', 1)", "@v", l_par(1), "@l", l_int_licencia, "@p", l_int_parametro)
+            Next
+            ' el cliente dice 25 equipos (sobre su tope) y el mismo módulo: no coincide
+            Dim l_str_valores As String = String.Concat({"Empresa", "LIC-" & l_str_serial, "ALQ", "", "", "", "25", "", l_str_serial}.Select(Function(v) "<string>" & v & "</string>"))
+
+            Assert.Equal("false", f_str_soapXml("/servicios/ws_samm/ws_samm.asmx", NS_TEMPURI, "f_bol_evaluarLicencia", "<p_strV>" & l_str_valores & "</p_strV>").ToLower())
+        End Sub
+
+        ' ---- L14 ws_reporteInventario (reporte de inventario y fotos desde el móvil) ----
+
+        <Fact>
+        Public Sub ReporteInventario_Subir_ActualizaLaSucursalYLosAtributosDelEquipo()
+            Dim l_str_u As String = f_str_unico()
+            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, eid, active) values (@c, 'Bodega norte', '01', 1)", "@c", "SUC-" & l_str_u)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo, id_sucursal, eid, active) values (@c, 'Andamio', @s, '01', 1)", "@c", "EQ-" & l_str_u, "@s", l_int_sucursal)
+            Dim l_int_secSucursal As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Sucursal', '01', 1)", "@c", "SUC-" & l_str_u)
+            Dim l_int_secEquipo As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Equipos', '01', 1)", "@c", "EQU-" & l_str_u)
+            Dim l_int_telefono As Integer = f_int_insertar("cat_atributo", "atributo_codigo", "insert into cat_atributo (atributo_codigo, atributo, id_seccionAtributo, eid, active) values (@c, 'telefono', @s, '01', 1)", "@c", "dfl-telefono", "@s", l_int_secSucursal)
+            Dim l_int_pintura As Integer = f_int_insertar("cat_atributo", "atributo", "insert into cat_atributo (atributo, id_seccionAtributo, eid, active) values (@a, @s, '01', 1)", "@a", "Pintura " & l_str_u, "@s", l_int_secEquipo)
+            Dim l_str_xml As String = "<NewDataSet><sucursal><id>" & l_int_sucursal & "</id></sucursal>" &
+                                      "<SUC-1><id_seccion>" & l_int_secSucursal & "</id_seccion><id_atributo>" & l_int_telefono & "</id_atributo><valor>555 0101</valor></SUC-1>" &
+                                      "<EQU-1><id_seccion>" & l_int_secEquipo & "</id_seccion><id_atributo>" & l_int_pintura & "</id_atributo><valor>Buena</valor><id_equipo>" & l_int_equipo & "</id_equipo></EQU-1></NewDataSet>"
+
+            Assert.Equal("ok|2", f_str_soap("/servicios/ws_reporteInventario/ws_reporteInventario.asmx", "http://samm.com/", "f_str_subirReporteInventario", "p_str_xmlReporteInventario", l_str_xml))
+            Assert.Equal("555 0101", CStr(f_obj_escalar("select telefono from ter_sucursal where id = @s", "@s", l_int_sucursal)))
+            Assert.Equal("Buena", CStr(f_obj_escalar("select equipoAtributo from equ_equipoAtributo where id_equipo = @e and id_atributo = @a and active = 1", "@e", l_int_equipo, "@a", l_int_pintura)))
+        End Sub
+
+        <Fact>
+        Public Sub ReporteInventario_SubirFoto_QuedaComoImagenDelEquipo()
+            Dim l_str_u As String = f_str_unico()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo, eid, active) values (@c, 'Andamio', '01', 1)", "@c", "EQ-" & l_str_u)
+            Dim l_bytV_foto As Byte() = {137, 80, 78, 71, 13, 10, 26, 10, 1, 2, 3}
+            Dim l_str_xml As String = "<NewDataSet><configuracion><sesion>movil</sesion></configuracion><equipo><id>" & l_int_equipo & "</id><consecutivo>/fotos/andamio.png</consecutivo></equipo>" &
+                                      "<archivo><contenido>" & Convert.ToBase64String(l_bytV_foto) & "</contenido></archivo></NewDataSet>"
+
+            Assert.StartsWith("OK|", f_str_soap("/servicios/ws_reporteInventario/ws_reporteInventario.asmx", "http://samm.com/", "f_str_subirArchivo", "p_str_xmlArchivo", l_str_xml))
+            Assert.Equal(1, f_int_contar("select count(*) from gen_archivo where tabla = 'equ_equipo' and idObjeto = @e and archivo = 'andamio.png' and esPrincipal = 1 and length(archivoBinario) = 11", "@e", l_int_equipo))
+        End Sub
+
         ' ---- L17 registroEnvio (ScriptService: JSON desde la grilla) ----
 
         <Fact>

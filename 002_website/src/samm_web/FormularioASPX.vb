@@ -164,6 +164,7 @@ Public Class FormularioASPX
         End If
 
         web.s_guardarPreferencia(p_str_pref, variable_pref)
+        HttpContext.Current.Session("preferencias") = Nothing
         Dim objPage As FormularioASPX = New FormularioASPX
         Return ListaColumnaOrden
     End Function
