@@ -20,7 +20,7 @@ Namespace samcore_pruebas
             Dim l_int_equipo As Integer = f_int_crearEquipo(0, Today)
             Dim l_int_alquilerA As Integer = f_int_crearAlquiler("ALQ", 501)
             Dim l_int_alquilerB As Integer = f_int_crearAlquiler("ALQ", 502)
-            s_ejecutar("insert into equ_detalleAlquiler (eid, active, `id_documento.alquiler`, id_equipo, estadoalquiler, fechaDespacho_ff) values ('01', 1, @alquiler, @equipo, 1, @fecha)",
+            s_ejecutar("insert into equ_detalleAlquiler (eid, active, `id_documento.alquiler`, id_equipo, estadoalquiler, fechaDespacho_ff) values ('01', 1, @alquiler, @equipo, 2, @fecha)",
                        "@alquiler", l_int_alquilerA, "@equipo", l_int_equipo, "@fecha", Today.AddDays(-3))
 
             Dim l_obj_despacho As IDespacho = FabricaDespacho.f_obj_despacho()
@@ -251,7 +251,8 @@ Namespace samcore_pruebas
             Dim l_obj As IDespacho = FabricaDespacho.f_obj_despacho()
             Dim l_str As String = l_obj.f_str_realizarDespacho(l_dtt_equipos, l_dtt_repuestos, New DataTable, 3, Today, l_int_alquiler, "obs", l_int_subtipo, 1, "01")
             Assert.StartsWith("ok|", l_str)
-            Assert.Equal("DES-11", l_str.Split("|"c)(2))
+            ' el consecutivo del subtipo es el número siguiente
+            Assert.Equal("DES-10", l_str.Split("|"c)(2))
             Dim l_int_salida As Integer = CInt(l_str.Split("|"c)(1))
             Assert.True(l_obj.f_bol_equipoalquilado(l_int_equipo, l_int_alquiler))
             Assert.Equal(2, CInt(f_obj_escalar("select count(*) from alq_detallealquiler_itemdocumento x inner join doc_itemDocumento i on i.id = x.id_itemdocumento where i.id_documento = @s", "@s", l_int_salida)))

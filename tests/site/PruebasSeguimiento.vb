@@ -279,6 +279,28 @@ Namespace sitio_pruebas.seguimiento
             Assert.Equal(0, CInt(f_obj_sql("select coalesce(id_usuario_enUso, 0) from doc_documento where id = @id", "@id", l_int_doc)))
         End Sub
 
+        <Fact>
+        Public Sub CambiarEstado_ObservacionObligatoriaSinNotas_AvisaYNoCambia()
+            s_configSiFalta("documentos", "devolverElementosOT", "0")
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+            Dim l_int_abierta As Integer = f_int_estado(3, "abierta " & l_str_sufijo, 51)
+            Dim l_int_anulada As Integer = f_int_estado(3, "anulada " & l_str_sufijo, 52)
+            f_obj_sql("update doc_estadoTipoDocumento set observacionesObligatorio = 1 where id = @e", "@e", l_int_anulada)
+            Dim l_int_doc As Integer = f_int_documento(3, 0, l_int_abierta)
+            Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc
+            Const POPUP As String = "ctl00$cph_barraHerramientas$popupInterno$doc/pop_cambiarEstado.ascx$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado.x", "1"}, {"ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado.y", "1"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {POPUP & "drp_estados", CStr(l_int_anulada)}, {POPUP & "txt_notas", ""}, {POPUP & "bti_aceptar.x", "1"}, {POPUP & "bti_aceptar.y", "1"}})
+                Assert.Equal("/forms/doc/doc_documento_requisicion.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "observacionObligatorio")))
+            End Using
+            Assert.Equal(l_int_abierta, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
+        End Sub
+
         ''' <summary>
         ''' Cambio masivo de estado (cambioEstadoMasivoDocumentos.aspx) como en el navegador: elegir el subtipo, buscar, marcar
         ''' los documentos, siguiente, elegir el estado (debe ofrecerse) y aceptar. Devuelve la última página.
@@ -360,28 +382,31 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ' Cierre masivo de OT, segundo paso: con la OT marcada, siguiente abre el cierre, que busca el subtipo del documento
-        ' que crea entre los configurados (ots/Doc_SubTipo_Doc).
         <Fact>
-        Public Sub CierreMasivoOT_Siguiente_AbreElCierreDeLasOTsMarcadas()
-            Const RUTA As String = "/forms/doc/cierreMasivoOT.aspx"
-            Const BUS As String = "ctl00$cph_general$buscarOT1$"
+        Public Sub CierreMasivoOT_Preliquidacion_LlevaElSiguienteNumeroDeSuSubtipo()
             Dim l_int_cerrada As Integer = f_int_estadoCodigo(2, "CER")
             Dim l_int_ejecutada As Integer = f_int_estado(2, "ejecutada " & Guid.NewGuid().ToString("N").Substring(0, 6), 55)
             f_int_flujo(0, l_int_cerrada, l_int_ejecutada)
             Dim l_int_ot As Integer = f_int_ot(0, l_int_ejecutada)
+            ' subtipo de la preliquidación (cotización) que la pantalla ofrece (gen_config ots/Doc_SubTipo_Doc), consecutivo 7
+            f_int_estado(4, "abierta " & Guid.NewGuid().ToString("N").Substring(0, 6), 1)
+            Dim l_int_subtipo As Integer = f_int_subtipo(4)
+            f_obj_sql("update doc_subtipoDocumento set consecutivo = 7 where id = @s", "@s", l_int_subtipo)
+            s_configSiFalta("ots", "Doc_SubTipo_Doc", "0")
+            f_obj_sql("update gen_config set valor = @s where modulo = 'ots' and config = 'Doc_SubTipo_Doc'", "@s", CStr(l_int_subtipo))
             s_superioresSinNulos()
+            Const RUTA As String = "/forms/doc/cierreMasivoOT.aspx", BUS As String = "ctl00$cph_general$buscarOT1$", CER As String = "ctl00$cph_general$cerrarOTs1$"
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(RUTA)
                 Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_ot_(ctl\d+)_lbl_id"">" & l_int_ot & "<")
-                Assert.True(l_obj_m.Success, "la búsqueda no lista la OT " & l_int_ot)
-
+                Assert.True(l_obj_m.Success, "la búsqueda no lista la OT")
                 l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
                     {BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"}, {BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}})
-
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {CER & "bus_subtipoDocumento$hdi_drpselect", CStr(l_int_subtipo)}, {CER & "txt_notas", "cierre de prueba"}, {CER & "bti_aceptar.x", "1"}, {CER & "bti_aceptar.y", "1"}})
                 Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
-                Assert.Contains("cerrarOTs1_bus_subtipoDocumento", l_str_html)
             End Using
+            Assert.Equal(7, CInt(f_obj_sql("select documento_numero from doc_documento where id_subtipoDocumento = @s", "@s", l_int_subtipo)))
         End Sub
 
         ''' <summary>
