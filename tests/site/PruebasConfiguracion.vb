@@ -354,7 +354,7 @@ Namespace sitio_pruebas.maestros
                       " values ('01', '', 1, 'Vence su alquiler', '7_Obra [obra]: su alquiler vence', 1, 'prueba_correoAlquiler', 0, 50, 1, 0)")
             Try
                 For Each l_par In New Dictionary(Of String, String) From {{"correoServidor", "127.0.0.1"}, {"correoPuerto", CStr(CType(l_obj_escucha.LocalEndpoint, IPEndPoint).Port)}, {"correoRemitente", "samm@prueba.local"}}
-                    f_obj_sql("insert into gen_config (eid, uid, active, modulo, config, valor, descripcion, config_codigo) values ('01', '', 1, 'otros', @c, @v, '', @m)", "@c", l_par.Key, "@v", l_par.Value, "@m", l_str_marca)
+                    f_obj_sql("update gen_config set valor = @v where eid = '01' and modulo = 'otros' and config = @c", "@c", l_par.Key, "@v", l_par.Value)
                 Next
                 Dim l_tsk_servidor As Task(Of String) = Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
                 Using l_obj As New ClienteSitio()
@@ -368,7 +368,7 @@ Namespace sitio_pruebas.maestros
             Finally
                 l_obj_escucha.Stop()
                 f_obj_sql("delete from gen_envioCorreo where tabla = 'prueba_correoAlquiler'")
-                f_obj_sql("delete from gen_config where eid = '01' and modulo = 'otros' and config_codigo = @m", "@m", l_str_marca)
+                f_obj_sql("update gen_config set valor = case config when 'correoPuerto' then '25' else '' end where eid = '01' and modulo = 'otros' and config in ('correoServidor', 'correoPuerto', 'correoRemitente')")
             End Try
         End Sub
 
