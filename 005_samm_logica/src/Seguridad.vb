@@ -102,9 +102,9 @@
             If Aplicacion.f_str_parametroGeneral(enu_config.exigeSimbolos.ToString, "seguridad", p_str_eid) = "1" Then l_str_expresion &= "(?=.*[^A-Za-z0-9])"
             Return l_str_expresion & ".{" & Math.Max(l_int_longitud, 1) & ",}$"
         End Function
-        ''' <summary>Pestañas de equipos (hijas de la funcionalidad) asignadas al perfil.</summary>
+        ''' <summary>Permiso del perfil sobre la pestaña de equipos dada (la fila de la pestaña, si la tiene asignada).</summary>
         Public Function f_dtt_permisoTabEquipos(ByVal p_int_idPerfil As Integer, ByVal p_int_idFuncionalidad As Integer) As DataTable
-            Return f_dtt_permisosPerfil(p_int_idPerfil, p_int_idFuncionalidad)
+            Return New DataView(f_dtt_permisosPerfil(p_int_idPerfil), "id_funcionalidad = " & p_int_idFuncionalidad, "", DataViewRowState.CurrentRows).ToTable()
         End Function
         ''' <summary>Cifra un texto con la clave dada (AES de samcore).</summary>
         Public Function f_str_encriptar(ByVal p_str_texto As String, ByVal p_str_clave As String) As String
