@@ -61,6 +61,10 @@
     <td>
       <asp:Label ID="lbl_gasto" runat="server"></asp:Label>
       <uc:controles_ort_ort_gastos ID="ort_gastos" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_reporteNumero" runat="server"></asp:Label>
       <asp:TextBox ID="txt_numero" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_reporteNumero" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_numero"></asp:RequiredFieldValidator>
@@ -69,28 +73,29 @@
     </td>
     <td id="td_separador" runat="server"></td>
   </tr>
-  <tr id="tr_separador" runat="server">
+  <tr id="tr_separador" runat="server"><td><hr /></td></tr>
+  <tr>
     <td>
       <asp:Label ID="lbl_trabajos" runat="server"></asp:Label>
       <asp:Label ID="Label9" runat="server"></asp:Label>
-      <uc:controles_general_textoAvanzado ID="txt_trabajos" runat="server" />
+      <uc:controles_general_textoAvanzado ID="txt_trabajos" a_int_maxLength="65535" runat="server" />
       <asp:Label ID="lbl_compromiso" runat="server"></asp:Label>
       <asp:Label ID="Label10" runat="server"></asp:Label>
-      <uc:controles_general_textoAvanzado ID="txt_compromisos" runat="server" />
+      <uc:controles_general_textoAvanzado ID="txt_compromisos" a_int_maxLength="65535" runat="server" />
       <asp:CheckBox ID="chb_recordarCompromiso" runat="server" />
       <asp:Label ID="lbl_recomendacion" runat="server"></asp:Label>
       <asp:Label ID="Label11" runat="server"></asp:Label>
-      <uc:controles_general_textoAvanzado ID="txt_recomendaciones" runat="server" />
+      <uc:controles_general_textoAvanzado ID="txt_recomendaciones" a_int_maxLength="65535" runat="server" />
       <asp:CheckBox ID="chb_recordarRecomendaciones" runat="server" />
       <asp:Label ID="lbl_diagnostico" runat="server"></asp:Label>
       <asp:Label ID="Label2" runat="server"></asp:Label>
-      <uc:controles_general_textoAvanzado ID="txt_diagnostico" runat="server" />
+      <uc:controles_general_textoAvanzado ID="txt_diagnostico" a_int_maxLength="255" runat="server" />
     </td>
   </tr>
   <tr id="tr_comentario" runat="server">
     <td>
       <asp:Label ID="lbl_comentario" runat="server"></asp:Label>
-      <uc:controles_general_textoAvanzado ID="txt_comentario" runat="server" />
+      <uc:controles_general_textoAvanzado ID="txt_comentario" a_int_maxLength="65535" runat="server" />
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
       <asp:ValidationSummary ID="vls" runat="server" />
       <asp:Label ID="lblmensaje" runat="server"></asp:Label>

@@ -1,7 +1,7 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/slider.ascx.vb" Inherits="website.samm_controles.controles_general_slider" %>
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><ajaxToolkit:SliderExtender ID="SliderExtender2" runat="server" TargetControlID="txtDuracion" /></td></tr>
+  <tr><td><ajaxToolkit:SliderExtender ID="SliderExtender2" runat="server" TargetControlID="Slider2" BoundControlID="txtDuracion" Minimum="0" Maximum="24" Decimals="2" /></td></tr>
   <tr><td><asp:TextBox ID="txtDuracion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horafinal" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horaFin" runat="server" /></td></tr>

@@ -64,3 +64,13 @@ function f_str_calculaCruceDisp(ot, duracion, idFecha, idHora, idHoraFin, idEtiq
 function f_str_calculaCruceDispHora(ot, idDuracion, idFecha, idHora, idHoraFin, idEtiqueta, idCargando, idTecnicos) {
     f_str_calculaCruceDisp(ot, (document.getElementById(idDuracion) || {}).value || '', idFecha, idHora, idHoraFin, idEtiqueta, idCargando, idTecnicos);
 }
+
+// Tiempos del reporte (controles/ort/inc_tiempos.ascx): la duración de la actividad = hora hasta - hora desde ("H:m"),
+// escrita con el separador decimal que usa el filtro de teclas de la caja (pulsaNumero(..., 'separador')).
+function calcularFechaFinDesdeDuracionTiempo(desde, idHoraHasta, idCantidad) {
+    var ini = f_dbl_horas(desde), fin = f_dbl_horas((document.getElementById(idHoraHasta) || {}).value);
+    var c = document.getElementById(idCantidad);
+    if (isNaN(ini) || isNaN(fin) || !c) { return; }
+    var separador = (/'([.,])'\)/.exec(c.getAttribute('onkeypress') || '') || [])[1] || '.';
+    c.value = String(Math.round((fin - ini) * 100) / 100).replace('.', separador);
+}
