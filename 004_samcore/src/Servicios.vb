@@ -299,6 +299,8 @@ Public Class DiarioTecnico
     Private ReadOnly m_int_usuario As Integer
     Private ReadOnly m_str_eid As String
     Private ReadOnly m_str_uid As String
+    ' Tipo de las programaciones de un reporte (ort_tipoProgramacion "Reportado"), el que leen las páginas del reporte técnico.
+    Private Const TIPO_REPORTADA As Integer = 6
 
     Public Sub New(ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String)
         m_int_usuario = p_int_usuario
@@ -334,7 +336,8 @@ Public Class DiarioTecnico
     ''' <summary>
     ''' Reporte con control de tiempos: si uno de los técnicos ya tiene en la orden una programación reportada a la misma
     ''' hora, devuelve "multiple|id del reporte" para editarlo; si se cruza con otra programación reportada del técnico,
-    ''' "fallo|cruceHorario|: técnico". Si no, crea el reporte y devuelve "".
+    ''' "fallo|cruceHorario|: técnico". Si no, crea el reporte y devuelve también "multiple|id": el formulario completa
+    ''' en él lo demás (diagnóstico, número, duración) como en una edición.
     ''' </summary>
     Public Function f_str_crearReporteTecnicoConControlTiempos(ByVal p_arr_ots As ArrayList, ByVal p_arr_actividades As ArrayList, ByVal p_arr_tecnicos As ArrayList, ByVal p_dat_inicio As Date, ByVal p_dbl_duracion As Double,
                                                                ByVal p_tup_trabajos As (Texto As String, TextoEnriquecido As String), ByVal p_tup_recomendaciones As (Texto As String, TextoEnriquecido As String),
@@ -360,8 +363,9 @@ Public Class DiarioTecnico
                                                            {p_tup_trabajos, p_tup_recomendaciones, ("", ""), p_tup_compromisos}, "",
                                                            If(String.IsNullOrEmpty(p_str_numero1), p_str_numero2, p_str_numero1), p_str_comentario, 0, l_int_id)
         If l_str_error <> "" Then Return respuesta.fallo.ToString() & "|errorGuardar|: " & l_str_error
-        Return ""
+        Return respuesta.multiple.ToString() & "|" & l_int_id
     End Function
+
 
     ''' <summary>Reporte de un servicio (con canal de servicio). "exitoso|id" o el error.</summary>
     Public Function f_str_crearReporteTecnicoServ(ByVal p_arr_ots As ArrayList, ByVal p_arr_actividades As ArrayList, ByVal p_arr_tecnicos As ArrayList, ByVal p_dat_inicio As Date, ByVal p_dbl_duracion As Double,
@@ -463,14 +467,14 @@ Public Class DiarioTecnico
                     For Each l_int_actividad As Integer In l_lst_actividades
                         If Not l_bol_programacionUsada Then
                             ' La programación de la que viene el reporte queda reportada con la fecha y duración reales.
-                            f_int_ejecutar("update ort_programacion set id_reporteTecnico = @reporte, desde_fh = @desde, duracion = @duracion, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id",
-                                           "@reporte", p_int_id, "@desde", p_dat_inicio, "@duracion", l_dbl_duracion, "@fecha", Now, "@usuario", m_int_usuario, "@id", p_int_idProgramacion)
+                            f_int_ejecutar("update ort_programacion set id_reporteTecnico = @reporte, id_tipoProgramacion = @tipo, desde_fh = @desde, duracion = @duracion, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id",
+                                           "@reporte", p_int_id, "@tipo", TIPO_REPORTADA, "@desde", p_dat_inicio, "@duracion", l_dbl_duracion, "@fecha", Now, "@usuario", m_int_usuario, "@id", p_int_idProgramacion)
                             l_bol_programacionUsada = True
                             Continue For
                         End If
-                        f_int_ejecutar("insert into ort_programacion (`id_documento.ot`, id_usuario, `id_catalogo.actividad`, desde_fh, duracion, id_reporteTecnico, comentario, eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                                       "values (@ot, @tecnico, @actividad, @desde, @duracion, @reporte, @comentario, @eid, @uid, 1, @fecha, @fecha, @usuario, @usuario)",
-                                       "@ot", l_int_ot, "@tecnico", l_int_tecnico, "@actividad", l_int_actividad, "@desde", p_dat_inicio, "@duracion", l_dbl_duracion, "@reporte", p_int_id,
+                        f_int_ejecutar("insert into ort_programacion (`id_documento.ot`, id_usuario, `id_catalogo.actividad`, desde_fh, duracion, id_reporteTecnico, id_tipoProgramacion, comentario, eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                                       "values (@ot, @tecnico, @actividad, @desde, @duracion, @reporte, @tipo, @comentario, @eid, @uid, 1, @fecha, @fecha, @usuario, @usuario)",
+                                       "@ot", l_int_ot, "@tecnico", l_int_tecnico, "@actividad", l_int_actividad, "@desde", p_dat_inicio, "@duracion", l_dbl_duracion, "@reporte", p_int_id, "@tipo", TIPO_REPORTADA,
                                        "@comentario", If(p_str_comentario, ""), "@eid", m_str_eid, "@uid", m_str_uid, "@fecha", Now, "@usuario", m_int_usuario)
                     Next
                 Next

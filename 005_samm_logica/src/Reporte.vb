@@ -436,9 +436,9 @@
             Return l_lst
         End Function
         Private Shared Sub s_insertarProgramacion(ByVal p_int_reporte As Integer, ByVal p_int_ot As Integer, ByVal p_int_tecnico As Integer, ByVal p_int_actividad As Integer, ByVal p_dat_desde As Date, ByVal p_dbl_horas As Double, ByVal p_str_comentario As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String)
-            f_int_ejecutar("insert into ort_programacion (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_reporteTecnico, `id_documento.ot`, id_usuario, `id_catalogo.actividad`, desde_fh, duracion, comentario)" &
-                           " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @r, @ot, @t, @a, @d, @h, @c)",
-                           "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@r", p_int_reporte, "@ot", p_int_ot, "@t", p_int_tecnico, "@a", p_int_actividad, "@d", p_dat_desde, "@h", p_dbl_horas, "@c", If(p_str_comentario, ""))
+            f_int_ejecutar("insert into ort_programacion (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_reporteTecnico, `id_documento.ot`, id_usuario, `id_catalogo.actividad`, desde_fh, duracion, comentario, id_tipoProgramacion)" &
+                           " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @r, @ot, @t, @a, @d, @h, @c, @tipo)",
+                           "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@r", p_int_reporte, "@ot", p_int_ot, "@t", p_int_tecnico, "@a", p_int_actividad, "@d", p_dat_desde, "@h", p_dbl_horas, "@c", If(p_str_comentario, ""), "@tipo", CInt(enu_tipoProgramacion.Reporte))
         End Sub
         ' Las programaciones de cada técnico en el reporte y la OT quedan una tras otra desde la primera.
         Private Shared Sub s_encadenarProgramaciones(ByVal p_int_reporte As Integer, ByVal p_int_ot As Integer, ByVal p_int_usuario As Integer)

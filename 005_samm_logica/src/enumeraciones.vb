@@ -933,7 +933,7 @@
         [disponible] = 5
         [PRO] = 6
         [Reagendado] = 7
-        [Reporte] = 8
+        [Reporte] = 6
         [Individual] = 9
         [trabajoEnSitio] = 10
     End Enum

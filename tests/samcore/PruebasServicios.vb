@@ -217,9 +217,12 @@ Namespace samcore_pruebas
             Dim l_obj As IDiarioTecnico = FabricaDiarioTecnico.f_obj_obtenerDiario(1, "01", "")
             Dim l_tup As (Texto As String, TextoEnriquecido As String) = ("trabajo", "<b>trabajo</b>")
 
-            Assert.Equal("", l_obj.f_str_crearReporteTecnicoConControlTiempos(New ArrayList From {CStr(l_int_ot)}, New ArrayList, New ArrayList From {l_str_login}, l_dat_inicio, 2, l_tup, l_tup, l_tup, False, False, "", "", "", "", ""))
-            Dim l_str_repetido As String = l_obj.f_str_crearReporteTecnicoConControlTiempos(New ArrayList From {CStr(l_int_ot)}, New ArrayList, New ArrayList From {l_str_login}, l_dat_inicio, 2, l_tup, l_tup, l_tup, False, False, "", "", "", "", "")
-            Assert.StartsWith(respuesta.multiple.ToString() & "|", l_str_repetido)
+            ' el reporte nuevo vuelve como "multiple|id" (el formulario lo completa); repetido, devuelve el mismo sin crear otro
+            Dim l_str_nuevo As String = l_obj.f_str_crearReporteTecnicoConControlTiempos(New ArrayList From {CStr(l_int_ot)}, New ArrayList, New ArrayList From {l_str_login}, l_dat_inicio, 2, l_tup, l_tup, l_tup, False, False, "", "", "", "", "")
+            Assert.StartsWith(respuesta.multiple.ToString() & "|", l_str_nuevo)
+            Assert.Equal(l_str_nuevo, l_obj.f_str_crearReporteTecnicoConControlTiempos(New ArrayList From {CStr(l_int_ot)}, New ArrayList, New ArrayList From {l_str_login}, l_dat_inicio, 2, l_tup, l_tup, l_tup, False, False, "", "", "", "", ""))
+            Assert.Equal(1, CInt(f_obj_escalar("select count(*) from ort_reporteTecnico where `id_documento.ot` = @ot", "@ot", l_int_ot)))
+
             Dim l_str_cruce As String = l_obj.f_str_crearReporteTecnicoConControlTiempos(New ArrayList From {"0"}, New ArrayList, New ArrayList From {l_str_login}, l_dat_inicio.AddHours(1), 1, l_tup, l_tup, l_tup, False, False, "", "", "", "", "")
             Assert.StartsWith(respuesta.fallo.ToString() & "|", l_str_cruce)
         End Sub
