@@ -18,7 +18,7 @@
             <asp:Image ID="image" runat="server" />
             <asp:Label ID="Label1" runat="server"></asp:Label>
             <asp:Panel ID="pnl_control" runat="server"></asp:Panel>
-            <asp:UpdatePanel ID="UpdatePanel" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel>
+            <asp:UpdatePanel ID="UpdatePanel" runat="server" UpdateMode="Conditional"><ContentTemplate></ContentTemplate></asp:UpdatePanel>
             <asp:Panel ID="pnl_buscar" runat="server"></asp:Panel>
             <asp:GridView ID="grd_buscar" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" /> <asp:DropDownList ID="drp_buscar" runat="server" /> <asp:CheckBox ID="chb_seleccionar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" />

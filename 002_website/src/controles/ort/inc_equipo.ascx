@@ -24,26 +24,39 @@
         <tr id="tr_tipo_ot" runat="server">
           <td>
             <asp:Label ID="lbl_tipo_ot" runat="server"></asp:Label>
-            <uc:controles_busquedaAvanzada ID="bus_tipo_ots" runat="server" />
+            <uc:controles_busquedaAvanzada ID="bus_tipo_ots" a_str_tabla="doc_subtipoDocumento" runat="server" />
           </td>
         </tr>
         <tr id="tr_nuevaOt" runat="server">
           <td>
             <asp:Label ID="lbl_tiposervicio" runat="server"></asp:Label>
             <uc:controles_busquedaAvanzada ID="bus_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
+          </td>
+        </tr>
+        <tr>
+          <td>
             <samm:BotonImagen ID="bti_crearOT" runat="server" SkinID="Nuevo" />
             <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
             <samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" />
-            <asp:GridView ID="grs_otsEquipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:LinkButton ID="lnk_documento" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-            <uc:controles_generales_tabs ID="tab_equi" runat="server" />
-            <uc:controles_ort_inc_fallas ID="ort_fallas1" runat="server" />
-            <uc:controles_ort_ort_variables ID="inc_variables" runat="server" />
-            <uc:controles_ort_inc_tiempos ID="ort_tiempo1" runat="server" />
-            <uc:controles_doc_inc_pendientes ID="ort_pendiente1" runat="server" />
-            <uc:controles_ort_ort_reporteTecnico_equipo ID="ort_reporte" runat="server" />
           </td>
         </tr>
       </table>
+    </td>
+  </tr>
+  <tr>
+    <td>
+      <asp:GridView ID="grs_otsEquipos" runat="server" AutoGenerateColumns="False">
+        <Columns>
+          <asp:TemplateField HeaderText="doc_documento_ot_pruebachecklist_id_documento_ot"><ItemTemplate><asp:LinkButton ID="lnk_documento" runat="server" Text='<%# Eval("documento") %>' CommandName='<%# Eval("ot") %>' CommandArgument='<%# Eval("id") %>'></asp:LinkButton></ItemTemplate></asp:TemplateField>
+          <asp:BoundField DataField="equipo" HeaderText="doc_documento_ot_id_equipo" />
+        </Columns>
+      </asp:GridView>
+      <uc:controles_generales_tabs ID="tab_equi" runat="server" />
+      <uc:controles_ort_inc_fallas ID="ort_fallas1" runat="server" />
+      <uc:controles_ort_ort_variables ID="inc_variables" runat="server" />
+      <uc:controles_ort_inc_tiempos ID="ort_tiempo1" runat="server" />
+      <uc:controles_doc_inc_pendientes ID="ort_pendiente1" runat="server" />
+      <uc:controles_ort_ort_reporteTecnico_equipo ID="ort_reporte" runat="server" />
     </td>
   </tr>
 </table>

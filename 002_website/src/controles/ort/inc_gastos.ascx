@@ -19,7 +19,7 @@
             <asp:GridView ID="grd_detalleGasto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbDetalle" runat="server" SkinID="Detalle" /> <asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:TextBox ID="txt_detalle" runat="server" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <asp:Label ID="lbl_mensajeGasto" runat="server"></asp:Label>
             <asp:Label ID="lbl_mensajeGasto2" runat="server"></asp:Label>
-            <asp:UpdatePanel ID="UpdatePanel2" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel>
+            <asp:UpdatePanel ID="UpdatePanel2" runat="server" UpdateMode="Conditional"><ContentTemplate></ContentTemplate></asp:UpdatePanel>
             <samm:BotonImagen ID="bti_guardarGasto" runat="server" SkinID="Guardar" />
             <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
             <uc:controles_general_popup ID="popupInterno1" runat="server" />
