@@ -2017,8 +2017,11 @@ CREATE TABLE `doc_pendienteDocumento_doc_itemDocumento` (
   `id_usuario_creo` int NULL,
   `id_usuario_modifico` int NULL,
   `pendienteDocumento_doc_itemDocumento` varchar(255) NULL,
-  `pendienteDocumento_doc_itemDocumento_codigo` varchar(255) NULL
+  `pendienteDocumento_doc_itemDocumento_codigo` varchar(255) NULL,
+  `id_pendienteDocumento` int NULL,
+  `id_itemDocumento` int NULL
 );
+
 
 CREATE TABLE `doc_pregunta` (
   `id` int NOT NULL AUTO_INCREMENT PRIMARY KEY,
@@ -2665,12 +2668,13 @@ CREATE TABLE `equ_trazabilidad` (
   `id_estadoEquipo` int NULL,
   `trazabilidad` varchar(255) NULL,
   `id_documento` int NULL,
-  `id_reporteTecnico` int NULL,
+  `id_reporteTecnico` int NULL DEFAULT 0,
   `esSoporte` tinyint(1) NULL,
   `id_equipo_padre` int NULL,
   `id_cicloHorometro` int NULL,
   `id_alquiler` int NULL,
-  `id_evento` int NULL,
+  `id_evento` int NULL DEFAULT 0,
+
   `id_prestamo` int NULL,
   `trazabilidad_codigo` varchar(255) NULL,
   `id_documento.alquiler` int NULL

@@ -19394,13 +19394,16 @@ CREATE OR REPLACE VIEW `view_doc_pendienteDocumento` AS SELECT
   j4.`puedeSerMayor` AS `puedeSerMayor`,
   j4.`puedeSerMenor` AS `puedeSerMenor`,
   j5.`tipoPendiente` AS `tipoPendiente`,
-  j5.`tipoPendiente_codigo` AS `tipoPendiente_codigo`
+  j5.`tipoPendiente_codigo` AS `tipoPendiente_codigo`,
+  j6.`tipoCatalogo` AS `cat_tipoCatalogo_tipoCatalogo`
 FROM `doc_pendienteDocumento` t
 LEFT JOIN `cat_catalogo` j1 ON j1.`id` = t.`id_catalogo`
 LEFT JOIN `doc_documento` j2 ON j2.`id` = t.`id_documento`
 LEFT JOIN `ort_reporteTecnico` j3 ON j3.`id` = t.`id_reporteTecnico`
 LEFT JOIN `doc_tipoDocumento` j4 ON j4.`id` = t.`id_tipoDocumento`
-LEFT JOIN `doc_tipoPendiente` j5 ON j5.`id` = t.`id_tipoPendiente`;
+LEFT JOIN `doc_tipoPendiente` j5 ON j5.`id` = t.`id_tipoPendiente`
+LEFT JOIN `cat_tipoCatalogo` j6 ON j6.`id` = j1.`id_tipoCatalogo`;
+
 
 CREATE OR REPLACE VIEW `view_doc_pendienteDocumento_doc_itemDocumento` AS SELECT
   t.`id` AS `id`,
@@ -19412,9 +19415,13 @@ CREATE OR REPLACE VIEW `view_doc_pendienteDocumento_doc_itemDocumento` AS SELECT
   t.`id_usuario_creo` AS `id_usuario_creo`,
   t.`id_usuario_modifico` AS `id_usuario_modifico`,
   t.`pendienteDocumento_doc_itemDocumento` AS `pendienteDocumento_doc_itemDocumento`,
-  t.`pendienteDocumento_doc_itemDocumento_codigo` AS `pendienteDocumento_doc_itemDocumento_codigo`
+  t.`pendienteDocumento_doc_itemDocumento_codigo` AS `pendienteDocumento_doc_itemDocumento_codigo`,
+  t.`id_pendienteDocumento` AS `id_pendienteDocumento`,
+  t.`id_itemDocumento` AS `id_itemDocumento`,
+  j1.`id_documento` AS `doc_pendienteDocumento_id_documento`
 FROM `doc_pendienteDocumento_doc_itemDocumento` t
-;
+LEFT JOIN `doc_pendienteDocumento` j1 ON j1.`id` = t.`id_pendienteDocumento`;
+
 
 CREATE OR REPLACE VIEW `view_doc_pregunta` AS SELECT
   t.`id` AS `id`,

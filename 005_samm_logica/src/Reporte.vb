@@ -174,7 +174,7 @@
         ''' <summary>
         ''' Guarda las fallas que envía la aplicación móvil (tabla reportefallas: idmob, el reporte técnico en idreportetecnico o
         ''' idreporte, la falla en idfalla y, si vienen, la OT en idot o iddocumentoot y la fecha en fecha): cada falla queda en el
-        ''' reporte (ort_reporteTecnico_falla) y como traza del equipo de la OT en el reporte (equ_trazabilidad.id_evento), como
+        ''' reporte (ort_reporteTecnico_falla) y como evento del equipo con su traza en el reporte (s_registrarFallaEquipo), como
         ''' las guarda la pantalla (f_str_guardarFallas); una falla que el reporte ya tiene no se repite. Devuelve, como las demás
         ''' subidas, la tabla reportefallas con idmob, idsamm (id en ort_reporteTecnico_falla) y mensaje ("" o el error).
         ''' </summary>
@@ -206,9 +206,7 @@
                             If l_int_ot <= 0 Then l_int_ot = f_int_valor(l_dtt_reporte.Rows(0)("ot"))
                             Dim l_obj_fecha As Object = f_obj_primeraColumna(l_drw, "fecha", "fechaff")
                             Dim l_dat_fecha As Date = If(IsDate(l_obj_fecha), CDate(l_obj_fecha), If(IsDBNull(l_dtt_reporte.Rows(0)("desde")), Now, CDate(l_dtt_reporte.Rows(0)("desde"))))
-                            f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_documento, id_reporteTecnico, id_evento, fecha_ff)" &
-                                           " values (@eid, '', 1, @ahora, @ahora, @u, @u, (select o.id_equipo from `doc_documento.ot` o where o.id = @ot), @ot, @r, @f, @fecha)",
-                                           "@eid", l_str_eid, "@ahora", Now, "@u", p_int_usuario, "@ot", l_int_ot, "@r", l_int_reporte, "@f", l_int_falla, "@fecha", l_dat_fecha)
+                            s_registrarFallaEquipo(l_str_eid, p_int_usuario, f_int_valor(f_obj_escalar("select id_equipo from `doc_documento.ot` where id = @ot", "@ot", l_int_ot)), l_int_ot, l_int_reporte, l_int_falla, l_dat_fecha)
                         End If
                     End If
                 Catch ex As Exception
@@ -218,6 +216,17 @@
             Next
             Return l_dts
         End Function
+        ' La falla queda como evento del equipo (dis_evento con la falla) y la traza del equipo en el reporte apunta a él.
+        Private Shared Sub s_registrarFallaEquipo(ByVal p_str_eid As String, ByVal p_int_usuario As Integer, ByVal p_int_equipo As Integer, ByVal p_int_ot As Integer, ByVal p_int_reporte As Integer, ByVal p_int_falla As Integer, ByVal p_dat_fecha As Date)
+            Dim l_int_evento As Integer = f_int_valor(f_obj_escalar("insert into dis_evento (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_falla, id_usuario, fechaHoraInicio_ff, evento)" &
+                                                                    " values (@eid, '', 1, @ahora, @ahora, @u, @u, @e, @f, @u, @fecha, (select falla from equ_falla where id = @f)); select last_insert_id()",
+                                                                    "@eid", p_str_eid, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo, "@f", p_int_falla, "@fecha", p_dat_fecha))
+            ' La traza es del tipo evento y lleva el estado y el horómetro que el equipo tiene.
+            f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_documento, id_reporteTecnico, id_evento, fecha_ff, id_tipoTrazabilidad, id_estadoEquipo, horometro)" &
+                           " select @eid, '', 1, @ahora, @ahora, @u, @u, @e, @ot, @r, @ev, @fecha, @tipo, coalesce(max(id_estadoEquipo), 0), coalesce(max(horometroActual), 0) from equ_equipo where id = @e",
+                           "@eid", p_str_eid, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo, "@ot", p_int_ot, "@r", p_int_reporte, "@ev", l_int_evento, "@fecha", p_dat_fecha, "@tipo", CInt(enu_tipoTraza.evento))
+
+        End Sub
         ' Valor de la primera de las columnas que trae la fila; Nothing si no trae ninguna.
         Private Shared Function f_obj_primeraColumna(ByVal p_drw As DataRow, ByVal ParamArray p_strV_columnas() As String) As Object
             For Each l_str As String In p_strV_columnas
@@ -343,9 +352,10 @@
             End Try
         End Function
         ''' <summary>
-        ''' Guarda las fallas marcadas del reporte de la programación: cada falla nueva queda como traza de su OT y equipo en el
-        ''' reporte (equ_trazabilidad.id_evento = falla) y en ort_reporteTecnico_falla; las trazas de la tabla dada (id,
-        ''' id_evento) cuya falla ya no está marcada se inactivan. Como espera la pantalla, devuelve "ok" si guardó y "" si no.
+        ''' Guarda las fallas marcadas del reporte de la programación: cada falla nueva queda como evento del equipo con su traza
+        ''' de la OT en el reporte (s_registrarFallaEquipo) y en ort_reporteTecnico_falla; las trazas de la tabla dada (id,
+        ''' id_evento) cuya falla ya no está marcada se inactivan con su evento. Como espera la pantalla, devuelve "ok" si guardó y "" si no.
+
         ''' </summary>
         Public Shared Function f_str_guardarFallas(ByVal p_intV_fallas As Integer(), ByVal p_obj_programacion As capadatos.samm_datos.ort_programacion, ByVal p_dtt_existentes As DataTable) As String
             If p_obj_programacion Is Nothing OrElse p_obj_programacion.a_int_id <= 0 Then Return ""
@@ -355,23 +365,23 @@
             Dim l_str_eid As String = p_obj_programacion.f_str_getEid()
             Try
                 Dim l_int_equipo As Integer = f_int_valor(f_obj_escalar("select id_equipo from `doc_documento.ot` where id = @ot", "@ot", l_int_ot))
+                ' Las trazas del reporte apuntan a su evento (dis_evento), que lleva la falla.
                 Dim l_lst_existentes As New HashSet(Of Integer)
                 If p_dtt_existentes IsNot Nothing Then
                     For Each l_drw As DataRow In p_dtt_existentes.Rows
-                        Dim l_int_falla As Integer = f_int_valor(l_drw("id_evento"))
+                        Dim l_int_falla As Integer = f_int_valor(f_obj_escalar("select id_falla from dis_evento where id = @ev", "@ev", f_int_valor(l_drw("id_evento"))))
                         If l_lst_fallas.Contains(l_int_falla) Then
                             l_lst_existentes.Add(l_int_falla)
                         Else
                             f_int_ejecutar("update equ_trazabilidad set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @id", "@ahora", Now, "@u", l_int_usuario, "@id", f_int_valor(l_drw("id")))
+                            f_int_ejecutar("update dis_evento set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @ev", "@ahora", Now, "@u", l_int_usuario, "@ev", f_int_valor(l_drw("id_evento")))
                         End If
                     Next
                 End If
                 For Each l_int_falla As Integer In l_lst_fallas
-                    If l_lst_existentes.Contains(l_int_falla) Then Continue For
-                    f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_documento, id_reporteTecnico, id_evento, fecha_ff)" &
-                                   " values (@eid, '', 1, @ahora, @ahora, @u, @u, @e, @ot, @r, @f, @fecha)",
-                                   "@eid", l_str_eid, "@ahora", Now, "@u", l_int_usuario, "@e", l_int_equipo, "@ot", l_int_ot, "@r", l_int_r, "@f", l_int_falla, "@fecha", p_obj_programacion.a_dat_desde_fh)
+                    If Not l_lst_existentes.Contains(l_int_falla) Then s_registrarFallaEquipo(l_str_eid, l_int_usuario, l_int_equipo, l_int_ot, l_int_r, l_int_falla, p_obj_programacion.a_dat_desde_fh)
                 Next
+
                 f_int_ejecutar("update ort_reporteTecnico_falla set active = 0 where id_reportetecnico = @r and active = 1", "@r", l_int_r)
                 For Each l_int_falla As Integer In l_lst_fallas
                     f_int_ejecutar("insert into ort_reporteTecnico_falla (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_falla, id_reportetecnico) values (@eid, '', 1, @ahora, @ahora, @u, @u, @f, @r)",

@@ -121,7 +121,9 @@ Namespace samm_logica_pruebas
             Assert.Equal(l_int_idsamm.ToString(), CStr(l_dtt_respuesta.Rows(0)("idsamm")))
             Assert.Equal("", CStr(l_dtt_respuesta.Rows(0)("mensaje")))
             Assert.Equal("Falla no válida", CStr(l_dtt_respuesta.Rows(1)("mensaje")))
-            Assert.Equal(l_int_equipo, CInt(f_obj_valor("select id_equipo from equ_trazabilidad where id_reporteTecnico = @r and id_evento = @f and active = 1", "@r", l_int_reporte, "@f", l_int_falla)))
+            ' la traza del equipo apunta al evento de la falla, como la lee la pestaña de fallas del reporte
+            Assert.Equal(l_int_equipo, CInt(f_obj_valor("select t.id_equipo from equ_trazabilidad t inner join dis_evento v on v.id = t.id_evento where t.id_reporteTecnico = @r and v.id_falla = @f and t.active = 1", "@r", l_int_reporte, "@f", l_int_falla)))
+
             ' Reenviar la misma falla no la repite.
             Reporte.f_dts_guardarFallas(l_dtt, 1)
             Assert.Equal(1, CInt(f_obj_valor("select count(*) from ort_reporteTecnico_falla where id_reportetecnico = @r and active = 1", "@r", l_int_reporte)))

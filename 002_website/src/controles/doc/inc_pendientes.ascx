@@ -11,6 +11,18 @@
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="ValidationSummary1" runat="server" /></td></tr>
-  <tr><td><asp:GridView ID="grvElementos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drp_clasificacion" runat="server" /> <asp:Label ID="lblId" runat="server"></asp:Label> <asp:TextBox ID="txtCantidad" runat="server" /> <asp:TextBox ID="txt_descripcion" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grvElementos" runat="server" AutoGenerateColumns="False">
+    <Columns>
+      <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" CommandName="Delete" CausesValidation="false" /> <asp:Label ID="lblId" runat="server" Text='<%# Eval("id") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="doc_tipodocumento_tipodocumento" HeaderText="Documento" />
+      <asp:BoundField DataField="codigo" HeaderText="Código" />
+      <asp:BoundField DataField="cat_catalogo_catalogo" HeaderText="Catálogo" />
+      <asp:BoundField DataField="cat_tipoCatalogo_tipocatalogo" HeaderText="Tipo" />
+      <asp:TemplateField HeaderText="Cantidad"><ItemTemplate><asp:TextBox ID="txtCantidad" runat="server" Text='<%# Eval("cantidad") %>' /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Clasificación"><ItemTemplate><asp:DropDownList ID="drp_clasificacion" runat="server" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Descripción"><ItemTemplate><asp:TextBox ID="txt_descripcion" runat="server" Text='<%# Eval("pendienteDocumento") %>' /></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="uso" HeaderText="Uso" HtmlEncode="false" />
+    </Columns>
+  </asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="btiGuardar" runat="server" SkinID="Guardar" /></td></tr>
 </table>

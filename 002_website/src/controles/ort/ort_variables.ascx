@@ -16,7 +16,15 @@
   <tr><td><asp:HyperLink ID="hyp_evento" runat="server"></asp:HyperLink></td></tr>
   <tr><td><asp:Label ID="lbl_reporte" runat="server"></asp:Label></td></tr>
   <tr><td><asp:HyperLink ID="hyp_reporte" runat="server"></asp:HyperLink></td></tr>
-  <tr><td><asp:GridView ID="grvAtributos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_valor" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:RequiredFieldValidator ID="rfv_valor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valor"></asp:RequiredFieldValidator> <asp:Label ID="lbl_vmx" runat="server"></asp:Label> <asp:Label ID="lbl_vmn" runat="server"></asp:Label> <asp:HiddenField ID="hid_id" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grvAtributos" runat="server" AutoGenerateColumns="False">
+    <Columns>
+      <asp:BoundField DataField="cat_atributo_atributo" HeaderText="Variable" />
+      <asp:BoundField DataField="ultimo_valor" HeaderText="Último valor" />
+      <asp:TemplateField HeaderText="Valor"><ItemTemplate><asp:TextBox ID="txt_valor" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id_atributo") %>' Visible="false"></asp:Label> <asp:RequiredFieldValidator ID="rfv_valor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valor" Visible="false" EnableClientScript="false"></asp:RequiredFieldValidator> <asp:HiddenField ID="hid_id" runat="server" Value='<%# If(CStr(Eval("esSeccion")) = "True", "-1", If(IsDBNull(Eval("id")), "0", CStr(Eval("id")))) %>' /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Máximo"><ItemTemplate><asp:Label ID="lbl_vmx" runat="server" Text='<%# Eval("valormaximo") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField HeaderText="Mínimo"><ItemTemplate><asp:Label ID="lbl_vmn" runat="server" Text='<%# Eval("valorminimo") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+    </Columns>
+  </asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>
