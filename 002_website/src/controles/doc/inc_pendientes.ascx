@@ -13,7 +13,7 @@
   <tr><td><asp:ValidationSummary ID="ValidationSummary1" runat="server" /></td></tr>
   <tr><td><asp:GridView ID="grvElementos" runat="server" AutoGenerateColumns="False">
     <Columns>
-      <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbEliminar" runat="server" SkinID="Eliminar" CommandName="Delete" CausesValidation="false" /> <asp:Label ID="lblId" runat="server" Text='<%# Eval("id") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="imbEliminar" runat="server" SkinID="Eliminar" CommandName="Delete" CausesValidation="false" /> <asp:Label ID="lblId" runat="server" Text='<%# Eval("id") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField>
       <asp:BoundField DataField="doc_tipodocumento_tipodocumento" HeaderText="Documento" />
       <asp:BoundField DataField="codigo" HeaderText="Código" />
       <asp:BoundField DataField="cat_catalogo_catalogo" HeaderText="Catálogo" />

@@ -4,6 +4,6 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_observaciones" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label9" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_textoAvanzado ID="txt_observaciones" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_textoAvanzado ID="txt_observaciones" a_int_maxLength="65535" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiGuardar" runat="server" SkinID="Guardar" /></td></tr>
 </table>
