@@ -35,7 +35,7 @@ END //
 CREATE PROCEDURE `_actividadesReporteUnificado`(IN p_idot INT, IN p_tipo INT, IN p_eid VARCHAR(10), IN p_usuario INT)
 BEGIN
   SELECT i.id, a.id AS idCatalogo, REPLACE(REPLACE(COALESCE(a.`catalogo.actividad`, c.catalogo, ''), '"', ''), '''', '') AS textoDescripcion,
-         c.codigoInventario, f.familia AS categoria, i.cantidadPlaneado, i.cantidadEjecutado
+         c.codigoInventario, COALESCE(f.familia, '') AS categoria, i.cantidadPlaneado, i.cantidadEjecutado
   FROM doc_itemDocumento i INNER JOIN `cat_catalogo.actividad` a ON a.id = i.id_catalogo INNER JOIN cat_catalogo c ON c.id = a.id
   LEFT JOIN gen_familia f ON f.id = c.id_familia
   WHERE i.id_documento = p_idot AND i.active = 1

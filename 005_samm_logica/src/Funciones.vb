@@ -29,7 +29,16 @@
         Public Function f_str_version() As String
             Return Aplicacion.f_str_version()
         End Function
-        Public Property FuncionalidadCodigo As String
+        ''' <summary>
+        ''' Funcionalidad (formulario) del reporte técnico, de la que cuelgan los textos por defecto de sus campos (trabajos,
+        ''' compromisos, recomendaciones) que ofrece el reporte del técnico; 0 si no está.
+        ''' </summary>
+        Public ReadOnly Property FuncionalidadCodigo As String
+            Get
+                Return f_int_valor(f_obj_escalar("select id from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'ort_reporteTecnico' and active = 1 order by id")).ToString()
+            End Get
+        End Property
+
         Public Property idioma As Object
         ''' <summary>Estado del formulario al buscar.</summary>
         Public ReadOnly Property COM_str_ESTADO_BUSQUEDA As samm_logica.enu_estadoFormulario

@@ -70,7 +70,10 @@ Namespace samm_datos
         ''' <summary>Programaciones que cumplen el filtro, con su fin (hasta_fh = desde_fh + duracion en horas).</summary>
         Public Shared Function f_dtt_infoProgramaciones(p_str_filtro As String, p_str_eid As String) As DataTable
             Dim l_dtt As DataTable = f_dtt_consultar(str_vista, p_str_filtro, "desde_fh", "", p_str_eid)
+            ' La vista ya trae hasta_fh (desde_fh + duración).
+            If l_dtt.Columns.Contains("hasta_fh") Then Return l_dtt
             l_dtt.Columns.Add("hasta_fh", GetType(Date))
+
             For Each l_dtr As DataRow In l_dtt.Rows
                 If Not IsDBNull(l_dtr("desde_fh")) Then l_dtr("hasta_fh") = CDate(l_dtr("desde_fh")).AddHours(If(IsDBNull(l_dtr("duracion")), 0, CDbl(l_dtr("duracion"))))
             Next

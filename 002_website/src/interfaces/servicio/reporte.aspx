@@ -1,7 +1,7 @@
 <%@ Page Language="vb" AutoEventWireup="false" CodeBehind="~/samm_web/interfaces_servicio_reporte.aspx.vb" Inherits="website.samm_web.interfaces_servicio_reporte" %>
 <!DOCTYPE html>
 <html xmlns="http://www.w3.org/1999/xhtml">
-<head id="Head1" runat="server"><title></title></head>
+<head id="Head1" runat="server"><title></title><script type="text/javascript" src="../../js/reporte/reporte.js"></script></head>
 <body>
 <form id="frm_main" runat="server">
   <asp:ScriptManager ID="ScriptManager1" runat="server" EnablePageMethods="true" />
@@ -41,7 +41,12 @@
     <tr><td><div id="div_variables" runat="server"></div></td></tr>
     <tr><td><span id="lbl_secvariables" runat="server"></span></td></tr>
     <tr><td><span id="lbl_sinVariables" runat="server"></span></td></tr>
-    <tr><td><asp:Repeater ID="rpt_variables" runat="server"><ItemTemplate><asp:GridView ID="grd_atributosVariables" runat="server" OnRowDataBound="grd_atributosVariables_RowDataBound"></asp:GridView> <asp:TextBox ID="txt_valorVariables" runat="server" /> <asp:HiddenField ID="hdd_id" runat="server" /> <asp:RequiredFieldValidator ID="rfv_textoVariables" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valorVariables"></asp:RequiredFieldValidator> <asp:Label ID="lbl_nombreEquipo" runat="server"></asp:Label></ItemTemplate></asp:Repeater></td></tr>
+    <tr><td><asp:Repeater ID="rpt_variables" runat="server"><ItemTemplate><asp:Label ID="lbl_nombreEquipo" runat="server"></asp:Label>
+      <asp:GridView ID="grd_atributosVariables" runat="server" AutoGenerateColumns="False" ShowHeader="False" OnRowDataBound="grd_atributosVariables_RowDataBound"><Columns><asp:TemplateField><ItemTemplate>
+        <div id="lbl_atributosVariables" runat="server"><%# Eval("cat_atributo_atributo") %></div>
+        <asp:TextBox ID="txt_valorVariables" runat="server" /> <asp:RequiredFieldValidator ID="rfv_textoVariables" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valorVariables"></asp:RequiredFieldValidator>
+        <asp:HiddenField ID="hdd_id" runat="server" Value='<%# Eval("id_atributo") %>' /> <asp:HiddenField ID="hdd_detalle" runat="server" Value='<%# Eval("detalle") %>' /> <asp:HiddenField ID="hdd_minimo" runat="server" Value='<%# Eval("valorminimo") %>' /> <asp:HiddenField ID="hdd_maximo" runat="server" Value='<%# Eval("valormaximo") %>' />
+      </ItemTemplate></asp:TemplateField></Columns></asp:GridView></ItemTemplate></asp:Repeater></td></tr>
     <tr><td><div id="div_gastos" runat="server"></div></td></tr>
     <tr><td><span id="lbl_secgastos" runat="server"></span></td></tr>
     <tr><td><span id="lbl_subCat" runat="server"></span></td></tr>
