@@ -147,6 +147,27 @@ Namespace capadatos_pruebas
             Assert.Equal(1, gui_funcionalidad.f_dttgui_funcionalidades("id=" & l_obj_hijo.a_int_id & " and gui_funcionalidad_padre_nombreControl='doc_documento_ot'", "", "id", "").Rows.Count)
         End Sub
 
+
+        <Fact>
+        Public Sub Informacion_de_la_programacion_trae_su_hora_final()
+            ' el reporte del técnico arma inicio y fin de la programación con f_dtt_infoProgramaciones
+            Dim l_int_id As Integer = CInt(tablas.f_dtt_ejecutarcomando("insert into ort_programacion (eid, active, id_usuario, desde_fh, duracion) values ('01', 1, 1, '2026-05-04 08:00:00', 2.5); select last_insert_id()").Rows(0)(0))
+            Dim l_dtt As DataTable = ort_programacion.f_dtt_infoProgramaciones("id =" & l_int_id, "01")
+            Assert.Equal(New Date(2026, 5, 4, 10, 30, 0), CDate(l_dtt.Rows(0)("hasta_fh")))
+        End Sub
+
+        <Fact>
+        Public Sub Actividades_del_reporte_sin_familia_van_en_una_categoria_vacia()
+            ' el reporte del técnico agrupa las actividades de la OT por categoría (la familia del catálogo)
+            Dim l_int_ot As Integer = CInt(tablas.f_dtt_ejecutarcomando("insert into doc_documento (eid, active, id_tipoDocumento) values ('01', 1, 2); select last_insert_id()").Rows(0)(0))
+            Dim l_int_actividad As Integer = CInt(tablas.f_dtt_ejecutarcomando("insert into cat_catalogo (eid, active, catalogo, codigoInventario, id_familia) values ('01', 1, 'Ajuste', 'AJ-" & l_int_ot & "', 0); select last_insert_id()").Rows(0)(0))
+            tablas.f_dtt_ejecutarcomando("insert into `cat_catalogo.actividad` (id, eid, active) values (" & l_int_actividad & ", '01', 1); insert into doc_itemDocumento (eid, active, id_documento, id_catalogo, cantidadPlaneado) values ('01', 1, " & l_int_ot & ", " & l_int_actividad & ", 1); select 1")
+            Dim l_dtt As DataTable = cat_catalogo_actividad.f_dtt_ejecutar_actividadesReporteUnificado(CStr(l_int_ot), 0, "01", 1, "_actividadesReporteUnificado")
+            Assert.Equal(1, l_dtt.Rows.Count)
+            Assert.Equal("AJ-" & l_int_ot, CStr(l_dtt.Rows(0)("codigoInventario")))
+            Assert.Equal("", l_dtt.Rows(0)("categoria"))
+        End Sub
     End Class
+
 
 End Namespace

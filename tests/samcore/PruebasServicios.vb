@@ -206,7 +206,10 @@ Namespace samcore_pruebas
             Assert.Equal(1, CInt(f_obj_escalar("select count(*) from ort_programacion where id_reporteTecnico = @r and id_usuario = @t and `id_catalogo.actividad` = @a and `id_documento.ot` = @ot",
                                                "@r", l_int_reporte, "@t", l_int_tecnico, "@a", l_int_actividad, "@ot", l_int_ot)))
             Assert.Equal(2.5, CDbl(f_obj_escalar("select duracion from ort_programacion where id_reporteTecnico = @r", "@r", l_int_reporte)))
+            ' del tipo reportada (6), el que leen las páginas del reporte técnico
+            Assert.Equal(6, CInt(f_obj_escalar("select id_tipoProgramacion from ort_programacion where id_reporteTecnico = @r", "@r", l_int_reporte)))
         End Sub
+
 
         <Fact>
         Public Sub ReporteTecnico_ControlDeTiemposNoRepiteNiCruzaHoras()

@@ -95,6 +95,22 @@ Namespace samm_logica_pruebas
             Assert.Equal("10[%] [_]x", Seguridad.f_str_AsegurarSQL("10% _x", True, enu_tipoConsulta.select))
             Assert.Equal("O'Brien", Seguridad.f_str_AsegurarSQL("O'Brien", False, enu_tipoConsulta.NO_Reemplazar_Comillas_Simples))
         End Sub
+
+        <Fact>
+        Public Sub PestanasDelEquipoDelReporteTecnico_ElAdministradorLasTiene()
+            ' las pestañas del equipo del reporte técnico (hijas de su sección inc_equipo) que arma ort_inc_equipo
+            Dim l_int_equipo As Integer = CInt(capadatos.samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=1 and nombreControl='inc_equipo'", , "id").Rows(0)("id"))
+            Dim l_dtt_pestanas As DataTable = capadatos.samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=1 and id_funcionalidad=" & l_int_equipo, "orden", "id,nombreControl")
+            Assert.Equal({"ort_variables", "inc_fallas", "inc_tiempos", "inc_pendientes", "inc_observaciones"}, l_dtt_pestanas.AsEnumerable().Select(Function(r) CStr(r("nombreControl"))).ToArray())
+            Dim l_obj_seguridad As New Seguridad()
+            For Each l_drw As DataRow In l_dtt_pestanas.Rows
+                Dim l_dtt As DataTable = l_obj_seguridad.f_dtt_permisoTabEquipos(1, CInt(l_drw("id")))
+                Assert.Equal(1, New DataView(l_dtt, "nombreControl = '" & CStr(l_drw("nombreControl")) & "'", "", DataViewRowState.CurrentRows).Count)
+            Next
+            ' un perfil sin la pestaña asignada no la tiene
+            Assert.Equal(0, l_obj_seguridad.f_dtt_permisoTabEquipos(f_int_nuevo("insert into seg_perfil (eid, active, perfil) values ('01', 1, @n)", "@n", f_str_nombre("p")), CInt(l_dtt_pestanas.Rows(0)("id"))).Rows.Count)
+        End Sub
     End Class
+
 
 End Namespace

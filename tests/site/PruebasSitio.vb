@@ -75,7 +75,23 @@ Namespace sitio_pruebas
         End Sub
 
         <Fact>
+        Public Sub BotonesDeImagen_EnvianElFormularioUnaSolaVez()
+            ' El clic de un botón de la barra solo valida (WebForm_DoPostback con clientSubmit en false): el envío lo hace el
+            ' botón; con true el formulario llegaba dos veces (p. ej. dos valores de una variable en el reporte técnico).
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = WebUtility.HtmlDecode(l_obj.f_str_get("/forms/cat/cat_marca.aspx"))
+                Dim l_col As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(l_str_html, "WebForm_DoPostback\(""[^""]*imb\w+"",""[^""]*"",\w+,(\w+),(\w+),(\w+),(\w+)")
+                Assert.True(l_col.Count > 0, "la barra no tiene botones de imagen")
+                For Each l_obj_m As System.Text.RegularExpressions.Match In l_col
+                    Assert.Equal("false", l_obj_m.Groups(4).Value)
+                Next
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub DetrasDeLaLicencia_ElInicioMuestraElMenuConLasPantallas()
+
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
 
