@@ -2022,7 +2022,6 @@ CREATE TABLE `doc_pendienteDocumento_doc_itemDocumento` (
   `id_itemDocumento` int NULL
 );
 
-
 CREATE TABLE `doc_pregunta` (
   `id` int NOT NULL AUTO_INCREMENT PRIMARY KEY,
   `eid` varchar(10) NULL,
@@ -2674,7 +2673,6 @@ CREATE TABLE `equ_trazabilidad` (
   `id_cicloHorometro` int NULL,
   `id_alquiler` int NULL,
   `id_evento` int NULL DEFAULT 0,
-
   `id_prestamo` int NULL,
   `trazabilidad_codigo` varchar(255) NULL,
   `id_documento.alquiler` int NULL

@@ -19404,7 +19404,6 @@ LEFT JOIN `doc_tipoDocumento` j4 ON j4.`id` = t.`id_tipoDocumento`
 LEFT JOIN `doc_tipoPendiente` j5 ON j5.`id` = t.`id_tipoPendiente`
 LEFT JOIN `cat_tipoCatalogo` j6 ON j6.`id` = j1.`id_tipoCatalogo`;
 
-
 CREATE OR REPLACE VIEW `view_doc_pendienteDocumento_doc_itemDocumento` AS SELECT
   t.`id` AS `id`,
   t.`eid` AS `eid`,
@@ -19421,7 +19420,6 @@ CREATE OR REPLACE VIEW `view_doc_pendienteDocumento_doc_itemDocumento` AS SELECT
   j1.`id_documento` AS `doc_pendienteDocumento_id_documento`
 FROM `doc_pendienteDocumento_doc_itemDocumento` t
 LEFT JOIN `doc_pendienteDocumento` j1 ON j1.`id` = t.`id_pendienteDocumento`;
-
 
 CREATE OR REPLACE VIEW `view_doc_pregunta` AS SELECT
   t.`id` AS `id`,

@@ -65,12 +65,12 @@ UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Fallas', 'inc_fallas', 
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Tiempos', 'inc_tiempos', 0, 0, p.`id`, 1, 3, 'inc_tiempos', 'inc_tiempos', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 1 AND p.`nombreControl` = 'inc_equipo'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Pendientes', 'inc_pendientes', 0, 0, p.`id`, 1, 4, 'inc_pendientes', 'inc_pendientes', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 1 AND p.`nombreControl` = 'inc_equipo'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Observaciones', 'inc_observaciones', 0, 0, p.`id`, 1, 5, 'inc_observaciones', 'inc_observaciones', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 1 AND p.`nombreControl` = 'inc_equipo';
+
 -- Botón Firmar de la barra del reporte técnico (abre la firma del reporte con su formato).
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Firmar', 'formatos/reporteTecnico', 0, 0, p.`id`, 2, 1, 'firmar', 'firma', '', '', '', 'Firmar', '', 'firmar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'ort_reporteTecnico';
 
--- Unificar registros duplicados
- (C4): botón de la barra de las tablas que tienen su ventana pop_unificar*.
+-- Unificar registros duplicados (C4): botón de la barra de las tablas que tienen su ventana pop_unificar*.
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Unificar', '', 0, 0, p.`id`, 2, 1, 'unificar', 'pop_unificarContacto', '', '', '', 'Unificar', '', 'duplicar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'ter_contacto'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Unificar', '', 0, 0, p.`id`, 2, 1, 'unificar', 'pop_unificarActividades', '', '', '', 'Unificar', '', 'duplicar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'cat_catalogo_actividad'

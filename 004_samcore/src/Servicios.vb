@@ -366,7 +366,6 @@ Public Class DiarioTecnico
         Return respuesta.multiple.ToString() & "|" & l_int_id
     End Function
 
-
     ''' <summary>Reporte de un servicio (con canal de servicio). "exitoso|id" o el error.</summary>
     Public Function f_str_crearReporteTecnicoServ(ByVal p_arr_ots As ArrayList, ByVal p_arr_actividades As ArrayList, ByVal p_arr_tecnicos As ArrayList, ByVal p_dat_inicio As Date, ByVal p_dbl_duracion As Double,
                                                   ByVal p_obj_trabajos As Object, ByVal p_obj_recomendaciones As Object, ByVal p_obj_diagnostico As Object, ByVal p_obj_compromisos As Object,

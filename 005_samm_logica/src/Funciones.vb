@@ -38,7 +38,6 @@
                 Return f_int_valor(f_obj_escalar("select id from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'ort_reporteTecnico' and active = 1 order by id")).ToString()
             End Get
         End Property
-
         Public Property idioma As Object
         ''' <summary>Estado del formulario al buscar.</summary>
         Public ReadOnly Property COM_str_ESTADO_BUSQUEDA As samm_logica.enu_estadoFormulario

@@ -225,7 +225,6 @@
             f_int_ejecutar("insert into equ_trazabilidad (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_equipo, id_documento, id_reporteTecnico, id_evento, fecha_ff, id_tipoTrazabilidad, id_estadoEquipo, horometro)" &
                            " select @eid, '', 1, @ahora, @ahora, @u, @u, @e, @ot, @r, @ev, @fecha, @tipo, coalesce(max(id_estadoEquipo), 0), coalesce(max(horometroActual), 0) from equ_equipo where id = @e",
                            "@eid", p_str_eid, "@ahora", Now, "@u", p_int_usuario, "@e", p_int_equipo, "@ot", p_int_ot, "@r", p_int_reporte, "@ev", l_int_evento, "@fecha", p_dat_fecha, "@tipo", CInt(enu_tipoTraza.evento))
-
         End Sub
         ' Valor de la primera de las columnas que trae la fila; Nothing si no trae ninguna.
         Private Shared Function f_obj_primeraColumna(ByVal p_drw As DataRow, ByVal ParamArray p_strV_columnas() As String) As Object

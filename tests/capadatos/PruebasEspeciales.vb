@@ -169,5 +169,4 @@ Namespace capadatos_pruebas
         End Sub
     End Class
 
-
 End Namespace

@@ -112,5 +112,4 @@ Namespace samm_logica_pruebas
         End Sub
     End Class
 
-
 End Namespace

@@ -91,7 +91,6 @@ Namespace sitio_pruebas
 
         <Fact>
         Public Sub DetrasDeLaLicencia_ElInicioMuestraElMenuConLasPantallas()
-
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
 

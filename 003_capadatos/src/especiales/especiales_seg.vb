@@ -73,7 +73,6 @@ Namespace samm_datos
             ' La vista ya trae hasta_fh (desde_fh + duración).
             If l_dtt.Columns.Contains("hasta_fh") Then Return l_dtt
             l_dtt.Columns.Add("hasta_fh", GetType(Date))
-
             For Each l_dtr As DataRow In l_dtt.Rows
                 If Not IsDBNull(l_dtr("desde_fh")) Then l_dtr("hasta_fh") = CDate(l_dtr("desde_fh")).AddHours(If(IsDBNull(l_dtr("duracion")), 0, CDbl(l_dtr("duracion"))))
             Next
