@@ -68,7 +68,7 @@ function f_str_calculaCruceDispHora(ot, idDuracion, idFecha, idHora, idHoraFin, 
 // Tiempos del reporte (controles/ort/inc_tiempos.ascx): la duración de la actividad = hora hasta - hora desde ("H:m"),
 // escrita con el separador decimal que usa el filtro de teclas de la caja (pulsaNumero(..., 'separador')).
 function calcularFechaFinDesdeDuracionTiempo(desde, idHoraHasta, idCantidad) {
-    var ini = f_dbl_horas(desde), fin = f_dbl_horas((document.getElementById(idHoraHasta) || {}).value);
+    var p = String(desde).split(':'), ini = parseInt(p[0], 10) + parseInt(p[1], 10) / 60, fin = f_dbl_horas((document.getElementById(idHoraHasta) || {}).value);
     var c = document.getElementById(idCantidad);
     if (isNaN(ini) || isNaN(fin) || !c) { return; }
     var separador = (/'([.,])'\)/.exec(c.getAttribute('onkeypress') || '') || [])[1] || '.';
