@@ -59,8 +59,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'Contratos', 'con', 'True', 'Contratos', 'Módulo de contratos activo'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'devolverElementosOT', 'documentos', '0', 'devolverElementosOT', '1: al cambiar de estado la OT devuelve sus elementos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'sitioTecnicoRT_defectoSeccionesOT', 'ots', '9,15,16', 'sitioTecnicoRT_defectoSeccionesOT', 'Secciones (enu_seccionesReporte) del reporte técnico que la aplicación móvil muestra por defecto'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'config_Secciones_Reporte_Trabajo', 'ots', '9,15,16,4,17,6,2,8', 'config_Secciones_Reporte_Trabajo', 'Secciones (enu_seccionesReporte) del reporte de trabajo del técnico'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'registrosEnCheckList', 'ots', '10', 'registrosEnCheckList', 'Registros por página de la lista de chequeo del reporte del técnico');
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'config_Secciones_Reporte_Trabajo', 'ots', '9,15,16,4,17,6,2,8', 'config_Secciones_Reporte_Trabajo', 'Secciones (enu_seccionesReporte) del reporte de trabajo del técnico');
 
 -- Parámetros que las pantallas leen sin valor por omisión (un módulo primero) y los que guardan las pestañas de los maestros
 -- (/forms/gen/maestros.aspx): con filas del módulo la pestaña solo actualiza las que hay, nunca inserta las que faltan.
