@@ -1,2 +1,25 @@
 // Funciones de los formularios de las páginas con grilla.
 function restaurar_enter() { return true; }
+
+// Tercero: con solo "prospecto" marcado (ningún otro tipo en 1) los datos de cliente dejan de ser obligatorios y el
+// contacto pasa a serlo; con cualquier otro tipo vuelven a serlo (lo mismo que s_cambiarEstilo en el servidor).
+function obligatoriosTipoTercero(cliente, proveedor, fabricante, transportador, prospecto, rfvNombreCorto, rfvDireccion,
+    rfvCliente, rfvProveedor, rfvTransportador, rfvFabricante, rfvNit, valZona, valEstado, valNaturaleza, rfvContacto,
+    lblNombreCorto, lblNit, lblZona, lblEstado, lblNaturaleza, lblDireccion, lblContacto, lblCliente, lblFabricante,
+    lblProveedor, lblTransportador, revNit, trCrearDocumento, rfvZona, rfvEstado, rfvNaturaleza) {
+    var valor = function (id) { var m = document.querySelector('#' + id + ' input:checked'); return m ? m.value : ''; };
+    var soloProspecto = valor(prospecto) == '1' && [cliente, proveedor, fabricante, transportador].every(function (id) { return valor(id) != '1'; });
+    [rfvNombreCorto, rfvDireccion, rfvCliente, rfvProveedor, rfvTransportador, rfvFabricante, rfvNit, valZona, valEstado, valNaturaleza,
+        revNit, rfvZona, rfvEstado, rfvNaturaleza].forEach(function (id) {
+        var v = document.getElementById(id);
+        if (v && typeof ValidatorEnable == 'function') ValidatorEnable(v, !soloProspecto);
+    });
+    var c = document.getElementById(rfvContacto);
+    if (c && typeof ValidatorEnable == 'function') ValidatorEnable(c, soloProspecto);
+    [lblNombreCorto, lblNit, lblZona, lblEstado, lblNaturaleza, lblDireccion, lblCliente, lblFabricante, lblProveedor, lblTransportador].forEach(function (id) {
+        var l = document.getElementById(id);
+        if (l) l.className = soloProspecto ? 'lbl' : 'lblobligatorio';
+    });
+    var lc = document.getElementById(lblContacto);
+    if (lc) lc.className = soloProspecto ? 'lblobligatorio' : 'lbl';
+}
