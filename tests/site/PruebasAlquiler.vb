@@ -191,6 +191,19 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
+        ''' <summary>G5: la configuración del alquiler lista los ítems adicionales del documento (la tarifa aún sin línea) con su enlace para editarlos.</summary>
+        <Fact>
+        Public Sub Configuracion_ListaLosAdicionalesDelAlquiler()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                Assert.Equal("/forms/alq/Configuracion.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches("grd_adicional_ctl\d+_lnk_tarifa""[^>]*>Tarifa<", l_str_html)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el

@@ -261,6 +261,8 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_abierta As Integer = f_int_estado(3, "abierta " & l_str_sufijo, 51)
             Dim l_int_aprobada As Integer = f_int_estado(3, "aprobada " & l_str_sufijo, 52)
             Dim l_int_doc As Integer = f_int_documento(3, 0, l_int_abierta)
+            ' en pesos (moneda 1) la ventana no pide tasa de cambio, pero sí las notas
+            f_obj_sql("update doc_documento set id_moneda = 1 where id = @id", "@id", l_int_doc)
             Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc
             Const POPUP As String = "ctl00$cph_barraHerramientas$popupInterno$doc/pop_cambiarEstado.ascx$"
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()

@@ -222,12 +222,18 @@ Namespace sitio_pruebas.seguimiento
         End Sub
 
         <Fact>
-        Public Sub PlanDeVisitasDelContrato_GuardaLaEstrategiaYAfiliaLosEquiposElegidos()
+        Public Sub PlanDeVisitasDelContrato_GuardaLaEstrategiaAfiliaLosEquiposYGeneraLasVisitas()
             s_configSiFalta("con", "Contratos", "True")
             Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
             Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, fechaInicio_ff, fechaFin_ff)" &
                                                            " values ('01', '', 1, now(), 1, @c, 'W-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", Today.AddYears(-1), "@hasta", Today.AddYears(1))
-            Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial) values ('01', '', 1, now(), 1, 0, 'bomba', @s)", "@s", "SER-" & l_str_sufijo)
+            ' modelo del equipo con un tempario de 30 días que se proyecta
+            Dim l_int_modelo As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "modelo " & l_str_sufijo)
+            f_obj_sql("insert into `cat_catalogo.equipo`(id, eid, uid, active, manejaHorometro) values (@id, '01', '', 1, 0)", "@id", l_int_modelo)
+            Dim l_int_tempario As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "rutina " & l_str_sufijo)
+            f_obj_sql("insert into `cat_catalogo.tempario`(id, eid, uid, active, periodoDias, periodoHoras, esCiclico, proyectar) values (@id, '01', '', 1, 30, 0, 0, 1)", "@id", l_int_tempario)
+            f_obj_sql("insert into `cat_catalogo.equipo_catalogo.tempario`(eid, uid, active, `id_catalogo.equipo`, `id_catalogo.tempario`) values ('01', '', 1, @m, @t)", "@m", l_int_modelo, "@t", l_int_tempario)
+            Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial, `id_catalogo.equipo`) values ('01', '', 1, now(), 1, 0, 'bomba', @s, @m)", "@s", "SER-" & l_str_sufijo, "@m", l_int_modelo)
             Dim l_str_ruta As String = "/forms/cnt/cnt_contratoDetalleVisita.aspx?c=" & l_int_contrato
             Const ESTRATEGIA As String = "ctl00$cph_general$inc_estrategia$"
             Const BUSCAR As String = "ctl00$cph_general$inc_buscar$"
@@ -244,7 +250,13 @@ Namespace sitio_pruebas.seguimiento
                 l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
                     {BUSCAR & "grd_equipo$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"}, {BUSCAR & "bti_agregar.x", "1"}, {BUSCAR & "bti_agregar.y", "1"}})
                 Assert.Contains("inc_buscar_lbl_numEquipos"">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_cnt", "numEquiposAfiliacion") & ": 1<", l_str_html)
+                ' paso 3: siguiente lista el equipo con su tempario; generar crea sus visitas
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{BUSCAR & "bti_siguiente.x", "1"}, {BUSCAR & "bti_siguiente.y", "1"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_general$inc_equipos$bti_generar.x", "1"}, {"ctl00$cph_general$inc_equipos$bti_generar.y", "1"}})
+                Assert.Equal(200, l_obj.a_int_estado)
             End Using
+            Assert.True(CInt(f_obj_sql("select count(*) from cnt_visitaFija v inner join cnt_contratoEquipo ce on ce.id = v.id_contratoEquipo where ce.id_contrato = @c and ce.id_equipo = @e and v.`id_catalogo.tempario` = @t and v.active = 1",
+                                       "@c", l_int_contrato, "@e", l_int_equipo, "@t", l_int_tempario)) > 0)
         End Sub
 
         <Fact>
@@ -264,10 +276,17 @@ Namespace sitio_pruebas.seguimiento
                 l_obj_m = Text.RegularExpressions.Regex.Match(l_str_respuesta, ">ok\|(\d+)<")
                 Assert.True(l_obj_m.Success, l_str_respuesta)
                 Assert.Equal("seccion " & l_str_nombre, CStr(f_obj_sql("select seccionAtributo from cat_seccionAtributo where id = @id", "@id", CInt(l_obj_m.Groups(1).Value))))
+                ' una pregunta de selección única con su opción en la sección
+                l_str_respuesta = l_obj.f_str_post(SERVICIO, "", New Dictionary(Of String, String) From {
+                    {"p_str_tipoPeticion", "atb"}, {"p_str_json", "{""id"":0,""active"":true,""nombre"":""pregunta " & l_str_nombre & """,""esVariable"":false,""valormin"":0,""valormax"":0,""obligatorio"":false,""tipo"":4,""orden"":1," &
+                                                               """id_seccionAtributo"":" & l_obj_m.Groups(1).Value & ",""id_pruebaChecklist"":" & l_int_lista & ",""opcionAtributo"":[{""numOpc"":1,""id"":0,""active"":true,""nombre"":""opcion " & l_str_nombre & """,""orden"":1}]}"}})
+                Assert.Contains("""respuesta"": ""ok""", l_str_respuesta)
 
                 Dim l_str_html As String = l_obj.f_str_get("/forms/samm/checkdest.aspx?id=" & l_int_lista)
                 Assert.Equal("/forms/samm/checkdest.aspx", l_obj.f_str_rutaFinal())
                 Assert.Contains(l_str_nombre, l_str_html)
+                Assert.Contains("pregunta " & l_str_nombre, l_str_html)
+                Assert.Contains("opcion " & l_str_nombre, l_str_html)
             End Using
         End Sub
 

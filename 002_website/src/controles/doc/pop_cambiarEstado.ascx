@@ -30,6 +30,10 @@
       <asp:Label ID="lbl_trm" runat="server"></asp:Label>
       <asp:TextBox ID="txt_trm" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_notas" runat="server"></asp:Label>
       <asp:TextBox ID="txt_notas" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_notas" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_notas"></asp:RequiredFieldValidator>
@@ -50,6 +54,10 @@
     <td>
       <asp:Label ID="lbl_fechamovimiento" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_remision" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_maxNotas" runat="server"></asp:Label>
       <asp:Label ID="lbl_correos" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_tipoTabla" runat="server"></asp:RadioButtonList>

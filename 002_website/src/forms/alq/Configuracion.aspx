@@ -64,7 +64,7 @@
     <tr><td><asp:Label ID="lbl_tcantidadAdicional" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_cantidadAdicional" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="btn_aceptarAdicional" runat="server" SkinID="Aceptar" /></td></tr>
-    <tr><td><asp:GridView ID="grd_adicional" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" SkinID="Eliminar" /> <asp:LinkButton ID="lnk_tarifa" runat="server"></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_adicional" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" SkinID="Eliminar" CommandName="eliminarConfiguracion" CommandArgument='<%# Eval("id") %>' /> <asp:LinkButton ID="lnk_tarifa" runat="server" CommandName="editarAdicional" CommandArgument='<%# Eval("id") %>' Text='<%# Eval("itemdocumento") %>'></asp:LinkButton></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><uc:controles_general_popup ID="pop_tarifa" runat="server" /></td></tr>
     <tr><td><uc:controles_general_popup ID="pop_sucursal" runat="server" /></td></tr>
   </table>

@@ -7,7 +7,7 @@
     <tr><td><asp:UpdatePanel ID="updPlantilla" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel></td></tr>
     <tr><td><asp:LinkButton ID="LinkButton1" runat="server"></asp:LinkButton></td></tr>
     <tr><td><input id="hddIdAtributo" runat="server" type="hidden" /></td></tr>
-    <tr><td><asp:Repeater ID="dtlPlantilla" runat="server"><ItemTemplate><asp:Repeater ID="dtlSeccion" runat="server"></asp:Repeater> <asp:Label ID="lblIdSeccion" runat="server"></asp:Label> <asp:Repeater ID="rptOpcionAtributo" runat="server"></asp:Repeater></ItemTemplate></asp:Repeater></td></tr>
+    <tr><td><asp:Repeater ID="dtlPlantilla" runat="server"><ItemTemplate><asp:Label ID="lblIdSeccion" runat="server" Text='<%# Eval("idseccion") %>' Visible="false"></asp:Label> <b><%# Eval("seccion") %></b> <asp:Repeater ID="dtlSeccion" runat="server"><ItemTemplate><div><%# Eval("atributo") %> <asp:Repeater ID="rptOpcionAtributo" runat="server"><ItemTemplate><span><%# Eval("opcionAtributo") %></span> </ItemTemplate></asp:Repeater></div></ItemTemplate></asp:Repeater></ItemTemplate></asp:Repeater></td></tr>
     <tr><td><asp:DropDownList ID="drpAtributos" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
     <tr><td><asp:Repeater ID="rptOpcionesDep" runat="server"><ItemTemplate><asp:Repeater ID="rptOpcionAtributo" runat="server"></asp:Repeater></ItemTemplate></asp:Repeater></td></tr>
     <tr><td><asp:Repeater ID="rptFamilia" runat="server"><ItemTemplate><asp:Repeater ID="rptOpcionAtributo" runat="server"></asp:Repeater></ItemTemplate></asp:Repeater></td></tr>
