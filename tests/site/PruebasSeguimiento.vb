@@ -175,6 +175,23 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>La bandeja de comentarios (documentoComentario.aspx, desde el menú) lista el recordatorio abierto del usuario con su texto.</summary>
+        <Fact>
+        Public Sub BandejaDeComentarios_ListaElRecordatorioDelUsuario()
+            Dim l_str_texto As String = "recordatorio " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_aviso As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, comentario)" &
+                                                        " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, @texto)", "@doc", f_int_documento(2), "@fecha", Now.AddDays(1), "@texto", l_str_texto)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/doc/documentoComentario.aspx")
+                    Assert.Equal("/forms/doc/documentoComentario.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Contains(l_str_texto, l_str_html)
+                End Using
+            Finally
+                f_obj_sql("update doc_documentoComentario set active = 0 where id = @id", "@id", l_int_aviso)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub CalcularFecha_SumaElTiempoDeRespuestaDeLaPrioridad()
             Dim l_int_prioridad As Integer = f_int_insertar("insert into doc_prioridadDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, prioridadDocumento, tiempoRespuesta)" &
