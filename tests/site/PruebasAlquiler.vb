@@ -372,10 +372,12 @@ Namespace sitio_pruebas.alquiler
         ''' G8: el detalle del alquiler (detalleAlquiler.aspx) lista el equipo despachado por facturar, con su multa y el enlace al
         ''' reporte de su hoja de vida (rep_reporte equ/HojaVidaEquipo).
         ''' </summary>
-        <Fact(Skip:="Pendiente: la grilla del detalle (grd_detalleAlquiler) aún no enlaza sus campos en el marcado: grd_detalleAlquiler_RowDataBound da formato a un valor vacío")>
+        <Fact>
         Public Sub DetalleAlquiler_ListaElEquipoConElEnlaceASuHojaDeVida()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
             f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            ' los valores de la línea como los escribe la aplicación (la línea de prueba los deja nulos)
+            s_ejecutar("UPDATE equ_detalleAlquiler SET valorPeriodo = 1000, valorHoraStandBy = 0 WHERE id = @p0", l_obj_alq.a_int_detalle)
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get("/forms/equ/detalleAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
