@@ -258,8 +258,8 @@
                         Dim l_int_k As Integer = 1
                         Dim l_dat_visita As Date = l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias))
                         While l_dat_visita <= l_dat_fin
-                            f_int_ejecutar("insert into cnt_visitaFija (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_contratoEquipo, `id_catalogo.tempario`, fecha_ff, id_contratoDetalleVisita, esPorTrabajo, horometro, fechaCreada_ff)" &
-                                           " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @ce, @t, @f, @d, @pt, @h, @hoy)",
+                            f_int_ejecutar("insert into cnt_visitaFija (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_contratoEquipo, `id_catalogo.tempario`, fecha_ff, id_contratoDetalleVisita, esPorTrabajo, horometro, fechaCreada_ff, `id_documento.ot`)" &
+                                           " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @ce, @t, @f, @d, @pt, @h, @hoy, 0)",
                                            "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@ce", l_int_afiliacion, "@t", CInt(l_objV(0)), "@f", l_dat_visita, "@d", p_obj_detalle.a_int_id,
                                            "@pt", l_bol_porHoras, "@h", If(l_bol_porHoras, CDbl(l_dtt_equipo.Rows(0)("horometro")) + l_int_k * f_dbl_numeroContrato(l_objV(2)), 0.0), "@hoy", Today)
                             l_int_k += 1
