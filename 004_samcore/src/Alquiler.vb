@@ -202,9 +202,9 @@ Public Class ConfiguracionAlquiler
                                "left join doc_itemDocumento i on i.id = l.id_itemDocumento where l.active = 1 and d.`id_documento.alquiler` = @alquiler order by l.fechaInicio_fh", "@alquiler", p_int_idAlquiler)
     End Function
 
-    ''' <summary>Líneas del alquiler que no tienen tarifa.</summary>
+    ''' <summary>Líneas del alquiler que no tienen tarifa, con su equipo o elemento (itemdocumento) que el despacho lista.</summary>
     Public Function f_dtt_tarifasNoasignadas(ByVal p_int_idAlquiler As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As DataTable Implements IConfiguracion.f_dtt_tarifasNoasignadas
-        Return f_dtt_consultar("select * from view_equ_detalleAlquiler d where d.active = 1 and d.`id_documento.alquiler` = @alquiler " &
+        Return f_dtt_consultar("select d.*, coalesce(d.equ_equipo_equipo, d.cat_catalogo_catalogo) as itemdocumento from view_equ_detalleAlquiler d where d.active = 1 and d.`id_documento.alquiler` = @alquiler " &
                                "and not exists (select 1 from alq_tarifa t where t.active = 1 and t.id_detallealquiler = d.id)", "@alquiler", p_int_idAlquiler)
     End Function
 
