@@ -473,9 +473,9 @@
             Next
             Return l_dtt
         End Function
-        ''' <summary>Cómo se calcula el margen de los ítems (gen_config general/calcular_margen_doc, valor numérico de enu_calcularMargen).</summary>
+        ''' <summary>Cómo se calcula el margen de los ítems (gen_config documentos/calcular_margen_doc, valor numérico de enu_calcularMargen).</summary>
         Public Shared Function f_enu_obtenerCalculoMargen(ByVal p_str_eid As String) As samm_logica.enu_calcularMargen
-            Dim l_str_valor As String = Aplicacion.f_str_parametroGeneral(enu_config.calcular_margen_doc.ToString, "general", p_str_eid)
+            Dim l_str_valor As String = Aplicacion.f_str_parametroGeneral(enu_config.calcular_margen_doc.ToString, "documentos", p_str_eid)
             If IsNumeric(l_str_valor) AndAlso [Enum].IsDefined(GetType(enu_calcularMargen), CInt(l_str_valor)) Then Return CType(CInt(l_str_valor), enu_calcularMargen)
             Dim l_enu As enu_calcularMargen
             If [Enum].TryParse(l_str_valor, True, l_enu) Then Return l_enu

@@ -24,13 +24,13 @@ Namespace Perfil
             If l_dtt.Rows.Count = 0 Then Return ""
             Return If(p_bol_esSucursal, "id", "id_sucursal") & " in (" & Miscelanea.f_str_campoToComas(l_dtt, "id_sucursal", ",") & ")"
         End Function
-        ''' <summary>Cargo de los técnicos externos (gen_config general/cargoTecnicoExterno).</summary>
+        ''' <summary>Cargo de los técnicos externos (gen_config seguridad/cargoTecnicoExterno).</summary>
         Public Function f_int_cargoTecnicoExterno(ByVal p_str_eid As String) As Integer
-            Return f_int_valor(Aplicacion.f_str_parametroGeneral(enu_config.cargoTecnicoExterno.ToString, "general", p_str_eid))
+            Return f_int_valor(Aplicacion.f_str_parametroGeneral(enu_config.cargoTecnicoExterno.ToString, "seguridad", p_str_eid))
         End Function
-        ''' <summary>Perfil de los técnicos externos (gen_config general/perfilTecnicoExterno).</summary>
+        ''' <summary>Perfil de los técnicos externos (gen_config seguridad/perfilTecnicoExterno).</summary>
         Public Function f_int_perfilTecnicoExterno(ByVal p_str_eid As String) As Integer
-            Return f_int_valor(Aplicacion.f_str_parametroGeneral(enu_config.perfilTecnicoExterno.ToString, "general", p_str_eid))
+            Return f_int_valor(Aplicacion.f_str_parametroGeneral(enu_config.perfilTecnicoExterno.ToString, "seguridad", p_str_eid))
         End Function
         ' El tercero del contacto asociado al usuario cuando su perfil tiene marcada la columna dada (paraCliente, paraProveedor).
         Private Function f_int_terceroDelPerfil(ByVal p_obj_usuario As Object, ByVal p_str_columnaPerfil As String) As Integer

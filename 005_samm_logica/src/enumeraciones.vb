@@ -273,7 +273,7 @@
         [preliquidacionConsolidadoCliente] = 57
         [preliquidacionConsolidadoDistribuidor] = 58
         [preliquidacionConsolidadoFabricante] = 59
-        [prf_administrar_contactos_x_jerarquia] = 60
+        [administrarContactosXJerarquia] = 60
         [prf_archivos_items_cotizacion] = 61
         [prf_cot_costear_valor_ingreso] = 62
         [prf_cot_dias_alrm_fech_lim] = 63
@@ -286,7 +286,7 @@
         [prf_estrategia_costo] = 70
         [prf_facturar_todo_elemento] = 71
         [prf_maneja_almacen] = 72
-        [prf_servicio_a_prospecto] = 73
+        [PermitirServicioProspecto] = 73
         [prf_usar_clientes_asociados_documentos] = 74
         [prf_usar_devolucion_x_elemento] = 75
         [prf_usar_soporte_item] = 76
@@ -334,7 +334,7 @@
         [tempariosParaOts] = 118
         [textoMapearMime] = 119
         [tiempoejecucion] = 120
-        [usar_hilos_conversacion] = 121
+        [UsarHilosConversacion] = 121
         [a_equ_detalleAlquiler_dato_subtipoPreliquidaciones] = 122
         [actualizarVisitas] = 123
         [alq_ejecutardevolucion] = 124

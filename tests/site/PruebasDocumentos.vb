@@ -196,7 +196,7 @@ Namespace sitio_pruebas.documentos
             f_obj_consultar("update doc_subtipoDocumento set subtipoDocumento_codigo = '' where subtipoDocumento_codigo is null")
             ' foto del registro (solicitud, cotización, entrada) y bloqueo de campos de la OT con contrato
             s_configuracion("general", "tomaFotoEnBD", "0")
-            s_configuracion("con", "bloquearCamposOT", "0")
+            s_configuracion("con", "bloquearCamposOrdenServicio", "0")
         End Sub
 
         ''' <summary>Inactiva los estados y subtipos de la prueba: sus tipos son los reales y otras pruebas los consultan.</summary>

@@ -301,8 +301,8 @@ Partial Public Class controles_seg_doc_documento_ot
             lbl_taxonomia.Visible = True
 
             'campo bloqueo sucursal, cliente y equipo
-            If CInt(gen_config.f_dttgen_configes("modulo = 'con' and config='bloquearCamposOT'", "eid", "valor", web.f_str_empresaActual()).Rows.Item(0).Item("valor")) = 1 Then
-                ' The config read above needs a 'bloquearCamposOT' row for the current company,
+            If CInt(gen_config.f_dttgen_configes("modulo = 'con' and config='bloquearCamposOrdenServicio'", "eid", "valor", web.f_str_empresaActual()).Rows.Item(0).Item("valor")) = 1 Then
+                ' The config read above needs a 'bloquearCamposOrdenServicio' row (the contract tab's setting) for the current company,
                 ' because row 0 is read without a count check. The work order is loaded first,
                 ' because AndAlso evaluates left to right, so it is built even when the selected
                 ' id is 0. Equipment, branch and client lock only when inserting from a selected

@@ -661,7 +661,7 @@ Partial Class controles_barraHerramientas
     Public Function f_str_determinarUbicacionArchivos() As String
         ' "1" means files are stored in the database, and any other value means folders. A missing
         ' config row throws.
-        Return CStr(gen_config.f_dttgen_configes("modulo = 'general' AND config='archivosEnBD'", "eid", "id, config,valor", "01").Rows(0)("valor"))
+        Return CStr(gen_config.f_dttgen_configes("modulo = 'general' AND config='arhivosEnBD'", "eid", "id, config,valor", "01").Rows(0)("valor"))
     End Function
 
     Public Function f_str_contarArchivos(ByVal str_commando As String, Optional ByVal p_str_filtro As String = "") As Integer

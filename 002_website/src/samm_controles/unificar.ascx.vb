@@ -195,9 +195,9 @@ Partial Class controles_general_unificar
         Dim str_emp As String = web.f_str_empresaActual("gen_archivo")
         Dim str_codLic As String = web.f_str_licencia(True)
         Dim int_usuario As Integer = web.f_int_usuarioActual
-        ' Files live either in the database or in folders, depending on the archivosEnBD parameter
+        ' Files live either in the database or in folders, depending on the arhivosEnBD parameter
         ' for the current company.
-        If (Aplicacion.f_str_parametroGeneral("archivosEnBD", "general", str_emp) = "1") Then
+        If (Aplicacion.f_str_parametroGeneral("arhivosEnBD", "general", str_emp) = "1") Then
             Dim dtt As DataTable = gen_archivo.f_dttgen_archivos("tabla='" & Me.a_str_tabla.Replace(".", "_") & "' and idObjeto='" & bus_Origen.ValorSeleccionado & "'", "", "id,archivo,archivo_codigo,tabla,descripcion,archivoBinario", str_emp)
             Dim archivo As gen_archivo
             For Each dr As DataRow In dtt.Rows

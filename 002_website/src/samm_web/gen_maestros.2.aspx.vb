@@ -180,10 +180,10 @@ Namespace samm_web
                         ' assignment in this loop.
                         rbl_costearValorIngreso.SelectedValue = str_valor
                         lbl_costearValorIngreso.ToolTip = str_descripcion
-                    Case enu_config.prf_usar_clientes_asociados_documentos.ToString
+                    Case enu_config.CotClientesAsociados.ToString
                         rbl_CotClientesAsociados.SelectedValue = str_valor
                         lbl_CotClientesAsociados.ToolTip = str_descripcion
-                    Case enu_config.prf_administrar_contactos_x_jerarquia.ToString
+                    Case enu_config.administrarContactosXJerarquia.ToString
                         rbl_administrarContactosXJerarquia.SelectedValue = str_valor
                         lbl_administrarContactosXJerarquia.ToolTip = str_descripcion
                     Case enu_config.prf_crear_doc_attr_obligatorio.ToString
@@ -207,9 +207,9 @@ Namespace samm_web
                         rdb_recordatorio.SelectedValue = str_valor
                     Case enu_config.prf_archivos_items_cotizacion.ToString
                         rbl_archivositemsCotizados.SelectedValue = str_valor
-                    Case enu_config.prf_servicio_a_prospecto.ToString
+                    Case enu_config.PermitirServicioProspecto.ToString
                         rbl_servicioProspecto.SelectedValue = str_valor
-                    Case enu_config.usar_hilos_conversacion.ToString
+                    Case enu_config.UsarHilosConversacion.ToString
                         rbl_hilosConversacion.SelectedValue = str_valor
                     Case enu_config.calcular_margen_doc.ToString
                         drp_calcularMargen.SelectedValue = str_valor
@@ -248,9 +248,9 @@ Namespace samm_web
                             dtConfig.a_str_valor = txt_porcentajeUtilidad.Text
                         Case enu_config.prf_cot_costear_valor_ingreso.ToString
                             dtConfig.a_str_valor = rbl_costearValorIngreso.SelectedValue
-                        Case enu_config.prf_usar_clientes_asociados_documentos.ToString
+                        Case enu_config.CotClientesAsociados.ToString
                             dtConfig.a_str_valor = rbl_CotClientesAsociados.SelectedValue
-                        Case enu_config.prf_administrar_contactos_x_jerarquia.ToString
+                        Case enu_config.administrarContactosXJerarquia.ToString
                             dtConfig.a_str_valor = rbl_administrarContactosXJerarquia.SelectedValue
                         Case enu_config.prf_crear_doc_attr_obligatorio.ToString
                             dtConfig.a_str_valor = rdb_crearDocAtributoObligatorio.SelectedValue
@@ -266,9 +266,9 @@ Namespace samm_web
                             dtConfig.a_str_valor = txt_validezCOT.Text
                         Case enu_config.prf_archivos_items_cotizacion.ToString
                             dtConfig.a_str_valor = rbl_archivositemsCotizados.SelectedValue
-                        Case enu_config.prf_servicio_a_prospecto.ToString
+                        Case enu_config.PermitirServicioProspecto.ToString
                             dtConfig.a_str_valor = rbl_servicioProspecto.SelectedValue
-                        Case enu_config.usar_hilos_conversacion.ToString
+                        Case enu_config.UsarHilosConversacion.ToString
                             dtConfig.a_str_valor = rbl_hilosConversacion.SelectedValue
                         Case enu_config.calcular_margen_doc.ToString
                             dtConfig.a_str_valor = drp_calcularMargen.SelectedValue
@@ -284,8 +284,8 @@ Namespace samm_web
                 s_insertarConfig("documentos", enu_config.prf_cot_por_impre.ToString, txt_porcentajeImprevistos.Text)
                 s_insertarConfig("documentos", enu_config.prf_cot_por_util.ToString, txt_porcentajeUtilidad.Text)
                 s_insertarConfig("documentos", enu_config.prf_cot_costear_valor_ingreso.ToString, rbl_costearValorIngreso.SelectedValue)
-                s_insertarConfig("documentos", enu_config.prf_administrar_contactos_x_jerarquia.ToString, rbl_administrarContactosXJerarquia.SelectedValue)
-                s_insertarConfig("documentos", enu_config.prf_usar_clientes_asociados_documentos.ToString, rbl_CotClientesAsociados.SelectedValue)
+                s_insertarConfig("documentos", enu_config.administrarContactosXJerarquia.ToString, rbl_administrarContactosXJerarquia.SelectedValue)
+                s_insertarConfig("documentos", enu_config.CotClientesAsociados.ToString, rbl_CotClientesAsociados.SelectedValue)
                 s_insertarConfig("documentos", enu_config.prf_crear_doc_attr_obligatorio.ToString, rdb_crearDocAtributoObligatorio.SelectedValue)
                 s_insertarConfig("documentos", enu_config.prf_doc_prl_detalle_pre_encabezado.ToString, txt_encabezadoPreliquidacion.Texto)
                 s_insertarConfig("documentos", enu_config.prf_usar_devolucion_x_elemento.ToString, rdb_devolverElemento.SelectedValue)
@@ -293,7 +293,7 @@ Namespace samm_web
                 s_insertarConfig("documentos", enu_config.prf_usar_soporte_item.ToString, rbl_usarSoporteItem.SelectedValue)
                 s_insertarConfig("documentos", enu_config.prf_cot_validez.ToString, txt_validezCOT.Text)
                 s_insertarConfig("documentos", enu_config.prf_archivos_items_cotizacion.ToString, rbl_archivositemsCotizados.SelectedValue)
-                s_insertarConfig("documentos", enu_config.prf_servicio_a_prospecto.ToString, rbl_servicioProspecto.SelectedValue)
+                s_insertarConfig("documentos", enu_config.PermitirServicioProspecto.ToString, rbl_servicioProspecto.SelectedValue)
 
             End If
         End Sub

@@ -30,7 +30,7 @@
         <tr><td><asp:Label ID="lbl_calidad" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_calidad" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_arhivosEnBD" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_arhivosEnBD" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_arhivosEnBD" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:LinkButton ID="lnkMigrar" runat="server"></asp:LinkButton></td></tr>
         <tr><td><asp:Label ID="lbl_mapeoMimesRegistro" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_mapeoMimeRegistro" runat="server"></asp:RadioButtonList></td></tr>
@@ -102,7 +102,7 @@
         <tr><td><asp:Label ID="lbl_reportesNumerados" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_reportesNumerados" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_cierreEvaluacion" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_cierreEvaluacion" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_cierreEvaluacion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_horaInicioProgramacion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_horaInicioProgramacion" runat="server" /></td></tr>
         <tr><td><ajaxToolkit:MaskedEditValidator ID="mev_horaInicioProgramacion" runat="server" ControlToValidate="txt_horaInicioProgramacion" ControlExtender="mee_horaInicioProgramacion" /></td></tr>
@@ -114,7 +114,7 @@
         <tr><td><ajaxToolkit:MaskedEditExtender ID="mee_horaFinProgramacion" runat="server" TargetControlID="txt_horaFinProgramacion" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_horaFinProgramacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horaFinProgramacion"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_cobroActividadHora" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_cobroActividadHora" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_cobroActividadHora" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionCliente" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionCliente" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionDistribuidor" runat="server"></asp:Label></td></tr>
@@ -126,9 +126,9 @@
         <tr><td><asp:Label ID="lbl_peso" runat="server"></asp:Label></td></tr>
         <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
         <tr><td><asp:Label ID="lbl_aprobarAlCrearOT" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_aprobarAlCrearOT" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_aprobarAlCrearOT" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_costeoGastos" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:DropDownList ID="drp_costeogastos" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:DropDownList ID="drp_costeogastos" runat="server"><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_consolidaPreliquidacion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_consolidaPreliquidacion" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_horaEvento" runat="server"></asp:Label></td></tr>
@@ -139,13 +139,13 @@
         <tr><td><asp:Label ID="lbl_cerrarOT" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_cerrarOT" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_taxonomia" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_usarTaxonomia" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_usarTaxonomia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_canOtHome" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_canOtHome" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_controldeTiempos" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_usarControlTiempo" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_usarControlTiempo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_textoEnriquecido" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_textoEnriquecido" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_textoEnriquecido" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_campoTecnico" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_campoTecnico" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_seccionesreporte" runat="server"></asp:Label></td></tr>
@@ -190,7 +190,7 @@
         <tr><td><asp:RangeValidator ID="rgv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad" Type="String"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_costearValorIngreso" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_costearValorIngreso" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_costearValorIngreso" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_archivositemsCotizados" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_archivositemsCotizados" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_CotClientesAsociados" runat="server"></asp:Label></td></tr>
@@ -210,11 +210,11 @@
         <tr><td><asp:Label ID="lbl_usarSoporteItem" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_usarSoporteItem" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_servicioProspecto" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_servicioProspecto" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_servicioProspecto" runat="server"><asp:ListItem Value="True">True</asp:ListItem><asp:ListItem Value="False">False</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_hilosConversacion" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_hilosConversacion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_hilosConversacion" runat="server"><asp:ListItem Value="True">True</asp:ListItem><asp:ListItem Value="False">False</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_calcularMargen" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:DropDownList ID="drp_calcularMargen" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:DropDownList ID="drp_calcularMargen" runat="server"><asp:ListItem Value="5">5</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarDocumentos" runat="server" SkinID="Guardar" /></td></tr>
         <tr><td><asp:ValidationSummary ID="vls_doc" runat="server" /></td></tr>
       </table>
@@ -249,7 +249,7 @@
         <tr><td><asp:Label ID="lbl_crearUsuarioCon" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBox ID="chk_crearUsuarioCon" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_bloquarCamposOT" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_bloquarCamposOT" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_bloquarCamposOT" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarContrato" runat="server" SkinID="Guardar" /></td></tr>
         <tr><td><asp:ValidationSummary ID="vls_con" runat="server" /></td></tr>
       </table>
