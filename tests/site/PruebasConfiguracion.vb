@@ -49,6 +49,52 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ''' <summary>Abre la pestaña de /forms/gen/maestros.aspx, la guarda con los campos dados y devuelve el valor que queda en gen_config (modulo, config).</summary>
+        Private Shared Function f_str_guardarPestana(ByVal p_str_pestana As String, ByVal p_str_boton As String, ByVal p_dic_campos As Dictionary(Of String, String), ByVal p_str_modulo As String, ByVal p_str_config As String) As String
+            f_obj_sql("update gen_config set descripcion = '' where eid = '01' and descripcion is null")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/gen/maestros.aspx"
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "",
+                    New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$" & p_str_pestana}, {"__EVENTARGUMENT", ""}})
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & p_str_boton, p_dic_campos)
+                Return CStr(f_obj_sql("select valor from gen_config where eid = '01' and modulo = @m and config = @c", "@m", p_str_modulo, "@c", p_str_config))
+            End Using
+        End Function
+
+        ' D1: la pestaña de documentos abre y guarda los hilos de conversación bajo el nombre que leen las páginas de documentos.
+        <Fact>
+        Public Sub Parametros_PestanaDocumentos_GuardaLosHilosQueLeenLosDocumentos()
+            Try
+                Assert.Equal("False", f_str_guardarPestana("lnk_doc", "btn_guardarDocumentos",
+                    New Dictionary(Of String, String) From {{GENERAL & "rbl_hilosConversacion", "False"}}, "documentos", "UsarHilosConversacion"))
+            Finally
+                f_obj_sql("update gen_config set valor = 'True' where eid = '01' and modulo = 'documentos' and config in ('UsarHilosConversacion', 'PermitirServicioProspecto')")
+            End Try
+        End Sub
+
+        ' D1: la pestaña de órdenes de trabajo abre (sus listas tienen opciones) y guarda el costeo de gastos.
+        <Fact>
+        Public Sub Parametros_PestanaOTs_AbreYGuardaElCosteoDeGastos()
+            Try
+                Assert.Equal("1", f_str_guardarPestana("lnk_ort", "btn_guardarOTS",
+                    New Dictionary(Of String, String) From {{GENERAL & "drp_costeogastos", "1"}}, "ots", "costeoGastos"))
+            Finally
+                f_obj_sql("update gen_config set valor = '0' where eid = '01' and modulo = 'ots' and config = 'costeoGastos'")
+            End Try
+        End Sub
+
+        ' D1: la pestaña de contratos guarda el bloqueo de los campos de la OT con contrato que lee la OT.
+        <Fact>
+        Public Sub Parametros_PestanaContratos_GuardaElBloqueoQueLeeLaOT()
+            Try
+                Assert.Equal("1", f_str_guardarPestana("lnk_con", "btn_guardarContrato",
+                    New Dictionary(Of String, String) From {{GENERAL & "rbl_bloquarCamposOT", "1"}}, "con", "bloquearCamposOrdenServicio"))
+            Finally
+                f_obj_sql("update gen_config set valor = '0' where eid = '01' and modulo = 'con' and config = 'bloquearCamposOrdenServicio'")
+            End Try
+        End Sub
+
         ' D4: elegir un día del calendario y aceptar el motivo crea el festivo.
         <Fact>
         Public Sub Festivos_ElegirDiaYAceptarMotivo_CreaElFestivo()
