@@ -438,6 +438,9 @@ Namespace sitio_pruebas.acceso
                     l_str_html = l_obj.f_str_get("/forms/cat/cat_marca.aspx")
                     Assert.Equal("/forms/cat/cat_marca.aspx", l_obj.f_str_rutaFinal())
                     Assert.Contains("<option selected=""selected"" value=""" & l_obj_empresa.a_str_codigo & """>", l_str_html)
+                    ' también las que leen la tabla de parámetros directamente (la OT lee PermitirServicioProspecto al abrir)
+                    l_obj.f_str_get("/forms/doc/doc_documento_ot.aspx")
+                    Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
                 End Using
             Finally
                 s_ejecutar("delete from gen_empresa where id = @id", "@id", l_obj_empresa.a_int_id)

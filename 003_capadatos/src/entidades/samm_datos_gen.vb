@@ -640,8 +640,24 @@ Namespace samm_datos
             s_cargar(p_int_id)
         End Sub
 
+        ''' <summary>
+        ''' Filas de gen_config de la empresa. Un parámetro pedido por nombre (config) que la empresa no tiene se lee como en
+        ''' Aplicacion.f_str_parametroGeneral: el de su empresa padre, subiendo por el árbol, y si ninguna lo tiene, el de la
+        ''' empresa por defecto (la de menor código).
+        ''' </summary>
         Public Shared Function f_dttgen_configes(Optional p_str_where As String = "", Optional p_str_orden As String = "", Optional p_str_campos As String = "", Optional p_str_eid As String = "") As DataTable
-            Return f_dtt_consultar(str_vista, p_str_where, p_str_orden, p_str_campos, p_str_eid)
+            Dim l_dtt As DataTable = f_dtt_consultar(str_vista, p_str_where, p_str_orden, p_str_campos, p_str_eid)
+            Dim l_lst_empresas As New List(Of String) From {p_str_eid}
+            Do While l_dtt.Rows.Count = 0 AndAlso Not String.IsNullOrEmpty(p_str_eid) AndAlso If(p_str_where, "").Contains("config")
+                Dim l_dtt_eid As DataTable = f_dtt_consultaParametros("select p.codigo from gen_empresa e inner join gen_empresa p on p.id = e.id_empresa where e.codigo = @eid and e.active = 1 and p.active = 1" &
+                    " union all select min(codigo) from gen_empresa where active = 1", "@eid", l_lst_empresas.Last())
+                Dim l_str_eid As String = (From l_row As DataRow In l_dtt_eid.Rows Let l_str = If(IsDBNull(l_row(0)), "", CStr(l_row(0)))
+                                           Where l_str <> "" AndAlso Not l_lst_empresas.Contains(l_str) Select l_str).FirstOrDefault()
+                If l_str_eid Is Nothing Then Exit Do
+                l_lst_empresas.Add(l_str_eid)
+                l_dtt = f_dtt_consultar(str_vista, p_str_where, p_str_orden, p_str_campos, l_str_eid)
+            Loop
+            Return l_dtt
         End Function
 
         Public Property a_str_valor As String
