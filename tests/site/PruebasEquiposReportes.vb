@@ -449,6 +449,22 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today.AddDays(10), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE id = @p0", l_int_contrato)).Date)
         End Sub
 
+        ''' <summary>H7: el botón Tiempo de respuesta de la barra del contrato abre su ventana, que guarda el tiempo límite del contrato.</summary>
+        <Fact>
+        Public Sub Contrato_TiempoDeRespuesta_GuardaElTiempoDelContrato()
+            Dim l_int_contrato As Integer = f_int_crearContrato()
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & l_int_contrato
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "barraHerramientas$imb_tiempoRespuesta")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}})
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "pop_tiempoRespuesta.ascx$bti_guardar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "pop_tiempoRespuesta.ascx$txt_tiempo"), "24"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+            End Using
+            Assert.Equal(24, CInt(f_obj_escalar("SELECT tiempoLimite FROM cnt_tiempoRespuesta WHERE id_contrato = @p0", l_int_contrato)))
+        End Sub
+
         ''' <summary>Contrato de prueba iniciado hace 30 días que termina en 10.</summary>
         Private Shared Function f_int_crearContrato() As Integer
             Return f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "contrato_codigo", f_str_unico("CT"), "id_tercero", 0,

@@ -8,7 +8,7 @@
   <tr><td><asp:Label ID="lbl_prioridad" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_prioridad" a_str_tabla="doc_prioridadDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estrategia" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_estrategia" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_estrategia" a_str_tabla="doc_estrategiaPrioridad" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
 </table>
