@@ -794,19 +794,19 @@
     End Enum
 
     Public Enum enu_gen_config
-        [Cargo_Ocultar] = 1
-        [Cod_Zona_Ocultar] = 2
-        [Comp_Servicio_Ocultar] = 3
-        [Contacto_Ocultar] = 4
-        [Depto_Ocultar] = 5
-        [Direccion_Ocultar] = 6
-        [email_Ocultar] = 7
-        [EnTaller_Ocultar] = 8
-        [estado_Ocultar] = 9
-        [Fax_Ocultar] = 10
-        [Fecha_Sugerida_Ocultar] = 11
+        [Cargo_Ocultar] = 4
+        [Cod_Zona_Ocultar] = 11
+        [Comp_Servicio_Ocultar] = 2
+        [Contacto_Ocultar] = 3
+        [Depto_Ocultar] = 9
+        [Direccion_Ocultar] = 5
+        [email_Ocultar] = 8
+        [EnTaller_Ocultar] = 13
+        [estado_Ocultar] = 0
+        [Fax_Ocultar] = 7
+        [Fecha_Sugerida_Ocultar] = 1
         [Recla_Fabrica] = 12
-        [Telefono_Ocultar] = 13
+        [Telefono_Ocultar] = 6
     End Enum
 
     Public Enum enu_detalleVisitaCronogramaLight
@@ -912,16 +912,16 @@
     End Enum
 
     Public Enum enu_opcionesSolicitud
-        [cargo] = 1
+        [cargo] = 3
         [contacto] = 2
-        [correo] = 3
-        [Departamento] = 4
-        [direccion] = 5
-        [documento] = 6
-        [fax] = 7
-        [fechaSugerida] = 8
+        [correo] = 7
+        [Departamento] = 8
+        [direccion] = 4
+        [documento] = 0
+        [fax] = 6
+        [fechaSugerida] = 1
         [medioSolicitud] = 9
-        [telefono] = 10
+        [telefono] = 5
         [zona] = 11
     End Enum
 

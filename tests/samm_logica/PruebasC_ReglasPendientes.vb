@@ -30,17 +30,17 @@ Namespace samm_logica_pruebas
             Dim l_str_eid As String = f_str_empresa()
             ' Sin configuración no se oculta nada.
             Assert.Equal("", OT.f_str_camposOcultos(l_str_eid))
-            ' Se muestran todos menos el teléfono (13) y el fax (10).
-            f_int_nuevo("insert into gen_config (eid, active, modulo, config, valor) values (@eid, 1, 'param', 'CamposOT', '1,2,3,4,5,6,7,8,9,11,12')", "@eid", l_str_eid)
+            ' Se muestran todos menos el teléfono (6) y el fax (7): los números de la lista de campos de la OT de la pantalla de parámetros.
+            f_int_nuevo("insert into gen_config (eid, active, modulo, config, valor) values (@eid, 1, 'param', 'CamposOT', '0,1,2,3,4,5,8,9,10,11,12,13')", "@eid", l_str_eid)
             Assert.Equal("fax,ter_sucursal_telefono,telefono", OT.f_str_camposOcultos(l_str_eid))
         End Sub
 
         <Fact>
         Public Sub CamposOcultosSolicitud_OcultaLasColumnasDeLosCamposNoMarcados()
             Dim l_str_eid As String = f_str_empresa()
-            ' Se muestran todos menos la zona (11).
-            f_int_nuevo("insert into gen_config (eid, active, modulo, config, valor) values (@eid, 1, 'param', 'CamposSolicitud', '1,2,3,4,5,6,7,8,9,10')", "@eid", l_str_eid)
-            Assert.Equal("gen_zona_zona_codigo,gen_zona_zona", Documento.f_str_camposOcultosSolicitud(l_str_eid))
+            ' Se muestran todos menos el fax (6): los números de la lista de campos de la solicitud de la pantalla de parámetros.
+            f_int_nuevo("insert into gen_config (eid, active, modulo, config, valor) values (@eid, 1, 'param', 'CamposSolicitud', '0,1,2,3,4,5,7,8,9,10,11')", "@eid", l_str_eid)
+            Assert.Equal("fax,ter_sucursal_Fax", Documento.f_str_camposOcultosSolicitud(l_str_eid))
         End Sub
 
         <Fact>
