@@ -95,6 +95,25 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ' D1: los campos de la OT que la pestaña de parámetros deja sin marcar no se ofrecen en el editor de columnas de la OT.
+        <Fact>
+        Public Sub Parametros_CamposOT_ElEditorDeColumnasDeLaOTQuitaLosNoMarcados()
+            f_obj_sql("delete from gen_config where eid = '01' and modulo = 'param'")
+            Try
+                ' sin parámetros la pestaña marca todos los campos: se desmarca el teléfono (6)
+                Assert.Equal("0,1,2,3,4,5,7,8,9,10,11,12,13,14,15,16,17,18,19", f_str_guardarPestana("lnk_param", "btn_guardarParametros",
+                    New Dictionary(Of String, String) From {{GENERAL & "chb_camposOT$6", ""}}, "param", "CamposOT"))
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?t=col&nc=doc_documento_ot")
+                    Assert.Contains(">enTaller<", l_str_html)
+                    Assert.DoesNotContain(">telefono<", l_str_html)
+                End Using
+            Finally
+                f_obj_sql("delete from gen_config where eid = '01' and modulo = 'param'")
+            End Try
+        End Sub
+
         ' D4: elegir un día del calendario y aceptar el motivo crea el festivo.
         <Fact>
         Public Sub Festivos_ElegirDiaYAceptarMotivo_CreaElFestivo()
