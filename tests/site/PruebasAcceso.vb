@@ -393,6 +393,21 @@ Namespace sitio_pruebas.acceso
             Assert.False(CBool(f_obj_valor("select cambiarClave from seg_usuario where id = @id", "@id", l_int_id)))
         End Sub
 
+        ' A11: la página avisa las reglas de la clave que la pestaña de seguridad de los parámetros guarda (exigeMayusculas).
+        <Fact>
+        Public Sub CambiarClave_AvisaLasReglasDeLosParametros()
+            s_ejecutar("update gen_config set valor = '1' where eid = '01' and modulo = 'seguridad' and config = 'exigeMayusculas'")
+            Try
+                Using l_obj As New ClienteSitio()
+                    l_obj.f_str_crearTicket()
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/general/cambiarclave.aspx")
+                    Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "contraseñaMayuscula")))
+                End Using
+            Finally
+                s_ejecutar("update gen_config set valor = '0' where eid = '01' and modulo = 'seguridad' and config = 'exigeMayusculas'")
+            End Try
+        End Sub
+
         ' A11: con la clave anterior equivocada no cambia nada.
         <Fact>
         Public Sub CambiarClave_ConLaAnteriorEquivocada_NoLaCambia()

@@ -70,15 +70,15 @@ Partial Public Class controles_seg_inc_usuarioGenerarClave
         Dim l_bus_usuario As seg_usuario = New seg_usuario(a_int_idRegistro, web.f_int_usuarioActual)
         l_str_mensajeError = Resources.res_mensajes.contraseñaMalConstruida & "<br />"
 
-        If Aplicacion.f_str_parametroGeneral("claveExigeMayusculas", "seguridad", l_bus_usuario.f_str_getEid()) > "0" Then
+        If Aplicacion.f_str_parametroGeneral("exigeMayusculas", "seguridad", l_bus_usuario.f_str_getEid()) > "0" Then
             l_str_mensajeError = l_str_mensajeError & Resources.res_mensajes.contraseñaMayuscula & "<br />"
         End If
 
-        If Aplicacion.f_str_parametroGeneral("claveExigeNumeros", "seguridad", l_bus_usuario.f_str_getEid()) > "0" Then
+        If Aplicacion.f_str_parametroGeneral("exigeNumeros", "seguridad", l_bus_usuario.f_str_getEid()) > "0" Then
             l_str_mensajeError = l_str_mensajeError & Resources.res_mensajes.contraseñaNumeros & "<br />"
         End If
 
-        If Aplicacion.f_str_parametroGeneral("claveExigeSimbolos", "seguridad", l_bus_usuario.f_str_getEid()) > "0" Then
+        If Aplicacion.f_str_parametroGeneral("exigeSimbolos", "seguridad", l_bus_usuario.f_str_getEid()) > "0" Then
             l_str_mensajeError = l_str_mensajeError & Resources.res_mensajes.contraseñaSimbolos
         End If
 

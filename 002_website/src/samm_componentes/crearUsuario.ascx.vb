@@ -173,16 +173,16 @@ Public Class controles_ter_pop_crearUsuario
 
         l_str_mensaje = Resources.res_mensajes.contraseñaMalConstruida + "<br />"
 
-        If f_str_parametroGeneral("claveExigeMayusculas", "seguridad", l_obj_usuario.f_str_getEid) > "0" Then ' está activado que la contraseña exija mayúsculas 
+        If f_str_parametroGeneral("exigeMayusculas", "seguridad", l_obj_usuario.f_str_getEid) > "0" Then ' está activado que la contraseña exija mayúsculas 
             l_str_mensaje = l_str_mensaje + Resources.res_mensajes.contraseñaMayuscula + "<br />"
         End If
-        If f_str_parametroGeneral("claveExigeNumeros", "seguridad", l_obj_usuario.f_str_getEid) > "0" Then ' está activado que la contraseña exija números 
+        If f_str_parametroGeneral("exigeNumeros", "seguridad", l_obj_usuario.f_str_getEid) > "0" Then ' está activado que la contraseña exija números 
 
             l_str_mensaje = l_str_mensaje + Resources.res_mensajes.contraseñaNumeros + "<br />"
 
         End If
 
-        If f_str_parametroGeneral("claveExigeSimbolos", "seguridad", l_obj_usuario.f_str_getEid) > "0" Then ' está activado que la contraseña exija simbolos 
+        If f_str_parametroGeneral("exigeSimbolos", "seguridad", l_obj_usuario.f_str_getEid) > "0" Then ' está activado que la contraseña exija simbolos 
 
             l_str_mensaje = l_str_mensaje + Resources.res_mensajes.contraseñaSimbolos
 

@@ -214,13 +214,13 @@ Partial Class forms_general_cambiarClave
 
         ' This is a string comparison, not a numeric one. "1" is greater than "0", and an empty
         ' parameter is not.
-        If samm_logica.Aplicacion.f_str_parametroGeneral("claveExigeMayusculas", "seguridad", obj_usuario.f_str_getEid) > "0" Then
+        If samm_logica.Aplicacion.f_str_parametroGeneral("exigeMayusculas", "seguridad", obj_usuario.f_str_getEid) > "0" Then
             str_mensaje = str_mensaje & website.Resources.res_mensajes.contraseñaMayuscula & "<br />"
         End If
-        If samm_logica.Aplicacion.f_str_parametroGeneral("claveExigeNumeros", "seguridad", obj_usuario.f_str_getEid) > "0" Then
+        If samm_logica.Aplicacion.f_str_parametroGeneral("exigeNumeros", "seguridad", obj_usuario.f_str_getEid) > "0" Then
             str_mensaje = str_mensaje & website.Resources.res_mensajes.contraseñaNumeros & "<br />"
         End If
-        If samm_logica.Aplicacion.f_str_parametroGeneral("claveExigeSimbolos", "seguridad", obj_usuario.f_str_getEid) > "0" Then
+        If samm_logica.Aplicacion.f_str_parametroGeneral("exigeSimbolos", "seguridad", obj_usuario.f_str_getEid) > "0" Then
             ' This is the last possible line, so no "<br />" follows it.
             str_mensaje = str_mensaje & website.Resources.res_mensajes.contraseñaSimbolos
         End If
