@@ -273,7 +273,7 @@
         [preliquidacionConsolidadoCliente] = 57
         [preliquidacionConsolidadoDistribuidor] = 58
         [preliquidacionConsolidadoFabricante] = 59
-        [prf_administrar_contactos_x_jerarquia] = 60
+        [administrarContactosXJerarquia] = 60
         [prf_archivos_items_cotizacion] = 61
         [prf_cot_costear_valor_ingreso] = 62
         [prf_cot_dias_alrm_fech_lim] = 63
@@ -286,7 +286,7 @@
         [prf_estrategia_costo] = 70
         [prf_facturar_todo_elemento] = 71
         [prf_maneja_almacen] = 72
-        [prf_servicio_a_prospecto] = 73
+        [PermitirServicioProspecto] = 73
         [prf_usar_clientes_asociados_documentos] = 74
         [prf_usar_devolucion_x_elemento] = 75
         [prf_usar_soporte_item] = 76
@@ -334,7 +334,7 @@
         [tempariosParaOts] = 118
         [textoMapearMime] = 119
         [tiempoejecucion] = 120
-        [usar_hilos_conversacion] = 121
+        [UsarHilosConversacion] = 121
         [a_equ_detalleAlquiler_dato_subtipoPreliquidaciones] = 122
         [actualizarVisitas] = 123
         [alq_ejecutardevolucion] = 124
@@ -794,19 +794,19 @@
     End Enum
 
     Public Enum enu_gen_config
-        [Cargo_Ocultar] = 1
-        [Cod_Zona_Ocultar] = 2
-        [Comp_Servicio_Ocultar] = 3
-        [Contacto_Ocultar] = 4
-        [Depto_Ocultar] = 5
-        [Direccion_Ocultar] = 6
-        [email_Ocultar] = 7
-        [EnTaller_Ocultar] = 8
-        [estado_Ocultar] = 9
-        [Fax_Ocultar] = 10
-        [Fecha_Sugerida_Ocultar] = 11
+        [Cargo_Ocultar] = 4
+        [Cod_Zona_Ocultar] = 11
+        [Comp_Servicio_Ocultar] = 2
+        [Contacto_Ocultar] = 3
+        [Depto_Ocultar] = 9
+        [Direccion_Ocultar] = 5
+        [email_Ocultar] = 8
+        [EnTaller_Ocultar] = 13
+        [estado_Ocultar] = 0
+        [Fax_Ocultar] = 7
+        [Fecha_Sugerida_Ocultar] = 1
         [Recla_Fabrica] = 12
-        [Telefono_Ocultar] = 13
+        [Telefono_Ocultar] = 6
     End Enum
 
     Public Enum enu_detalleVisitaCronogramaLight
@@ -912,16 +912,16 @@
     End Enum
 
     Public Enum enu_opcionesSolicitud
-        [cargo] = 1
+        [cargo] = 3
         [contacto] = 2
-        [correo] = 3
-        [Departamento] = 4
-        [direccion] = 5
-        [documento] = 6
-        [fax] = 7
-        [fechaSugerida] = 8
+        [correo] = 7
+        [Departamento] = 8
+        [direccion] = 4
+        [documento] = 0
+        [fax] = 6
+        [fechaSugerida] = 1
         [medioSolicitud] = 9
-        [telefono] = 10
+        [telefono] = 5
         [zona] = 11
     End Enum
 
