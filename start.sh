@@ -67,6 +67,7 @@ command -v mono >/dev/null 2>&1 && [ -d /usr/lib/mono/4.5 ] || FALTAN="$FALTAN m
 command -v fastcgi-mono-server4 >/dev/null 2>&1 || FALTAN="$FALTAN mono-fastcgi-server4"
 command -v nginx >/dev/null 2>&1 || [ -x /usr/sbin/nginx ] || FALTAN="$FALTAN nginx-light"
 command -v mariadbd >/dev/null 2>&1 || [ -x /usr/sbin/mariadbd ] || FALTAN="$FALTAN mariadb-server"
+[ -f /usr/share/javascript/jquery/jquery.min.js ] || FALTAN="$FALTAN libjs-jquery"
 if [ -n "$FALTAN" ]; then
   echo "instalando:$FALTAN"
   SUDO=""; [ "$(id -u)" != 0 ] && SUDO=sudo
@@ -162,6 +163,8 @@ http {
     location ^~ /api/ { return 404; }
     location ^~ /reportes/ { return 404; }
     location ^~ /soporte/ { return 404; }
+    # jQuery que las páginas cargan de js/bootstrap/jquery.js: el de Debian (libjs-jquery)
+    location = /js/bootstrap/jquery.js { alias /usr/share/javascript/jquery/jquery.min.js; }
     location / {
       fastcgi_pass 127.0.0.1:$PUERTO_FCGI;
       include /etc/nginx/fastcgi_params;

@@ -167,7 +167,7 @@ Partial Public Class interfaces_servicio_reporte
         If l_dtt_datos.Rows.Count > 0 Then
             For Each dr_fila As DataRow In l_dtt_datos.Rows
                 ' With a_bol_checks False the query still runs but nothing on the page changes.
-                If a_bol_checks Then
+                If a_bol_checks AndAlso Not IsDBNull(dr_fila("id_catalogo")) Then
                     Dim l_dtt_actividades As DataTable = samm_datos.cat_catalogo.f_dttcat_catalogos("id=" & dr_fila("id_catalogo"), "", "catalogo, codigoInventario", f_str_empresaActual)
                     If l_dtt_actividades.Rows.Count > 0 Then
                         If a_dtt_actividades Is Nothing Then
