@@ -631,11 +631,11 @@
         End Function
         ' Atributos activos de la prueba de chequeo en su orden (cat_pruebaCheckList_atributo) con el valor registrado al equipo
         ' para la orden de trabajo (o el último del equipo con esa prueba si no se da la orden): id (del valor, nulo si no hay),
-        ' id_atributo, atributo, valor ("" si no hay), fechaToma, id_opcionatributo, valorDefecto, tipo, sección, obligatorio,
+        ' id_atributo, atributo, valor ("" si no hay), fechaToma, id_opcionatributo, valorDefecto (también pruebaCheckList_atributo, que lee el reporte del técnico), tipo, sección, obligatorio,
         ' límites y la prueba.
         Private Shared Function f_dtt_checklist(ByVal p_int_idPrueba As Integer, ByVal p_int_idEquipo As Integer, ByVal p_int_idOT As Integer) As DataTable
             Return f_dtt_consultar("select ea.id, a.id as id_atributo, a.atributo, a.atributo as cat_atributo_atributo, coalesce(ea.equipoAtributo, '') as valor, ea.fecha_ff as fechaToma," &
-                " ea.id_opcionAtributo as id_opcionatributo, pa.valorDefecto, a.id_tipoAtributo as cat_atributo_id_tipoAtributo, a.id_seccionAtributo as cat_atributo_id_seccionAtributo," &
+                " ea.id_opcionAtributo as id_opcionatributo, coalesce(pa.valorDefecto, '') as valorDefecto, coalesce(pa.valorDefecto, '') as pruebaCheckList_atributo, a.id_tipoAtributo as cat_atributo_id_tipoAtributo, a.id_seccionAtributo as cat_atributo_id_seccionAtributo," &
                 " coalesce(a.esObligatorio, 0) as obligatorio, a.ValorMaximo as valormaximo, a.valorMinimo as valorminimo, 0 as esseccion, pa.orden, pa.id_pruebaCheckList as id_pruebachecklist" &
                 " from cat_pruebaCheckList_atributo pa inner join cat_atributo a on a.id = pa.id_atributo and a.active = 1" &
                 " left join equ_equipoAtributo ea on ea.id = (select x.id from equ_equipoAtributo x where @e > 0 and x.id_equipo = @e and x.id_atributo = a.id and x.active = 1" &
