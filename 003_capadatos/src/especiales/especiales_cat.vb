@@ -193,7 +193,6 @@ Namespace samm_datos
         End Function
     End Class
 
-    <Serializable>
     Partial Public Class equ_equipo
 
         ''' <summary>True si el equipo está en un contrato activo y vigente a la fecha (hoy si no se da).</summary>

@@ -29,7 +29,6 @@ Namespace samm_datos
     ''' Cada clase derivada declara Const str_tabla / str_vista y sus propiedades a_tipo_columna.
     ''' Un subtipo (doc_documento.ot, cat_catalogo.equipo) hereda de su padre y comparte el id con la fila del padre.
     ''' </summary>
-    <Serializable>
     Public MustInherit Class EntidadBase
 
         Private m_int_usuario As Integer
