@@ -57,8 +57,9 @@ function autocompletarControl(idCaja, json, tabla, idOculto, valor, descripcion)
     lista.id = idCaja + '_lista';
     lista.innerHTML = '';
     for (var i = 0; i < filas.length; i++) {
+        if (filas[i][descripcion] == null || filas[i][descripcion] === '') { continue; }
         var op = document.createElement('option');
-        op.value = filas[i][descripcion] == null ? '' : filas[i][descripcion];
+        op.value = filas[i][descripcion];
         lista.appendChild(op);
     }
     caja.parentNode.appendChild(lista);
