@@ -125,6 +125,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'nombreVariables', 'ots', '', 'nombreVariables', 'Variables de la sección del reporte'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'registrosEnCheckList', 'ots', '10', 'registrosEnCheckList', 'Registros por página de la lista de chequeo del reporte del técnico'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'ordenesTrabajo', 'ots', '9,13,12,32,26,2,27', 'ordenesTrabajo', 'Secciones (enu_seccionesReporte) que el reporte del técnico valida y guarda'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'ots_tipoFlujo', 'ots', 'act', 'ots_tipoFlujo', 'Pasos del reporte del técnico (act: registra las actividades elegidas)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'equiposPorTercerocomprador', 'ots', '0', 'equiposPorTercerocomprador', 'Equipos por tercero comprador'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'documentosPreferencia', 'ots', '-1', 'documentosPreferencia', 'Documentos de preferencia (-1: ninguno)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'enlazarSugeridosOTOrigen', 'ots', '0', 'enlazarSugeridosOTOrigen', 'Enlazar los sugeridos a la OT de origen (0: no)'),

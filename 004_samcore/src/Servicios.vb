@@ -465,9 +465,9 @@ Public Class DiarioTecnico
                 For Each l_int_tecnico As Integer In l_lst_tecnicos
                     For Each l_int_actividad As Integer In l_lst_actividades
                         If Not l_bol_programacionUsada Then
-                            ' La programación de la que viene el reporte queda reportada con la fecha y duración reales.
-                            f_int_ejecutar("update ort_programacion set id_reporteTecnico = @reporte, id_tipoProgramacion = @tipo, desde_fh = @desde, duracion = @duracion, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id",
-                                           "@reporte", p_int_id, "@tipo", TIPO_REPORTADA, "@desde", p_dat_inicio, "@duracion", l_dbl_duracion, "@fecha", Now, "@usuario", m_int_usuario, "@id", p_int_idProgramacion)
+                            ' La programación de la que viene el reporte queda reportada con la actividad, la fecha y la duración reales.
+                            f_int_ejecutar("update ort_programacion set id_reporteTecnico = @reporte, id_tipoProgramacion = @tipo, `id_catalogo.actividad` = @actividad, desde_fh = @desde, duracion = @duracion, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id",
+                                           "@reporte", p_int_id, "@tipo", TIPO_REPORTADA, "@actividad", l_int_actividad, "@desde", p_dat_inicio, "@duracion", l_dbl_duracion, "@fecha", Now, "@usuario", m_int_usuario, "@id", p_int_idProgramacion)
                             l_bol_programacionUsada = True
                             Continue For
                         End If

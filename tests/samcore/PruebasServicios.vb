@@ -212,6 +212,23 @@ Namespace samcore_pruebas
 
 
         <Fact>
+        Public Sub ReporteTecnico_DesdeUnaProgramacion_EstaQuedaConLaActividadReportada()
+            ' la pestaña de equipos del reporte técnico lee la actividad de cada programación reportada
+            Dim l_str_login As String = f_str_unico("tec")
+            Dim l_int_tecnico As Integer = f_int_crearUsuario(l_str_login, "t", 1)
+            Dim l_int_ot As Integer = f_int_crearAlquiler("OT", 1002)
+            Dim l_str_codigo As String = f_str_unico("ACT")
+            Dim l_int_actividad As Integer = f_int_insertar("insert into cat_catalogo (eid, active, catalogo, codigoInventario) values ('01', 1, 'Ajuste', @c)", "@c", l_str_codigo)
+            s_ejecutar("insert into `cat_catalogo.actividad` (id, eid, active) values (@id, '01', 1)", "@id", l_int_actividad)
+            Dim l_int_prog As Integer = f_int_insertar("insert into ort_programacion (eid, active, `id_documento.ot`, id_usuario, desde_fh, duracion, id_tipoProgramacion) values ('01', 1, @ot, @t, @f, 1, 1)", "@ot", l_int_ot, "@t", l_int_tecnico, "@f", Today.AddHours(9))
+
+            Dim l_str As String = FabricaDiarioTecnico.f_obj_obtenerDiario(1, "01", "").f_str_crearReporteTecnico(New ArrayList From {l_int_ot}, New ArrayList From {l_str_codigo}, New ArrayList From {l_str_login},
+                                                                                                              Today.AddHours(9), 1, "ajustado", "", "", False, False, "", "", "", "", "", l_int_prog)
+            Assert.StartsWith("ok|", l_str)
+            Assert.Equal(l_int_actividad, CInt(f_obj_escalar("select `id_catalogo.actividad` from ort_programacion where id = @id and id_reporteTecnico = @r", "@id", l_int_prog, "@r", CInt(l_str.Substring(3)))))
+        End Sub
+
+        <Fact>
         Public Sub ReporteTecnico_ControlDeTiemposNoRepiteNiCruzaHoras()
             Dim l_str_login As String = f_str_unico("tec")
             f_int_crearUsuario(l_str_login, "t", 1)

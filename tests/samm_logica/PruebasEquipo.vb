@@ -26,6 +26,18 @@ Namespace samm_logica_pruebas
         End Sub
 
         <Fact>
+        Public Sub ListaDeChequeo_ElValorPorDefectoDeUnaPreguntaLlegaConElNombreQueLeeElReporteDelTecnico()
+            ' el reporte del técnico elige la opción por defecto de una lista desplegable de pruebaCheckList_atributo
+            Dim l_int_prueba As Integer = f_int_nuevo("insert into cat_pruebaCheckList (eid, active, pruebaCheckList) values ('01', 1, @n)", "@n", f_str_nombre("lc"))
+            Dim l_int_atributo As Integer = f_int_nuevo("insert into cat_atributo (eid, active, atributo, id_tipoAtributo, id_seccionAtributo) values ('01', 1, @n, 3, 1)", "@n", f_str_nombre("at"))
+            f_int_nuevo("insert into cat_pruebaCheckList_atributo (eid, active, id_atributo, id_pruebaCheckList, orden, valorDefecto) values ('01', 1, @a, @p, 1, '7')", "@a", l_int_atributo, "@p", l_int_prueba)
+
+            Dim l_dtt As DataTable = Equipo.f_dtt_variablesChecklist(0, 0, "01", l_int_prueba, False)
+
+            Assert.Equal("7", CStr(l_dtt.Rows(0)("pruebaCheckList_atributo")))
+        End Sub
+
+        <Fact>
         Public Sub MovimientoHaciaSucursal_DejaElEquipoEnLaSucursal()
             Dim l_int_equipo As Integer = f_int_nuevo("insert into equ_equipo (eid, active, equipo, id_sucursal, id_tercero) values ('01', 1, @n, 0, 0)", "@n", f_str_nombre("eq"))
             Dim l_int_tercero As Integer = f_int_nuevo("insert into ter_tercero (eid, active, tercero) values ('01', 1, @n)", "@n", f_str_nombre("t"))
