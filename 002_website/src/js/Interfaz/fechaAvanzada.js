@@ -24,19 +24,3 @@ function validarFecha(caja) {
     caja.title = ok ? '' : 'dd/mm/aaaa';
     return ok;
 }
-
-// Al salir de la caja de hora (hh:mm, 24 horas) o de fecha (dd/mm/aaaa) de los controles de fecha: un valor que no lo es
-// queda en rojo, con el formato como ayuda.
-function validarHora(caja) {
-    var ok = !caja.value || /^([01]?\d|2[0-3]):[0-5]\d$/.test(caja.value);
-    caja.style.color = ok ? '' : 'red';
-    caja.title = ok ? '' : 'hh:mm';
-    return ok;
-}
-function validarFecha(caja) {
-    var m = /^(\d{1,2})\/(\d{1,2})\/(\d{4})$/.exec(caja.value || ''), d = m ? new Date(+m[3], m[2] - 1, +m[1]) : null;
-    var ok = !caja.value || (d !== null && d.getDate() === +m[1] && d.getMonth() === m[2] - 1);
-    caja.style.color = ok ? '' : 'red';
-    caja.title = ok ? '' : 'dd/mm/aaaa';
-    return ok;
-}
