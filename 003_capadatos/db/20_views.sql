@@ -31121,3 +31121,22 @@ WHERE d.`active` = 1
   AND (d.`estadoalquiler` IN (1, 2)
        OR (d.`estadoalquiler` = 4 AND d.`fechaDevolucion_ff` > COALESCE(d.`fechaUltimaFactura_fh`, d.`fechaInicioFactura_fh`, d.`fechaDespacho_ff`)))
 GROUP BY d.`id_documento.alquiler`;
+
+-- Documentos que pueden ser padre de otro (asociar documento, pop_asociarDocumento): cliente, sucursal y equipo de
+-- cada documento según su tipo (sucursal en los tipos 1 a 7, equipo en solicitud, OT y cotización), subtipo y estado.
+CREATE OR REPLACE VIEW `v_documentosPadreAsociar` AS SELECT
+  d.`id` AS `id`,
+  d.`id_tercero_cliente` AS `id_cliente`,
+  COALESCE(so.`id_sucursal`, ot.`id_sucursal`, rq.`id_sucursal`, co.`id_sucursal`, en.`id_sucursal`, sa.`id_sucursal`, oc.`id_sucursal`, 0) AS `id_sucursal`,
+  COALESCE(so.`id_equipo`, ot.`id_equipo`, co.`id_equipo`, 0) AS `id_equipo`,
+  d.`id_subtipoDocumento` AS `id_subtipoDocumento`,
+  d.`id_estadoTipoDocumento` AS `id_estadoTipoDocumento`
+FROM `doc_documento` d
+LEFT JOIN `doc_documento.solicitud` so ON so.`id` = d.`id`
+LEFT JOIN `doc_documento.ot` ot ON ot.`id` = d.`id`
+LEFT JOIN `doc_documento.requisicion` rq ON rq.`id` = d.`id`
+LEFT JOIN `doc_documento.cotizacion` co ON co.`id` = d.`id`
+LEFT JOIN `doc_documento.entrada` en ON en.`id` = d.`id`
+LEFT JOIN `doc_documento.salida` sa ON sa.`id` = d.`id`
+LEFT JOIN `doc_documento.ordenCompra` oc ON oc.`id` = d.`id`
+WHERE d.`active` = 1;

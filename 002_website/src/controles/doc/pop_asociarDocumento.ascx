@@ -7,7 +7,7 @@
   <tr><td><asp:CheckBox ID="chb_sucursal" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_equipo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_padre" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_padre" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_padre" a_str_tabla="doc_documento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_advertencia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Panel ID="pnl_sinCambioEstado" runat="server"></asp:Panel></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
