@@ -27,31 +27,31 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_consecutivo" runat="server" TargetControlID="txt_consecutivo" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_consecutivo_bus" runat="server" TargetControlID="txt_consecutivo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_programar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_programar" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_programar" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_programar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_programar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_bloqueaDes" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_bloqueaDes" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_bloqueaDes" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_ejecDevolucion" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_ejecDevolucion" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_ejecDevolucion" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_ejecDevolucion" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_ejecDevolucion"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_cerrarSol" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_cerrarSol" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_cerrarSol" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_carg_urgente" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_carg_urgente" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_carg_urgente" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_carg_solicitante" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_carg_solicitante" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_carg_solicitante" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_centroCosto" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_centroCosto" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_centroCosto" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadAuxiliar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_cantidadAuxiliar" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_cantidadAuxiliar" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_incoterm" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_incoterm" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_incoterm" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr id="tr_tipoCobro" runat="server">
     <td>
       <asp:Label ID="lbl_tipocobro" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_tipocobro" runat="server"></asp:DropDownList>
       <asp:Label ID="lbl_mostrarpendiente" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_mostrarpendien" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_mostrarpendien" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList>
     </td>
   </tr>
   <tr id="tr_archivosAdjuntosApp" runat="server">

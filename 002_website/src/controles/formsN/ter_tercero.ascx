@@ -74,7 +74,7 @@
   <tr id="tr_crearDocumento" runat="server">
     <td>
       <asp:Label ID="lbl_crearCotizacion" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_subtipoCotizacion" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_subtipoCotizacion" a_str_tabla="doc_subtipoDocumento" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -22,7 +22,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_idusoSeccionAtributo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_idUsoSeccionAtributo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_idUsoSeccionAtributo" a_str_tabla="cat_usoSeccionAtributo" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

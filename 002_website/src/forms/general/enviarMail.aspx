@@ -13,7 +13,7 @@
     <tr><td><asp:Label ID="lblContacto" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_contactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lblUsuario" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" a_str_tabla="seg_usuario" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" a_str_tabla="seg_usuario" a_str_campo="email" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lblPara" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txtPara" runat="server" /></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPara"></asp:RequiredFieldValidator></td></tr>
