@@ -67,6 +67,46 @@ Namespace sitio_pruebas.marcado
             End Using
         End Sub
 
+        ' Enviar correo: los usuarios elegidos en el buscador de usuarios van al Para con su correo y el mensaje llega a ambos.
+        <Fact>
+        Public Sub EnviarCorreo_ADosUsuariosElegidos_LlegaACadaUno()
+            Dim l_str_marca As String = f_str_nombre("")
+            Dim l_intV_usuarios As Integer() = {f_int_crearUsuario("a" & l_str_marca, "Clave.17"), f_int_crearUsuario("b" & l_str_marca, "Clave.17")}
+            Const RUTA As String = "/forms/general/enviarMail.aspx", BUSCADOR As String = "ctl00$cph_general$bum_usuarios$"
+            Dim l_obj_escucha As New TcpListener(IPAddress.Loopback, 0)
+            l_obj_escucha.Start()
+            Dim l_str_marcaCorreo As String = f_str_configurarCorreo(l_obj_escucha)
+            Try
+                Dim l_tsk_servidor As Task(Of String) = Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
+                Using l_obj As New ClienteSitio()
+                    l_obj.f_str_crearTicket()
+                    Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                    l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_boton(BUSCADOR & "bti_busqueda"))
+                    Dim l_dic As Dictionary(Of String, String) = f_dic_boton(BUSCADOR & "imb_buscar")
+                    l_dic(BUSCADOR & "grd_buscar$ctl02$txt_buscar") = l_str_marca
+                    l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+                    l_dic = f_dic_boton(BUSCADOR & "imb_aceptar")
+                    For Each l_int_usuario As Integer In l_intV_usuarios
+                        Dim l_obj_fila As Match = Regex.Match(l_str_html, "name=""([^""]*\$chb_seleccionar)""[^>]*/> <span id=""[^""]*lbl_id"">" & l_int_usuario & "<")
+                        Assert.True(l_obj_fila.Success, "el usuario " & l_int_usuario & " no está en la búsqueda")
+                        l_dic(l_obj_fila.Groups(1).Value) = "on"
+                    Next
+                    l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+
+                    l_dic = f_dic_boton("ctl00$cph_general$btiAceptar")
+                    l_dic("ctl00$cph_general$txtAsunto") = "Aviso " & l_str_marca
+                    l_dic("ctl00$cph_general$texMensaje$txt_texto") = "Hola a los dos"
+                    f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+                End Using
+                Assert.True(l_tsk_servidor.Wait(20000), "no se envió el correo")
+                Assert.Contains("RCPT TO:<a" & l_str_marca & "@prueba.local>", l_tsk_servidor.Result)
+                Assert.Contains("RCPT TO:<b" & l_str_marca & "@prueba.local>", l_tsk_servidor.Result)
+            Finally
+                s_restaurarCorreo(l_str_marcaCorreo)
+                l_obj_escucha.Stop()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

@@ -16,15 +16,15 @@
     <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bum_usuarios" a_str_tabla="seg_usuario" a_str_campo="email" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lblPara" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txtPara" runat="server" /></td></tr>
-    <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPara"></asp:RequiredFieldValidator></td></tr>
+    <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPara" ValidationGroup="enviarMail"></asp:RequiredFieldValidator></td></tr>
     <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txtCC" runat="server" /></td></tr>
     <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txtAsunto" runat="server" /></td></tr>
-    <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtAsunto"></asp:RequiredFieldValidator></td></tr>
+    <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtAsunto" ValidationGroup="enviarMail"></asp:RequiredFieldValidator></td></tr>
     <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_general_textoAvanzado ID="texMensaje" runat="server" /></td></tr>
-    <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
+    <tr><td><uc:controles_general_textoAvanzado ID="texMensaje" a_str_grupoValidacion="enviarMail" runat="server" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" ValidationGroup="enviarMail" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popup1" runat="server" /></td></tr>
   </table>
