@@ -67,6 +67,38 @@ Namespace sitio_pruebas.marcado
             End Using
         End Sub
 
+        ' Remitente propio de un envío de correo (pestaña Remitentes): los datos y las opciones Sí/No se guardan en el remitente
+        ' nuevo, que queda ligado al envío.
+        <Fact>
+        Public Sub RemitenteCorreo_GuardarConCertificado_CreaElRemitenteDelEnvio()
+            Dim l_str_marca As String = f_str_nombre("r")
+            f_obj_consultar("insert into gen_envioCorreo (eid, uid, active, envioCorreo, id_remitenteCorreo) values ('01', '', 1, @m, 0)", "@m", l_str_marca)
+            Dim l_int_envio As Integer = f_int_consultar("select id from gen_envioCorreo where envioCorreo = @m", "@m", l_str_marca)
+            Dim l_str_ruta As String = "/forms/gen/gen_envioCorreo.aspx?id=" & l_int_envio
+            Const TAB As String = "ctl00$cph_general$inc_remitenteCorreo$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_remitenteCorreo)&#39;")
+                Assert.True(l_obj_m.Success, "sin la pestaña de remitentes")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(TAB & "btn_guardar")
+                l_dic(TAB & "txt_correoServidor") = "smtp.prueba.local"
+                l_dic(TAB & "txt_correoRemitente") = l_str_marca & "@prueba.local"
+                l_dic(TAB & "txt_correoPuerto") = "587"
+                l_dic(TAB & "rbl_correoCertificado") = "1"
+                l_dic(TAB & "rbl_correoEsGSuite") = "0"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+            End Using
+
+            Dim l_int_remitente As Integer = f_int_consultar("select id_remitenteCorreo from gen_envioCorreo where id = @e", "@e", l_int_envio)
+            Assert.True(l_int_remitente > 0, "el envío no quedó con remitente")
+            Assert.Equal(l_str_marca & "@prueba.local", CStr(f_obj_consultar("select remitenteCorreo from gen_remitenteCorreo where id = @r", "@r", l_int_remitente)))
+            Assert.True(CBool(f_obj_consultar("select certificado from gen_remitenteCorreo where id = @r", "@r", l_int_remitente)))
+            Assert.False(CBool(f_obj_consultar("select esGSuite from gen_remitenteCorreo where id = @r", "@r", l_int_remitente)))
+        End Sub
+
         ' Enviar correo: los usuarios elegidos en el buscador de usuarios van al Para con su correo y el mensaje llega a ambos.
         <Fact>
         Public Sub EnviarCorreo_ADosUsuariosElegidos_LlegaACadaUno()
