@@ -99,6 +99,22 @@ Namespace sitio_pruebas.marcado
             Assert.False(CBool(f_obj_consultar("select esGSuite from gen_remitenteCorreo where id = @r", "@r", l_int_remitente)))
         End Sub
 
+        ' Nuevo subtipo desde la pestaña de subtipos de un tipo de documento (ventana Nuevo con tid): las opciones Sí/No y el
+        ' botón Guardar se muestran. (Guardar aún falla: enu_archivosAdjuntosAPP solo tiene Ninguno, la lista de adjuntos
+        ' queda vacía y doc_subtipoDocumento_N.ascx.vb:474 convierte su valor "" con CInt.)
+        <Fact>
+        Public Sub SubtipoDocumento_NuevoDeUnTipo_MuestraLasOpcionesSiNoYGuardar()
+            Const FORM As String = "ctl00$cph_general$doc_subtipoDocumento$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?nc=doc_subtipoDocumento&tid=" & REQUISICION)
+
+                Assert.Matches("name=""" & Regex.Escape(FORM) & "rbl_programar"" value=""1"" />\s*<label[^>]*>" & ClienteSitio.f_str_textoRecurso("res_etiquetas", "si") & "<", l_str_html)
+                Assert.Matches("name=""" & Regex.Escape(FORM) & "rbl_carg_solicitante"" value=""1"" checked=""checked""", l_str_html)
+                Assert.Contains("name=""" & FORM & "imbGuardar""", l_str_html)
+            End Using
+        End Sub
+
         ' Enviar correo: los usuarios elegidos en el buscador de usuarios van al Para con su correo y el mensaje llega a ambos.
         <Fact>
         Public Sub EnviarCorreo_ADosUsuariosElegidos_LlegaACadaUno()

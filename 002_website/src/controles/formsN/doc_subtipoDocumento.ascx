@@ -50,19 +50,19 @@
     <td>
       <asp:Label ID="lbl_tipocobro" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_tipocobro" runat="server"></asp:DropDownList>
-      <asp:Label ID="lbl_mostrarpendiente" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_mostrarpendien" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList>
     </td>
   </tr>
+  <tr><td><asp:Label ID="lbl_mostrarpendiente" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_mostrarpendien" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr id="tr_archivosAdjuntosApp" runat="server">
     <td>
       <asp:Label ID="lbl_archivosAdjuntosApp" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_archivosAdjuntosApp" runat="server"></asp:DropDownList>
-      <asp:ValidationSummary ID="vlsFormulario" runat="server" />
-      <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
-      <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-      <asp:HiddenField ID="hddEstadoFormulario" runat="server" />
-      <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
     </td>
   </tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
 </table>
