@@ -15,6 +15,7 @@ Namespace sitio_pruebas.marcado
         Implements IDisposable
 
         Private Const REQUISICION As Integer = 3
+        Private Const COTIZACION As Integer = 4
 
         Public Sub New()
             ' como en PruebasDocumentos: padres y textos nulos de filas insertadas por SQL, que los buscadores no admiten
@@ -113,6 +114,30 @@ Namespace sitio_pruebas.marcado
                 Assert.Matches("name=""" & Regex.Escape(FORM) & "rbl_carg_solicitante"" value=""1"" checked=""checked""", l_str_html)
                 Assert.Contains("name=""" & FORM & "imbGuardar""", l_str_html)
             End Using
+        End Sub
+
+        ' Nuevo tercero prospecto: elige el subtipo de cotización de su seguimiento y al guardarlo se crea la cotización.
+        <Fact>
+        Public Sub TerceroProspecto_GuardarConSubtipoDeCotizacion_CreaLaCotizacion()
+            Dim l_int_estado As Integer = f_int_estado(COTIZACION, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(COTIZACION, 0, l_int_estado)
+            f_obj_consultar("insert into doc_flujodocumento (id, eid, active, flujoDocumento, id_subtipoDocumento_origen, id_estadoTipoDocumento_origen, id_subtipoDocumento_destino)" &
+                            " select coalesce(max(id), 0) + 1, '01', 1, 'prueba prospecto', 0, 0, @d from doc_flujodocumento", "@d", l_int_subtipo)
+            Dim l_str_tercero As String = f_str_nombre("Prospecto ")
+            Const RUTA As String = "/forms/general/formNuevo.aspx?nc=ter_tercero", FORM As String = "ctl00$cph_general$ter_tercero$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(FORM & "imbGuardar")
+                l_dic(FORM & "txt_tercero") = l_str_tercero
+                l_dic(FORM & "rbl_esProspecto") = "1"
+                l_dic(FORM & "bus_subtipoCotizacion$hdi_drpselect") = CStr(l_int_subtipo)
+                f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+            End Using
+
+            Dim l_int_tercero As Integer = f_int_consultar("select max(id) from ter_tercero where tercero = @t", "@t", l_str_tercero)
+            Assert.True(l_int_tercero > 0, "no se creó el tercero")
+            Assert.Equal(l_int_tercero, f_int_consultar("select id_tercero_cliente from doc_documento where id_subtipoDocumento = @s", "@s", l_int_subtipo))
         End Sub
 
         ' Enviar correo: los usuarios elegidos en el buscador de usuarios van al Para con su correo y el mensaje llega a ambos.
