@@ -460,6 +460,11 @@ INSERT INTO `ort_tipoProgramacion` (`id`, `eid`, `uid`, `active`, `fechaCreacion
   (5, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cancelada', 'CAN'),
   (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Reportado', 'REP');
 
+-- Usos de las secciones de atributos (ids fijos que el código lee): 1 modelos de equipo, 2 cuadrícula de los documentos.
+INSERT INTO `cat_usoSeccionAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `usoseccionatributo`, `usoseccionatributo_codigo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Modelos de equipo', 'MOD'),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cuadrícula', 'CUA');
+
 -- Tipos de documento (ids de samm_logica.enu_tipoDocumento; el código es la tabla del documento, como lo busca docsSamm).
 INSERT INTO `doc_tipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoDocumento`, `tipoDocumento_codigo`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Solicitud de servicio', 'doc_documento_solicitud'),

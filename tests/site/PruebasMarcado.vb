@@ -140,6 +140,26 @@ Namespace sitio_pruebas.marcado
             Assert.Equal(l_int_tercero, f_int_consultar("select id_tercero_cliente from doc_documento where id_subtipoDocumento = @s", "@s", l_int_subtipo))
         End Sub
 
+        ' Nueva sección de atributos (ventana Nuevo): se elige su uso y se guarda con él.
+        <Fact>
+        Public Sub SeccionAtributo_NuevaConUsoCuadricula_LaGuardaConSuUso()
+            Dim l_str_seccion As String = f_str_nombre("Sección ")
+            Const RUTA As String = "/forms/general/formNuevo.aspx?nc=cat_seccionAtributo", FORM As String = "ctl00$cph_general$cat_seccionAtributo$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(FORM & "imbGuardar")
+                l_dic(FORM & "txt_seccionAtributo") = l_str_seccion
+                l_dic(FORM & "txt_seccionAtributo_codigo") = l_str_seccion
+                l_dic(FORM & "txt_orden") = "1"
+                l_dic(FORM & "bus_idUsoSeccionAtributo$hdi_drpselect") = "2"
+                l_dic(FORM & "bus_idUsoSeccionAtributo$drpListado") = "2"
+                f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+            End Using
+
+            Assert.Equal(2, f_int_consultar("select id_usoSeccionAtributo from cat_seccionAtributo where seccionAtributo = @s", "@s", l_str_seccion))
+        End Sub
+
         ' Enviar correo: los usuarios elegidos en el buscador de usuarios van al Para con su correo y el mensaje llega a ambos.
         <Fact>
         Public Sub EnviarCorreo_ADosUsuariosElegidos_LlegaACadaUno()
