@@ -59,10 +59,10 @@ Namespace sitio_pruebas.marcado
                 Assert.True(l_obj_padre.Success, "sin el buscador del documento padre")
                 Assert.Matches("<option[^>]*value=""" & l_int_padre & """", l_str_html)
 
-                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(l_obj_padre.Groups(1).Value.Replace("$bus_padre$", "$bti_aceptar"))
-                l_dic(l_obj_padre.Groups(1).Value & "drpListado") = CStr(l_int_padre)
-                l_dic(l_obj_padre.Groups(1).Value & "hdi_drpselect") = CStr(l_int_padre)
-                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                ' elegir en la lista la envía (AutoPostBack); luego Aceptar
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_obj_padre.Groups(1).Value & "drpListado"}, {"__EVENTARGUMENT", ""}, {l_obj_padre.Groups(1).Value & "drpListado", CStr(l_int_padre)}})
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(l_obj_padre.Groups(1).Value.Replace("$bus_padre$", "$bti_aceptar")))
 
                 Assert.Equal(l_int_padre, f_int_consultar("select id_documento from doc_documento where id = @d", "@d", l_int_hijo))
             End Using

@@ -10,8 +10,8 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_padre" a_str_tabla="doc_documento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_advertencia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Panel ID="pnl_sinCambioEstado" runat="server"></asp:Panel></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" CausesValidation="false" /></td></tr>
   <tr><td><asp:Panel ID="pnl_aceptar_cambiarEstado" runat="server"></asp:Panel></td></tr>
-  <tr><td><samm:BotonImagen ID="bti_aceptar_cambiarEstado" runat="server" SkinID="Aceptar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="bti_aceptar_cambiarEstado" runat="server" SkinID="Aceptar" CausesValidation="false" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>
