@@ -13,7 +13,8 @@ Public Enum FilterModes
     InvalidChars = 2
 End Enum
 
-''' <summary>Deja escribir en el TextBox destino solo los caracteres que el filtro admite (también al pegar).</summary>
+''' <summary>Deja escribir en el TextBox destino solo los caracteres que el filtro admite (también al pegar); un filtro
+''' sin tipo ni caracteres (el marcado que no los da) no filtra.</summary>
 Public Class FilteredTextBoxExtender
     Inherits ExtenderControlBase
 
@@ -57,7 +58,7 @@ Public Class FilteredTextBoxExtender
         Return "var t=document.getElementById(" & f_str_js(p_ctl_destino.ClientID) & ");if(!t||t.__ajxFiltro)return;t.__ajxFiltro=1;" &
             "var tipo=" & CInt(FilterType) & ",inv=" & If(FilterMode = FilterModes.InvalidChars, "1", "0") &
             ",v=" & f_str_js(ValidChars) & ",x=" & f_str_js(InvalidChars) & ";" &
-            "function ok(c){if(inv)return x.indexOf(c)<0;" &
+            "function ok(c){if(inv)return x.indexOf(c)<0;if(tipo==1&&!v)return true;" &
             "return ((tipo&2)&&c>='0'&&c<='9')||((tipo&4)&&c>='A'&&c<='Z')||((tipo&8)&&c>='a'&&c<='z')||((tipo&1)&&v.indexOf(c)>=0);}" &
             "t.addEventListener('keypress',function(e){var c=e.key;if(e.ctrlKey||e.altKey||e.metaKey||!c||c.length!=1)return;if(!ok(c))e.preventDefault();});" &
             "t.addEventListener('input',function(){var s='',a=t.value;for(var i=0;i<a.length;i++)if(ok(a.charAt(i)))s+=a.charAt(i);if(s!==a)t.value=s;});"
