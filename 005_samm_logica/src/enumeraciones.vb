@@ -1372,6 +1372,9 @@
 
     Public Enum enu_archivosAdjuntosAPP
         [Ninguno] = 1
+        [none] = 0
+        [ot] = 2
+        [reporteTecnico] = 3
     End Enum
 
     Public Enum enu_camposSolicitud
