@@ -101,10 +101,9 @@ Namespace sitio_pruebas.marcado
         End Sub
 
         ' Nuevo subtipo desde la pestaña de subtipos de un tipo de documento (ventana Nuevo con tid): las opciones Sí/No y el
-        ' botón Guardar se muestran. (Guardar aún falla: enu_archivosAdjuntosAPP solo tiene Ninguno, la lista de adjuntos
-        ' queda vacía y doc_subtipoDocumento_N.ascx.vb:474 convierte su valor "" con CInt.)
+        ' botón Guardar se muestran, y Guardar crea el subtipo (la lista de adjuntos de la app tiene sus opciones).
         <Fact>
-        Public Sub SubtipoDocumento_NuevoDeUnTipo_MuestraLasOpcionesSiNoYGuardar()
+        Public Sub SubtipoDocumento_NuevoDeUnTipo_MuestraLasOpcionesSiNoYGuarda()
             Const FORM As String = "ctl00$cph_general$doc_subtipoDocumento$"
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
@@ -113,6 +112,16 @@ Namespace sitio_pruebas.marcado
                 Assert.Matches("name=""" & Regex.Escape(FORM) & "rbl_programar"" value=""1"" />\s*<label[^>]*>" & ClienteSitio.f_str_textoRecurso("res_etiquetas", "si") & "<", l_str_html)
                 Assert.Matches("name=""" & Regex.Escape(FORM) & "rbl_carg_solicitante"" value=""1"" checked=""checked""", l_str_html)
                 Assert.Contains("name=""" & FORM & "imbGuardar""", l_str_html)
+
+                Dim l_str_nombre As String = "Subtipo nuevo " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(FORM & "imbGuardar")
+                l_dic(FORM & "txt_subtipoDocumento") = l_str_nombre
+                l_dic(FORM & "txt_prefijo") = "SN"
+                l_dic(FORM & "rbl_programar") = "0"
+                f_str_enviar(l_obj, "/forms/general/formNuevo.aspx?nc=doc_subtipoDocumento&tid=" & REQUISICION, l_str_html, l_dic)
+                Dim l_obj_id As Object = f_obj_consultar("select id from doc_subtipoDocumento where id_tipoDocumento = @t and subtipoDocumento = @n", "@t", REQUISICION, "@n", l_str_nombre)
+                Assert.NotNull(l_obj_id)
+                a_lst_subtipos.Add(CInt(l_obj_id))
             End Using
         End Sub
 
