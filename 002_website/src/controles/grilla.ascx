@@ -1,7 +1,7 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/controles_grilla.ascx.vb" Inherits="website.samm_controles.controles_grilla" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
+<asp:UpdatePanel ID="upp_grilla" runat="server" UpdateMode="Conditional"><ContentTemplate>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:UpdatePanel ID="upp_grilla" runat="server" UpdateMode="Conditional"><ContentTemplate></ContentTemplate></asp:UpdatePanel></td></tr>
   <tr>
     <td id="td_vistaHorizontal" runat="server">
       <table id="tbl_paginacion_vistaHorizontal" runat="server" border="0" cellpadding="2" cellspacing="0">
@@ -68,3 +68,4 @@
     </td>
   </tr>
 </table>
+</ContentTemplate></asp:UpdatePanel>

@@ -7,15 +7,15 @@
     <table border="0" cellpadding="0" cellspacing="0">
         <tr>
             <td>
-                <samm:BotonImagen ID="imbNuevo" CssClass="btn_estandar" runat="server" SkinID="Nuevo"></samm:BotonImagen>
-                <samm:BotonImagen ID="imbDuplicar" CssClass="btn_estandar" runat="server" SkinID="Duplicar" />
-                <samm:BotonImagen ID="imbBuscar" CssClass="btn_estandar" runat="server" SkinID="Buscar" />
-                <samm:BotonImagen ID="imbEliminar" CssClass="btn_estandar" runat="server" SkinID="Eliminar" />
-                <samm:BotonImagen ID="imbImprimir" CssClass="btn_estandar" runat="server" SkinID="Imprimir" OnClientClick="javascript: popup_ventanaNuevo('dis_evento','imp');return false;" />
+                <samm:BotonImagen ID="imbNuevo" CausesValidation="false" CssClass="btn_estandar" runat="server" SkinID="Nuevo"></samm:BotonImagen>
+                <samm:BotonImagen ID="imbDuplicar" CausesValidation="false" CssClass="btn_estandar" runat="server" SkinID="Duplicar" />
+                <samm:BotonImagen ID="imbBuscar" CausesValidation="false" CssClass="btn_estandar" runat="server" SkinID="Buscar" />
+                <samm:BotonImagen ID="imbEliminar" CausesValidation="false" CssClass="btn_estandar" runat="server" SkinID="Eliminar" />
+                <samm:BotonImagen ID="imbImprimir" CausesValidation="false" CssClass="btn_estandar" runat="server" SkinID="Imprimir" OnClientClick="javascript: popup_ventanaNuevo('dis_evento','imp');return false;" />
                 <samm:BotonImagen ID="imbColumnas" CssClass="btn_estandar" runat="server" SkinID="Columnas" OnClientClick="javascript: popup_ventanaNuevo('dis_evento','col');return false;" />
                 <samm:BotonImagen ID="imbCompartir" CssClass="btn_estandar" runat="server" SkinID="Compartir" OnClientClick="javascript: popup_ventanaNuevo('dis_evento','com');return false;" />
                 <samm:BotonImagen ID="imbExportar" CssClass="btn_estandar" runat="server" SkinID="Exportar" OnClientClick="javascript: popup_ventanaNuevo('dis_evento','exp');return false;" />
-                <samm:BotonImagen ID="imbGirar" CssClass="btn_estandar" runat="server" SkinID="Girar" />
+                <samm:BotonImagen ID="imbGirar" CausesValidation="false" CssClass="btn_estandar" runat="server" SkinID="Girar" />
                 <samm:BotonImagen ID="imbAyuda" CssClass="btn_estandar" runat="server" SkinID="Ayuda" />
             </td>
         </tr>

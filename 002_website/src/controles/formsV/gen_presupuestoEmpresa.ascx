@@ -6,8 +6,8 @@
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <%@ Register Src="~/controles/general/bocadillo.ascx" TagPrefix="uc" TagName="controles_general_bocadillo" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><samm:BotonImagen ID="imbNuevo" runat="server" SkinID="Nuevo" /></td></tr>
-  <tr><td><samm:BotonImagen ID="imbEliminar" runat="server" SkinID="Eliminar" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbNuevo" CausesValidation="false" runat="server" SkinID="Nuevo" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbEliminar" CausesValidation="false" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><uc:controles_grilla ID="grd_presupuesto" runat="server" /></td></tr>
   <tr><td><asp:Panel ID="pan_formulario" runat="server"></asp:Panel></td></tr>
   <tr><td><ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" /></td></tr>

@@ -16,7 +16,7 @@
             <samm:BotonImagen ID="imb_editarTodas" runat="server" SkinID="Editar" />
             <asp:HyperLink ID="hyp_VerOt" runat="server"></asp:HyperLink>
             <samm:BotonImagen ID="imbRepetir" runat="server" SkinID="Duplicar" />
-            <samm:BotonImagen ID="imbImprimir" runat="server" SkinID="Imprimir" />
+            <samm:BotonImagen ID="imbImprimir" CausesValidation="false" runat="server" SkinID="Imprimir" />
             <samm:BotonImagen ID="imbVerReporte" runat="server" SkinID="Reportes" />
             <asp:ImageButton ID="imb_historico" runat="server" ImageUrl="../../images/iconos/historico.png" SkinID="Historial" />
             <asp:Label ID="lbl_OT" runat="server"></asp:Label>

@@ -36,7 +36,7 @@
               <samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" OnClick="btnEliminar_Click" />
               <samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" OnClick="btn_editar_Click" />
               <samm:BotonImagen ID="imbCompartir" runat="server" SkinID="Compartir" />
-              <samm:BotonImagen ID="imbImprimir" runat="server" SkinID="Imprimir" />
+              <samm:BotonImagen ID="imbImprimir" CausesValidation="false" runat="server" SkinID="Imprimir" />
               <asp:Label ID="lblMensaje" runat="server"></asp:Label>
               <asp:Label ID="lbl_pruebaCheckList" runat="server"></asp:Label>
               <uc:controles_busquedaAvanzada ID="bus_pruebaCheckList" a_str_tabla="cat_pruebaCheckList" runat="server" />

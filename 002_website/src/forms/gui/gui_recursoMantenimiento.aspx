@@ -7,9 +7,9 @@
 </asp:Content>
 <asp:Content ID="cnt_barraHerramientas" ContentPlaceHolderID="cph_barraHerramientas" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
-    <tr><td><samm:BotonImagen ID="imbNuevo" runat="server" SkinID="Nuevo" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbNuevo" CausesValidation="false" runat="server" SkinID="Nuevo" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbEditar" runat="server" SkinID="Editar" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbBuscar" runat="server" SkinID="Buscar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbBuscar" CausesValidation="false" runat="server" SkinID="Buscar" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbActualizar" runat="server" SkinID="Actualizar" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbMigrar" runat="server" SkinID="Aplicar" /></td></tr>
   </table>

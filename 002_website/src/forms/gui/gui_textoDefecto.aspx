@@ -10,15 +10,15 @@
 </asp:Content>
 <asp:Content ID="cnt_barraHerramientas" ContentPlaceHolderID="cph_barraHerramientas" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
-    <tr><td><samm:BotonImagen ID="imbNuevo" runat="server" SkinID="Nuevo" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbDuplicar" runat="server" SkinID="Duplicar" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbBuscar" runat="server" SkinID="Buscar" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbEliminar" runat="server" SkinID="Eliminar" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbImprimir" runat="server" SkinID="Imprimir" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbNuevo" CausesValidation="false" runat="server" SkinID="Nuevo" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbDuplicar" CausesValidation="false" runat="server" SkinID="Duplicar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbBuscar" CausesValidation="false" runat="server" SkinID="Buscar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbEliminar" CausesValidation="false" runat="server" SkinID="Eliminar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbImprimir" CausesValidation="false" runat="server" SkinID="Imprimir" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbColumnas" runat="server" SkinID="Columnas" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbCompartir" runat="server" SkinID="Compartir" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbExportar" runat="server" SkinID="Exportar" /></td></tr>
-    <tr><td><samm:BotonImagen ID="imbGirar" runat="server" SkinID="Girar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="imbGirar" CausesValidation="false" runat="server" SkinID="Girar" /></td></tr>
     <tr><td><samm:BotonImagen ID="imbAyuda" runat="server" SkinID="Ayuda" /></td></tr>
     <tr><td><uc:controles_general_popup ID="popupInterno" runat="server" /></td></tr>
   </table>
