@@ -184,6 +184,42 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: la grilla de la búsqueda muestra las columnas de datos de la tabla con sus títulos, no solo el id.
+        <Fact>
+        Public Sub TablaMarca_Buscar_LaGrillaMuestraLasColumnasDeDatos()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
+                Assert.True(f_int_crearMarca(l_obj, l_str_marca & "A", "G1") > 0)
+                Assert.True(f_int_crearMarca(l_obj, l_str_marca & "B", "G2") > 0)
+
+                Dim l_str_html As String = l_obj.f_str_get(MARCA)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, BARRA & "imbBuscar",
+                    New Dictionary(Of String, String) From {{FORM_MARCA & "txt_marca", l_str_marca}})
+
+                Dim l_str_grilla As String = Regex.Match(l_str_html, "id=""[^""]*grvLista"".*?</table>", RegexOptions.Singleline).Value
+                Assert.Contains(">" & ClienteSitio.f_str_textoRecurso("res_campoGrilla", "cat_marca_marca") & "<", l_str_grilla)
+                Assert.Contains(">" & l_str_marca & "B<", l_str_grilla)
+                Assert.Contains(">G1<", l_str_grilla)
+            End Using
+        End Sub
+
+        ' C1: nuevo y buscar de la barra no validan el formulario en el navegador (con sus campos requeridos vacíos el clic
+        ' no enviaba nada).
+        <Fact>
+        Public Sub TablaMarca_NuevoYBuscar_NoValidanElFormulario()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = WebUtility.HtmlDecode(l_obj.f_str_get(MARCA))
+                For Each l_str_boton As String In {"imbNuevo", "imbBuscar"}
+                    Dim l_str_etiqueta As String = Regex.Match(l_str_html, "<input[^>]*name=""" & Regex.Escape(BARRA & l_str_boton) & """[^>]*>").Value
+                    Assert.NotEqual("", l_str_etiqueta)
+                    Assert.DoesNotMatch("WebForm_DoPostback\([^)]*,\w+,\w+,true", l_str_etiqueta)
+                Next
+            End Using
+        End Sub
+
         ' C1: eliminar pide confirmación y, aceptada, desactiva el registro.
         <Fact>
         Public Sub TablaMarca_EliminarConfirmado_DesactivaElRegistro()

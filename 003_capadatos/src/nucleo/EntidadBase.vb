@@ -88,8 +88,21 @@ Namespace samm_datos
             If Not String.IsNullOrWhiteSpace(p_str_orden) Then l_str_sql &= " ORDER BY " & p_str_orden
             Using l_obj_cmd As DbCommand = l_obj_bd.GetSqlStringCommand(l_str_sql)
                 If Not String.IsNullOrEmpty(p_str_eid) Then l_obj_bd.AddInParameter(l_obj_cmd, "@p_eid", DbType.String, p_str_eid)
-                Return l_obj_bd.ExecuteDataSet(l_obj_cmd).Tables(0)
+                Dim l_dtt As DataTable = l_obj_bd.ExecuteDataSet(l_obj_cmd).Tables(0)
+                ' la tabla lleva el nombre de la tabla de la vista (cat_marca, doc_documento.ot): la grilla saca de él los títulos
+                If m_dic_tablaDeVista.ContainsKey(p_str_vista) Then l_dtt.TableName = m_dic_tablaDeVista(p_str_vista)
+                Return l_dtt
             End Using
+        End Function
+
+        Private Shared ReadOnly m_dic_tablaDeVista As Dictionary(Of String, String) = f_dic_tablaDeVista()
+
+        Private Shared Function f_dic_tablaDeVista() As Dictionary(Of String, String)
+            Dim l_dic As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+            For Each l_typ As Type In GetType(EntidadBase).Assembly.GetTypes()
+                If l_typ.GetField("str_vista", BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly) IsNot Nothing AndAlso l_typ.GetField("str_tabla", BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly) IsNot Nothing Then l_dic(f_str_vistaDe(l_typ)) = f_str_tablaDe(l_typ)
+            Next
+            Return l_dic
         End Function
 
         ''' <summary>Ejecuta una consulta con parámetros (nombre, valor) y devuelve la primera tabla.</summary>
