@@ -184,7 +184,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: la grilla de la búsqueda muestra las columnas de datos de la tabla con sus títulos, no solo el id.
+        ' C1: la grilla de la búsqueda muestra las columnas de datos de la tabla con sus títulos, no solo el id, y sus filas se eligen.
         <Fact>
         Public Sub TablaMarca_Buscar_LaGrillaMuestraLasColumnasDeDatos()
             Using l_obj As New ClienteSitio()
@@ -202,6 +202,9 @@ Namespace sitio_pruebas.maestros
                 Assert.Contains(">" & ClienteSitio.f_str_textoRecurso("res_campoGrilla", "cat_marca_marca") & "<", l_str_grilla)
                 Assert.Contains(">" & l_str_marca & "B<", l_str_grilla)
                 Assert.Contains(">G1<", l_str_grilla)
+                ' el clic en una fila llama a s_postbackGrilla antes de elegirla: los scripts de la página la definen
+                Assert.Contains("s_postbackGrilla(", l_str_grilla)
+                Assert.Contains("function s_postbackGrilla(", l_obj.f_str_scriptsPagina(l_str_html))
             End Using
         End Sub
 
