@@ -127,7 +127,7 @@
       <asp:TextBox ID="txt_duracionEstimada_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_reclamacionFabrica" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_reclamacionFabrica"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_contrato" runat="server"></asp:Label>
-      <asp:RequiredFieldValidator ID="rfv_id_contrato" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_duracionEstimada_bus"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_id_contrato" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_duracionEstimada_bus"></asp:RequiredFieldValidator>
       <asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_estados" runat="server"></asp:Label>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />

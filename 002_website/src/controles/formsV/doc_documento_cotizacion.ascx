@@ -26,7 +26,7 @@
       <asp:Label ID="lbl_validez_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_validez" runat="server" />
       <asp:TextBox ID="txt_validez_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_validez_bus"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_validez_bus"></asp:RequiredFieldValidator>
       <asp:RequiredFieldValidator ID="rfv_validez" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_validez"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" TargetControlID="txt_validez" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" TargetControlID="txt_validez_bus" />

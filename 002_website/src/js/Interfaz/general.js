@@ -118,3 +118,6 @@ function iniciarVisitas() {
     document.cookie = 'samm_correoVisitas=' + hoy + '; path=/';
     PageMethods.s_enviaCorreoVisitas(function () { }, function () { });
 }
+
+// Pone el foco en la caja dada (la de búsqueda de la página) al cargar.
+function buscarFoco(formulario, id) { var e = document.getElementById(id); if (e) { try { e.focus(); } catch (x) { } } }
