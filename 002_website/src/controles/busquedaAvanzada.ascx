@@ -21,9 +21,9 @@
                 <td>
                   <asp:Panel ID="pan_busqueda" runat="server"></asp:Panel>
                   <asp:GridView ID="grd_buscar" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" /> <asp:DropDownList ID="drp_buscar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-                  <samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" />
+                  <samm:BotonImagen ID="imb_buscar" runat="server" CausesValidation="false" SkinID="Buscar" />
                   <samm:BotonImagen ID="imb_nuevo" runat="server" SkinID="Nuevo" />
-                  <samm:BotonImagen ID="imb_deseleccionar" runat="server" SkinID="Limpiar" />
+                  <samm:BotonImagen ID="imb_deseleccionar" runat="server" CausesValidation="false" SkinID="Limpiar" />
                   <uc:controles_grilla ID="grilla" runat="server" />
                   <table id="tbl_arbol" runat="server" border="0" cellpadding="2" cellspacing="0">
                     <tr>
@@ -41,8 +41,8 @@
                         <asp:DropDownList ID="drp_auxHora" runat="server"></asp:DropDownList>
                         <asp:TextBox ID="txt_busqueda" runat="server" />
                         <asp:TextBox ID="txt_buscado" runat="server" />
-                        <samm:BotonImagen ID="imb_busqueda" runat="server" SkinID="Buscar" />
-                        <samm:BotonImagen ID="imb_busquedaArbol" runat="server" SkinID="Buscar" />
+                        <samm:BotonImagen ID="imb_busqueda" runat="server" CausesValidation="false" SkinID="Buscar" />
+                        <samm:BotonImagen ID="imb_busquedaArbol" runat="server" CausesValidation="false" SkinID="Buscar" />
                         <samm:BotonImagen ID="imb_edita" runat="server" SkinID="Editar" />
                         <asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator>
                         <asp:HiddenField ID="hddPosicionScroll" runat="server" />

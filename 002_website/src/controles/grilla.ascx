@@ -7,13 +7,13 @@
       <table id="tbl_paginacion_vistaHorizontal" runat="server" border="0" cellpadding="2" cellspacing="0">
         <tr>
           <td>
-            <samm:BotonImagen ID="imbAnterior_vistaHorizontal" runat="server" SkinID="Anterior" />
-            <samm:BotonImagen ID="imbSiguiente_vistaHorizontal" runat="server" SkinID="Siguiente" />
-            <asp:LinkButton ID="lnk_pagina1_vistaHorizontal" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina2_vistaHorizontal" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina3_vistaHorizontal" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina4_vistaHorizontal" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina5_vistaHorizontal" runat="server"></asp:LinkButton>
+            <samm:BotonImagen ID="imbAnterior_vistaHorizontal" runat="server" CausesValidation="false" SkinID="Anterior" />
+            <samm:BotonImagen ID="imbSiguiente_vistaHorizontal" runat="server" CausesValidation="false" SkinID="Siguiente" />
+            <asp:LinkButton ID="lnk_pagina1_vistaHorizontal" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina2_vistaHorizontal" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina3_vistaHorizontal" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina4_vistaHorizontal" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina5_vistaHorizontal" runat="server" CausesValidation="false"></asp:LinkButton>
             <asp:Label ID="lbl_registrosPagina_vistaHorizontal" runat="server"></asp:Label>
             <asp:Label ID="lbl_NumeroRegistros_vistaHorizontal" runat="server"></asp:Label>
           </td>
@@ -43,23 +43,23 @@
       <table id="tbl_paginacion_vistaVertical" runat="server" border="0" cellpadding="2" cellspacing="0">
         <tr>
           <td>
-            <samm:BotonImagen ID="imbOrdenColumnas" runat="server" SkinID="Columnas" />
-            <samm:BotonImagen ID="imbImportar" runat="server" SkinID="Compartir" />
-            <samm:BotonImagen ID="imbExportar" runat="server" SkinID="Exportar" />
-            <samm:BotonImagen ID="imbAnterior_vistaVertical" runat="server" SkinID="Anterior" />
-            <samm:BotonImagen ID="imbSiguiente_vistaVertical" runat="server" SkinID="Siguiente" />
-            <asp:LinkButton ID="lnk_pagina1_vistaVertical" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina2_vistaVertical" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina3_vistaVertical" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina4_vistaVertical" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnk_pagina5_vistaVertical" runat="server"></asp:LinkButton>
+            <samm:BotonImagen ID="imbOrdenColumnas" runat="server" CausesValidation="false" SkinID="Columnas" />
+            <samm:BotonImagen ID="imbImportar" runat="server" CausesValidation="false" SkinID="Compartir" />
+            <samm:BotonImagen ID="imbExportar" runat="server" CausesValidation="false" SkinID="Exportar" />
+            <samm:BotonImagen ID="imbAnterior_vistaVertical" runat="server" CausesValidation="false" SkinID="Anterior" />
+            <samm:BotonImagen ID="imbSiguiente_vistaVertical" runat="server" CausesValidation="false" SkinID="Siguiente" />
+            <asp:LinkButton ID="lnk_pagina1_vistaVertical" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina2_vistaVertical" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina3_vistaVertical" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina4_vistaVertical" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnk_pagina5_vistaVertical" runat="server" CausesValidation="false"></asp:LinkButton>
             <asp:Label ID="lbl_registrosPagina_vistaVertical" runat="server"></asp:Label>
             <asp:Label ID="lbl_NumeroRegistros_vistaVertical" runat="server"></asp:Label>
           </td>
           <td id="td_mensajeGrillaVertical" runat="server">
             <asp:TextBox ID="txt_mensajeGrilla_vistaVertical" runat="server" />
-            <asp:LinkButton ID="lnkArriba" runat="server"></asp:LinkButton>
-            <asp:LinkButton ID="lnkAbajo" runat="server"></asp:LinkButton>
+            <asp:LinkButton ID="lnkArriba" runat="server" CausesValidation="false"></asp:LinkButton>
+            <asp:LinkButton ID="lnkAbajo" runat="server" CausesValidation="false"></asp:LinkButton>
             <asp:HiddenField ID="hddPosicionScroll" runat="server" />
             <asp:HiddenField ID="hdd_anchoMensajes" runat="server" />
           </td>

@@ -121,3 +121,6 @@ function iniciarVisitas() {
 
 // Pone el foco en la caja dada (la de búsqueda de la página) al cargar.
 function buscarFoco(formulario, id) { var e = document.getElementById(id); if (e) { try { e.focus(); } catch (x) { } } }
+
+// Elemento por id o por nombre.
+function MM_findObj(n) { return document.getElementById(n) || (document.getElementsByName(n) || [])[0] || null; }
