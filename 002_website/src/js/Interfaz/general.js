@@ -124,3 +124,7 @@ function buscarFoco(formulario, id) { var e = document.getElementById(id); if (e
 
 // Elemento por id o por nombre.
 function MM_findObj(n) { return document.getElementById(n) || (document.getElementsByName(n) || [])[0] || null; }
+
+// Navegador de la página: las ventanas del formulario nuevo ajustan su tamaño según sea de la familia IE o de las otras.
+var g_browser = { isIE: /MSIE|Trident/.test(navigator.userAgent) };
+g_browser.isNS = !g_browser.isIE;
