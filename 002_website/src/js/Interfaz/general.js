@@ -128,3 +128,6 @@ function MM_findObj(n) { return document.getElementById(n) || (document.getEleme
 // Navegador de la página: las ventanas del formulario nuevo ajustan su tamaño según sea de la familia IE o de las otras.
 var g_browser = { isIE: /MSIE|Trident/.test(navigator.userAgent) };
 g_browser.isNS = !g_browser.isIE;
+
+// Foco del formulario en el control dado (preferencia samm_focusForm).
+function DoFocusControl(id) { var e = document.getElementById(id); if (e && e.focus) { e.focus(); } }
