@@ -131,3 +131,7 @@ g_browser.isNS = !g_browser.isIE;
 
 // Foco del formulario en el control dado (preferencia samm_focusForm).
 function DoFocusControl(id) { var e = document.getElementById(id); if (e && e.focus) { e.focus(); } }
+
+// Imagen de un botón al pasar el ratón (MM_swapImage) y la de antes al salir (MM_swapImgRestore).
+function MM_swapImage(id, x, src) { var e = MM_findObj(id); if (e) { e.__srcAntes = e.src; e.src = src; window.__imgCambiada = e; } }
+function MM_swapImgRestore() { var e = window.__imgCambiada; if (e && e.__srcAntes) { e.src = e.__srcAntes; } window.__imgCambiada = null; }
