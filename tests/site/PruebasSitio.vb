@@ -1,4 +1,5 @@
 Imports System.Net
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 Namespace sitio_pruebas
@@ -127,6 +128,25 @@ Namespace sitio_pruebas
                 Assert.False(l_obj.f_str_get("/forms/publica/checkSession.aspx?u=x").StartsWith("ok|"))
                 l_obj.f_str_get("/forms/general/inicio.aspx")
                 Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PaginaDeDocumento_LasFuncionesQueLlamanSusControlesEstanEnSusScripts()
+            ' Una función de cliente que falta deja sin efecto el control que la llama (y, en los scripts de inicio, el envío
+            ' del formulario): las de los atributos on* de la solicitud de servicio (fechas, búsquedas, barra) existen.
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = WebUtility.HtmlDecode(l_obj.f_str_get("/forms/doc/doc_documento_solicitud.aspx"))
+                Dim l_str_scripts As String = l_obj.f_str_scriptsPagina(l_str_html) & l_str_html
+                Dim l_lst_propias As New List(Of String) From {"if", "return", "function", "javascript", "catch", "typeof", "new", "setTimeout", "confirm", "alert", "eval"}
+                For Each l_obj_m As Match In Regex.Matches(l_str_html, "\son\w+=""([^""]*)""")
+                    For Each l_obj_f As Match In Regex.Matches(l_obj_m.Groups(1).Value, "(?<![\w.$])([A-Za-z_]\w*)\s*\(")
+                        Dim l_str_f As String = l_obj_f.Groups(1).Value
+                        If l_lst_propias.Contains(l_str_f) Then Continue For
+                        Assert.True(Regex.IsMatch(l_str_scripts, "function\s+" & l_str_f & "\s*\(|\b" & l_str_f & "\s*=\s*(function|\w)"), "sin definir: " & l_str_f)
+                    Next
+                Next
             End Using
         End Sub
 
