@@ -9,17 +9,18 @@ function f_formatoHora(idHora, idAmPm) {
     a.value = ('0' + ((hh % 12) || 12)).slice(-2) + ':' + m[2] + (hh < 12 ? ' AM' : ' PM');
 }
 
-// Al salir de la caja: una fecha (dd/mm/aaaa) o una hora (hh:mm) que no existe se borra, y los validadores del campo lo
-// señalan al guardar; vacía o válida queda como está.
-function validarFecha(caja) {
-    var m = /^(\d{1,2})\/(\d{1,2})\/(\d{4})$/.exec(caja.value || ''), d = m ? new Date(m[3], m[2] - 1, m[1]) : null;
-    var ok = !caja.value || (d && d.getDate() == m[1] && d.getMonth() == m[2] - 1);
-    if (!ok) { caja.value = ''; }
+// Al salir de la caja de hora (hh:mm, 24 horas) o de fecha (dd/mm/aaaa) de los controles de fecha: un valor que no lo es
+// queda en rojo, con el formato como ayuda.
+function validarHora(caja) {
+    var ok = !caja.value || /^([01]?\d|2[0-3]):[0-5]\d$/.test(caja.value);
+    caja.style.color = ok ? '' : 'red';
+    caja.title = ok ? '' : 'hh:mm';
     return ok;
 }
-function validarHora(caja) {
-    var m = /^(\d{1,2}):(\d{2})$/.exec(caja.value || '');
-    var ok = !caja.value || (m && m[1] < 24 && m[2] < 60);
-    if (!ok) { caja.value = ''; }
+function validarFecha(caja) {
+    var m = /^(\d{1,2})\/(\d{1,2})\/(\d{4})$/.exec(caja.value || ''), d = m ? new Date(+m[3], m[2] - 1, +m[1]) : null;
+    var ok = !caja.value || (d !== null && d.getDate() === +m[1] && d.getMonth() === m[2] - 1);
+    caja.style.color = ok ? '' : 'red';
+    caja.title = ok ? '' : 'dd/mm/aaaa';
     return ok;
 }
