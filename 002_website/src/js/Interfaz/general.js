@@ -118,3 +118,20 @@ function iniciarVisitas() {
     document.cookie = 'samm_correoVisitas=' + hoy + '; path=/';
     PageMethods.s_enviaCorreoVisitas(function () { }, function () { });
 }
+
+// Pone el foco en la caja dada (la de búsqueda de la página) al cargar.
+function buscarFoco(formulario, id) { var e = document.getElementById(id); if (e) { try { e.focus(); } catch (x) { } } }
+
+// Elemento por id o por nombre.
+function MM_findObj(n) { return document.getElementById(n) || (document.getElementsByName(n) || [])[0] || null; }
+
+// Navegador de la página: las ventanas del formulario nuevo ajustan su tamaño según sea de la familia IE o de las otras.
+var g_browser = { isIE: /MSIE|Trident/.test(navigator.userAgent) };
+g_browser.isNS = !g_browser.isIE;
+
+// Foco del formulario en el control dado (preferencia samm_focusForm).
+function DoFocusControl(id) { var e = document.getElementById(id); if (e && e.focus) { e.focus(); } }
+
+// Imagen de un botón al pasar el ratón (MM_swapImage) y la de antes al salir (MM_swapImgRestore).
+function MM_swapImage(id, x, src) { var e = MM_findObj(id); if (e) { e.__srcAntes = e.src; e.src = src; window.__imgCambiada = e; } }
+function MM_swapImgRestore() { var e = window.__imgCambiada; if (e && e.__srcAntes) { e.src = e.__srcAntes; } window.__imgCambiada = null; }
