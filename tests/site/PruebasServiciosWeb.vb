@@ -247,6 +247,22 @@ Namespace sitio_pruebas.servicios
         End Sub
 
         <Fact>
+        Public Sub DocsSamm_Documento_CreaLaCotizacionConLaPrioridadDeCotizaciones()
+            Dim l_str_u As String = f_str_unico()
+            f_int_insertar("doc_subtipoDocumento", "subtipoDocumento_codigo", "insert into doc_subtipoDocumento (subtipoDocumento_codigo, subtipoDocumento, prefijo, id_tipoDocumento, eid, active) values (@c, 'Cotización integración', 'CW', 4, '01', 1)", "@c", "COT-" & l_str_u)
+            ' la prioridad como la guarda la pantalla de cotizaciones: del tipo cotización (4)
+            Dim l_int_prioridad As Integer = f_int_insertar("doc_prioridadDocumento", "prioridadDocumento_codigo", "insert into doc_prioridadDocumento (prioridadDocumento_codigo, prioridadDocumento, tiempoRespuesta, id_tipoDocumento, eid, active) values (@c, 'Alta', 24, 4, '01', 1)", "@c", "PR-" & l_str_u)
+            f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, eid, active) values (@c, 'Cliente cotización', '01', 1)", "@c", "TER-" & l_str_u)
+            Dim l_str_xml As String = "<NewDataSet><doc_documento_cotizacion><prioridadDocumento>PR-" & l_str_u & "</prioridadDocumento><tercero_cliente>TER-" & l_str_u & "</tercero_cliente>" &
+                                      "<documento>Cotización web</documento><moneda>COP</moneda><subtipoDocumento>COT-" & l_str_u & "</subtipoDocumento></doc_documento_cotizacion></NewDataSet>"
+
+            Dim l_strV_respuesta() As String = f_str_soapXml("/servicios/docsSamm/docsSamm.asmx", "http://integracion.example/intgr", "f_str_documento", "<p_xml_dsDocSam>" & l_str_xml & "</p_xml_dsDocSam>").Split("|"c)
+
+            Assert.Equal({"OK", "CW-1"}, l_strV_respuesta.Take(2).ToArray())
+            Assert.Equal(l_int_prioridad, CInt(f_obj_escalar("select id_prioridadDocumento from doc_documento where id = @id", "@id", CInt(l_strV_respuesta(2)))))
+        End Sub
+
+        <Fact>
         Public Sub DocsSamm_CambiarEstadoDocumentos_CambiaElEstado()
             Dim l_int_tipo As Integer
             Dim l_int_estadoNuevo As Integer = f_int_prepararTipoSolicitud(l_int_tipo)
