@@ -8,13 +8,13 @@
         [buscando] = 1
         [insertar] = 0
         [Editar] = 0
-        [Consultar] = 0
+        [Consultar] = 5
         [Duplicando] = 3
         [insercion] = 0
         [Creando] = 0
         [Consultando] = 2
         [crear] = 0
-        [inicial] = 0
+        [inicial] = 1
         [creacion] = 0
         [insertando] = 0
         [editando] = 0
@@ -530,6 +530,8 @@
         [tabs_seleccionadas] = 113
     End Enum
 
+    ' Va en orden de valor: así Mono no lo reordena y Enum.GetName/ToString dan, por búsqueda binaria, el nombre que esté en la
+    ' posición que toca; el de cada tipo con página (doc_documento_<nombre>.aspx) va en esa posición.
     Public Enum enu_tipoDocumento
         [sol] = 1
         [SolicitudServicio] = 1
@@ -576,34 +578,34 @@
         [compras_inventario] = 5
         [dev] = 5
         [Entrada_de_inventario] = 5
+        [Documento] = 5
         [remision_salida] = 6
         [enu_6_ordenSalida] = 6
         [salidas] = 6
         [doc_remision] = 6
         [documentoSalida] = 6
-        [entregaRepuesto] = 6
         [salida] = 6
+        [entregaRepuesto] = 6
         [Salida_de_inventario] = 6
         [COM] = 7
         [Orden_de_Compra] = 7
         [orden_compra] = 7
-        [ORD_COMP] = 7
         [ordenCompra] = 7
+        [ORD_COMP] = 7
         [enu_5_solicitudTraslado] = 8
-        [doc_traslado] = 8
         [traslado] = 8
+        [doc_traslado] = 8
         [OrdenTraslado] = 8
         [AfliacionEquipoAlquiler] = 9
-        [sub_alquiler] = 9
         [alquiler] = 9
+        [sub_alquiler] = 9
         [AlquilerDeEquipo] = 9
         [ServicioAlquiler] = 9
         [SolicitudAlquiler] = 9
         [GastoCaja] = 11
-        [Anticipos] = 11
         [gasto] = 11
+        [Anticipos] = 11
         [doc_documento] = 12
-        [Documento] = 13
         [Acta_de_reemplazos] = 14
         [Actas_de_cartera] = 15
         [contrato] = 16
@@ -1510,8 +1512,20 @@
         [activo] = 1
     End Enum
 
+    ''' <summary>
+    ''' Casos de la regla de envío de correo: la pantalla de la regla los numera desde 1 en este orden y guarda el número al
+    ''' frente del código ("4_plantilla"), que es lo que buscan quienes envían (4, 5, 6, 7 y 9). 2, 3 y 8 no los busca nadie.
+    ''' </summary>
     Public Enum enu_casoEnvioCorreo
-        ninguno = 0
+        ninguno = 1
+        sinUso2 = 2
+        sinUso3 = 3
+        estadoDocumento = 4
+        reporteTecnico = 5
+        visitas = 6
+        alquileres = 7
+        sinUso8 = 8
+        reporteTecnicoMovil = 9
     End Enum
 
     Public Enum enu_dia
