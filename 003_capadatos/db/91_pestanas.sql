@@ -114,6 +114,11 @@ UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Desagrupar repuestos', 
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Ajustar inventario', '', 0, 0, p.`id`, 2, 6, 'ajustar', 'pop_ajustar', '', '', '', 'Ajustar inventario', '', 'editar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'cat_catalogo_repuesto'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Unificar', '', 0, 0, p.`id`, 2, 2, 'unificar', 'pop_unificarSucursal', '', '', '', 'Unificar', '', 'duplicar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'ter_sucursal';
 
+-- Tipo de servicio: tiposervicio.aspx busca el formulario de su pantalla entre las hijas con enu_tipoFuncionalidad.control
+-- (3, formulario, como lo leen cat_dimension y textoAvanzado), no entre las pestañas (tipo 1).
+INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
+SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Detalle Tipo de Servicio', 'gen_tipoServicio', 0, 0, p.`id`, 3, 1, 'gen_tipoServicio', 'gen_tipoServicio', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'gen_tipoServicio';
+
 -- El administrador (perfil 1) tiene también las funcionalidades nuevas.
 INSERT INTO `seg_perfil_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `id_funcionalidad`, `id_perfil`, `perfil_funcionalidad`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, f.`id`, 1, NULL FROM `gui_funcionalidad` f

@@ -5,6 +5,7 @@ Imports capadatos.samm_datos
 Namespace fenvovel_datos
 
     ''' <summary>Registro de la tabla cat_sistema_catalogo.equipo.</summary>
+    <Serializable>
     Partial Public Class cat_sistema_catalogo_equipo
         Inherits EntidadBase
 

@@ -5,6 +5,7 @@ Imports capadatos.samm_datos
 Namespace fenvovel_datos
 
     ''' <summary>Registro de la tabla doc_evaluacion.</summary>
+    <Serializable>
     Partial Public Class doc_evaluacion
         Inherits EntidadBase
 
@@ -37,6 +38,7 @@ Namespace fenvovel_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_pregunta.</summary>
+    <Serializable>
     Partial Public Class doc_pregunta
         Inherits EntidadBase
 
@@ -65,6 +67,7 @@ Namespace fenvovel_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_opcionRespuesta.</summary>
+    <Serializable>
     Partial Public Class doc_opcionRespuesta
         Inherits EntidadBase
 

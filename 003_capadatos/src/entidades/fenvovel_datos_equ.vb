@@ -5,6 +5,7 @@ Imports capadatos.samm_datos
 Namespace fenvovel_datos
 
     ''' <summary>Registro de la tabla equ_equipo.</summary>
+    <Serializable>
     Partial Public Class equ_equipo
         Inherits EntidadBase
 
@@ -37,6 +38,7 @@ Namespace fenvovel_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_estadoEquipo.</summary>
+    <Serializable>
     Partial Public Class equ_estadoEquipo
         Inherits EntidadBase
 

@@ -5,6 +5,7 @@ Imports capadatos.samm_datos
 Namespace fenvovel_datos
 
     ''' <summary>Registro de la tabla ter_contacto.</summary>
+    <Serializable>
     Partial Public Class ter_contacto
         Inherits EntidadBase
 
@@ -33,6 +34,7 @@ Namespace fenvovel_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_tercero.</summary>
+    <Serializable>
     Partial Public Class ter_tercero
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla alq_detalleLiquidacion.</summary>
+    <Serializable>
     Partial Public Class alq_detalleLiquidacion
         Inherits EntidadBase
 
@@ -39,6 +40,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla alq_detallealquiler_itemdocumento.</summary>
+    <Serializable>
     Partial Public Class alq_detallealquiler_itemdocumento
         Inherits EntidadBase
 
@@ -68,6 +70,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla alq_tarifa.</summary>
+    <Serializable>
     Partial Public Class alq_tarifa
         Inherits EntidadBase
 
@@ -95,6 +98,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla alq_tipotarifa.</summary>
+    <Serializable>
     Partial Public Class alq_tipotarifa
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla cat_catalogo.tempario.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_tempario
         Inherits cat_catalogo
 
@@ -46,6 +47,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_tarifa.</summary>
+    <Serializable>
     Partial Public Class cat_tarifa
         Inherits EntidadBase
 
@@ -97,6 +99,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.repuesto.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_repuesto
         Inherits cat_catalogo
 
@@ -131,6 +134,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_detalleTempario.</summary>
+    <Serializable>
     Partial Public Class cat_detalleTempario
         Inherits EntidadBase
 
@@ -173,6 +177,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo
         Inherits EntidadBase
 
@@ -185,6 +190,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -217,6 +223,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.equipo.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_equipo
         Inherits cat_catalogo
 
@@ -229,6 +236,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -250,6 +258,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_atributo.</summary>
+    <Serializable>
     Partial Public Class cat_atributo
         Inherits EntidadBase
 
@@ -291,6 +300,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo_bodega.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_bodega
         Inherits EntidadBase
 
@@ -329,6 +339,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.otro.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_otro
         Inherits cat_catalogo
 
@@ -341,6 +352,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -359,6 +371,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.actividad.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_actividad
         Inherits cat_catalogo
 
@@ -391,6 +404,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_reemplazo.</summary>
+    <Serializable>
     Partial Public Class cat_reemplazo
         Inherits EntidadBase
 
@@ -425,6 +439,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_tarifaRango.</summary>
+    <Serializable>
     Partial Public Class cat_tarifaRango
         Inherits EntidadBase
 
@@ -459,6 +474,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_detalleRepuesto.</summary>
+    <Serializable>
     Partial Public Class cat_detalleRepuesto
         Inherits EntidadBase
 
@@ -493,6 +509,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_listaPrecio.</summary>
+    <Serializable>
     Partial Public Class cat_listaPrecio
         Inherits EntidadBase
 
@@ -526,6 +543,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_subTipoCatalogo.</summary>
+    <Serializable>
     Partial Public Class cat_subTipoCatalogo
         Inherits EntidadBase
 
@@ -557,6 +575,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_dimension.</summary>
+    <Serializable>
     Partial Public Class cat_dimension
         Inherits EntidadBase
 
@@ -589,6 +608,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_tipoCatalogo.</summary>
+    <Serializable>
     Partial Public Class cat_tipoCatalogo
         Inherits EntidadBase
 
@@ -601,6 +621,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -620,6 +641,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_sistema.</summary>
+    <Serializable>
     Partial Public Class cat_sistema
         Inherits EntidadBase
 
@@ -651,6 +673,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_marca.</summary>
+    <Serializable>
     Partial Public Class cat_marca
         Inherits EntidadBase
 
@@ -663,6 +686,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -682,6 +706,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_versionEquipo.</summary>
+    <Serializable>
     Partial Public Class cat_versionEquipo
         Inherits EntidadBase
 
@@ -713,6 +738,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_pruebaCheckList.</summary>
+    <Serializable>
     Partial Public Class cat_pruebaCheckList
         Inherits EntidadBase
 
@@ -743,6 +769,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.equipo_atributo.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_equipo_atributo
         Inherits EntidadBase
 
@@ -789,6 +816,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.producto.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_producto
         Inherits cat_catalogo
 
@@ -817,6 +845,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_posicion.</summary>
+    <Serializable>
     Partial Public Class cat_posicion
         Inherits EntidadBase
 
@@ -850,6 +879,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo_listaPrecio.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_listaPrecio
         Inherits EntidadBase
 
@@ -882,6 +912,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_seccionAtributo.</summary>
+    <Serializable>
     Partial Public Class cat_seccionAtributo
         Inherits EntidadBase
 
@@ -913,6 +944,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_pruebaCheckList_atributo.</summary>
+    <Serializable>
     Partial Public Class cat_pruebaCheckList_atributo
         Inherits EntidadBase
 
@@ -944,6 +976,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_soporteActividad.</summary>
+    <Serializable>
     Partial Public Class cat_soporteActividad
         Inherits EntidadBase
 
@@ -975,6 +1008,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.equipo_catalogo.tempario.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_equipo_catalogo_tempario
         Inherits EntidadBase
 
@@ -1009,6 +1043,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_tipoCatalogo_listaPrecio.</summary>
+    <Serializable>
     Partial Public Class cat_tipoCatalogo_listaPrecio
         Inherits EntidadBase
 
@@ -1039,6 +1074,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_tarifaCatalogo.</summary>
+    <Serializable>
     Partial Public Class cat_tarifaCatalogo
         Inherits EntidadBase
 
@@ -1069,6 +1105,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_reemplazo_catalogo.equipo.</summary>
+    <Serializable>
     Partial Public Class cat_reemplazo_catalogo_equipo
         Inherits EntidadBase
 
@@ -1099,6 +1136,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_sistema_catalogo.equipo.</summary>
+    <Serializable>
     Partial Public Class cat_sistema_catalogo_equipo
         Inherits EntidadBase
 
@@ -1128,6 +1166,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_versionEquipo_detalleTempario.</summary>
+    <Serializable>
     Partial Public Class cat_versionEquipo_detalleTempario
         Inherits EntidadBase
 
@@ -1157,6 +1196,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_catalogo.equipo_pruebaCheckList.</summary>
+    <Serializable>
     Partial Public Class cat_catalogo_equipo_pruebaCheckList
         Inherits EntidadBase
 
@@ -1194,6 +1234,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_tipoReemplazo.</summary>
+    <Serializable>
     Partial Public Class cat_tipoReemplazo
         Inherits EntidadBase
 
@@ -1221,6 +1262,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cat_usoSeccionAtributo.</summary>
+    <Serializable>
     Partial Public Class cat_usoSeccionAtributo
         Inherits EntidadBase
 

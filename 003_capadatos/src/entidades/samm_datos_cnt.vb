@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla cnt_contrato.</summary>
+    <Serializable>
     Partial Public Class cnt_contrato
         Inherits EntidadBase
 
@@ -51,6 +52,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_visitaFija.</summary>
+    <Serializable>
     Partial Public Class cnt_visitaFija
         Inherits EntidadBase
 
@@ -87,6 +89,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_contratoDetalleVisita.</summary>
+    <Serializable>
     Partial Public Class cnt_contratoDetalleVisita
         Inherits EntidadBase
 
@@ -99,6 +102,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -124,6 +128,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_contrato_catalogo.</summary>
+    <Serializable>
     Partial Public Class cnt_contrato_catalogo
         Inherits EntidadBase
 
@@ -162,6 +167,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_tipoContrato.</summary>
+    <Serializable>
     Partial Public Class cnt_tipoContrato
         Inherits EntidadBase
 
@@ -191,6 +197,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_periodoContrato.</summary>
+    <Serializable>
     Partial Public Class cnt_periodoContrato
         Inherits EntidadBase
 
@@ -220,6 +227,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_tiempoRespuesta.</summary>
+    <Serializable>
     Partial Public Class cnt_tiempoRespuesta
         Inherits EntidadBase
 
@@ -251,6 +259,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_contrato_tipoServicio.</summary>
+    <Serializable>
     Partial Public Class cnt_contrato_tipoServicio
         Inherits EntidadBase
 
@@ -281,6 +290,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_visitaFija_catalogo.</summary>
+    <Serializable>
     Partial Public Class cnt_visitaFija_catalogo
         Inherits EntidadBase
 
@@ -312,6 +322,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_contratoEquipo.</summary>
+    <Serializable>
     Partial Public Class cnt_contratoEquipo
         Inherits EntidadBase
 
@@ -344,6 +355,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_pagosContrato.</summary>
+    <Serializable>
     Partial Public Class cnt_pagosContrato
         Inherits EntidadBase
 
@@ -379,6 +391,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_contrato_sucursal.</summary>
+    <Serializable>
     Partial Public Class cnt_contrato_sucursal
         Inherits EntidadBase
 
@@ -408,6 +421,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_corrimientoVisitaFija.</summary>
+    <Serializable>
     Partial Public Class cnt_corrimientoVisitaFija
         Inherits EntidadBase
 
@@ -437,6 +451,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_contrato_zona.</summary>
+    <Serializable>
     Partial Public Class cnt_contrato_zona
         Inherits EntidadBase
 
@@ -464,6 +479,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla cnt_configContrato.</summary>
+    <Serializable>
     Partial Public Class cnt_configContrato
         Inherits EntidadBase
 

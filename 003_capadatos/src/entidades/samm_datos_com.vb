@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla com_comision.</summary>
+    <Serializable>
     Partial Public Class com_comision
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla dis_evento.</summary>
+    <Serializable>
     Partial Public Class dis_evento
         Inherits EntidadBase
 
@@ -52,6 +53,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_obra.</summary>
+    <Serializable>
     Partial Public Class dis_obra
         Inherits EntidadBase
 
@@ -85,6 +87,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_obra_catalogo.</summary>
+    <Serializable>
     Partial Public Class dis_obra_catalogo
         Inherits EntidadBase
 
@@ -119,6 +122,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_motivoEvento.</summary>
+    <Serializable>
     Partial Public Class dis_motivoEvento
         Inherits EntidadBase
 
@@ -131,6 +135,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -151,6 +156,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_evento_catalogo.</summary>
+    <Serializable>
     Partial Public Class dis_evento_catalogo
         Inherits EntidadBase
 
@@ -184,6 +190,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_estadoEvento.</summary>
+    <Serializable>
     Partial Public Class dis_estadoEvento
         Inherits EntidadBase
 
@@ -213,6 +220,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_obra_equipo.</summary>
+    <Serializable>
     Partial Public Class dis_obra_equipo
         Inherits EntidadBase
 
@@ -243,6 +251,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_evento_estadoEvento.</summary>
+    <Serializable>
     Partial Public Class dis_evento_estadoEvento
         Inherits EntidadBase
 
@@ -274,6 +283,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla dis_metodoDeteccion.</summary>
+    <Serializable>
     Partial Public Class dis_metodoDeteccion
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla doc_documento.ot.</summary>
+    <Serializable>
     Partial Public Class doc_documento_ot
         Inherits doc_documento
 
@@ -16,6 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -75,6 +77,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.cotizacion.</summary>
+    <Serializable>
     Partial Public Class doc_documento_cotizacion
         Inherits doc_documento
 
@@ -87,6 +90,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -133,6 +137,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.solicitud.</summary>
+    <Serializable>
     Partial Public Class doc_documento_solicitud
         Inherits doc_documento
 
@@ -145,6 +150,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -183,6 +189,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.salida.</summary>
+    <Serializable>
     Partial Public Class doc_documento_salida
         Inherits doc_documento
 
@@ -230,6 +237,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_itemDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_itemDocumento
         Inherits EntidadBase
 
@@ -242,6 +250,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -293,6 +302,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.requisicion.</summary>
+    <Serializable>
     Partial Public Class doc_documento_requisicion
         Inherits doc_documento
 
@@ -305,6 +315,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -336,6 +347,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.entrada.</summary>
+    <Serializable>
     Partial Public Class doc_documento_entrada
         Inherits doc_documento
 
@@ -348,6 +360,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -384,6 +397,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.traslado.</summary>
+    <Serializable>
     Partial Public Class doc_documento_traslado
         Inherits doc_documento
 
@@ -424,6 +438,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.ordenCompra.</summary>
+    <Serializable>
     Partial Public Class doc_documento_ordenCompra
         Inherits doc_documento
 
@@ -436,6 +451,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -470,6 +486,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.</summary>
+    <Serializable>
     Partial Public Class doc_documento
         Inherits EntidadBase
 
@@ -482,6 +499,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -529,6 +547,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.alquiler.</summary>
+    <Serializable>
     Partial Public Class doc_documento_alquiler
         Inherits doc_documento
 
@@ -541,6 +560,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -563,6 +583,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documentoComentario.</summary>
+    <Serializable>
     Partial Public Class doc_documentoComentario
         Inherits EntidadBase
 
@@ -608,6 +629,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_tipoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_tipoDocumento
         Inherits EntidadBase
 
@@ -620,6 +642,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -644,6 +667,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_subtipoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_subtipoDocumento
         Inherits EntidadBase
 
@@ -656,6 +680,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -689,6 +714,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_flujoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_flujoDocumento
         Inherits EntidadBase
 
@@ -731,6 +757,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.gasto.</summary>
+    <Serializable>
     Partial Public Class doc_documento_gasto
         Inherits doc_documento
 
@@ -766,6 +793,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_estadoTipoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_estadoTipoDocumento
         Inherits EntidadBase
 
@@ -778,6 +806,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -806,6 +835,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_tarea.</summary>
+    <Serializable>
     Partial Public Class doc_tarea
         Inherits EntidadBase
 
@@ -843,6 +873,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_prioridadDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_prioridadDocumento
         Inherits EntidadBase
 
@@ -855,6 +886,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -882,6 +914,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_pendienteDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_pendienteDocumento
         Inherits EntidadBase
 
@@ -917,6 +950,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_pregunta.</summary>
+    <Serializable>
     Partial Public Class doc_pregunta
         Inherits EntidadBase
 
@@ -951,6 +985,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_opcionCondicion.</summary>
+    <Serializable>
     Partial Public Class doc_opcionCondicion
         Inherits EntidadBase
 
@@ -982,6 +1017,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_condicion.</summary>
+    <Serializable>
     Partial Public Class doc_condicion
         Inherits EntidadBase
 
@@ -1012,6 +1048,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_formaPago.</summary>
+    <Serializable>
     Partial Public Class doc_formaPago
         Inherits EntidadBase
 
@@ -1042,6 +1079,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documentoAtributo.</summary>
+    <Serializable>
     Partial Public Class doc_documentoAtributo
         Inherits EntidadBase
 
@@ -1073,6 +1111,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_centroCosto.</summary>
+    <Serializable>
     Partial Public Class doc_centroCosto
         Inherits EntidadBase
 
@@ -1102,6 +1141,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_medioSolicitud.</summary>
+    <Serializable>
     Partial Public Class doc_medioSolicitud
         Inherits EntidadBase
 
@@ -1131,6 +1171,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_opcion.</summary>
+    <Serializable>
     Partial Public Class doc_opcion
         Inherits EntidadBase
 
@@ -1160,6 +1201,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_tipoPendiente.</summary>
+    <Serializable>
     Partial Public Class doc_tipoPendiente
         Inherits EntidadBase
 
@@ -1189,6 +1231,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_incoterm.</summary>
+    <Serializable>
     Partial Public Class doc_incoterm
         Inherits EntidadBase
 
@@ -1218,6 +1261,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_motivoestado.</summary>
+    <Serializable>
     Partial Public Class doc_motivoestado
         Inherits EntidadBase
 
@@ -1249,6 +1293,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_subtipoDocumento_atributo.</summary>
+    <Serializable>
     Partial Public Class doc_subtipoDocumento_atributo
         Inherits EntidadBase
 
@@ -1283,6 +1328,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.ot_centroCosto.</summary>
+    <Serializable>
     Partial Public Class doc_documento_ot_centroCosto
         Inherits EntidadBase
 
@@ -1318,6 +1364,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_opcionRespuesta.</summary>
+    <Serializable>
     Partial Public Class doc_opcionRespuesta
         Inherits EntidadBase
 
@@ -1350,6 +1397,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.cotizacion_condicion.</summary>
+    <Serializable>
     Partial Public Class doc_documento_cotizacion_condicion
         Inherits EntidadBase
 
@@ -1382,6 +1430,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento_catalogo.tempario.</summary>
+    <Serializable>
     Partial Public Class doc_documento_catalogo_tempario
         Inherits EntidadBase
 
@@ -1412,6 +1461,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_subtipoLectura.</summary>
+    <Serializable>
     Partial Public Class doc_subtipoLectura
         Inherits EntidadBase
 
@@ -1442,6 +1492,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento_evaluacion.</summary>
+    <Serializable>
     Partial Public Class doc_documento_evaluacion
         Inherits EntidadBase
 
@@ -1474,6 +1525,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento_estadoTipoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_documento_estadoTipoDocumento
         Inherits EntidadBase
 
@@ -1504,6 +1556,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_prioridadSubtipoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_prioridadSubtipoDocumento
         Inherits EntidadBase
 
@@ -1533,6 +1586,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento_opcionRespuesta.</summary>
+    <Serializable>
     Partial Public Class doc_documento_opcionRespuesta
         Inherits EntidadBase
 
@@ -1563,6 +1617,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_estadoTipoDocumento_subtipoDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_estadoTipoDocumento_subtipoDocumento
         Inherits EntidadBase
 
@@ -1593,6 +1648,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_evaluacion.</summary>
+    <Serializable>
     Partial Public Class doc_evaluacion
         Inherits EntidadBase
 
@@ -1622,6 +1678,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.ot_pruebaCheckList.</summary>
+    <Serializable>
     Partial Public Class doc_documento_ot_pruebaCheckList
         Inherits EntidadBase
 
@@ -1655,6 +1712,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_estadoTipoDocumento_perfil.</summary>
+    <Serializable>
     Partial Public Class doc_estadoTipoDocumento_perfil
         Inherits EntidadBase
 
@@ -1692,6 +1750,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_soporteItemDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_soporteItemDocumento
         Inherits EntidadBase
 
@@ -1720,6 +1779,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento_contacto.</summary>
+    <Serializable>
     Partial Public Class doc_documento_contacto
         Inherits EntidadBase
 
@@ -1752,6 +1812,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_pendienteDocumento_doc_itemDocumento.</summary>
+    <Serializable>
     Partial Public Class doc_pendienteDocumento_doc_itemDocumento
         Inherits EntidadBase
 
@@ -1779,6 +1840,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_costeo.</summary>
+    <Serializable>
     Partial Public Class doc_costeo
         Inherits EntidadBase
 
@@ -1806,6 +1868,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_estrategiaPrioridad.</summary>
+    <Serializable>
     Partial Public Class doc_estrategiaPrioridad
         Inherits EntidadBase
 
@@ -1833,6 +1896,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla doc_documento.compra.</summary>
+    <Serializable>
     Partial Public Class doc_documento_compra
         Inherits doc_documento
 

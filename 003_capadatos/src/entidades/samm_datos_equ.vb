@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla equ_equipo.</summary>
+    <Serializable>
     Partial Public Class equ_equipo
         Inherits EntidadBase
 
@@ -16,6 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -70,6 +72,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_detalleAlquiler.</summary>
+    <Serializable>
     Partial Public Class equ_detalleAlquiler
         Inherits EntidadBase
 
@@ -120,6 +123,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_trazabilidad.</summary>
+    <Serializable>
     Partial Public Class equ_trazabilidad
         Inherits EntidadBase
 
@@ -164,6 +168,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_alquiler.</summary>
+    <Serializable>
     Partial Public Class equ_alquiler
         Inherits EntidadBase
 
@@ -202,6 +207,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_campana.</summary>
+    <Serializable>
     Partial Public Class equ_campana
         Inherits EntidadBase
 
@@ -239,6 +245,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_prestamo.</summary>
+    <Serializable>
     Partial Public Class equ_prestamo
         Inherits EntidadBase
 
@@ -274,6 +281,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_equipoAtributo.</summary>
+    <Serializable>
     Partial Public Class equ_equipoAtributo
         Inherits EntidadBase
 
@@ -313,6 +321,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_pagoAlquiler.</summary>
+    <Serializable>
     Partial Public Class equ_pagoAlquiler
         Inherits EntidadBase
 
@@ -349,6 +358,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_detallePagoAlquiler.</summary>
+    <Serializable>
     Partial Public Class equ_detallePagoAlquiler
         Inherits EntidadBase
 
@@ -387,6 +397,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_opcionAtributo.</summary>
+    <Serializable>
     Partial Public Class equ_opcionAtributo
         Inherits EntidadBase
 
@@ -419,6 +430,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_falla.</summary>
+    <Serializable>
     Partial Public Class equ_falla
         Inherits EntidadBase
 
@@ -451,6 +463,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_estadoEquipo.</summary>
+    <Serializable>
     Partial Public Class equ_estadoEquipo
         Inherits EntidadBase
 
@@ -481,6 +494,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_equipo_itemDocumento.</summary>
+    <Serializable>
     Partial Public Class equ_equipo_itemDocumento
         Inherits EntidadBase
 
@@ -512,6 +526,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_prestamo_equipo.</summary>
+    <Serializable>
     Partial Public Class equ_prestamo_equipo
         Inherits EntidadBase
 
@@ -545,6 +560,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_cicloHorometro.</summary>
+    <Serializable>
     Partial Public Class equ_cicloHorometro
         Inherits EntidadBase
 
@@ -576,6 +592,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_campana_documento.OT.</summary>
+    <Serializable>
     Partial Public Class equ_campana_documento_OT
         Inherits EntidadBase
 
@@ -605,6 +622,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_overhall.</summary>
+    <Serializable>
     Partial Public Class equ_overhall
         Inherits EntidadBase
 
@@ -634,6 +652,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_familia_falla.</summary>
+    <Serializable>
     Partial Public Class equ_familia_falla
         Inherits EntidadBase
 
@@ -666,6 +685,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_analisisFalla.</summary>
+    <Serializable>
     Partial Public Class equ_analisisFalla
         Inherits EntidadBase
 
@@ -693,6 +713,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_estadoPrestamo.</summary>
+    <Serializable>
     Partial Public Class equ_estadoPrestamo
         Inherits EntidadBase
 
@@ -721,6 +742,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_tipoAtributo.</summary>
+    <Serializable>
     Partial Public Class equ_tipoAtributo
         Inherits EntidadBase
 
@@ -748,6 +770,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_tipoTrazabilidad.</summary>
+    <Serializable>
     Partial Public Class equ_tipoTrazabilidad
         Inherits EntidadBase
 
@@ -775,6 +798,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla equ_tipoFalla.</summary>
+    <Serializable>
     Partial Public Class equ_tipoFalla
         Inherits EntidadBase
 

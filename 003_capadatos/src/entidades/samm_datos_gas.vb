@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla gas_gasto.</summary>
+    <Serializable>
     Partial Public Class gas_gasto
         Inherits EntidadBase
 
@@ -16,6 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -46,6 +48,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gas_detalleGasto.</summary>
+    <Serializable>
     Partial Public Class gas_detalleGasto
         Inherits EntidadBase
 
@@ -83,6 +86,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gas_documento.ot_detalleGasto.</summary>
+    <Serializable>
     Partial Public Class gas_documento_ot_detalleGasto
         Inherits EntidadBase
 
@@ -118,6 +122,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gas_tipoGasto.</summary>
+    <Serializable>
     Partial Public Class gas_tipoGasto
         Inherits EntidadBase
 
@@ -130,6 +135,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)

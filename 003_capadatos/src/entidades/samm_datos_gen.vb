@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla gen_envioCorreo.</summary>
+    <Serializable>
     Partial Public Class gen_envioCorreo
         Inherits EntidadBase
 
@@ -48,6 +49,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_zona.</summary>
+    <Serializable>
     Partial Public Class gen_zona
         Inherits EntidadBase
 
@@ -82,6 +84,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_archivo.</summary>
+    <Serializable>
     Partial Public Class gen_archivo
         Inherits EntidadBase
 
@@ -118,6 +121,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_presupuestoEmpresa.</summary>
+    <Serializable>
     Partial Public Class gen_presupuestoEmpresa
         Inherits EntidadBase
 
@@ -152,6 +156,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_accesosSamm.</summary>
+    <Serializable>
     Partial Public Class gen_accesosSamm
         Inherits EntidadBase
 
@@ -185,6 +190,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_bodega.</summary>
+    <Serializable>
     Partial Public Class gen_bodega
         Inherits EntidadBase
 
@@ -197,6 +203,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -217,6 +224,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_tipoServicio.</summary>
+    <Serializable>
     Partial Public Class gen_tipoServicio
         Inherits EntidadBase
 
@@ -248,6 +256,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_remitenteCorreo.</summary>
+    <Serializable>
     Partial Public Class gen_remitenteCorreo
         Inherits EntidadBase
 
@@ -283,6 +292,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_familia.</summary>
+    <Serializable>
     Partial Public Class gen_familia
         Inherits EntidadBase
 
@@ -314,6 +324,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_moneda.</summary>
+    <Serializable>
     Partial Public Class gen_moneda
         Inherits EntidadBase
 
@@ -326,6 +337,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -345,6 +357,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_impuesto.</summary>
+    <Serializable>
     Partial Public Class gen_impuesto
         Inherits EntidadBase
 
@@ -357,6 +370,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -375,6 +389,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_empresa.</summary>
+    <Serializable>
     Partial Public Class gen_empresa
         Inherits EntidadBase
 
@@ -405,6 +420,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_firma.</summary>
+    <Serializable>
     Partial Public Class gen_firma
         Inherits EntidadBase
 
@@ -438,6 +454,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_unidad.</summary>
+    <Serializable>
     Partial Public Class gen_unidad
         Inherits EntidadBase
 
@@ -467,6 +484,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_tipoArchivo.</summary>
+    <Serializable>
     Partial Public Class gen_tipoArchivo
         Inherits EntidadBase
 
@@ -496,6 +514,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_diaFestivo.</summary>
+    <Serializable>
     Partial Public Class gen_diaFestivo
         Inherits EntidadBase
 
@@ -526,6 +545,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_localizacion.</summary>
+    <Serializable>
     Partial Public Class gen_localizacion
         Inherits EntidadBase
 
@@ -557,6 +577,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_localizacion_itemDocumento.</summary>
+    <Serializable>
     Partial Public Class gen_localizacion_itemDocumento
         Inherits EntidadBase
 
@@ -591,6 +612,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_bodega_usuario.</summary>
+    <Serializable>
     Partial Public Class gen_bodega_usuario
         Inherits EntidadBase
 
@@ -621,6 +643,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_config.</summary>
+    <Serializable>
     Partial Public Class gen_config
         Inherits EntidadBase
 
@@ -651,6 +674,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_configuracionServicio.</summary>
+    <Serializable>
     Partial Public Class gen_configuracionServicio
         Inherits EntidadBase
 
@@ -681,6 +705,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_registroEnvio.</summary>
+    <Serializable>
     Partial Public Class gen_registroEnvio
         Inherits EntidadBase
 
@@ -710,6 +735,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gen_detalleRegistroEnvio.</summary>
+    <Serializable>
     Partial Public Class gen_detalleRegistroEnvio
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla gui_funcionalidad.</summary>
+    <Serializable>
     Partial Public Class gui_funcionalidad
         Inherits EntidadBase
 
@@ -47,6 +48,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gui_detalleBloqueHome.</summary>
+    <Serializable>
     Partial Public Class gui_detalleBloqueHome
         Inherits EntidadBase
 
@@ -85,6 +87,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gui_bloqueHome.</summary>
+    <Serializable>
     Partial Public Class gui_bloqueHome
         Inherits EntidadBase
 
@@ -122,6 +125,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gui_textoDefecto.</summary>
+    <Serializable>
     Partial Public Class gui_textoDefecto
         Inherits EntidadBase
 
@@ -154,6 +158,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gui_campoTexto.</summary>
+    <Serializable>
     Partial Public Class gui_campoTexto
         Inherits EntidadBase
 
@@ -186,6 +191,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gui_ayuda.</summary>
+    <Serializable>
     Partial Public Class gui_ayuda
         Inherits EntidadBase
 
@@ -217,6 +223,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla gui_tipoFuncionalidad.</summary>
+    <Serializable>
     Partial Public Class gui_tipoFuncionalidad
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla lic_licencia.</summary>
+    <Serializable>
     Partial Public Class lic_licencia
         Inherits EntidadBase
 
@@ -41,6 +42,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla lic_parametro.</summary>
+    <Serializable>
     Partial Public Class lic_parametro
         Inherits EntidadBase
 
@@ -71,6 +73,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla lic_licencia_parametro.</summary>
+    <Serializable>
     Partial Public Class lic_licencia_parametro
         Inherits EntidadBase
 
@@ -102,6 +105,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla lic_catalogo_parametro.</summary>
+    <Serializable>
     Partial Public Class lic_catalogo_parametro
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla ort_programacion.</summary>
+    <Serializable>
     Partial Public Class ort_programacion
         Inherits EntidadBase
 
@@ -16,6 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -42,6 +44,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_reporteTecnico.</summary>
+    <Serializable>
     Partial Public Class ort_reporteTecnico
         Inherits EntidadBase
 
@@ -81,6 +84,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_departamentoSolicitud.</summary>
+    <Serializable>
     Partial Public Class ort_departamentoSolicitud
         Inherits EntidadBase
 
@@ -111,6 +115,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_programacionHistorico.</summary>
+    <Serializable>
     Partial Public Class ort_programacionHistorico
         Inherits EntidadBase
 
@@ -147,6 +152,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_motivoCancelacion.</summary>
+    <Serializable>
     Partial Public Class ort_motivoCancelacion
         Inherits EntidadBase
 
@@ -177,6 +183,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_reporteTecnico_ot.</summary>
+    <Serializable>
     Partial Public Class ort_reporteTecnico_ot
         Inherits EntidadBase
 
@@ -207,6 +214,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_tipoProgramacion_motivoCancelacion.</summary>
+    <Serializable>
     Partial Public Class ort_tipoProgramacion_motivoCancelacion
         Inherits EntidadBase
 
@@ -234,6 +242,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_tipoProgramacion.</summary>
+    <Serializable>
     Partial Public Class ort_tipoProgramacion
         Inherits EntidadBase
 
@@ -261,6 +270,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_reporteTecnico_falla.</summary>
+    <Serializable>
     Partial Public Class ort_reporteTecnico_falla
         Inherits EntidadBase
 
@@ -288,6 +298,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_vale.</summary>
+    <Serializable>
     Partial Public Class ort_vale
         Inherits EntidadBase
 
@@ -315,6 +326,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ort_canalAtencion.</summary>
+    <Serializable>
     Partial Public Class ort_canalAtencion
         Inherits EntidadBase
 

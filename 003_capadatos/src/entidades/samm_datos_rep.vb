@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla rep_indicador.</summary>
+    <Serializable>
     Partial Public Class rep_indicador
         Inherits EntidadBase
 
@@ -46,6 +47,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_campoReporte.</summary>
+    <Serializable>
     Partial Public Class rep_campoReporte
         Inherits EntidadBase
 
@@ -83,6 +85,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_reporte.</summary>
+    <Serializable>
     Partial Public Class rep_reporte
         Inherits EntidadBase
 
@@ -118,6 +121,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_opcionReporte.</summary>
+    <Serializable>
     Partial Public Class rep_opcionReporte
         Inherits EntidadBase
 
@@ -149,6 +153,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_categoria.</summary>
+    <Serializable>
     Partial Public Class rep_categoria
         Inherits EntidadBase
 
@@ -180,6 +185,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_origenDato.</summary>
+    <Serializable>
     Partial Public Class rep_origenDato
         Inherits EntidadBase
 
@@ -211,6 +217,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_reporte_categoria.</summary>
+    <Serializable>
     Partial Public Class rep_reporte_categoria
         Inherits EntidadBase
 
@@ -241,6 +248,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla rep_tipoCampoReporte.</summary>
+    <Serializable>
     Partial Public Class rep_tipoCampoReporte
         Inherits EntidadBase
 

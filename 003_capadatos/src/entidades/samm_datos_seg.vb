@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla seg_usuario.</summary>
+    <Serializable>
     Partial Public Class seg_usuario
         Inherits EntidadBase
 
@@ -16,6 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -59,6 +61,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_cargo.</summary>
+    <Serializable>
     Partial Public Class seg_cargo
         Inherits EntidadBase
 
@@ -93,6 +96,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_perfil.</summary>
+    <Serializable>
     Partial Public Class seg_perfil
         Inherits EntidadBase
 
@@ -126,6 +130,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_grupo.</summary>
+    <Serializable>
     Partial Public Class seg_grupo
         Inherits EntidadBase
 
@@ -156,6 +161,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_sesion.</summary>
+    <Serializable>
     Partial Public Class seg_sesion
         Inherits EntidadBase
 
@@ -185,6 +191,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_registroPeticion.</summary>
+    <Serializable>
     Partial Public Class seg_registroPeticion
         Inherits EntidadBase
 
@@ -215,6 +222,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_perfil_subtipoDocumento.</summary>
+    <Serializable>
     Partial Public Class seg_perfil_subtipoDocumento
         Inherits EntidadBase
 
@@ -244,6 +252,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_usuario_catalogo.equipo.</summary>
+    <Serializable>
     Partial Public Class seg_usuario_catalogo_equipo
         Inherits EntidadBase
 
@@ -271,6 +280,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_perfil_funcionalidad.</summary>
+    <Serializable>
     Partial Public Class seg_perfil_funcionalidad
         Inherits EntidadBase
 
@@ -303,6 +313,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_perfil_bloqueHome.</summary>
+    <Serializable>
     Partial Public Class seg_perfil_bloqueHome
         Inherits EntidadBase
 
@@ -335,6 +346,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_cargo_envioCorreo.</summary>
+    <Serializable>
     Partial Public Class seg_cargo_envioCorreo
         Inherits EntidadBase
 
@@ -367,6 +379,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_perfil_tercero.</summary>
+    <Serializable>
     Partial Public Class seg_perfil_tercero
         Inherits EntidadBase
 
@@ -394,6 +407,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla seg_cargo_actividad.</summary>
+    <Serializable>
     Partial Public Class seg_cargo_actividad
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla syn_puntoIntegracion.</summary>
+    <Serializable>
     Partial Public Class syn_puntoIntegracion
         Inherits EntidadBase
 
@@ -31,6 +32,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla syn_campointegracion.</summary>
+    <Serializable>
     Partial Public Class syn_campointegracion
         Inherits EntidadBase
 
@@ -58,6 +60,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla syn_puntointegraciontabla.</summary>
+    <Serializable>
     Partial Public Class syn_puntointegraciontabla
         Inherits EntidadBase
 
@@ -85,6 +88,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla syn_sistemaintegrar.</summary>
+    <Serializable>
     Partial Public Class syn_sistemaintegrar
         Inherits EntidadBase
 
@@ -112,6 +116,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla syn_tipoautenticacion.</summary>
+    <Serializable>
     Partial Public Class syn_tipoautenticacion
         Inherits EntidadBase
 

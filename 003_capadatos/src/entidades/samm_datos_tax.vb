@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla tax_nivelTax.</summary>
+    <Serializable>
     Partial Public Class tax_nivelTax
         Inherits EntidadBase
 
@@ -39,6 +40,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla tax_objetoTax.</summary>
+    <Serializable>
     Partial Public Class tax_objetoTax
         Inherits EntidadBase
 

@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla ter_tercero.</summary>
+    <Serializable>
     Partial Public Class ter_tercero
         Inherits EntidadBase
 
@@ -16,6 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -59,6 +61,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_sucursal.</summary>
+    <Serializable>
     Partial Public Class ter_sucursal
         Inherits EntidadBase
 
@@ -71,6 +74,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -109,6 +113,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_contacto.</summary>
+    <Serializable>
     Partial Public Class ter_contacto
         Inherits EntidadBase
 
@@ -121,6 +126,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -150,6 +156,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_estadoTercero.</summary>
+    <Serializable>
     Partial Public Class ter_estadoTercero
         Inherits EntidadBase
 
@@ -162,6 +169,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -180,6 +188,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_sector.</summary>
+    <Serializable>
     Partial Public Class ter_sector
         Inherits EntidadBase
 
@@ -209,6 +218,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_naturalezaTercero.</summary>
+    <Serializable>
     Partial Public Class ter_naturalezaTercero
         Inherits EntidadBase
 
@@ -238,6 +248,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_cargoContacto.</summary>
+    <Serializable>
     Partial Public Class ter_cargoContacto
         Inherits EntidadBase
 
@@ -267,6 +278,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_contacto_sucursal.</summary>
+    <Serializable>
     Partial Public Class ter_contacto_sucursal
         Inherits EntidadBase
 
@@ -301,6 +313,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_contacto_equipo.</summary>
+    <Serializable>
     Partial Public Class ter_contacto_equipo
         Inherits EntidadBase
 
@@ -331,6 +344,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_tercero_listaprecio.</summary>
+    <Serializable>
     Partial Public Class ter_tercero_listaprecio
         Inherits EntidadBase
 
@@ -360,6 +374,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_tercero_sector.</summary>
+    <Serializable>
     Partial Public Class ter_tercero_sector
         Inherits EntidadBase
 
@@ -392,6 +407,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_sucursal_listaprecio.</summary>
+    <Serializable>
     Partial Public Class ter_sucursal_listaprecio
         Inherits EntidadBase
 
@@ -419,6 +435,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_sucursal_usuario.</summary>
+    <Serializable>
     Partial Public Class ter_sucursal_usuario
         Inherits EntidadBase
 
@@ -446,6 +463,7 @@ Namespace samm_datos
     End Class
 
     ''' <summary>Registro de la tabla ter_tercero_usuario.</summary>
+    <Serializable>
     Partial Public Class ter_tercero_usuario
         Inherits EntidadBase
 

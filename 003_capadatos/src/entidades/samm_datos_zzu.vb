@@ -4,6 +4,7 @@ Imports System.Data.Common
 Namespace samm_datos
 
     ''' <summary>Registro de la tabla zzu_itemRentaSap.</summary>
+    <Serializable>
     Partial Public Class zzu_itemRentaSap
         Inherits EntidadBase
 

@@ -29,6 +29,7 @@ Namespace samm_datos
     ''' Cada clase derivada declara Const str_tabla / str_vista y sus propiedades a_tipo_columna.
     ''' Un subtipo (doc_documento.ot, cat_catalogo.equipo) hereda de su padre y comparte el id con la fila del padre.
     ''' </summary>
+    <Serializable>
     Public MustInherit Class EntidadBase
 
         Private m_int_usuario As Integer
@@ -44,6 +45,25 @@ Namespace samm_datos
 
         Protected Sub New(p_int_usuario As Integer)
             m_int_usuario = p_int_usuario
+        End Sub
+
+        ' Valores que cargó s_cargarConUnArgumento (Nothing si no cargó nada).
+        Private m_dic_cargados As Dictionary(Of String, Object)
+
+        ''' <summary>
+        ''' Constructor de un argumento: unos lo llaman con el id del registro que leen (New ter_sucursal(id)), otros con el
+        ''' usuario de un registro nuevo (New doc_itemDocumento(usuario) y f_strInsertar). Carga el registro salvo que el valor
+        ''' sea el usuario de la sesión (en seg_usuario, ese usuario es su registro); el usuario de auditoría es el de la sesión.
+        ''' </summary>
+        Protected Sub s_cargarConUnArgumento(p_int_valor As Integer)
+            Dim l_obj_ctx As System.Web.HttpContext = System.Web.HttpContext.Current
+            Dim l_str_sesion As String = ""
+            If l_obj_ctx IsNot Nothing AndAlso l_obj_ctx.User IsNot Nothing AndAlso l_obj_ctx.User.Identity.IsAuthenticated Then l_str_sesion = l_obj_ctx.User.Identity.Name
+            If p_int_valor <= 0 OrElse (CStr(p_int_valor) = l_str_sesion AndAlso Not TypeOf Me Is seg_usuario) Then Exit Sub
+            s_cargar(p_int_valor)
+            If a_int_id = 0 Then Exit Sub
+            m_int_usuario = CInt(Val(l_str_sesion))
+            m_dic_cargados = New Dictionary(Of String, Object)(m_dic_originales)
         End Sub
 
         ''' <summary>Usuario que hace los cambios (columnas id_usuario_creo / id_usuario_modifico).</summary>
@@ -290,6 +310,17 @@ Namespace samm_datos
             Return f_str_enTransaccion(p_trx,
                 Function(l_trx As DbTransaction) As String
                     Dim l_int_id As Integer = 0
+                    ' Registro nuevo sobre uno que cargó el constructor de un argumento: no se lleva los textos que no se cambiaron.
+                    If m_dic_cargados IsNot Nothing Then
+                        For Each l_typ As Type In f_lst_niveles()
+                            For Each l_par As KeyValuePair(Of PropertyInfo, String) In f_lst_columnas(l_typ)
+                                Dim l_obj_cargado As Object = Nothing
+                                If m_dic_cargados.TryGetValue(l_par.Key.Name, l_obj_cargado) AndAlso TypeOf l_obj_cargado Is String AndAlso
+                                    Object.ReferenceEquals(l_par.Key.GetValue(Me, Nothing), l_obj_cargado) Then l_par.Key.SetValue(Me, Nothing, Nothing)
+                            Next
+                        Next
+                        m_dic_cargados = Nothing
+                    End If
                     s_antesDeInsertar(l_trx)
                     For Each l_typ As Type In f_lst_niveles()
                         Dim l_str_cols As String = "", l_str_vals As String = "", l_str_asig As String = ""
