@@ -298,6 +298,8 @@ Namespace sitio_pruebas.maestros
                     Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                     Dim l_str_ruta As String = "/forms/general/enviarMail.aspx"
                     Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    ' la copia va, de entrada, al correo del usuario que escribe
+                    Assert.Equal(CStr(f_obj_sql("select email from seg_usuario where usuario = 'admin'")), FormularioSitio.f_str_valorCampo(l_str_html, "$txtCC"))
                     FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "btiAceptar", New Dictionary(Of String, String) From {
                         {GENERAL & "txtPara", "ana@prueba.local"}, {GENERAL & "txtCC", "luis@prueba.local"},
                         {GENERAL & "txtAsunto", "Aviso " & l_str_marca}, {GENERAL & "texMensaje$txt_texto", "Cuerpo " & l_str_marca}})

@@ -179,7 +179,6 @@ Namespace sitio_pruebas.documentos
         ''' (la grilla los convierte a entero) y sus permisos de ítems salen del id_tipoDocumento del documento, que las pantallas
         ''' dejan en 0. Con esas correcciones aplicadas a mano la prueba pasa.
         ''' </summary>
-        Private Const BLOQUEO_ITEMS As String = "Requiere capadatos con <Serializable> en sus registros (el estado de vista de la página guarda un doc_subtipoDocumento)"
 
         ''' <summary>
         ''' Los buscadores de documento padre, sucursal, equipo y zona de estos formularios ordenan por la columna padre y no
@@ -307,7 +306,7 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
-        <Fact(Skip:="Pendiente: el formulario de entradas enlaza sus subtipos con enu_tipoDocumento.Documento (13), no con la entrada (5); darle 5 cambia el nombre que ToString da a los tipos con sinónimos, del que dependen las páginas de documentos")>
+        <Fact>
         Public Sub Entrada_NuevoYGuardar_CreaLaEntradaNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(ENTRADA, 1, True)
             Dim l_int_subtipo As Integer = f_int_subtipo(ENTRADA, 0, l_int_estado)
@@ -411,7 +410,7 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
-        <Fact(Skip:=BLOQUEO_ITEMS)>
+        <Fact>
         Public Sub Items_AgregarItem_CreaLaLineaDelDocumentoYLaMuestraEnLaGrilla()
             Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True)
             Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
@@ -426,8 +425,11 @@ Namespace sitio_pruebas.documentos
                 Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
                 Assert.Equal(0, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d", "@d", l_int_doc))
 
+                ' dos líneas seguidas: la página guarda en su estado de vista los registros que lee
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton("ctl00$cph_general$bti_agregarItem"))
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton("ctl00$cph_general$bti_agregarItem"))
                 Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal(2, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d and active = 1", "@d", l_int_doc))
 
                 ' una línea de categoría (sin catálogo ni cantidad) en el primer nivel del documento, y la grilla la lista
                 Dim l_int_item As Integer = f_int_consultar("select max(id) from doc_itemDocumento where id_documento = @d and active = 1", "@d", l_int_doc)
@@ -435,7 +437,9 @@ Namespace sitio_pruebas.documentos
                 Assert.Equal(0, f_int_consultar("select id_catalogo from doc_itemDocumento where id = @i", "@i", l_int_item))
                 Assert.Equal(0, f_int_consultar("select id_itemDocumento_superior from doc_itemDocumento where id = @i", "@i", l_int_item))
                 Assert.Equal(0.0, CDbl(f_obj_consultar("select cantidadPlaneado from doc_itemDocumento where id = @i", "@i", l_int_item)))
-                Assert.Matches("id=""[^""]*grd_itemDocumento_ctl02_lbl_id"">" & l_int_item & "<", l_str_html)
+                For Each l_int_linea As Integer In {l_int_item, f_int_consultar("select min(id) from doc_itemDocumento where id_documento = @d", "@d", l_int_doc)}
+                    Assert.Matches("id=""[^""]*grd_itemDocumento_ctl0[23]_lbl_id"">" & l_int_linea & "<", l_str_html)
+                Next
                 Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
             End Using
         End Sub

@@ -205,6 +205,38 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: en las páginas de tabla cuyos formularios leen el estado con otros nombres (o números) que los que pone la página,
+        ' "nuevo" y "duplicar" de la barra, con guardar, crean cada uno su registro. gas_gasto pide un tipo de gasto;
+        ' gen_envioCorreo, el caso de la regla (4: cambio de estado del documento), que guarda al frente del código.
+        <Theory>
+        <InlineData("/forms/gas/gas_gasto.aspx", "gasto", "")>
+        <InlineData("/forms/gen/gen_envioCorreo.aspx", "envioCorreo", "drp_envioCorreo_codigo=4-estadoDocumento")>
+        <InlineData("/forms/ort/ort_motivoCancelacion.aspx", "motivoCancelacion", "")>
+        <InlineData("/forms/ter/ter_sector.aspx", "sector", "")>
+        <InlineData("/forms/equ/equ_estadoEquipo.aspx", "estadoEquipo", "")>
+        <InlineData("/forms/gen/gen_zona.aspx", "zona", "")>
+        Public Sub PaginaTabla_NuevoYDuplicar_GuardanCadaRegistro(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_otro As String)
+            Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
+            Dim l_str_form As String = "ctl00$cph_general$" & l_str_tabla & "$"
+            Dim l_str_nuevo As String = FormularioSitio.f_str_unico("N"), l_str_copia As String = FormularioSitio.f_str_unico("D")
+            ClienteSitio.f_obj_escalar("insert into gas_tipoGasto (eid, active, tipoGasto, tipoGasto_codigo) select '01', 1, 'Peajes', 'TGP' from dual where not exists (select 1 from gas_tipoGasto where active = 1)", "@x", "")
+            Dim l_dic As New Dictionary(Of String, String) From {{l_str_form & "txt_" & p_str_campo, l_str_nuevo}}
+            If p_str_otro <> "" Then l_dic(l_str_form & p_str_otro.Split("="c)(0)) = p_str_otro.Split("="c)(1)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(p_str_ruta)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, BARRA & "imbNuevo")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, l_str_form & "imbGuardar", l_dic)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, BARRA & "imbDuplicar")
+                FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, l_str_form & "imbGuardar",
+                    New Dictionary(Of String, String) From {{l_str_form & "txt_" & p_str_campo, l_str_copia}})
+            End Using
+            For Each l_str_valor As String In {l_str_nuevo, l_str_copia}
+                Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from " & l_str_tabla & " where active = 1 and " & p_str_campo & " = @v", "@v", l_str_valor)))
+            Next
+            If p_str_otro <> "" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
+        End Sub
+
         Private Const TERCERO As String = "/forms/ter/ter_tercero.aspx"
         Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
 
@@ -280,8 +312,7 @@ Namespace sitio_pruebas.maestros
         ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
         ' Fuera: equ_campana, equ_falla, gas_gasto, gen_bodega y ter_sucursal abren en una base nueva pero no con las filas incompletas que
         ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); cnt_contrato, dis_evento, dis_obra,
-        ' equ_alquiler, equ_equipo, gen_diaFestivo (no hay controles/formsV/gen_diaFestivo.ascx) y gen_tipoServicio (sus
-        ' pestañas se buscan con tipo 3 bajo la fila tipo 3) no abren.
+        ' equ_alquiler, equ_equipo y gen_diaFestivo (no hay controles/formsV/gen_diaFestivo.ascx) no abren.
         Public Shared ReadOnly Property PaginasTabla As IEnumerable(Of Object())
             Get
                 Return New List(Of Object()) From {
@@ -324,6 +355,7 @@ Namespace sitio_pruebas.maestros
                     New Object() {"/forms/gen/gen_impuesto.aspx"},
                     New Object() {"/forms/gen/gen_moneda.aspx"},
                     New Object() {"/forms/gen/gen_tipoArchivo.aspx"},
+                    New Object() {"/forms/gen/gen_tipoServicio.aspx"},
                     New Object() {"/forms/gen/gen_unidad.aspx"},
                     New Object() {"/forms/gen/gen_zona.aspx"},
                     New Object() {"/forms/gui/gui_ayuda.aspx"},
