@@ -17,7 +17,7 @@ Namespace sitio_pruebas.pantallas
     ''' días festivos se llevan en /forms/gen/diaFestivo.aspx, que sí está en la lista).
     ''' - /forms/gen/empresa.aspx: el tope de empresas sale de la licencia (num_empresas), que el servicio de licencias
     '''   rechaza siempre; la verificación de licencia sigue en vigor.
-    ''' - /forms/gen/gen_impuesto.aspx, /forms/gen/gen_tipoServicio.aspx, /forms/doc/doc_documento_entrada.aspx: buscan sus
+    ''' - /forms/gen/gen_impuesto.aspx, /forms/doc/doc_documento_entrada.aspx: buscan sus
     '''   pestañas con los valores de samm_logica.enu_tipoFuncionalidad (Tab/Control/tab = 3, seccion = 1), al revés que la
     '''   semilla y que las demás pantallas de tabla (pantalla 3, pestaña 1): no encuentran su formulario.
     ''' - /forms/equ/equ_campana.aspx, /forms/doc/doc_flujoDocumento.aspx, /forms/gas/gas_gasto.aspx,
