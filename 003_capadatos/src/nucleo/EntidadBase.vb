@@ -55,12 +55,13 @@ Namespace samm_datos
         ''' usuario de un registro nuevo (New doc_itemDocumento(usuario) y f_strInsertar). En una página (usuario en la sesión)
         ''' carga el registro salvo que el valor sea ese usuario (en seg_usuario, ese usuario es su registro); el usuario de
         ''' auditoría es entonces el de la sesión. Fuera de una página (servicios, reglas) el valor es el usuario.
+        ''' p_bol_soloRegistro: las clases que el código solo construye así con un id cargan también ese id.
         ''' </summary>
-        Protected Sub s_cargarConUnArgumento(p_int_valor As Integer)
+        Protected Sub s_cargarConUnArgumento(p_int_valor As Integer, Optional p_bol_soloRegistro As Boolean = False)
             Dim l_obj_ctx As System.Web.HttpContext = System.Web.HttpContext.Current
             Dim l_str_sesion As String = ""
             If l_obj_ctx IsNot Nothing AndAlso l_obj_ctx.User IsNot Nothing AndAlso l_obj_ctx.User.Identity.IsAuthenticated Then l_str_sesion = l_obj_ctx.User.Identity.Name
-            If l_str_sesion = "" OrElse p_int_valor <= 0 OrElse (CStr(p_int_valor) = l_str_sesion AndAlso Not TypeOf Me Is seg_usuario) Then Exit Sub
+            If l_str_sesion = "" OrElse p_int_valor <= 0 OrElse (Not p_bol_soloRegistro AndAlso CStr(p_int_valor) = l_str_sesion AndAlso Not TypeOf Me Is seg_usuario) Then Exit Sub
             s_cargar(p_int_valor)
             If a_int_id = 0 Then Exit Sub
             m_int_usuario = CInt(Val(l_str_sesion))
