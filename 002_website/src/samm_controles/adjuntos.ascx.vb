@@ -13,7 +13,7 @@ Namespace samm_controles
         Private Sub s_cargarValores()
             Dim p_str_nombreTabla As String = str_nombre_tabla
             Dim p_int_documento As Integer = int_id_documento
-            Dim p_str_tabla As Integer = str_tabla
+            Dim p_str_tabla As String = str_tabla
             ' Both images open the same popup. Only which one is visible differs.
             img_conAdjuntos.Attributes("onclick") = "popup_ventanaNuevo('-','','','','&t=arc&tab=" & str_tabla.ToString & "&id=" & int_id_documento & "');"
             img_sinAdjuntos.Attributes("onclick") = "popup_ventanaNuevo('-','','','','&t=arc&tab=" & str_tabla.ToString & "&id=" & int_id_documento & "');"
