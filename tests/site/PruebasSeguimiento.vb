@@ -175,20 +175,31 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>La bandeja de comentarios (documentoComentario.aspx, desde el menú) lista el recordatorio abierto del usuario con su texto.</summary>
+        ''' <summary>La bandeja de comentarios (documentoComentario.aspx, desde el menú) lista el recordatorio abierto del usuario con su
+        ''' texto; su botón Más muestra la respuesta.</summary>
         <Fact>
         Public Sub BandejaDeComentarios_ListaElRecordatorioDelUsuario()
             Dim l_str_texto As String = "recordatorio " & Guid.NewGuid().ToString("N").Substring(0, 8)
-            Dim l_int_aviso As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, comentario)" &
-                                                        " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, @texto)", "@doc", f_int_documento(2), "@fecha", Now.AddDays(1), "@texto", l_str_texto)
+            Dim l_str_respuesta As String = "respuesta " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_str_insert As String = "insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, comentario)" &
+                                         " values ('01', '', 1, now(), 1, 1, 1, @doc, @padre, 0, 1, 1, 0, 0, @fecha, @texto)"
+            Dim l_int_doc As Integer = f_int_documento(2)
+            Dim l_int_aviso As Integer = f_int_insertar(l_str_insert, "@doc", l_int_doc, "@padre", 0, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
+            Dim l_int_respuesta As Integer = f_int_insertar(l_str_insert, "@doc", l_int_doc, "@padre", l_int_aviso, "@fecha", Now.AddDays(1), "@texto", l_str_respuesta)
             Try
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                     Dim l_str_html As String = l_obj.f_str_get("/forms/doc/documentoComentario.aspx")
                     Assert.Equal("/forms/doc/documentoComentario.aspx", l_obj.f_str_rutaFinal())
                     Assert.Contains(l_str_texto, l_str_html)
+                    ' el botón Más de la fila del recordatorio (el último antes de su texto)
+                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html.Substring(0, l_str_html.IndexOf(l_str_texto)), "name=""([^""]*\$bti_mas)""", RegularExpressions.RegexOptions.RightToLeft)
+                    Assert.True(l_obj_m.Success, "sin el botón Más")
+                    l_str_html = l_obj.f_str_post("/forms/doc/documentoComentario.aspx", l_str_html, New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value & ".x", "5"}, {l_obj_m.Groups(1).Value & ".y", "5"}})
+                    Assert.Equal("/forms/doc/documentoComentario.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Contains(l_str_respuesta, l_str_html)
                 End Using
             Finally
-                f_obj_sql("update doc_documentoComentario set active = 0 where id = @id", "@id", l_int_aviso)
+                f_obj_sql("update doc_documentoComentario set active = 0 where id in (@id, @r)", "@id", l_int_aviso, "@r", l_int_respuesta)
             End Try
         End Sub
 

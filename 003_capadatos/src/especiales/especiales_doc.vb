@@ -241,15 +241,21 @@ Namespace samm_datos
                                    "id_documento", "id_documento as id, count(*) as cantidad, min(fechaRecordar_fh) as min, count(*) as total", "")
         End Function
 
-        ''' <summary>Comentarios del usuario por documento (comentario, detalle, id_tercero, cantidadComentarios).</summary>
+        ''' <summary>
+        ''' Comentarios del usuario (para él o hechos por él), uno por fila como los lee la bandeja (documentoComentario.aspx):
+        ''' id del comentario, comentario, detalle, id_tercero, id_documentoComentario (padre, 0 en la raíz), conRespuesta,
+        ''' cerrada, relevante, id_usuario, id_usuarioOriginal, fechaRecordar_fh, fechaCreacion, seg_usuario_nombre (quien lo
+        ''' escribió); cantidadComentarios (la bandeja la lee de la primera fila) cuenta los comentarios principales; id_documentoOrden ordena por documento, el más reciente primero.
+        ''' </summary>
         Public Shared Function f_dtt_recordatoriosXtabla(p_str_filtro As String, p_int_usuario As Integer) As DataTable
-            ' id_documentoOrden / id_documentoComentario: el orden de la bandeja (documento más reciente; comentario padre, 0 en la raíz,
-            ' que la bandeja muestra); la primera fila es la del documento con más comentarios (la bandeja lee de ella el mayor)
-            Return f_dtt_consultaParametros("SELECT c.id_documento AS id, MAX(c.comentario) AS comentario, MAX(d.documento) AS detalle, MAX(d.id_tercero_cliente) AS id_tercero, COUNT(*) AS cantidadComentarios, " &
-                                            "c.id_documento AS id_documentoOrden, MIN(COALESCE(c.id_documentoComentario, 0)) AS id_documentoComentario " &
-                                            "FROM (SELECT * FROM view_doc_documentoComentario WHERE active=1 AND id_usuario=@p_u" &
-                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & ") c INNER JOIN doc_documento d ON d.id=c.id_documento GROUP BY c.id_documento" &
-                                            " ORDER BY COUNT(*) DESC, c.id_documento DESC", "@p_u", p_int_usuario)
+            Return f_dtt_consultaParametros("SELECT c.id, c.comentario, d.documento AS detalle, d.id_tercero_cliente AS id_tercero, " &
+                                            "COUNT(CASE WHEN COALESCE(c.id_documentoComentario, 0)=0 THEN 1 END) OVER () AS cantidadComentarios, " &
+                                            "c.id_documento AS id_documentoOrden, COALESCE(c.id_documentoComentario, 0) AS id_documentoComentario, " &
+                                            "c.conRespuesta, c.cerrada, c.relevante, c.id_usuario, c.id_usuarioOriginal, c.fechaRecordar_fh, c.fechaCreacion, " &
+                                            "(SELECT u.nombre FROM seg_usuario u WHERE u.id=c.id_usuarioOriginal) AS seg_usuario_nombre " &
+                                            "FROM (SELECT * FROM view_doc_documentoComentario WHERE active=1 AND (id_usuario=@p_u OR id_usuarioOriginal=@p_u)" &
+                                            If(String.IsNullOrWhiteSpace(p_str_filtro), "", " AND (" & p_str_filtro & ")") & ") c INNER JOIN doc_documento d ON d.id=c.id_documento" &
+                                            " ORDER BY c.id_documento DESC, c.id", "@p_u", p_int_usuario)
         End Function
 
     End Class
