@@ -370,7 +370,7 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' G8: el detalle del alquiler (detalleAlquiler.aspx) lista el equipo despachado por facturar, con su multa y el enlace al
-        ''' reporte de su hoja de vida (rep_reporte equ/HojaVidaEquipo).
+        ''' reporte de su hoja de vida (rep_reporte equ/HojaVidaEquipo), y los otros ítems del alquiler por facturar.
         ''' </summary>
         <Fact>
         Public Sub DetalleAlquiler_ListaElEquipoConElEnlaceASuHojaDeVida()
@@ -378,12 +378,16 @@ Namespace sitio_pruebas.alquiler
             f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
             ' los valores de la línea como los escribe la aplicación (la línea de prueba los deja nulos)
             s_ejecutar("UPDATE equ_detalleAlquiler SET valorPeriodo = 1000, valorHoraStandBy = 0 WHERE id = @p0", l_obj_alq.a_int_detalle)
+            ' otro ítem del alquiler, sin tarifa de una línea: va a la grilla de otros elementos por facturar
+            Dim l_str_otro As String = f_str_unico("Instalacion")
+            f_int_insertar("doc_itemDocumento", "id_documento", l_obj_alq.a_int_alquiler, "id_catalogo", l_obj_alq.a_int_tarifa, "itemdocumento", l_str_otro, "valorunitarioplaneado", 50, "cantidadplaneado", 2, "porcdto", 0)
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get("/forms/equ/detalleAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
 
                 Assert.Equal("/forms/equ/detalleAlquiler.aspx", l_obj.f_str_rutaFinal())
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_otro))
                 Assert.Contains("rep_indicador.aspx?r=" & CInt(f_obj_escalar("SELECT id FROM rep_reporte WHERE reporte_codigo = 'equ/HojaVidaEquipo'")) & "&", l_str_html.Replace("&amp;", "&"))
             End Using
         End Sub
