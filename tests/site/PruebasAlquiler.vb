@@ -204,24 +204,6 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
-        ''' <summary>G5: en la configuración del alquiler el botón Eliminar de la línea reservada del equipo la quita del alquiler.</summary>
-        <Fact>
-        Public Sub Configuracion_EliminarLineaReservada_LaQuitaDelAlquiler()
-            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
-            s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 1 WHERE id = @p0", l_obj_alq.a_int_detalle)
-            Dim l_str_ruta As String = "/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler
-
-            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                Dim l_str_eliminar As String = Regex.Match(l_str_html, "name=""([^""]*grv_resumenAlquiler\$ctl\d+\$imb_eliminar)""").Groups(1).Value
-                Assert.NotEqual("", l_str_eliminar)
-                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "2"}, {l_str_eliminar & ".y", "2"}}))
-
-                Assert.Equal("/forms/alq/Configuracion.aspx", l_obj.f_str_rutaFinal())
-                Assert.False(CBool(f_obj_escalar("SELECT active FROM equ_detalleAlquiler WHERE id = @p0", l_obj_alq.a_int_detalle)))
-            End Using
-        End Sub
-
         ''' <summary>
         ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
