@@ -82,7 +82,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'a_equ_detalleAlquiler_dato_subtipoPreliquidaciones', 'alq', 'select id from doc_subtipoDocumento where id_tipoDocumento = 4 and active = 1', 'a_equ_detalleAlquiler_dato_subtipoPreliquidaciones', 'Subtipos (ids o consulta de ids) de las preliquidaciones del detalle de alquiler: los de cotización'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'numeroDecimales', 'general', '2', 'numeroDecimales', 'Decimales de los precios'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'numeroDecimalesFloat', 'general', '2', 'numeroDecimalesFloat', 'Decimales de las cantidades'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'validacionNIT', 'general', '', 'validacionNIT', 'Expresión regular del NIT (vacío: sin validación)'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'validacionNIT', 'general', '.*', 'validacionNIT', 'Expresión regular del NIT (.*: cualquiera)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'arhivosEnBD', 'general', '0', 'arhivosEnBD', 'Archivos en la base de datos (1) o en la carpeta de archivos (0)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'ExpresionURL', 'general', '', 'ExpresionURL', 'Expresión regular de las direcciones de los atributos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'formatoHoraReloj', 'general', '', 'formatoHoraReloj', 'Formato de la hora del reloj'),

@@ -132,7 +132,7 @@ Namespace samm_componentes
 
             ' The tax ID pattern is a general parameter read from the current company's
             ' gen_config. An empty value turns the pattern check off below.
-            Dim lm_str_expresionRegularNit As String = Aplicacion.f_str_parametroGeneral(enu_config.et_intercambio_expresionRegularNit.ToString, "general", web.f_str_empresaActual("gen_config"))
+            Dim lm_str_expresionRegularNit As String = Aplicacion.f_str_parametroGeneral(enu_config.validacionNIT.ToString, "general", web.f_str_empresaActual("gen_config"))
 
 
             lbl_esProspecto.Text = web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_tercero_esProspecto")

@@ -117,7 +117,7 @@ Public Partial Class controles_seg_ter_tercero_N
         rbl_esProspecto.Attributes("onChange") = s_funcionJavascriptRBL()
 
         '#1326
-        Dim str_patronNitTercero As String = Aplicacion.f_str_parametroGeneral(enu_config.regexNit.ToString(), "general", web.f_str_empresaActual("gen_config"))
+        Dim str_patronNitTercero As String = Aplicacion.f_str_parametroGeneral(enu_config.validacionNIT.ToString(), "general", web.f_str_empresaActual("gen_config"))
         ' The NIT pattern is read from a general parameter of the company. When the parameter is
         ' empty, the regex validator is switched off here.
         If str_patronNitTercero <> "" Then
