@@ -25,7 +25,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_ot" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_ot" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_ot" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_ot"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_ot" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_documento_ot"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_ComentarioCancelada" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_ComentarioCancelada" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_Comentarios" runat="server"></asp:Label></td></tr>
@@ -106,6 +106,11 @@
   <tr id="tr_taxonomia" runat="server">
     <td>
       <asp:Label ID="lbl_taxonomia" runat="server"></asp:Label>
+      <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <uc:controles_equ_equ_documentosCurso ID="eqSols" runat="server" />
       <asp:Label ID="lbl_id_prioridadDocumento" runat="server"></asp:Label>
       <asp:Label ID="lbl_fechaLimite_fh" runat="server"></asp:Label>
@@ -148,7 +153,6 @@
       <uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" />
       <asp:Label ID="lbl_sucursalBloqueado" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
-      <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
       <uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" />
       <uc:controles_busquedaAvanzada ID="bus_prioridadDocumento" a_str_tabla="doc_prioridadDocumento" runat="server" />
       <uc:controles_general_fechaAvanzada ID="fec_fechaLimite_fh" runat="server" />

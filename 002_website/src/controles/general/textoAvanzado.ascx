@@ -2,7 +2,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:TextBox ID="txt_texto" runat="server" /></td></tr>
   <tr><td><asp:Image ID="img_textos" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_texto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_texto"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_texto" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_texto"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:RegularExpressionValidator ID="rev_texto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_texto" ValidationExpression="^[\S\s]*$"></asp:RegularExpressionValidator></td></tr>
   <tr><td><asp:CustomValidator ID="cvf_maxLength" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_texto"></asp:CustomValidator></td></tr>
   <tr><td><div id="divTextoDefecto" runat="server"></div></td></tr>
