@@ -125,7 +125,7 @@
       <asp:Label ID="lbl_subtotal_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_subtotal" runat="server" />
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_subtotal" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
       <asp:Label ID="lbl_descuento" runat="server"></asp:Label>
@@ -133,7 +133,7 @@
       <asp:Label ID="lbl_descuento_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_descuento" runat="server" />
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" TargetControlID="txt_descuento" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
       <asp:Label ID="lbl_iva" runat="server"></asp:Label>
@@ -141,7 +141,7 @@
       <asp:Label ID="lbl_iva_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_iva" runat="server" />
       <asp:TextBox ID="txt_iva_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" TargetControlID="txt_iva" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
       <asp:Label ID="lbl_total" runat="server"></asp:Label>
@@ -149,7 +149,7 @@
       <asp:Label ID="lbl_total_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_total" runat="server" />
       <asp:TextBox ID="txt_total_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_total" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" TargetControlID="txt_total" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
       <asp:Label ID="lbl_costo" runat="server"></asp:Label>
@@ -157,7 +157,7 @@
       <asp:Label ID="lbl_costo_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_costo" runat="server" />
       <asp:TextBox ID="txt_costo_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" />
       <asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label>
@@ -165,7 +165,7 @@
       <asp:Label ID="lbl_rentabilidad_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_rentabilidad" runat="server" />
       <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" TargetControlID="txt_rentabilidad" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
       <asp:Label ID="lbl_trm" runat="server"></asp:Label>
@@ -173,7 +173,7 @@
       <asp:Label ID="lbl_trm_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_trm" runat="server" />
       <asp:TextBox ID="txt_trm_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
       <asp:Panel ID="pan_formulario" runat="server"></asp:Panel>
       <ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" />
       <asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label>
@@ -251,7 +251,7 @@
     <td></td>
     <td id="td_cot_trm" runat="server">
       <asp:Label ID="lbl_cot_trm" runat="server"></asp:Label>
-      <asp:RequiredFieldValidator ID="rfv_cot_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cot_trm"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_cot_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_cot_trm"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_motivoestado" a_str_tabla="doc_motivoestado" runat="server" />
       <asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label>
