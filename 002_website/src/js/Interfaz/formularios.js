@@ -23,3 +23,14 @@ function obligatoriosTipoTercero(cliente, proveedor, fabricante, transportador, 
     var lc = document.getElementById(lblContacto);
     if (lc) lc.className = soloProspecto ? 'lblobligatorio' : 'lbl';
 }
+
+// Equipo: con la casilla del nombre automático marcada la caja del nombre queda bloqueada y muestra el texto de la casilla
+// (vacía si el oculto ya trae el nombre generado), como s_controlesEdicion en el servidor; desmarcada se habilita con el
+// nombre que guarda el oculto, para escribir otro.
+function f_deshabilitartxt(chk, txt, texto, hid) {
+    var c = document.getElementById(chk), t = document.getElementById(txt), h = document.getElementById(hid);
+    if (!c || !t) return;
+    var nombre = h ? h.value : '';
+    t.disabled = c.checked;
+    t.value = c.checked ? (nombre == '' ? texto : '') : nombre;
+}
