@@ -499,7 +499,7 @@ Namespace sitio_pruebas.alquiler
         ''' <summary>
         ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
         ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
-        ''' remisión de salida del alquiler y la línea despachada con la fecha de hoy.
+        ''' remisión de salida del alquiler, la línea despachada con la fecha de hoy y, del repuesto reservado, las unidades escritas.
         ''' </summary>
         <Fact>
         Public Sub DespacharEquipos_EquipoDeLaObra_CreaLaRemisionDeSalida()
@@ -527,6 +527,10 @@ Namespace sitio_pruebas.alquiler
                                                          "id_sucursal", 0, "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
             Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_equipo, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", 0,
                                                           "esSerializado", 1, "estadoalquiler", 1, "id_tercero", l_int_cliente, "fechaDespacho_ff", New Date(1900, 1, 1), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            ' segunda línea reservada: 5 unidades de un repuesto (no serializado), de las que se despachan 3
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioDesp"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_repuesto,
+                                                             "esSerializado", 0, "estadoalquiler", 1, "id_tercero", l_int_cliente, "cantidadSolicitada", 5, "cantidadalquilada", "0")
             Dim l_str_ruta As String = "/forms/alq/alq_despachoEquipos.aspx?id=" & l_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -538,6 +542,7 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_despachar As String = f_str_nombreControl(l_str_html, "$btn_despachar")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "grv_equipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "$txt_observacionesDesp"), "Despacho de prueba"},
+                    {f_str_nombreControl(l_str_html, "grv_repuestos$ctl02$txt_cantidadDespacho"), "3"},
                     {l_str_despachar & ".x", "2"}, {l_str_despachar & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
             End Using
@@ -546,12 +551,15 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDespacho_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
             ' la línea reservada (1) queda despachada como la buscan las devoluciones
             Assert.Equal("2|Alquilado", CStr(f_obj_escalar("SELECT CONCAT(estadoalquiler, '|', detalleAlquiler_codigo) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
+            ' y del repuesto salen las 3 unidades, en un ítem de la remisión
+            Assert.Equal("3", CStr(f_obj_escalar("SELECT cantidadalquilada FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_salida, l_int_repuesto)))
         End Sub
 
         ''' <summary>
         ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
-        ''' alquiler y la línea devuelta con la fecha de hoy.
+        ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas.
         ''' </summary>
         <Fact>
         Public Sub DevolucionEquipos_EquipoAlquilado_CreaLaEntrada()
@@ -581,6 +589,14 @@ Namespace sitio_pruebas.alquiler
                                                           "esSerializado", 1, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "detalleAlquiler", "Equipo",
                                                           "id_tercero", l_int_cliente, "fechaDespacho_ff", Today.AddDays(-10), "fechaDevolucion_ff", New Date(1900, 1, 1),
                                                           "fechaInicioFactura_fh", Today.AddDays(-10), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            ' segunda línea: 4 unidades de un repuesto que salieron a la obra en una remisión del alquiler y vuelven todas
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioDev"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_repuesto,
+                                                             "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "id_tercero", l_int_cliente,
+                                                             "cantidadSolicitada", 4, "cantidadalquilada", "4", "fechaDespacho_ff", Today.AddDays(-10))
+            Dim l_int_salida As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 6, "id_tercero_cliente", l_int_cliente, "prefijo", "SDV", "documento_numero", 1, "fecha_fh", Today.AddDays(-10), "id_documento", l_int_alquiler)
+            s_insertarConId("doc_documento.salida", l_int_salida, "id_sucursal", l_int_obra)
+            f_int_insertar("doc_itemDocumento", "id_documento", l_int_salida, "id_catalogo", l_int_repuesto, "cantidadPlaneado", 4, "cantidadEjecutado", 4)
             Dim l_str_ruta As String = "/forms/alq/alq_DevolucionEquipos.aspx?id=" & l_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -592,6 +608,7 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_devolver As String = f_str_nombreControl(l_str_html, "$btn_devolver")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$txt_horometroDev"), "0"},
+                    {f_str_nombreControl(l_str_html, "grv_devrepuestos$ctl02$txt_devolucion"), "4"},
                     {l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
                 ' la línea devuelta ya no se ofrece para otra devolución
@@ -603,6 +620,7 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_entrada, l_int_alquiler)))
             Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.Devuelto), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
             Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+            Assert.Equal("4|" & CInt(samm_logica.enu_estadosAlquiler.Devuelto), CStr(f_obj_escalar("SELECT CONCAT(cantidaddevuelta, '|', estadoalquiler) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
         End Sub
 
         ''' <summary>

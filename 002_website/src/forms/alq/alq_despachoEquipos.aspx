@@ -64,9 +64,27 @@
     <tr><td><uc:controles_busquedaAvanzada ID="bus_departamentoSolicitud" a_str_tabla="ort_departamentoSolicitud" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="pnl_repuesto" runat="server"></asp:Panel></td></tr>
     <tr><td><samm:BotonImagen ID="btn_agregarRepuesto" runat="server" SkinID="Agregar" /></td></tr>
-    <tr><td><asp:GridView ID="grv_repuestos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" /> <asp:TextBox ID="txt_cantidadDespacho" runat="server" /> <asp:Label ID="lbl_idDetalle" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:HiddenField ID="bloqueadespacho_repuesto" runat="server" /> <asp:Label ID="lbl_existencias" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><%-- Repuestos por despachar: celdas 1 repuesto, 3 existencias, 4 alquilada y 5 planeada (f_dtt_crearTablaRepuestos las lee) --%>
+      <asp:GridView ID="grv_repuestos" runat="server" AutoGenerateColumns="False">
+        <Columns>
+          <asp:TemplateField>
+            <ItemTemplate>
+              <asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" />
+              <asp:Label ID="lbl_idDetalle" runat="server" CssClass="oculto" Text='<%# Eval("id_detalleAlquiler") %>'></asp:Label>
+              <asp:Label ID="lbl_idcatalogo" runat="server" CssClass="oculto" Text='<%# Eval("id_catalogo") %>'></asp:Label>
+              <asp:HiddenField ID="bloqueadespacho_repuesto" runat="server" Value='<%# If(IsDBNull(Eval("bloquearDespacho")), "False", CStr(CBool(Eval("bloquearDespacho")))) %>' />
+            </ItemTemplate>
+          </asp:TemplateField>
+          <asp:BoundField DataField="repuesto" HeaderText="res_metadata,cat_catalogo_catalogo" />
+          <asp:BoundField DataField="codigoinventario" HeaderText="res_metadata,cat_catalogo_codigoinventario" />
+          <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_existencias" runat="server" Text='<%# Eval("existencias") %>'></asp:Label></ItemTemplate></asp:TemplateField>
+          <asp:BoundField DataField="cantidadalquilada" HeaderText="res_metadata,equ_detallealquiler_cantidadalquilada" />
+          <asp:BoundField DataField="cantidadplaneada" HeaderText="res_metadata,doc_itemdocumento_cantidadplaneado" />
+          <asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidadDespacho" runat="server" Text='<%# Eval("cantidadDespacho") %>' /></ItemTemplate></asp:TemplateField>
+        </Columns>
+      </asp:GridView></td></tr>
     <tr><td><asp:Panel ID="pnl_adicional" runat="server"></asp:Panel></td></tr>
-    <tr><td><asp:GridView ID="grv_adicionales" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grv_adicionales" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_idcatalogo" runat="server" CssClass="oculto" Text='<%# Eval("id_catalogo") %>'></asp:Label> <asp:Label ID="lbl_id" runat="server" CssClass="oculto" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><samm:BotonImagen ID="btn_despachar" runat="server" SkinID="Enviar" /></td></tr>
   </table>
 </asp:Content>
