@@ -1438,11 +1438,12 @@ Public Class Devolucion
                     End If
                 End If
                 ' Lo faltante también cierra la cantidad alquilada (no vuelve a bodega).
-                f_int_ejecutar("update equ_detalleAlquiler set cantidaddevuelta = coalesce(cantidaddevuelta, 0) + @devuelto, " &
+                ' MariaDB asigna de izquierda a derecha: lo devuelto se suma al final, tras compararlo con lo alquilado.
+                f_int_ejecutar("update equ_detalleAlquiler set " &
                                "estadoalquiler = case when coalesce(cantidaddevuelta, 0) + @devuelto >= coalesce(cantidadalquilada, 0) then @estado else estadoalquiler end, " &
                                "detalleAlquiler_codigo = case when coalesce(cantidaddevuelta, 0) + @devuelto >= coalesce(cantidadalquilada, 0) then @codigo else detalleAlquiler_codigo end, " &
                                "fechaDevolucion_ff = case when coalesce(cantidaddevuelta, 0) + @devuelto >= coalesce(cantidadalquilada, 0) then @fecha else fechaDevolucion_ff end, " &
-                               "fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
+                               "cantidaddevuelta = coalesce(cantidaddevuelta, 0) + @devuelto, fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
                                l_objV_comun.Concat({"@devuelto", l_dbl_cantidad + l_dbl_falta, "@estado", CInt(enu_estadoDetalleAlquiler.devuelto), "@codigo", c_str_codigoDevuelto, "@fecha", p_dat_fecha, "@id", l_int_detalle}).ToArray())
             Next
             For Each l_drw As DataRow In l_dtt_adicionales.Rows

@@ -559,7 +559,7 @@ Namespace sitio_pruebas.alquiler
         ''' <summary>
         ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
-        ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas.
+        ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas (la línea sigue alquilada).
         ''' </summary>
         <Fact>
         Public Sub DevolucionEquipos_EquipoAlquilado_CreaLaEntrada()
@@ -589,7 +589,7 @@ Namespace sitio_pruebas.alquiler
                                                           "esSerializado", 1, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "detalleAlquiler", "Equipo",
                                                           "id_tercero", l_int_cliente, "fechaDespacho_ff", Today.AddDays(-10), "fechaDevolucion_ff", New Date(1900, 1, 1),
                                                           "fechaInicioFactura_fh", Today.AddDays(-10), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
-            ' segunda línea: 4 unidades de un repuesto que salieron a la obra en una remisión del alquiler y vuelven todas
+            ' segunda línea: 4 unidades de un repuesto que salieron a la obra en una remisión del alquiler; vuelven 3
             Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioDev"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
             Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_repuesto,
                                                              "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "id_tercero", l_int_cliente,
@@ -608,7 +608,7 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_devolver As String = f_str_nombreControl(l_str_html, "$btn_devolver")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$txt_horometroDev"), "0"},
-                    {f_str_nombreControl(l_str_html, "grv_devrepuestos$ctl02$txt_devolucion"), "4"},
+                    {f_str_nombreControl(l_str_html, "grv_devrepuestos$ctl02$txt_devolucion"), "3"},
                     {l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
                 ' la línea devuelta ya no se ofrece para otra devolución
@@ -620,7 +620,8 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_entrada, l_int_alquiler)))
             Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.Devuelto), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
             Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
-            Assert.Equal("4|" & CInt(samm_logica.enu_estadosAlquiler.Devuelto), CStr(f_obj_escalar("SELECT CONCAT(cantidaddevuelta, '|', estadoalquiler) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
+            ' la línea del repuesto sigue alquilada con la unidad que falta por volver
+            Assert.Equal("3|" & CInt(samm_logica.enu_estadosAlquiler.Alquilado), CStr(f_obj_escalar("SELECT CONCAT(cantidaddevuelta, '|', estadoalquiler) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
         End Sub
 
         ''' <summary>
