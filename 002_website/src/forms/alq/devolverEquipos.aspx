@@ -38,7 +38,17 @@
     <asp:View ID="vw_noser" runat="server">
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_noSerializados" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:GridView ID="grv_noSerializados" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="bus_bodega" runat="server"></asp:Label> <asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:Label ID="lbl_idAlquiler" runat="server"></asp:Label> <asp:Label ID="fec_fechaDevolucion" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidad" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+        <tr><td><asp:GridView ID="grv_noSerializados" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate>
+      <asp:CheckBox ID="chb_seleccionar" runat="server" AutoPostBack="true" OnCheckedChanged="chb_CheckedChanged" />
+      <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label>
+      <asp:Label ID="lbl_idcatalogo" runat="server" Text='<%# Eval("id_catalogo") %>' style="display:none"></asp:Label>
+      <asp:Label ID="lbl_idAlquiler" runat="server" Text='<%# Eval("id_alquiler") %>' style="display:none"></asp:Label>
+      <asp:Label ID="lbl_detalleAlquiler" runat="server" Text='<%# Eval("detalleAlquiler") %>'></asp:Label>
+      <asp:Label ID="lbl_cantidadAlquilada" runat="server" Text='<%# Eval("cantidadAlquilada") %>'></asp:Label>
+      <uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" />
+      <uc:controles_general_fechaAvanzada ID="fec_fechaDevolucion" runat="server" FechaSeleccionada='<%# If(IsDBNull(Eval("fechaDevolucion")) OrElse CDate(Eval("fechaDevolucion")).Year <= 1900, Now, Eval("fechaDevolucion")) %>' />
+      <asp:TextBox ID="txt_cantidad" runat="server" />
+    </ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
         <tr><td><asp:CheckBox ID="chb_ejecutarMovimiento" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="bti_aceptarNoSerializados" runat="server" SkinID="Aceptar" /></td></tr>
       </table>
