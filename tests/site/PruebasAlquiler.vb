@@ -238,6 +238,45 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(2, CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_obj_alq.a_int_detalle)))
         End Sub
 
+        ''' <summary>
+        ''' G4, no serializados: en la pestaña de no serializados se marca el repuesto alquilado, se elige la bodega (de una
+        ''' sucursal de alquiler de la empresa propia, asignada al usuario) y la cantidad, y al aceptar queda la entrada del
+        ''' alquiler con esas unidades en la bodega y la línea con la fecha de devolución de hoy.
+        ''' </summary>
+        <Fact>
+        Public Sub DevolverEquipos_RepuestoAlquilado_CreaLaEntrada()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            f_int_prepararDevolucion(l_obj_alq, Now.Date.AddDays(-1))
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioAlq"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "id_catalogo", l_int_repuesto,
+                                                          "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", "Alquilado", "detalleAlquiler", "Andamio", "cantidadSolicitada", 3, "cantidadalquilada", "3",
+                                                          "fechaDespacho_ff", Now.Date.AddDays(-5), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            Dim l_int_propia As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("Propia"), "esEmpresaPropia", 1, "id_zona", 0)
+            Dim l_str_patio As String = f_str_unico("Patio")
+            Dim l_int_patio As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_propia, "sucursal", l_str_patio, "sucursal_codigo", l_str_patio, "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_bodega As String = f_str_unico("BodegaPatio")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", l_int_patio)
+            f_int_insertar("gen_bodega_usuario", "id_bodega", l_int_bodega, "id_usuario", 1)
+            Dim l_str_ruta As String = "/forms/alq/devolverEquipos.aspx?alq=" & l_obj_alq.a_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$tb_devolver$lnk_noser"}, {"__EVENTARGUMENT", ""}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "Andamio"), l_obj.a_str_urlFinal)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "grv_noSerializados$ctl02$bus_bodega", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptarNoSerializados")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grv_noSerializados$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_noSerializados$ctl02$txt_cantidad"), "2"},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/alq/devolverEquipos.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(2.0, CDbl(f_obj_escalar("SELECT i.cantidadPlaneado FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento " &
+                                                  "WHERE d.id_documento = @p0 AND i.id_catalogo = @p1 AND i.id_bodega = @p2", l_obj_alq.a_int_alquiler, l_int_repuesto, l_int_bodega)))
+            Assert.Equal(Now.Date, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+        End Sub
+
         ''' <summary>Deja la línea alquilada (estado 2), la fecha fin del alquiler dada y crea la sucursal de alquiler que recibe.</summary>
         Private Shared Function f_int_prepararDevolucion(ByVal p_obj_alq As AlquilerPrueba, ByVal p_dat_fin As Date) As Integer
             s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 2 WHERE id = @p0", p_obj_alq.a_int_detalle)
