@@ -256,7 +256,7 @@ Namespace sitio_pruebas.alquiler
             Dim l_int_patio As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_propia, "sucursal", l_str_patio, "sucursal_codigo", l_str_patio, "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
             Dim l_str_bodega As String = f_str_unico("BodegaPatio")
             Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", l_int_patio)
-            f_int_insertar("gen_bodega_usuario", "id_bodega", l_int_bodega, "id_usuario", 1)
+            Dim l_int_bodegaUsuario As Integer = f_int_insertar("gen_bodega_usuario", "id_bodega", l_int_bodega, "id_usuario", 1)
             Dim l_str_ruta As String = "/forms/alq/devolverEquipos.aspx?alq=" & l_obj_alq.a_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -275,6 +275,8 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(2.0, CDbl(f_obj_escalar("SELECT i.cantidadPlaneado FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento " &
                                                   "WHERE d.id_documento = @p0 AND i.id_catalogo = @p1 AND i.id_bodega = @p2", l_obj_alq.a_int_alquiler, l_int_repuesto, l_int_bodega)))
             Assert.Equal(Now.Date, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+            ' la asignación sale de las otras pruebas: con bodegas asignadas al usuario las devoluciones solo ofrecen esas
+            s_ejecutar("UPDATE gen_bodega_usuario SET active = 0 WHERE id = @p0", l_int_bodegaUsuario)
         End Sub
 
         ''' <summary>Deja la línea alquilada (estado 2), la fecha fin del alquiler dada y crea la sucursal de alquiler que recibe.</summary>
