@@ -238,6 +238,47 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(2, CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_obj_alq.a_int_detalle)))
         End Sub
 
+        ''' <summary>
+        ''' G4, no serializados: en la pestaña de no serializados se marca el repuesto alquilado, se elige la bodega (de una
+        ''' sucursal de alquiler de la empresa propia, asignada al usuario) y la cantidad, y al aceptar queda la entrada del
+        ''' alquiler con esas unidades en la bodega y la línea con la fecha de devolución de hoy.
+        ''' </summary>
+        <Fact>
+        Public Sub DevolverEquipos_RepuestoAlquilado_CreaLaEntrada()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            f_int_prepararDevolucion(l_obj_alq, Now.Date.AddDays(-1))
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioAlq"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "id_catalogo", l_int_repuesto,
+                                                          "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", "Alquilado", "detalleAlquiler", "Andamio", "cantidadSolicitada", 3, "cantidadalquilada", "3",
+                                                          "fechaDespacho_ff", Now.Date.AddDays(-5), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            Dim l_int_propia As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("Propia"), "esEmpresaPropia", 1, "id_zona", 0)
+            Dim l_str_patio As String = f_str_unico("Patio")
+            Dim l_int_patio As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_propia, "sucursal", l_str_patio, "sucursal_codigo", l_str_patio, "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_bodega As String = f_str_unico("BodegaPatio")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", l_int_patio)
+            Dim l_int_bodegaUsuario As Integer = f_int_insertar("gen_bodega_usuario", "id_bodega", l_int_bodega, "id_usuario", 1)
+            Dim l_str_ruta As String = "/forms/alq/devolverEquipos.aspx?alq=" & l_obj_alq.a_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$tb_devolver$lnk_noser"}, {"__EVENTARGUMENT", ""}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "Andamio"), l_obj.a_str_urlFinal)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "grv_noSerializados$ctl02$bus_bodega", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptarNoSerializados")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grv_noSerializados$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_noSerializados$ctl02$txt_cantidad"), "2"},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/alq/devolverEquipos.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(2.0, CDbl(f_obj_escalar("SELECT i.cantidadPlaneado FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento " &
+                                                  "WHERE d.id_documento = @p0 AND i.id_catalogo = @p1 AND i.id_bodega = @p2", l_obj_alq.a_int_alquiler, l_int_repuesto, l_int_bodega)))
+            Assert.Equal(Now.Date, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+            ' la asignación sale de las otras pruebas: con bodegas asignadas al usuario las devoluciones solo ofrecen esas
+            s_ejecutar("UPDATE gen_bodega_usuario SET active = 0 WHERE id = @p0", l_int_bodegaUsuario)
+        End Sub
+
         ''' <summary>Deja la línea alquilada (estado 2), la fecha fin del alquiler dada y crea la sucursal de alquiler que recibe.</summary>
         Private Shared Function f_int_prepararDevolucion(ByVal p_obj_alq As AlquilerPrueba, ByVal p_dat_fin As Date) As Integer
             s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 2 WHERE id = @p0", p_obj_alq.a_int_detalle)
@@ -499,7 +540,7 @@ Namespace sitio_pruebas.alquiler
         ''' <summary>
         ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
         ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
-        ''' remisión de salida del alquiler y la línea despachada con la fecha de hoy.
+        ''' remisión de salida del alquiler, la línea despachada con la fecha de hoy y, del repuesto reservado, las unidades escritas.
         ''' </summary>
         <Fact>
         Public Sub DespacharEquipos_EquipoDeLaObra_CreaLaRemisionDeSalida()
@@ -527,6 +568,10 @@ Namespace sitio_pruebas.alquiler
                                                          "id_sucursal", 0, "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
             Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_equipo, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", 0,
                                                           "esSerializado", 1, "estadoalquiler", 1, "id_tercero", l_int_cliente, "fechaDespacho_ff", New Date(1900, 1, 1), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            ' segunda línea reservada: 5 unidades de un repuesto (no serializado), de las que se despachan 3
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioDesp"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_repuesto,
+                                                             "esSerializado", 0, "estadoalquiler", 1, "id_tercero", l_int_cliente, "cantidadSolicitada", 5, "cantidadalquilada", "0")
             Dim l_str_ruta As String = "/forms/alq/alq_despachoEquipos.aspx?id=" & l_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -538,6 +583,7 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_despachar As String = f_str_nombreControl(l_str_html, "$btn_despachar")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "grv_equipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "$txt_observacionesDesp"), "Despacho de prueba"},
+                    {f_str_nombreControl(l_str_html, "grv_repuestos$ctl02$txt_cantidadDespacho"), "3"},
                     {l_str_despachar & ".x", "2"}, {l_str_despachar & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
             End Using
@@ -546,12 +592,15 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDespacho_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
             ' la línea reservada (1) queda despachada como la buscan las devoluciones
             Assert.Equal("2|Alquilado", CStr(f_obj_escalar("SELECT CONCAT(estadoalquiler, '|', detalleAlquiler_codigo) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
+            ' y del repuesto salen las 3 unidades, en un ítem de la remisión
+            Assert.Equal("3", CStr(f_obj_escalar("SELECT cantidadalquilada FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_salida, l_int_repuesto)))
         End Sub
 
         ''' <summary>
         ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
-        ''' alquiler y la línea devuelta con la fecha de hoy.
+        ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas (la línea sigue alquilada).
         ''' </summary>
         <Fact>
         Public Sub DevolucionEquipos_EquipoAlquilado_CreaLaEntrada()
@@ -581,6 +630,14 @@ Namespace sitio_pruebas.alquiler
                                                           "esSerializado", 1, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "detalleAlquiler", "Equipo",
                                                           "id_tercero", l_int_cliente, "fechaDespacho_ff", Today.AddDays(-10), "fechaDevolucion_ff", New Date(1900, 1, 1),
                                                           "fechaInicioFactura_fh", Today.AddDays(-10), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            ' segunda línea: 4 unidades de un repuesto que salieron a la obra en una remisión del alquiler; vuelven 3
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioDev"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_repuesto,
+                                                             "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", samm_logica.enu_estadosAlquiler.Alquilado.ToString(), "id_tercero", l_int_cliente,
+                                                             "cantidadSolicitada", 4, "cantidadalquilada", "4", "fechaDespacho_ff", Today.AddDays(-10))
+            Dim l_int_salida As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 6, "id_tercero_cliente", l_int_cliente, "prefijo", "SDV", "documento_numero", 1, "fecha_fh", Today.AddDays(-10), "id_documento", l_int_alquiler)
+            s_insertarConId("doc_documento.salida", l_int_salida, "id_sucursal", l_int_obra)
+            f_int_insertar("doc_itemDocumento", "id_documento", l_int_salida, "id_catalogo", l_int_repuesto, "cantidadPlaneado", 4, "cantidadEjecutado", 4)
             Dim l_str_ruta As String = "/forms/alq/alq_DevolucionEquipos.aspx?id=" & l_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -592,6 +649,7 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_devolver As String = f_str_nombreControl(l_str_html, "$btn_devolver")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grv_devequipos$ctl02$txt_horometroDev"), "0"},
+                    {f_str_nombreControl(l_str_html, "grv_devrepuestos$ctl02$txt_devolucion"), "3"},
                     {l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
                 ' la línea devuelta ya no se ofrece para otra devolución
@@ -603,6 +661,8 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_entrada, l_int_alquiler)))
             Assert.Equal(CInt(samm_logica.enu_estadosAlquiler.Devuelto), CInt(f_obj_escalar("SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)))
             Assert.Equal(Today, CDate(f_obj_escalar("SELECT fechaDevolucion_ff FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalle)).Date)
+            ' la línea del repuesto sigue alquilada con la unidad que falta por volver
+            Assert.Equal("3|" & CInt(samm_logica.enu_estadosAlquiler.Alquilado), CStr(f_obj_escalar("SELECT CONCAT(cantidaddevuelta, '|', estadoalquiler) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
         End Sub
 
         ''' <summary>
