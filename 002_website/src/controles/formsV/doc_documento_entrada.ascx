@@ -50,7 +50,7 @@
   <tr><td><asp:Label ID="lbl_costo_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_costo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_costo_bus" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_costo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label></td></tr>
@@ -58,7 +58,7 @@
   <tr><td><asp:Label ID="lbl_rentabilidad_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_rentabilidad" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_rentabilidad_bus" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" TargetControlID="txt_rentabilidad" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_trm" runat="server"></asp:Label></td></tr>
@@ -66,7 +66,7 @@
   <tr><td><asp:Label ID="lbl_trm_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_trm" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_trm_bus" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_moneda" runat="server"></asp:Label></td></tr>
