@@ -1,6 +1,6 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/controles_grilla.ascx.vb" Inherits="website.samm_controles.controles_grilla" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
-<asp:UpdatePanel ID="upp_grilla" runat="server" UpdateMode="Conditional"><ContentTemplate>
+<samm:PanelGrilla ID="upp_grilla" runat="server" UpdateMode="Conditional"><ContentTemplate>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr>
     <td id="td_vistaHorizontal" runat="server">
@@ -68,4 +68,4 @@
     </td>
   </tr>
 </table>
-</ContentTemplate></asp:UpdatePanel>
+</ContentTemplate></samm:PanelGrilla>
