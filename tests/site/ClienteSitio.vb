@@ -40,8 +40,9 @@ Namespace sitio_pruebas
             Return f_str_leer(m_obj_http.GetAsync(SITIO & p_str_ruta).Result)
         End Function
 
-        ''' <summary>Envía el formulario de la página dada (campos ocultos de la página + los campos indicados).</summary>
-        Friend Function f_str_post(ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_dic_campos As Dictionary(Of String, String)) As String
+        ''' <summary>Envía el formulario de la página dada (campos ocultos de la página + los campos indicados); parcial: como lo envía
+        ''' un UpdatePanel (X-MicrosoftAjax: Delta=true), y la respuesta es la parcial de ASP.NET AJAX.</summary>
+        Friend Function f_str_post(ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_dic_campos As Dictionary(Of String, String), Optional ByVal p_bol_parcial As Boolean = False) As String
             Dim l_lst As New List(Of KeyValuePair(Of String, String))
             For Each l_obj_m As Match In Regex.Matches(p_str_html, "<input[^>]*type=""hidden""[^>]*>", RegexOptions.IgnoreCase)
                 Dim l_str_nombre As String = f_str_atributo(l_obj_m.Value, "name")
@@ -54,7 +55,9 @@ Namespace sitio_pruebas
             Next
             ' El cuerpo se codifica aquí: FormUrlEncodedContent de Mono no admite campos de más de 64 KB (estado de vista grande)
             Dim l_str_cuerpo As String = String.Join("&", l_lst.Select(Function(p) WebUtility.UrlEncode(p.Key) & "=" & WebUtility.UrlEncode(p.Value)))
-            Return f_str_leer(m_obj_http.PostAsync(SITIO & p_str_ruta, New StringContent(l_str_cuerpo, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result)
+            Dim l_obj_pedido As New HttpRequestMessage(HttpMethod.Post, SITIO & p_str_ruta) With {.Content = New StringContent(l_str_cuerpo, Text.Encoding.UTF8, "application/x-www-form-urlencoded")}
+            If p_bol_parcial Then l_obj_pedido.Headers.Add("X-MicrosoftAjax", "Delta=true")
+            Return f_str_leer(m_obj_http.SendAsync(l_obj_pedido).Result)
         End Function
 
         ''' <summary>Llamada a un método de página como la hace ASP.NET AJAX: POST JSON a &lt;página&gt;/&lt;método&gt;; devuelve el JSON {"d":...}.</summary>

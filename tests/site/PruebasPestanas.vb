@@ -96,6 +96,30 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' La pestaña Sucursales del tercero se abre como en el navegador, con una petición parcial de upp_detalle: la respuesta
+        ' no pide refrescar aparte el panel de su grilla (upp_grilla), que aún no está en la página; el cliente la rechazaría
+        ' ("Could not find UpdatePanel with ID ...") y la pestaña no se abriría.
+        <Fact>
+        Public Sub PestanaSucursales_PeticionParcial_RefrescaSoloPanelesQueEstanEnLaPagina()
+            Dim l_int_id As Integer = f_int_crearFila("ter_tercero", "tercero", FormularioSitio.f_str_unico("Tercero "))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/ter/ter_tercero.aspx?id=" & l_int_id
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_pestana As String = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_sucursalesTercero)&#39;").Groups(1).Value
+
+                Dim l_str_parcial As String = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$scm_general", "ctl00$upp_detalle|" & l_str_pestana}, {"__EVENTTARGET", l_str_pestana}, {"__EVENTARGUMENT", ""}, {"__ASYNCPOST", "true"}}, True)
+
+                Assert.Contains("inc_sucursalesTercero_gri_sucursales_upp_grilla", l_str_parcial)
+                Dim l_obj_paneles As Match = Regex.Match(l_str_parcial, "\|panelsToRefreshIDs\|\|([^|]*)\|")
+                Assert.True(l_obj_paneles.Success, "sin respuesta parcial")
+                For Each l_str_panel As String In l_obj_paneles.Groups(1).Value.Split(","c)
+                    Assert.Contains("id=""" & l_str_panel.Replace("$", "_") & """", l_str_html)
+                Next
+            End Using
+        End Sub
+
         ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
