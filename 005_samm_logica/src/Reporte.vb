@@ -413,8 +413,9 @@
             End Try
         End Function
         ''' <summary>
-        ''' Quita el técnico (su id) del reporte: inactiva sus programaciones; el reporte no puede quedar sin técnicos. Lleva las
-        ''' horas a las OT. Devuelve "" o el error.
+        ''' Quita el técnico (su id) del reporte: borra sus programaciones del reporte (la pestaña de técnicos y la información del
+        ''' reporte listan todas las del reporte, activas o no); el reporte no puede quedar sin técnicos. Lleva las horas a las OT.
+        ''' Devuelve "" o el error.
         ''' </summary>
         Public Shared Function f_str_quitarTecnico(ByVal p_obj_tecnico As Object, ByVal p_obj_reporte As capadatos.samm_datos.ort_reporteTecnico, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
             If p_obj_reporte Is Nothing OrElse p_obj_reporte.a_int_id <= 0 Then Return "Reporte no válido"
@@ -424,8 +425,7 @@
             End If
             Try
                 Dim l_dtt_ots As DataTable = f_dtt_consultar("select distinct coalesce(`id_documento.ot`, 0) as ot from ort_programacion where id_reporteTecnico = @r and id_usuario = @t and active = 1", "@r", p_obj_reporte.a_int_id, "@t", l_int_tecnico)
-                f_int_ejecutar("update ort_programacion set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id_reporteTecnico = @r and id_usuario = @t and active = 1",
-                               "@ahora", Now, "@u", p_int_usuario, "@r", p_obj_reporte.a_int_id, "@t", l_int_tecnico)
+                f_int_ejecutar("delete from ort_programacion where id_reporteTecnico = @r and id_usuario = @t", "@r", p_obj_reporte.a_int_id, "@t", l_int_tecnico)
                 For Each l_drw As DataRow In l_dtt_ots.Rows
                     Dim l_str_error As String = f_str_sincronizarActividadesOT(f_int_valor(l_drw("ot")), p_int_usuario, p_str_eid, p_str_uid)
                     If l_str_error <> "" Then Return l_str_error

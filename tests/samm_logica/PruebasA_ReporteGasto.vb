@@ -66,6 +66,8 @@ Namespace samm_logica_pruebas
             Assert.True(CInt(f_obj_valor("select count(*) from ort_programacion where id_reporteTecnico = @r and id_usuario = @t and active = 1", "@r", l_obj_reporte.a_int_id, "@t", l_int_t3)) > 0)
             ' Quitar técnicos: no puede quedar sin ninguno.
             Assert.Equal("", Reporte.f_str_quitarTecnico(l_int_t3, l_obj_reporte, 1, "01", ""))
+            ' La pestaña de técnicos lista las programaciones del reporte (view_ort_programacion, activas o no): el quitado ya no está.
+            Assert.Equal(0, CInt(f_obj_valor("select count(*) from view_ort_programacion where id_reporteTecnico = @r and id_usuario = @t", "@r", l_obj_reporte.a_int_id, "@t", l_int_t3)))
             Assert.NotEqual("", Reporte.f_str_quitarTecnico(l_int_t1, l_obj_reporte, 1, "01", ""))
         End Sub
 
