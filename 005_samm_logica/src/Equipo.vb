@@ -371,10 +371,11 @@
         End Function
         ''' <summary>
         ''' Lista de chequeo del equipo en la orden de trabajo: los atributos activos de la prueba en su orden con el valor
-        ''' registrado al equipo para esa orden (id nulo y valor "" si aún no se registra).
+        ''' registrado al equipo para esa orden (id nulo y valor "" si aún no se registra); dado el reporte técnico (el quinto valor,
+        ''' su id: la pestaña de listas del reporte; False en la de la OT), lo registrado en ese reporte.
         ''' </summary>
         Public Shared Function f_dtt_variablesChecklistEquipo(ByVal p_int_idEquipo As Integer, ByVal p_int_idOT As Integer, ByVal p_str_eid As String, ByVal p_int_idPrueba As Integer, ByVal p_obj_5 As Object) As DataTable
-            Return f_dtt_checklist(p_int_idPrueba, p_int_idEquipo, p_int_idOT)
+            Return f_dtt_checklist(p_int_idPrueba, p_int_idEquipo, p_int_idOT, f_int_valor(p_obj_5))
         End Function
         ''' <summary>
         ''' Estado (color) del equipo en el alquiler, según su detalle de alquiler activo más reciente: Verde si aún no se
@@ -633,14 +634,14 @@
         ' para la orden de trabajo (o el último del equipo con esa prueba si no se da la orden): id (del valor, nulo si no hay),
         ' id_atributo, atributo, valor ("" si no hay), fechaToma, id_opcionatributo, valorDefecto (también pruebaCheckList_atributo, que lee el reporte del técnico), tipo, sección, obligatorio,
         ' límites y la prueba.
-        Private Shared Function f_dtt_checklist(ByVal p_int_idPrueba As Integer, ByVal p_int_idEquipo As Integer, ByVal p_int_idOT As Integer) As DataTable
+        Private Shared Function f_dtt_checklist(ByVal p_int_idPrueba As Integer, ByVal p_int_idEquipo As Integer, ByVal p_int_idOT As Integer, Optional ByVal p_int_idReporte As Integer = 0) As DataTable
             Return f_dtt_consultar("select ea.id, a.id as id_atributo, a.atributo, a.atributo as cat_atributo_atributo, coalesce(ea.equipoAtributo, '') as valor, ea.fecha_ff as fechaToma," &
                 " ea.id_opcionAtributo as id_opcionatributo, coalesce(pa.valorDefecto, '') as valorDefecto, coalesce(pa.valorDefecto, '') as pruebaCheckList_atributo, a.id_tipoAtributo as cat_atributo_id_tipoAtributo, a.id_seccionAtributo as cat_atributo_id_seccionAtributo," &
                 " coalesce(a.esObligatorio, 0) as obligatorio, a.ValorMaximo as valormaximo, a.valorMinimo as valorminimo, 0 as esseccion, pa.orden, pa.id_pruebaCheckList as id_pruebachecklist" &
                 " from cat_pruebaCheckList_atributo pa inner join cat_atributo a on a.id = pa.id_atributo and a.active = 1" &
-                " left join equ_equipoAtributo ea on ea.id = (select x.id from equ_equipoAtributo x where @e > 0 and x.id_equipo = @e and x.id_atributo = a.id and x.active = 1" &
-                "   and x.id_pruebaCheckList = pa.id_pruebaCheckList and (@ot = 0 or x.`id_documento.ot` = @ot) order by x.fecha_ff desc, x.id desc limit 1)" &
-                " where pa.active = 1 and pa.id_pruebaCheckList = @p order by pa.orden, a.atributo", "@e", p_int_idEquipo, "@ot", p_int_idOT, "@p", p_int_idPrueba)
+                " left join equ_equipoAtributo ea on ea.id = (select x.id from equ_equipoAtributo x where (@r > 0 and x.id_reporteTecnico = @r or @r <= 0 and @e > 0 and x.id_equipo = @e) and x.id_atributo = a.id and x.active = 1" &
+                "   and x.id_pruebaCheckList = pa.id_pruebaCheckList and (@r > 0 or @ot = 0 or x.`id_documento.ot` = @ot) order by x.fecha_ff desc, x.id desc limit 1)" &
+                " where pa.active = 1 and pa.id_pruebaCheckList = @p order by pa.orden, a.atributo", "@e", p_int_idEquipo, "@ot", p_int_idOT, "@p", p_int_idPrueba, "@r", p_int_idReporte)
         End Function
         ''' <summary>Ciclos de horómetro del equipo (equ_cicloHorometro), en orden.</summary>
         Public Shared Function f_dtt_ciclosHorometro(ByVal p_int_idEquipo As Integer) As DataTable

@@ -38,6 +38,21 @@ Namespace samm_logica_pruebas
         End Sub
 
         <Fact>
+        Public Sub ListaDeChequeoDelReporte_DevuelveLoGuardadoEnElReporte()
+            ' la pestaña de listas del reporte técnico guarda cada valor con su reporte y lo vuelve a leer con él (quinto valor)
+            Dim l_int_prueba As Integer = f_int_nuevo("insert into cat_pruebaCheckList (eid, active, pruebaCheckList) values ('01', 1, @n)", "@n", f_str_nombre("lc"))
+            Dim l_int_atributo As Integer = f_int_nuevo("insert into cat_atributo (eid, active, atributo, id_tipoAtributo, id_seccionAtributo) values ('01', 1, @n, 2, 1)", "@n", f_str_nombre("at"))
+            f_int_nuevo("insert into cat_pruebaCheckList_atributo (eid, active, id_atributo, id_pruebaCheckList, orden) values ('01', 1, @a, @p, 1)", "@a", l_int_atributo, "@p", l_int_prueba)
+            Dim l_int_reporte As Integer = f_int_nuevo("insert into ort_reporteTecnico (eid, active, trabajos) values ('01', 1, 'lista')")
+            f_int_nuevo("insert into equ_equipoAtributo (eid, active, id_atributo, id_equipo, `id_documento.ot`, id_pruebaCheckList, id_reporteTecnico, equipoAtributo, fecha_ff) values ('01', 1, @a, 0, 0, @p, @r, '120 psi', now())",
+                        "@a", l_int_atributo, "@p", l_int_prueba, "@r", l_int_reporte)
+
+            Dim l_dtt As DataTable = Equipo.f_dtt_variablesChecklistEquipo(0, 0, "01", l_int_prueba, l_int_reporte)
+
+            Assert.Equal("120 psi", CStr(l_dtt.Rows(0)("valor")))
+        End Sub
+
+        <Fact>
         Public Sub MovimientoHaciaSucursal_DejaElEquipoEnLaSucursal()
             Dim l_int_equipo As Integer = f_int_nuevo("insert into equ_equipo (eid, active, equipo, id_sucursal, id_tercero) values ('01', 1, @n, 0, 0)", "@n", f_str_nombre("eq"))
             Dim l_int_tercero As Integer = f_int_nuevo("insert into ter_tercero (eid, active, tercero) values ('01', 1, @n)", "@n", f_str_nombre("t"))
