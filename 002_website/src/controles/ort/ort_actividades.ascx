@@ -2,7 +2,7 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Src="~/controles/general/busquedaAvanzadaMultiple.ascx" TagPrefix="uc" TagName="controles_general_busquedaAvanzadaMultiple" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:RadioButtonList ID="rblFiltroActividades" runat="server" AutoPostBack="true"><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rblFiltroActividades" runat="server" AutoPostBack="true"><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas_ort, actTodas %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_etiquetas_ort, actTempario %>" /><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas_ort, actPlaneadas %>" /></asp:RadioButtonList></td></tr>
   <tr><td><div id="Div1" runat="server"></div></td></tr>
   <tr><td><asp:TreeView ID="trv_temparios" runat="server"></asp:TreeView></td></tr>
   <tr><td><asp:TreeView ID="trv_items" runat="server"></asp:TreeView></td></tr>
