@@ -468,7 +468,7 @@
         Public Shared Function f_dtt_tablaParaActualizarItems() As DataTable
             Dim l_dtt As New DataTable("items")
             For Each l_str As String In {"id", "id_sup", "item", "nivel", "id_listaprecio", "cantAuxiliar", "vlrlista", "vlrbase", "porcedescuento", "descuento", "precio",
-                                         "cantidad", "cantidadPadre", "porciva", "urgente", "costear", "id_catalogo", "id_centroCosto", "id_incoterm", "margenPlaneado", "porcentajeMargen"}
+                                         "cantidad", "cantidadPadre", "porciva", "urgente", "costear", "id_catalogo", "id_centroCosto", "id_incoterm", "margenPlaneado", "porcentajeMargen", "orden"}
                 l_dtt.Columns.Add(l_str, GetType(Object))
             Next
             Return l_dtt
