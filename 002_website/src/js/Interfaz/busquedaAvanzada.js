@@ -54,3 +54,5 @@ function eventoClick() { return true; }
 function getXTotal() { return window.pageXOffset || document.documentElement.scrollLeft || 0; }
 function getYTotal() { return window.pageYOffset || document.documentElement.scrollTop || 0; }
 function s_maximizar() { window.scrollTo(0, 0); }
+// Casilla de una fila de la búsqueda múltiple: la cantidad de seleccionados sube o baja en uno.
+function validar_checkBox(marcado, cantidad) { return (parseInt(cantidad, 10) || 0) + (marcado ? 1 : -1); }
