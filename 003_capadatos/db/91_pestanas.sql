@@ -70,6 +70,10 @@ UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Observaciones', 'inc_ob
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Firmar', 'formatos/reporteTecnico', 0, 0, p.`id`, 2, 1, 'firmar', 'firma', '', '', '', 'Firmar', '', 'firmar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'ort_reporteTecnico';
 
+-- Botón Ítems de la barra de la salida: lleva a las líneas del documento (a_str_parametrosLink de la página: itemDocumento,d=<id>).
+INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
+SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Ítems', '', 0, 0, p.`id`, 2, 1, 'itemDocumento', '', '', '/forms/doc/itemDocumento.aspx', '', 'Ítems', '', 'detalle.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'doc_documento_salida';
+
 -- Unificar registros duplicados (C4): botón de la barra de las tablas que tienen su ventana pop_unificar*.
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Unificar', '', 0, 0, p.`id`, 2, 1, 'unificar', 'pop_unificarContacto', '', '', '', 'Unificar', '', 'duplicar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'ter_contacto'
