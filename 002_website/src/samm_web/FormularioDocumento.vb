@@ -658,7 +658,7 @@ Public MustInherit Class FormularioDocumento
     Public Shared Function f_str_accionesAlCrearDocumento(ByVal p_int_idRegistroDuplicar As Integer, ByVal p_int_idDocumento As Integer, ByRef p_int_numeroDocumento As Integer) As String
 
         Dim str_puedeDuplicar As String = ""
-        Dim obj_doc As New doc_documento(p_int_idDocumento)
+        Dim obj_doc As New doc_documento(p_int_idDocumento, f_int_usuarioActual)
         str_puedeDuplicar = f_str_accionesAlCrearDocumento1(p_int_idDocumento, p_int_idRegistroDuplicar, f_int_usuarioActual, f_str_empresaActual("doc_documento"), f_str_licencia(True))
 
         p_int_numeroDocumento = obj_doc.a_int_documento_numero
