@@ -372,7 +372,46 @@ Namespace sitio_pruebas.documentos
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal(SALIDA, f_int_consultar("select id_tipoDocumento from doc_documento where id = @d", "@d", l_int_doc))
                 Assert.Equal(l_str_texto, CStr(f_obj_consultar("select `documento.salida` from `doc_documento.salida` where id = @d", "@d", l_int_doc)))
+                Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_salida", "txt_documento_numero"))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+
+                ' dos artículos con existencias en una bodega; el botón Ítems de la salida lleva a sus líneas
+                Dim l_str_articulo As String = "Articulo" & f_str_unico()
+                f_obj_consultar("insert into cat_tipoCatalogo (eid, uid, active, tipoCatalogo, afectaInventario) values ('01', '', 1, @n, 1)", "@n", l_str_articulo)
+                f_obj_consultar("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) select '01', '', 1, @n, id from cat_tipoCatalogo where tipoCatalogo = @n", "@n", l_str_articulo)
+                f_obj_consultar("insert into gen_bodega (eid, uid, active, bodega, salidasEnRojo) values ('01', '', 1, @n, 0)", "@n", l_str_articulo)
+                Dim l_lst_catalogos As New List(Of Integer)
+                For Each l_int_existencia As Integer In {10, 20}
+                    f_obj_consultar("insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_subTipoCatalogo) select '01', '', 1, @c, id_tipoCatalogo, id from cat_subtipoCatalogo where subtipoCatalogo = @n",
+                                    "@c", l_str_articulo & l_int_existencia, "@n", l_str_articulo)
+                    l_lst_catalogos.Add(f_int_consultar("select id from cat_catalogo where catalogo = @c", "@c", l_str_articulo & l_int_existencia))
+                    f_obj_consultar("insert into cat_catalogo_bodega (eid, uid, active, id_catalogo, id_bodega, existencia) select '01', '', 1, @c, id, @e from gen_bodega where bodega = @n",
+                                    "@c", l_lst_catalogos.Last(), "@e", l_int_existencia, "@n", l_str_articulo)
+                Next
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                Assert.Matches("forms/doc/itemDocumento\.aspx\?d=" & l_int_doc & "(&#39;|')", l_str_html)
+                l_str_html = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
+
+                ' búsqueda de catálogo: se abre, se filtra por el nombre, se marcan los dos y se acepta
+                Const CATALOGO As String = "ctl00$cph_general$bus_catalogo$"
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(CATALOGO & "bti_busqueda"))
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(CATALOGO & "imb_buscar")
+                l_dic(CATALOGO & "grd_buscar$ctl02$txt_buscar") = l_str_articulo
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                l_dic = f_dic_boton(CATALOGO & "imb_aceptar")
+                For Each l_obj_fila As Match In Regex.Matches(l_str_html, "bus_catalogo_grd_busquedaMultiple_(ctl\d+)_lbl_id"">(\d+)<")
+                    If l_lst_catalogos.Contains(CInt(l_obj_fila.Groups(2).Value)) Then l_dic(CATALOGO & "grd_busquedaMultiple$" & l_obj_fila.Groups(1).Value & "$chb_seleccionar") = "on"
+                Next
+                Assert.Equal(4, l_dic.Count)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+
+                ' una línea por artículo, cantidad 1, y la grilla compara cada cantidad con la existencia de su artículo
+                Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal(2, f_int_consultar("select count(distinct id_catalogo) from doc_itemDocumento where active = 1 and cantidadPlaneado = 1 and id_documento = @d and id_catalogo in (@a, @b)",
+                                                "@d", l_int_doc, "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1)))
+                Assert.Matches("validarExistencia\((&#39;|')10(&#39;|')", l_str_html)
+                Assert.Matches("validarExistencia\((&#39;|')20(&#39;|')", l_str_html)
             End Using
         End Sub
 
