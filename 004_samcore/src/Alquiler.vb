@@ -128,9 +128,9 @@ Friend Module ModuloAlquiler
         Dim l_int_numero As Integer = capadatos.samm_datos.doc_documento.f_int_siguienteNumero(p_int_subtipo)
         Dim l_int_estado As Integer = f_int_valor(f_obj_escalar("select id from doc_estadoTipoDocumento where active = 1 and id_tipoDocumento = @tipo order by orden, id", "@tipo", l_int_tipo))
         Dim l_int_cliente As Integer = f_int_valor(f_obj_escalar("select id_tercero_cliente from doc_documento where id = @id", "@id", p_int_origen))
-        Dim l_int_id As Integer = f_int_insertar("insert into doc_documento (id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, id_tercero_cliente, prefijo, documento_numero, fecha_fh, documento, id_documento, " &
+        Dim l_int_id As Integer = f_int_insertar("insert into doc_documento (id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, id_tercero_cliente, prefijo, documento_numero, fecha_fh, documento, id_documento, id_moneda, " &
                                                  "eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                                                 "values (@tipo, @subtipo, @estado, @cliente, @prefijo, @numero, @fecha, @observaciones, @origen, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
+                                                 "values (@tipo, @subtipo, @estado, @cliente, @prefijo, @numero, @fecha, @observaciones, @origen, 1, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
                                                  p_objV_comun.Concat({"@tipo", l_int_tipo, "@subtipo", p_int_subtipo, "@estado", l_int_estado, "@cliente", l_int_cliente, "@prefijo", f_str_valor(l_dtt_subtipo.Rows(0)("prefijo")),
                                                                       "@numero", l_int_numero, "@fecha", p_dat_fecha, "@observaciones", If(p_str_observaciones, ""), "@origen", p_int_origen}).ToArray())
         f_int_ejecutar("insert into `" & p_str_tablaSubtipo & "` (id, id_sucursal, observaciones, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
@@ -140,8 +140,10 @@ Friend Module ModuloAlquiler
     End Function
 
     Friend Function f_int_crearItem(ByVal p_int_documento As Integer, ByVal p_int_catalogo As Integer, ByVal p_str_item As String, ByVal p_dbl_cantidad As Double, ByVal p_int_superior As Integer, ByVal p_objV_comun() As Object) As Integer
-        Return f_int_insertar("insert into doc_itemDocumento (id_documento, id_catalogo, itemDocumento, cantidadPlaneado, cantidadEjecutado, id_itemDocumento_superior, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                              "values (@documento, @catalogo, @item, @cantidad, @cantidad, @superior, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
+        Return f_int_insertar("insert into doc_itemDocumento (id_documento, id_catalogo, itemDocumento, cantidadPlaneado, cantidadEjecutado, id_itemDocumento_superior, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, " &
+                              "valorUnitarioPlaneado, valorUnitarioEjecutado, ivaPlaneado, ivaEjecutado, dtoPlaneado, dtoEjecutado, subtotalPlaneado, subtotalEjecutado, totalPlaneado, totalEjecutado, " &
+                              "costoPlaneado, costoEjecutado, esUrgente, id_bodega, id_centroCosto, id_incoterm) " &
+                              "values (@documento, @catalogo, @item, @cantidad, @cantidad, @superior, @eid, 1, @ahora, @ahora, @usuario, @usuario, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)",
                               p_objV_comun.Concat({"@documento", p_int_documento, "@catalogo", p_int_catalogo, "@item", p_str_item, "@cantidad", p_dbl_cantidad, "@superior", p_int_superior}).ToArray())
     End Function
 
