@@ -527,6 +527,10 @@ Namespace sitio_pruebas.alquiler
                 Assert.Equal("/forms/doc/doc_documento_salida.aspx", l_obj.f_str_rutaFinal())
                 Assert.Equal(CStr(f_obj_escalar("SELECT documento_numero FROM doc_documento WHERE id = @p0", CInt(l_obj_enlace.Groups(2).Value))),
                              Regex.Match(Regex.Match(l_str_paginaSalida, "<input[^>]*name=""ctl00\$cph_general\$doc_documento_salida\$txt_documento_numero""[^>]*>").Value, "value=""([^""]*)""").Groups(1).Value)
+                ' y sus ítems (botón Ítems de la remisión) listan el equipo despachado
+                Dim l_str_items As String = l_obj.f_str_get("/forms/doc/itemDocumento.aspx?d=" & l_obj_enlace.Groups(2).Value)
+                Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_items, l_str_equipo))
             End Using
 
             Dim l_int_alquiler As Integer = CInt(f_obj_escalar("SELECT MAX(id) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_tercero_cliente = @p1", l_int_subtipo, l_int_cliente))
