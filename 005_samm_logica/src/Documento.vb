@@ -449,12 +449,8 @@
             Return f_int_valor(f_obj_escalar("select count(*) from doc_flujoDocumento where active = 1 and id_subtipoDocumento_origen = @s and (id_estadoTipoDocumento_origen = @e or id_estadoTipoDocumento_origen = 0)" &
                                              " and id_subtipoDocumento_destino in (" & String.Join(",", l_lst) & ")", "@s", p_int_subtipoOrigen, "@e", p_int_estadoOrigen)) > 0
         End Function
-        ''' <summary>Comentarios del documento que no responden a otro (los que abren conversación), del más reciente al más antiguo.</summary>
+        ''' <summary>Documentos padre del documento (padre, abuelo...), uno por fila (id, documento): la pestaña de comentarios muestra los comentarios de cada uno.</summary>
         Public Shared Function f_dtt_comentariosPadres(ByVal p_int_idDocumento As Integer, ByVal p_str_eid As String) As DataTable
-            Return f_dtt_consultar("select * from doc_documentoComentario where id_documento = @d and active = 1 and coalesce(id_documentoComentario, 0) = 0 order by fechaCreacion desc, id desc", "@d", p_int_idDocumento)
-        End Function
-        ''' <summary>Comentarios de las versiones anteriores del documento (sus documentos padre), del más reciente al más antiguo.</summary>
-        Public Shared Function f_dtt_comentariosVersionesAnteriores(ByVal p_int_idDocumento As Integer, ByVal p_str_eid As String) As DataTable
             Dim l_lst As New List(Of Integer)
             Dim l_int_actual As Integer = f_int_valor(f_obj_escalar("select id_documento from doc_documento where id = @id", "@id", p_int_idDocumento))
             While l_int_actual > 0 AndAlso Not l_lst.Contains(l_int_actual)
@@ -462,7 +458,12 @@
                 l_int_actual = f_int_valor(f_obj_escalar("select id_documento from doc_documento where id = @id", "@id", l_int_actual))
             End While
             If l_lst.Count = 0 Then l_lst.Add(0)
-            Return f_dtt_consultar("select * from doc_documentoComentario where active = 1 and id_documento in (" & String.Join(",", l_lst) & ") order by fechaCreacion desc, id desc")
+            Return f_dtt_consultar("select id, concat(coalesce(prefijo, ''), ' ', coalesce(documento_numero, '')) as documento from doc_documento where id in (" & String.Join(",", l_lst) & ") order by field(id, " & String.Join(",", l_lst) & ")")
+        End Function
+        ''' <summary>Versiones anteriores de una cotización: las hechas antes desde la misma cotización (hermanas) y esa cotización, una por fila (id, documento), de la más reciente a la más antigua.</summary>
+        Public Shared Function f_dtt_comentariosVersionesAnteriores(ByVal p_int_idDocumento As Integer, ByVal p_str_eid As String) As DataTable
+            Return f_dtt_consultar("select h.id, concat(coalesce(h.prefijo, ''), ' ', coalesce(h.documento_numero, '')) as documento from doc_documento d join doc_documento h on h.active = 1 and h.id < d.id" &
+                                   " and ((h.id_documento = d.id_documento and h.id_tipoDocumento = d.id_tipoDocumento) or h.id = d.id_documento) where d.id = @d and d.id_documento > 0 order by h.id desc", "@d", p_int_idDocumento)
         End Function
         ''' <summary>Estructura de la tabla con que las páginas envían los ítems editados a f_str_guardarDetalleDocumento.</summary>
         Public Shared Function f_dtt_tablaParaActualizarItems() As DataTable

@@ -229,6 +229,35 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>En la pestaña Comentarios de una OT, "Comentarios padre" lista el documento padre con sus comentarios.</summary>
+        <Fact>
+        Public Sub PestanaComentarios_ComentariosPadreListaLosDelDocumentoPadre()
+            Dim l_int_padre As Integer = f_int_documento(1)
+            Dim l_int_doc As Integer = f_int_documento(2)
+            f_obj_sql("update doc_documento set id_documento = @p where id = @d", "@p", l_int_padre, "@d", l_int_doc)
+            Dim l_str_texto As String = "padre " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                      " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_padre, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
+            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
+                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
+            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    For Each l_str_enlace As String In {"lnk_inc_comentarios", "lnk_comentarioPadre"}
+                        Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$" & l_str_enlace & ")&#39;")
+                        Assert.True(l_obj_m.Success, "sin " & l_str_enlace)
+                        l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                        Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
+                    Next
+                    Assert.Contains(l_str_texto, l_str_html)
+                End Using
+            Finally
+                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub CalcularFecha_SumaElTiempoDeRespuestaDeLaPrioridad()
             Dim l_int_prioridad As Integer = f_int_insertar("insert into doc_prioridadDocumento(eid, uid, active, fechaCreacion, id_usuario_creo, prioridadDocumento, tiempoRespuesta)" &
