@@ -701,9 +701,13 @@
         Public Shared Function f_dtt_overHaults(ByVal p_int_idEquipo As Integer) As DataTable
             Return f_dtt_consultar("select * from equ_cicloHorometro where id_equipo = @e and active = 1 and reparacionMayor = 1 order by nciclo, id", "@e", p_int_idEquipo)
         End Function
-        ''' <summary>Componentes montados en el equipo (todas las columnas de view_equ_equipo).</summary>
+        ''' <summary>Componentes montados en el equipo (todas las columnas de view_equ_equipo y sus horas de instalación como horometro); sistema vacío ("") en los que no tienen sistema.</summary>
         Public Shared Function f_dtt_subEquipos(ByVal p_obj_idEquipo As Object, ByVal p_str_eid As String) As DataTable
-            Return f_dtt_componentesEquipos(f_int_valor(p_obj_idEquipo), 0, "*")
+            Dim l_dtt As DataTable = f_dtt_componentesEquipos(f_int_valor(p_obj_idEquipo), 0, "*, equipo_horasInstalacion as horometro")
+            For Each l_drw As DataRow In l_dtt.Rows
+                If IsDBNull(l_drw("sistema")) Then l_drw("sistema") = ""
+            Next
+            Return l_dtt
         End Function
         ''' <summary>Equipo en el que está montado (equ_equipo.id_equipo); 0 si no está montado.</summary>
         Public Shared Function f_int_idEquipoEnMontaje(ByVal p_int_idEquipo As Integer, ByVal p_str_eid As String) As Integer

@@ -5,5 +5,5 @@
   <tr><td><samm:BotonImagen ID="bti_montar" runat="server" SkinID="Montar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiDesmontar" runat="server" SkinID="Desmontar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiActualizar" runat="server" SkinID="Actualizar" /></td></tr>
-  <tr><td><asp:GridView ID="grdEquipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_equipo" runat="server"></asp:Label> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grdEquipos" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_equipo" runat="server" Text='<%# Eval("equipo") %>' CssClass='<%# If(Eval("id_sistema").ToString() = "-1", "lbl_tituloResaltado", "") %>'></asp:Label> <asp:Label ID="lbl_id" runat="server" style="display:none" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="equipo_serial" /><asp:BoundField DataField="horometro" /></Columns></asp:GridView></td></tr>
 </table>
