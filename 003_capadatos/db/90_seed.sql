@@ -431,7 +431,9 @@ INSERT INTO `gui_funcionalidad` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, 
   (1097, '01', '', 1, '2026-01-01 00:00:00', 1, 'Naturaleza del Tercero', 'ter_naturalezaTercero', 0, 0, 236, 1, 1, 'ter_naturalezaTercero', 'ter_naturalezaTercero', '', '', '', '', '', ''),
   (1098, '01', '', 1, '2026-01-01 00:00:00', 1, 'Sector', 'ter_sector', 0, 0, 237, 1, 1, 'ter_sector', 'ter_sector', '', '', '', '', '', ''),
   (1099, '01', '', 1, '2026-01-01 00:00:00', 1, 'Sucursal del Tercero', 'ter_sucursal', 0, 0, 238, 1, 1, 'ter_sucursal', 'ter_sucursal', '', '', '', '', '', ''),
-  (1100, '01', '', 1, '2026-01-01 00:00:00', 1, 'Detalle Tercero', 'ter_tercero', 0, 0, 239, 1, 1, 'ter_tercero', 'ter_tercero', '', '', '', '', '', '');
+  (1100, '01', '', 1, '2026-01-01 00:00:00', 1, 'Detalle Tercero', 'ter_tercero', 0, 0, 239, 1, 1, 'ter_tercero', 'ter_tercero', '', '', '', '', '', ''),
+  (1101, '01', '', 1, '2026-01-01 00:00:00', 1, 'Serializados', 'equ', 0, 0, 101, 1, 1, 'equ', 'equ', '', '', '', '', '', ''),
+  (1102, '01', '', 1, '2026-01-01 00:00:00', 1, 'No serializados', 'noser', 0, 0, 101, 1, 2, 'noser', 'noser', '', '', '', '', '', '');
 
 -- El administrador (perfil 1) tiene todas las funcionalidades.
 INSERT INTO `seg_perfil_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `id_funcionalidad`, `id_perfil`, `perfil_funcionalidad`)

@@ -148,6 +148,34 @@ Namespace sitio_pruebas.alquiler
                                                  l_obj_alq.a_int_equipo, l_obj_alq.a_int_alquiler)))
         End Sub
 
+        ''' <summary>En afiliar, repuestos: elegidos el repuesto y la bodega, la grilla lista su existencia en esa bodega para marcarla.</summary>
+        <Fact>
+        Public Sub Afiliar_RepuestoYBodega_ListaLaExistenciaParaAfiliar()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(1, False, True)
+            Dim l_int_subtipo As Integer = f_int_insertar("cat_subTipoCatalogo", "id_tipoCatalogo", 2, "subTipoCatalogo", f_str_unico("Repuestos"))
+            Dim l_str_repuesto As String = f_str_unico("RepuestoAlq")
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_repuesto, "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", l_int_subtipo)
+            Dim l_str_bodega As String = f_str_unico("BodegaAlq")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "id_sucursal", l_obj_alq.a_int_sucursal)
+            f_int_insertar("cat_catalogo_bodega", "id_catalogo", l_int_repuesto, "id_bodega", l_int_bodega, "existencia", 5)
+            Dim l_str_ruta As String = "/forms/alq/afiliar.aspx?alq=" & l_obj_alq.a_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                ' pestaña de los no serializados
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_noser)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                ' cada búsqueda múltiple, como la deja su script al encontrar un solo registro: el id en su campo oculto y su postback
+                For Each l_par In {({"bus_repuesto", CStr(l_int_repuesto)}), ({"bus_bodega", CStr(l_int_bodega)})}
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                        {f_str_nombreControl(l_str_html, "inc_repuestos$" & l_par(0) & "$hdd_valorSeleccionado_unresultado"), l_par(1)},
+                        {"__EVENTTARGET", "ctl00$cph_general$inc_repuestos$" & l_par(0) & "$lnk_nuevoDrp"}, {"__EVENTARGUMENT", ""}})
+                Next
+                Assert.Equal("/forms/alq/afiliar.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches("grv_repuestonSinalquiler_ctl02_chb_seleccionar", l_str_html)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_repuesto), l_obj.a_str_urlFinal)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' G9: la búsqueda de la liquidación masiva (corte hoy, mes anticipado) lista el alquiler con equipo despachado y sin
         ''' facturar, con su enlace a la liquidación; uno sin líneas no sale.
