@@ -88,7 +88,7 @@
         ''' del tempario y fecha sugerida la de la visita. Devuelve el documento creado (id 0 si no se pudo).
         ''' </summary>
         Public Shared Function f_SOL_nuevaSOL(ByVal p_obj_visita As capadatos.samm_datos.cnt_visitaFija, ByVal p_int_usuario As Integer, ByVal p_obj_subtipo As Object, ByVal p_str_uid As String, ByVal p_str_eidEstado As String, ByVal p_str_eidPrioridad As String, ByVal p_str_eid As String) As capadatos.samm_datos.doc_documento
-            Dim l_obj_sol As New capadatos.samm_datos.doc_documento_solicitud(p_int_usuario)
+            Dim l_obj_sol As New capadatos.samm_datos.doc_documento_solicitud(0, p_int_usuario)
             Dim l_drw As DataRow = f_drw_datosVisita(p_obj_visita)
             If l_drw Is Nothing OrElse f_int_valor(p_obj_subtipo) <= 0 Then Return l_obj_sol
             With l_obj_sol
@@ -100,7 +100,7 @@
                 .a_str_motivoServicio = f_str_valor(l_drw("tempario"))
                 .a_dat_fechaSugerida_fh = p_obj_visita.a_dat_fecha_ff
             End With
-            If Documento.f_str_crearDocumentoNuevo(l_obj_sol, f_int_valor(p_obj_subtipo), 0, p_int_usuario, p_str_eid, p_str_uid) <> "" Then Return New capadatos.samm_datos.doc_documento(p_int_usuario)
+            If Documento.f_str_crearDocumentoNuevo(l_obj_sol, f_int_valor(p_obj_subtipo), 0, p_int_usuario, p_str_eid, p_str_uid) <> "" Then Return New capadatos.samm_datos.doc_documento(0, p_int_usuario)
             Equipo.f_str_actualizarTrazabilidadDocumento(l_obj_sol.a_int_id, l_obj_sol.a_int_id_equipo, l_obj_sol.a_int_id_sucursal, p_str_eid, p_str_uid, p_int_usuario)
             Return l_obj_sol
         End Function

@@ -1191,7 +1191,7 @@
                 If l_int_subtipoRQ <= 0 Then
                     l_str_error = "errorFlujoDocumento=" & l_int_subtipoOT
                 Else
-                    Dim l_obj_rq As New capadatos.samm_datos.doc_documento_requisicion(p_int_usuario)
+                    Dim l_obj_rq As New capadatos.samm_datos.doc_documento_requisicion(0, p_int_usuario)
                     l_obj_rq.a_int_id_sucursal = l_obj_cot.a_int_id_sucursal
                     l_obj_rq.a_str_observaciones = p_str_notas
                     l_str_error = f_str_crearDocumentoHijo(l_obj_rq, l_obj_ot, l_int_subtipoRQ, p_int_usuario, p_str_eid, p_str_uid)

@@ -136,7 +136,7 @@
             Dim l_obj_pre As capadatos.samm_datos.doc_documento = Nothing
             If p_bol_generarPreliquidacion AndAlso p_int_subtipoPreliquidacion > 0 Then
                 ' La preliquidación se crea antes del cierre: el flujo sale del estado actual de la OT.
-                l_obj_pre = New capadatos.samm_datos.doc_documento(p_int_usuario)
+                l_obj_pre = New capadatos.samm_datos.doc_documento(0, p_int_usuario)
                 Select Case p_int_quienPaga
                     Case enu_tipoPreliquidacion.Distribuidor : l_obj_pre.a_int_id_tercero_cliente = p_int_terceroDistribuidor
                     Case enu_tipoPreliquidacion.Otro : l_obj_pre.a_int_id_tercero_cliente = p_int_tercero

@@ -243,18 +243,28 @@ Namespace sitio_pruebas.documentos
             Dim l_str_cliente As String = "Cliente " & f_str_unico()
             f_obj_consultar("insert into ter_tercero (eid, active, tercero, esCliente) values ('01', 1, @t, 1)", "@t", l_str_cliente)
             Dim l_int_cliente As Integer = f_int_consultar("select id from ter_tercero where tercero = @t", "@t", l_str_cliente)
-            f_obj_consultar("insert into ter_sucursal (eid, active, sucursal, id_tercero, id_sucursal) values ('01', 1, @s, @t, 0)", "@s", l_str_cliente, "@t", l_int_cliente)
-            Dim l_int_sucursal As Integer = f_int_consultar("select id from ter_sucursal where sucursal = @s", "@s", l_str_cliente)
+            ' la sucursal lleva el id del usuario que entra: la pantalla la lee con el constructor de un argumento
+            Dim l_int_sucursal As Integer = f_int_consultar("select id from seg_usuario where usuario = 'admin'")
+            f_obj_consultar("insert into ter_sucursal (id, eid, active, sucursal, id_tercero, id_sucursal) values (@i, '01', 1, @s, @t, 0)" &
+                            " on duplicate key update active = 1, sucursal = @s, id_tercero = @t, id_sucursal = 0", "@i", l_int_sucursal, "@s", l_str_cliente, "@t", l_int_cliente)
             Dim l_str_contacto As String = "Contacto " & f_str_unico()
+            Const FORM As String = "ctl00$cph_general$doc_documento_ot$"
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
-                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_ot", l_int_subtipo, New Dictionary(Of String, String) From {
-                    {"txt_contacto", l_str_contacto}, {"bus_tercero_cliente$hdi_drpselect", CStr(l_int_cliente)}, {"bus_sucursal$hdi_drpselect", CStr(l_int_sucursal)}})
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx"
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), f_dic_boton(BARRA & "imbNuevo"))
+                ' como una persona: elige el cliente y luego la sucursal en sus listas (cada una envía el formulario)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{FORM & "bus_subtipoDocumento$hdi_drpselect", CStr(l_int_subtipo)},
+                    {"__EVENTTARGET", FORM & "bus_tercero_cliente$drpListado"}, {"__EVENTARGUMENT", ""}, {FORM & "bus_tercero_cliente$drpListado", CStr(l_int_cliente)}})
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{FORM & "bus_subtipoDocumento$hdi_drpselect", CStr(l_int_subtipo)},
+                    {"__EVENTTARGET", FORM & "bus_sucursal$drpListado"}, {"__EVENTARGUMENT", ""}, {FORM & "bus_sucursal$drpListado", CStr(l_int_sucursal)}})
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(FORM & "imbGuardar")
+                l_dic(FORM & "bus_subtipoDocumento$hdi_drpselect") = CStr(l_int_subtipo)
+                l_dic(FORM & "txt_contacto") = l_str_contacto
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
 
-                ' el prefijo no se comprueba: la OT lo toma de New doc_subtipoDocumento(id), que en la capa de datos crea un
-                ' registro en blanco (el constructor de un argumento recibe el usuario), y queda vacío
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
-                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado, False)
+                s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal(l_int_cliente, f_int_consultar("select id_tercero_cliente from doc_documento where id = @d", "@d", l_int_doc))
                 Assert.Equal(l_int_sucursal, f_int_consultar("select id_sucursal from `doc_documento.ot` where id = @d", "@d", l_int_doc))
                 Assert.Equal(l_str_contacto, CStr(f_obj_consultar("select contacto from `doc_documento.ot` where id = @d", "@d", l_int_doc)))

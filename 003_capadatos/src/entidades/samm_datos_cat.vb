@@ -16,11 +16,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -111,11 +111,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -235,12 +235,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -351,12 +351,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -383,11 +383,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -621,7 +621,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -686,7 +686,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -828,11 +828,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 

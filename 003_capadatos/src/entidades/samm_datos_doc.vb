@@ -16,12 +16,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -89,12 +89,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -149,12 +149,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -201,11 +201,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -314,12 +314,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -359,12 +359,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -409,11 +409,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -450,12 +450,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -499,7 +499,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -559,12 +559,12 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargarConUnArgumento(p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -769,11 +769,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 
@@ -1908,11 +1908,11 @@ Namespace samm_datos
         End Sub
 
         Public Sub New(p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
-            MyBase.New(p_int_usuario)
+            MyBase.New(0, p_int_usuario)
             s_cargar(p_int_id)
         End Sub
 

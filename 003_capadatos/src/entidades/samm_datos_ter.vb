@@ -17,7 +17,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -74,7 +74,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)
@@ -169,7 +169,7 @@ Namespace samm_datos
 
         Public Sub New(p_int_usuario As Integer)
             MyBase.New(p_int_usuario)
-            s_cargarConUnArgumento(p_int_usuario)
+            s_cargarConUnArgumento(p_int_usuario, True)
         End Sub
 
         Public Sub New(p_int_id As Integer, p_int_usuario As Integer)

@@ -55,7 +55,8 @@ Namespace samm_datos
         ''' usuario de un registro nuevo (New doc_itemDocumento(usuario) y f_strInsertar). En una página (usuario en la sesión)
         ''' carga el registro salvo que el valor sea ese usuario (en seg_usuario, ese usuario es su registro); el usuario de
         ''' auditoría es entonces el de la sesión. Fuera de una página (servicios, reglas) el valor es el usuario.
-        ''' p_bol_soloRegistro: las clases que el código solo construye así con un id cargan también ese id.
+        ''' p_bol_soloRegistro: las clases que el código solo construye así con un id (o con el usuario solo para activar un id
+        ''' que le pone después) cargan también ese id. Los subtipos llaman al constructor de dos argumentos del padre con id 0.
         ''' </summary>
         Protected Sub s_cargarConUnArgumento(p_int_valor As Integer, Optional p_bol_soloRegistro As Boolean = False)
             Dim l_obj_ctx As System.Web.HttpContext = System.Web.HttpContext.Current
