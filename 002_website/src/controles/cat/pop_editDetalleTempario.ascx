@@ -20,11 +20,11 @@
   <tr><td><asp:Label ID="lblCantidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtCantidad" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtCantidad"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" TargetControlID="txtCantidad" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txtCantidad" /></td></tr>
   <tr><td><asp:Label ID="lblCantidadFabricante" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtCantidadFabricante" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtCantidadFabricante"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftbCantidadFabricante" runat="server" TargetControlID="txtCantidadFabricante" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftbCantidadFabricante" runat="server" FilterType="Numbers, Custom" TargetControlID="txtCantidadFabricante" /></td></tr>
   <tr><td><asp:Label ID="lblorden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtOrden" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator3" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtOrden"></asp:RequiredFieldValidator></td></tr>

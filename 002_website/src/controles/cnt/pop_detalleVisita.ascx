@@ -56,7 +56,7 @@
                         <asp:Label ID="lbl_horometro_h" runat="server"></asp:Label>
                         <asp:TextBox ID="txt_horometro" runat="server" />
                         <asp:RequiredFieldValidator ID="rfv_horometro" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometro"></asp:RequiredFieldValidator>
-                        <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" />
+                        <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" />
                         <asp:Label ID="lbl_promedio" runat="server"></asp:Label>
                         <asp:TextBox ID="txt_promedio" runat="server" />
                         <asp:RequiredFieldValidator ID="rfv_promedio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_promedio"></asp:RequiredFieldValidator>
@@ -69,7 +69,7 @@
                         <uc:controles_busquedaAvanzada ID="bus_tipoCatalogo" a_str_tabla="cat_tipoCatalogo" runat="server" />
                         <asp:Label ID="lbl_tercero_4" runat="server"></asp:Label>
                         <uc:controles_busquedaAvanzada ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" />
-                        <asp:GridView ID="grd_catalogo" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" TargetControlID="txt_precio" /> <asp:TextBox ID="txt_precio" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+                        <asp:GridView ID="grd_catalogo" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precio" /> <asp:TextBox ID="txt_precio" runat="server" /> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
                         <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
                         <asp:LinkButton ID="lnk_crearOT" runat="server"></asp:LinkButton>
                       </td>

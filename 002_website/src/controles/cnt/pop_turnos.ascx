@@ -9,7 +9,7 @@
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtNuevoHorometro" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_horometro" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtNuevoHorometro"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txtNuevoHorometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txtNuevoHorometro" /></td></tr>
   <tr><td><asp:TextBox ID="Label1" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fecFecha" runat="server" /></td></tr>
@@ -17,7 +17,7 @@
   <tr><td><asp:Label ID="Label2_f" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtNuevoHorometro_f" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_horometro_f" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtNuevoHorometro_f"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro_f" runat="server" TargetControlID="txtNuevoHorometro_f" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro_f" runat="server" FilterType="Numbers, Custom" TargetControlID="txtNuevoHorometro_f" /></td></tr>
   <tr><td><asp:Label ID="lbl_horasTotales" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horasTotales" runat="server" /></td></tr>
   <tr><td><asp:Label ID="Label3_f" runat="server"></asp:Label></td></tr>

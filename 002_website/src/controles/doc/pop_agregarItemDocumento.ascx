@@ -37,7 +37,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_vencimientoGarantia_ff" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horasGarantia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horasGarantia" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasGarantia" runat="server" TargetControlID="txt_horasGarantia" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasGarantia" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horasGarantia" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><uc:controles_general_popup ID="pop" runat="server" /></td></tr>

@@ -9,7 +9,7 @@
   <tr><td><asp:Panel ID="PanelTRM" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_trm" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_trm" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_otPadre" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_crearOT" runat="server"></asp:RadioButtonList></td></tr>

@@ -29,7 +29,7 @@
     <td>
       <asp:Label ID="lbl_trm" runat="server"></asp:Label>
       <asp:TextBox ID="txt_trm" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" />
     </td>
   </tr>
   <tr>

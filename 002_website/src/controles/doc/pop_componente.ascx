@@ -13,7 +13,7 @@
   <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometro"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_montar" runat="server" SkinID="Montar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_desmontar" runat="server" SkinID="Desmontar" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vls" runat="server" /></td></tr>

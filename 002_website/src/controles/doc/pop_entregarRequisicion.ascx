@@ -11,7 +11,7 @@
   <tr><td><asp:Label ID="lbl_salida" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_salida" runat="server" /></td></tr>
   <tr><td><asp:LinkButton ID="bti_limpiar" runat="server"></asp:LinkButton></td></tr>
-  <tr><td><asp:GridView ID="grd_entrega" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_entregar" runat="server"></asp:Label> <asp:TextBox ID="txt_entrega" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_ejecutado" runat="server"></asp:Label> <asp:Label ID="lbl_existencia" runat="server"></asp:Label> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_entrega" runat="server" TargetControlID="txt_entrega" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_entrega" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_entregar" runat="server"></asp:Label> <asp:TextBox ID="txt_entrega" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_ejecutado" runat="server"></asp:Label> <asp:Label ID="lbl_existencia" runat="server"></asp:Label> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_entrega" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_entrega" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_observaciones" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_observaciones" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>

@@ -14,7 +14,7 @@
       <asp:Label ID="lbl_montoFactura" runat="server"></asp:Label>
       <asp:TextBox ID="txt_montoFactura" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_montoFactura" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_montoFactura"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_montoFactura" runat="server" TargetControlID="txt_montoFactura" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_montoFactura" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_montoFactura" />
     </td>
   </tr>
   <tr id="tr_codigoFactura" runat="server">

@@ -20,7 +20,7 @@
   <tr><td><asp:Label ID="Label4" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometro"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" /></td></tr>
   <tr><td><asp:Label ID="lbl_ubicacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_ubicacion" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_ubicacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_ubicacion"></asp:RequiredFieldValidator></td></tr>
@@ -46,7 +46,7 @@
   <tr><td><asp:Label ID="lbl_horometroInstalacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometroInstalacion" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_HorometroInstalacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometroInstalacion"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroInstalacion" runat="server" TargetControlID="txt_horometroInstalacion" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroInstalacion" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometroInstalacion" /></td></tr>
   <tr><td><asp:Label ID="lbl_ubicacionInstalacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_ubicacionInstalacion" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_ubicacionInstalacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_ubicacionInstalacion"></asp:RequiredFieldValidator></td></tr>

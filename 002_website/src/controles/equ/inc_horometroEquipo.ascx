@@ -21,7 +21,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_cicloHorometro" a_str_tabla="equ_cicloHorometro" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lblmensaje" runat="server"></asp:Label></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" /></td></tr>
   <tr><td><asp:HyperLink ID="lnk_exportar" runat="server"></asp:HyperLink></td></tr>
   <tr><td><samm:BotonImagen ID="btnNuevo" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="btnBuscar" runat="server" SkinID="Buscar" /></td></tr>

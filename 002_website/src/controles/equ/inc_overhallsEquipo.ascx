@@ -18,7 +18,7 @@
   <tr><td><asp:RequiredFieldValidator ID="rfvReiniciar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_reiniciar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="Label3" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtHorometroInicial" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txtHorometroInicial" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txtHorometroInicial" /></td></tr>
   <tr><td><asp:Label ID="lbl_afectaProyeccion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_afectarProyeccion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfvAfectar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_afectarProyeccion"></asp:RequiredFieldValidator></td></tr>

@@ -16,7 +16,7 @@
       <asp:Label ID="lbl_horometroActual" runat="server"></asp:Label>
       <asp:TextBox ID="txt_horometroActual" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_horometroActual" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometroActual"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroActual" runat="server" TargetControlID="txt_horometroActual" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroActual" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometroActual" />
       <asp:Label ID="lbl_ultimaLectura_fh" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_ultimaLectura_fh" runat="server" />
       <asp:Label ID="lbl_notas" runat="server"></asp:Label>

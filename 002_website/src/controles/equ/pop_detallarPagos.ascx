@@ -4,7 +4,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr>
     <td id="td_pre" runat="server">
-      <asp:GridView ID="grd_detallePagos" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" TargetControlID="txt_valor" /> <asp:TextBox ID="txt_valor" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:Label ID="lbl_valorHora" runat="server"></asp:Label> <asp:Label ID="lblId" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+      <asp:GridView ID="grd_detallePagos" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /> <asp:TextBox ID="txt_valor" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:Label ID="lbl_valorHora" runat="server"></asp:Label> <asp:Label ID="lblId" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
     </td>

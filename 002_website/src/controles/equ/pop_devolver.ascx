@@ -6,7 +6,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_fechaPrestamo_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaCompromiso_ff" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_horometro" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_horometro" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" /> <asp:TextBox ID="txt_horometro" runat="server" /> <asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl2" runat="server"></asp:Label></td></tr>

@@ -16,7 +16,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_sistema" a_str_tabla="cat_sistema" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtHorometro" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txtHorometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txtHorometro" /></td></tr>
   <tr><td><asp:Label ID="Label2" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horometroFuturo" runat="server"></asp:Label></td></tr>
@@ -24,7 +24,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroFuturo" runat="server" TargetControlID="txt_horometroFuturo" /></td></tr>
   <tr><td><asp:Label ID="lbl_promedio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_promedio" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" TargetControlID="txt_promedio" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_promedio" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_mostrarTodo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_tempario" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tempario" a_str_tabla="cat_catalogo.tempario" runat="server" /></td></tr>

@@ -3,7 +3,7 @@
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:GridView ID="grd_detalleAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" TargetControlID="txt_valor" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_periodo" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_fechaUltimaFactura" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_detalleAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_periodo" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_fechaUltimaFactura" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr>
     <td>
       <table id="tbl_periodo" runat="server" border="0" cellpadding="2" cellspacing="0">

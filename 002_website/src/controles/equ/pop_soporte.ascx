@@ -16,7 +16,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fecFecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtHorometro" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txtHorometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txtHorometro" /></td></tr>
   <tr><td><asp:CheckBox ID="chkImprimirEntrada" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lblMensaje" runat="server"></asp:Label></td></tr>

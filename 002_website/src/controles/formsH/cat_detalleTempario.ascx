@@ -29,7 +29,7 @@
   <tr><td><asp:TextBox ID="txt_cantidadEstandar" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadEstandar_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidadEstandar" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadEstandar"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadEstandar" runat="server" TargetControlID="txt_cantidadEstandar" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadEstandar" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_cantidadEstandar" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadEstandar_bus" runat="server" TargetControlID="txt_cantidadEstandar_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_orden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busDesde" runat="server"></asp:Label></td></tr>
@@ -45,7 +45,7 @@
   <tr><td><asp:TextBox ID="txt_cantidadTropicalizada" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadTropicalizada_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidadTropicalizada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadTropicalizada"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadTropicalizada" runat="server" TargetControlID="txt_cantidadTropicalizada" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadTropicalizada" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_cantidadTropicalizada" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadTropicalizada_bus" runat="server" TargetControlID="txt_cantidadTropicalizada_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -41,7 +41,7 @@
   <tr><td><asp:TextBox ID="txt_precio" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_precio_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_precio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_precio"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" TargetControlID="txt_precio" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precio" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio_bus" runat="server" TargetControlID="txt_precio_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorPorUnidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_valorPorUnidad" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
@@ -51,7 +51,7 @@
   <tr><td><asp:Label ID="lbl_minimo_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_minimo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_minimo_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_minimo" runat="server" TargetControlID="txt_minimo" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_minimo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_minimo" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_minimo_bus" runat="server" TargetControlID="txt_minimo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_prioridad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_prioridad_busDesde" runat="server"></asp:Label></td></tr>

@@ -37,7 +37,7 @@
   <tr><td><asp:Label ID="lbl_dias" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_dias" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rf_dias" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_dias"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias" runat="server" TargetControlID="txt_dias" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_dias" /></td></tr>
   <tr><td><asp:Label ID="lbl_concepto" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_concepto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_consignado" runat="server"></asp:Label></td></tr>

@@ -22,7 +22,7 @@
   <tr><td><asp:Label ID="lbl_tiempoDesplazamiento_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoDesplazamiento" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoDesplazamiento_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoDesplazamiento" runat="server" TargetControlID="txt_tiempoDesplazamiento" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoDesplazamiento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_tiempoDesplazamiento" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoDesplazamiento_bus" runat="server" TargetControlID="txt_tiempoDesplazamiento_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_nivel" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_nivel_busDesde" runat="server"></asp:Label></td></tr>

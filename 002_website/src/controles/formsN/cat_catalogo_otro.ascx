@@ -30,8 +30,8 @@
   <tr><td><asp:Label ID="lbl_precioVenta_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" TargetControlID="txt_precioVenta" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" TargetControlID="txt_precioVenta_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoConsecucion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoConsecucion_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoConsecucion_busA" runat="server"></asp:Label></td></tr>
@@ -48,8 +48,8 @@
   <tr><td><asp:TextBox ID="txt_costo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_costo_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_costo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_periodoAlquiler" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_periodoAlquiler" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>

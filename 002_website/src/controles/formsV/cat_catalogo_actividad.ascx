@@ -28,7 +28,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_unidad" a_str_tabla="gen_unidad" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_dias_garantia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_dias_garantia" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia" runat="server" TargetControlID="txt_dias_garantia" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_dias_garantia" /></td></tr>
   <tr><td><asp:Label ID="lbl_esProductiva" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_esProductiva" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_duracionEstimada" runat="server"></asp:Label></td></tr>
@@ -36,15 +36,15 @@
   <tr><td><asp:Label ID="lbl_duracionEstimada_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_duracionEstimada" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_duracionEstimada_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" TargetControlID="txt_duracionEstimada" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" TargetControlID="txt_precioVenta" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" TargetControlID="txt_precioVenta_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_procedimiento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_procedimiento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_descripcion" runat="server"></asp:Label></td></tr>

@@ -31,8 +31,8 @@
   <tr><td><asp:Label ID="lbl_precioVenta_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" TargetControlID="txt_precioVenta" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" TargetControlID="txt_precioVenta_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_garantiaDias" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_garantiaDias_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_garantiaDias_busA" runat="server"></asp:Label></td></tr>

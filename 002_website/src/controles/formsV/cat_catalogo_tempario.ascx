@@ -31,8 +31,8 @@
   <tr><td><asp:Label ID="lbl_duracionEstimada_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_duracionEstimada" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_duracionEstimada_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" TargetControlID="txt_duracionEstimada" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_enTaller" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator></td></tr>
@@ -44,15 +44,15 @@
   <tr><td><asp:Label ID="lbl_horasDetencion_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horasDetencion" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_horasDetencion_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasDetencion" runat="server" TargetControlID="txt_horasDetencion" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasDetencion_bus" runat="server" TargetControlID="txt_horasDetencion_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasDetencion" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horasDetencion" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasDetencion_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horasDetencion_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precioVenta_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_precioVenta_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" TargetControlID="txt_precioVenta" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" TargetControlID="txt_precioVenta_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta_bus" /></td></tr>
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_tiempoConsecucion" runat="server"></asp:Label>

@@ -71,7 +71,7 @@
       <asp:TextBox ID="txt_subtotal" runat="server" />
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_subtotal" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_subtotal" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
     </td>
   </tr>
@@ -83,7 +83,7 @@
       <asp:TextBox ID="txt_descuento" runat="server" />
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" TargetControlID="txt_descuento" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuento" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
     </td>
   </tr>
@@ -95,7 +95,7 @@
       <asp:TextBox ID="txt_iva" runat="server" />
       <asp:TextBox ID="txt_iva_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" TargetControlID="txt_iva" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_iva" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
     </td>
   </tr>
@@ -107,7 +107,7 @@
       <asp:TextBox ID="txt_total" runat="server" />
       <asp:TextBox ID="txt_total_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" TargetControlID="txt_total" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_total" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
       <asp:Label ID="lbl_costo" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
@@ -115,7 +115,7 @@
       <asp:TextBox ID="txt_costo" runat="server" />
       <asp:TextBox ID="txt_costo_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" />
     </td>
   </tr>
@@ -127,7 +127,7 @@
       <asp:TextBox ID="txt_rentabilidad" runat="server" />
       <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" TargetControlID="txt_rentabilidad" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rentabilidad" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
     </td>
   </tr>
@@ -139,7 +139,7 @@
       <asp:TextBox ID="txt_trm" runat="server" />
       <asp:TextBox ID="txt_trm_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />

@@ -36,7 +36,7 @@
   <tr><td><asp:TextBox ID="txt_valor" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_valor_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valor"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" TargetControlID="txt_valor" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" TargetControlID="txt_valor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_dias" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_dias_busDesde" runat="server"></asp:Label></td></tr>

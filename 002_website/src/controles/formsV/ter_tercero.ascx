@@ -36,7 +36,7 @@
   <tr><td><asp:Label ID="lbl_fechaEntrega" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_fechaEntrega" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_fechaEntrega"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_fechaEntrega" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_fechaEntrega" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_naturalezaTercero" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_naturalezaTercero" a_str_tabla="ter_naturalezaTercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_sector" runat="server"></asp:Label></td></tr>

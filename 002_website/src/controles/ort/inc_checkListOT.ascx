@@ -23,7 +23,7 @@
               <td id="tdDer" runat="server">
                 <asp:TextBox ID="txtValor" runat="server" /> <asp:RequiredFieldValidator ID="rfv_texto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtValor" Enabled="false"></asp:RequiredFieldValidator>
                 <asp:DropDownList ID="drpValor" runat="server" /> <asp:CheckBoxList ID="chbValores" runat="server" /> <asp:TextBox ID="txtDescList" runat="server" />
-                <asp:TextBox ID="txtValorNumerico" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftbValorNumerico" runat="server" TargetControlID="txtValorNumerico" />
+                <asp:TextBox ID="txtValorNumerico" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftbValorNumerico" runat="server" FilterType="Numbers, Custom" TargetControlID="txtValorNumerico" />
                 <uc:controles_general_fechaAvanzada ID="fecValor" a_bln_obligatorio="false" runat="server" /> <uc:controles_general_fechaAvanzada ID="horaValor" a_bln_obligatorio="false" runat="server" />
                 <asp:HyperLink ID="archivo_link" runat="server"></asp:HyperLink> <asp:TextBox ID="txt_fecha" runat="server" Visible="false" />
               </td>

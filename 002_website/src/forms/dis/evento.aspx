@@ -84,7 +84,7 @@
     <tr><td><asp:Label ID="lbl_horometro" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
     <tr><td><asp:RequiredFieldValidator ID="rfv_horometro" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometro"></asp:RequiredFieldValidator></td></tr>
-    <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /></td></tr>
+    <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" /></td></tr>
     <tr><td><asp:HiddenField ID="hdd_horometro" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_id_usuario" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" /></td></tr>
@@ -108,7 +108,7 @@
     <tr><td><asp:Label ID="lbl_mensajeHorometro" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_popup ID="popInterno" runat="server" /></td></tr>
     <tr><td><samm:BotonImagen ID="bti_historicoEstatus" runat="server" SkinID="Historial" OnClick="bti_historicoEstatus_Click" /></td></tr>
-    <tr><td><asp:GridView ID="grd_catalogo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idObra" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:RangeValidator ID="rnv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidad"></asp:RangeValidator> <asp:TextBox ID="txt_valorUnitario" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorUnitario" runat="server" TargetControlID="txt_valorUnitario" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:CheckBox ID="chb" runat="server" /> <asp:TextBox ID="txt_observaciones" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+    <tr><td><asp:GridView ID="grd_catalogo" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idObra" runat="server"></asp:Label> <asp:Label ID="lbl_idcatalogo" runat="server"></asp:Label> <asp:TextBox ID="txt_cantidad" runat="server" /> <asp:RangeValidator ID="rnv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidad"></asp:RangeValidator> <asp:TextBox ID="txt_valorUnitario" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorUnitario" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorUnitario" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:CheckBox ID="chb" runat="server" /> <asp:TextBox ID="txt_observaciones" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
     <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
     <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -19,7 +19,7 @@
     <tr><td><asp:TextBox ID="txt_numFactura" runat="server" /></td></tr>
     <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaFactura" runat="server" /></td></tr>
     <tr><td><asp:TextBox ID="txt_valorFactura" runat="server" /></td></tr>
-    <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorF" runat="server" TargetControlID="txt_valorFactura" /></td></tr>
+    <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorF" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorFactura" /></td></tr>
     <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
     <tr><td><asp:Panel ID="pnl_elementosPreliq" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:GridView ID="grd_otrosPreliq" runat="server" AutoGenerateColumns="False"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idElemento" runat="server" Text='<%# Eval("id_item") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="item" HeaderText="res_metadata,doc_itemdocumento_itemdocumento" /><asp:BoundField DataField="total" HeaderText="res_metadata,doc_itemdocumento_valorunitarioplaneado" /><asp:HyperLinkField DataTextField="numero_ot" DataNavigateUrlFields="link_ot" /><asp:HyperLinkField DataTextField="numero_preliquidacion" DataNavigateUrlFields="link_preliquidacion" /></Columns></asp:GridView></td></tr>
