@@ -276,6 +276,27 @@ Namespace sitio_pruebas.maestros
             If p_str_otro <> "" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
         End Sub
 
+        ' C1: el árbol de zonas abre una zona (llamada del cliente) y muestra sus zonas hijas; el tiempo de desplazamiento
+        ' admite cifras además del separador decimal que le pone el código (filtro Numbers, Custom).
+        <Fact>
+        Public Sub Zona_AbrirNodoDelArbol_MuestraSusZonasHijas()
+            Dim l_str_padre As String = FormularioSitio.f_str_unico("ZP")
+            ClienteSitio.f_obj_escalar("insert into gen_zona (eid, active, zona, zona_codigo, id_zona, nivel) values ('01', 1, @v, @v, 0, 1)", "@v", l_str_padre)
+            ClienteSitio.f_obj_escalar("insert into gen_zona (eid, active, zona, zona_codigo, id_zona, nivel) select '01', 1, concat(zona, 'H'), concat(zona, '-H'), id, 2 from gen_zona where zona = @v", "@v", l_str_padre)
+            Dim l_str_idPadre As String = CStr(ClienteSitio.f_obj_escalar("select id from gen_zona where zona = @v", "@v", l_str_padre))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get("/forms/gen/gen_zona.aspx")
+                Dim l_obj_nodo As Match = Regex.Match(WebUtility.HtmlDecode(l_str_html), "TreeView_ToggleExpand \('[^']*Inc_zona1_trv','([0-9_]+)','" & l_str_idPadre & "'")
+                Assert.True(l_obj_nodo.Success, "sin la zona en el árbol")
+                Assert.DoesNotContain(l_str_padre & "H", l_str_html)
+                Assert.Contains("txt_tiempoDesplazamiento"");if(!t||t.__ajxFiltro)return;t.__ajxFiltro=1;var tipo=3,", l_str_html)
+                Dim l_str_respuesta As String = FormularioSitio.f_str_enviar(l_obj, "/forms/gen/gen_zona.aspx", l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__CALLBACKID", "ctl00$cph_general$Inc_zona1$trv"}, {"__CALLBACKPARAM", l_obj_nodo.Groups(1).Value & "|" & l_str_idPadre & "|||"}})
+                Assert.Contains(l_str_padre & "H", l_str_respuesta)
+            End Using
+        End Sub
+
         Private Const TERCERO As String = "/forms/ter/ter_tercero.aspx"
         Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
 

@@ -110,6 +110,8 @@ Partial Class controles_gen_inc_zona
     End Sub
 
     Protected Sub s_enlazarNodo(ByVal sender As Object, ByVal e As TreeNodeEventArgs) Handles trv.TreeNodePopulate
+        ' Un nodo que se abre después (llamada del cliente o envío) llega sin las zonas que cargó s_enlazar.
+        If m_dtt_zona Is Nothing Then m_dtt_zona = gen_zona.f_dttgen_zonas("", "", "id, zona, id_zona", IIf(Aplicacion.f_bol_tablaMultiempresa("gen_zona"), f_str_empresaActual, ""))
         If m_bol_arbolBusqueda Then
             Call s_crearNodosBusqueda(e.Node.ChildNodes, e.Node.Value)
         Else
