@@ -276,6 +276,21 @@ Namespace sitio_pruebas.maestros
             If p_str_otro <> "" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
         End Sub
 
+        ' C1: "nuevo" en un navegador no exige los campos que el programa llena al guardar (número del gasto, totales de la
+        ' requisición): sus validadores llegan apagados, o el navegador no envía el formulario.
+        <Theory>
+        <InlineData("/forms/gas/gas_gasto.aspx", "rfv_numero")>
+        <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total")>
+        Public Sub Nuevo_NoExigeLosCamposQueLlenaElPrograma(ByVal p_str_ruta As String, ByVal p_str_validadores As String)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_obj.f_str_get(p_str_ruta), BARRA & "imbNuevo")
+                For Each l_str_validador As String In p_str_validadores.Split(","c)
+                    Assert.Contains("_" & l_str_validador & ".enabled = ""False"";", l_str_html)
+                Next
+            End Using
+        End Sub
+
         ' C1: el árbol de zonas abre una zona (llamada del cliente) y muestra sus zonas hijas; el tiempo de desplazamiento
         ' admite cifras además del separador decimal que le pone el código (filtro Numbers, Custom).
         <Fact>

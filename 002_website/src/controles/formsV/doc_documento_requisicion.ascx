@@ -60,7 +60,7 @@
       <asp:Label ID="lbl_subtotal_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_subtotal" runat="server" />
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_subtotal" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
     </td>
@@ -72,7 +72,7 @@
       <asp:Label ID="lbl_descuento_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_descuento" runat="server" />
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuento" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
       <asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label>
@@ -121,12 +121,12 @@
       <asp:Label ID="lbl_iva_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_iva_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_iva_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
       <asp:Label ID="lbl_total_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_total_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_total_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_total" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
       <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
       <asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" />

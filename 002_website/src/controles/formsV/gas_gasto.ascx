@@ -15,7 +15,7 @@
   <tr><td><asp:Label ID="lbl_numero_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_numero" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_numero_bus" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_numero" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_numero"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_numero" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_numero"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero" runat="server" TargetControlID="txt_numero" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero_bus" runat="server" TargetControlID="txt_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipogasto" runat="server"></asp:Label></td></tr>
