@@ -12,3 +12,10 @@ function TRMmostrar(idMoneda) {
     });
 }
 var TRMmostrarComprar = TRMmostrar, TRMmostrarN = TRMmostrar;
+
+// Requisición y orden de compra: al elegir un subtipo de los que cargan el solicitante (ids separados por comas), el
+// solicitante es el usuario.
+function s_actualizarDocumentoOC(idLista, ids, idSolicitante, nombre) {
+    var d = document.getElementById(idLista), t = document.getElementById(idSolicitante);
+    if (d && t && (',' + ids + ',').indexOf(',' + d.value + ',') >= 0) { t.value = nombre; }
+}
