@@ -254,6 +254,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/ter/ter_sector.aspx", "sector", "")>
         <InlineData("/forms/equ/equ_estadoEquipo.aspx", "estadoEquipo", "")>
         <InlineData("/forms/gen/gen_zona.aspx", "zona", "")>
+        <InlineData("/forms/dis/dis_estadoEvento.aspx", "estadoEvento", "")>
         Public Sub PaginaTabla_NuevoYDuplicar_GuardanCadaRegistro(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_otro As String)
             Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
             Dim l_str_form As String = "ctl00$cph_general$" & l_str_tabla & "$"
