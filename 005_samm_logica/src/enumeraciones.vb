@@ -928,16 +928,16 @@
     End Enum
 
     Public Enum enu_tipoProgramacion
-        [programado] = 1
-        [reportadas] = 2
-        [no_disponible] = 3
-        [ot] = 4
-        [disponible] = 5
+        [programado] = 3
+        [reportadas] = 6
+        [no_disponible] = 2
+        [ot] = 3
+        [disponible] = 1
         [PRO] = 6
         [Reagendado] = 7
         [Reporte] = 6
         [Individual] = 9
-        [trabajoEnSitio] = 10
+        [trabajoEnSitio] = 6
     End Enum
 
     Public Enum enu_tipoTraza

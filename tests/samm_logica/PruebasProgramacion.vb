@@ -25,6 +25,19 @@ Namespace samm_logica_pruebas
             l_obj_nueva.a_dat_desde_fh = New Date(2026, 4, 6, 9, 0, 0)
             Assert.Equal(0, Programacion.f_int_validarHorario(l_obj_nueva, CStr(CInt(enu_tipoProgramacion.no_disponible)), "01", False))
         End Sub
+
+        ''' <summary>
+        ''' La programación automática de una OT queda con el tipo "OT asignada" (3), el de las programaciones de OT que leen
+        ''' el calendario (enlace al reporte con la OT) y el reporte del técnico (sus técnicos del día en la OT).
+        ''' </summary>
+        <Fact>
+        Public Sub ProgramacionAutomatica_QuedaComoOTAsignada()
+            Dim l_int_tecnico As Integer = f_int_nuevo("insert into seg_usuario (eid, active, usuario) values ('01', 1, @n)", "@n", f_str_nombre("tec"))
+            Dim l_int_ot As Integer = f_int_nuevo("insert into doc_documento (eid, active, id_tipoDocumento) values ('01', 1, 2)")
+            Dim l_dat_desde As New Date(2026, 4, 7, 8, 0, 0)
+            Assert.Equal("", Programacion.f_str_programacionAutomatica(l_int_tecnico, l_int_ot, 2, l_dat_desde, l_dat_desde.AddDays(1), False, False, False, "01", "", 1))
+            Assert.Equal(3, CInt(f_obj_valor("select id_tipoProgramacion from ort_programacion where `id_documento.ot` = @ot and id_usuario = @t", "@ot", l_int_ot, "@t", l_int_tecnico)))
+        End Sub
     End Class
 
 End Namespace
