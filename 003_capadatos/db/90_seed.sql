@@ -478,6 +478,13 @@ INSERT INTO `doc_tipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, 
   (9, '01', '', 1, '2026-01-01 00:00:00', 1, 'Alquiler', 'doc_documento_alquiler'),
   (11, '01', '', 1, '2026-01-01 00:00:00', 1, 'Gasto', 'doc_documento_gasto');
 
+-- Estados de los gastos (gas_gasto): tipo de documento 0, como los filtran la pantalla de gastos y su búsqueda de estados;
+-- el código los lee por código: NUE al crear el gasto, APR al aprobarlo, CER el que lo cierra.
+INSERT INTO `doc_estadoTipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `id_tipoDocumento`, `estadoTipoDocumento`, `estadoTipoDocumento_codigo`, `orden`, `editaDocumento`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 0, 'Nuevo', 'NUE', 1, 1),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 0, 'Aprobado', 'APR', 2, 0),
+  (3, '01', '', 1, '2026-01-01 00:00:00', 1, 0, 'Cerrado', 'CER', 3, 0);
+
 -- Moneda 1: la que guardan los documentos que el código crea (a_int_id_moneda = 1) y con la que las líneas dan formato a sus valores.
 INSERT INTO `gen_moneda` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `moneda`, `moneda_codigo`, `abreviatura`, `cambio`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Peso colombiano', 'COP', 'COP', 1);

@@ -68,7 +68,7 @@
         End Function
         ''' <summary>
         ''' Aprueba el adelanto de fondos: el gasto debe tener detalle y no estar aprobado; queda con el usuario que aprobó, su
-        ''' valor (suma de cantidad × valor del detalle) y el estado APR de los gastos si existe. Devuelve "" o el error.
+        ''' valor (suma de cantidad × valor del detalle) y el estado APR de los gastos (tipo de documento 0) si existe. Devuelve "" o el error.
         ''' </summary>
         Public Shared Function f_str_aprobarAdelantoDeFondos(ByVal p_obj_gasto As capadatos.samm_datos.gas_gasto, ByVal p_str_uid As String, ByVal p_str_eid As String, ByVal p_int_usuario As Integer) As String
             If p_obj_gasto Is Nothing OrElse p_obj_gasto.a_int_id <= 0 Then Return "Gasto no válido"
@@ -76,7 +76,7 @@
             If p_obj_gasto.a_int_id_usuario_aprobo > 0 Then Return "El gasto ya está aprobado"
             p_obj_gasto.a_int_id_usuario_aprobo = p_int_usuario
             p_obj_gasto.a_dbl_valor = f_dbl_totalGasto(p_obj_gasto.a_int_id)
-            Dim l_int_aprobado As Integer = Documento.f_int_estadoDocumento("APR", CInt(enu_tipoDocumento.gasto))
+            Dim l_int_aprobado As Integer = Documento.f_int_estadoDocumento("APR", 0)
             If l_int_aprobado > 0 Then p_obj_gasto.a_int_id_estadoTipoDocumento = l_int_aprobado
             Return p_obj_gasto.f_strActualizar(Nothing)
         End Function
@@ -103,7 +103,7 @@
             f_int_ejecutar("update gas_gasto set valor = @v, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @g", "@v", f_dbl_totalGasto(p_int_idGasto), "@ahora", Now, "@u", p_int_usuario, "@g", p_int_idGasto)
         End Sub
         ''' <summary>
-        ''' Crea un gasto (registro de gastos: tipo REG si existe) del usuario con el texto y la fecha, estado NUE de los gastos
+        ''' Crea un gasto (registro de gastos: tipo REG si existe) del usuario con el texto y la fecha, estado NUE de los gastos (tipo 0)
         ''' y el siguiente número, y una línea de detalle por fila de la tabla (cantidad, valor, idCatalogo, detalleGasto)
         ''' ligada a las OT dadas. Devuelve el id del gasto.
         ''' </summary>
@@ -115,7 +115,7 @@
                 .a_dat_fecha_ff = p_dat_fecha
                 .a_int_id_usuario_solicitante = p_int_usuario
                 .a_int_numero = f_int_siguenteGasto(p_str_eid)
-                .a_int_id_estadoTipoDocumento = Documento.f_int_estadoDocumento("NUE", CInt(enu_tipoDocumento.gasto))
+                .a_int_id_estadoTipoDocumento = Documento.f_int_estadoDocumento("NUE", 0)
                 .a_int_id_tipogasto = f_int_valor(f_obj_escalar("select id from gas_tipoGasto where tipoGasto_codigo = 'REG' and active = 1 order by id"))
                 If .a_int_id_tipogasto <= 0 Then .a_int_id_tipogasto = enu_tipoGasto.otroGasto
             End With

@@ -82,6 +82,8 @@ Namespace samm_logica_pruebas
 
             Dim l_int_gasto As Integer = Gasto.s_crearGasto(l_dtt, "viaje", Today, l_int_ot1 & "," & l_int_ot2, 1, "", "01")
             Assert.True(l_int_gasto > 0)
+            ' Estados de los gastos (tipo de documento 0): nace en NUE y la aprobación lo pasa a APR.
+            Assert.Equal("NUE", CStr(f_obj_valor("select e.estadoTipoDocumento_codigo from gas_gasto g join doc_estadoTipoDocumento e on e.id = g.id_estadoTipoDocumento and e.id_tipoDocumento = 0 where g.id = @g", "@g", l_int_gasto)))
             Assert.Equal(100.0, CDbl(f_obj_valor("select valor from gas_gasto where id = @g", "@g", l_int_gasto)), 6)
             ' Cada OT lleva la mitad de la cantidad con el valor del gasto como costo: 2 x 25.
             For Each l_int_ot As Integer In {l_int_ot1, l_int_ot2}
@@ -92,6 +94,7 @@ Namespace samm_logica_pruebas
             Dim l_obj_gasto As New capadatos.samm_datos.gas_gasto(l_int_gasto, 1)
             Assert.Equal("", Gasto.f_str_aprobarAdelantoDeFondos(l_obj_gasto, "", "01", 1))
             Assert.Equal(1, CInt(f_obj_valor("select id_usuario_aprobo from gas_gasto where id = @g", "@g", l_int_gasto)))
+            Assert.Equal("APR", CStr(f_obj_valor("select e.estadoTipoDocumento_codigo from gas_gasto g join doc_estadoTipoDocumento e on e.id = g.id_estadoTipoDocumento and e.id_tipoDocumento = 0 where g.id = @g", "@g", l_int_gasto)))
             Assert.NotEqual("", Gasto.f_str_aprobarAdelantoDeFondos(New capadatos.samm_datos.gas_gasto(l_int_gasto, 1), "", "01", 1))
         End Sub
     End Class

@@ -31,7 +31,7 @@
                         <asp:TreeView ID="trv" runat="server"></asp:TreeView>
                         <asp:Label ID="lbl_path" runat="server"></asp:Label>
                         <asp:Label ID="lbl_buscado" runat="server"></asp:Label>
-                        <asp:DropDownList ID="drpListado" runat="server" AutoPostBack="true"></asp:DropDownList>
+                        <samm:ListaDesplegable ID="drpListado" runat="server" AutoPostBack="true"></samm:ListaDesplegable>
                         <samm:BotonImagen ID="imb_nuevoDRP" runat="server" SkinID="Nuevo" />
                         <samm:BotonImagen ID="imb_editaDRP" runat="server" SkinID="Editar" />
                         <asp:Label ID="lbl" runat="server"></asp:Label>
