@@ -91,6 +91,23 @@ Namespace sitio_pruebas
                         "sin el aviso de las reglas de cierre")
         End Sub
 
+        ' Elegir un tipo de servicio y cambiar a "OT existente": la ventana vuelve a enlazar esa búsqueda (en "Seleccione") en la
+        ' misma petición en que llega el tipo elegido y muestra las OT. El desplegable de Mono fallaba ("SelectedIndex and
+        ' SelectedValue are mutually exclusive"), como la búsqueda de catálogos de la pestaña Gastos del reporte técnico.
+        <Fact>
+        Public Sub ReportarAtencion_CambiarDeOpcionTrasElegirTipoDeServicio_MuestraLasOTs()
+            Dim l_obj_esc As Escenario = f_obj_escenario()
+            Dim l_int_tipo As Integer = f_int_insertar("insert into gen_tipoServicio (eid, active, tipoServicio, tipoServicio_codigo) values ('01', 1, @t, @t)", "@t", "servicio " & f_str_unico())
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = f_str_abrirVentana(l_obj, l_obj_esc.a_int_solicitud, "1")
+                Assert.Contains("value=""" & l_int_tipo & """", l_str_html)
+                l_str_html = f_str_enviar(l_obj, l_obj_esc.a_int_solicitud, l_str_html, New Dictionary(Of String, String) From {
+                    {POP & "bus_tipoServicio$drpListado", l_int_tipo.ToString()}, {POP & "rdl_ot", "2"}, {"__EVENTTARGET", POP & "rdl_ot"}})
+                Assert.Contains(POP & "bus_ots$drpListado", l_str_html)
+            End Using
+        End Sub
+
         ' Fecha: un fin anterior al inicio no reporta nada y la ventana pide la duración.
         <Fact>
         Public Sub ReportarAtencion_FinAntesDelInicio_NoReporta()
