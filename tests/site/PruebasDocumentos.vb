@@ -374,6 +374,8 @@ Namespace sitio_pruebas.documentos
                 Assert.Equal(l_str_texto, CStr(f_obj_consultar("select `documento.salida` from `doc_documento.salida` where id = @d", "@d", l_int_doc)))
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_salida", "txt_documento_numero"))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+                ' la lista de estados muestra el estado inicial con que quedó la salida
+                Assert.Contains("selected=""selected"" value=""" & l_int_estado & """", Regex.Match(l_str_html, "bus_estadoTipoDocumento\$drpListado""[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value)
 
                 ' dos artículos con existencias en una bodega; el botón Ítems de la salida lleva a sus líneas
                 Dim l_str_articulo As String = "Articulo" & f_str_unico()

@@ -498,14 +498,8 @@ Public Class frm_doc_documento_salida
                 End If
 
                 griPrincipal.a_int_valorSeleccionado = m_obj_formulario.a_int_idRegistroSeleccionado
-                a_int_idRegistroSeleccionado = griPrincipal.a_int_valorSeleccionado
-                s_bloquearPorEstado(m_obj_formulario, a_int_idRegistroSeleccionado)
-                barraHerramientas.a_int_idDocumento = a_int_idRegistroSeleccionado
-                barraHerramientas.a_str_parametrosLink = f_str_parametrosBarra(New capadatos.samm_datos.doc_documento(a_int_idRegistroSeleccionado, -1), False) & "|itemDocumento,d=" & a_int_idRegistroSeleccionado & "|archivos,t=arc&tab=" & m_str_tabla & "&id=" & a_int_idRegistroSeleccionado
-                barraHerramientas.a_bln_inhabilitarTodos = False
-                barraHerramientas.s_enlazar(True)
 
-                CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp',null,null,'&id=" & a_int_idRegistroSeleccionado & "');return false;"
+                s_seleccionarItemGrilla(Me, New CommandEventArgs("", m_obj_formulario.a_int_idRegistroSeleccionado))
 
                 If CType(p_comando.CommandArgument, String).Contains("inc_datosEquipo") Then
                     Tabs.s_inhabilitarLinks()
