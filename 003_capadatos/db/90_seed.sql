@@ -465,6 +465,16 @@ INSERT INTO `cat_usoSeccionAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreaci
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Modelos de equipo', 'MOD'),
   (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'Cuadrícula', 'CUA');
 
+-- Tipos de catálogo (ids de samm_logica.enu_tipoCatalogo; afectan inventario los equipos, repuestos y productos, como lo leen el alquiler y los ítems).
+INSERT INTO `cat_tipoCatalogo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoCatalogo`, `tipoCatalogo_codigo`, `afectaInventario`, `afectaProduccion`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Equipo', 'EQU', 1, 0),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'Repuesto', 'REP', 1, 0),
+  (3, '01', '', 1, '2026-01-01 00:00:00', 1, 'Actividad', 'ACT', 0, 0),
+  (4, '01', '', 1, '2026-01-01 00:00:00', 1, 'Tempario', 'TEM', 0, 0),
+  (5, '01', '', 1, '2026-01-01 00:00:00', 1, 'Producto', 'PRO', 1, 0),
+  (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Otro', 'OTR', 0, 0),
+  (7, '01', '', 1, '2026-01-01 00:00:00', 1, 'Adicional', 'ADI', 0, 0);
+
 -- Tipos de documento (ids de samm_logica.enu_tipoDocumento; el código es la tabla del documento, como lo busca docsSamm).
 INSERT INTO `doc_tipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoDocumento`, `tipoDocumento_codigo`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Solicitud de servicio', 'doc_documento_solicitud'),

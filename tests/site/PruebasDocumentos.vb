@@ -377,10 +377,9 @@ Namespace sitio_pruebas.documentos
                 ' la lista de estados muestra el estado inicial con que quedó la salida
                 Assert.Contains("selected=""selected"" value=""" & l_int_estado & """", Regex.Match(l_str_html, "bus_estadoTipoDocumento\$drpListado""[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value)
 
-                ' dos artículos con existencias en una bodega; el botón Ítems de la salida lleva a sus líneas
+                ' dos artículos con existencias en una bodega, de un subtipo del tipo de catálogo Repuesto de la semilla; el botón Ítems de la salida lleva a sus líneas
                 Dim l_str_articulo As String = "Articulo" & f_str_unico()
-                f_obj_consultar("insert into cat_tipoCatalogo (eid, uid, active, tipoCatalogo, afectaInventario) values ('01', '', 1, @n, 1)", "@n", l_str_articulo)
-                f_obj_consultar("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) select '01', '', 1, @n, id from cat_tipoCatalogo where tipoCatalogo = @n", "@n", l_str_articulo)
+                f_obj_consultar("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) values ('01', '', 1, @n, @t)", "@n", l_str_articulo, "@t", CInt(samm_logica.enu_tipoCatalogo.repuesto))
                 f_obj_consultar("insert into gen_bodega (eid, uid, active, bodega, salidasEnRojo) values ('01', '', 1, @n, 0)", "@n", l_str_articulo)
                 Dim l_lst_catalogos As New List(Of Integer)
                 For Each l_int_existencia As Integer In {10, 20}
