@@ -8456,6 +8456,7 @@ LEFT JOIN `seg_usuario` j22 ON j22.`id` = p.`id_usuario_asignado`;
 CREATE OR REPLACE VIEW `view_doc_documento_cotizacion` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -9581,6 +9582,7 @@ LEFT JOIN `doc_opcionCondicion` j4 ON j4.`id` = t.`id_opcionCondicion`;
 CREATE OR REPLACE VIEW `view_doc_documento_entrada` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -11283,6 +11285,7 @@ LEFT JOIN `seg_usuario` j23 ON j23.`id` = p.`id_usuario_asignado`;
 CREATE OR REPLACE VIEW `view_doc_documento_ordenCompra` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -12112,6 +12115,7 @@ LEFT JOIN `seg_usuario` j24 ON j24.`id` = p.`id_usuario_asignado`;
 CREATE OR REPLACE VIEW `view_doc_documento_ot` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -13600,6 +13604,7 @@ LEFT JOIN `doc_documento` j3 ON j3.`id` = t.`id_documento.ot`;
 CREATE OR REPLACE VIEW `view_doc_documento_requisicion` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -14415,6 +14420,7 @@ LEFT JOIN `seg_usuario` j23 ON j23.`id` = p.`id_usuario_asignado`;
 CREATE OR REPLACE VIEW `view_doc_documento_salida` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -15303,6 +15309,7 @@ LEFT JOIN `seg_usuario` j25 ON j25.`id` = p.`id_usuario_asignado`;
 CREATE OR REPLACE VIEW `view_doc_documento_solicitud` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,
@@ -16220,6 +16227,7 @@ LEFT JOIN `seg_usuario` j27 ON j27.`id` = p.`id_usuario_asignado`;
 CREATE OR REPLACE VIEW `view_doc_documento_traslado` AS SELECT
   t.`id` AS `id`,
   p.`eid` AS `eid`,
+  p.`eid` AS `multiempresa`,
   p.`uid` AS `uid`,
   p.`active` AS `active`,
   p.`fechaCreacion` AS `fechaCreacion`,

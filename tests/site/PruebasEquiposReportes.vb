@@ -527,6 +527,32 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' H2: en la hoja de vida del tercero (t=t), la pestaña de documentos con el tipo Salida y sin fechas lista las salidas
+        ''' del cliente abiertas, con el enlace a su página.
+        ''' </summary>
+        <Fact>
+        Public Sub HojaVida_DocumentosDelTercero_ListaSusSalidas()
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClienteHVD"), "esCliente", 1)
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "orden", 1)
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", f_str_unico("SalHV"), "prefijo", "SHV", "consecutivo", 1)
+            Dim l_int_salida As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 6, "id_subtipoDocumento", l_int_subtipo, "id_estadoTipoDocumento", l_int_estado,
+                                                         "id_tercero_cliente", l_int_cliente, "documento_numero", 1, "prefijo", "SHV", "fecha_fh", Now)
+            s_insertarConId("doc_documento.salida", l_int_salida, "documento.salida", "Salida hoja de vida")
+            Dim l_str_ruta As String = "/forms/equ/hojavida.aspx?t=t&id=" & l_int_cliente
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_TipoDoc", "6", "", f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptarDoc")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+
+                Assert.Equal("/forms/equ/hojavida.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("doc_documento_salida.aspx?id=" & l_int_salida & """", l_str_html)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "Salida hoja de vida"))
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' H4: en equipos, con el equipo elegido, el enlace del estado (lkb_estadoEquipo, que se arma en la información del
         ''' equipo) abre la ventana de cambio de estado; al elegir otro estado y aceptar, el equipo queda en ese estado y su
         ''' traza registra el cambio.

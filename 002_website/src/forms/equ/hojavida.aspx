@@ -49,9 +49,13 @@
             <td>
               <asp:Label ID="Label4" runat="server"></asp:Label>
               <uc:controles_general_busquedaAvanzadaMultiple ID="busm_tipoServicio" a_str_tabla="gen_tipoServicio" runat="server" />
+            </td>
+          </tr>
+          <tr>
+            <td>
               <samm:BotonImagen ID="bti_aceptarDoc" runat="server" SkinID="Aceptar" />
               <asp:Label ID="lbl_doc_res" runat="server"></asp:Label>
-              <asp:GridView ID="gri_resultados_documentos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+              <asp:GridView ID="gri_resultados_documentos" runat="server" AutoGenerateColumns="False"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:HyperLinkField DataTextField="prefijo_txt" DataNavigateUrlFields="link" HeaderText="res_campoGrilla,doc_documento_documento_numero" /><asp:BoundField DataField="Fecha" HeaderText="Fecha" /><asp:BoundField DataField="Estado" HeaderText="res_campoGrilla,doc_documento_id_estadotipodocumento" /><asp:BoundField DataField="Prioridad" HeaderText="res_campoGrilla,doc_documento_id_prioridaddocumento" /><asp:BoundField DataField="Total" HeaderText="res_campoGrilla,doc_documento_total" /><asp:BoundField DataField="trabajos" HeaderText="res_campoGrilla,doc_documento_ot_trabajos" /><asp:BoundField DataField="id_tipoServicio" HeaderText="Tipo de servicio" /><asp:BoundField DataField="ort_departamentoSolicitud_departamentoSolicitud" HeaderText="Departamento solicitud" /><asp:BoundField DataField="requisiscion" HeaderText="Requisición" /><asp:BoundField DataField="multiempresa" HeaderText="Multi empresa" /><asp:BoundField DataField="documento.cotizacion" HeaderText="Documento cotización" /><asp:BoundField DataField="seg_usuario_asesor_usuario" HeaderText="Asesor" /><asp:BoundField DataField="doc_documento_cotizacion_totalPlaneado" HeaderText="Total planeado" /><asp:BoundField DataField="documento.ordencompra" HeaderText="Orden de compra" /><asp:BoundField DataField="doc_documento_ordencompra_total" HeaderText="Total" /><asp:BoundField DataField="subtipo" HeaderText="Subtipo" /><asp:BoundField DataField="documento.entrada" HeaderText="Entrada" /><asp:BoundField DataField="documento.salida" HeaderText="Salida" /></Columns></asp:GridView>
             </td>
             <td id="td_detalle_doc" runat="server">
               <asp:Label ID="lbl_doc_detRes" runat="server"></asp:Label>
