@@ -219,6 +219,19 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
+        ''' <summary>G5: la configuración carga el alquiler aunque su id sea el del usuario: su estado deja editar y ofrece reservar equipos.</summary>
+        <Fact>
+        Public Sub Configuracion_AlquilerConElIdDelUsuario_OfreceReservarEquipos()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_str_usuario As String = f_str_unico("Usr")
+            s_ejecutar("CREATE TEMPORARY TABLE t_usr SELECT * FROM seg_usuario WHERE usuario = 'admin'; UPDATE t_usr SET id = @p0, usuario = @p1, usuario_codigo = @p1;" &
+                       " INSERT INTO seg_usuario SELECT * FROM t_usr; DROP TEMPORARY TABLE t_usr", l_obj_alq.a_int_alquiler, l_str_usuario)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|" & l_obj_alq.a_int_alquiler & "|", l_obj.f_str_get("/forms/publica/ticket.aspx?u=" & l_str_usuario & "&p=admin"))
+                Assert.Contains("btn_aceptarEquipos", l_obj.f_str_get("/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler))
+            End Using
+        End Sub
+
         ''' <summary>G5: la configuración del alquiler lista los ítems adicionales del documento (la tarifa aún sin línea) con su enlace para editarlos.</summary>
         <Fact>
         Public Sub Configuracion_ListaLosAdicionalesDelAlquiler()

@@ -81,7 +81,7 @@ Partial Class forms_alq_Configuracion
         If Not Page.IsPostBack Then
             a_int_id_doc_alquiler = CInt(Request.QueryString("id"))
 
-            Dim t_obj_alquiler As New doc_documento_alquiler(a_int_id_doc_alquiler)
+            Dim t_obj_alquiler As New doc_documento_alquiler(a_int_id_doc_alquiler, web.f_int_usuarioActual)
             Call s_consultarEquipos()
             Call s_consultarRepuestos()
             Call s_obtenerSucursal(a_int_id_doc_alquiler)
@@ -171,7 +171,7 @@ Partial Class forms_alq_Configuracion
         End If
 
 
-        Dim t_obj_doc = New doc_documento_alquiler(a_int_id_doc_alquiler)
+        Dim t_obj_doc = New doc_documento_alquiler(a_int_id_doc_alquiler, web.f_int_usuarioActual)
         Dim t_obj_documento = New doc_estadoTipoDocumento(t_obj_doc.a_int_id_estadoTipoDocumento, web.f_int_usuarioActual)
 
         If Not (t_obj_documento.a_bol_editaDocumento And f_bol_permisoCantidades()) Then
@@ -581,7 +581,7 @@ Partial Class forms_alq_Configuracion
     Function f_str_manejaFludoDocumento() As String
         Dim t_str_resultado As String = ""
         Dim t_obj_documento As doc_documento
-        t_obj_documento = New doc_documento_alquiler(a_int_id_doc_alquiler)
+        t_obj_documento = New doc_documento_alquiler(a_int_id_doc_alquiler, web.f_int_usuarioActual)
         Dim t_str_condicion As String = "active = 1 and id_subtipoDocumento_origen=" & t_obj_documento.a_int_id_subtipoDocumento & " and id_estadoTipoDocumento_origen = " & t_obj_documento.a_int_id_estadoTipoDocumento & " and flujoDocumento_codigo = 'genOT' "
         Dim t_dtt_Docflujos As DataTable
         t_dtt_Docflujos = doc_flujoDocumento.f_dttdoc_flujoDocumentos(t_str_condicion, , "top 1 *", web.f_str_empresaActual("doc_flujoDocumento"))
