@@ -513,6 +513,8 @@ Namespace sitio_pruebas.seguimiento
                 Assert.True(l_obj_m.Success, "la búsqueda no lista la OT")
                 l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
                     {BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on"}, {BUS & "bti_siguiente.x", "1"}, {BUS & "bti_siguiente.y", "1"}})
+                ' sin factura marcada no se piden (ni validan en el navegador) el monto y el número de la factura
+                Assert.DoesNotContain("cerrarOTs1_txt_montoFactura", l_str_html)
                 l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
                     {CER & "bus_subtipoDocumento$hdi_drpselect", CStr(l_int_subtipo)}, {CER & "txt_notas", "cierre de prueba"}, {CER & "bti_aceptar.x", "1"}, {CER & "bti_aceptar.y", "1"}})
                 Assert.Equal(RUTA, l_obj.f_str_rutaFinal())

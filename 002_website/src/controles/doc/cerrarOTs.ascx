@@ -29,13 +29,13 @@
       <asp:CheckBox ID="chb_factura" runat="server" AutoPostBack="true" />
     </td>
   </tr>
-  <tr id="tr_fechaFactura" runat="server">
+  <tr id="tr_fechaFactura" runat="server" visible="false">
     <td>
       <asp:Label ID="lbl_fechaFactura" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fechaFactura" runat="server" />
     </td>
   </tr>
-  <tr id="tr_montoFactura" runat="server">
+  <tr id="tr_montoFactura" runat="server" visible="false">
     <td>
       <asp:Label ID="lbl_montoFactura" runat="server"></asp:Label>
       <asp:TextBox ID="txt_montoFactura" runat="server" />
@@ -43,11 +43,15 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_montoFactura" runat="server" TargetControlID="txt_montoFactura" />
     </td>
   </tr>
-  <tr id="tr_codigoFactura" runat="server">
+  <tr id="tr_codigoFactura" runat="server" visible="false">
     <td>
       <asp:Label ID="lbl_codigoFactura" runat="server"></asp:Label>
       <asp:TextBox ID="txt_codigoFactura" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_codigoFactura" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_codigoFactura"></asp:RequiredFieldValidator>
+    </td>
+  </tr>
+  <tr>
+    <td>
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <asp:Label ID="txt_documento_numero" runat="server"></asp:Label>
