@@ -8,11 +8,11 @@
   <tr><td><asp:DropDownList ID="drp_estados" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:HiddenField ID="hdd_correosDefecto" runat="server" /></td></tr>
   <tr><td><asp:HiddenField ID="hdd_reportes" runat="server" /></td></tr>
-  <tr><td><asp:DropDownList ID="drp_total" runat="server"></asp:DropDownList></td></tr>
-  <tr><td><asp:DropDownList ID="drp_colores" runat="server"></asp:DropDownList></td></tr>
-  <tr><td><asp:DropDownList ID="drp_orden" runat="server"></asp:DropDownList></td></tr>
-  <tr><td><asp:DropDownList ID="drp_descripcion" runat="server"></asp:DropDownList></td></tr>
-  <tr><td><asp:DropDownList ID="drp_inventario" runat="server"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_total" runat="server" style="display:none"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_colores" runat="server" style="display:none"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_orden" runat="server" style="display:none"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_descripcion" runat="server" style="display:none"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_inventario" runat="server" style="display:none"></asp:DropDownList></td></tr>
   <tr><td><asp:HiddenField ID="hdd_motivoSeleccionado" runat="server" /></td></tr>
   <tr><td><asp:Panel ID="pnl_color" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_estados" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_estados"></asp:RequiredFieldValidator></td></tr>
