@@ -28,7 +28,7 @@ Public Interface ILiquidacionAlquiler
     Function f_dtt_obtenerEventosAlquiler(ByVal p_int_idAlquiler As Integer, ByVal p_dtt_eventos As DataTable, ByVal p_dtt_repuestos As DataTable, ByVal p_dtt_tarifas As DataTable) As DataTable
     Function f_dtt_obtenerLiquidacionMasiva(ByVal p_str_filtro As String, ByVal p_dat_corte As Date) As DataTable
     Function f_str_cancelarLiquidacion(ByVal p_int_idDocumento As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
-    Function f_str_registrarLiquidacion(ByVal p_dts_detalles As DataSet, ByVal p_int_idAlquiler As Integer, ByVal p_int_idSubtipo As Integer, ByVal p_str_numFactura As String, ByVal p_dat_fechaFactura As Date, ByVal p_int_preliquidada As Integer, ByVal p_int_usuario As Integer, ByVal p_int_idSucursal As Integer, ByVal p_str_eid As String) As String
+    Function f_str_registrarLiquidacion(ByVal p_dts_detalles As DataSet, ByVal p_int_idAlquiler As Integer, ByVal p_int_idSubtipo As Integer, ByVal p_str_numFactura As String, ByVal p_dat_fechaFactura As Date, ByRef p_int_preliquidada As Integer, ByVal p_int_usuario As Integer, ByVal p_int_idSucursal As Integer, ByVal p_str_eid As String) As String
     Function f_str_registrarLiquidacionAnticipada(ByVal p_int_idAlquiler As Integer, ByVal p_dtt_detalle As DataTable, ByVal p_dts_datos As DataSet, ByVal p_dat_fecha As Date, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
     Function f_str_registrarLiquidacionMasiva(ByVal p_dtt_alquileres As DataTable, ByVal p_int_idSubtipo As Integer, ByVal p_dat_fechaFactura As Date, ByVal p_str_numFactura As String, ByVal p_dat_corte As Date, ByVal p_str_generacion As String, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
 End Interface
@@ -987,11 +987,11 @@ Public Class LiquidacionAlquiler
 
     ''' <summary>
     ''' Registra la liquidación elegida en la página: en la preliquidación dada (p_int_preliquidada) o en un documento
-    ''' nuevo del subtipo con el número y la fecha de la factura. Devuelve "" o el motivo por el que no se registró.
+    ''' nuevo del subtipo con el número y la fecha de la factura; p_int_preliquidada queda con el documento registrado
+    ''' (la página enlaza la liquidación creada). Devuelve "" o el motivo por el que no se registró.
     ''' </summary>
-    Public Function f_str_registrarLiquidacion(ByVal p_dts_detalles As DataSet, ByVal p_int_idAlquiler As Integer, ByVal p_int_idSubtipo As Integer, ByVal p_str_numFactura As String, ByVal p_dat_fechaFactura As Date, ByVal p_int_preliquidada As Integer, ByVal p_int_usuario As Integer, ByVal p_int_idSucursal As Integer, ByVal p_str_eid As String) As String Implements ILiquidacionAlquiler.f_str_registrarLiquidacion
-        Dim l_int_documento As Integer
-        Return f_str_registrar(p_dts_detalles, p_int_idAlquiler, p_int_idSubtipo, p_str_numFactura, p_dat_fechaFactura, p_int_preliquidada, p_int_usuario, p_int_idSucursal, p_str_eid, l_int_documento)
+    Public Function f_str_registrarLiquidacion(ByVal p_dts_detalles As DataSet, ByVal p_int_idAlquiler As Integer, ByVal p_int_idSubtipo As Integer, ByVal p_str_numFactura As String, ByVal p_dat_fechaFactura As Date, ByRef p_int_preliquidada As Integer, ByVal p_int_usuario As Integer, ByVal p_int_idSucursal As Integer, ByVal p_str_eid As String) As String Implements ILiquidacionAlquiler.f_str_registrarLiquidacion
+        Return f_str_registrar(p_dts_detalles, p_int_idAlquiler, p_int_idSubtipo, p_str_numFactura, p_dat_fechaFactura, p_int_preliquidada, p_int_usuario, p_int_idSucursal, p_str_eid, p_int_preliquidada)
     End Function
 
     Private Shared Function f_str_registrar(ByVal p_dts_detalles As DataSet, ByVal p_int_idAlquiler As Integer, ByVal p_int_idSubtipo As Integer, ByVal p_str_numFactura As String, ByVal p_dat_fechaFactura As Date,

@@ -131,9 +131,10 @@ Namespace samcore_pruebas
             l_dtt_equipo.Rows.Add(l_int_linea, 0, l_int_item, m_dat_despacho, m_dat_despacho.AddDays(9), New Date(1900, 1, 1), 1000, 10, "-1")
             Dim l_dts As New DataSet
             l_dts.Tables.Add(l_dtt_equipo)
-            Assert.Equal("", l_obj.f_str_registrarLiquidacion(l_dts, l_int_alquiler, l_int_subtipo, "F-1", Today, 0, 1, 7, "01"))
-
-            Dim l_int_documento As Integer = CInt(f_obj_escalar("select id from doc_documento where id_subtipoDocumento = @s and id_documento = @a", "@s", l_int_subtipo, "@a", l_int_alquiler))
+            ' La página recibe la liquidación creada (enlaza a ella; con 0 avisa que no se creó).
+            Dim l_int_documento As Integer = 0
+            Assert.Equal("", l_obj.f_str_registrarLiquidacion(l_dts, l_int_alquiler, l_int_subtipo, "F-1", Today, l_int_documento, 1, 7, "01"))
+            Assert.Equal(CInt(f_obj_escalar("select id from doc_documento where id_subtipoDocumento = @s and id_documento = @a", "@s", l_int_subtipo, "@a", l_int_alquiler)), l_int_documento)
             Assert.Equal(1000.0, CDbl(f_obj_escalar("select totalPlaneado from doc_documento where id = @id", "@id", l_int_documento)))
             Assert.Equal(7, CInt(f_obj_escalar("select id_sucursal from `doc_documento.cotizacion` where id = @id", "@id", l_int_documento)))
             Dim l_dts_despues As DataSet = l_obj.f_ds_obtenerdatosAlquiler(l_int_alquiler)
