@@ -27,13 +27,6 @@ function f_textoParalelo(idLista, idParalela) {
 }
 function f_bol_enLista(valor, lista) { return valor !== '' && (',' + lista + ',').indexOf(',' + valor + ',') >= 0; }
 function s_mostrarFila(id, ver) { var e = document.getElementById(id); if (e) { e.style.display = ver ? '' : 'none'; } }
-function s_activarValidador(id, activo) {
-    var v = document.getElementById(id);
-    if (!v) { return; }
-    if (typeof ValidatorEnable == 'function') { ValidatorEnable(v, activo); return; }
-    v._enabled = activo; v.enabled = activo ? 'True' : 'False';
-    if (!activo) { v.isvalid = true; v.style.display = 'none'; }
-}
 // Notas y motivo son obligatorios solo para los estados que lo piden (ids separados por comas).
 function HabilitarCamposObligatorios(idEstados, idsObservacion, idsMotivo, idRfvMotivo, idRfvNotas) {
     var estado = f_valorEstado(idEstados);

@@ -81,8 +81,12 @@ function ubicarPop(idTabla, idVisible, idX, idY, idPanel, ocultarScroll) {
     if (ocultarScroll === 'True') { document.body.style.overflow = 'hidden'; }
 }
 
-// Cierra la ventana emergente: oculta el fondo y la tabla y marca el estado para el servidor.
+// Cierra la ventana emergente: oculta el fondo y la tabla y marca el estado para el servidor. Los validadores de la ventana cerrada dejan de validar: ya no detienen los demás botones de la página.
 function cerrarPop(idModal, idTabla, idEstado, cerrado) {
+    var t = document.getElementById(idTabla);
+    if (t && window.Page_Validators) {
+        for (var i = 0; i < Page_Validators.length; i++) { if (Page_Validators[i] && t.contains(Page_Validators[i])) { s_activarValidador(Page_Validators[i].id, false); } }
+    }
     ocultar(idModal);
     ocultar(idTabla);
     var h = document.getElementById(idEstado);
@@ -146,4 +150,13 @@ function s_checkTodoEquipo(chk, grilla, filas) {
         var c = document.getElementById(id + '_ctl' + (i + 2 < 10 ? '0' : '') + (i + 2) + '_' + nombre);
         if (c && !c.disabled) { c.checked = chk.checked; }
     }
+}
+
+// Activa o desactiva un validador de ASP.NET (Mono no trae ValidatorEnable: usa su marca _enabled).
+function s_activarValidador(id, activo) {
+    var v = document.getElementById(id);
+    if (!v) { return; }
+    if (typeof ValidatorEnable == 'function') { ValidatorEnable(v, activo); return; }
+    v._enabled = activo; v.enabled = activo ? 'True' : 'False';
+    if (!activo) { v.isvalid = true; v.style.display = 'none'; }
 }
