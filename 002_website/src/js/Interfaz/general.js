@@ -81,8 +81,12 @@ function ubicarPop(idTabla, idVisible, idX, idY, idPanel, ocultarScroll) {
     if (ocultarScroll === 'True') { document.body.style.overflow = 'hidden'; }
 }
 
-// Cierra la ventana emergente: oculta el fondo y la tabla y marca el estado para el servidor.
+// Cierra la ventana emergente: oculta el fondo y la tabla y marca el estado para el servidor. Los validadores de la ventana cerrada dejan de validar: ya no detienen los demás botones de la página.
 function cerrarPop(idModal, idTabla, idEstado, cerrado) {
+    var t = document.getElementById(idTabla);
+    if (t && window.Page_Validators) {
+        for (var i = 0; i < Page_Validators.length; i++) { if (Page_Validators[i] && t.contains(Page_Validators[i])) { s_activarValidador(Page_Validators[i].id, false); } }
+    }
     ocultar(idModal);
     ocultar(idTabla);
     var h = document.getElementById(idEstado);
@@ -135,3 +139,24 @@ function DoFocusControl(id) { var e = document.getElementById(id); if (e && e.fo
 // Imagen de un botón al pasar el ratón (MM_swapImage) y la de antes al salir (MM_swapImgRestore).
 function MM_swapImage(id, x, src) { var e = MM_findObj(id); if (e) { e.__srcAntes = e.src; e.src = src; window.__imgCambiada = e; } }
 function MM_swapImgRestore() { var e = window.__imgCambiada; if (e && e.__srcAntes) { e.src = e.__srcAntes; } window.__imgCambiada = null; }
+
+// Enlace de un grupo (liquidación de alquiler): muestra u oculta la celda de su detalle.
+function s_mostrarcontrol(id) { var e = document.getElementById(id); if (e) { e.style.display = e.style.display == 'none' ? '' : 'none'; } }
+
+// Casilla del encabezado de una grilla (el control o su id y el número de filas): marca o desmarca la casilla del mismo nombre en cada fila.
+function s_checkTodoEquipo(chk, grilla, filas) {
+    var id = typeof grilla == 'string' ? grilla : grilla.id, nombre = chk.id.replace(/^.*_ctl\d+_/, '');
+    for (var i = 0; i < filas; i++) {
+        var c = document.getElementById(id + '_ctl' + (i + 2 < 10 ? '0' : '') + (i + 2) + '_' + nombre);
+        if (c && !c.disabled) { c.checked = chk.checked; }
+    }
+}
+
+// Activa o desactiva un validador de ASP.NET (Mono no trae ValidatorEnable: usa su marca _enabled).
+function s_activarValidador(id, activo) {
+    var v = document.getElementById(id);
+    if (!v) { return; }
+    if (typeof ValidatorEnable == 'function') { ValidatorEnable(v, activo); return; }
+    v._enabled = activo; v.enabled = activo ? 'True' : 'False';
+    if (!activo) { v.isvalid = true; v.style.display = 'none'; }
+}
