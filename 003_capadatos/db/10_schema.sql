@@ -717,7 +717,10 @@ CREATE TABLE `cnt_configContrato` (
   `id_usuario_creo` int NULL,
   `id_usuario_modifico` int NULL,
   `configContrato` varchar(255) NULL,
-  `configContrato_codigo` varchar(255) NULL
+  `configContrato_codigo` varchar(255) NULL,
+  `id_contratoEquipo` int NULL,
+  `id_catalogo.tempario` int NULL,
+  `id_tercero_proveedor` int NULL
 );
 
 CREATE TABLE `cnt_contrato` (

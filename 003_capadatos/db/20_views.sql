@@ -3840,9 +3840,13 @@ CREATE OR REPLACE VIEW `view_cnt_configContrato` AS SELECT
   t.`id_usuario_creo` AS `id_usuario_creo`,
   t.`id_usuario_modifico` AS `id_usuario_modifico`,
   t.`configContrato` AS `configContrato`,
-  t.`configContrato_codigo` AS `configContrato_codigo`
+  t.`configContrato_codigo` AS `configContrato_codigo`,
+  t.`id_contratoEquipo` AS `id_contratoEquipo`,
+  t.`id_catalogo.tempario` AS `id_catalogo.tempario`,
+  t.`id_tercero_proveedor` AS `id_tercero_proveedor`,
+  j1.`tercero` AS `ter_tercero_proveedor_tercero`
 FROM `cnt_configContrato` t
-;
+LEFT JOIN `ter_tercero` j1 ON j1.`id` = t.`id_tercero_proveedor`;
 
 CREATE OR REPLACE VIEW `view_cnt_contrato` AS SELECT
   t.`id` AS `id`,

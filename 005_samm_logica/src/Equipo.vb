@@ -583,11 +583,11 @@
         End Function
         ''' <summary>
         ''' El equipo está afiliado a un contrato activo vigente hoy (entre fechaInicio_ff y fechaFin_ff).
-        ''' Devuelve en p_dtt_contratos las afiliaciones (filas de view_cnt_contratoEquipo).
+        ''' Devuelve en p_dtt_contratos las afiliaciones (filas de view_cnt_contratoEquipo, con el nombre del tipo de contrato en tipocontrato).
         ''' </summary>
         Public Shared Function f_bln_enContrato(ByVal p_obj_equipo As Object, ByRef p_dtt_contratos As DataTable) As Boolean
             Dim l_int_idEquipo As Integer = If(p_obj_equipo Is Nothing, 0, f_int_valor(p_obj_equipo.a_int_id))
-            p_dtt_contratos = f_dtt_consultar("select * from view_cnt_contratoEquipo where id_equipo = @equipo and active = 1 and cnt_contrato_active = 1" &
+            p_dtt_contratos = f_dtt_consultar("select v.*, tc.tipoContrato as tipocontrato from view_cnt_contratoEquipo v left join cnt_tipoContrato tc on tc.id = v.id_tipoContrato where id_equipo = @equipo and v.active = 1 and cnt_contrato_active = 1" &
                 " and (cnt_contrato_fechaInicio_ff is null or cnt_contrato_fechaInicio_ff <= @hoy) and (cnt_contrato_fechaFin_ff is null or cnt_contrato_fechaFin_ff >= @hoy)",
                 "@equipo", l_int_idEquipo, "@hoy", Today)
             Return p_dtt_contratos.Rows.Count > 0

@@ -527,6 +527,45 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' Equipo con contrato vigente: su página abre (la información del equipo lista el contrato con su tipo) y su pestaña
+        ''' Contratos (inc_contratosEquipo, como la configura una instalación) lista las visitas del contrato, cuyo proveedor sale de
+        ''' la configuración del contrato por equipo y tempario (view_cnt_configContrato).
+        ''' </summary>
+        <Fact>
+        Public Sub Equipo_PestanaContratos_ListaLasVisitasDelContrato()
+            s_normalizarPadres()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCT"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_str_contrato As String = f_str_unico("Contrato")
+            Dim l_int_contrato As Integer = f_int_insertar("cnt_contrato", "contrato", l_str_contrato, "id_tercero", 0, "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(300))
+            Dim l_int_contratoEquipo As Integer = f_int_insertar("cnt_contratoEquipo", "id_contrato", l_int_contrato, "id_equipo", l_int_equipo)
+            For Each l_dat_visita As Date In {New Date(2027, 2, 3), New Date(2027, 3, 17)}
+                f_int_insertar("cnt_visitaFija", "fecha_ff", l_dat_visita, "id_contratoEquipo", l_int_contratoEquipo, "id_documento.ot", 0, "id_catalogo.tempario", 0, "horometro", 0)
+            Next
+            f_int_insertar("cnt_configContrato", "id_contratoEquipo", l_int_contratoEquipo, "id_catalogo.tempario", 0, "id_tercero_proveedor", 0)
+            Dim l_int_tab As Integer = f_int_insertar("gui_funcionalidad", "funcionalidad", "Contratos", "nombreControl", "inc_contratosEquipo", "nombreComando", "inc_contratosEquipo", "id_tipoFuncionalidad", 1, "orden", 9, "esMenu", 0, "esMvc", 0,
+                                                      "funcionalidad_codigo", "inc_contratosEquipo", "colorModulo", "", "url", "", "targetUrl", "", "toolTip", "", "urlFormulario", "", "urlImagen", "",
+                                                      "id_funcionalidad", CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = 3 AND nombreControl = 'equ_equipo'")))
+            f_int_insertar("seg_perfil_funcionalidad", "id_funcionalidad", l_int_tab, "id_perfil", 1)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Assert.Equal("/forms/equ/equ_equipo.aspx", l_obj.f_str_rutaFinal())
+                    Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_contratosEquipo)&#39;")
+                    Assert.True(l_obj_m.Success, "sin la pestaña de contratos")
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+
+                    Assert.Equal("/forms/equ/equ_equipo.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Contains(l_str_contrato, l_str_html)
+                    Assert.Contains("03/02/2027", l_str_html)
+                    Assert.Contains("17/03/2027", l_str_html)
+                End Using
+            Finally
+                s_ejecutar("DELETE FROM seg_perfil_funcionalidad WHERE id_funcionalidad = @p0; DELETE FROM gui_funcionalidad WHERE id = @p0", l_int_tab)
+            End Try
+        End Sub
+
+        ''' <summary>
         ''' H4: en equipos, con el equipo elegido, el enlace del estado (lkb_estadoEquipo, que se arma en la información del
         ''' equipo) abre la ventana de cambio de estado; al elegir otro estado y aceptar, el equipo queda en ese estado y su
         ''' traza registra el cambio.
