@@ -19390,7 +19390,6 @@ CREATE OR REPLACE VIEW `view_doc_pendienteDocumento` AS SELECT
   j3.`id_documento.ot` AS `id_documento.ot`,
   j4.`esSalida` AS `esSalida`,
   j4.`tipoDocumento_codigo` AS `tipoDocumento_codigo`,
-  j4.`tipoDocumento` AS `tipoDocumento`,
   j4.`mostrarCentroCosto` AS `mostrarCentroCosto`,
   j4.`mostrarIncoterm` AS `mostrarIncoterm`,
   j4.`esUrgente` AS `esUrgente`,

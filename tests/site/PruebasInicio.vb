@@ -62,6 +62,38 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' B1: el bloque Sugeridos abre, por tipo de documento, la ventana con los elementos pendientes de ese tipo; las casillas
+        ' del título marcan su columna con funciones que los scripts de la página definen.
+        <Fact>
+        Public Sub Sugeridos_AbreLosPendientesDelTipoDeDocumento()
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("ps"), {c_int_inicio})
+            Dim l_intV_bloques As Integer() = {f_int_crearBloque(l_int_perfil, f_str_nombre("Sugeridos "), "sugeridos", False, 1)}
+            Assert.Equal("", New capadatos.samm_datos.seg_perfil_bloqueHome(1).f_str_actualizarXperfil(l_intV_bloques, l_int_perfil, "01", ""))
+            Dim l_str_usuario As String = f_str_nombre("is")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Dim l_str_catalogo As String = f_str_nombre("Filtro ")
+            s_ejecutar("insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo) values ('01', '', 1, @c, 2)", "@c", l_str_catalogo)
+            s_ejecutar("insert into doc_subtipoDocumento (eid, uid, active, id_tipoDocumento, subtipoDocumento, prefijo) values ('01', '', 1, 2, @c, 'OTS')", "@c", l_str_catalogo)
+            s_ejecutar("insert into doc_documento (eid, uid, active, id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, documento_numero, prefijo, documento, fecha_fh)" &
+                       " select '01', '', 1, 2, max(id), 0, 1, 'OTS', 'OT origen', now() from doc_subtipoDocumento")
+            s_ejecutar("insert into doc_pendienteDocumento (eid, uid, active, cantidad, id_catalogo, id_documento, id_reporteTecnico, id_tipoDocumento, olvidar, id_tipoPendiente)" &
+                       " select '01', '', 1, 2, (select max(id) from cat_catalogo where catalogo = @c), max(id), 0, 4, 0, 0 from doc_documento", "@c", l_str_catalogo)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_tipo)&#39;,&#39;&#39;\)"">Cotizaci")
+                Assert.True(l_obj_m.Success, "sin el enlace de cotizaciones")
+
+                l_str_html = l_obj.f_str_post("/forms/general/inicio.aspx", l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+
+                Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains(l_str_catalogo, l_str_html)
+                Assert.Contains("s_checkTodoEnable(this,", l_str_html)
+                Assert.Contains("function s_checkTodoEnable(", l_obj.f_str_scriptsPagina(l_str_html))
+                Assert.Contains("function s_dosCheckTodo(", l_obj.f_str_scriptsPagina(l_str_html))
+            End Using
+        End Sub
+
         ' B2: el contador del inicio cuenta las filas de la tabla con el filtro.
         <Fact>
         Public Sub ContadorDelInicio_CuentaLasFilasDelFiltro()

@@ -11,3 +11,17 @@ function formatoFilaRemoverSeleccion(idGrilla) {
     var c = g.querySelectorAll('.gri_itemSeleccionado');
     for (var i = 0; i < c.length; i++) { c[i].className = 'gri_item'; }
 }
+
+// Casilla del título que marca o desmarca la casilla de la columna (1 = primera) en las n filas de su grilla;
+// s_checkTodoEnable deja como están las casillas deshabilitadas.
+function s_dosCheckTodo(chk, n, col) { s_marcarColumna(chk, n, col, false); }
+function s_checkTodoEnable(chk, n, col) { s_marcarColumna(chk, n, col, true); }
+function s_marcarColumna(chk, n, col, soloHabilitadas) {
+    var t = chk; while (t && t.tagName != 'TABLE') { t = t.parentNode; }
+    if (!t) { return; }
+    for (var i = 1; i <= n && i < t.rows.length; i++) {
+        var c = t.rows[i].cells[col - 1]; if (!c) { continue; }
+        var cajas = c.querySelectorAll('input[type=checkbox]');
+        for (var j = 0; j < cajas.length; j++) { if (!(soloHabilitadas && cajas[j].disabled)) { cajas[j].checked = chk.checked; } }
+    }
+}
