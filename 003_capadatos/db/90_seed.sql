@@ -34,6 +34,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'exigeNumeros', 'seguridad', '0', 'exigeNumeros', 'La clave exige números'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'exigeSimbolos', 'seguridad', '0', 'exigeSimbolos', 'La clave exige símbolos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimalesPrecios', 'general', '2', 'decimalesPrecios', 'Decimales de los precios'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'moneda', 'general', '2', 'moneda', 'Decimales de la moneda base (precios de las listas de precios de un artículo)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'decimalesFloat', 'general', '2', 'decimalesFloat', 'Decimales de las cantidades'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'versionbd', 'general', '1.0', 'versionbd', 'Versión de la base de datos'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'ver_fotos_publicas', 'general', '0', 'ver_fotos_publicas', 'Fotos del panel de información: 0 desde la carpeta de archivos; otro: desde la base de datos'),

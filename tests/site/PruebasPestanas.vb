@@ -120,6 +120,66 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C5: la pestaña de descuentos de la lista de precios lista los tipos de catálogo y guarda el porcentaje escrito para cada uno.
+        <Fact>
+        Public Sub ListaPrecio_Descuentos_GuardaElPorcentajeDelTipoDeCatalogo()
+            Dim l_int_lista As Integer = f_int_crearFila("cat_listaPrecio", "listaPrecio", FormularioSitio.f_str_unico("Lista "))
+            Dim l_int_tipo As Integer = f_int_crearFila("cat_tipoCatalogo", "tipoCatalogo", FormularioSitio.f_str_unico("Tipo "))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_listaPrecio.aspx?id=" & l_int_lista
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_descuento")
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "name=""([^""]*\$txt_porcentaje)""[^>]*>\s*<span id=""[^""]*_lbl_id""[^>]*>" & l_int_tipo & "<")
+                Assert.True(l_obj_m.Success, "sin la fila del tipo de catálogo")
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_descuento\$bti_aceptar)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value, "15"}})
+            End Using
+            Assert.Equal(15, CInt(f_obj_sql("select porcentaje from cat_tipoCatalogo_listaPrecio where active = 1 and id_listaPrecio = @l and id_tipoCatalogo = @t",
+                                            "@l", CStr(l_int_lista), "@t", CStr(l_int_tipo))))
+        End Sub
+
+        ' C5: la pestaña de atributos de la lista de chequeo lista cada sección con sus atributos y guarda el orden escrito.
+        <Fact>
+        Public Sub ListaChequeo_Atributos_GuardaElOrdenDelAtributo()
+            Dim l_int_lista As Integer = f_int_crearFila("cat_pruebaCheckList", "pruebaCheckList", FormularioSitio.f_str_unico("Lista "))
+            Dim l_int_seccion As Integer = f_int_crearFila("cat_seccionAtributo", "seccionAtributo", FormularioSitio.f_str_unico("Sección "))
+            Dim l_int_atributo As Integer = f_int_crearFila("cat_atributo", "atributo", FormularioSitio.f_str_unico("Atributo "))
+            f_obj_sql("update cat_atributo set id_seccionAtributo = @s, id_tipoAtributo = 2 where id = @a", "@s", CStr(l_int_seccion), "@a", CStr(l_int_atributo))
+            f_obj_sql("insert into cat_pruebaCheckList_atributo (eid, uid, active, id_atributo, id_pruebaCheckList, orden, valorDefecto) values ('01', '', 1, @a, @l, 1, '')",
+                      "@a", CStr(l_int_atributo), "@l", CStr(l_int_lista))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_pruebaCheckList.aspx?id=" & l_int_lista
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_atributosListas")
+                Dim l_str_orden As String = Regex.Match(l_str_html, "name=""([^""]*\$txt_OrdenAtributo)""").Groups(1).Value
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_atributosListas\$bti_aceptar)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{l_str_orden, "5"}})
+            End Using
+            Assert.Equal(5, CInt(f_obj_sql("select orden from cat_pruebaCheckList_atributo where id_pruebaCheckList = @l", "@l", CStr(l_int_lista))))
+        End Sub
+
+        ' C3: el botón "Valor en las listas de precios" de un artículo abre sus precios por lista y guarda el precio escrito.
+        <Fact>
+        Public Sub Articulo_ValorEnListasDePrecios_GuardaElPrecio()
+            Dim l_int_otro As Integer = f_int_crearFila("cat_catalogo_otro", "catalogo", FormularioSitio.f_str_unico("Otro "))
+            Dim l_int_lista As Integer = f_int_crearFila("cat_listaPrecio", "listaPrecio", FormularioSitio.f_str_unico("Lista "))
+            f_obj_sql("insert into cat_catalogo_listaPrecio (eid, uid, active, id_catalogo, id_listaPrecio, PrecioVenta, catalogo_listaPrecio) values ('01', '', 1, @c, @l, 1500, 'precio')",
+                      "@c", CStr(l_int_otro), "@l", CStr(l_int_lista))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_otro.aspx?id=" & l_int_otro
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_botones$barraHerramientas$imb_valorLista")
+                Dim l_str_precio As String = Regex.Match(l_str_html, "name=""([^""]*pop_valorListaOtros\.ascx\$[^""]*\$txt_precio)""").Groups(1).Value
+                Assert.NotEqual("", l_str_precio)
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*pop_valorListaOtros\.ascx\$btn_aceptar)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{l_str_precio, "1750"}})
+            End Using
+            Assert.Equal(1750, CInt(f_obj_sql("select PrecioVenta from cat_catalogo_listaPrecio where id_catalogo = @c", "@c", CStr(l_int_otro))))
+        End Sub
+
         ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
