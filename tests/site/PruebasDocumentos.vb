@@ -236,6 +236,37 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ''' <summary>
+        ''' E2: la OT nueva con elementos pendientes abre la ventana de pendientes, que lista los recordatorios de los documentos del
+        ''' cliente (la casilla del título los marca todos: s_checkTodoEquipo); marcar uno y descartarlos al guardar lo deja sin recordar. (El pendiente se crea por SQL con el id que tendrá la OT.)
+        ''' </summary>
+        <Fact>
+        Public Sub OT_NuevaConPendientes_ListaLosRecordatoriosDelClienteYLosDescarta()
+            Dim l_int_subtipo As Integer = f_int_subtipo(OT, 0, f_int_estado(OT, 1, True))
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, active, tercero, esCliente) values ('01', 1, @t, 1)", "@t", l_str_cliente)
+            Dim l_int_cliente As Integer = f_int_consultar("select id from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            f_obj_consultar("insert into ter_sucursal (eid, active, sucursal, id_tercero, id_sucursal) values ('01', 1, @s, @t, 0)", "@s", l_str_cliente, "@t", l_int_cliente)
+            Dim l_int_sucursal As Integer = f_int_consultar("select id from ter_sucursal where sucursal = @s", "@s", l_str_cliente)
+            Dim l_str_texto As String = "recordatorio " & f_str_unico()
+            f_obj_consultar("insert into doc_documento (eid, active, id_tipoDocumento, id_subtipoDocumento, id_tercero_cliente, documento, prefijo, documento_numero) values ('01', 1, 2, @s, @t, '', 'RC', 1)", "@s", l_int_subtipo, "@t", l_int_cliente)
+            f_obj_consultar("insert into doc_documentoComentario (eid, active, id_documento, id_usuario, recordar, comentario) select '01', 1, max(id), 1, 1, @c from doc_documento", "@c", l_str_texto)
+            f_obj_consultar("insert into doc_pendienteDocumento (eid, active, cantidad, id_catalogo, id_documento, id_reporteTecnico, id_tipoDocumento, olvidar)" &
+                            " select '01', 1, 1, 0, auto_increment, 0, 2, 0 from information_schema.tables where table_schema = database() and table_name = 'doc_documento'")
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_ot", l_int_subtipo, New Dictionary(Of String, String) From {{"bus_tercero_cliente$hdi_drpselect", CStr(l_int_cliente)}, {"bus_sucursal$hdi_drpselect", CStr(l_int_sucursal)}})
+                Assert.Contains(l_str_texto, l_str_html)
+                Assert.Contains("function s_checkTodoEquipo(", l_obj.f_str_scriptsPagina(l_str_html))
+                Dim l_str_pop As String = Regex.Match(l_str_html, "name=""([^""]*pop_pendientes\.ascx\$)imbGuardar""").Groups(1).Value
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(l_str_pop & "imbGuardar")
+                l_dic(Regex.Match(l_str_html, "name=""([^""]*grvComentarios\$ctl02\$chb_seleccionar)""").Groups(1).Value) = "on"
+                l_dic(l_str_pop & "chkDescartarComentarios") = "on"
+                f_str_enviar(l_obj, "/forms/doc/doc_documento_ot.aspx", l_str_html, l_dic)
+            End Using
+            Assert.Equal(0, f_int_consultar("select recordar from doc_documentoComentario where comentario = @c", "@c", l_str_texto))
+        End Sub
+
         <Fact>
         Public Sub OT_NuevoYGuardar_CreaLaOTDelClienteNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(OT, 1, True)

@@ -25,3 +25,15 @@ function s_marcarColumna(chk, n, col, soloHabilitadas) {
         for (var j = 0; j < cajas.length; j++) { if (!(soloHabilitadas && cajas[j].disabled)) { cajas[j].checked = chk.checked; } }
     }
 }
+
+// Casilla del título de la grilla (su elemento o su id): marca o desmarca la casilla del mismo nombre en cada fila habilitada.
+function s_checkTodoEquipo(chk, grilla, n) {
+    if (typeof grilla == 'string') { grilla = document.getElementById(grilla); }
+    if (!grilla) { return; }
+    var nombre = '_' + chk.id.replace(/^.*_ctl\d+_/, '');
+    var cajas = grilla.querySelectorAll('input[type=checkbox]');
+    for (var i = 0; i < cajas.length; i++) {
+        var c = cajas[i];
+        if (c != chk && !c.disabled && c.id.substr(c.id.length - nombre.length) == nombre) { c.checked = chk.checked; }
+    }
+}
