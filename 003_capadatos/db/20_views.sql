@@ -17976,6 +17976,7 @@ CREATE OR REPLACE VIEW `view_doc_documentoComentario` AS SELECT
   j2.`id` AS `seg_usuario_id`,
   j2.`active` AS `seg_usuario_active`,
   j2.`nombre` AS `seg_usuario_nombre`,
+  j7.`nombre` AS `seg_usuario_creo_nombre`,
   j2.`id_perfil` AS `seg_usuario_id_perfil`,
   j2.`usuario` AS `seg_usuario_usuario`,
   j2.`email` AS `seg_usuario_email`,
@@ -18188,7 +18189,8 @@ LEFT JOIN `seg_usuario` j2 ON j2.`id` = t.`id_usuario`
 LEFT JOIN `doc_documento` j3 ON j3.`id` = t.`id_documento`
 LEFT JOIN `ter_contacto` j4 ON j4.`id` = t.`id_contacto`
 LEFT JOIN `doc_tarea` j5 ON j5.`id` = t.`id_tarea`
-LEFT JOIN `cnt_contratoDetalleVisita` j6 ON j6.`id` = t.`id_contratoDetalleVisita`;
+LEFT JOIN `cnt_contratoDetalleVisita` j6 ON j6.`id` = t.`id_contratoDetalleVisita`
+LEFT JOIN `seg_usuario` j7 ON j7.`id` = t.`id_usuario_creo`;
 
 CREATE OR REPLACE VIEW `view_doc_estadoTipoDocumento` AS SELECT
   t.`id` AS `id`,

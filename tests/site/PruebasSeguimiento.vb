@@ -229,6 +229,35 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>Sin hilos de conversación (documentos/UsarHilosConversacion False) la pestaña Comentarios de la OT es la de
+        ''' comentarios anteriores (inc_comentariosAnt), que lista el comentario del documento.</summary>
+        <Fact>
+        Public Sub PestanaComentariosAnteriores_ListaElComentarioDelDocumento()
+            Dim l_int_doc As Integer = f_int_documento(2)
+            Dim l_str_texto As String = "anterior " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                      " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
+            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
+                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
+            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
+            f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "False")
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
+                    Assert.True(l_obj_m.Success, "sin la pestaña de comentarios")
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                    Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Contains("inc_comentariosAnt_gri_motivos", l_str_html)
+                    Assert.Contains(l_str_texto, l_str_html)
+                End Using
+            Finally
+                f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "True")
+                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
+            End Try
+        End Sub
+
         ''' <summary>En la pestaña Comentarios de una OT, "Comentarios padre" lista el documento padre con sus comentarios.</summary>
         <Fact>
         Public Sub PestanaComentarios_ComentariosPadreListaLosDelDocumentoPadre()
