@@ -180,6 +180,27 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(1750, CInt(f_obj_sql("select PrecioVenta from cat_catalogo_listaPrecio where id_catalogo = @c", "@c", CStr(l_int_otro))))
         End Sub
 
+        ' C6: los archivos adjuntos de un registro (formNuevo t=arc, botón Archivos de la barra) listan el archivo con su enlace y guardan
+        ' la descripción escrita.
+        <Fact>
+        Public Sub ArchivosAdjuntos_ListaElArchivoYGuardaSuDescripcion()
+            Dim l_int_tercero As Integer = f_int_crearFila("ter_tercero", "tercero", FormularioSitio.f_str_unico("Tercero "))
+            f_obj_sql("update ter_tercero set esCliente = 1, esProveedor = 0 where id = @t", "@t", CStr(l_int_tercero))
+            Dim l_str_archivo As String = FormularioSitio.f_str_unico("acta") & ".txt"
+            f_obj_sql("insert into gen_archivo (eid, uid, active, fechaCreacion, id_usuario_creo, archivo, archivoBinario, tabla, idObjeto, esPrincipal, archivo_codigo, descripcion, id_tipoArchivo)" &
+                      " values ('01', '', 1, now(), 1, @a, 'texto', 'ter_tercero', @t, 0, '', @a, 0)", "@a", l_str_archivo, "@t", CStr(l_int_tercero))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?t=arc&tab=ter_tercero&id=" & l_int_tercero
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Contains(">" & l_str_archivo & "</a>", l_str_html)
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*\$bti_guardarDescripcion)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txt_descripcion)""").Groups(1).Value, "acta firmada"}})
+            End Using
+            Assert.Equal("acta firmada", CStr(f_obj_sql("select descripcion from gen_archivo where archivo = @a", "@a", l_str_archivo)))
+        End Sub
+
         ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
