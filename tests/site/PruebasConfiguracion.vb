@@ -229,9 +229,13 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' D10: la auditoría en modo sesiones activas lista la sesión abierta.
+        ' D10: la auditoría en modo sesiones activas lista la sesión abierta; cerrar la de otro la deja fallida.
         <Fact>
         Public Sub Auditoria_SesionesActivas_ListaLaSesionPropia()
+            Dim l_str_otra As String
+            Using l_obj_otro As New ClienteSitio()
+                l_str_otra = l_obj_otro.f_str_crearTicket().Split("|"c)(2).Trim()
+            End Using
             Using l_obj As New ClienteSitio()
                 Dim l_str_ticket As String = l_obj.f_str_crearTicket()
                 Assert.StartsWith("ok|", l_str_ticket)
@@ -248,7 +252,12 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(l_str_ruta, l_obj.f_str_rutaFinal())
                 Assert.Contains("gri_sesionActiva", l_str_html)
                 Assert.Contains(l_str_sesion, l_str_html)
+
+                Dim l_str_fila As String = Regex.Match(l_str_html, "gri_sesionActiva_(ctl\d+)_lbl_id_sesion""[^>]*>" & l_str_otra & "<").Groups(1).Value
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "gri_sesionActiva$" & l_str_fila & "$bti_cerrarSesion",
+                    New Dictionary(Of String, String) From {{GENERAL & "rdb_tipoBusqueda", "0"}})
             End Using
+            Assert.Equal("Fallido", CStr(f_obj_sql("select sesion from seg_sesion where id = @id", "@id", l_str_otra)))
         End Sub
 
         ' D12: el registro de envíos (interfaz nueva) toma sus filas del servicio registroEnvio.asmx.

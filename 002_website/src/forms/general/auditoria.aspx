@@ -33,7 +33,7 @@
       </td>
       <td id="td_ses" runat="server">
         <asp:Label ID="Label3" runat="server"></asp:Label>
-        <asp:GridView ID="gri_sesionActiva" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="img_restaurar" runat="server" SkinID="Restaurar" /> <samm:BotonImagen ID="bti_cerrarSesion" runat="server" SkinID="Cerrar" /> <asp:Label ID="lbl_id_sesion" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+        <asp:GridView ID="gri_sesionActiva" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="img_restaurar" runat="server" SkinID="Restaurar" /> <samm:BotonImagen ID="bti_cerrarSesion" runat="server" SkinID="Cerrar" OnClick="bti_bti_cerrarSesion_Click" /> <asp:Label ID="lbl_id_sesion" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
       </td>
     </tr>
   </table>
