@@ -201,6 +201,23 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("acta firmada", CStr(f_obj_sql("select descripcion from gen_archivo where archivo = @a", "@a", l_str_archivo)))
         End Sub
 
+        ' C5: la pestaña de rangos de la tarifa lista cada rango con su inicio, fin y precio y guarda el precio escrito.
+        <Fact>
+        Public Sub Tarifa_Rangos_GuardaElPrecioDelRango()
+            Dim l_int_tarifa As Integer = f_int_crearFila("cat_tarifa", "tarifa", FormularioSitio.f_str_unico("Tarifa "))
+            f_obj_sql("update cat_tarifa set estrategia = 1 where estrategia is null")
+            f_obj_sql("insert into cat_tarifaRango (eid, uid, active, id_tarifa, rangoInicio, rangoFin, precio) values ('01', '', 1, @t, 0, 10, 50)", "@t", CStr(l_int_tarifa))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_tarifa.aspx?id=" & l_int_tarifa
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_tarifasRango")
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_tarifasRango\$bti_aceptar)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txt_precio)""").Groups(1).Value, "35"}})
+            End Using
+            Assert.Equal(35, CInt(f_obj_sql("select precio from cat_tarifaRango where id_tarifa = @t", "@t", CStr(l_int_tarifa))))
+        End Sub
+
         ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
