@@ -3840,9 +3840,13 @@ CREATE OR REPLACE VIEW `view_cnt_configContrato` AS SELECT
   t.`id_usuario_creo` AS `id_usuario_creo`,
   t.`id_usuario_modifico` AS `id_usuario_modifico`,
   t.`configContrato` AS `configContrato`,
-  t.`configContrato_codigo` AS `configContrato_codigo`
+  t.`configContrato_codigo` AS `configContrato_codigo`,
+  t.`id_contratoEquipo` AS `id_contratoEquipo`,
+  t.`id_catalogo.tempario` AS `id_catalogo.tempario`,
+  t.`id_tercero_proveedor` AS `id_tercero_proveedor`,
+  j1.`tercero` AS `ter_tercero_proveedor_tercero`
 FROM `cnt_configContrato` t
-;
+LEFT JOIN `ter_tercero` j1 ON j1.`id` = t.`id_tercero_proveedor`;
 
 CREATE OR REPLACE VIEW `view_cnt_contrato` AS SELECT
   t.`id` AS `id`,
@@ -17980,6 +17984,7 @@ CREATE OR REPLACE VIEW `view_doc_documentoComentario` AS SELECT
   j2.`id` AS `seg_usuario_id`,
   j2.`active` AS `seg_usuario_active`,
   j2.`nombre` AS `seg_usuario_nombre`,
+  j7.`nombre` AS `seg_usuario_creo_nombre`,
   j2.`id_perfil` AS `seg_usuario_id_perfil`,
   j2.`usuario` AS `seg_usuario_usuario`,
   j2.`email` AS `seg_usuario_email`,
@@ -18192,7 +18197,8 @@ LEFT JOIN `seg_usuario` j2 ON j2.`id` = t.`id_usuario`
 LEFT JOIN `doc_documento` j3 ON j3.`id` = t.`id_documento`
 LEFT JOIN `ter_contacto` j4 ON j4.`id` = t.`id_contacto`
 LEFT JOIN `doc_tarea` j5 ON j5.`id` = t.`id_tarea`
-LEFT JOIN `cnt_contratoDetalleVisita` j6 ON j6.`id` = t.`id_contratoDetalleVisita`;
+LEFT JOIN `cnt_contratoDetalleVisita` j6 ON j6.`id` = t.`id_contratoDetalleVisita`
+LEFT JOIN `seg_usuario` j7 ON j7.`id` = t.`id_usuario_creo`;
 
 CREATE OR REPLACE VIEW `view_doc_estadoTipoDocumento` AS SELECT
   t.`id` AS `id`,
@@ -19394,7 +19400,6 @@ CREATE OR REPLACE VIEW `view_doc_pendienteDocumento` AS SELECT
   j3.`id_documento.ot` AS `id_documento.ot`,
   j4.`esSalida` AS `esSalida`,
   j4.`tipoDocumento_codigo` AS `tipoDocumento_codigo`,
-  j4.`tipoDocumento` AS `tipoDocumento`,
   j4.`mostrarCentroCosto` AS `mostrarCentroCosto`,
   j4.`mostrarIncoterm` AS `mostrarIncoterm`,
   j4.`esUrgente` AS `esUrgente`,

@@ -11,3 +11,29 @@ function formatoFilaRemoverSeleccion(idGrilla) {
     var c = g.querySelectorAll('.gri_itemSeleccionado');
     for (var i = 0; i < c.length; i++) { c[i].className = 'gri_item'; }
 }
+
+// Casilla del título que marca o desmarca la casilla de la columna (1 = primera) en las n filas de su grilla;
+// s_checkTodoEnable deja como están las casillas deshabilitadas.
+function s_dosCheckTodo(chk, n, col) { s_marcarColumna(chk, n, col, false); }
+function s_checkTodoEnable(chk, n, col) { s_marcarColumna(chk, n, col, true); }
+function s_marcarColumna(chk, n, col, soloHabilitadas) {
+    var t = chk; while (t && t.tagName != 'TABLE') { t = t.parentNode; }
+    if (!t) { return; }
+    for (var i = 1; i <= n && i < t.rows.length; i++) {
+        var c = t.rows[i].cells[col - 1]; if (!c) { continue; }
+        var cajas = c.querySelectorAll('input[type=checkbox]');
+        for (var j = 0; j < cajas.length; j++) { if (!(soloHabilitadas && cajas[j].disabled)) { cajas[j].checked = chk.checked; } }
+    }
+}
+
+// Casilla del título de la grilla (su elemento o su id): marca o desmarca la casilla del mismo nombre en cada fila habilitada.
+function s_checkTodoEquipo(chk, grilla, n) {
+    if (typeof grilla == 'string') { grilla = document.getElementById(grilla); }
+    if (!grilla) { return; }
+    var nombre = '_' + chk.id.replace(/^.*_ctl\d+_/, '');
+    var cajas = grilla.querySelectorAll('input[type=checkbox]');
+    for (var i = 0; i < cajas.length; i++) {
+        var c = cajas[i];
+        if (c != chk && !c.disabled && c.id.substr(c.id.length - nombre.length) == nombre) { c.checked = chk.checked; }
+    }
+}
