@@ -542,7 +542,7 @@ Namespace sitio_pruebas.alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_TipoDoc", "6", "", f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_TipoDoc", "6", "Salida", f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$bti_aceptarDoc")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
 

@@ -131,7 +131,7 @@ Public Class MasterPage
 
         s_culturaDefault.DateTimeFormat.FullDateTimePattern = "dd/MM/yyyy HH:mm"
         s_culturaDefault.DateTimeFormat.LongDatePattern = "dd/MM/yyyy"
-        ' An empty date reads "01/01/0001 00:00" only with a two-digit day; Mono's es-CO short date is "d/MM/yyyy".
+        ' Una fecha vacía se lee "01/01/0001 00:00" solo con el día en dos cifras; la fecha corta es-CO de Mono es "d/MM/yyyy".
         s_culturaDefault.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
         s_culturaDefault.DateTimeFormat.LongTimePattern = "HH:mm"
         Threading.Thread.CurrentThread.CurrentCulture = s_culturaDefault
