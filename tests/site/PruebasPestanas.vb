@@ -218,6 +218,28 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(35, CInt(f_obj_sql("select precio from cat_tarifaRango where id_tarifa = @t", "@t", CStr(l_int_tarifa))))
         End Sub
 
+        ' C5: la pestaña Detalle de un repuesto (kit) lista sus repuestos hijos y guarda la cantidad escrita.
+        <Fact>
+        Public Sub Repuesto_Detalle_GuardaLaCantidadDelHijo()
+            Dim l_intV As New List(Of Integer)
+            For Each l_str_nombre As String In {FormularioSitio.f_str_unico("Kit "), FormularioSitio.f_str_unico("Filtro ")}
+                f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 2, 0, 0)", "@n", l_str_nombre)
+                l_intV.Add(CInt(f_obj_sql("select max(id) from cat_catalogo where catalogo = @n", "@n", l_str_nombre)))
+                f_obj_sql("insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, peso, garantiaDias, garantiaHoras, vigente, id_marca, codigoInventario) values (@id, '01', '', 1, @n, 0, 0, 0, 1, 0, @n)",
+                          "@id", CStr(l_intV.Last()), "@n", l_str_nombre)
+            Next
+            f_obj_sql("insert into cat_detalleRepuesto (eid, uid, active, cantidad, `id_catalogo.repuesto`, `id_catalogo.repuesto_hijo`) values ('01', '', 1, 2, @p, @h)", "@p", CStr(l_intV(0)), "@h", CStr(l_intV(1)))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_repuesto.aspx?id=" & l_intV(0)
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_detalle")
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_detalle\$bti_aceptar)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txt_cantidad)""").Groups(1).Value, "3"}})
+            End Using
+            Assert.Equal(3, CInt(f_obj_sql("select cantidad from cat_detalleRepuesto where `id_catalogo.repuesto` = @p", "@p", CStr(l_intV(0)))))
+        End Sub
+
         ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
