@@ -139,7 +139,8 @@ Namespace sitio_pruebas.maestros
                                             "@l", CStr(l_int_lista), "@t", CStr(l_int_tipo))))
         End Sub
 
-        ' C5: la pestaña de atributos de la lista de chequeo lista cada sección con sus atributos y guarda el orden escrito.
+        ' C5: la pestaña de atributos de la lista de chequeo lista cada sección con sus atributos (la casilla del título los marca:
+        ' s_checkTodo) y guarda el orden escrito.
         <Fact>
         Public Sub ListaChequeo_Atributos_GuardaElOrdenDelAtributo()
             Dim l_int_lista As Integer = f_int_crearFila("cat_pruebaCheckList", "pruebaCheckList", FormularioSitio.f_str_unico("Lista "))
@@ -152,6 +153,7 @@ Namespace sitio_pruebas.maestros
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_ruta As String = "/forms/cat/cat_pruebaCheckList.aspx?id=" & l_int_lista
                 Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_atributosListas")
+                Assert.Contains("function s_checkTodo(", l_obj.f_str_scriptsPagina(l_str_html))
                 Dim l_str_orden As String = Regex.Match(l_str_html, "name=""([^""]*\$txt_OrdenAtributo)""").Groups(1).Value
 
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_atributosListas\$bti_aceptar)""").Groups(1).Value,

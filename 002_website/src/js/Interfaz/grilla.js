@@ -13,9 +13,10 @@ function formatoFilaRemoverSeleccion(idGrilla) {
 }
 
 // Casilla del título que marca o desmarca la casilla de la columna (1 = primera) en las n filas de su grilla;
-// s_checkTodoEnable deja como están las casillas deshabilitadas.
+// s_checkTodoEnable y s_checkTodo dejan como están las casillas deshabilitadas.
 function s_dosCheckTodo(chk, n, col) { s_marcarColumna(chk, n, col, false); }
 function s_checkTodoEnable(chk, n, col) { s_marcarColumna(chk, n, col, true); }
+function s_checkTodo(chk, n, col) { s_marcarColumna(chk, n, col, true); }
 function s_marcarColumna(chk, n, col, soloHabilitadas) {
     var t = chk; while (t && t.tagName != 'TABLE') { t = t.parentNode; }
     if (!t) { return; }
@@ -30,10 +31,16 @@ function s_marcarColumna(chk, n, col, soloHabilitadas) {
 function s_checkTodoEquipo(chk, grilla, n) {
     if (typeof grilla == 'string') { grilla = document.getElementById(grilla); }
     if (!grilla) { return; }
-    var nombre = '_' + chk.id.replace(/^.*_ctl\d+_/, '');
+    // la del título puede llamarse como las de las filas más una T (chb_habilitarT)
+    var nombres = ['_' + chk.id.replace(/^.*_ctl\d+_/, ''), '_' + chk.id.replace(/^.*_ctl\d+_/, '').replace(/T$/, '')];
     var cajas = grilla.querySelectorAll('input[type=checkbox]');
     for (var i = 0; i < cajas.length; i++) {
         var c = cajas[i];
-        if (c != chk && !c.disabled && c.id.substr(c.id.length - nombre.length) == nombre) { c.checked = chk.checked; }
+        for (var k = 0; k < 2; k++) {
+            if (c != chk && !c.disabled && c.id.substr(c.id.length - nombres[k].length) == nombres[k]) { c.checked = chk.checked; break; }
+        }
     }
 }
+
+// Igual, con el id de la grilla (archivos adjuntos, devolución de préstamos).
+function habilitarTodos(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
