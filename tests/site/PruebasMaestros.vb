@@ -465,6 +465,8 @@ Namespace sitio_pruebas.maestros
         <Theory>
         <MemberData(NameOf(PaginasTabla))>
         Public Sub PaginaTabla_Abre_ConBarraYFormularioDeSuTabla(ByVal p_str_ruta As String)
+            ' las competencias (usuarios) hacen una columna por tipo de servicio: que haya uno
+            ClienteSitio.f_obj_escalar("insert into gen_tipoServicio (eid, active, tipoServicio, tipoServicio_codigo) select '01', 1, 'Preventivo', 'PRE' from dual where not exists (select 1 from gen_tipoServicio where active = 1)", "@x", "")
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")

@@ -347,9 +347,9 @@ Namespace samm_datos
     End Class
 
     Partial Public Class gen_tipoServicio
-        ''' <summary>Tipos de servicio activos (id, tipoServicio).</summary>
+        ''' <summary>Tipos de servicio activos (id y el nombre como gen_tiposervicio, la columna que leen las competencias).</summary>
         Public Shared Function f_dttListagen_tipoServicios(p_str_eid As String) As DataTable
-            Return f_dtt_consultar(str_vista, "active=1", "tipoServicio", "id, tipoServicio, tipoServicio_codigo", p_str_eid)
+            Return f_dtt_consultar(str_vista, "active=1", "tipoServicio", "id, tipoServicio AS gen_tiposervicio, tipoServicio_codigo", p_str_eid)
         End Function
     End Class
 
