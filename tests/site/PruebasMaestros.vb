@@ -277,12 +277,15 @@ Namespace sitio_pruebas.maestros
             If p_str_otro <> "" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
         End Sub
 
-        ' C1: "nuevo" en un navegador no exige los campos que el programa llena al guardar (número del gasto, totales de la
-        ' requisición): sus validadores llegan apagados, o el navegador no envía el formulario.
+        ' C1: "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
+        ' tasa de cambio de la orden de compra al elegir moneda): sus validadores llegan apagados, o el navegador no envía.
         <Theory>
         <InlineData("/forms/gas/gas_gasto.aspx", "rfv_numero")>
         <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total")>
+        <InlineData("/forms/doc/doc_documento_ordenCompra.aspx", "rfv_cot_trm")>
         Public Sub Nuevo_NoExigeLosCamposQueLlenaElPrograma(ByVal p_str_ruta As String, ByVal p_str_validadores As String)
+            ' el gasto nuevo lee el tipo de gasto elegido en su lista: que haya uno
+            ClienteSitio.f_obj_escalar("insert into gas_tipoGasto (eid, active, tipoGasto, tipoGasto_codigo) select '01', 1, 'Peajes', 'TGP' from dual where not exists (select 1 from gas_tipoGasto where active = 1)", "@x", "")
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_obj.f_str_get(p_str_ruta), BARRA & "imbNuevo")

@@ -144,7 +144,7 @@
     <td id="td_cot_trm" runat="server">
       <asp:Label ID="lbl_cot_trm" runat="server"></asp:Label>
       <asp:TextBox ID="txt_cot_trm" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_cot_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cot_trm"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_cot_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_cot_trm"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_id_motivoestado" runat="server"></asp:Label>
