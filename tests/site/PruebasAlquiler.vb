@@ -224,7 +224,7 @@ Namespace sitio_pruebas.alquiler
         Public Sub Configuracion_AlquilerConElIdDelUsuario_OfreceReservarEquipos()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
             Dim l_str_usuario As String = f_str_unico("Usr")
-            s_ejecutar("CREATE TEMPORARY TABLE t_usr SELECT * FROM seg_usuario WHERE usuario = 'admin'; UPDATE t_usr SET id = @p0, usuario = @p1, usuario_codigo = @p1;" &
+            s_ejecutar("CREATE TEMPORARY TABLE t_usr SELECT * FROM seg_usuario WHERE usuario = 'admin'; UPDATE t_usr SET id = @p0, usuario = @p1, usuario_codigo = @p1, nombre = @p1, email = CONCAT(@p1, '@prueba.local');" &
                        " INSERT INTO seg_usuario SELECT * FROM t_usr; DROP TEMPORARY TABLE t_usr", l_obj_alq.a_int_alquiler, l_str_usuario)
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|" & l_obj_alq.a_int_alquiler & "|", l_obj.f_str_get("/forms/publica/ticket.aspx?u=" & l_str_usuario & "&p=admin"))
