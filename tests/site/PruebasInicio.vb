@@ -138,6 +138,8 @@ Namespace sitio_pruebas.acceso
                 Assert.Contains("MisMarcas,1,#654321", f_str_preferencias(l_int_id))
                 Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, "MiCuenta") AndAlso ClienteSitio.f_bol_contieneTexto(l_str_html, "MisMarcas"))
+                ' el grupo de recientes se resalta con un color (colorMenuRecientes)
+                Assert.Matches("class=""my_AC""[^>]*onmouseover=""f_cambiocolorPriLin\(this,'#[0-9A-Fa-f]{6}'\)""", l_str_html)
 
                 l_obj.f_str_get("/servicios/img/rdrmnu.aspx?rdr=" & Uri.EscapeDataString("//otro.ejemplo/x") & "&func=Otro&col=1")
                 Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
