@@ -221,8 +221,8 @@ Public Class ConfiguracionAlquiler
         End If
         Dim l_int_catalogo As Integer = f_int_valor(f_obj_escalar("select `id_catalogo.equipo` from equ_equipo where id = @id", "@id", p_int_idEquipo))
         Try
-            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, esSerializado, estadoalquiler, detalleAlquiler_codigo, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                           "values (@alquiler, @equipo, @catalogo, @sucursal, 1, 1, @estado, @codigo, @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
+            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, esSerializado, estadoalquiler, detalleAlquiler_codigo, detalleAlquiler, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                           "values (@alquiler, @equipo, @catalogo, @sucursal, 1, 1, @estado, @codigo, (select catalogo from cat_catalogo where id = @catalogo), @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
                            "@alquiler", p_int_idAlquiler, "@equipo", p_int_idEquipo, "@catalogo", l_int_catalogo, "@sucursal", p_int_idSucursal, "@estado", CInt(enu_estadoDetalleAlquiler.reservado), "@codigo", c_str_codigoDisponible,
                            "@despacho", p_dat_fechaDespacho, "@devolucion", p_dat_fechaDevolucion, "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario)
             Return respuesta.correcto.ToString() & "|"
@@ -239,8 +239,8 @@ Public Class ConfiguracionAlquiler
             Return respuesta.incorrecto.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "fechadevmenorades")
         End If
         Try
-            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, estadoalquiler, detalleAlquiler_codigo, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                           "values (@alquiler, 0, @catalogo, @sucursal, @cantidad, @estado, @codigo, @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
+            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, estadoalquiler, detalleAlquiler_codigo, detalleAlquiler, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                           "values (@alquiler, 0, @catalogo, @sucursal, @cantidad, @estado, @codigo, (select catalogo from cat_catalogo where id = @catalogo), @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
                            "@alquiler", f_int_valor(p_int_idAlquiler), "@catalogo", f_int_valor(p_int_idCatalogo), "@sucursal", p_int_idSucursal, "@cantidad", CInt(Math.Round(l_dbl_cantidad)),
                            "@estado", CInt(enu_estadoDetalleAlquiler.reservado), "@codigo", c_str_codigoDisponible, "@despacho", CDate(p_dat_fechaDespacho), "@devolucion", CDate(p_dat_fechaDevolucion), "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario)
             Return respuesta.correcto.ToString() & "|"
@@ -306,8 +306,8 @@ Public Class ConfiguracionAlquiler
             Return respuesta.incorrecto.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "fechadevmenorades")
         End If
         Try
-            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, esSerializado, estadoalquiler, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                           "values (@alquiler, 0, @catalogo, @sucursal, 1, 1, @estado, @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
+            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, esSerializado, estadoalquiler, detalleAlquiler, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                           "values (@alquiler, 0, @catalogo, @sucursal, 1, 1, @estado, (select catalogo from cat_catalogo where id = @catalogo), @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
                            "@alquiler", f_int_valor(p_str_idAlquiler), "@catalogo", f_int_valor(p_str_idModelos), "@sucursal", p_int_idSucursal, "@estado", CInt(enu_estadoDetalleAlquiler.reservado),
                            "@despacho", CDate(p_str_fechaDespacho), "@devolucion", CDate(p_str_fechaDevolucion), "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario)
             Return respuesta.correcto.ToString() & "|"

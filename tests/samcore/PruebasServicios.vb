@@ -42,7 +42,11 @@ Namespace samcore_pruebas
             Assert.Equal(respuesta.correcto.ToString() & "|", l_obj_config.f_str_reservarEquipo(l_int_alquiler, l_int_equipo, 0, Today, Today.AddDays(5), 1, "01"))
             ' Un modelo de equipo se reserva sin serial y cuenta como equipo; un repuesto, por cantidad.
             Assert.Equal(respuesta.correcto.ToString() & "|", l_obj_config.f_str_reservarModeloEquipo(l_int_alquiler, 55, 0, Today, Today.AddDays(5), 1, "01"))
-            Assert.Equal(respuesta.correcto.ToString() & "|", l_obj_config.f_str_reservarRepuestos(l_int_alquiler, 66, Today, Today.AddDays(5), 0, "3", 1, "01"))
+            Dim l_str_repuesto As String = f_str_unico("REP")
+            Dim l_int_repuesto As Integer = f_int_insertar("insert into cat_catalogo (eid, active, catalogo) values ('01', 1, @c)", "@c", l_str_repuesto)
+            Assert.Equal(respuesta.correcto.ToString() & "|", l_obj_config.f_str_reservarRepuestos(l_int_alquiler, l_int_repuesto, Today, Today.AddDays(5), 0, "3", 1, "01"))
+            ' la línea lleva el nombre de su catálogo, el que muestran el despacho y la devolución
+            Assert.Equal(l_str_repuesto, CStr(f_obj_escalar("select detalleAlquiler from equ_detalleAlquiler where `id_documento.alquiler` = @a and id_catalogo = @c", "@a", l_int_alquiler, "@c", l_int_repuesto)))
             Assert.Equal(2, l_obj_config.f_dtt_consultaEquiposXalquiler(l_int_alquiler, "id, id_equipo, estadoalquiler").Rows.Count)
             Assert.Equal(3, CInt(l_obj_config.f_dtt_consultaRepuestosXalquiler(l_int_alquiler, "id, cantidadSolicitada").Rows(0)("cantidadSolicitada")))
 
