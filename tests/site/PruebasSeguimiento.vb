@@ -615,7 +615,7 @@ Namespace sitio_pruebas.seguimiento
             ' la bodega es de una sucursal, como las que crea el programa (las pantallas de alquiler filtran por ella)
             Dim l_int_sucursal As Integer = f_int_insertar("insert into ter_sucursal(eid, uid, active, sucursal, id_sucursal) values ('01', '', 1, 'sucursal prueba', 0)")
             Dim l_int_bodega As Integer = f_int_insertar("insert into gen_bodega(eid, uid, active, bodega, usaLocalizacion, id_sucursal) values ('01', '', 1, 'bodega prueba', 1, @s)", "@s", l_int_sucursal)
-            f_int_insertar("insert into gen_bodega_usuario(eid, uid, active, id_bodega, id_usuario, sugerir) values ('01', '', 1, @b, 1, 1)", "@b", l_int_bodega)
+            Dim l_int_bodegaUsuario As Integer = f_int_insertar("insert into gen_bodega_usuario(eid, uid, active, id_bodega, id_usuario, sugerir) values ('01', '', 1, @b, 1, 1)", "@b", l_int_bodega)
             Dim l_int_catalogoBodega As Integer = f_int_insertar("insert into cat_catalogo_bodega(eid, uid, active, id_bodega, id_catalogo, existencia, existenciaMaxima) values ('01', '', 1, @b, @c, 0, 100)", "@b", l_int_bodega, "@c", l_int_catalogo)
             Dim l_int_localizacion As Integer = f_int_insertar("insert into gen_localizacion(eid, uid, active, localizacion, id_catalogo_bodega, existencia, existenciaMaxima) values ('01', '', 1, @l, @cb, 0, 50)", "@l", "LOC-" & l_str_sufijo, "@cb", l_int_catalogoBodega)
             Dim l_int_doc As Integer = f_int_documento(5, 0, f_int_estado(5, "abierta " & l_str_sufijo, 51))
@@ -635,6 +635,8 @@ Namespace sitio_pruebas.seguimiento
                 Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria"), l_str_html)
             End Using
             Assert.Equal(4.0, CDbl(f_obj_sql("select cantidad from gen_localizacion_itemDocumento where active = 1 and id_itemDocumento = @i and id_localizacion = @l", "@i", l_int_item, "@l", l_int_localizacion)))
+            ' la bodega asignada al administrador no queda como la única que le ofrecen el despacho y la devolución de alquileres
+            f_obj_sql("update gen_bodega_usuario set active = 0 where id = @id", "@id", l_int_bodegaUsuario)
         End Sub
 
         <Fact>
