@@ -97,16 +97,18 @@
         ''' <summary>
         ''' Programaciones del día (p_bol_dia) o de la semana (lunes a domingo) de la fecha, de los tipos dados (ids separados por
         ''' coma), de las OT del filtro (consulta "select id ..." o vacío) y con el filtro de usuarios de la pantalla (columnas
-        ''' T0.id_usuario, seg_usuario_habilitado): datos de la programación, la OT, su equipo, cliente, sucursal, zona y estado.
+        ''' T0.id_usuario, seg_usuario_habilitado): datos de la programación (con su fin, hasta_fh), la OT, su equipo, cliente, sucursal,
+        ''' zona y estado; sin OT, reporte o fechas de garantía, 0 y 1900-01-01 como los compara la grilla de turnos.
         ''' </summary>
         Public Function f_dtt_infoProgramaciones(ByVal p_dat_fecha As Date, ByVal p_str_eid As String, ByVal p_bol_dia As Boolean, ByVal p_str_tipos As String, ByVal p_str_filtroOTs As String, ByVal p_str_filtroUsuarios As String) As DataTable
             Dim l_dat_desde As Date = f_dat_inicioRango(p_dat_fecha, p_bol_dia)
-            Dim l_str_sql As String = "select T0.* from (select p.id, p.id_usuario, p.desde_fh, coalesce(p.duracion, 0) as duracion, p.id_tipoProgramacion, p.id_reporteTecnico, coalesce(p.comentario, '') as comentario," &
-                " p.`id_documento.ot`, p.`id_documento.ot` as id_ot, coalesce(u.habilitado, 1) as seg_usuario_habilitado," &
+            Dim l_str_sql As String = "select T0.* from (select p.id, p.id_usuario, p.desde_fh, coalesce(p.duracion, 0) as duracion, p.id_tipoProgramacion, coalesce(p.id_reporteTecnico, 0) as id_reporteTecnico, coalesce(p.comentario, '') as comentario," &
+                " coalesce(p.id_programacion, 0) as id_programacion, coalesce(p.programacion, '') as programacion, date_add(p.desde_fh, interval cast(coalesce(p.duracion, 0) * 60 as signed) minute) as hasta_fh," &
+                " coalesce(p.`id_documento.ot`, 0) as `id_documento.ot`, coalesce(p.`id_documento.ot`, 0) as id_ot, coalesce(u.habilitado, 1) as seg_usuario_habilitado," &
                 " d.prefijo, d.documento_numero, d.documento_codigo, coalesce(est.estadoTipoDocumento, '') as estadoTipoDocumento, coalesce(pr.prioridadDocumento_codigo, '') as prioridadDocumento_codigo," &
                 " coalesce(o.motivoServicio, '') as motivoServicio, coalesce(o.enTaller, 0) as enTaller, coalesce(o.direccionUbicacion, '') as direccionUbicacion, coalesce(o.contacto, '') as contacto," &
                 " coalesce(ts.tipoServicio, '') as tipoServicio, coalesce(e.equipo, '') as equipo, coalesce(e.equipo_serial, '') as equipo_serial, coalesce(e.garantiaCancelada, '') as garantiaCancelada," &
-                " e.vencimientoGarantiaDistribuidor_ff, e.vencimientoGarantiaFabrica_ff, coalesce(t.tercero_nombreCorto, t.tercero, '') as tercero_nombreCorto, coalesce(s.sucursal, '') as sucursal," &
+                " coalesce(e.vencimientoGarantiaDistribuidor_ff, cast('1900-01-01' as datetime)) as vencimientoGarantiaDistribuidor_ff, coalesce(e.vencimientoGarantiaFabrica_ff, cast('1900-01-01' as datetime)) as vencimientoGarantiaFabrica_ff, coalesce(t.tercero_nombreCorto, t.tercero, '') as tercero_nombreCorto, coalesce(s.sucursal, '') as sucursal," &
                 " coalesce(z.zona, '') as zona, coalesce(z.tiempoDesplazamiento, 0) as tiempoDesplazamiento," &
                 " case when exists (select 1 from gen_firma f where f.tabla = 'ort_reporteTecnico' and f.idobjeto = p.id_reporteTecnico and f.active = 1 and coalesce(p.id_reporteTecnico, 0) > 0) then 1 else 0 end as firmado" &
                 " from ort_programacion p left join seg_usuario u on u.id = p.id_usuario left join doc_documento d on d.id = p.`id_documento.ot` left join `doc_documento.ot` o on o.id = d.id" &
@@ -117,9 +119,10 @@
             Return f_dtt_consultar(l_str_sql, "@desde", l_dat_desde, "@hasta", l_dat_desde.AddDays(If(p_bol_dia, 1, 7)))
         End Function
         ''' <summary>
-        ''' Técnicos (usuarios de cargo técnico o con programaciones en el rango) con sus programaciones del día o de la semana de
-        ''' los tipos y OT del filtro: id_tecnico, nombre, usuario, cargo, item (id de la programación, vacío si no tiene),
-        ''' desde_fh, duracion, id_tipoProgramacion, id_ot; con el filtro de usuarios de la pantalla (id_usuario, seg_usuario_habilitado).
+        ''' Técnicos con sus programaciones del día o de la semana de los tipos y OT del filtro, con el filtro de usuarios de la
+        ''' pantalla (id_usuario, seg_usuario_habilitado). Del día: una fila por programación (los usuarios de cargo técnico sin
+        ''' ninguna, una fila sin ella) con id_tecnico, nombre, usuario, cargo, item e id (id de la programación), desde_fh,
+        ''' duracion, id_tipoProgramacion, id_ot. De la semana: la grilla que pinta la pantalla (f_dtt_grillaSemana).
         ''' </summary>
         Public Function f_dtt_tecnicosPorSemana(ByVal p_dat_fecha As Date, ByVal p_str_eid As String, ByVal p_bol_dia As Boolean, ByVal p_str_tipos As String, ByVal p_str_filtroOTs As String, ByVal p_str_filtroUsuarios As String) As DataTable
             Dim l_dat_desde As Date = f_dat_inicioRango(p_dat_fecha, p_bol_dia)
@@ -127,10 +130,41 @@
                 " where p.active = 1 and p.desde_fh < @hasta and date_add(p.desde_fh, interval cast(coalesce(p.duracion, 0) * 60 as signed) minute) > @desde" & f_str_filtroTipos(p_str_tipos, "p.") &
                 If(String.IsNullOrWhiteSpace(p_str_filtroOTs), "", " and p.`id_documento.ot` in (" & p_str_filtroOTs & ")")
             Dim l_str_sql As String = "select T0.* from (select u.id as id_tecnico, u.id as id_usuario, coalesce(u.nombre, '') as nombre, coalesce(u.usuario, '') as usuario, coalesce(c.cargo, '') as cargo," &
-                " coalesce(u.habilitado, 1) as seg_usuario_habilitado, q.id as item, q.desde_fh, q.duracion, q.id_tipoProgramacion, q.id_ot" &
+                " coalesce(u.habilitado, 1) as seg_usuario_habilitado, q.id as item, q.id, q.desde_fh, q.duracion, q.id_tipoProgramacion, q.id_ot" &
                 " from seg_usuario u left join seg_cargo c on c.id = u.id_cargo left join (" & l_str_programaciones & ") q on q.id_usuario = u.id" &
                 " where u.active = 1 and (coalesce(c.esTecnico, 0) = 1 or q.id is not null)) T0 where 1 = 1 " & If(p_str_filtroUsuarios, "") & " order by T0.nombre, T0.id_tecnico, T0.desde_fh"
-            Return f_dtt_consultar(l_str_sql, "@desde", l_dat_desde, "@hasta", l_dat_desde.AddDays(If(p_bol_dia, 1, 7)))
+            Dim l_dtt As DataTable = f_dtt_consultar(l_str_sql, "@desde", l_dat_desde, "@hasta", l_dat_desde.AddDays(If(p_bol_dia, 1, 7)))
+            If p_bol_dia Then Return l_dtt
+            Return f_dtt_grillaSemana(l_dtt, l_dat_desde)
+        End Function
+        ''' <summary>
+        ''' Grilla de la semana desde el lunes dado: por cada técnico con programaciones, una fila por hora del día con id_tecnico,
+        ''' item (la hora, "HH-mm") y, de lunes a domingo, dos columnas: la del hueco (vacía) y la del día (con el nombre del día)
+        ''' con el id de la primera programación que ocupa esa hora; al final nombre, usuario y cargo del técnico. Los técnicos
+        ''' sin programaciones los agrega la pantalla.
+        ''' </summary>
+        Private Shared Function f_dtt_grillaSemana(ByVal p_dtt_programaciones As DataTable, ByVal p_dat_lunes As Date) As DataTable
+            Dim l_dtt As New DataTable("semana")
+            l_dtt.Columns.Add("id_tecnico", GetType(Integer))
+            l_dtt.Columns.Add("item", GetType(String))
+            For l_int_dia As Integer = 0 To 6
+                Dim l_str_dia As String = p_dat_lunes.AddDays(l_int_dia).ToString("dddd")
+                l_dtt.Columns.Add("hueco_" & l_str_dia, GetType(String))
+                l_dtt.Columns.Add(l_str_dia, GetType(String))
+            Next
+            l_dtt.Columns.Add("nombre") : l_dtt.Columns.Add("usuario") : l_dtt.Columns.Add("cargo")
+            For Each l_grp As IGrouping(Of Integer, DataRow) In p_dtt_programaciones.Rows.Cast(Of DataRow)().Where(Function(r) Not IsDBNull(r("id"))).GroupBy(Function(r) CInt(r("id_tecnico")))
+                For l_int_hora As Integer = 0 To 23
+                    Dim l_drw As DataRow = l_dtt.Rows.Add(l_grp.Key, l_int_hora.ToString("00") & "-00")
+                    l_drw("nombre") = l_grp.First()("nombre") : l_drw("usuario") = l_grp.First()("usuario") : l_drw("cargo") = l_grp.First()("cargo")
+                    For l_int_dia As Integer = 0 To 6
+                        Dim l_dat_hora As Date = p_dat_lunes.AddDays(l_int_dia).AddHours(l_int_hora)
+                        Dim l_drw_prog As DataRow = l_grp.FirstOrDefault(Function(r) CDate(r("desde_fh")) < l_dat_hora.AddHours(1) AndAlso CDate(r("desde_fh")).AddHours(CDbl(r("duracion"))) > l_dat_hora)
+                        If l_drw_prog IsNot Nothing Then l_drw(3 + 2 * l_int_dia) = CStr(l_drw_prog("id"))
+                    Next
+                Next
+            Next
+            Return l_dtt
         End Function
         ' Inicio del rango: el día de la fecha o el lunes de su semana.
         Private Shared Function f_dat_inicioRango(ByVal p_dat_fecha As Date, ByVal p_bol_dia As Boolean) As Date

@@ -42,25 +42,32 @@ Namespace samm_logica_pruebas
             Dim l_int_tecnico As Integer = f_int_nuevo("insert into seg_usuario (eid, active, usuario, nombre, id_cargo, habilitado) values ('01', 1, @n, @n, @c, 1)", "@n", f_str_nombre("tec"), "@c", l_int_cargo)
             Dim l_int_ot As Integer = f_int_nuevo("insert into doc_documento (eid, active, id_tipoDocumento, prefijo, documento_numero) values ('01', 1, 2, 'OT', 77)")
             f_int_nuevo("insert into `doc_documento.ot` (id, eid, active, motivoServicio) values (@id, '01', 1, 'cambio de aceite')", "@id", l_int_ot)
-            ' Miércoles 16/9/2026 a las 9, programada (1); y una no disponible (3) el viernes.
-            Dim l_int_prog As Integer = f_int_nuevo("insert into ort_programacion (eid, active, id_usuario, `id_documento.ot`, desde_fh, duracion, id_tipoProgramacion) values ('01', 1, @t, @ot, @f, 2, 1)",
+            ' Miércoles 16/9/2026 de 9 a 11, de OT (3); y una no disponible (2) el viernes de 8 a 16.
+            Dim l_int_prog As Integer = f_int_nuevo("insert into ort_programacion (eid, active, id_usuario, `id_documento.ot`, desde_fh, duracion, id_tipoProgramacion) values ('01', 1, @t, @ot, @f, 2, 3)",
                                                     "@t", l_int_tecnico, "@ot", l_int_ot, "@f", New Date(2026, 9, 16, 9, 0, 0))
-            f_int_nuevo("insert into ort_programacion (eid, active, id_usuario, desde_fh, duracion, id_tipoProgramacion) values ('01', 1, @t, @f, 8, 3)", "@t", l_int_tecnico, "@f", New Date(2026, 9, 18, 8, 0, 0))
+            Dim l_int_noDisponible As Integer = f_int_nuevo("insert into ort_programacion (eid, active, id_usuario, desde_fh, duracion, id_tipoProgramacion) values ('01', 1, @t, @f, 8, 2)", "@t", l_int_tecnico, "@f", New Date(2026, 9, 18, 8, 0, 0))
             Dim l_obj As New Programacion()
             Dim l_str_usuario As String = " and id_usuario in (" & l_int_tecnico & ")"
 
-            ' Semana del lunes 14/9, solo programadas: la del miércoles.
-            Dim l_dtt As DataTable = l_obj.f_dtt_tecnicosPorSemana(New Date(2026, 9, 17), "01", False, "0,1", "", l_str_usuario)
-            Assert.Equal(1, l_dtt.Rows.Count)
-            Assert.Equal(l_int_prog, CInt(l_dtt.Rows(0)("item")))
+            ' Semana del lunes 14/9, solo de OT: la grilla que lee la pantalla, una fila por hora con 16 celdas (técnico, hora y
+            ' hueco + día de lunes a domingo) y nombre, usuario y cargo; el miércoles (celda 7) de 9 a 11 lleva la programación.
+            Dim l_dtt As DataTable = l_obj.f_dtt_tecnicosPorSemana(New Date(2026, 9, 17), "01", False, "0,3", "", l_str_usuario)
+            Assert.Equal(24, l_dtt.Rows.Count)
+            Assert.Equal(19, l_dtt.Columns.Count)
+            Assert.Equal("09-00", CStr(l_dtt.Rows(9)("item")))
+            Assert.Equal({"", CStr(l_int_prog), CStr(l_int_prog), ""}, {8, 9, 10, 11}.Select(Function(h) l_dtt.Rows(h)(7).ToString()).ToArray())
             Assert.Equal("técnico", CStr(l_dtt.Rows(0)("cargo")))
-            ' Con las no disponibles, las dos; el día 17 solo, ninguna (el técnico aparece sin programación).
-            Assert.Equal(2, l_obj.f_dtt_tecnicosPorSemana(New Date(2026, 9, 17), "01", False, "0,1,3", "", l_str_usuario).Rows.Count)
-            l_dtt = l_obj.f_dtt_tecnicosPorSemana(New Date(2026, 9, 17), "01", True, "0,1,3", "", l_str_usuario)
+            Assert.True(IsDBNull(l_dtt.Rows(8)(11)))
+            ' Con las no disponibles, el viernes (celda 11) de 8 a 16.
+            l_dtt = l_obj.f_dtt_tecnicosPorSemana(New Date(2026, 9, 17), "01", False, "0,2,3", "", l_str_usuario)
+            Assert.Equal(CStr(l_int_noDisponible), CStr(l_dtt.Rows(15)(11)))
+            Assert.True(IsDBNull(l_dtt.Rows(16)(11)))
+            ' El día 17 solo: el técnico aparece sin programación.
+            l_dtt = l_obj.f_dtt_tecnicosPorSemana(New Date(2026, 9, 17), "01", True, "0,2,3", "", l_str_usuario)
             Assert.Equal(1, l_dtt.Rows.Count)
-            Assert.True(IsDBNull(l_dtt.Rows(0)("item")))
+            Assert.True(IsDBNull(l_dtt.Rows(0)("id")))
 
-            l_dtt = l_obj.f_dtt_infoProgramaciones(New Date(2026, 9, 16), "01", True, "0,1", "select " & l_int_ot, " and T0.id_usuario = " & l_int_tecnico)
+            l_dtt = l_obj.f_dtt_infoProgramaciones(New Date(2026, 9, 16), "01", True, "0,3", "select " & l_int_ot, " and T0.id_usuario = " & l_int_tecnico)
             Assert.Equal(1, l_dtt.Rows.Count)
             Assert.Equal("cambio de aceite", CStr(l_dtt.Rows(0)("motivoServicio")))
             Assert.Equal(77, CInt(l_dtt.Rows(0)("documento_numero")))
