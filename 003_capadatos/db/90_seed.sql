@@ -492,3 +492,22 @@ INSERT INTO `gen_moneda` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usu
 -- Reporte de la hoja de vida del equipo: el detalle del alquiler enlaza cada equipo a este reporte (código equ/HojaVidaEquipo).
 INSERT INTO `rep_reporte` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `reporte_codigo`, `reporte`, `esFormato`, `basica`, `tieneGraficos`, `id_funcionalidad`, `orden`, `esmvc`, `cabecera`) VALUES
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'equ/HojaVidaEquipo', 'Hoja de vida del equipo', 1, 0, 0, 0, 0, 0, '');
+
+-- Tipos de atributo (cat_atributo.id_tipoAtributo) con los ids que leen las pantallas (samm_logica.enu_tipoAtributo): las
+-- opciones (equ_opcionAtributo) son de los tipos 4, 5, 9 y 10; el 2 pide unidad; el 5 no entra en la búsqueda por valor.
+INSERT INTO `equ_tipoAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoatributo`, `tipoatributo_codigo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Fecha', 'FEC'),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'Número', 'NUM'),
+  (3, '01', '', 1, '2026-01-01 00:00:00', 1, 'Texto', 'TXT'),
+  (4, '01', '', 1, '2026-01-01 00:00:00', 1, 'Lista', 'LIS'),
+  (5, '01', '', 1, '2026-01-01 00:00:00', 1, 'Lista múltiple', 'LMU'),
+  (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Memo', 'MEM'),
+  (8, '01', '', 1, '2026-01-01 00:00:00', 1, 'Hora', 'HOR'),
+  (9, '01', '', 1, '2026-01-01 00:00:00', 1, 'Opción', 'OPC'),
+  (10, '01', '', 1, '2026-01-01 00:00:00', 1, 'Lista designada', 'LDE'),
+  (11, '01', '', 1, '2026-01-01 00:00:00', 1, 'Memo avanzado', 'MAV'),
+  (12, '01', '', 1, '2026-01-01 00:00:00', 1, 'Monetario', 'MON'),
+  (17, '01', '', 1, '2026-01-01 00:00:00', 1, 'Documento', 'DOC'),
+  (19, '01', '', 1, '2026-01-01 00:00:00', 1, 'Fotografía', 'FOT'),
+  (25, '01', '', 1, '2026-01-01 00:00:00', 1, 'Área', 'ARE'),
+  (44, '01', '', 1, '2026-01-01 00:00:00', 1, 'Texto sugerido', 'TSU');

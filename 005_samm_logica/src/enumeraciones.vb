@@ -638,20 +638,25 @@
         [ter] = 43
     End Enum
 
+    ''' <summary>
+    ''' Tipos de atributo (equ_tipoAtributo) con los ids que comparan las pantallas: 2 numérico (pide unidad), 3 texto, 4 y 5
+    ''' listas (5, la múltiple, fuera de la búsqueda por valor), 4, 5, 9 y 10 con opciones (9, las listas de la lista de chequeo).
+    ''' Los nombres de cada pantalla para un mismo tipo comparten su id.
+    ''' </summary>
     Public Enum enu_tipoAtributo
         [Fecha] = 1
-        [texto] = 2
-        [Lista] = 3
-        [ListaMultiple] = 4
-        [Hora] = 5
-        [ListaDesignada] = 6
+        [texto] = 3
+        [Lista] = 4
+        [ListaMultiple] = 5
+        [Hora] = 8
+        [ListaDesignada] = 10
         [combo] = 7
-        [Entero] = 8
+        [Entero] = 2
         [ListaArchivo] = 9
-        [Memo] = 10
+        [Memo] = 6
         [Memo_Avanzado] = 11
         [Monetario] = 12
-        [Numero] = 13
+        [Numero] = 2
         [radiobutton] = 14
         [abierto] = 15
         [Archivo] = 16
@@ -660,7 +665,7 @@
         [fotografia] = 19
         [ImagenPostData] = 20
         [ListaConTextoMultiple] = 21
-        [numerico] = 22
+        [numerico] = 2
         [opcionAtributo] = 23
         [SimpleTexto] = 24
         [area] = 25
@@ -670,13 +675,13 @@
         [lista_desplegableDatos] = 29
         [lista_desplegablePrueba] = 30
         [Lista_Multiple_Afirmaciones] = 31
-        [listaCheck] = 32
+        [listaCheck] = 5
         [ListaConTexto] = 33
         [listaControlada] = 34
         [Listado] = 35
         [moneda] = 36
         [Multiple] = 37
-        [opcion] = 38
+        [opcion] = 9
         [personaDocente] = 39
         [personalAdministrativo] = 40
         [SencibleTexto] = 41

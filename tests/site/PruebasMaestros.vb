@@ -184,6 +184,20 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' F8: el formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
+        ' 9 opción de la lista de chequeo, con opciones 4, 5, 9 y 10).
+        <Fact>
+        Public Sub TablaAtributo_OfreceLosTiposDeAtributo()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = WebUtility.HtmlDecode(l_obj.f_str_get("/forms/cat/cat_atributo.aspx"))
+                Dim l_str_lista As String = Regex.Match(l_str_html, "<select[^>]*bus_tipoAtributo_drpListado[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
+                For Each l_str_tipo As String In {"2"">Número", "3"">Texto", "4"">Lista", "5"">Lista múltiple", "9"">Opción", "10"">Lista designada"}
+                    Assert.Contains("value=""" & l_str_tipo & "<", l_str_lista)
+                Next
+            End Using
+        End Sub
+
         ' C1: la grilla de la búsqueda muestra las columnas de datos de la tabla con sus títulos, no solo el id, y sus filas se eligen.
         <Fact>
         Public Sub TablaMarca_Buscar_LaGrillaMuestraLasColumnasDeDatos()
