@@ -185,16 +185,21 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' F8: el formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
-        ' 9 opción de la lista de chequeo, con opciones 4, 5, 9 y 10).
+        ' 9 opción de la lista de chequeo; con opciones 4, 5, 9 y 10) y guarda un atributo nuevo del tipo elegido.
         <Fact>
-        Public Sub TablaAtributo_OfreceLosTiposDeAtributo()
+        Public Sub TablaAtributo_NuevoDelTipoElegido_OfreceLosTiposYLoGuarda()
+            Const RUTA As String = "/forms/cat/cat_atributo.aspx", FORM As String = "ctl00$cph_general$cat_atributo$"
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_html As String = WebUtility.HtmlDecode(l_obj.f_str_get("/forms/cat/cat_atributo.aspx"))
-                Dim l_str_lista As String = Regex.Match(l_str_html, "<select[^>]*bus_tipoAtributo_drpListado[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                Dim l_str_lista As String = Regex.Match(WebUtility.HtmlDecode(l_str_html), "<select[^>]*bus_tipoAtributo_drpListado[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
                 For Each l_str_tipo As String In {"2"">Número", "3"">Texto", "4"">Lista", "5"">Lista múltiple", "9"">Opción", "10"">Lista designada"}
                     Assert.Contains("value=""" & l_str_tipo & "<", l_str_lista)
                 Next
+                Dim l_str_atributo As String = FormularioSitio.f_str_unico("Estado ")
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_atributo", l_str_atributo}, {FORM & "rbl_esVariable", "0"}, {FORM & "rbl_resaltado", "1"}, {FORM & "bus_tipoAtributo$drpListado", "9"}})
+                Assert.Equal(9, CInt(ClienteSitio.f_obj_escalar("select id_tipoAtributo from cat_atributo where atributo = @a", "@a", l_str_atributo)))
             End Using
         End Sub
 

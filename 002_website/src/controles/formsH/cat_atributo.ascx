@@ -46,10 +46,10 @@
       <asp:Label ID="lbl_esObligatorio" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esObligatorio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esObligatorio"></asp:RequiredFieldValidator>
-      <asp:ValidationSummary ID="vlsFormulario" runat="server" />
-      <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
-      <asp:HiddenField ID="hddEstadoFormulario" runat="server" />
-      <uc:controles_general_bocadillo ID="Bocadillo" runat="server" />
     </td>
   </tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_bocadillo ID="Bocadillo" runat="server" /></td></tr>
 </table>
