@@ -35,7 +35,7 @@ Namespace samm_logica_pruebas
 
             ' Duplicar la sección: un atributo nuevo con sus dos opciones, en la plantilla.
             Dim l_int_seccion2 As Integer = f_int_id(PlantillaCheckList.f_str_duplicarSeccion(l_int_plantilla, l_int_seccion, "", "01", 1))
-            Dim l_int_copia As Integer = CInt(f_obj_valor("select id from cat_atributo where id_seccionAtributo = @s and active = 1", "@s", l_int_seccion2))
+            Dim l_int_copia As Integer = CInt(f_obj_valor("select id from cat_atributo where id_seccionAtributo = @s and atributo = 'Nivel de aceite' and active = 1", "@s", l_int_seccion2))
             Assert.NotEqual(l_int_atributo, l_int_copia)
             Assert.Equal(2, CInt(f_obj_valor("select count(*) from equ_opcionAtributo where id_atributo = @a and active = 1", "@a", l_int_copia)))
             Assert.Equal(2, CInt(f_obj_valor("select count(*) from cat_pruebaCheckList_atributo where id_pruebaCheckList = @c and active = 1", "@c", l_int_plantilla)))
