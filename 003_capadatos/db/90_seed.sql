@@ -165,7 +165,8 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'efectuarAlquiler', 'alq', '0', 'efectuarAlquiler', 'Efectuar el alquiler'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'detallealquilerliquidar', 'alq', '0', 'detallealquilerliquidar', 'Detalle del alquiler a liquidar'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'bodegaPerdidos', 'alq', '0', 'bodegaPerdidos', 'Bodega de los elementos perdidos'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'verReservasAlquiler', 'alq', '0', 'verReservasAlquiler', 'Ver las reservas del alquiler');
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'verReservasAlquiler', 'alq', '0', 'verReservasAlquiler', 'Ver las reservas del alquiler'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'nivelXDefecto', 'general', '1', 'nivelXDefecto', 'Nivel de zona (1: las zonas raíz, código sin guiones) desde el que las listas de zonas arman el árbol');
 
 
 -- gui_funcionalidad: el árbol del menú (esMenu=1, padre id_funcionalidad; id 2 solo para el superadministrador),

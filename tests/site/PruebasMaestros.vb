@@ -339,10 +339,12 @@ Namespace sitio_pruebas.maestros
         Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
 
         ' Terceros: "nuevo" y guardar crean cada tercero con su primera sucursal (código nit-1), que su pestaña Sucursales lista;
-        ' buscar con parte del nombre encuentra los dos.
+        ' buscar con parte del nombre encuentra los dos. La lista de zonas del nuevo ofrece una zona raíz (nivel 1, nivelXDefecto).
         <Fact>
         Public Sub Tercero_NuevoGuardarYBuscar_CreaYEncuentraLosDos()
             Dim l_str_nombre As String = FormularioSitio.f_str_unico("Tercero ")
+            Dim l_str_zona As String = FormularioSitio.f_str_unico("ZT")
+            ClienteSitio.f_obj_escalar("insert into gen_zona (eid, active, zona, zona_codigo, id_zona, nivel) values ('01', 1, @v, @v, 0, 1)", "@v", l_str_zona)
             Dim l_lst_ids As New List(Of Integer)
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
@@ -350,6 +352,7 @@ Namespace sitio_pruebas.maestros
                 For Each l_str_letra As String In {"A", "B"}
                     l_str_html = l_obj.f_str_get(TERCERO)
                     l_str_html = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, BARRA & "imbNuevo")
+                    Assert.Matches("<option value=""\d+"">" & l_str_zona & "</option>", l_str_html)
                     l_str_html = FormularioSitio.f_str_enviar(l_obj, TERCERO, l_str_html, FORM_TERCERO & "imbGuardar", New Dictionary(Of String, String) From {
                         {FORM_TERCERO & "txt_tercero", l_str_nombre & l_str_letra}, {FORM_TERCERO & "txt_tercero_nombreCorto", l_str_letra},
                         {FORM_TERCERO & "txt_tercero_nit", l_str_nombre.Substring(8) & l_str_letra}, {FORM_TERCERO & "rbl_esProspecto", "0"},
