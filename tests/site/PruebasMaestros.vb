@@ -185,13 +185,17 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' F8: el formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
-        ' 9 opción de la lista de chequeo; con opciones 4, 5, 9 y 10) y guarda un atributo nuevo del tipo elegido.
+        ' 9 opción de la lista de chequeo; con opciones 4, 5, 9 y 10) y guarda un atributo nuevo del tipo elegido. "Es variable"
+        ' muestra y esconde el mínimo y el máximo con esconderSegunEsVariableAtributo, de los scripts de la página.
         <Fact>
         Public Sub TablaAtributo_NuevoDelTipoElegido_OfreceLosTiposYLoGuarda()
             Const RUTA As String = "/forms/cat/cat_atributo.aspx", FORM As String = "ctl00$cph_general$cat_atributo$"
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                Dim l_str_inicio As String = l_obj.f_str_get(RUTA)
+                Assert.Contains("function esconderSegunEsVariableAtributo(", l_obj.f_str_scriptsPagina(l_str_inicio))
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_inicio, BARRA & "imbNuevo")
+                Assert.Contains("esconderSegunEsVariableAtributo(document.getElementById(", l_str_html)
                 Dim l_str_lista As String = Regex.Match(WebUtility.HtmlDecode(l_str_html), "<select[^>]*bus_tipoAtributo_drpListado[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
                 For Each l_str_tipo As String In {"2"">Número", "3"">Texto", "4"">Lista", "5"">Lista múltiple", "9"">Opción", "10"">Lista designada"}
                     Assert.Contains("value=""" & l_str_tipo & "<", l_str_lista)

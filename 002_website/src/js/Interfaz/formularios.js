@@ -34,3 +34,9 @@ function f_deshabilitartxt(chk, txt, texto, hid) {
     t.disabled = c.checked;
     t.value = c.checked ? (nombre == '' ? texto : '') : nombre;
 }
+
+// Atributo: el primer botón de "es variable" (valor 1) muestra el elemento (etiqueta o caja del valor mínimo o máximo);
+// sin él lo esconde, como s_esconderSegunEnlaceEsVariable en el servidor.
+function esconderSegunEsVariableAtributo(esVariable, elemento) {
+    if (elemento) elemento.style.display = esVariable ? '' : 'none';
+}
