@@ -497,6 +497,11 @@ INSERT INTO `doc_estadoTipoDocumento` (`id`, `eid`, `uid`, `active`, `fechaCreac
   (2, '01', '', 1, '2026-01-01 00:00:00', 1, 0, 'Aprobado', 'APR', 2, 0),
   (3, '01', '', 1, '2026-01-01 00:00:00', 1, 0, 'Cerrado', 'CER', 3, 0);
 
+-- Tipo de gasto que el código lee por código y por nombre: REG ("Registro", el gasto de reporte) esconde el valor del gasto
+-- y no ajusta las OT; la lista de tipos del gasto nuevo espera al menos uno.
+INSERT INTO `gas_tipoGasto` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipoGasto_codigo`, `tipogasto`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'REG', 'Registro');
+
 -- Moneda 1: la que guardan los documentos que el código crea (a_int_id_moneda = 1) y con la que las líneas dan formato a sus valores.
 INSERT INTO `gen_moneda` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `moneda`, `moneda_codigo`, `abreviatura`, `cambio`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Peso colombiano', 'COP', 'COP', 1);

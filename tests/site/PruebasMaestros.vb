@@ -282,7 +282,6 @@ Namespace sitio_pruebas.maestros
             Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
             Dim l_str_form As String = "ctl00$cph_general$" & l_str_tabla & "$"
             Dim l_str_nuevo As String = FormularioSitio.f_str_unico("N"), l_str_copia As String = FormularioSitio.f_str_unico("D")
-            ClienteSitio.f_obj_escalar("insert into gas_tipoGasto (eid, active, tipoGasto, tipoGasto_codigo) select '01', 1, 'Peajes', 'TGP' from dual where not exists (select 1 from gas_tipoGasto where active = 1)", "@x", "")
             Dim l_dic As New Dictionary(Of String, String) From {{l_str_form & "txt_" & p_str_campo, l_str_nuevo}}
             If p_str_otro <> "" Then l_dic(l_str_form & p_str_otro.Split("="c)(0)) = p_str_otro.Split("="c)(1)
             Using l_obj As New ClienteSitio()
@@ -307,8 +306,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total")>
         <InlineData("/forms/doc/doc_documento_ordenCompra.aspx", "rfv_cot_trm")>
         Public Sub Nuevo_NoExigeLosCamposQueLlenaElPrograma(ByVal p_str_ruta As String, ByVal p_str_validadores As String)
-            ' el gasto nuevo lee el tipo de gasto elegido en su lista: que haya uno
-            ClienteSitio.f_obj_escalar("insert into gas_tipoGasto (eid, active, tipoGasto, tipoGasto_codigo) select '01', 1, 'Peajes', 'TGP' from dual where not exists (select 1 from gas_tipoGasto where active = 1)", "@x", "")
+            ' el gasto nuevo lee el tipo elegido en su lista, que tiene el tipo sembrado (REG)
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_obj.f_str_get(p_str_ruta), BARRA & "imbNuevo")
