@@ -242,6 +242,32 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(3, CInt(f_obj_sql("select cantidad from cat_detalleRepuesto where `id_catalogo.repuesto` = @p", "@p", CStr(l_intV(0)))))
         End Sub
 
+        ' C6: con tipoCargueArchivos = 0 los archivos del registro se leen de su carpeta (archivos.ascx): la grilla lista el archivo
+        ' con su enlace y guarda la descripción escrita sin cambiar su nombre.
+        <Fact>
+        Public Sub ArchivosEnCarpeta_ListaElArchivoYGuardaSuDescripcion()
+            Dim l_int_tercero As Integer = f_int_crearFila("ter_tercero", "tercero", FormularioSitio.f_str_unico("Tercero "))
+            f_obj_sql("update ter_tercero set esCliente = 1, esProveedor = 0 where id = @t", "@t", CStr(l_int_tercero))
+            f_obj_sql("delete from gen_config where config = 'tipoCargueArchivos'")
+            f_obj_sql("insert into gen_config (eid, uid, active, config, modulo, valor, config_codigo) values ('01', '', 1, 'tipoCargueArchivos', 'general', '0', 'tipoCargueArchivos')")
+            Dim l_str_carpeta As String = IO.Path.Combine(acceso.AyudaAcceso.f_str_carpetaSitio(), "archivos", "ter_tercero", CStr(l_int_tercero))
+            IO.Directory.CreateDirectory(l_str_carpeta)
+            IO.File.WriteAllText(IO.Path.Combine(l_str_carpeta, "acta.txt"), "texto")
+            Try
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?t=arc&tab=ter_tercero&id=" & l_int_tercero
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Assert.Contains(">acta.txt</a>", l_str_html)
+                    FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*\$imbGuardar)""").Groups(1).Value,
+                                                 New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txt_editar)""").Groups(1).Value, "acta firmada"}})
+                End Using
+                Assert.Equal("acta firmada", CStr(f_obj_sql("select descripcion from gen_archivo where tabla = 'ter_tercero' and idObjeto = @t and archivo = 'acta.txt'", "@t", CStr(l_int_tercero))))
+            Finally
+                f_obj_sql("delete from gen_config where config = 'tipoCargueArchivos'")
+            End Try
+        End Sub
+
         ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()

@@ -95,6 +95,9 @@ Partial Class controles_general_archivos
                     Try
                         If Not f_bln_rutaEnCarpeta(Server.MapPath("../../archivos/" & a_str_tabla & "/" & a_int_id & ""), p_str_nuevoNombreArchivo & p_str_extensionArchivo) Then
                             lbl_mensaje.Text = Aplicacion.f_str_textoRecurso("res_mensajes", "existeArchivo") & txt_editaArchivo.Text
+                        ElseIf p_str_nuevoNombreArchivo & p_str_extensionArchivo = p_str_nombreAnterior Then
+                            ' mismo nombre: no se mueve el archivo sobre sí mismo (Mono lo rechaza como archivo existente)
+                            p_strNombreArchivo = txt_editaArchivo.Text & p_str_extensionArchivo
                         ElseIf hlk_archivoLink.Text = txt_editaArchivo.Text Then
                             Rename(p_str_nombreAnterior, p_str_nuevoNombreArchivo & p_str_extensionArchivo)
                             p_strNombreArchivo = txt_editaArchivo.Text & p_str_extensionArchivo

@@ -539,7 +539,7 @@ Namespace samm_web
             dtt.Columns.Add("nom_archivo")
             dtt.Columns.Add("link")
             For Each archivo As String In VectorArchivos
-                arch = archivo.Split("\")(archivo.Split("\").Length - 1)
+                arch = IO.Path.GetFileName(archivo)
                 If dtt_archivoXcarpeta Is Nothing OrElse dtt_archivoXcarpeta.Select("archivo = '" & arch & "'").Length Then
                     fila = dtt.NewRow
                     fila("archivo") = arch
