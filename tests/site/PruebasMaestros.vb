@@ -286,9 +286,12 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_html As String = l_obj.f_str_get(p_str_ruta)
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, BARRA & "imbNuevo")
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, l_str_form & "imbGuardar", l_dic)
+                ' el registro guardado (nuevo o dúplica) queda en edición
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), documentos.f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, BARRA & "imbDuplicar")
-                FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, l_str_form & "imbGuardar",
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, l_str_form & "imbGuardar",
                     New Dictionary(Of String, String) From {{l_str_form & "txt_" & p_str_campo, l_str_copia}})
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), documentos.f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
             End Using
             For Each l_str_valor As String In {l_str_nuevo, l_str_copia}
                 Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from " & l_str_tabla & " where active = 1 and " & p_str_campo & " = @v", "@v", l_str_valor)))

@@ -95,7 +95,7 @@ Public Class controles_seg_dis_estadoEvento
             txt_estadoEvento.CssClass = "txt_formulario_bus"
             txt_estadoEvento_codigo.CssClass = "txt_formulario_bus"
         End If
-        If a_enu_estadoFormulario = enu_estadoFormulario.Consultar Then
+        If a_enu_estadoFormulario = enu_estadoFormulario.Editar Then
             s_ocultarControlesBusqueda()
 
             txt_estadoEvento.CssClass = "txt_formulario"
@@ -147,9 +147,9 @@ Public Class controles_seg_dis_estadoEvento
 
             If m_bol_registroEditable Then
                 If a_int_idRegistroSeleccionado = 0 And a_bln_puedeCrear Then
-                    a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+                    a_enu_estadoFormulario = enu_estadoFormulario.Editar
                 ElseIf a_int_idRegistroSeleccionado > 0 And a_bln_puedeEditar Then
-                    a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+                    a_enu_estadoFormulario = enu_estadoFormulario.Editar
                 Else
                     a_enu_estadoFormulario = enu_estadoFormulario.SoloLectura
                 End If

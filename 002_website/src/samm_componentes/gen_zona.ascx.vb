@@ -201,6 +201,8 @@ Namespace samm_componentes
             Else
                 If a_int_idRegistroSeleccionado <> obj_zona.a_int_id Then
                     a_int_idRegistroSeleccionado = obj_zona.a_int_id
+                    'El registro ya guardado (nuevo o dúplica) queda en edición
+                    a_enu_estadoFormulario = 0
                     s_cambiarEstadoControles()
                 End If
                 bus_zona.s_enlazar()
