@@ -418,6 +418,15 @@ Namespace sitio_pruebas.documentos
                 ' la lista de estados muestra el estado inicial con que quedó la salida
                 Assert.Contains("selected=""selected"" value=""" & l_int_estado & """", Regex.Match(l_str_html, "bus_estadoTipoDocumento\$drpListado""[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value)
 
+                ' "duplicar" de la barra y guardar crean la copia, como en la entrada
+                Dim l_str_form As String = "ctl00$cph_general$doc_documento_salida$"
+                Dim l_str_copia As String = f_str_enviar(l_obj, "/forms/doc/doc_documento_salida.aspx", l_str_html, f_dic_boton(BARRA & "imbDuplicar"))
+                Dim l_dic_copia As Dictionary(Of String, String) = f_dic_boton(l_str_form & "imbGuardar")
+                l_dic_copia(l_str_form & "bus_subtipoDocumento$hdi_drpselect") = CStr(l_int_subtipo)
+                l_dic_copia(l_str_form & "txt_documento_salida") = l_str_texto & " D"
+                f_str_enviar(l_obj, "/forms/doc/doc_documento_salida.aspx", l_str_copia, l_dic_copia)
+                Assert.Equal(1, f_int_consultar("select count(*) from `doc_documento.salida` where `documento.salida` = @t", "@t", l_str_texto & " D"))
+
                 ' dos artículos con existencias en una bodega, de un subtipo del tipo de catálogo Repuesto de la semilla; el botón Ítems de la salida lleva a sus líneas
                 Dim l_str_articulo As String = "Articulo" & f_str_unico()
                 f_obj_consultar("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) values ('01', '', 1, @n, @t)", "@n", l_str_articulo, "@t", CInt(samm_logica.enu_tipoCatalogo.repuesto))

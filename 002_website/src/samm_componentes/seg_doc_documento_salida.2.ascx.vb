@@ -602,8 +602,8 @@ Partial Public Class controles_seg_doc_documento_salida
 #Region "EVENTOS DE LOS CONTROLES"
 
     Protected Sub imbGuardar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbGuardar.Click
-        ' Saving is allowed only in Edicion and Inicial.
-        If a_enu_estadoFormulario = enu_estadoFormulario.Edicion Or a_enu_estadoFormulario = enu_estadoFormulario.Inicial Then
+        ' Saving is allowed only in Edicion and EdicionMultiple (the duplicate), as in the entry.
+        If a_enu_estadoFormulario = enu_estadoFormulario.Edicion Or a_enu_estadoFormulario = enu_estadoFormulario.EdicionMultiple Then
             s_guardarFormulario()
             ' Success is judged only by lbl_mensaje being empty after the save. Any text left
             ' there, error or not, skips the grid refresh and the bar update.
