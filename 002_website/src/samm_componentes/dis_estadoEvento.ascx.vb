@@ -37,8 +37,8 @@ Public Class controles_seg_dis_estadoEvento
     End Sub
 
     Protected Sub imbGuardar_Click(sender As Object, e As ImageClickEventArgs) Handles imbGuardar.Click
-        ' Saving happens in Consultar (a loaded editable record), Crear/Editar (the page's new and
-        ' duplicate) or Duplicar mode. Buscar only refreshes the grid with the filter.
+        ' Saving happens in Crear/Editar (the page's new and duplicate, and a loaded editable record),
+        ' Consultar or Duplicar mode. Buscar only refreshes the grid with the filter.
         If a_enu_estadoFormulario = enu_estadoFormulario.Consultar Or a_enu_estadoFormulario = enu_estadoFormulario.Crear Or a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
             'Graba el formulario
             s_guardarFormulario()
