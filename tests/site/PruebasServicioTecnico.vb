@@ -301,6 +301,9 @@ Namespace sitio_pruebas.seguimiento
                 Assert.Contains(l_str_nombre, l_str_html)
                 Assert.Contains("pregunta " & l_str_nombre, l_str_html)
                 Assert.Contains("opcion " & l_str_nombre, l_str_html)
+                ' el menú de plantillas y la lista de clientes que la página entrega a su script al pintarse
+                Assert.Contains("function menu(", l_obj.f_str_scriptsPagina(l_str_html))
+                Assert.Contains("function asignar(", l_obj.f_str_scriptsPagina(l_str_html))
             End Using
         End Sub
 

@@ -1,8 +1,10 @@
 <%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_FormularioSinGrilla.master" CodeBehind="~/samm_checkdest.aspx.vb" Inherits="website.forms_samm_checkdest" %>
 <%@ Register Src="~/controles/samm7/menuM.ascx" TagPrefix="uc" TagName="controles_samm7_menuM" %>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
+  <script type="text/javascript" src="../../js/Interfaz/plantillaCheckList.js"></script>
   <table border="0" cellpadding="2" cellspacing="0">
     <tr><td><uc:controles_samm7_menuM ID="menuFinal1" runat="server" /></td></tr>
+    <tr><td><ul id="ul_menuPlantillas"></ul></td></tr>
     <tr><td><asp:Label ID="lblTituloPlantilla" runat="server"></asp:Label></td></tr>
     <tr><td><asp:UpdatePanel ID="updPlantilla" runat="server"><ContentTemplate></ContentTemplate></asp:UpdatePanel></td></tr>
     <tr><td><asp:LinkButton ID="LinkButton1" runat="server"></asp:LinkButton></td></tr>
