@@ -9,7 +9,7 @@ Namespace sitio_pruebas.marcado
 
     ''' <summary>
     ''' Atributos e ítems del marcado que el código de las pantallas lee (issue 16): asociar un documento a su padre,
-    ''' enviar correo a usuarios elegidos.
+    ''' enviar correo a usuarios elegidos; los scripts que las páginas registran.
     ''' </summary>
     Public Class PruebasMarcado
         Implements IDisposable
@@ -207,6 +207,27 @@ Namespace sitio_pruebas.marcado
                 s_restaurarCorreo(l_str_marcaCorreo)
                 l_obj_escucha.Stop()
             End Try
+        End Sub
+
+        ''' <summary>
+        ''' Scripts que las páginas registran (issue 16): cada página sirve, en los scripts que incluye, las funciones que su
+        ''' código y su marcado llaman (sin ellas el bloque de scripts de inicio de Mono se corta y los botones no envían).
+        ''' </summary>
+        <Theory>
+        <InlineData("/forms/doc/doc_documento_ot.aspx", "otroCierreOT,f_habilitartxtDef,s_mostrarBocadilloElemento,s_iniciarReporteMasivo,s_cancelarReporteMasivo,eval_enter,recalcularFechaLimite")>
+        <InlineData("/forms/equ/equ_equipo.aspx", "setserial,resultadoEquipoSerial,clientErrorCallback,s_actualizarFechasEquipo,f_habilitartxt")>
+        <InlineData("/forms/cnt/cronogramaMantenimientoLight.aspx", "setAllVisitas,s_guardarCheck,s_guardarcheckTodo")>
+        <InlineData("/forms/cnt/cnt_contratoDetalleVisita.aspx", "habilitarEstrategia,habilitarDias,establecerPromedio")>
+        Public Sub Pagina_SirveLasFuncionesQueLlama(ByVal p_str_ruta As String, ByVal p_str_funciones As String)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = l_obj.f_str_get(p_str_ruta)
+                Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
+                Dim l_str_scripts As String = l_obj.f_str_scriptsPagina(l_str_html)
+                For Each l_str_funcion As String In p_str_funciones.Split(","c)
+                    Assert.Contains("function " & l_str_funcion & "(", l_str_scripts)
+                Next
+            End Using
         End Sub
 
     End Class

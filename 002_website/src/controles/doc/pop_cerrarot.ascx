@@ -19,8 +19,7 @@
     <td>
       <asp:Label ID="lbl_quienPaga" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_quienPaga" runat="server"></asp:DropDownList>
-      <div id="popCerrarOTdivOtroTercero" runat="server"></div>
-      <uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" />
+      <div id="popCerrarOTdivOtroTercero" runat="server"><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></div>
     </td>
   </tr>
   <tr id="tr_datosPRQdistribuidor" runat="server">
