@@ -625,6 +625,41 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE active = 1 AND id_equipo = @p0", l_int_equipo)))
         End Sub
 
+        ''' <summary>
+        ''' H4: el botón Prestar de la barra del préstamo solicitado abre la ventana con cada herramienta y su horómetro; al
+        ''' elegir la sucursal del cliente, escribir la lectura y aceptar, el préstamo queda prestado y la herramienta en la
+        ''' sucursal con esa lectura.
+        ''' </summary>
+        <Fact>
+        Public Sub Prestamo_PrestarDesdeLaBarra_LlevaLaHerramientaALaSucursal()
+            s_normalizarPadres()
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloPre"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo préstamo", "manejaHorometro", 1)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("Taladro"), "horometroActual", 100, "id_equipo", 0,
+                                                         "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClientePre"), "esCliente", 1, "id_zona", 0)
+            Dim l_str_sucursal As String = f_str_unico("SedePre")
+            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_sucursal, "sucursal_codigo", l_str_sucursal, "id_sucursal", 0, "id_zona", 0)
+            Dim l_int_prestamo As Integer = f_int_insertar("equ_prestamo", "prestamo", f_str_unico("Prestamo"), "id_estadoPrestamo", 1, "fechaPrestamo_ff", Now.AddDays(-1), "fechaCompromiso_ff", Now.AddDays(5))
+            f_int_insertar("equ_prestamo_equipo", "id_prestamo", l_int_prestamo, "id_equipo", l_int_equipo)
+            Dim l_str_ruta As String = "/forms/equ/equ_prestamo.aspx?id=" & l_int_prestamo
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_prestar As String = f_str_nombreControl(l_str_html, "$imb_prestar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_prestar & ".x", "2"}, {l_str_prestar & ".y", "2"}}))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_prestar.ascx$bus_sucursal", CStr(l_int_sucursal), l_str_sucursal, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "pop_prestar.ascx$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "pop_prestar.ascx$grd_horometro$ctl02$txt_horometro"), "120"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/equ/equ_prestamo.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(2, CInt(f_obj_escalar("SELECT id_estadoPrestamo FROM equ_prestamo WHERE id = @p0", l_int_prestamo)))
+            Assert.Equal(l_int_sucursal, CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+            Assert.Equal(120.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+        End Sub
+
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
         Private Shared Function f_str_rutaInforme(ByVal p_str_json As String) As String
             Dim l_str_sobre As String = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" &

@@ -7,7 +7,7 @@
   <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_herramientas" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_herramientas" runat="server" /></td></tr>
+  <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_herramientas" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_devolver" runat="server" SkinID="Devolver" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_devolverTodos" runat="server" SkinID="Devolver" /></td></tr>
