@@ -660,6 +660,103 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(120.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_int_equipo)))
         End Sub
 
+        ''' <summary>
+        ''' Pestaña del control bajo la página de la tabla, como la configura una instalación (fila tipo 1 con el permiso del
+        ''' administrador); devuelve su id para quitarla con s_quitarPestanas.
+        ''' </summary>
+        Private Function f_int_pestana(ByVal p_str_tabla As String, ByVal p_str_control As String) As Integer
+            Dim l_int_tab As Integer = f_int_insertar("gui_funcionalidad", "funcionalidad", p_str_control, "nombreControl", p_str_control, "nombreComando", p_str_control, "id_tipoFuncionalidad", 1, "orden", 9, "esMenu", 0, "esMvc", 0,
+                                                      "funcionalidad_codigo", p_str_control, "colorModulo", "", "url", "", "targetUrl", "", "toolTip", "", "urlFormulario", "", "urlImagen", "",
+                                                      "id_funcionalidad", CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = 3 AND nombreControl = @p0", p_str_tabla)))
+            f_int_insertar("seg_perfil_funcionalidad", "id_funcionalidad", l_int_tab, "id_perfil", 1)
+            Return l_int_tab
+        End Function
+
+        Private Sub s_quitarPestanas(ByVal ParamArray p_intV_tabs As Integer())
+            For Each l_int_tab As Integer In p_intV_tabs
+                s_ejecutar("DELETE FROM seg_perfil_funcionalidad WHERE id_funcionalidad = @p0; DELETE FROM gui_funcionalidad WHERE id = @p0", l_int_tab)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Contrato con un equipo y dos visitas manuales, con las pestañas de equipos y visitas del contrato (inc_equipos,
+        ''' inc_visitas); devuelve el id del contrato y deja en p_intV_ids la línea del equipo, las visitas y las pestañas.
+        ''' </summary>
+        Private Function f_int_contratoConPestanas(ByRef p_intV_ids As Integer()) As Integer
+            s_normalizarPadres()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCE"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
+            Dim l_int_contrato As Integer = f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "id_tercero", 0, "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(300))
+            Dim l_int_linea As Integer = f_int_insertar("cnt_contratoEquipo", "id_contrato", l_int_contrato, "id_equipo", l_int_equipo, "precioVisita", 10, "precioServicio", 20, "id_contratodetallevisita", 0, "fecha_ff", Today)
+            Dim l_lst As New List(Of Integer) From {l_int_linea}
+            For Each l_dat_visita As Date In {Today.AddDays(1), Today.AddDays(3)}
+                l_lst.Add(f_int_insertar("cnt_visitaFija", "fecha_ff", l_dat_visita, "id_contratoEquipo", l_int_linea, "id_documento.ot", 0, "id_catalogo.tempario", 0, "horometro", 0, "esPorTrabajo", 0, "id_contratoDetalleVisita", 0))
+            Next
+            l_lst.Add(f_int_pestana("cnt_contrato", "inc_equipos"))
+            l_lst.Add(f_int_pestana("cnt_contrato", "inc_visitas"))
+            p_intV_ids = l_lst.ToArray()
+            Return l_int_contrato
+        End Function
+
+        ''' <summary>Abre la página con el registro y pulsa la pestaña del control (postback de su enlace).</summary>
+        Private Function f_str_pestana(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_control As String) As String
+            Dim l_str_html As String = p_obj.f_str_get(p_str_ruta)
+            Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_" & p_str_control & ")&#39;")
+            Assert.True(l_obj_m.Success, "sin la pestaña " & p_str_control)
+            Return f_str_enviar(p_obj, p_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+        End Function
+
+        ''' <summary>
+        ''' Pestaña de equipos del contrato: lista cada equipo con sus precios de visita y servicio, y al aceptar guarda el
+        ''' precio escrito en la línea del equipo (la fila lleva su id).
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_PestanaEquipos_GuardaElPrecioDeLaVisita()
+            Dim l_intV_ids As Integer() = Nothing
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_equipos")
+                    Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "inc_equipos$bti_aceptar")
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {f_str_nombreControl(l_str_html, "grd_equipo$ctl02$txt_visita"), "15"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                    Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                End Using
+                Assert.Equal(15.0, CDbl(f_obj_escalar("SELECT precioVisita FROM cnt_contratoEquipo WHERE id = @p0", l_intV_ids(0))))
+            Finally
+                s_quitarPestanas(l_intV_ids(3), l_intV_ids(4))
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Pestaña de visitas del contrato: busca las visitas de la semana, elegir la primera (fila que lleva su id) habilita
+        ''' eliminarla, y su ventana la elimina sin tocar la otra.
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_PestanaVisitas_EliminaLaVisitaElegida()
+            Dim l_intV_ids As Integer() = Nothing
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_visitas")
+                    For Each l_str_boton As String In {"inc_visitas$bti_aceptar", "", "inc_visitas$bti_eliminar", "pop_eliminarVisita.ascx$bti_eliminar"}
+                        Dim l_dic As Dictionary(Of String, String)
+                        If l_str_boton = "" Then
+                            l_dic = New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(l_str_html, "([\w$]+\$grd_visitas)&#39;,&#39;Select\$0").Groups(1).Value}, {"__EVENTARGUMENT", "Select$0"}}
+                        Else
+                            Dim l_str_nombre As String = f_str_nombreControl(l_str_html, l_str_boton)
+                            l_dic = New Dictionary(Of String, String) From {{l_str_nombre & ".x", "2"}, {l_str_nombre & ".y", "2"}}
+                        End If
+                        l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
+                        Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                    Next
+                End Using
+                Assert.False(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(1))))
+                Assert.True(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(2))))
+            Finally
+                s_quitarPestanas(l_intV_ids(3), l_intV_ids(4))
+            End Try
+        End Sub
+
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
         Private Shared Function f_str_rutaInforme(ByVal p_str_json As String) As String
             Dim l_str_sobre As String = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" &
