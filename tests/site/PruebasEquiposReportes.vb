@@ -757,6 +757,40 @@ Namespace sitio_pruebas.alquiler
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Pestañas de la obra y del evento (inc_cantidades bajo dis_obra, inc_detalle bajo dis_evento, como las configura una
+        ''' instalación): en la obra se guarda la cantidad escrita para su concepto (la fila lleva su id); en un evento del
+        ''' equipo de la obra, el concepto de la obra con cantidad y valor queda como concepto del evento (la fila lleva el
+        ''' catálogo).
+        ''' </summary>
+        <Fact>
+        Public Sub ObraYEvento_PestanasDeConceptos_GuardanLasCantidades()
+            s_normalizarPadres()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoObra"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_int_obra As Integer = f_int_insertar("dis_obra", "obra", f_str_unico("Obra"), "fechaInicial_ff", Today, "fechaFinal_ff", Today.AddDays(30), "id_sucursal", 0)
+            f_int_insertar("dis_obra_equipo", "id_obra", l_int_obra, "id_equipo", l_int_equipo, "promedioEsperado", 0)
+            Dim l_int_catalogo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Cemento"), "precioVenta", 12, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_concepto As Integer = f_int_insertar("dis_obra_catalogo", "id_obra", l_int_obra, "id_catalogo", l_int_catalogo, "cantidad", 2, "valorUnitario", 12, "promedioDia", 1, "valorMinimo", 0, "valorMaximo", 0, "total", 0)
+            Dim l_int_evento As Integer = f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", f_str_unico("Evento"), "notas", "", "id_motivoEvento", 0, "id_estadoEvento", 0,
+                                                         "fechaHoraInicio_ff", Now, "duracion_hh", Now.AddHours(2))
+            Dim l_intV_tabs As Integer() = {f_int_pestana("dis_obra", "inc_cantidades"), f_int_pestana("dis_evento", "inc_detalle")}
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    For Each l_strV As String() In {New String() {"/forms/dis/dis_obra.aspx?id=" & l_int_obra, "inc_cantidades"}, New String() {"/forms/dis/dis_evento.aspx?id=" & l_int_evento, "inc_detalle"}}
+                        Dim l_str_html As String = f_str_pestana(l_obj, l_strV(0), l_strV(1))
+                        Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, l_strV(1) & "$bti_aceptar")
+                        l_str_html = f_str_enviar(l_obj, l_strV(0), l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                            {f_str_nombreControl(l_str_html, "grd_catalogo$ctl02$txt_cantidad"), "7"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                        Assert.Equal(l_strV(0).Split("?"c)(0), l_obj.f_str_rutaFinal())
+                    Next
+                End Using
+                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_obra_catalogo WHERE id = @p0", l_int_concepto)))
+                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0 AND id_catalogo = @p1", l_int_evento, l_int_catalogo)))
+            Finally
+                s_quitarPestanas(l_intV_tabs)
+            End Try
+        End Sub
+
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
         Private Shared Function f_str_rutaInforme(ByVal p_str_json As String) As String
             Dim l_str_sobre As String = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" &
