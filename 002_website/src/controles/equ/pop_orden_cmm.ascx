@@ -3,7 +3,7 @@
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_campos" runat="server"><Columns><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_orden" /> <asp:CheckBox ID="chk_mostrar" runat="server" /> <asp:TextBox ID="txt_orden" runat="server" /> <asp:HiddenField ID="hid_campo" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_campos" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_mostrar" runat="server" /> <asp:HiddenField ID="hid_campo" runat="server" Value='<%# Eval("campo") %>' /></ItemTemplate></asp:TemplateField><asp:BoundField DataField="campo" /><asp:BoundField DataField="valor" /><asp:TemplateField><ItemTemplate><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_orden" /> <asp:TextBox ID="txt_orden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:RadioButtonList ID="rdb_aplicar" runat="server"></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_Preview" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_vistaPrevia" runat="server" SkinID="VistaPrevia" /></td></tr>
