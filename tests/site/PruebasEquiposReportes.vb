@@ -625,6 +625,172 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_trazabilidad WHERE active = 1 AND id_equipo = @p0", l_int_equipo)))
         End Sub
 
+        ''' <summary>
+        ''' H4: el botón Prestar de la barra del préstamo solicitado abre la ventana con cada herramienta y su horómetro; al
+        ''' elegir la sucursal del cliente, escribir la lectura y aceptar, el préstamo queda prestado y la herramienta en la
+        ''' sucursal con esa lectura.
+        ''' </summary>
+        <Fact>
+        Public Sub Prestamo_PrestarDesdeLaBarra_LlevaLaHerramientaALaSucursal()
+            s_normalizarPadres()
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloPre"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo préstamo", "manejaHorometro", 1)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("Taladro"), "horometroActual", 100, "id_equipo", 0,
+                                                         "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClientePre"), "esCliente", 1, "id_zona", 0)
+            Dim l_str_sucursal As String = f_str_unico("SedePre")
+            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_sucursal, "sucursal_codigo", l_str_sucursal, "id_sucursal", 0, "id_zona", 0)
+            Dim l_int_prestamo As Integer = f_int_insertar("equ_prestamo", "prestamo", f_str_unico("Prestamo"), "id_estadoPrestamo", 1, "fechaPrestamo_ff", Now.AddDays(-1), "fechaCompromiso_ff", Now.AddDays(5))
+            f_int_insertar("equ_prestamo_equipo", "id_prestamo", l_int_prestamo, "id_equipo", l_int_equipo)
+            Dim l_str_ruta As String = "/forms/equ/equ_prestamo.aspx?id=" & l_int_prestamo
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_prestar As String = f_str_nombreControl(l_str_html, "$imb_prestar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_prestar & ".x", "2"}, {l_str_prestar & ".y", "2"}}))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_prestar.ascx$bus_sucursal", CStr(l_int_sucursal), l_str_sucursal, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "pop_prestar.ascx$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "pop_prestar.ascx$grd_horometro$ctl02$txt_horometro"), "120"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/equ/equ_prestamo.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(2, CInt(f_obj_escalar("SELECT id_estadoPrestamo FROM equ_prestamo WHERE id = @p0", l_int_prestamo)))
+            Assert.Equal(l_int_sucursal, CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+            Assert.Equal(120.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_int_equipo)))
+        End Sub
+
+        ''' <summary>
+        ''' Pestaña del control bajo la página de la tabla, como la configura una instalación (fila tipo 1 con el permiso del
+        ''' administrador); devuelve su id para quitarla con s_quitarPestanas.
+        ''' </summary>
+        Private Function f_int_pestana(ByVal p_str_tabla As String, ByVal p_str_control As String) As Integer
+            Dim l_int_tab As Integer = f_int_insertar("gui_funcionalidad", "funcionalidad", p_str_control, "nombreControl", p_str_control, "nombreComando", p_str_control, "id_tipoFuncionalidad", 1, "orden", 9, "esMenu", 0, "esMvc", 0,
+                                                      "funcionalidad_codigo", p_str_control, "colorModulo", "", "url", "", "targetUrl", "", "toolTip", "", "urlFormulario", "", "urlImagen", "",
+                                                      "id_funcionalidad", CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = 3 AND nombreControl = @p0", p_str_tabla)))
+            f_int_insertar("seg_perfil_funcionalidad", "id_funcionalidad", l_int_tab, "id_perfil", 1)
+            Return l_int_tab
+        End Function
+
+        Private Sub s_quitarPestanas(ByVal ParamArray p_intV_tabs As Integer())
+            For Each l_int_tab As Integer In p_intV_tabs
+                s_ejecutar("DELETE FROM seg_perfil_funcionalidad WHERE id_funcionalidad = @p0; DELETE FROM gui_funcionalidad WHERE id = @p0", l_int_tab)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Contrato con un equipo y dos visitas manuales, con las pestañas de equipos y visitas del contrato (inc_equipos,
+        ''' inc_visitas); devuelve el id del contrato y deja en p_intV_ids la línea del equipo, las visitas y las pestañas.
+        ''' </summary>
+        Private Function f_int_contratoConPestanas(ByRef p_intV_ids As Integer()) As Integer
+            s_normalizarPadres()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCE"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
+            Dim l_int_contrato As Integer = f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "id_tercero", 0, "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(300))
+            Dim l_int_linea As Integer = f_int_insertar("cnt_contratoEquipo", "id_contrato", l_int_contrato, "id_equipo", l_int_equipo, "precioVisita", 10, "precioServicio", 20, "id_contratodetallevisita", 0, "fecha_ff", Today)
+            Dim l_lst As New List(Of Integer) From {l_int_linea}
+            For Each l_dat_visita As Date In {Today.AddDays(1), Today.AddDays(3)}
+                l_lst.Add(f_int_insertar("cnt_visitaFija", "fecha_ff", l_dat_visita, "id_contratoEquipo", l_int_linea, "id_documento.ot", 0, "id_catalogo.tempario", 0, "horometro", 0, "esPorTrabajo", 0, "id_contratoDetalleVisita", 0))
+            Next
+            l_lst.Add(f_int_pestana("cnt_contrato", "inc_equipos"))
+            l_lst.Add(f_int_pestana("cnt_contrato", "inc_visitas"))
+            p_intV_ids = l_lst.ToArray()
+            Return l_int_contrato
+        End Function
+
+        ''' <summary>Abre la página con el registro y pulsa la pestaña del control (postback de su enlace).</summary>
+        Private Function f_str_pestana(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_control As String) As String
+            Dim l_str_html As String = p_obj.f_str_get(p_str_ruta)
+            Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_" & p_str_control & ")&#39;")
+            Assert.True(l_obj_m.Success, "sin la pestaña " & p_str_control)
+            Return f_str_enviar(p_obj, p_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+        End Function
+
+        ''' <summary>
+        ''' Pestaña de equipos del contrato: lista cada equipo con sus precios de visita y servicio, y al aceptar guarda el
+        ''' precio escrito en la línea del equipo (la fila lleva su id).
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_PestanaEquipos_GuardaElPrecioDeLaVisita()
+            Dim l_intV_ids As Integer() = Nothing
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_equipos")
+                    Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "inc_equipos$bti_aceptar")
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {f_str_nombreControl(l_str_html, "grd_equipo$ctl02$txt_visita"), "15"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                    Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                End Using
+                Assert.Equal(15.0, CDbl(f_obj_escalar("SELECT precioVisita FROM cnt_contratoEquipo WHERE id = @p0", l_intV_ids(0))))
+            Finally
+                s_quitarPestanas(l_intV_ids(3), l_intV_ids(4))
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Pestaña de visitas del contrato: busca las visitas de la semana, elegir la primera (fila que lleva su id) habilita
+        ''' eliminarla, y su ventana la elimina sin tocar la otra.
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_PestanaVisitas_EliminaLaVisitaElegida()
+            Dim l_intV_ids As Integer() = Nothing
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_visitas")
+                    For Each l_str_boton As String In {"inc_visitas$bti_aceptar", "", "inc_visitas$bti_eliminar", "pop_eliminarVisita.ascx$bti_eliminar"}
+                        Dim l_dic As Dictionary(Of String, String)
+                        If l_str_boton = "" Then
+                            l_dic = New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(l_str_html, "([\w$]+\$grd_visitas)&#39;,&#39;Select\$0").Groups(1).Value}, {"__EVENTARGUMENT", "Select$0"}}
+                        Else
+                            Dim l_str_nombre As String = f_str_nombreControl(l_str_html, l_str_boton)
+                            l_dic = New Dictionary(Of String, String) From {{l_str_nombre & ".x", "2"}, {l_str_nombre & ".y", "2"}}
+                        End If
+                        l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
+                        Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                    Next
+                End Using
+                Assert.False(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(1))))
+                Assert.True(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(2))))
+            Finally
+                s_quitarPestanas(l_intV_ids(3), l_intV_ids(4))
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Pestañas de la obra y del evento (inc_cantidades bajo dis_obra, inc_detalle bajo dis_evento, como las configura una
+        ''' instalación): en la obra se guarda la cantidad escrita para su concepto (la fila lleva su id); en un evento del
+        ''' equipo de la obra, el concepto de la obra con cantidad y valor queda como concepto del evento (la fila lleva el
+        ''' catálogo).
+        ''' </summary>
+        <Fact>
+        Public Sub ObraYEvento_PestanasDeConceptos_GuardanLasCantidades()
+            s_normalizarPadres()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoObra"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_int_obra As Integer = f_int_insertar("dis_obra", "obra", f_str_unico("Obra"), "fechaInicial_ff", Today, "fechaFinal_ff", Today.AddDays(30), "id_sucursal", 0)
+            f_int_insertar("dis_obra_equipo", "id_obra", l_int_obra, "id_equipo", l_int_equipo, "promedioEsperado", 0)
+            Dim l_int_catalogo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Cemento"), "precioVenta", 12, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_concepto As Integer = f_int_insertar("dis_obra_catalogo", "id_obra", l_int_obra, "id_catalogo", l_int_catalogo, "cantidad", 2, "valorUnitario", 12, "promedioDia", 1, "valorMinimo", 0, "valorMaximo", 0, "total", 0)
+            Dim l_int_evento As Integer = f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", f_str_unico("Evento"), "notas", "", "id_motivoEvento", 0, "id_estadoEvento", 0,
+                                                         "fechaHoraInicio_ff", Now, "duracion_hh", Now.AddHours(2))
+            Dim l_intV_tabs As Integer() = {f_int_pestana("dis_obra", "inc_cantidades"), f_int_pestana("dis_evento", "inc_detalle")}
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    For Each l_strV As String() In {New String() {"/forms/dis/dis_obra.aspx?id=" & l_int_obra, "inc_cantidades"}, New String() {"/forms/dis/dis_evento.aspx?id=" & l_int_evento, "inc_detalle"}}
+                        Dim l_str_html As String = f_str_pestana(l_obj, l_strV(0), l_strV(1))
+                        Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, l_strV(1) & "$bti_aceptar")
+                        l_str_html = f_str_enviar(l_obj, l_strV(0), l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                            {f_str_nombreControl(l_str_html, "grd_catalogo$ctl02$txt_cantidad"), "7"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                        Assert.Equal(l_strV(0).Split("?"c)(0), l_obj.f_str_rutaFinal())
+                    Next
+                End Using
+                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_obra_catalogo WHERE id = @p0", l_int_concepto)))
+                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0 AND id_catalogo = @p1", l_int_evento, l_int_catalogo)))
+            Finally
+                s_quitarPestanas(l_intV_tabs)
+            End Try
+        End Sub
+
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
         Private Shared Function f_str_rutaInforme(ByVal p_str_json As String) As String
             Dim l_str_sobre As String = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" &
