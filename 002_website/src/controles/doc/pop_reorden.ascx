@@ -4,7 +4,7 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_bodega" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
-  <tr><td><asp:GridView ID="grd_items" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_idCatalogo" runat="server" /> <asp:TextBox ID="txt_sugerido" runat="server" /> <asp:Label ID="lbl_catalogo" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_items" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdd_idCatalogo" runat="server" Value='<%# Eval("id_catalogo") %>' /> <asp:TextBox ID="txt_sugerido" runat="server" Text='<%# Eval("sugerir") %>' /> <asp:Label ID="lbl_catalogo" runat="server" Text='<%# Eval("catalogo") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
 </table>
