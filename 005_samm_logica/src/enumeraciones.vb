@@ -550,7 +550,6 @@
         [OrdenTrabajoInterno] = 2
         [doc_OT] = 2
         [enu_7_ot] = 2
-        [intV_ordenServicioEjecucion] = 2
         [orden_trabajo] = 2
         [Ordenes_Servicio] = 2
         [OrdenTrabajoExterno] = 2
@@ -558,27 +557,31 @@
         [DOCUMENTO_REQUISICION] = 3
         [requisicionDeCompra] = 3
         [solicitudDeRepuesto] = 3
-        [requisicion] = 3
         [enu_8_requisicion] = 3
+        [requisicion] = 3
         [COT_COMP] = 4
         [cot] = 4
         [solReCotizacion] = 4
         [documento_cotizacion] = 4
-        [cotizacion] = 4
         [COT_VENT] = 4
+        [cotizacion] = 4
         [enu_4_cotizacion] = 4
         [entradaInventario] = 5
         [entradas] = 5
         [InventarioEntrada] = 5
         [recepcionEntrada] = 5
-        [entrada] = 5
         [devolucion] = 5
+        [entrada] = 5
         [DOCUMENTO_ENTRADA] = 5
         [ingresoEquipoReparacion] = 5
         [compras_inventario] = 5
         [dev] = 5
         [Entrada_de_inventario] = 5
         [Documento] = 5
+        ' La entrada que recibe equipos: sus ítems de equipo piden seriales (la columna de seriales solo se ve en la entrada).
+        ' Con ella el grupo 5 crece y los grupos 3 y 4 retroceden: requisicion, cotizacion y entrada bajan un puesto para
+        ' seguir donde cae la búsqueda binaria.
+        [intV_ordenServicioEjecucion] = 5
         [remision_salida] = 6
         [enu_6_ordenSalida] = 6
         [salidas] = 6

@@ -11,7 +11,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
-  <tr><td><asp:GridView ID="grv_programacion" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:CheckBox ID="chb_habilitarT" runat="server" /> <asp:Label ID="lblId" runat="server"></asp:Label> <asp:TextBox ID="txt_serial" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grv_programacion" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_habilitarT" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /> <asp:Label ID="lblId" runat="server" Text='<%# Eval("id") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="equ_equipo_equipo" /><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_serial" runat="server" Text='<%# Eval("equ_equipo_equipo_serial") %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
