@@ -6,7 +6,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="btiImprimir" runat="server" SkinID="Imprimir" /></td></tr>
-  <tr><td><asp:GridView ID="grvTraslados" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idDocumento" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grvTraslados" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_idDocumento" runat="server" Text='<%# Eval("id_documento") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr><td><asp:Panel ID="pnlCrear" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>

@@ -44,3 +44,5 @@ function s_checkTodoEquipo(chk, grilla, n) {
 
 // Igual, con el id de la grilla (archivos adjuntos, devolución de préstamos).
 function habilitarTodos(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
+// Igual, para las prioridades de un subtipo de documento.
+function habilitarTodosFuncionalidad(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
