@@ -148,6 +148,41 @@ Namespace sitio_pruebas.documentos
                             " where not exists (select 1 from gen_config where modulo = @m and config = @c)", "@m", p_str_modulo, "@c", p_str_config, "@v", p_str_valor)
         End Sub
 
+        ''' <summary>
+        ''' Artículos con existencias en una bodega, de un subtipo nuevo del tipo de catálogo dado; subtipo, bodega y artículos
+        ''' se llaman p_str_nombre (los artículos más su existencia). Devuelve los ids de los artículos.
+        ''' </summary>
+        Friend Function f_lst_articulos(ByVal p_str_nombre As String, ByVal p_int_tipoCatalogo As Integer, ByVal ParamArray p_intV_existencias() As Integer) As List(Of Integer)
+            f_obj_consultar("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) values ('01', '', 1, @n, @t)", "@n", p_str_nombre, "@t", p_int_tipoCatalogo)
+            f_obj_consultar("insert into gen_bodega (eid, uid, active, bodega, salidasEnRojo) values ('01', '', 1, @n, 0)", "@n", p_str_nombre)
+            Dim l_lst_catalogos As New List(Of Integer)
+            For Each l_int_existencia As Integer In p_intV_existencias
+                f_obj_consultar("insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_subTipoCatalogo) select '01', '', 1, @c, id_tipoCatalogo, id from cat_subtipoCatalogo where subtipoCatalogo = @n",
+                                "@c", p_str_nombre & l_int_existencia, "@n", p_str_nombre)
+                l_lst_catalogos.Add(f_int_consultar("select id from cat_catalogo where catalogo = @c", "@c", p_str_nombre & l_int_existencia))
+                f_obj_consultar("insert into cat_catalogo_bodega (eid, uid, active, id_catalogo, id_bodega, existencia) select '01', '', 1, @c, id, @e from gen_bodega where bodega = @n",
+                                "@c", l_lst_catalogos.Last(), "@e", l_int_existencia, "@n", p_str_nombre)
+            Next
+            Return l_lst_catalogos
+        End Function
+
+        ''' <summary>
+        ''' Búsqueda múltiple (p_str_buscador: nombre del control terminado en $): se abre, se filtra por el texto, se marcan las
+        ''' filas de los ids dados y se acepta. Devuelve la página después de aceptar.
+        ''' </summary>
+        Friend Function f_str_buscarYMarcar(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_str_buscador As String, ByVal p_str_texto As String, ByVal p_lst_ids As List(Of Integer)) As String
+            Dim l_str_html As String = f_str_enviar(p_obj_cliente, p_str_ruta, p_str_html, f_dic_boton(p_str_buscador & "bti_busqueda"))
+            Dim l_dic As Dictionary(Of String, String) = f_dic_boton(p_str_buscador & "imb_buscar")
+            l_dic(p_str_buscador & "grd_buscar$ctl02$txt_buscar") = p_str_texto
+            l_str_html = f_str_enviar(p_obj_cliente, p_str_ruta, l_str_html, l_dic)
+            l_dic = f_dic_boton(p_str_buscador & "imb_aceptar")
+            For Each l_obj_fila As Match In Regex.Matches(l_str_html, Regex.Escape(p_str_buscador.Replace("$", "_")) & "grd_busquedaMultiple_(ctl\d+)_lbl_id"">(\d+)<")
+                If p_lst_ids.Contains(CInt(l_obj_fila.Groups(2).Value)) Then l_dic(p_str_buscador & "grd_busquedaMultiple$" & l_obj_fila.Groups(1).Value & "$chb_seleccionar") = "on"
+            Next
+            Assert.Equal(2 + p_lst_ids.Count, l_dic.Count)
+            Return f_str_enviar(p_obj_cliente, p_str_ruta, l_str_html, l_dic)
+        End Function
+
         ''' <summary>Id del último documento del subtipo (0 si no hay).</summary>
         Friend Function f_int_documento(ByVal p_int_subtipo As Integer) As Integer
             Return f_int_consultar("select max(id) from doc_documento where id_subtipoDocumento = @s", "@s", p_int_subtipo)
@@ -429,33 +464,14 @@ Namespace sitio_pruebas.documentos
 
                 ' dos artículos con existencias en una bodega, de un subtipo del tipo de catálogo Repuesto de la semilla; el botón Ítems de la salida lleva a sus líneas
                 Dim l_str_articulo As String = "Articulo" & f_str_unico()
-                f_obj_consultar("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) values ('01', '', 1, @n, @t)", "@n", l_str_articulo, "@t", CInt(samm_logica.enu_tipoCatalogo.repuesto))
-                f_obj_consultar("insert into gen_bodega (eid, uid, active, bodega, salidasEnRojo) values ('01', '', 1, @n, 0)", "@n", l_str_articulo)
-                Dim l_lst_catalogos As New List(Of Integer)
-                For Each l_int_existencia As Integer In {10, 20}
-                    f_obj_consultar("insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_subTipoCatalogo) select '01', '', 1, @c, id_tipoCatalogo, id from cat_subtipoCatalogo where subtipoCatalogo = @n",
-                                    "@c", l_str_articulo & l_int_existencia, "@n", l_str_articulo)
-                    l_lst_catalogos.Add(f_int_consultar("select id from cat_catalogo where catalogo = @c", "@c", l_str_articulo & l_int_existencia))
-                    f_obj_consultar("insert into cat_catalogo_bodega (eid, uid, active, id_catalogo, id_bodega, existencia) select '01', '', 1, @c, id, @e from gen_bodega where bodega = @n",
-                                    "@c", l_lst_catalogos.Last(), "@e", l_int_existencia, "@n", l_str_articulo)
-                Next
+                Dim l_lst_catalogos As List(Of Integer) = f_lst_articulos(l_str_articulo, CInt(samm_logica.enu_tipoCatalogo.repuesto), 10, 20)
                 Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
                 Assert.Matches("forms/doc/itemDocumento\.aspx\?d=" & l_int_doc & "(&#39;|')", l_str_html)
                 l_str_html = l_obj.f_str_get(l_str_ruta)
                 Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
 
                 ' búsqueda de catálogo: se abre, se filtra por el nombre, se marcan los dos y se acepta
-                Const CATALOGO As String = "ctl00$cph_general$bus_catalogo$"
-                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(CATALOGO & "bti_busqueda"))
-                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(CATALOGO & "imb_buscar")
-                l_dic(CATALOGO & "grd_buscar$ctl02$txt_buscar") = l_str_articulo
-                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
-                l_dic = f_dic_boton(CATALOGO & "imb_aceptar")
-                For Each l_obj_fila As Match In Regex.Matches(l_str_html, "bus_catalogo_grd_busquedaMultiple_(ctl\d+)_lbl_id"">(\d+)<")
-                    If l_lst_catalogos.Contains(CInt(l_obj_fila.Groups(2).Value)) Then l_dic(CATALOGO & "grd_busquedaMultiple$" & l_obj_fila.Groups(1).Value & "$chb_seleccionar") = "on"
-                Next
-                Assert.Equal(4, l_dic.Count)
-                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                l_str_html = f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$bus_catalogo$", l_str_articulo, l_lst_catalogos)
 
                 ' una línea por artículo, cantidad 1, y la grilla compara cada cantidad con la existencia de su artículo
                 Assert.Equal("/forms/doc/itemDocumento.aspx", l_obj.f_str_rutaFinal())
@@ -531,6 +547,133 @@ Namespace sitio_pruebas.documentos
                     Assert.Matches("id=""[^""]*grd_itemDocumento_ctl0[23]_lbl_id"">" & l_int_linea & "<", l_str_html)
                 Next
                 Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
+            End Using
+        End Sub
+
+        ' Entrada por ajuste: "Calcular" de sus ítems abre el conteo de cada línea junto a la existencia de su bodega; el conteo
+        ' digitado queda en el detalle de la línea y la diferencia con la existencia en su cantidad; la línea sin contar no cambia.
+        <Fact>
+        Public Sub EntradaPorAjuste_Calcular_GuardaElConteoYSuDiferenciaConLaExistencia()
+            Dim l_int_subtipo As Integer = f_int_subtipo(ENTRADA, 0, f_int_estado(ENTRADA, 1, True))
+            Dim l_str_articulo As String = "Conteo" & f_str_unico()
+            Dim l_lst_catalogos As List(Of Integer) = f_lst_articulos(l_str_articulo, CInt(samm_logica.enu_tipoCatalogo.repuesto), 10, 4)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_entrada", l_int_subtipo, New Dictionary(Of String, String) From {{"rbl_esPorAjuste", "1"}})
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                f_str_buscarYMarcar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_general$bus_catalogo$", l_str_articulo, l_lst_catalogos)
+                ' las líneas van a la bodega de los artículos
+                f_obj_consultar("update doc_itemDocumento set id_bodega = (select id from gen_bodega where bodega = @n) where id_documento = @d", "@n", l_str_articulo, "@d", l_int_doc)
+
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), f_dic_boton("ctl00$cph_general$bti_calcular"))
+                Dim l_obj_fila As Match = Regex.Match(l_str_html, "grv_programacion_(ctl\d+)_lbl_existencia"">10<")
+                Assert.True(l_obj_fila.Success, "sin la fila del artículo con existencia 10")
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton("ctl00$cph_general$pop$doc/pop_calcularInventario.ascx$bti_aceptar")
+                l_dic("ctl00$cph_general$pop$doc/pop_calcularInventario.ascx$grv_programacion$" & l_obj_fila.Groups(1).Value & "$txt_cantidadPlaneado") = "12"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+
+                Const LINEA As String = "select {0} from doc_itemDocumento where id_documento = @d and id_catalogo = @c"
+                Assert.Equal("12", CStr(f_obj_consultar(String.Format(LINEA, "detalle"), "@d", l_int_doc, "@c", l_lst_catalogos(0))))
+                Assert.Equal(2.0, CDbl(f_obj_consultar(String.Format(LINEA, "cantidadPlaneado"), "@d", l_int_doc, "@c", l_lst_catalogos(0))))
+                Assert.Equal(1.0, CDbl(f_obj_consultar(String.Format(LINEA, "cantidadPlaneado"), "@d", l_int_doc, "@c", l_lst_catalogos(1))))
+            End Using
+        End Sub
+
+        ' Reorden de una solicitud de servicio: al elegir la bodega se listan sus artículos bajo el mínimo con la cantidad sugerida;
+        ' aceptar agrega una línea por artículo con cantidad, y no la del que se dejó en cero.
+        <Fact>
+        Public Sub Solicitud_Reorden_AgregaLosArticulosBajoElMinimoDeLaBodega()
+            Dim l_int_subtipo As Integer = f_int_subtipo(SOLICITUD, 0, f_int_estado(SOLICITUD, 1, True))
+            Dim l_str_articulo As String = "Reorden" & f_str_unico()
+            Dim l_lst_catalogos As List(Of Integer) = f_lst_articulos(l_str_articulo, CInt(samm_logica.enu_tipoCatalogo.repuesto), 10, 4)
+            f_obj_consultar("update cat_catalogo_bodega set existenciaMinima = 15, reservado = 0, enOrdenes = 0 where id_catalogo in (@a, @b)", "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1))
+            Dim l_int_bodega As Integer = f_int_consultar("select id from gen_bodega where bodega = @n", "@n", l_str_articulo)
+            Const POP As String = "ctl00$cph_general$pop$doc/pop_reorden.ascx$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_solicitud", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), f_dic_boton("ctl00$cph_general$bti_reorden"))
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", POP & "bus_bodega$drpListado"}, {"__EVENTARGUMENT", ""}, {POP & "bus_bodega$drpListado", CStr(l_int_bodega)}, {POP & "bus_bodega$hdi_drpselect", CStr(l_int_bodega)}})
+
+                ' sugerido = mínimo - existencia: 5 y 11; el segundo se deja en cero
+                Assert.Matches("value=""5"" name=""[^""]*grd_items\$ctl\d+\$txt_sugerido""", l_str_html)
+                Dim l_obj_sugerido As Match = Regex.Match(l_str_html, "value=""11"" name=""([^""]*grd_items\$ctl\d+\$txt_sugerido)""")
+                Assert.True(l_obj_sugerido.Success, "sin la fila del artículo con existencia 4")
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(POP & "bti_aceptar")
+                l_dic(l_obj_sugerido.Groups(1).Value) = "0"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+
+                Assert.Equal(5.0, CDbl(f_obj_consultar("select cantidadPlaneado from doc_itemDocumento where active = 1 and id_documento = @d and id_catalogo = @c", "@d", l_int_doc, "@c", l_lst_catalogos(0))))
+                Assert.Equal(0, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d and id_catalogo = @c", "@d", l_int_doc, "@c", l_lst_catalogos(1)))
+            End Using
+        End Sub
+
+        ' Seriales de la entrada: la línea de un equipo muestra su botón de seriales; en la ventana se busca y marca el equipo
+        ' recibido, aceptar lo asocia a la línea y lo lista con su serial, que se corrige y se guarda en el equipo.
+        <Fact>
+        Public Sub Entrada_SerialesDeUnaLineaDeEquipo_AsociaElEquipoYGuardaSuSerial()
+            Dim l_int_subtipo As Integer = f_int_subtipo(ENTRADA, 0, f_int_estado(ENTRADA, 1, True))
+            Dim l_str_modelo As String = "Modelo" & f_str_unico()
+            Dim l_int_modelo As Integer = f_lst_articulos(l_str_modelo, CInt(samm_logica.enu_tipoCatalogo.EQUIPO), 0)(0)
+            f_obj_consultar("insert into equ_equipo (eid, uid, active, equipo, equipo_serial, id_tercero, id_sucursal, id_equipo, `id_catalogo.equipo`) values ('01', '', 1, @n, 'S-1', 0, 0, 0, @m)", "@n", l_str_modelo & "A", "@m", l_int_modelo)
+            Dim l_int_equipo As Integer = f_int_consultar("select id from equ_equipo where equipo = @n", "@n", l_str_modelo & "A")
+            Const POP As String = "ctl00$cph_general$pop$doc/pop_equiposSeriales.ascx$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_entrada", l_int_subtipo, New Dictionary(Of String, String) From {{"rbl_esPorAjuste", "0"}})
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                f_str_buscarYMarcar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_general$bus_catalogo$", l_str_modelo, New List(Of Integer) From {l_int_modelo})
+
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_boton As Match = Regex.Match(l_str_html, "name=""([^""]*\$imbSerial)""")
+                Assert.True(l_obj_boton.Success, "la línea del equipo no muestra el botón de seriales")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(l_obj_boton.Groups(1).Value))
+                l_str_html = f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, POP & "bus_equipo$", l_str_modelo, New List(Of Integer) From {l_int_equipo})
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(POP & "bti_aceptar"))
+                Assert.Equal(1, f_int_consultar("select count(*) from equ_equipo_itemDocumento where active = 1 and id_equipo = @e", "@e", l_int_equipo))
+                Assert.Contains("value=""S-1""", l_str_html)
+
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(POP & "bti_aceptar")
+                l_dic(POP & "grv_programacion$ctl02$txt_serial") = "S-1B"
+                l_dic(POP & "grv_programacion$ctl02$chb_habilitar") = "on"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                Assert.Equal("S-1B", CStr(f_obj_consultar("select equipo_serial from equ_equipo where id = @e", "@e", l_int_equipo)))
+            End Using
+        End Sub
+
+        ' Historial de catálogos: en un documento cuyo subtipo lee el subtipo de otro, elegir un artículo que ese otro documento ya
+        ' tiene abre la ventana con el artículo y ese documento; marcarlo y aceptar lo agrega como línea.
+        <Fact>
+        Public Sub Items_ArticuloConHistorial_MuestraSusDocumentosYLoAgrega()
+            Dim l_int_subtipoEntrada As Integer = f_int_subtipo(ENTRADA, 0, f_int_estado(ENTRADA, 1, True))
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, f_int_estado(REQUISICION, 1, True))
+            f_obj_consultar("insert into doc_subtipoLectura (eid, uid, active, id_subtipoDocumento, id_subtipoDocumento_origen) values ('01', '', 1, @s, @o)", "@s", l_int_subtipo, "@o", l_int_subtipoEntrada)
+            Dim l_str_articulo As String = "Historial" & f_str_unico()
+            Dim l_lst_catalogos As List(Of Integer) = f_lst_articulos(l_str_articulo, CInt(samm_logica.enu_tipoCatalogo.repuesto), 5)
+            Const POP As String = "ctl00$cph_general$pop$doc/pop_documentoCatalogos.ascx$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_entrada", l_int_subtipoEntrada, New Dictionary(Of String, String) From {{"rbl_esPorAjuste", "0"}})
+                Dim l_int_entrada As Integer = f_int_documento(l_int_subtipoEntrada)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_entrada
+                f_str_buscarYMarcar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_general$bus_catalogo$", l_str_articulo, l_lst_catalogos)
+
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                l_str_ruta = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                Dim l_str_html As String = f_str_buscarYMarcar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_general$bus_catalogo$", l_str_articulo, l_lst_catalogos)
+                Assert.Contains("doc_documento.aspx?id=" & l_int_entrada & "'", l_str_html)
+                Assert.Equal(0, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d", "@d", l_int_doc))
+
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(POP & "bti_aceptar")
+                l_dic(POP & "grvCatalogos$ctl02$chb_habilitar") = "on"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                Assert.Equal(1, f_int_consultar("select count(*) from doc_itemDocumento where active = 1 and id_documento = @d and id_catalogo = @c", "@d", l_int_doc, "@c", l_lst_catalogos(0)))
             End Using
         End Sub
 
