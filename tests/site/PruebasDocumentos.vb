@@ -546,6 +546,10 @@ Namespace sitio_pruebas.documentos
                 For Each l_int_linea As Integer In {l_int_item, f_int_consultar("select min(id) from doc_itemDocumento where id_documento = @d", "@d", l_int_doc)}
                     Assert.Matches("id=""[^""]*grd_itemDocumento_ctl0[23]_lbl_id"">" & l_int_linea & "<", l_str_html)
                 Next
+
+                ' el botón Duplicar de una fila agrega la copia de su línea
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton("ctl00$cph_general$grd_itemDocumento$ctl02$bti_duplicar"))
+                Assert.Equal(3, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d and active = 1", "@d", l_int_doc))
                 Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
             End Using
         End Sub

@@ -72,7 +72,7 @@
         <asp:CheckBox ID="chb_mostrarUbicacionesExistencia" runat="server" AutoPostBack="true" />
         <asp:CheckBox ID="chb_mostrarUltimosRepuestos" runat="server" AutoPostBack="true" />
         <asp:GridView ID="grd_itemDocumento" runat="server" AutoGenerateColumns="False" ShowFooter="True"><Columns>
-          <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" /> <samm:BotonImagen ID="bti_historico" runat="server" SkinID="Historial" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><samm:BotonImagen ID="bti_duplicar" runat="server" SkinID="Duplicar" CommandName="duplicar" CommandArgument='<%# Eval("id") %>' /> <samm:BotonImagen ID="bti_historico" runat="server" SkinID="Historial" CommandName="historico" CommandArgument='<%# Eval("id") %>' /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_habilitar" runat="server" /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id_itemDoc" runat="server" Text='<%# Eval("id_itemDoc") %>'></asp:Label></ItemTemplate></asp:TemplateField>
