@@ -110,21 +110,41 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla.
+        ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
+        ' del usuario el orden elegido (cada fila lleva el nombre de su columna en lbl_n_col).
         <Fact>
-        Public Sub FormNuevo_Columnas_ListaLasColumnasDeLaTabla()
+        Public Sub FormNuevo_Columnas_ListaLasColumnasYGuardaElOrdenElegido()
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-
-                Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?t=col&nc=cat_marca")
+                Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?t=col&nc=cat_marca"
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
 
                 Assert.Equal("/forms/general/formNuevo.aspx", l_obj.f_str_rutaFinal())
                 Dim l_str_texto As String = System.Net.WebUtility.HtmlDecode(Regex.Replace(l_str_html.Substring(Math.Max(0, l_str_html.IndexOf("grd_columnas"))), "<[^>]+>", " "))
                 Assert.Contains(" marca_codigo ", l_str_texto)
                 Assert.Contains(" Código de marca ", l_str_texto)
-                Assert.Contains("$grd_columnas$", l_str_html)
+                ' el código primero, la marca después; las demás columnas ocultas (0)
+                Dim l_dic As New Dictionary(Of String, String)
+                For Each l_obj_m As Match In Regex.Matches(l_str_html, "name=""([^""]*\$drp_posicion)"".*?</select>\s*<span[^>]*>([^<]*)<", RegexOptions.Singleline)
+                    l_dic(l_obj_m.Groups(1).Value) = If(l_obj_m.Groups(2).Value = "marca_codigo", "1", If(l_obj_m.Groups(2).Value = "marca", "2", "0"))
+                Next
+                Assert.True(l_dic.Count > 2, "sin las listas de posición")
+                Dim l_str_antes As String = f_str_preferenciasAdmin()
+                Try
+                    f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*\$imb_aceptar)""").Groups(1).Value, l_dic)
+                    Assert.Contains(":preferencia:samm_orden(cat_marca)=valor=id, marca_codigo, marca", f_str_preferenciasAdmin())
+                Finally
+                    ' la grilla de marcas de las demás pruebas vuelve a sus columnas
+                    ClienteSitio.f_obj_escalar("update seg_usuario set preferencias = @p where usuario = 'admin'", "@p", l_str_antes)
+                End Try
             End Using
         End Sub
+
+        ''' <summary>Preferencias guardadas del administrador (seg_usuario.preferencias) como texto.</summary>
+        Private Shared Function f_str_preferenciasAdmin() As String
+            Dim l_obj As Object = ClienteSitio.f_obj_escalar("select preferencias from seg_usuario where usuario = @u", "@u", "admin")
+            Return If(TypeOf l_obj Is Byte(), System.Text.Encoding.Default.GetString(CType(l_obj, Byte())), "")
+        End Function
 
         ' C1: el registro elegido (?id=) queda en edición y guarda el cambio.
         <Fact>

@@ -8,7 +8,7 @@
         <tr id="trBarraTitulo" runat="server">
           <td>
             <asp:Label ID="lbl_tituloPopup" runat="server"></asp:Label>
-            <asp:GridView ID="grd_columnas" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:DropDownList ID="drp_posicion" runat="server" /> <asp:Label ID="lbl_n_col" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            <asp:GridView ID="grd_columnas" runat="server" AutoGenerateColumns="false"><Columns><asp:BoundField DataField="columna" HeaderText="Columna" /><asp:TemplateField HeaderText="Posición"><ItemTemplate><asp:DropDownList ID="drp_posicion" runat="server" /> <asp:Label ID="lbl_n_col" runat="server" Text='<%# Eval("n_columna") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="posicionActual" HeaderText="Actual" /></Columns></asp:GridView>
             <samm:BotonImagen ID="imb_aceptar" runat="server" SkinID="Aceptar" />
             <asp:Label ID="lbl_ocultarTodos" runat="server"></asp:Label>
           </td>

@@ -44,3 +44,26 @@ function s_checkTodoEquipo(chk, grilla, n) {
 
 // Igual, con el id de la grilla (archivos adjuntos, devolución de préstamos).
 function habilitarTodos(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
+
+// Ventana de columnas (editarColumnas.ascx): la lista de posición de la fila fila (de n) cambió; las demás listas de la
+// grilla idGrilla corren su posición para que las columnas mostradas sigan numeradas 1, 2, 3... sin repetir (0 = Ocultar).
+function Reorder(lista, fila, n) {
+    var g = document.getElementById(idGrilla);
+    if (!g) { return; }
+    var listas = g.getElementsByTagName('select');
+    var antes = lista.getAttribute('data-posicion');
+    if (antes == null) { for (var k = 0; k < lista.options.length; k++) { if (lista.options[k].defaultSelected) { antes = lista.options[k].value; } } }
+    var a = parseInt(antes, 10) || 0, d = parseInt(lista.value, 10) || 0;
+    for (var i = 0; i < listas.length && i < n; i++) {
+        var l = listas[i]; if (l == lista) { continue; }
+        var p = parseInt(l.getAttribute('data-posicion') || l.value, 10) || 0;
+        if (p == 0) { l.setAttribute('data-posicion', '0'); continue; }
+        if (a == 0 && d > 0 && p >= d) { p++; }
+        else if (a > 0 && d == 0 && p > a) { p--; }
+        else if (a > 0 && d > a && p > a && p <= d) { p--; }
+        else if (a > 0 && d > 0 && d < a && p >= d && p < a) { p++; }
+        if (p > n) { p = 0; }
+        l.value = String(p); l.setAttribute('data-posicion', String(p));
+    }
+    lista.setAttribute('data-posicion', String(d));
+}
