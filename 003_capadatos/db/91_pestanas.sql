@@ -52,6 +52,14 @@ UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Usuarios', 'inc_usuario
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Remitentes', 'inc_remitenteCorreo', 0, 0, p.`id`, 1, 2, 'inc_remitenteCorreo', 'inc_remitenteCorreo', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'gen_envioCorreo'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Parámetros', 'inc_parametros', 0, 0, p.`id`, 1, 2, 'inc_parametros', 'inc_parametros', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'lic_licencia';
 
+-- Definición de reportes (rep_reporte): campos, indicadores, opciones y orígenes de datos del reporte (rep/inc_*.ascx, que filtran
+-- por id_reporte y abren sus ventanas pop_* desde la pestaña).
+INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
+SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Campos', 'inc_campoReporte', 0, 0, p.`id`, 1, 2, 'inc_campoReporte', 'inc_campoReporte', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'rep_reporte'
+UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Indicadores', 'inc_indicador', 0, 0, p.`id`, 1, 3, 'inc_indicador', 'inc_indicador', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'rep_reporte'
+UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Opciones', 'inc_opcionReporte', 0, 0, p.`id`, 1, 4, 'inc_opcionReporte', 'inc_opcionReporte', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'rep_reporte'
+UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Orígenes de datos', 'inc_origenDato', 0, 0, p.`id`, 1, 5, 'inc_origenDato', 'inc_origenDato', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'rep_reporte';
+
 -- Reporte técnico: secciones de la página (~/controles/ort/<nombreControl>.ascx) y, bajo inc_equipo, las pestañas del equipo
 -- (ort_inc_equipo.s_seleccionarTab carga la que termina en el argumento: variables, fallas, tiempos, pendientes, observaciones).
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)

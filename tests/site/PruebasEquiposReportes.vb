@@ -397,6 +397,38 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' I4: las pestañas de la definición de un informe (campos, indicadores, opciones, orígenes de datos) listan sus filas; elegir
+        ''' la segunda y Editar abre su ventana con ese registro (cada fila lleva su id en lbl_id).
+        ''' </summary>
+        <Theory>
+        <InlineData("campoReporte")>
+        <InlineData("indicador")>
+        <InlineData("opcionReporte")>
+        <InlineData("origenDato")>
+        Public Sub DefinicionInformes_PestanaElegirFilaYEditar_AbreEseRegistro(ByVal p_str_entidad As String)
+            Dim l_int_informe As Integer = f_int_insertar("rep_reporte", "reporte", f_str_unico("InformePest"), "reporte_codigo", f_str_unico("IP"), "id_funcionalidad", 0)
+            Dim l_str_segundo As String = f_str_unico("Segundo")
+            f_int_insertar("rep_" & p_str_entidad, "id_reporte", l_int_informe, p_str_entidad, f_str_unico("Primero"))
+            f_int_insertar("rep_" & p_str_entidad, "id_reporte", l_int_informe, p_str_entidad, l_str_segundo)
+            Dim l_str_ruta As String = "/forms/rep/rep_reporte.aspx?id=" & l_int_informe
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                ' la pestaña, y en su grilla la fila 1 (Select$1)
+                For Each l_str_evento As String() In {New String() {"\$lnk_inc_" & p_str_entidad, ""}, New String() {"\$inc_" & p_str_entidad & "\$gri_[a-z]+", "Select$1"}}
+                    Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*" & l_str_evento(0) & ")&#39;")
+                    Assert.True(l_obj_m.Success, "sin " & l_str_evento(0))
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_str_evento(1)}}))
+                Next
+                Dim l_str_editar As String = f_str_nombreControl(l_str_html, "inc_" & p_str_entidad & "$bti_editar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_editar & ".x", "2"}, {l_str_editar & ".y", "2"}}))
+
+                Assert.Equal(l_str_segundo, f_dic_campos(l_str_html, New Dictionary(Of String, String))(f_str_nombreControl(l_str_html, "$txt_" & p_str_entidad)))
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' H6: el editor del detalle de un tempario lista el ítem del tempario en su grilla; al escribir en su fila la cantidad
         ''' estándar y el orden y aceptar, quedan guardados en cat_detalleTempario.
         ''' </summary>

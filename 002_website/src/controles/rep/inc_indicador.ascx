@@ -6,5 +6,5 @@
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_EditarSP" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><asp:GridView ID="gri_origen" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="gri_origen" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField HeaderText="res_campoGrilla,rep_indicador_indicador"><ItemTemplate><asp:Label ID="lbl_id" runat="server" style="display:none" Text='<%# Eval("id") %>'></asp:Label><asp:Label ID="lbl_indicador" runat="server" Text='<%# Eval("indicador") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="res_campoGrilla,rep_indicador_indicador_codigo"><ItemTemplate><asp:Label ID="lbl_indicador_codigo" runat="server" Text='<%# Eval("indicador_codigo") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="res_campoGrilla,rep_indicador_titulo"><ItemTemplate><asp:Label ID="lbl_titulo" runat="server" Text='<%# Eval("titulo") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

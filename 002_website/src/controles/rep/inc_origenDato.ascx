@@ -6,5 +6,5 @@
   <tr><td><samm:BotonImagen ID="bti_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_eliminar" runat="server" SkinID="Eliminar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_EditarSP" runat="server" SkinID="Editar" /></td></tr>
-  <tr><td><asp:GridView ID="gri_origen" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="gri_origen" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField HeaderText="res_campoGrilla,rep_origendato_origendato"><ItemTemplate><asp:Label ID="lbl_id" runat="server" style="display:none" Text='<%# Eval("id") %>'></asp:Label><asp:Label ID="lbl_origenDato" runat="server" Text='<%# Eval("origenDato") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="res_campoGrilla,rep_origendato_origendato_codigo"><ItemTemplate><asp:Label ID="lbl_origenDato_codigo" runat="server" Text='<%# Eval("origenDato_codigo") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="res_campoGrilla,rep_origendato_duracion"><ItemTemplate><asp:Label ID="lbl_duracion" runat="server" Text='<%# Eval("duracion") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

@@ -6,7 +6,7 @@
   <tr><td><asp:TextBox ID="txt_campoReporte" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_campo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_campoReporte"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_tipoCampo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoCampo" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoCampo" runat="server" a_str_tabla="rep_tipoCampoReporte" /></td></tr>
   <tr><td><asp:Label ID="lbl_tabla" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tabla" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_tabla" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tabla"></asp:RequiredFieldValidator></td></tr>
@@ -14,10 +14,10 @@
   <tr><td><asp:TextBox ID="txt_carpoReporteCodigo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_carpoReporteCodigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esParamero" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esParamtero" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esParamtero" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esparametro" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esParamtero"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esSerie" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esSerie" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esSerie" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_serie" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esSerie"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_parametro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_parametro" runat="server" /></td></tr>

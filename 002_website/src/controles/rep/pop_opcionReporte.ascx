@@ -8,7 +8,7 @@
   <tr><td><asp:TextBox ID="txt_opcionCodigo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_codigo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_opcionCodigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_defecto" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_defecto" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_defecto" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_defecto" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_defecto"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
