@@ -428,6 +428,68 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
+        ''' <summary>Modelo de equipo con un atributo variable numérico (mínimo 1, máximo 2) y una característica de lista de dos opciones,
+        ''' marcados en su pestaña de atributos; devuelve la página del modelo con esa pestaña abierta y los ids (modelo, variable,
+        ''' característica, segunda opción).</summary>
+        Private Function f_str_abrirAtributosModelo(ByVal p_obj As ClienteSitio, ByRef p_intV_ids() As Integer) As String
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", "", "catalogo_codigo", f_str_unico("MOD"), "id_tipoCatalogo", 0, "precioVenta", 0, "id_impuesto", 0,
+                                                         "id_subTipoCatalogo", 0, "tiempoConsecucion", 0, "id_familia", 0, "esNacional", 0, "bloquearCostear", 0, "id_unidad", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", f_str_unico("Modelo"), "manejaHorometro", 0, "garantiaMeses", 0, "garantiaHoras", 0, "id_marca", 0)
+            Dim l_int_seccion As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo", f_str_unico("Sección"), "id_usoSeccionAtributo", 1)
+            Dim l_int_variable As Integer = f_int_insertar("cat_atributo", "atributo", f_str_unico("Temperatura"), "id_tipoAtributo", 2, "esVariable", 1, "id_seccionAtributo", l_int_seccion)
+            Dim l_int_lista As Integer = f_int_insertar("cat_atributo", "atributo", f_str_unico("Color"), "id_tipoAtributo", 4, "esVariable", 0, "id_seccionAtributo", l_int_seccion)
+            f_int_insertar("equ_opcionAtributo", "id_atributo", l_int_lista, "opcionAtributo", "Rojo", "orden", 1)
+            Dim l_int_opcion As Integer = f_int_insertar("equ_opcionAtributo", "id_atributo", l_int_lista, "opcionAtributo", "Azul", "orden", 2)
+            f_int_insertar("cat_catalogo.equipo_atributo", "id_catalogo.equipo", l_int_modelo, "id_atributo", l_int_variable, "valorMinimo", 1, "ValorMaximo", 2)
+            f_int_insertar("cat_catalogo.equipo_atributo", "id_catalogo.equipo", l_int_modelo, "id_atributo", l_int_lista, "orden", 1)
+            p_intV_ids = {l_int_modelo, l_int_variable, l_int_lista, l_int_opcion}
+            Dim l_str_ruta As String = "/forms/cat/cat_catalogo_equipo.aspx?id=" & l_int_modelo
+            Dim l_str_html As String = p_obj.f_str_get(l_str_ruta)
+            Return f_str_enviar(p_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_atributosModelo)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}}))
+        End Function
+
+        ''' <summary>Pulsa un botón de la página del modelo (de su pestaña de atributos o de la ventana que abre) con los campos dados.</summary>
+        Private Function f_str_pulsar(ByVal p_obj As ClienteSitio, ByVal p_int_modelo As Integer, ByVal p_str_html As String, ByVal p_str_boton As String,
+                                      ByVal p_dic As Dictionary(Of String, String)) As String
+            Dim l_str_boton As String = f_str_nombreControl(p_str_html, p_str_boton)
+            p_dic(l_str_boton & ".x") = "2" : p_dic(l_str_boton & ".y") = "2"
+            Return f_str_enviar(p_obj, "/forms/cat/cat_catalogo_equipo.aspx?id=" & p_int_modelo, p_str_html, f_dic_campos(p_str_html, p_dic))
+        End Function
+
+        ''' <summary>
+        ''' H: en la pestaña de atributos del modelo, Configurar (que guarda antes el árbol marcado sin perder lo configurado) lista
+        ''' las variables con su mínimo y máximo; los escritos y el bloqueo del cierre de la OT quedan guardados al aceptar.
+        ''' </summary>
+        <Fact>
+        Public Sub ModeloEquipo_ConfigurarAtributos_GuardaMinimoMaximoYBloqueo()
+            Dim l_intV_ids() As Integer = Nothing
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_abrirAtributosModelo(l_obj, l_intV_ids)
+                l_str_html = f_str_pulsar(l_obj, l_intV_ids(0), l_str_html, "$bti_configurarAtributos", New Dictionary(Of String, String))
+                Dim l_str_minimo As String = f_str_nombreControl(l_str_html, "$ctl02$txt_valorMinimo")
+                Assert.Equal("1", f_dic_campos(l_str_html, New Dictionary(Of String, String))(l_str_minimo))
+                f_str_pulsar(l_obj, l_intV_ids(0), l_str_html, "pop_configuracionAtributos.ascx$bti_aceptar", New Dictionary(Of String, String) From {
+                    {l_str_minimo, "10"}, {f_str_nombreControl(l_str_html, "$ctl02$txt_valorMaximo"), "90"}, {f_str_nombreControl(l_str_html, "$ctl02$chb_cierreot"), "on"}})
+            End Using
+            Assert.Equal("10|90|1", CStr(f_obj_escalar("SELECT CONCAT(valorMinimo, '|', ValorMaximo, '|', bloquearCierreOT) FROM `cat_catalogo.equipo_atributo` WHERE active = 1 AND `id_catalogo.equipo` = @p0 AND id_atributo = @p1",
+                                                       l_intV_ids(0), l_intV_ids(1))))
+        End Sub
+
+        ''' <summary>H: los valores por defecto del modelo listan sus características; la opción elegida en la lista queda como su valor.</summary>
+        <Fact>
+        Public Sub ModeloEquipo_ValoresPorDefecto_GuardaLaOpcionElegida()
+            Dim l_intV_ids() As Integer = Nothing
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_abrirAtributosModelo(l_obj, l_intV_ids)
+                l_str_html = f_str_pulsar(l_obj, l_intV_ids(0), l_str_html, "$bti_valoresDefecto", New Dictionary(Of String, String))
+                f_str_pulsar(l_obj, l_intV_ids(0), l_str_html, "pop_valoresDefectoAtributos.ascx$bti_aceptar", New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$ctl02$drpValor"), CStr(l_intV_ids(3))}})
+            End Using
+            Assert.Equal(CStr(l_intV_ids(3)), CStr(f_obj_escalar("SELECT `catalogo.equipo_atributo` FROM `cat_catalogo.equipo_atributo` WHERE active = 1 AND `id_catalogo.equipo` = @p0 AND id_atributo = @p1",
+                                                                 l_intV_ids(0), l_intV_ids(2))))
+        End Sub
+
         ''' <summary>
         ''' H6: el editor del detalle de un tempario lista el ítem del tempario en su grilla; al escribir en su fila la cantidad
         ''' estándar y el orden y aceptar, quedan guardados en cat_detalleTempario.

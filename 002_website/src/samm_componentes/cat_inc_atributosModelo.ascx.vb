@@ -59,10 +59,9 @@ Partial Class controles_cat_inc_atributosModelo
       ' The section list does not depend on the model, so the roots are built once and only the
       ' ticks are refreshed for each model.
       s_crearArbol()  ' SI EL ARBOL NO SE HA CRAEDO SE CREA
-      ' Only attribute nodes that already exist get marked; nodes added later by TreeNodePopulate
-      ' start unchecked.
-      s_enlazarAtributos()    ' ENLAZAMOS LOS ATRIBUTOS
+      ' ExpandAll crea antes los atributos de cada sección (TreeNodePopulate), para que queden marcados los del modelo
       trv_atributos.ExpandAll()
+      s_enlazarAtributos()    ' ENLAZAMOS LOS ATRIBUTOS
     Else
       s_ocultarControles()
     End If

@@ -808,9 +808,26 @@ Namespace samm_datos
             Return f_str_reemplazarRelacion("id_atributo", p_int_id, New String() {"id_catalogo.equipo"}, f_lst_filas(p_intV_ids), p_str_eid, p_str_uid)
         End Function
 
-        ''' <summary>Deja una fila (id_catalogo.equipo, id_atributo) por cada id de la lista y quita las otras filas del mismo id_catalogo.equipo.</summary>
+        ''' <summary>Deja una fila (id_catalogo.equipo, id_atributo) por cada id de la lista y quita las otras filas del mismo id_catalogo.equipo.
+        ''' Las filas activas de los atributos que siguen en la lista se conservan con lo que se les configuró (mínimo, máximo, bloqueo
+        ''' del cierre de la OT, valor por defecto, orden): la pestaña de atributos del modelo guarda su árbol antes de abrir esas ventanas.</summary>
         Public Function f_str_actualizarXcatalogo_equipo(p_intV_ids As Integer(), p_int_id As Integer, p_str_eid As String, p_str_uid As String) As String
-            Return f_str_reemplazarRelacion("id_catalogo.equipo", p_int_id, New String() {"id_atributo"}, f_lst_filas(p_intV_ids), p_str_eid, p_str_uid)
+            Dim l_lst_conservar As New List(Of Integer), l_lst_nuevos As New List(Of Integer)
+            Dim l_str_filtro As String = "", l_lst_par As New List(Of Object)
+            For Each l_drw As DataRow In f_dtt_consultar(str_vista, "active=1 and [id_catalogo.equipo]=" & p_int_id, "", "id_atributo", "").Rows
+                If Not IsDBNull(l_drw(0)) AndAlso p_intV_ids IsNot Nothing AndAlso Array.IndexOf(p_intV_ids, CInt(l_drw(0))) >= 0 AndAlso Not l_lst_conservar.Contains(CInt(l_drw(0))) Then
+                    l_str_filtro &= If(l_str_filtro = "", "", ", ") & "@p_c" & l_lst_conservar.Count
+                    l_lst_par.Add("@p_c" & l_lst_conservar.Count) : l_lst_par.Add(CInt(l_drw(0)))
+                    l_lst_conservar.Add(CInt(l_drw(0)))
+                End If
+            Next
+            If p_intV_ids IsNot Nothing Then
+                For Each l_int_id As Integer In p_intV_ids
+                    If Not l_lst_conservar.Contains(l_int_id) Then l_lst_nuevos.Add(l_int_id)
+                Next
+            End If
+            Return f_str_reemplazarRelacion("id_catalogo.equipo", p_int_id, New String() {"id_atributo"}, f_lst_filas(l_lst_nuevos), p_str_eid, p_str_uid,
+                                            If(l_str_filtro = "", "", " AND NOT (active = 1 AND [id_atributo] IN (" & l_str_filtro & "))"), l_lst_par.ToArray())
         End Function
 
     End Class

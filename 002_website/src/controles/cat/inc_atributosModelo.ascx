@@ -3,6 +3,6 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><samm:BotonImagen ID="bti_configurarAtributos" runat="server" SkinID="Configurar" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_valoresDefecto" runat="server" SkinID="Configurar" /></td></tr>
-  <tr><td><asp:TreeView ID="trv_atributos" runat="server"></asp:TreeView></td></tr>
+  <tr><td><asp:TreeView ID="trv_atributos" runat="server" ShowCheckBoxes="Leaf"></asp:TreeView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
 </table>
