@@ -63,6 +63,29 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
+        ' El botón Eliminar de la grilla de turnos abre la ventana de cerrar o eliminar programaciones: lista las de ayer y hoy con su
+        ' casilla, y eliminar desactiva solo la marcada.
+        <Fact>
+        Public Sub EliminarProgramaciones_DesactivaLaMarcada()
+            Const RUTA As String = "/forms/seg/asignarTurnos.aspx"
+            Dim l_int_tecnico As Integer = f_int_tecnico()
+            Dim l_str_nombre As String = CStr(f_obj_sql("select nombre from seg_usuario where id = @id", "@id", l_int_tecnico))
+            Dim l_int_uno As Integer = f_int_programacion(l_int_tecnico, Today.AddDays(-1).AddHours(9), 2, 1)
+            Dim l_int_dos As Integer = f_int_programacion(l_int_tecnico, Today.AddDays(-1).AddHours(14), 2, 1)
+            f_obj_sql("update ort_programacion set id_motivoCancelacion = 0 where id_usuario = @u", "@u", l_int_tecnico)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_general$btnEliminar.x", "2"}, {"ctl00$cph_general$btnEliminar.y", "2"}})
+                ' la casilla de la fila del técnico que empieza a las 9
+                Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "name=""([^""]*\$chb_habilitar)""[^<]*(</?(span|td|tr)[^>]*>\s*)*" & l_str_nombre & "</td><td>[^<]* 09:00</td>")
+                Assert.True(l_obj_m.Success, "sin la fila de la programación")
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "$btn_eliminar")
+                l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value, "on"}, {f_str_nombreControl(l_str_html, "$rblTipo"), "eliminar"}, {l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}})
+            End Using
+            Assert.False(CBool(f_obj_sql("select active from ort_programacion where id = @id", "@id", l_int_uno)))
+            Assert.True(CBool(f_obj_sql("select active from ort_programacion where id = @id", "@id", l_int_dos)))
+        End Sub
+
         <Fact>
         Public Sub EditarProgramacion_MueveLaProgramacionYGuardaElHistorico()
             Dim l_int_tecnico As Integer = f_int_tecnico()

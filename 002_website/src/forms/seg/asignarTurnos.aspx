@@ -27,7 +27,7 @@
     <tr><td><samm:BotonImagen ID="btiDisponibilidades" runat="server" SkinID="Mostrar" OnClick="btiDisponibilidades_Click" /></td></tr>
     <tr><td><samm:BotonImagen ID="btiProgramacionAutomatica" runat="server" SkinID="Generar" OnClick="btiProgramacionAutomatica_Click" /></td></tr>
     <tr><td><samm:BotonImagen ID="btiImprimir" runat="server" SkinID="Imprimir" /></td></tr>
-    <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" /></td></tr>
+    <tr><td><samm:BotonImagen ID="btnEliminar" runat="server" SkinID="Eliminar" OnClick="btiCerrarEliminarProgramacion_Click" /></td></tr>
     <tr><td><asp:Label ID="lbl_horarioLaboralNormal" runat="server"></asp:Label></td></tr>
     <tr><td><asp:CheckBox ID="chb_calendarioCompleto" runat="server" AutoPostBack="true" /></td></tr>
     <tr><td><asp:CheckBox ID="chkNoDisponibles" runat="server" /></td></tr>
