@@ -24,5 +24,5 @@
   <tr><td><asp:Label ID="lbl_duracionOtTexto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_numeroReportes" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_numeroReportesTexto" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:GridView ID="grd_trabajos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_trabajos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' Visible="false"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>
