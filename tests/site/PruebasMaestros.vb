@@ -95,6 +95,26 @@ Namespace sitio_pruebas.maestros
             Return If(l_obj_id Is Nothing OrElse IsDBNull(l_obj_id), 0, CInt(l_obj_id))
         End Function
 
+        ' Textos por defecto (gui_campoTexto de la pantalla, gui_textoDefecto): el campo de texto avanzado de la forma lista los suyos, y el
+        ' elegido llena el campo.
+        <Fact>
+        Public Sub TextoAvanzado_TextoPorDefectoElegido_LlenaElCampo()
+            Const RUTA As String = "/forms/lic/lic_parametro.aspx"
+            Dim l_str_nombre As String = FormularioSitio.f_str_unico("Nombre ")
+            Dim l_str_texto As String = FormularioSitio.f_str_unico("Texto ")
+            Dim l_str_campo As String = CStr(ClienteSitio.f_obj_escalar("insert into gui_campoTexto(eid, uid, active, campoTexto, campoTexto_codigo, id_funcionalidad) select '01', '', 1, @c, @c, id" &
+                " from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'lic_parametro'; select last_insert_id()", "@c", "txt_descripcion"))
+            ClienteSitio.f_obj_escalar("insert into gui_textoDefecto(eid, uid, active, textoDefecto, Texto, id_campoTexto) values ('01', '', 1, '" & l_str_nombre & "', @t, " & l_str_campo & ")", "@t", l_str_texto)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$txt_descripcion\$grvTextoDefecto)&#39;,&#39;(Select\$\d+)&#39;\)"">\s*<td>.*?</td><td>" & l_str_nombre & "</td>")
+                Assert.True(l_obj_m.Success, "sin el texto en la lista del campo")
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_m.Groups(2).Value}})
+                Assert.Equal(l_str_texto, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_descripcion$txt_texto"))
+            End Using
+        End Sub
+
         ' C2: la ventana nueva de la tabla guarda el registro.
         <Fact>
         Public Sub FormNuevo_MarcaNueva_GuardaElRegistro()

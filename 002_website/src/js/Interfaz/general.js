@@ -68,6 +68,21 @@ function pulsaNumero(e, id, permiteNegativo, permiteDecimal, separador) {
     return false;
 }
 
+// Lista de textos por defecto (textoAvanzado) o de precios de lista (precioVentaItemDocumento): la muestra junto al icono pulsado.
+function mostrartexdef(e, id) {
+    var x = document.getElementById(id);
+    if (!x) { return; }
+    e = e || window.event;
+    x.style.position = 'absolute';
+    x.style.zIndex = 10;
+    x.style.left = (e.pageX || 0) + 'px';
+    x.style.top = (e.pageY || 0) + 'px';
+    x.style.display = 'block';
+}
+
+// La misma lista en las ventanas de la OT: su posición viene en el estilo que le pone el control.
+function mostrartexdefOT(e, id) { var x = document.getElementById(id); if (x) { x.style.display = 'block'; } }
+
 // Ventana emergente del servidor (controles/general/popup.ascx): la ubica y la muestra.
 function ubicarPop(idTabla, idVisible, idX, idY, idPanel, ocultarScroll) {
     var tbl = document.getElementById(idTabla);
