@@ -89,6 +89,15 @@ Namespace sitio_pruebas
         End Function
 
         ''' <summary>Ruta (sin consulta) de la dirección final.</summary>
+        ''' <summary>
+        ''' Funciones de cliente dadas que la página no llama (en un onclick, onchange...) o que ninguno de los scripts que carga
+        ''' define, separadas por comas ("" si la página llama todas y sus scripts las definen).
+        ''' </summary>
+        Friend Function f_str_funcionesSinDefinir(ByVal p_str_html As String, ByVal ParamArray p_strV_funciones() As String) As String
+            Dim l_str_js As String = f_str_scriptsPagina(p_str_html)
+            Return String.Join(",", p_strV_funciones.Where(Function(f) Not WebUtility.HtmlDecode(p_str_html).Contains(f & "(") OrElse Not l_str_js.Contains("function " & f & "(")))
+        End Function
+
         Friend Function f_str_rutaFinal() As String
             Return New Uri(a_str_urlFinal).AbsolutePath
         End Function

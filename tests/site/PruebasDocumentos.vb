@@ -380,6 +380,27 @@ Namespace sitio_pruebas.documentos
                 ' la pantalla queda en el documento nuevo, en edición
                 Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+                ' abierta de nuevo: cambiar la fecha corre la fecha límite y Enter en Guardar guarda (js/Documento/EnvioCorreos.js)
+                l_str_html = l_obj.f_str_get("/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "recalcularFechaLimite", "eval_enter"))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Quién paga de un documento con un ítem sin catálogo: su casilla habilita las cajas de la fila, y cada parte (porcentaje,
+        ''' valor o salarios mínimos) recalcula la diferencia de la fila en el navegador (js/interfaz/arbol.js).
+        ''' </summary>
+        <Fact>
+        Public Sub QuienPaga_ItemSinCatalogo_SusCajasRecalculanLaDiferencia()
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, f_int_estado(REQUISICION, 1, True))
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                f_obj_consultar("insert into doc_itemDocumento (eid, active, id_documento, id_catalogo, itemDocumento, id_itemDocumento_superior, cantidadPlaneado, valorUnitarioPlaneado, totalPlaneado, totalEjecutado, porcentajeCliente, porcentajeDistribuidor, porcentajeFabricante)" &
+                                " values ('01', 1, @d, 0, 'Mano de obra', 0, 1, 1000, 1000, 1000, 100, 0, 0)", "@d", l_int_doc)
+                Dim l_str_html As String = l_obj.f_str_get("/forms/doc/quienPaga.aspx?d=" & l_int_doc)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "s_habilitarTXT", "CalcularDifQuienPaga", "SalarioMinimo"))
             End Using
         End Sub
 
