@@ -273,6 +273,8 @@ Namespace sitio_pruebas.alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                ' la hora de inicio pasa a la del estado, y la duración y el fin se calculan uno del otro (js/Disponible/evento.js)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "asignarHora", "calcularFechaFinDesdeDuracion", "calcularDuracionDesdeFechaFin"))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_equipo", CStr(l_int_equipo), l_str_equipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_evento), l_obj.a_str_urlFinal)
 
