@@ -387,20 +387,23 @@ Namespace sitio_pruebas.documentos
         End Sub
 
         ''' <summary>
-        ''' Quién paga de un documento con un ítem sin catálogo: su casilla habilita las cajas de la fila, y cada parte (porcentaje,
-        ''' valor o salarios mínimos) recalcula la diferencia de la fila en el navegador (js/interfaz/arbol.js).
+        ''' Pantallas de los ítems de un documento (uno sin catálogo): en quién paga su casilla habilita las cajas de la fila y cada
+        ''' parte (porcentaje, valor o salarios mínimos) recalcula la diferencia (js/interfaz/arbol.js); en localización la caja
+        ''' de cantidad donde está el usuario recupera el foco tras una recarga parcial (js/Documento/localizacion.js).
         ''' </summary>
-        <Fact>
-        Public Sub QuienPaga_ItemSinCatalogo_SusCajasRecalculanLaDiferencia()
+        <Theory>
+        <InlineData("/forms/doc/quienPaga.aspx?d=", "s_habilitarTXT,CalcularDifQuienPaga,SalarioMinimo")>
+        <InlineData("/forms/doc/localizacion.aspx?d=", "guardarfoco")>
+        Public Sub ItemsDelDocumento_LasCajasDeLaGrillaLlamanFuncionesDefinidas(ByVal p_str_pagina As String, ByVal p_str_funciones As String)
             Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, f_int_estado(REQUISICION, 1, True))
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
                 f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
-                f_obj_consultar("insert into doc_itemDocumento (eid, active, id_documento, id_catalogo, itemDocumento, id_itemDocumento_superior, cantidadPlaneado, valorUnitarioPlaneado, totalPlaneado, totalEjecutado, porcentajeCliente, porcentajeDistribuidor, porcentajeFabricante)" &
-                                " values ('01', 1, @d, 0, 'Mano de obra', 0, 1, 1000, 1000, 1000, 100, 0, 0)", "@d", l_int_doc)
-                Dim l_str_html As String = l_obj.f_str_get("/forms/doc/quienPaga.aspx?d=" & l_int_doc)
-                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "s_habilitarTXT", "CalcularDifQuienPaga", "SalarioMinimo"))
+                f_obj_consultar("insert into doc_itemDocumento (eid, active, id_documento, id_catalogo, id_bodega, itemDocumento, id_itemDocumento_superior, cantidadPlaneado, valorUnitarioPlaneado, totalPlaneado, totalEjecutado, porcentajeCliente, porcentajeDistribuidor, porcentajeFabricante)" &
+                                " values ('01', 1, @d, 0, 0, 'Mano de obra', 0, 1, 1000, 1000, 1000, 100, 0, 0)", "@d", l_int_doc)
+                Dim l_str_html As String = l_obj.f_str_get(p_str_pagina & l_int_doc)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, p_str_funciones.Split(","c)))
             End Using
         End Sub
 
