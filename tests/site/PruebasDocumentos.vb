@@ -387,6 +387,28 @@ Namespace sitio_pruebas.documentos
         End Sub
 
         ''' <summary>
+        ''' Cambio de estado hacia un estado con regla de correo del subtipo (correo adicional: el usuario 1): la ventana pasa a la
+        ''' lista de estados los correos de la regla, que al elegir ese estado se muestran con su validador activo
+        ''' (js/Documento/EnvioCorreos.js y ValidatorEnable, que Mono no trae, en general.js).
+        ''' </summary>
+        <Fact>
+        Public Sub CambioEstado_EstadoConCorreo_LaVentanaOfreceLosCorreosDeLaRegla()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True), l_int_destino As Integer = f_int_estado(REQUISICION, 2, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado, l_int_destino)
+            f_obj_consultar("insert into gen_envioCorreo (eid, uid, active, envioCorreo_codigo, envioCorreo, estrategia, id_estadoTipoDocumento, id_subtipoDocumento, id_reporte, correoAdicional, tabla, adjuntarArchivo)" &
+                            " values ('01', '', 1, '4_prueba', 'Aviso', 1, @e, @s, 0, 'seg_usuario|id=1', 'doc_documento', 0)", "@e", l_int_destino, "@s", l_int_subtipo)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & f_int_documento(l_int_subtipo)
+                Dim l_str_pagina As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_str_pagina, f_dic_boton("ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado"))
+                Assert.Contains("," & l_int_destino & "," & CStr(f_obj_consultar("select email from seg_usuario where id = 1")) & "'", WebUtility.HtmlDecode(l_str_html))
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_pagina & l_str_html, "ValidatorEnable", "correoContenido", "agregarCorreo", "correosPrecargados"))
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' Pantallas de los ítems de un documento (uno sin catálogo): en quién paga su casilla habilita las cajas de la fila y cada
         ''' parte (porcentaje, valor o salarios mínimos) recalcula la diferencia (js/interfaz/arbol.js); en localización la caja
         ''' de cantidad donde está el usuario recupera el foco tras una recarga parcial (js/Documento/localizacion.js).

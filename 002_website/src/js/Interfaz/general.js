@@ -151,3 +151,10 @@ function s_activarValidador(id, activo) {
     v._enabled = activo; v.enabled = activo ? 'True' : 'False';
     if (!activo) { v.isvalid = true; v.style.display = 'none'; }
 }
+// ValidatorEnable de ASP.NET, que Mono no trae y que llaman la ventana de cambio de estado (validador de correos) y la de
+// crear visita: activa o desactiva el validador dado (el elemento) con la misma marca que s_activarValidador.
+function ValidatorEnable(v, activo) {
+    if (!v) { return; }
+    activo = activo !== false; v._enabled = activo; v.enabled = activo ? 'True' : 'False';
+    if (!activo) { v.isvalid = true; v.style.display = 'none'; }
+}
