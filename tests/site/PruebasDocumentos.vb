@@ -415,6 +415,52 @@ Namespace sitio_pruebas.documentos
                 ' la pantalla queda en el documento nuevo, en edición
                 Assert.Equal("", f_str_etiqueta(l_str_html, "lbl_mensaje"))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+                ' abierta de nuevo: cambiar la fecha corre la fecha límite y Enter en Guardar guarda (js/Documento/EnvioCorreos.js)
+                l_str_html = l_obj.f_str_get("/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_doc)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "recalcularFechaLimite", "eval_enter"))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Cambio de estado hacia un estado con regla de correo del subtipo (correo adicional: el usuario 1): la ventana pasa a la
+        ''' lista de estados los correos de la regla, que al elegir ese estado se muestran con su validador activo
+        ''' (js/Documento/EnvioCorreos.js y ValidatorEnable, que Mono no trae, en general.js).
+        ''' </summary>
+        <Fact>
+        Public Sub CambioEstado_EstadoConCorreo_LaVentanaOfreceLosCorreosDeLaRegla()
+            Dim l_int_estado As Integer = f_int_estado(REQUISICION, 1, True), l_int_destino As Integer = f_int_estado(REQUISICION, 2, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado, l_int_destino)
+            f_obj_consultar("insert into gen_envioCorreo (eid, uid, active, envioCorreo_codigo, envioCorreo, estrategia, id_estadoTipoDocumento, id_subtipoDocumento, id_reporte, correoAdicional, tabla, adjuntarArchivo)" &
+                            " values ('01', '', 1, '4_prueba', 'Aviso', 1, @e, @s, 0, 'seg_usuario|id=1', 'doc_documento', 0)", "@e", l_int_destino, "@s", l_int_subtipo)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_requisicion.aspx?id=" & f_int_documento(l_int_subtipo)
+                Dim l_str_pagina As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_str_pagina, f_dic_boton("ctl00$cph_botones$barraHerramientas$doc_estado$bti_unEstado"))
+                Assert.Contains("," & l_int_destino & "," & CStr(f_obj_consultar("select email from seg_usuario where id = 1")) & "'", WebUtility.HtmlDecode(l_str_html))
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_pagina & l_str_html, "ValidatorEnable", "correoContenido", "agregarCorreo", "correosPrecargados"))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Pantallas de los ítems de un documento (uno sin catálogo): en quién paga su casilla habilita las cajas de la fila y cada
+        ''' parte (porcentaje, valor o salarios mínimos) recalcula la diferencia (js/interfaz/arbol.js); en localización la caja
+        ''' de cantidad donde está el usuario recupera el foco tras una recarga parcial (js/Documento/localizacion.js).
+        ''' </summary>
+        <Theory>
+        <InlineData("/forms/doc/quienPaga.aspx?d=", "s_habilitarTXT,CalcularDifQuienPaga,SalarioMinimo")>
+        <InlineData("/forms/doc/localizacion.aspx?d=", "guardarfoco")>
+        Public Sub ItemsDelDocumento_LasCajasDeLaGrillaLlamanFuncionesDefinidas(ByVal p_str_pagina As String, ByVal p_str_funciones As String)
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, f_int_estado(REQUISICION, 1, True))
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                f_obj_consultar("insert into doc_itemDocumento (eid, active, id_documento, id_catalogo, id_bodega, itemDocumento, id_itemDocumento_superior, cantidadPlaneado, valorUnitarioPlaneado, totalPlaneado, totalEjecutado, porcentajeCliente, porcentajeDistribuidor, porcentajeFabricante)" &
+                                " values ('01', 1, @d, 0, 0, 'Mano de obra', 0, 1, 1000, 1000, 1000, 100, 0, 0)", "@d", l_int_doc)
+                Dim l_str_html As String = l_obj.f_str_get(p_str_pagina & l_int_doc)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, p_str_funciones.Split(","c)))
             End Using
         End Sub
 
