@@ -1,32 +1,5 @@
 // Documentos: envío de correos de la ventana de cambio de estado (pop_cambiarEstado) y funciones de cliente de los
-// formularios de documento que registran este archivo (fecha límite, Enter en Guardar, solicitante, perfil).
-
-// Fecha dd/mm/aaaa de una caja, o null.
-function f_fechaCaja(id) {
-    var c = document.getElementById(id), m = c ? /^(\d{1,2})\/(\d{1,2})\/(\d{4})/.exec(c.value || '') : null;
-    return m ? new Date(+m[3], m[2] - 1, +m[1]) : null;
-}
-function f_textoFecha(d) { return ('0' + d.getDate()).slice(-2) + '/' + ('0' + (d.getMonth() + 1)).slice(-2) + '/' + d.getFullYear(); }
-
-// Al cambiar la fecha del documento, la fecha límite se corre los mismos días; la copia (oculta) guarda la fecha con que se
-// calculó la límite.
-function recalcularFechaLimite(idFecha, idFechaLimite, idFechaCopia) {
-    var f = f_fechaCaja(idFecha), l = f_fechaCaja(idFechaLimite), c = f_fechaCaja(idFechaCopia);
-    if (!f || !l || !c) { return; }
-    l.setDate(l.getDate() + Math.round((f - c) / 86400000));
-    document.getElementById(idFechaLimite).value = f_textoFecha(l);
-    document.getElementById(idFechaCopia).value = f_textoFecha(f);
-}
-
-// Enter sobre el botón Guardar: borra el mensaje anterior y guarda con un solo clic.
-function eval_enter(e, idBoton, idMensaje) {
-    e = e || window.event;
-    if ((e.which || e.keyCode) !== 13) { return true; }
-    var m = document.getElementById(idMensaje), b = document.getElementById(idBoton);
-    if (m) { m.innerText = ''; }
-    if (b) { b.click(); }
-    return false;
-}
+// formularios de documento que registran este archivo (solicitante, perfil).
 
 // Solicitud: al elegir un subtipo de los que cargan el solicitante (ids separados por comas), nombre, cargo y correo son
 // los del usuario.
