@@ -83,6 +83,19 @@ function mostrartexdef(e, id) {
 // La misma lista en las ventanas de la OT: su posición viene en el estilo que le pone el control.
 function mostrartexdefOT(e, id) { var x = document.getElementById(id); if (x) { x.style.display = 'block'; } }
 
+// Árboles con casillas (actividades del reporte, temparios, repuestos del contrato): la casilla de un nodo marca o desmarca
+// las de sus hijos, que el árbol pinta en el elemento que sigue a la tabla del nodo.
+function HandleCheckbox(e) {
+    e = e || window.event;
+    var o = e.target || e.srcElement;
+    if (!o || o.tagName != 'INPUT' || o.type != 'checkbox') { return; }
+    var t = o; while (t && t.tagName != 'TABLE') { t = t.parentNode; }
+    var hijos = t ? t.nextElementSibling : null;
+    if (!hijos || hijos.tagName == 'TABLE') { return; }
+    var c = hijos.querySelectorAll('input[type=checkbox]');
+    for (var i = 0; i < c.length; i++) { c[i].checked = o.checked; }
+}
+
 // Ventana emergente del servidor (controles/general/popup.ascx): la ubica y la muestra.
 function ubicarPop(idTabla, idVisible, idX, idY, idPanel, ocultarScroll) {
     var tbl = document.getElementById(idTabla);
