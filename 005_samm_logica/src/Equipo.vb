@@ -404,7 +404,7 @@
         ''' <summary>Préstamo abierto del equipo (equ_prestamo_equipo sin devolver); 0 si no está prestado.</summary>
         Public Shared Function f_int_idPrestamo(ByVal p_obj_idEquipo As Object, ByVal p_str_eid As String) As Integer
             Return f_int_valor(f_obj_escalar("select pe.id_prestamo from equ_prestamo_equipo pe inner join equ_prestamo p on p.id = pe.id_prestamo" &
-                                             " where pe.id_equipo = @e and pe.active = 1 and p.active = 1 and pe.fechadevolucion_ff is null and pe.fechadevolucion_fh is null order by pe.id desc",
+                                             " where pe.id_equipo = @e and pe.active = 1 and p.active = 1 and (pe.fechadevolucion_ff is null or pe.fechadevolucion_ff <= '1900-01-01') order by pe.id desc",
                                              "@e", f_int_valor(p_obj_idEquipo)))
         End Function
         ''' <summary>Siguiente id de equipo (para un serial provisional).</summary>
@@ -835,7 +835,7 @@
                     l_sbd.Append(l_str_error & "<br />")
                 End If
             Next
-            If f_int_valor(f_obj_escalar("select count(*) from equ_prestamo_equipo where id_prestamo = @p and active = 1 and fechadevolucion_ff is null", "@p", p_obj_prestamo.a_int_id)) = 0 Then
+            If f_int_valor(f_obj_escalar("select count(*) from equ_prestamo_equipo where id_prestamo = @p and active = 1 and (fechadevolucion_ff is null or fechadevolucion_ff <= '1900-01-01')", "@p", p_obj_prestamo.a_int_id)) = 0 Then
                 f_int_ejecutar("update equ_prestamo set id_estadoPrestamo = 3, fechadevolucion_ff = @f, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @p",
                                "@f", l_dat_ultima, "@ahora", Now, "@u", p_int_usuario, "@p", p_obj_prestamo.a_int_id)
             End If

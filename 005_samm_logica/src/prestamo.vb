@@ -1,13 +1,14 @@
     Public Class prestamo
-        ''' <summary>Equipos (herramientas) del préstamo con su devolución.</summary>
+        ''' <summary>Equipos (herramientas) del préstamo con su devolución, con los nombres de columna que titula la grilla.</summary>
         Public Function f_dttHerramientas(ByVal p_str_eid As String) As DataTable
-            Return f_dtt_consultar("select pe.id, pe.id_equipo, e.equipo, e.equipo_serial, pe.fechadevolucion_ff from equ_prestamo_equipo pe left join equ_equipo e on e.id = pe.id_equipo" &
+            Return f_dtt_consultar("select pe.id, pe.id_equipo, e.equipo as equ_equipo_equipo, e.equipo_serial as equ_equipo_equipo_serial, pe.fechadevolucion_ff as equ_prestamo_equipo_fechadevolucion_ff" &
+                                   " from equ_prestamo_equipo pe left join equ_equipo e on e.id = pe.id_equipo" &
                                    " where pe.id_prestamo = @p and pe.active = 1 order by e.equipo", "@p", m_int_idPrestamo)
         End Function
         ''' <summary>
         ''' Presta las herramientas (equipos) del préstamo al tercero: cada equipo de la tabla (id, horometro) pasa a la
         ''' sucursal del tercero con una traza del préstamo en su fecha y la lectura dada, y su línea del préstamo queda sin
-        ''' devolución. Devuelve "" o los errores.
+        ''' devolución (fecha vacía 1900-01-01, la que la ventana de devolución compara). Devuelve "" o los errores.
         ''' </summary>
         Public Shared Function f_str_prestar(ByVal p_obj_prestamo As capadatos.samm_datos.equ_prestamo, ByVal p_int_idTercero As Integer, ByVal p_int_idSucursal As Integer, ByVal p_dtt_horometros As DataTable,
                                              ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer) As String
@@ -17,7 +18,7 @@
             For Each l_drw As DataRow In p_dtt_horometros.Rows
                 Dim l_str_error As String = f_str_moverPrestamo(p_obj_prestamo.a_int_id, f_int_valor(l_drw("id")), p_int_idTercero, p_int_idSucursal, l_dat_fecha, l_drw("horometro"), p_int_usuario)
                 If l_str_error = "" Then
-                    f_int_ejecutar("update equ_prestamo_equipo set fechadevolucion_ff = null, fechadevolucion_fh = null, fechaModificacion = @ahora, id_usuario_modifico = @u where id_prestamo = @p and id_equipo = @e and active = 1",
+                    f_int_ejecutar("update equ_prestamo_equipo set fechadevolucion_ff = '1900-01-01', fechadevolucion_fh = '1900-01-01', fechaModificacion = @ahora, id_usuario_modifico = @u where id_prestamo = @p and id_equipo = @e and active = 1",
                                    "@ahora", Now, "@u", p_int_usuario, "@p", p_obj_prestamo.a_int_id, "@e", f_int_valor(l_drw("id")))
                 Else
                     l_sbd.Append(l_str_error & "<br />")

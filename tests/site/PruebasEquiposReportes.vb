@@ -627,37 +627,61 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' H4: el botón Prestar de la barra del préstamo solicitado abre la ventana con cada herramienta y su horómetro; al
-        ''' elegir la sucursal del cliente, escribir la lectura y aceptar, el préstamo queda prestado y la herramienta en la
-        ''' sucursal con esa lectura.
+        ''' elegir la sucursal del cliente, escribir la lectura y aceptar, el préstamo queda prestado y las herramientas en la
+        ''' sucursal. En la pestaña Herramientas, la primera se elige y se devuelve a otra sucursal con su lectura y la fecha de
+        ''' hoy: vuelve allí con esa lectura y el préstamo sigue prestado mientras la otra no vuelva.
         ''' </summary>
         <Fact>
-        Public Sub Prestamo_PrestarDesdeLaBarra_LlevaLaHerramientaALaSucursal()
+        Public Sub Prestamo_PrestarYDevolverUnaHerramienta_LasMueveYElPrestamoSiguePrestado()
             s_normalizarPadres()
             Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloPre"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
             s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo préstamo", "manejaHorometro", 1)
-            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("Taladro"), "horometroActual", 100, "id_equipo", 0,
-                                                         "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
             Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClientePre"), "esCliente", 1, "id_zona", 0)
-            Dim l_str_sucursal As String = f_str_unico("SedePre")
-            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_sucursal, "sucursal_codigo", l_str_sucursal, "id_sucursal", 0, "id_zona", 0)
+            Dim l_intV_sucursales(1) As Integer
+            Dim l_strV_sucursales(1) As String
+            For l_int_i As Integer = 0 To 1
+                l_strV_sucursales(l_int_i) = f_str_unico("SedePre")
+                l_intV_sucursales(l_int_i) = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_strV_sucursales(l_int_i), "sucursal_codigo", l_strV_sucursales(l_int_i), "id_sucursal", 0, "id_zona", 0)
+            Next
             Dim l_int_prestamo As Integer = f_int_insertar("equ_prestamo", "prestamo", f_str_unico("Prestamo"), "id_estadoPrestamo", 1, "fechaPrestamo_ff", Now.AddDays(-1), "fechaCompromiso_ff", Now.AddDays(5))
-            f_int_insertar("equ_prestamo_equipo", "id_prestamo", l_int_prestamo, "id_equipo", l_int_equipo)
+            Dim l_intV_equipos(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                l_intV_equipos(l_int_i) = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", "Taladro " & l_int_i & f_str_unico(""), "horometroActual", 100, "id_equipo", 0,
+                                                         "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
+                f_int_insertar("equ_prestamo_equipo", "id_prestamo", l_int_prestamo, "id_equipo", l_intV_equipos(l_int_i))
+            Next
             Dim l_str_ruta As String = "/forms/equ/equ_prestamo.aspx?id=" & l_int_prestamo
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 Dim l_str_prestar As String = f_str_nombreControl(l_str_html, "$imb_prestar")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_prestar & ".x", "2"}, {l_str_prestar & ".y", "2"}}))
-                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_prestar.ascx$bus_sucursal", CStr(l_int_sucursal), l_str_sucursal, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_prestar.ascx$bus_sucursal", CStr(l_intV_sucursales(0)), l_strV_sucursales(0), f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "pop_prestar.ascx$bti_aceptar")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "pop_prestar.ascx$grd_horometro$ctl02$txt_horometro"), "120"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal(2, CInt(f_obj_escalar("SELECT id_estadoPrestamo FROM equ_prestamo WHERE id = @p0", l_int_prestamo)))
+
+                ' devolución de la primera herramienta (fila 0 de la pestaña, ordenada por nombre)
+                l_str_html = f_str_pestana(l_obj, l_str_ruta, "inc_herramientasPrestamo")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "([\w$]+\$gri_herramientas\$grvLista)&#39;,&#39;Select\$0").Groups(1).Value}, {"__EVENTARGUMENT", "Select$0"}}))
+                Dim l_str_devolver As String = f_str_nombreControl(l_str_html, "inc_herramientasPrestamo$bti_devolver")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_devolver.ascx$bus_sucursal", CStr(l_intV_sucursales(1)), l_strV_sucursales(1), f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_aceptar = f_str_nombreControl(l_str_html, "pop_devolver.ascx$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "pop_devolver.ascx$grd_horometro$ctl02$chb_habilitar"), "on"},
+                    {f_str_nombreControl(l_str_html, "pop_devolver.ascx$grd_horometro$ctl02$txt_horometro"), "130"},
+                    {f_str_nombreControl(l_str_html, "pop_devolver.ascx$fec_fecha$txt_fecha"), Today.ToString("dd/MM/yyyy")},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
                 Assert.Equal("/forms/equ/equ_prestamo.aspx", l_obj.f_str_rutaFinal())
             End Using
 
+            Assert.Equal(l_intV_sucursales(1), CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_intV_equipos(0))))
+            Assert.Equal(130.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_intV_equipos(0))))
+            Assert.Equal(l_intV_sucursales(0), CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_intV_equipos(1))))
             Assert.Equal(2, CInt(f_obj_escalar("SELECT id_estadoPrestamo FROM equ_prestamo WHERE id = @p0", l_int_prestamo)))
-            Assert.Equal(l_int_sucursal, CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_int_equipo)))
-            Assert.Equal(120.0, CDbl(f_obj_escalar("SELECT horometroActual FROM equ_equipo WHERE id = @p0", l_int_equipo)))
         End Sub
 
         ''' <summary>
