@@ -1,7 +1,8 @@
 ' Sustituto (stand-in) de SQL Server: reescribe el T-SQL que envía el código al dialecto de MariaDB (sql_mode MSSQL).
 ' No es un analizador completo de T-SQL: divide el texto en piezas, las agrupa por paréntesis y por case..end, y
 ' reescribe solo las formas que el código envía: top N, exec, isnull, convert/cast, getdate/sysdatetime,
-' dateadd/datediff/datepart, len/charindex/datalength, concatenación con +, dbo., 'true'/'false' frente a bits.
+' dateadd/datediff/datepart, len/charindex/datalength, concatenación con +, dbo., 'true'/'false' frente a bits, números
+' frente a fechas (_ff, _fh).
 ' Los [corchetes] quedan como están (MariaDB los acepta en sql_mode MSSQL).
 Imports System.Globalization
 Imports System.Text
@@ -352,6 +353,7 @@ Public Module Reescritor
         Next
         s_funciones(p_lst)
         s_booleanos(p_lst)
+        s_fechasNumero(p_lst)
         s_booleanosInsert(p_lst)
         s_concatenar(p_lst)
         s_top(p_lst, p_bol_enIn)
@@ -636,6 +638,26 @@ Public Module Reescritor
 
     Private Sub s_errorFecha(ByVal p_str_literal As String)
         Throw New FormatException("Error de conversión al convertir una cadena de caracteres en fecha y/u hora: " & p_str_literal)
+    End Sub
+
+    ' fecha_ff = 0 (columnas de fecha del código, que terminan en _ff o _fh): SQL Server convierte el número en la fecha de
+    ' 1900-01-01 más esos días, la fecha vacía que guarda el código; MariaDB compararía con 0000-00-00.
+    Private Sub s_fechasNumero(ByVal p_lst As List(Of Nodo))
+        For i As Integer = 0 To p_lst.Count - 1
+            If p_lst(i).a_int_tipo <> enu_tipoNodo.Numero OrElse Not Regex.IsMatch(p_lst(i).a_str_texto, "^\d+$") Then Continue For
+            Dim a As Integer = f_int_anterior(p_lst, i - 1)
+            Dim s As Integer = f_int_siguiente(p_lst, i + 1)
+            Dim l_int_otro As Integer = -1
+            If a >= 0 AndAlso p_lst(a).f_bol_es(enu_tipoNodo.Simbolo, "=", "<>", "!=", "<", ">", "<=", ">=") Then
+                l_int_otro = f_int_anterior(p_lst, a - 1)
+            ElseIf s >= 0 AndAlso p_lst(s).f_bol_es(enu_tipoNodo.Simbolo, "=", "<>", "!=", "<", ">", "<=", ">=") Then
+                l_int_otro = f_int_siguiente(p_lst, s + 1)
+            End If
+            If l_int_otro >= 0 AndAlso (p_lst(l_int_otro).a_int_tipo = enu_tipoNodo.Palabra OrElse p_lst(l_int_otro).a_int_tipo = enu_tipoNodo.Identificador) AndAlso
+                    Regex.IsMatch(p_lst(l_int_otro).a_str_texto, "_f[fh]\]?$", RegexOptions.IgnoreCase) Then
+                p_lst(i) = f_nod_crudo("'" & New DateTime(1900, 1, 1).AddDays(Integer.Parse(p_lst(i).a_str_texto, m_cul)).ToString("yyyy-MM-dd", m_cul) & "'")
+            End If
+        Next
     End Sub
 
     ' bit = 'true' / 'false' (SQL Server convierte el texto a 1 / 0; MariaDB lo convertiría a 0).

@@ -201,6 +201,17 @@ Namespace pruebas_sqlserver
             End Using
         End Sub
 
+        ' equ_pop_devolver: "fechaDevolucion_ff=0" (sin devolver: la fecha vacía 1900-01-01, como la lee SQL Server).
+        <Fact>
+        Public Sub s_fechaIgualACero()
+            Using l_ctx As New ContextoSql("fechacero")
+                l_ctx.f_int_ejecutar("update " & l_ctx.a_str_tabla & " set fecha_ff = '1900-01-01' where documento_numero = 6")
+                Dim l_dtt As DataTable = l_ctx.f_dtt("select documento_numero from " & l_ctx.a_str_tabla & " where active=1 and fecha_ff=0")
+                Assert.Equal(1, l_dtt.Rows.Count)
+                Assert.Equal(6, CInt(l_dtt.Rows(0)("documento_numero")))
+            End Using
+        End Sub
+
         ' web.vb: "exec _nombreArchivoExportar " & documento (aquí con un procedimiento propio de la prueba).
         <Fact>
         Public Sub s_execProcedimiento()
