@@ -60,6 +60,13 @@ Namespace sitio_pruebas.seguimiento
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get("/forms/seg/asignarTurnos.aspx")
                 Assert.Matches("<td id=""[^""]*td_" & l_int_prog & """[^>]*rowspan=""2""", l_str_html)
+                ' Arrastrarla: Mono junta los scripts de inicio en un bloque, así que REDIPS.drag.init() cierra con punto y coma, y
+                ' los scripts de la página arrastran (drag.js), sueltan con EditarProgramacion (dragDrop.js) y ayudan al detalle.
+                Assert.Contains("REDIPS.drag.init();", l_str_html)
+                Dim l_str_scripts As String = l_obj.f_str_scriptsPagina(l_str_html)
+                For Each l_str_f As String In {"REDIPS.drag.init = function", "var bolEnDrag", "PageMethods.EditarProgramacion(", "function setScroll(", "function maxCaracteresProgramacion("}
+                    Assert.Contains(l_str_f, l_str_scripts)
+                Next
             End Using
         End Sub
 
@@ -99,6 +106,13 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_prog As Integer = f_int_programacion(l_int_tecnico, New Date(2026, 12, 20, 10, 0, 0), 2, 1)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Assert.Equal("{""d"":""requiereMotivoReagendamiento""}", l_obj.f_str_metodoPagina(EDITAR, f_str_json(l_int_prog, "21/12/2026 10:00", l_int_tecnico)))
+                ' Como dragDrop.js: abre el detalle con la nueva fecha ("id|técnico|fecha"), que muestra la fecha y el motivo.
+                Dim l_str_html As String = l_obj.f_str_get("/forms/seg/asignarTurnos.aspx")
+                l_str_html = l_obj.f_str_post("/forms/seg/asignarTurnos.aspx", l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$lnkSeleccionarProgramacion"}, {"__EVENTARGUMENT", ""},
+                    {"ctl00$cph_general$hddIdProgramacion", l_int_prog & "|" & l_int_tecnico & "|2026-12-21 10:00"}})
+                Assert.Matches("value=""21/12/2026""[^>]*fec_diaPuntual_txt_fecha""", l_str_html)
+                Assert.Contains("busMotivoReagendamiento_drpListado", l_str_html)
             End Using
             Assert.Equal(New Date(2026, 12, 20, 10, 0, 0), CDate(f_obj_sql("select desde_fh from ort_programacion where id = @id", "@id", l_int_prog)))
             Assert.Equal(0L, CLng(f_obj_sql("select count(*) from ort_programacionHistorico where id_programacion = @id", "@id", l_int_prog)))

@@ -107,7 +107,7 @@ Partial Class forms_seg_asignarTurnos
         s_establecerFiltroReporteSemana(f_dat_fechaSeleccionada)
         s_cargarfestivos()
         s_programacionesCalendario()
-        ScriptManager.RegisterStartupScript(Page, Page.GetType, "Inicializar", "javascript:REDIPS.drag.init()", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType, "Inicializar", "javascript:REDIPS.drag.init();", True)
 
     End Sub
 
@@ -128,7 +128,7 @@ Partial Class forms_seg_asignarTurnos
     Protected Sub Calendario4meses1_seleccionarFecha(ByVal sender As Object, ByVal e As System.EventArgs) Handles Calendario4meses1.seleccionarFecha
         Session("samm_fechaProgramacion") = Calendario4meses1.a_dat_fechaSeleccionada
         s_cargarCalendario()
-        ScriptManager.RegisterStartupScript(Page, Page.GetType, "Inicializar", "javascript:REDIPS.drag.init()", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType, "Inicializar", "javascript:REDIPS.drag.init();", True)
     End Sub
 
     Protected Sub Inc_seleccionarOT1_seleccionar(ByVal sender As Object, ByVal e As System.EventArgs) Handles Inc_seleccionarOT1.seleccionar
