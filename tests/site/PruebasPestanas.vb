@@ -96,6 +96,20 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' La imagen del cargo: cada imagen de images/personajes con su casilla, que actualizarRadio (Seguridad/cargo.js) deja sola.
+        <Fact>
+        Public Sub PestanaImagenCargo_MuestraLasImagenesYSuScript()
+            Dim l_int_id As Integer = f_int_crearFila("seg_cargo", "cargo", FormularioSitio.f_str_unico("Cargo "))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, "/forms/seg/seg_cargo.aspx?id=" & l_int_id, "inc_imagenCargo")
+
+                Assert.Matches("src=""[./]*images/personajes/no-foto\.jpg""", l_str_html)
+                Assert.Contains("actualizarRadio(&#39;", l_str_html)
+                Assert.Contains("function actualizarRadio(", l_obj.f_str_scriptsPagina(l_str_html))
+            End Using
+        End Sub
+
         ' La pestaña Sucursales del tercero se abre como en el navegador, con una petición parcial de upp_detalle: la respuesta
         ' no pide refrescar aparte el panel de su grilla (upp_grilla), que aún no está en la página; el cliente la rechazaría
         ' ("Could not find UpdatePanel with ID ...") y la pestaña no se abriría.

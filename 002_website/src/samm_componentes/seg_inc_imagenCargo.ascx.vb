@@ -31,8 +31,8 @@ Partial Class controles_seg_inc_imagenCargo
 
             ' The text after the last dot must be exactly "jpg". "a.JPG" is skipped.
             If strArchivo.Split(".")(strArchivo.Split(".").Length - 1) = "jpg" Then
-                ' Only the file name after the last backslash is kept.
-                strArchivo = strArchivo.Split("\")(strArchivo.Split("\").Length - 1)
+                ' Solo queda el nombre del archivo.
+                strArchivo = IO.Path.GetFileName(strArchivo)
                 dtr("imagen") = strArchivo
                 dtt.Rows.Add(dtr)
             End If
@@ -80,7 +80,7 @@ Partial Class controles_seg_inc_imagenCargo
         For Each strArchivo As String In arc
 
             If strArchivo.Split(".")(strArchivo.Split(".").Length - 1) = "jpg" Then
-                strArchivo = strArchivo.Split("\")(strArchivo.Split("\").Length - 1)
+                strArchivo = IO.Path.GetFileName(strArchivo)
 
                 If CDbl(strArchivo.Split("_")(0)) = Me.a_int_idRegistro Then
                     Return strArchivo.Substring(strArchivo.IndexOf("_") + 1)
