@@ -163,8 +163,10 @@ http {
     location ^~ /api/ { return 404; }
     location ^~ /reportes/ { return 404; }
     location ^~ /soporte/ { return 404; }
-    # jQuery que las páginas cargan de js/bootstrap/jquery.js: el de Debian (libjs-jquery)
+    # jQuery que las páginas cargan de js/bootstrap/jquery.js y la paleta de colores de js/paletaColor/jquery.js: el de
+    # Debian (libjs-jquery)
     location = /js/bootstrap/jquery.js { alias /usr/share/javascript/jquery/jquery.min.js; }
+    location = /js/paletaColor/jquery.js { alias /usr/share/javascript/jquery/jquery.min.js; }
     location / {
       fastcgi_pass 127.0.0.1:$PUERTO_FCGI;
       include /etc/nginx/fastcgi_params;

@@ -131,6 +131,20 @@ Namespace sitio_pruebas
             End Using
         End Sub
 
+        ' Paleta de colores (estado de tipo de documento): el enlace rel="colorpicker&objcode=..." abre la paleta de
+        ' paletaColor/color_picker.js, que usa el jQuery que el sitio sirve en paletaColor/jquery.js.
+        <Fact>
+        Public Sub PaletaDeColores_SuEnlaceYSusScriptsEstanEnLaPagina()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?nc=doc_estadoTipoDocumento")
+                Assert.Matches("rel=""colorpicker&amp;objcode=[^""]*paleta_color_txt_principal&amp;objshow=[^""]*paleta_color_myshowcolor", l_str_html)
+                Dim l_str_scripts As String = l_obj.f_str_scriptsPagina(l_str_html)
+                Assert.Contains("a[rel^=""colorpicker""]", l_str_scripts)
+                Assert.Matches("jQuery v\d", l_str_scripts)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub PaginaDeDocumento_LasFuncionesQueLlamanSusControlesEstanEnSusScripts()
             ' Una función de cliente que falta deja sin efecto el control que la llama (y, en los scripts de inicio, el envío
