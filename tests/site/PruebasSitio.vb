@@ -145,6 +145,14 @@ Namespace sitio_pruebas
             End Using
         End Sub
 
+        ' El índice de la ayuda no abre en Mono (HtmlIframe); su script de redimensionar sí se sirve.
+        <Fact>
+        Public Sub IndiceDeAyuda_SuScriptEstaEnElSitio()
+            Using l_obj As New ClienteSitio()
+                Assert.Contains("function redimensionarIframe(", l_obj.f_str_get("/js/ayuda/ayuda.js"))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub PaginaDeDocumento_LasFuncionesQueLlamanSusControlesEstanEnSusScripts()
             ' Una función de cliente que falta deja sin efecto el control que la llama (y, en los scripts de inicio, el envío
