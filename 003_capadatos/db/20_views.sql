@@ -27209,6 +27209,7 @@ CREATE OR REPLACE VIEW `view_ort_programacionHistorico` AS SELECT
   t.`programacionHistorico_codigo` AS `programacionHistorico_codigo`,
   t.`comentario` AS `comentario`,
   t.`programacionHistorico` AS `programacionHistorico`,
+  j4.`motivoCancelacion` AS `motivoCancelacion`,
   j1.`id` AS `ort_programacion_id`,
   j1.`active` AS `ort_programacion_active`,
   j1.`desde_fh` AS `ort_programacion_desde_fh`,
@@ -27350,7 +27351,8 @@ CREATE OR REPLACE VIEW `view_ort_programacionHistorico` AS SELECT
 FROM `ort_programacionHistorico` t
 LEFT JOIN `ort_programacion` j1 ON j1.`id` = t.`id_programacion`
 LEFT JOIN `seg_usuario` j2 ON j2.`id` = t.`id_usuario_actual`
-LEFT JOIN `seg_usuario` j3 ON j3.`id` = t.`id_usuario_programado`;
+LEFT JOIN `seg_usuario` j3 ON j3.`id` = t.`id_usuario_programado`
+LEFT JOIN `ort_motivoCancelacion` j4 ON j4.`id` = t.`id_motivo`;
 
 CREATE OR REPLACE VIEW `view_ort_reporteTecnico` AS SELECT
   t.`id` AS `id`,

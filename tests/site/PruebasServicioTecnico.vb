@@ -77,6 +77,11 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_prog As Integer = f_int_programacion(l_int_tecnico, New Date(2026, 12, 20, 10, 0, 0), 2, 1)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Assert.Equal("{""d"":""ok""}", l_obj.f_str_metodoPagina(EDITAR, f_str_json(l_int_prog, "19/12/2026 09:00", l_int_otro)))
+                ' Su detalle (clic en la programación) abre con el globo del histórico, que lee el motivo de cada cambio.
+                Dim l_str_html As String = l_obj.f_str_get("/forms/seg/asignarTurnos.aspx")
+                l_str_html = l_obj.f_str_post("/forms/seg/asignarTurnos.aspx", l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$lnkSeleccionarProgramacion"}, {"__EVENTARGUMENT", ""}, {"ctl00$cph_general$hddIdProgramacion", CStr(l_int_prog)}})
+                Assert.Contains("s_mostrarBocadilloPop(event,", l_str_html)
             End Using
             Assert.Equal(New Date(2026, 12, 19, 9, 0, 0), CDate(f_obj_sql("select desde_fh from ort_programacion where id = @id", "@id", l_int_prog)))
             Assert.Equal(l_int_otro, CInt(f_obj_sql("select id_usuario from ort_programacion where id = @id", "@id", l_int_prog)))

@@ -5,7 +5,7 @@
   <tr><td><asp:TextBox ID="txt_busqueda" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:TextBox ID="txt_buscado" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_busqueda" runat="server" SkinID="Buscar" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_busqueda"></asp:RequiredFieldValidator></td></tr>
   <tr><td><div id="divModal_bus" runat="server"></div></td></tr>
   <tr>
     <td>
