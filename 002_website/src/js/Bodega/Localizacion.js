@@ -11,3 +11,6 @@ function s_sumarCantidades(ids, idTotal) {
     var l = document.getElementById(idTotal);
     if (l) { l.innerText = Math.round(total * 100) / 100; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -67,3 +67,6 @@ function s_guardarcheckTodo(chk, filas, grilla) {
     }
     g_arr_visitasMarcadas = chk.checked ? g_arr_visitas.slice() : [];
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -69,3 +69,6 @@ function textoMotivo(valor, serial, idLista, idEvento) {
     if (!l || !t || !valor || l.selectedIndex < 0) { return; }
     t.value = l.options[l.selectedIndex].text + (serial ? ' - ' + serial : '');
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

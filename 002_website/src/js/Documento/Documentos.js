@@ -82,3 +82,6 @@ function maxCaracteres(caja, e, maximo) {
     if (caja.value.length > maximo) { caja.value = caja.value.substring(0, maximo); }
     return !(e && e.type == 'keypress' && caja.value.length >= maximo);
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -75,3 +75,6 @@ function s_estadoCerrada(idEstados, ids, idError) {
     if (err) { err.style.display = cerrada ? '' : 'none'; }
     if (cerrada) { d.selectedIndex = 0; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -25,3 +25,6 @@ function otroCierreOT(idLista, idDiv, idValidador) {
 function s_mostrarBocadilloElemento(e, texto) {
     s_mostrarBocadillo(e, texto);
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -50,3 +50,6 @@ function f_habilitartxt(idCheck, idTexto) {
     txt.disabled = !chk.checked;
     if (!chk.checked) { txt.value = ''; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -32,3 +32,6 @@ function s_recargarBloqueHome(btn) {
 }
 
 window.setInterval(s_actualizarHome, 60000);
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -16,3 +16,6 @@ function iniciarC(dibujar, id, valores, ancho, largo) {
         a = b;
     }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -2,3 +2,6 @@
 function s_moverTabla(e, id) {
     if (typeof dragStart === 'function') { dragStart(e, id); }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -5,3 +5,6 @@ function visualizar(id) {
     var d = document.getElementById(id);
     if (d) { d.style.display = (d.style.display === 'none') ? '' : 'none'; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -81,3 +81,6 @@ function checkTodo(idChk, idLista) {
     var cs = lista.querySelectorAll('input[type=checkbox]');
     for (var i = 0; i < cs.length; i++) { cs[i].checked = chk.checked; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -56,3 +56,6 @@ function getYTotal() { return window.pageYOffset || document.documentElement.scr
 function s_maximizar() { window.scrollTo(0, 0); }
 // Casilla de una fila de la búsqueda múltiple: la cantidad de seleccionados sube o baja en uno.
 function validar_checkBox(marcado, cantidad) { return (parseInt(cantidad, 10) || 0) + (marcado ? 1 : -1); }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -17,3 +17,6 @@ function mostrarMejoras(mejoras) {
     if (mejoras && mejoras.length) { for (var i = 0; i < mejoras.length; i++) { t.push(JSON.stringify(mejoras[i])); } }
     alert(t.join('\n'));
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -13,3 +13,6 @@ function checkUtilizarCookies() {
         aviso.style.display = 'none';
     };
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -24,3 +24,6 @@ function validarFecha(caja) {
     caja.title = ok ? '' : 'dd/mm/aaaa';
     return ok;
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -41,3 +41,6 @@ function save(idOculto) {
 }
 
 if (document.readyState === 'loading') { document.addEventListener('DOMContentLoaded', iniciarFirma); } else { iniciarFirma(); }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

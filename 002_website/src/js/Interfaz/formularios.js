@@ -71,3 +71,6 @@ function recalcularFechaLimite(idFecha, idFechaLimite, idFechaCopia) {
     }
     copia.value = fecha.value;
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -186,3 +186,6 @@ function ValidatorEnable(v, activo) {
     activo = activo !== false; v._enabled = activo; v.enabled = activo ? 'True' : 'False';
     if (!activo) { v.isvalid = true; v.style.display = 'none'; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

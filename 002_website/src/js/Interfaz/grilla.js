@@ -69,3 +69,6 @@ function Reorder(lista, fila, n) {
     }
     lista.setAttribute('data-posicion', String(d));
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

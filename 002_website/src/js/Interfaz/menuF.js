@@ -19,3 +19,6 @@ function mostrarNotificaciones() {
     var p = document.querySelector('.panelNotificaciones');
     if (p) { p.style.display = (p.style.display === 'none') ? '' : 'none'; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

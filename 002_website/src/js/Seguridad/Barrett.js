@@ -7,3 +7,6 @@ function biPotenciaModular(base, exp, m) {
     }
     return r;
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

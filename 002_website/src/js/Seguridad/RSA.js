@@ -13,3 +13,6 @@ function rsaCifrar(texto, eHex, mHex) {
     }
     return bloques.join(' ');
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

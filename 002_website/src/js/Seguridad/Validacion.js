@@ -22,3 +22,6 @@ function validateFormChangePassword_1(prefijo, idAnterior, idNueva, idConfirmar,
     document.getElementById('posx').value = rsaCifrar(reto.value + '\n' + anterior.value + '\n' + nueva.value, e.value, m.value);
     return true;
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

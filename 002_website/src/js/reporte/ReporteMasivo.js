@@ -28,3 +28,6 @@ function s_cancelarReporteMasivo() {
     var lbl = document.getElementById(window.lblAvance);
     if (lbl) { lbl.innerHTML = ''; }
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

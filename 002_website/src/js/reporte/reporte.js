@@ -75,3 +75,6 @@ function autocompletarControl(idCaja, json, tabla, idOculto, valor, descripcion)
         }
     };
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

@@ -74,3 +74,6 @@ function calcularFechaFinDesdeDuracionTiempo(desde, idHoraHasta, idCantidad) {
     var separador = (/'([.,])'\)/.exec(c.getAttribute('onkeypress') || '') || [])[1] || '.';
     c.value = String(Math.round((fin - ini) * 100) / 100).replace('.', separador);
 }
+
+// Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
+if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }
