@@ -168,13 +168,18 @@ Namespace sitio_pruebas.documentos
 
         ''' <summary>
         ''' Búsqueda múltiple (p_str_buscador: nombre del control terminado en $): se abre, se filtra por el texto, se marcan las
-        ''' filas de los ids dados y se acepta. Devuelve la página después de aceptar.
+        ''' filas de los ids dados y se acepta. Devuelve la página después de aceptar. Una búsqueda que da un solo registro ya lo
+        ''' selecciona y lo avisa por sí misma, y cierra la ventana (cerrarPopUnResultado): entonces no se marca ni se acepta otra vez.
         ''' </summary>
         Friend Function f_str_buscarYMarcar(ByVal p_obj_cliente As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_str_buscador As String, ByVal p_str_texto As String, ByVal p_lst_ids As List(Of Integer)) As String
             Dim l_str_html As String = f_str_enviar(p_obj_cliente, p_str_ruta, p_str_html, f_dic_boton(p_str_buscador & "bti_busqueda"))
             Dim l_dic As Dictionary(Of String, String) = f_dic_boton(p_str_buscador & "imb_buscar")
             l_dic(p_str_buscador & "grd_buscar$ctl02$txt_buscar") = p_str_texto
-            l_str_html = f_str_enviar(p_obj_cliente, p_str_ruta, l_str_html, l_dic)
+            If Not l_str_html.Contains("cerrarPopUnResultado") Then l_str_html = f_str_enviar(p_obj_cliente, p_str_ruta, l_str_html, l_dic)
+            If l_str_html.Contains("cerrarPopUnResultado") Then
+                Assert.Single(p_lst_ids)
+                Return l_str_html
+            End If
             l_dic = f_dic_boton(p_str_buscador & "imb_aceptar")
             For Each l_obj_fila As Match In Regex.Matches(l_str_html, Regex.Escape(p_str_buscador.Replace("$", "_")) & "grd_busquedaMultiple_(ctl\d+)_lbl_id"">(\d+)<")
                 If p_lst_ids.Contains(CInt(l_obj_fila.Groups(2).Value)) Then l_dic(p_str_buscador & "grd_busquedaMultiple$" & l_obj_fila.Groups(1).Value & "$chb_seleccionar") = "on"
@@ -678,6 +683,7 @@ Namespace sitio_pruebas.documentos
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
                 Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
                 f_str_buscarYMarcar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_general$bus_catalogo$", l_str_modelo, New List(Of Integer) From {l_int_modelo})
+                Assert.Equal(1, f_int_consultar("select count(*) from doc_itemDocumento where active = 1 and id_documento = @d", "@d", l_int_doc))
 
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 Dim l_obj_boton As Match = Regex.Match(l_str_html, "name=""([^""]*\$imbSerial)""")
