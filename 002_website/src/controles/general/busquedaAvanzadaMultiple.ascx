@@ -28,22 +28,18 @@
             <asp:GridView ID="grd_busquedaMultiple" runat="server"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <samm:BotonImagen ID="imb_aceptar" runat="server" SkinID="Aceptar" />
             <asp:Label ID="lbl_buscado" runat="server"></asp:Label>
-            <table id="tbl_bocadilloBusquedaAvanzadaMultiple" runat="server" border="0" cellpadding="2" cellspacing="0">
-              <tr>
-                <td></td>
-                <td id="td_textoBocadillo" runat="server">
-                  <asp:LinkButton ID="lnk_nuevoDrp" runat="server"></asp:LinkButton>
-                  <asp:HiddenField ID="hdd_id" runat="server" />
-                  <asp:HiddenField ID="hdd_tbl_posX" runat="server" />
-                  <asp:HiddenField ID="hdd_tbl_posY" runat="server" />
-                  <asp:HiddenField ID="hdd_tbl_visible" runat="server" />
-                  <asp:HiddenField ID="hdd_valorSeleccionado_unresultado" runat="server" />
-                </td>
-              </tr>
-            </table>
+            <asp:LinkButton ID="lnk_nuevoDrp" runat="server"></asp:LinkButton>
+            <asp:HiddenField ID="hdd_id" runat="server" />
+            <asp:HiddenField ID="hdd_tbl_posX" runat="server" />
+            <asp:HiddenField ID="hdd_tbl_posY" runat="server" />
+            <asp:HiddenField ID="hdd_tbl_visible" runat="server" />
+            <asp:HiddenField ID="hdd_valorSeleccionado_unresultado" runat="server" />
           </td>
         </tr>
       </table>
     </td>
   </tr>
+</table>
+<table id="tbl_bocadilloBusquedaAvanzadaMultiple" runat="server" border="0" cellpadding="2" cellspacing="0" class="tbl_bocadillo" style="display:none">
+  <tr><td id="td_textoBocadillo" runat="server"></td></tr>
 </table>

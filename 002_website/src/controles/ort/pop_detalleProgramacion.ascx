@@ -113,16 +113,12 @@
                 <td id="tr_cancelarGrupo" runat="server">
                   <asp:CheckBox ID="chb_eliminaGrupo" runat="server" />
                   <samm:BotonImagen ID="bti_mostrarGrupo" runat="server" SkinID="Mostrar" />
-                  <table id="tbl_mostrarGrupo" runat="server" border="0" cellpadding="2" cellspacing="0">
-                    <tr>
-                      <td></td>
-                      <td id="td_mostrarGrupo" runat="server">
-                        <asp:Label ID="lbl_elaborado" runat="server"></asp:Label>
-                        <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-                        <uc:controles_general_bocadillo ID="bocadillo1" runat="server" />
-                      </td>
-                    </tr>
+                  <table id="tbl_mostrarGrupo" runat="server" border="0" cellpadding="2" cellspacing="0" class="tbl_bocadillo" style="display:none">
+                    <tr><td id="td_mostrarGrupo" runat="server"></td></tr>
                   </table>
+                  <asp:Label ID="lbl_elaborado" runat="server"></asp:Label>
+                  <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+                  <uc:controles_general_bocadillo ID="bocadillo1" runat="server" />
                 </td>
               </tr>
             </table>

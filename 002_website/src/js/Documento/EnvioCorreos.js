@@ -12,13 +12,6 @@ function s_actualizarDocumento(idLista, ids, idSolicitante, idCargo, idEmail, no
     });
 }
 
-// Listas Sí/No que se excluyen (perfil para cliente o para proveedor): al elegir Sí en una, la otra queda en No.
-function cambiarperfil(idLista, idOtra) {
-    if (idLista === idOtra) { return; }
-    var si = document.getElementById(idLista + '_0'), no = document.getElementById(idOtra + '_1');
-    if (si && si.checked && no) { no.checked = true; }
-}
-
 // El estado elegido envía correos si está en la lista de estados con envío (ids separados por comas).
 function correoContenido(lista, idsEnvios) {
     return !!lista && lista.value !== '' && (',' + idsEnvios + ',').indexOf(',' + lista.value + ',') >= 0;

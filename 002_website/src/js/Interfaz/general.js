@@ -187,5 +187,108 @@ function ValidatorEnable(v, activo) {
     if (!activo) { v.isvalid = true; v.style.display = 'none'; }
 }
 
+// Mantiene en el servidor el estado de vista de la página abierta (FormularioASPX emite startTimers() y deja en viewClientID
+// el campo oculto con el número de la página): cada cinco minutos se lo pide al método de página s_mantvs.
+function startTimers() {
+    if (window.msgTimer) { return; }
+    window.msgTimer = window.setInterval(function () {
+        var h = document.getElementsByName(typeof viewClientID == 'undefined' ? '__VIEWSTATE_INDEX_KEY' : viewClientID)[0];
+        if (h && typeof PageMethods !== 'undefined' && PageMethods.s_mantvs) { PageMethods.s_mantvs(h.value, function () { }, function () { }); }
+    }, 300000);
+}
+
+// Números de las cajas en la cultura del sitio (es-CO: coma decimal, punto de miles) y de vuelta.
+function f_dbl_numero(texto) {
+    var s = String(texto || '').trim();
+    if (s.indexOf(',') >= 0) { s = s.replace(/\./g, '').replace(',', '.'); }
+    return parseFloat(s) || 0;
+}
+function f_str_numero(n) { return String(Math.round(n * 100) / 100).replace('.', ','); }
+function f_str_valor(id) { var e = document.getElementById(id); return e ? (e.value !== undefined ? e.value : e.innerHTML) : ''; }
+function s_ponerValor(id, valor) { var e = document.getElementById(id); if (!e) { return; } if (e.value !== undefined) { e.value = valor; } else { e.innerHTML = valor; } }
+
+// Horómetro inicial y final (producción de alquiler, turnos): la diferencia va a la etiqueta o caja dada.
+function obtenerdirerencias(idInicial, idFinal, idDiferencia) { s_ponerValor(idDiferencia, f_str_numero(f_dbl_numero(f_str_valor(idFinal)) - f_dbl_numero(f_str_valor(idInicial)))); }
+function calcularDiferencia(idInicial, idFinal, idTotal, horasEsperadas) { obtenerdirerencias(idInicial, idFinal, idTotal); }
+
+// Repuesto del contrato: saldo = cantidad - consumida.
+function calcularSaldo(idCantidad, idConsumida, idSaldo) { obtenerdirerencias(idConsumida, idCantidad, idSaldo); }
+
+// Detalle de pagos: el valor de la fila es el horómetro por el valor de la hora.
+function recalcularValorPago(idHorometro, valorHora, idValor) { s_ponerValor(idValor, f_str_numero(f_dbl_numero(f_str_valor(idHorometro)) * f_dbl_numero(valorHora))); }
+
+// Lista de chequeo de la OT: marcada la casilla, la fecha de arriba se copia en la fecha de cada fila.
+function CopiarFechas(idCasilla, idFecha, ids) {
+    var c = document.getElementById(idCasilla);
+    if (c && c.checked) { for (var i = 0; i < ids.length; i++) { s_ponerValor(ids[i], f_str_valor(idFecha)); } }
+}
+
+// Liquidación de alquiler: la fecha cambiada se copia en las fechas dadas (ids separados por comas).
+function s_aplicarAtodasFechas(idFecha, ids) { (ids || '').split(',').forEach(function (id) { if (id) { s_ponerValor(id, f_str_valor(idFecha)); } }); }
+
+// Fila que se ve solo con la casilla marcada (contratos del preventivo) o con la opción dada.
+function mostrarlistacontrato(chk, idFila) { var f = document.getElementById(idFila); if (f) { f.style.display = chk.checked ? '' : 'none'; } }
+function validar_proyeccion(marcado, elemento) { if (elemento) { elemento.style.display = marcado ? '' : 'none'; } }
+function f_str_valorLista(idLista) { var r = document.querySelector('#' + idLista + ' input:checked'); return r ? r.value : ''; }
+
+// Comentario del documento: las opciones del recordatorio se ven al aplazarlo (valor 0), no al cerrarlo (1).
+function verRecordar(idLista, idFila) { var f = document.getElementById(idFila); if (f) { f.style.display = f_str_valorLista(idLista) == '0' ? '' : 'none'; } }
+
+// Recordatorio: aplazar (0) muestra la fecha, con la del recordatorio; cerrar (1) la oculta y deja la de hoy, que pasa el rango.
+function habilitarFecha(idLista, idFila, idFecha, fechaRecordar, hoy) {
+    var aplazar = f_str_valorLista(idLista) == '0', f = document.getElementById(idFila);
+    if (f) { f.style.display = aplazar ? '' : 'none'; }
+    s_ponerValor(idFecha, (aplazar ? fechaRecordar : hoy).split(' ')[0]);
+}
+
+// Aceptar del recordatorio: la opción elegida queda en el oculto que lee el servidor.
+function verVLRrecordar(idLista, idOculto) { var v = f_str_valorLista(idLista); if (v !== '') { s_ponerValor(idOculto, v); } return true; }
+
+// Programación de disponibilidad desde una OT: el motivo se pide solo para los tipos que no son la OT (valor 3).
+function mostrarMotivoRBL(idLista, idFila) { var f = document.getElementById(idFila); if (f) { f.style.display = f_str_valorLista(idLista) == '3' ? 'none' : ''; } }
+
+// Evento de disponibilidad: con la caja del horómetro vacía sugiere la lectura anterior; las del día quedan en su ayuda
+// (el oculto trae 'anterior-lectura (fecha)-...').
+function sugerirHorometro(hora, idHorometro, idOculto) {
+    var t = document.getElementById(idHorometro), d = f_str_valor(idOculto).split('-');
+    if (!t) { return; }
+    if (t.value === '' && d[0] !== '') { t.value = d[0]; }
+    t.title = d.slice(1).join(' ');
+}
+
+// Componente: la posición sugerida es el nombre de las dimensiones X, Y y Z elegidas.
+function sugerirNombrePosicion(idX, idY, idZ, idPosicion) {
+    var n = [idX, idY, idZ].map(function (id) { var l = document.getElementById(id); return l && l.selectedIndex >= 0 && parseInt(l.value, 10) > 0 ? l.options[l.selectedIndex].text : ''; });
+    s_ponerValor(idPosicion, n.filter(function (s) { return s !== ''; }).join('-'));
+}
+
+// Precio de lista elegido en el ítem: pares (id de caja, valor); con número impar de argumentos, el último id recibe el
+// segundo valor (el precio).
+function asignarPrecio() {
+    for (var i = 0; i + 1 < arguments.length; i += 2) { if (arguments[i]) { s_ponerValor(arguments[i], arguments[i + 1]); } }
+    if (arguments.length % 2 == 1 && arguments[arguments.length - 1]) { s_ponerValor(arguments[arguments.length - 1], arguments[1]); }
+}
+
+// Pregunta antes de borrar.
+function confirmar(texto) { return confirm(texto); }
+
+// Despacho de equipos: el botón se deshabilita tras el clic (después de que parta el envío) para no despachar dos veces.
+function deshabilitarControl(b) { window.setTimeout(function () { b.disabled = true; }, 0); return true; }
+
+// Apariencia: el número de registros por grilla no pasa del límite (maxRegistrosGrilla).
+function valueH_changed(valor, limite) { s_limitarCaja('_txt_horizontal', valor, limite); }
+function valueV_changed(valor, limite) { s_limitarCaja('_txt_vertical', valor, limite); }
+function s_limitarCaja(sufijo, valor, limite) {
+    var t = document.querySelector('input[id$="' + sufijo + '"]'), v = parseInt(valor, 10) || 1, l = parseInt(limite, 10) || v;
+    if (t) { t.value = v > l ? l : v; }
+}
+
+// Listas Sí/No que se excluyen (perfil para cliente o para proveedor): al elegir Sí en una, la otra queda en No.
+function cambiarperfil(idLista, idOtra) {
+    if (idLista === idOtra) { return; }
+    var si = document.getElementById(idLista + '_0'), no = document.getElementById(idOtra + '_1');
+    if (si && si.checked && no) { no.checked = true; }
+}
+
 // Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
 if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }

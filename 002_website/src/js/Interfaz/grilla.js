@@ -70,5 +70,48 @@ function Reorder(lista, fila, n) {
     lista.setAttribute('data-posicion', String(d));
 }
 
+// Igual, para los reportes por firmar, las actividades a proyectar del contrato y los temparios habilitados.
+function s_checkTodoFirmar(chk, grilla, n) { s_checkTodoEquipo(chk, grilla, n); }
+function s_checkTodoProyectar(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
+function habilitarTodosTempario(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
+
+// Despacho y devolución de equipos: la casilla del título omite el horómetro de todas las filas; la caja del horómetro de
+// cada fila (nombre dado) queda deshabilitada mientras se omite.
+function s_checkTodoOmitirHorometro(chk, grilla, n, nombreTxt) {
+    if (typeof grilla == 'string') { grilla = document.getElementById(grilla); }
+    s_checkTodoEquipo(chk, grilla, n);
+    if (!grilla) { return; }
+    for (var i = 1; i < grilla.rows.length; i++) {
+        var t = grilla.rows[i].querySelector('input[id$="_' + nombreTxt + '"]');
+        if (t) { t.disabled = chk.checked; }
+    }
+}
+
+// Casilla de una fila que deshabilita su caja mientras está marcada (omitir horómetro).
+function s_deshabilitarAlCambiar(chk, txt) { if (chk && txt) { txt.disabled = chk.checked; } }
+
+// Competencias: la casilla del título de una columna (tipo de servicio) marca o desmarca las casillas de esa columna.
+function cambiarEstadoChecksXColumna(idChk, idGrilla) {
+    var chk = document.getElementById(idChk), g = document.getElementById(idGrilla);
+    if (!chk || !g) { return; }
+    var c = chk; while (c && c.tagName != 'TD' && c.tagName != 'TH') { c = c.parentNode; }
+    if (!c) { return; }
+    for (var i = 1; i < g.rows.length; i++) {
+        var celda = g.rows[i].cells[c.cellIndex]; if (!celda) { continue; }
+        var cajas = celda.querySelectorAll('input[type=checkbox]');
+        for (var j = 0; j < cajas.length; j++) { if (!cajas[j].disabled) { cajas[j].checked = chk.checked; } }
+    }
+}
+
+// Bodegas de los ítems: la bodega elegida en la lista general pasa a la lista de cada fila (columna indice de la grilla).
+function actualizarBodegas(idLista, idGrilla, indice) {
+    var l = document.getElementById(idLista), g = document.getElementById(idGrilla);
+    if (!l || !g) { return; }
+    for (var i = 1; i < g.rows.length; i++) {
+        var c = g.rows[i].cells[parseInt(indice, 10) || 0], d = c ? c.querySelector('select') : null;
+        if (d) { d.value = l.value; }
+    }
+}
+
 // Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
 if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }
