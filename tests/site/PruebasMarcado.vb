@@ -194,6 +194,8 @@ Namespace sitio_pruebas.marcado
                         l_dic(l_obj_fila.Groups(1).Value) = "on"
                     Next
                     l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+                    ' el globo con los elegidos, que se abre al entrar en la caja, está fuera de la ventana cerrada
+                    Assert.Contains("bum_usuarios_tbl_bocadilloBusquedaAvanzadaMultiple""", l_str_html)
 
                     l_dic = f_dic_boton("ctl00$cph_general$btiAceptar")
                     l_dic("ctl00$cph_general$txtAsunto") = "Aviso " & l_str_marca
@@ -214,10 +216,14 @@ Namespace sitio_pruebas.marcado
         ''' código y su marcado llaman (sin ellas el bloque de scripts de inicio de Mono se corta y los botones no envían).
         ''' </summary>
         <Theory>
-        <InlineData("/forms/doc/doc_documento_ot.aspx", "otroCierreOT,f_habilitartxtDef,s_mostrarBocadilloElemento,s_iniciarReporteMasivo,s_cancelarReporteMasivo,eval_enter,recalcularFechaLimite")>
+        <InlineData("/forms/doc/doc_documento_ot.aspx", "otroCierreOT,f_habilitartxtDef,s_mostrarBocadilloElemento,s_iniciarReporteMasivo,s_cancelarReporteMasivo,eval_enter,recalcularFechaLimite,CopiarFechas")>
         <InlineData("/forms/equ/equ_equipo.aspx", "setserial,resultadoEquipoSerial,clientErrorCallback,s_actualizarFechasEquipo,f_habilitartxt")>
         <InlineData("/forms/cnt/cronogramaMantenimientoLight.aspx", "setAllVisitas,s_guardarCheck,s_guardarcheckTodo")>
         <InlineData("/forms/cnt/cnt_contratoDetalleVisita.aspx", "habilitarEstrategia,habilitarDias,establecerPromedio")>
+        <InlineData("/forms/seg/seg_perfil.aspx", "cambiarperfil")>
+        <InlineData("/forms/general/enviarMail.aspx", "s_mostrarBocadilloBusquedaAvanzadaMultiple,ocultar_bocadilloBusquedaAvanzadaMultiple,sumarTodoSeleccionado,habilitarTodosBusquedaAvanzada")>
+        <InlineData("/forms/doc/doc_documento_solicitud.aspx", "establecerFechaLimiteFechaActual,establecerFechaLimite,cargarDatosSolicitante")>
+        <InlineData("/forms/alq/alq_despachoEquipos.aspx", "s_checkTodoOmitirHorometro,s_deshabilitarAlCambiar,deshabilitarControl")>
         Public Sub Pagina_SirveLasFuncionesQueLlama(ByVal p_str_ruta As String, ByVal p_str_funciones As String)
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
