@@ -175,6 +175,9 @@ Namespace sitio_pruebas.seguimiento
                     l_dic_marcar(BUS & "grd_ot$" & l_obj_m.Groups(1).Value & "$chb_seleccionar") = "on"
                 Next
                 l_str_html = l_obj.f_str_post(RUTA, l_str_html, l_dic_marcar)
+                ' la pantalla de firma trae el lienzo donde se dibuja y sirve las funciones que lo preparan y lo guardan
+                Assert.Contains("lienzoFirma", l_str_html)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "firmarReportes", "save"))
                 ' la firma dibujada llega como imagen en data URL
                 l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
                     {FIRMAR & "hdd_image", "data:image/png;base64,iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNkYPhfDwAChwGA60e6kgAAAABJRU5ErkJggg=="},

@@ -11,7 +11,8 @@
   </Columns></asp:GridView></td></tr>
   <tr id="tr_worpace" runat="server">
     <td>
-      <asp:Button ID="btn_limpiarfirma" runat="server" />
+      <canvas class="lienzoFirma" width="500" height="200" style="border:1px solid #999999;background:#ffffff;touch-action:none"></canvas>
+      <asp:Button ID="btn_limpiarfirma" runat="server" Text="Limpiar" CausesValidation="false" OnClientClick="limpiarFirma(); return false;" />
       <asp:ValidationSummary ID="vls_login" runat="server" />
       <input id="hdd_image" runat="server" type="hidden" />
       <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />

@@ -40,6 +40,9 @@ function save(idOculto) {
     if (h) { h.value = (c && firmaDibujada) ? c.toDataURL('image/png') : ''; }
 }
 
+// Firma de reportes técnicos (controles/doc/firmarReportes.ascx): prepara el lienzo que trae la vuelta parcial del servidor.
+function firmarReportes() { iniciarFirma(); }
+
 if (document.readyState === 'loading') { document.addEventListener('DOMContentLoaded', iniciarFirma); } else { iniciarFirma(); }
 
 // Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
