@@ -290,5 +290,19 @@ function cambiarperfil(idLista, idOtra) {
     if (si && si.checked && no) { no.checked = true; }
 }
 
+// Buscar documentos o reportes: con texto escrito en la búsqueda del subtipo, aún sin elegir, Aceptar queda deshabilitado
+// hasta que la búsqueda lo resuelva (la vuelta del servidor lo pinta de nuevo).
+function deshabilitarBoton(idCaja, idBoton) { var t = document.getElementById(idCaja), b = document.getElementById(idBoton); if (b) { b.disabled = !!(t && t.value !== ''); } }
+
+// Comentario del documento: el enlace de información se ve con un contacto elegido (modo 1, al cambiar la lista); al
+// pulsarlo (modo 0) muestra en el globo los datos del contacto, que trae la lista oculta de datos con el mismo id.
+function infoContactos(idContactos, idDatos, modo, idEnlace, texto) {
+    var c = document.getElementById(idContactos), d = document.getElementById(idDatos), a = document.getElementById(idEnlace);
+    if (!c) { return false; }
+    if (modo == 1) { if (a) { a.style.display = c.value !== '' ? '' : 'none'; } return true; }
+    for (var i = 0; d && i < d.options.length; i++) { if (d.options[i].value === c.value && c.value !== '') { s_mostrarBocadillo(window.event, d.options[i].text); } }
+    return false;
+}
+
 // Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
 if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }
