@@ -48,9 +48,9 @@ function habilitarTodos(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n);
 function habilitarTodosFuncionalidad(chk, idGrilla, n) { s_checkTodoEquipo(chk, idGrilla, n); }
 
 // Ventana de columnas (editarColumnas.ascx): la lista de posición de la fila fila (de n) cambió; las demás listas de la
-// grilla idGrilla corren su posición para que las columnas mostradas sigan numeradas 1, 2, 3... sin repetir (0 = Ocultar).
+// grilla de la lista corren su posición para que las columnas mostradas sigan numeradas 1, 2, 3... sin repetir (0 = Ocultar).
 function Reorder(lista, fila, n) {
-    var g = document.getElementById(idGrilla);
+    var g = lista; while (g && g.tagName != 'TABLE') { g = g.parentNode; }
     if (!g) { return; }
     var listas = g.getElementsByTagName('select');
     var antes = lista.getAttribute('data-posicion');
