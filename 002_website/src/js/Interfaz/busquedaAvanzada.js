@@ -36,7 +36,13 @@ function ejecutarEdicion(idOculto, tabla, nx) {
     popup_ventanaNuevo(tabla, '', '', '', '&id=' + h.value + '&nx=' + nx);
     return false;
 }
-var ejecutarEdicionpestana = ejecutarEdicion;
+// Con la preferencia editarDrop, editar abre en otra pestaña la página de la tabla en su módulo (ruta = sitio/forms/módulo).
+function ejecutarEdicionpestana(idOculto, ruta, tabla, nx) {
+    var h = document.getElementById(idOculto);
+    if (!h || !(parseInt(h.value, 10) > 0)) { return false; }
+    window.open(ruta + '/' + tabla + '.aspx?id=' + h.value, '_blank');
+    return false;
+}
 
 // Enter en la caja de búsqueda pulsa el botón buscar dado.
 function s_asignaEventoEnterBUS(e, idBoton) {
