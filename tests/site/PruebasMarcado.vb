@@ -221,7 +221,8 @@ Namespace sitio_pruebas.marcado
         <InlineData("/forms/cnt/cronogramaMantenimientoLight.aspx", "setAllVisitas,s_guardarCheck,s_guardarcheckTodo")>
         <InlineData("/forms/cnt/cnt_contratoDetalleVisita.aspx", "habilitarEstrategia,habilitarDias,establecerPromedio")>
         <InlineData("/forms/seg/seg_perfil.aspx", "cambiarperfil")>
-        <InlineData("/forms/general/enviarMail.aspx", "s_mostrarBocadilloBusquedaAvanzadaMultiple,ocultar_bocadilloBusquedaAvanzadaMultiple,sumarTodoSeleccionado,habilitarTodosBusquedaAvanzada")>
+        <InlineData("/forms/general/enviarMail.aspx", "s_mostrarBocadilloBusquedaAvanzadaMultiple,ocultar_bocadilloBusquedaAvanzadaMultiple,sumarTodoSeleccionado,habilitarTodosBusquedaAvanzada,WebForm_TextBoxKeyHandler")>
+        <InlineData("/forms/general/cambiarclave.aspx", "valueH_changed,valueV_changed")>
         <InlineData("/forms/doc/doc_documento_solicitud.aspx", "establecerFechaLimiteFechaActual,establecerFechaLimite,cargarDatosSolicitante,ejecutarEdicionpestana")>
         <InlineData("/forms/alq/alq_despachoEquipos.aspx", "s_checkTodoOmitirHorometro,s_deshabilitarAlCambiar,deshabilitarControl")>
         Public Sub Pagina_SirveLasFuncionesQueLlama(ByVal p_str_ruta As String, ByVal p_str_funciones As String)

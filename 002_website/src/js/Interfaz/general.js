@@ -304,5 +304,15 @@ function infoContactos(idContactos, idDatos, modo, idEnlace, texto) {
     return false;
 }
 
+// Tecla de las cajas con AutoPostBack, que Mono emite (onkeypress) y no trae: Enter deja la caja, lo que lanza su cambio
+// (su postback, una sola vez), en lugar de enviar el formulario con el botón por defecto; las demás teclas siguen.
+function WebForm_TextBoxKeyHandler(e) {
+    e = e || window.event;
+    var t = e.target || e.srcElement;
+    if ((e.which || e.keyCode) != 13 || !t) { return true; }
+    t.blur();
+    return false;
+}
+
 // Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
 if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }
