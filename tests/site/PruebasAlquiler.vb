@@ -127,7 +127,7 @@ Namespace sitio_pruebas.alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                ' el título de los equipos afiliados muestra u oculta su lista (js/Interfaz/alquiler.js)
+                ' el título de los equipos afiliados muestra u oculta su lista (js/Contrato/contrato.js)
                 Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "visualizar"))
                 Dim l_str_opcion As String = f_str_nombreControl(l_str_html, "$drp_opcionafiliacion")
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "inc_equipos$bus_sucursal", CStr(l_obj_alq.a_int_sucursal), l_obj_alq.a_str_sucursal,

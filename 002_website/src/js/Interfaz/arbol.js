@@ -1,33 +1,7 @@
-// Árboles con casillas (TreeView de temparios, ítems, documentos, sucursales) y otras funciones de cliente de las páginas
-// que registran este archivo (quién paga, reporte técnico). El TreeView pinta cada nodo en una tabla con su casilla y, si
-// tiene hijos, los pone en el div (o span) que sigue a esa tabla.
+// Árbol de sucursales de un contacto y otras funciones de cliente de las páginas que registran este archivo (quién paga,
+// reporte técnico); la casilla de los árboles (HandleCheckbox) está en general.js.
 
-// Casilla del nodo (la de su tabla) y contenedor de sus hijos (el elemento que sigue a la tabla).
-function f_chkNodo(tabla) { return tabla ? tabla.querySelector('input[type=checkbox]') : null; }
-function f_divHijos(tabla) { var d = (tabla && tabla.tagName === 'TABLE') ? tabla.nextElementSibling : null; return (d && (d.tagName === 'DIV' || d.tagName === 'SPAN')) ? d : null; }
-
-// Clic en un árbol: al marcar o desmarcar un nodo, sus hijos quedan igual y cada padre queda marcado solo si todos sus hijos
-// lo están.
-function HandleCheckbox(e) {
-    e = e || window.event;
-    var chk = e.target || e.srcElement;
-    if (!chk || chk.tagName !== 'INPUT' || chk.type !== 'checkbox') { return; }
-    var tabla = chk.closest('table'), hijos = f_divHijos(tabla);
-    if (hijos) {
-        var cs = hijos.querySelectorAll('input[type=checkbox]');
-        for (var i = 0; i < cs.length; i++) { cs[i].checked = chk.checked; }
-    }
-    var arbol = chk.closest('[onclick*="HandleCheckbox"]'), div = tabla ? tabla.parentElement : null;
-    while (div && div !== arbol && (!arbol || arbol.contains(div)) && f_divHijos(div.previousElementSibling) === div) {
-        var padre = f_chkNodo(div.previousElementSibling);
-        if (!padre) { break; }
-        var todos = div.querySelectorAll('input[type=checkbox]'), marcados = div.querySelectorAll('input[type=checkbox]:checked');
-        padre.checked = todos.length === marcados.length;
-        div = div.previousElementSibling.parentElement;
-    }
-}
-
-// Árbol de sucursales de un contacto: igual, y solo cuando el clic cae dentro de ese árbol.
+// Árbol de sucursales de un contacto: como HandleCheckbox, y solo cuando el clic cae dentro de ese árbol.
 function HandleCheckboxContacto(e, arbol) {
     e = e || window.event;
     var t = e.target || e.srcElement;

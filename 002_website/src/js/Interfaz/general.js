@@ -83,17 +83,31 @@ function mostrartexdef(e, id) {
 // La misma lista en las ventanas de la OT: su posición viene en el estilo que le pone el control.
 function mostrartexdefOT(e, id) { var x = document.getElementById(id); if (x) { x.style.display = 'block'; } }
 
-// Árboles con casillas (actividades del reporte, temparios, repuestos del contrato): la casilla de un nodo marca o desmarca
-// las de sus hijos, que el árbol pinta en el elemento que sigue a la tabla del nodo.
+// Árboles con casillas (actividades del reporte, temparios, repuestos del contrato, sucursales): el TreeView pinta cada
+// nodo en una tabla con su casilla y, si tiene hijos, los pone en el div (o span) que sigue a esa tabla.
+// Casilla del nodo (la de su tabla) y contenedor de sus hijos (el elemento que sigue a la tabla).
+function f_chkNodo(tabla) { return tabla ? tabla.querySelector('input[type=checkbox]') : null; }
+function f_divHijos(tabla) { var d = (tabla && tabla.tagName === 'TABLE') ? tabla.nextElementSibling : null; return (d && (d.tagName === 'DIV' || d.tagName === 'SPAN')) ? d : null; }
+
+// Clic en un árbol: al marcar o desmarcar un nodo, sus hijos quedan igual y cada padre queda marcado solo si todos sus hijos
+// lo están.
 function HandleCheckbox(e) {
     e = e || window.event;
-    var o = e.target || e.srcElement;
-    if (!o || o.tagName != 'INPUT' || o.type != 'checkbox') { return; }
-    var t = o; while (t && t.tagName != 'TABLE') { t = t.parentNode; }
-    var hijos = t ? t.nextElementSibling : null;
-    if (!hijos || hijos.tagName == 'TABLE') { return; }
-    var c = hijos.querySelectorAll('input[type=checkbox]');
-    for (var i = 0; i < c.length; i++) { c[i].checked = o.checked; }
+    var chk = e.target || e.srcElement;
+    if (!chk || chk.tagName !== 'INPUT' || chk.type !== 'checkbox') { return; }
+    var tabla = chk.closest('table'), hijos = f_divHijos(tabla);
+    if (hijos) {
+        var cs = hijos.querySelectorAll('input[type=checkbox]');
+        for (var i = 0; i < cs.length; i++) { cs[i].checked = chk.checked; }
+    }
+    var arbol = chk.closest('[onclick*="HandleCheckbox"]'), div = tabla ? tabla.parentElement : null;
+    while (div && div !== arbol && (!arbol || arbol.contains(div)) && f_divHijos(div.previousElementSibling) === div) {
+        var padre = f_chkNodo(div.previousElementSibling);
+        if (!padre) { break; }
+        var todos = div.querySelectorAll('input[type=checkbox]'), marcados = div.querySelectorAll('input[type=checkbox]:checked');
+        padre.checked = todos.length === marcados.length;
+        div = div.previousElementSibling.parentElement;
+    }
 }
 
 // Ventana emergente del servidor (controles/general/popup.ascx): la ubica y la muestra.
