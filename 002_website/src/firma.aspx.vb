@@ -1,4 +1,4 @@
 Partial Public Class forms_general_firma
-    Inherits System.Web.UI.Page
+    Inherits samm_web.FormularioASPX
 
 End Class

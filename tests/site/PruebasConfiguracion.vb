@@ -305,6 +305,50 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' K1: firmar un reporte técnico con "enviar por correo" marcado guarda la firma, abre la ventana del correo del reporte
+        ' (ort/pop_correoReporte) y el correo llega a los dos correos que se escriben en ella.
+        <Fact>
+        Public Sub Firma_ReporteConEnvioPorCorreo_LlegaALosCorreosEscritos()
+            Dim l_str_codigo As String = FormularioSitio.f_str_unico("RT-")
+            f_obj_sql("insert into ort_reporteTecnico (eid, uid, active, reporteTecnico, reporteTecnico_codigo) values ('01', '', 1, 'reporte prueba', @c)", "@c", l_str_codigo)
+            Dim l_str_id As String = CStr(f_obj_sql("select id from ort_reporteTecnico where reporteTecnico_codigo = @c", "@c", l_str_codigo))
+            f_obj_sql("insert into ort_programacion (eid, uid, active, id_usuario, desde_fh, duracion, id_tipoProgramacion, id_reporteTecnico) values ('01', '', 1, 1, now(), 1, 1, @r)", "@r", l_str_id)
+            ' la regla de correo del reporte (código 5_) muestra la casilla de envío
+            f_obj_sql("insert into gen_envioCorreo (eid, uid, active, envioCorreo, envioCorreo_codigo, estrategia, tabla) values ('01', '', 1, 'reporte firmado', @c, 0, 'ort_programacion')", "@c", "5_" & l_str_codigo)
+            Dim l_obj_escucha As New TcpListener(IPAddress.Loopback, 0)
+            l_obj_escucha.Start()
+            Try
+                For Each l_par In New Dictionary(Of String, String) From {{"correoServidor", "127.0.0.1"}, {"correoPuerto", CStr(CType(l_obj_escucha.LocalEndpoint, IPEndPoint).Port)}, {"correoRemitente", "samm@prueba.local"}}
+                    f_obj_sql("update gen_config set valor = @v where eid = '01' and modulo = 'otros' and config = @c", "@c", l_par.Key, "@v", l_par.Value)
+                Next
+                Dim l_tsk_servidor As Task(Of String) = Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    Dim l_str_ruta As String = "/forms/general/firma.aspx?id=" & l_str_id & "&t=ort_reporteTecnico"
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                        {GENERAL & "Firma1$hdd_image", "data:image/png;base64,iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg=="},
+                        {GENERAL & "Firma1$chk_envioCorreo", "on"}, {GENERAL & "Firma1$bti_guardar", "Guardar"}})
+
+                    Assert.Equal(1, CInt(f_obj_sql("select count(*) from gen_firma where tabla = 'ort_reporteTecnico' and idobjeto = @id", "@id", l_str_id)))
+                    Const CORREO As String = GENERAL & "popup$ort/pop_correoReporte.ascx$"
+                    Assert.Contains("name=""" & CORREO & "txt_correosAlternativos""", l_str_html)
+                    Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "ubicarPop", "cerrarPop"))
+                    FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, CORREO & "bti_aceptar", New Dictionary(Of String, String) From {
+                        {CORREO & "txt_correosAlternativos", "ana@prueba.local, luis@prueba.local"}})
+                End Using
+
+                Assert.True(l_tsk_servidor.Wait(15000), "el correo no llegó al servidor")
+                Assert.Contains("RCPT TO:<ana@prueba.local>", l_tsk_servidor.Result)
+                Assert.Contains("RCPT TO:<luis@prueba.local>", l_tsk_servidor.Result)
+                Assert.Contains(l_str_codigo, l_tsk_servidor.Result)
+            Finally
+                l_obj_escucha.Stop()
+                f_obj_sql("delete from gen_envioCorreo where envioCorreo_codigo = @c", "@c", "5_" & l_str_codigo)
+                f_obj_sql("update gen_config set valor = case config when 'correoPuerto' then '25' else '' end where eid = '01' and modulo = 'otros' and config in ('correoServidor', 'correoPuerto', 'correoRemitente')")
+            End Try
+        End Sub
+
         ' B6: el cargue de una página de ayuda (formNuevo t=ayu, desde la pantalla de ayudas) abre con la carpeta ayuda/es-CO.
         <Fact>
         Public Sub CargarAyuda_AbreElCargueDeLaPagina()

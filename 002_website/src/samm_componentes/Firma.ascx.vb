@@ -51,8 +51,8 @@ Partial Class controles_general_Firma
     End Sub
 
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(Page), "firma", "../../js/Interfaz/firma.js?" & Aplicacion.f_str_version)
         If Not IsPostBack Then
-            ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(Page), "firma", "../../js/Interfaz/firma.js?" & Aplicacion.f_str_version)
             If (Request.QueryString("er") IsNot Nothing) Then
                 lblMensaje.Text = f_str_textoDesdeArchivoRecurso("res_mensajes", Request.QueryString("er"))
             End If
