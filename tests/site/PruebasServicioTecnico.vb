@@ -319,6 +319,49 @@ Namespace sitio_pruebas.seguimiento
         End Sub
 
         <Fact>
+        Public Sub PlanDeVisitasPorPeriodo_GuardaFrecuenciaEstrategiaYDiaYGeneraLasVisitasDeDosEquipos()
+            s_configSiFalta("con", "Contratos", "True")
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, fechaInicio_ff, fechaFin_ff)" &
+                                                           " values ('01', '', 1, now(), 1, @c, 'P-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", Today.AddYears(-1), "@hasta", Today.AddYears(1))
+            ' modelo de los dos equipos con un tempario de 60 días que se proyecta
+            Dim l_int_modelo As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "modelo " & l_str_sufijo)
+            f_obj_sql("insert into `cat_catalogo.equipo`(id, eid, uid, active, manejaHorometro) values (@id, '01', '', 1, 0)", "@id", l_int_modelo)
+            Dim l_int_tempario As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "rutina " & l_str_sufijo)
+            f_obj_sql("insert into `cat_catalogo.tempario`(id, eid, uid, active, periodoDias, periodoHoras, esCiclico, proyectar) values (@id, '01', '', 1, 60, 0, 0, 1)", "@id", l_int_tempario)
+            f_obj_sql("insert into `cat_catalogo.equipo_catalogo.tempario`(eid, uid, active, `id_catalogo.equipo`, `id_catalogo.tempario`) values ('01', '', 1, @m, @t)", "@m", l_int_modelo, "@t", l_int_tempario)
+            Dim l_intV_equipos As Integer() = Enumerable.Range(1, 2).Select(Function(i) f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial, `id_catalogo.equipo`) values ('01', '', 1, now(), 1, 0, 'montacargas', @s, @m)",
+                                                                                                        "@s", "SER-" & i & "-" & l_str_sufijo, "@m", l_int_modelo)).ToArray()
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contratoDetalleVisita.aspx?c=" & l_int_contrato
+            Const ESTRATEGIA As String = "ctl00$cph_general$inc_estrategia$"
+            Const BUSCAR As String = "ctl00$cph_general$inc_buscar$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                ' paso 1: por período (la opción con que abre), semanal cada 2, el primer martes
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {ESTRATEGIA & "chlP", "on"}, {ESTRATEGIA & "drp_frecuencia", "2"}, {ESTRATEGIA & "txt_cada", "2"}, {ESTRATEGIA & "drp_estrategia", "1"}, {ESTRATEGIA & "drp_dias_2", "2"},
+                    {ESTRATEGIA & "bti_aceptar.x", "1"}, {ESTRATEGIA & "bti_aceptar.y", "1"}})
+                Assert.Equal("2|2|1|2", CStr(f_obj_sql("select concat(frecuencia, '|', cadaN, '|', estrategia, '|', dia) from cnt_contratoDetalleVisita where id_contrato = @c", "@c", l_int_contrato)))
+                ' paso 2: los dos equipos se agregan a la afiliación
+                Dim l_dic As New Dictionary(Of String, String) From {{BUSCAR & "bti_agregar.x", "1"}, {BUSCAR & "bti_agregar.y", "1"}}
+                For Each l_int_equipo As Integer In l_intV_equipos
+                    Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_equipo_(ctl\d+)_lbl_id"">" & l_int_equipo & "<")
+                    Assert.True(l_obj_m.Success, "la búsqueda no lista el equipo")
+                    l_dic.Add(BUSCAR & "grd_equipo$" & l_obj_m.Groups(1).Value & "$chb_seleccionar", "on")
+                Next
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, l_dic)
+                Assert.Contains("inc_buscar_lbl_numEquipos"">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_cnt", "numEquiposAfiliacion") & ": 2<", l_str_html)
+                ' paso 3: siguiente y generar
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{BUSCAR & "bti_siguiente.x", "1"}, {BUSCAR & "bti_siguiente.y", "1"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_general$inc_equipos$bti_generar.x", "1"}, {"ctl00$cph_general$inc_equipos$bti_generar.y", "1"}})
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria"), l_str_html)
+            End Using
+            ' cada equipo tiene sus visitas del tempario
+            Assert.Equal(2L, CLng(f_obj_sql("select count(distinct ce.id_equipo) from cnt_visitaFija v inner join cnt_contratoEquipo ce on ce.id = v.id_contratoEquipo where ce.id_contrato = @c and v.`id_catalogo.tempario` = @t and v.active = 1",
+                                            "@c", l_int_contrato, "@t", l_int_tempario)))
+        End Sub
+
+        <Fact>
         Public Sub DisenadorDeListas_CreaLaPlantillaYSuSeccionYLaPaginaLaMuestra()
             Const SERVICIO As String = "/servicios/plantillaCheckList/plantillaCheckList.asmx/f_str_manipularPlantilla"
             Dim l_str_nombre As String = "lista " & Guid.NewGuid().ToString("N").Substring(0, 8)
