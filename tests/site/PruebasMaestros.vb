@@ -380,6 +380,42 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: una zona abierta por su enlace (?id=) guarda su código cambiado y vuelve con su árbol; elegida en el árbol, "nuevo"
+        ' y guardar crean su hija. En Mono el árbol lanzaba SelectedNodeChanged al armarse con la zona ya elegida y
+        ' dejaba elegido el nodo quitado al vaciarse: las dos terminaban en la página de error.
+        <Fact>
+        Public Sub Zona_EditarYCrearHijaDesdeElArbol_VuelvenConSuArbol()
+            Const RUTA As String = "/forms/gen/gen_zona.aspx", FORM As String = "ctl00$cph_general$gen_zona$"
+            Dim l_str_zona As String = FormularioSitio.f_str_unico("ZE")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_zona", l_str_zona}, {FORM & "txt_zona_codigo", "E1"}})
+                Dim l_str_ruta As String = RUTA & "?id=" & CStr(ClienteSitio.f_obj_escalar("select id from gen_zona where zona = @z", "@z", l_str_zona))
+
+                l_str_html = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), FormularioSitio.f_str_estadoFormulario(l_str_html))
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, FORM & "imbGuardar",
+                    New Dictionary(Of String, String) From {{FORM & "txt_zona_codigo", "E2"}})
+                Assert.Equal("E2", CStr(ClienteSitio.f_obj_escalar("select zona_codigo from gen_zona where zona = @z", "@z", l_str_zona)))
+                Assert.Contains(">" & l_str_zona & "</a>", l_str_html)
+
+                l_str_html = l_obj.f_str_get(RUTA)
+                Dim l_obj_nodo As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$Inc_zona1\$trv)&#39;,&#39;(sel\|[0-9_]+)&#39;\)"">" & l_str_zona & "<")
+                Assert.True(l_obj_nodo.Success, "sin la zona en el árbol")
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_obj_nodo.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_nodo.Groups(2).Value}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, BARRA & "imbNuevo")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_zona", l_str_zona & "H"}, {FORM & "txt_zona_codigo", "H"}})
+
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), FormularioSitio.f_str_estadoFormulario(l_str_html))
+                Assert.Equal("E2-H", CStr(ClienteSitio.f_obj_escalar("select zona_codigo from gen_zona where zona = @z", "@z", l_str_zona & "H")))
+            End Using
+        End Sub
+
         Private Const TERCERO As String = "/forms/ter/ter_tercero.aspx"
         Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
 

@@ -48,6 +48,8 @@ Partial Class controles_gen_inc_familia
     End Sub
 
     Protected Sub trv_SelectedNodeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles trv.SelectedNodeChanged
+        ' Solo el clic en un nodo (Mono también lo lanza al agregar al árbol el nodo ya elegido en s_crearNodos).
+        If Request.Form("__EVENTTARGET") <> trv.UniqueID Then Exit Sub
         a_int_idRegistro = trv.SelectedNode.Value
 
         If a_int_idRegistro > 0 Then
@@ -148,6 +150,8 @@ Partial Class controles_gen_inc_familia
         Return filtro
     End Function
     Private Sub s_crearArbol()
+        ' Mono deja elegido el nodo quitado al vaciar el árbol (.NET lo suelta) y s_ocultarInnecesarios no hallaba su ruta.
+        If trv.SelectedNode IsNot Nothing Then trv.SelectedNode.Selected = False
         Me.trv.Nodes.Clear()
 
         If Me.trv.Nodes.Count = 0 Then

@@ -84,6 +84,8 @@ Partial Class controles_gen_inc_zona
     End Sub
     Protected Sub trv_SelectedNodeChanged(ByVal sender As Object, e As EventArgs) Handles trv.SelectedNodeChanged
         Dim l_dtt_zona As DataTable
+        ' Solo el clic en un nodo (Mono también lo lanza al agregar al árbol el nodo ya elegido en s_crearNodos).
+        If Request.Form("__EVENTTARGET") <> trv.UniqueID Then Exit Sub
         a_int_idRegistro = trv.SelectedNode.Value
         If a_int_idRegistro > 0 Then
 
@@ -136,6 +138,8 @@ Partial Class controles_gen_inc_zona
     Private Sub s_crearArbol()
         Dim l_trn_nodo As TreeNode
 
+        ' Mono deja elegido el nodo quitado al vaciar el árbol (.NET lo suelta) y s_ocultarInnecesarios no hallaba su ruta.
+        If trv.SelectedNode IsNot Nothing Then trv.SelectedNode.Selected = False
         trv.Nodes.Clear()
         If trv.Nodes.Count = 0 Then
 
