@@ -348,6 +348,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/gas/gas_gasto.aspx", "rfv_numero")>
         <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total")>
         <InlineData("/forms/doc/doc_documento_ordenCompra.aspx", "rfv_cot_trm")>
+        <InlineData("/forms/gen/gen_zona.aspx", "rfv_nivel")>
         Public Sub Nuevo_NoExigeLosCamposQueLlenaElPrograma(ByVal p_str_ruta As String, ByVal p_str_validadores As String)
             ' el gasto nuevo lee el tipo elegido en su lista, que tiene el tipo sembrado (REG)
             Using l_obj As New ClienteSitio()

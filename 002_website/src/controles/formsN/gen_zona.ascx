@@ -29,7 +29,7 @@
   <tr><td><asp:Label ID="lbl_nivel_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nivel" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_nivel_bus" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_nivel" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_nivel"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_nivel" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_nivel"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel" runat="server" TargetControlID="txt_nivel" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel_bus" runat="server" TargetControlID="txt_nivel_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
