@@ -248,6 +248,40 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G5: en la configuración, el enlace de tarifa de la línea del equipo abre sus tarifas; se busca la tarifa (ítem
+        ''' "otro" de periodo diario), se escriben las horas incluidas y se guarda: queda en alq_tarifa, la grilla la muestra
+        ''' al abrirla de nuevo y su botón eliminar la inactiva.
+        ''' </summary>
+        <Fact>
+        Public Sub Configuracion_TarifaDeLaLinea_SeGuardaSeMuestraYSeElimina()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            Dim l_str_ruta As String = "/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler
+            Dim l_dic_tarifa As New Dictionary(Of String, String) From {{"__EVENTTARGET", "ctl00$cph_general$grv_resumenAlquiler$ctl02$lnk_tarifa"}, {"__EVENTARGUMENT", ""}}
+            Const SQL As String = "SELECT COUNT(*) FROM alq_tarifa t INNER JOIN doc_itemDocumento i ON i.id = t.id_itemdocumento WHERE t.active = @p0 AND t.id_detallealquiler = @p1 AND i.id_catalogo = @p2 AND t.horasincluidas = '6'"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic_tarifa))
+                ' la búsqueda de tarifas: con un solo resultado lo agrega a la grilla; si hay más, se filtra por el nombre
+                Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "bus_tarifa$bti_busqueda")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                If Not ClienteSitio.f_bol_contieneTexto(l_str_html, "grv_tarifa$ctl02$") Then l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_tarifa", CStr(l_obj_alq.a_int_tarifa), l_obj_alq.a_str_tarifa)
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardartarifa")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grv_tarifa$ctl02$txt_horasincluidas"), "6"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.Equal(1, CInt(f_obj_escalar(SQL, 1, l_obj_alq.a_int_detalle, l_obj_alq.a_int_tarifa)))
+
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic_tarifa))
+                Assert.Contains(">" & l_obj_alq.a_str_tarifa & "<", l_str_html.Substring(l_str_html.IndexOf("_grv_tarifa""")))
+                Dim l_str_eliminar As String = f_str_nombreControl(l_str_html, "grv_tarifa$ctl02$imb_eliminar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "2"}, {l_str_eliminar & ".y", "2"}}))
+                Assert.Equal("/forms/alq/Configuracion.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(1, CInt(f_obj_escalar(SQL, 0, l_obj_alq.a_int_detalle, l_obj_alq.a_int_tarifa)))
+        End Sub
+
+        ''' <summary>
         ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
         ''' equipo pasa a la sucursal.
