@@ -423,6 +423,7 @@ Partial Class controles_general_busquedaAvanzadaMultiple
         hdd_estadoPop.Value = 0
         Session("cerrarPop") = False
         tbl_popup.Visible = True
+        tbl_popup.Style("display") = ""
         divModal_bus.Visible = True
         divModal_bus.Style("display") = ""
         lbl_cantidad.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "cantidadSeleccionados")
