@@ -203,6 +203,50 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>Hilo de una OT nueva: el comentario del administrador a otro usuario y la pregunta de ese usuario al administrador,
+        ''' sin respuesta; devuelve {otro usuario, documento, comentario, pregunta}.</summary>
+        Private Shared Function f_intV_hilo(ByVal p_str_comentario As String, ByVal p_str_pregunta As String) As Integer()
+            Dim l_int_otro As Integer = f_int_insertar("insert into seg_usuario (eid, active, usuario, nombre, id_perfil, habilitado, accesoActivo, cambiarClave) values ('01', 1, @u, @u, 1, 1, 1, 0)",
+                                                       "@u", "otro" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Dim l_int_doc As Integer = f_int_documento(2)
+            Dim l_str_insert As String = "insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                                         " values ('01', '', 1, now(), @de, @para, @de, @doc, @padre, 0, 1, 1, @resp, 0, @fecha, now(), now(), @texto, 'Tema')"
+            Dim l_int_raiz As Integer = f_int_insertar(l_str_insert, "@de", 1, "@para", l_int_otro, "@doc", l_int_doc, "@padre", 0, "@resp", 1, "@fecha", Now.AddDays(1), "@texto", p_str_comentario)
+            Dim l_int_pregunta As Integer = f_int_insertar(l_str_insert, "@de", l_int_otro, "@para", 1, "@doc", l_int_doc, "@padre", l_int_raiz, "@resp", 0, "@fecha", Now.AddDays(1), "@texto", p_str_pregunta)
+            Return {l_int_otro, l_int_doc, l_int_raiz, l_int_pregunta}
+        End Function
+
+        ''' <summary>El botón Responder de un comentario abre formNuevo.aspx?nc=doc_responderConversacion&amp;d=id: la ventana guarda la
+        ''' respuesta en el hilo del comentario (que queda con respuesta) y no guarda una respuesta vacía.</summary>
+        <Fact>
+        Public Sub VentanaResponder_GuardaLaRespuestaEnElHiloDelComentario()
+            Dim l_intV As Integer() = f_intV_hilo("filtro del compresor", "¿qué referencia?")
+            Dim l_str_respuesta As String = "respuesta " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=doc_responderConversacion&d=" & l_intV(3)
+            Const FRM As String = "ctl00$cph_general$doc_responderConversacion$"
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Assert.Contains(FRM & "imbGuardar", l_str_html)
+                    ' Pendiente: No (la instalación no usa recordatorios), y guardar sin escribir la respuesta
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", FRM & "rbl_recordar$1"}, {FRM & "rbl_recordar", "0"}})
+                    Dim l_dic As New Dictionary(Of String, String) From {
+                        {FRM & "rbl_recordar", "0"}, {FRM & "chb_relevante", "on"}, {FRM & "txt_comentarioRespuesta$txt_texto", ""},
+                        {FRM & "fec_fecha_recordatorio$txt_fecha", Format(Today.AddDays(1), "dd/MM/yyyy")}, {FRM & "fec_fecha_recordatorio$txt_hora", "08:00"},
+                        {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}}
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, l_dic)
+                    Assert.Contains(ClienteSitio.f_str_textoRecurso("res_etiquetas_doc", "doc_comentario_res"), l_str_html)
+                    Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documentoComentario = @r", "@r", l_intV(2))))
+                    l_dic(FRM & "txt_comentarioRespuesta$txt_texto") = l_str_respuesta
+                    l_obj.f_str_post(l_str_ruta, l_str_html, l_dic)
+                End Using
+                Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documentoComentario = @r and comentario = @t", "@r", l_intV(2), "@t", l_str_respuesta)))
+                Assert.Equal(1, CInt(f_obj_sql("select conRespuesta from doc_documentoComentario where id = @id", "@id", l_intV(3))))
+            Finally
+                f_obj_sql("update doc_documentoComentario set active = 0 where id_documento = @d; update seg_usuario set active = 0 where id = @u", "@d", l_intV(1), "@u", l_intV(0))
+            End Try
+        End Sub
+
         ''' <summary>La pestaña Comentarios de una OT (inc_comentarios) lista el comentario del documento.</summary>
         <Fact>
         Public Sub PestanaComentarios_ListaElComentarioDelDocumento()

@@ -26,7 +26,7 @@
       <asp:Label ID="lbl_contacto" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_contacto" a_str_tabla="ter_contacto" runat="server" />
       <asp:Label ID="lbl_recordar" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_recordar" runat="server" AutoPostBack="true"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_recordar" runat="server" AutoPostBack="true"><asp:ListItem Value="1">Sí</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList>
     </td>
   </tr>
   <tr id="tr_fechaRecordar" runat="server">
