@@ -247,6 +247,40 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>En la bandeja de comentarios, la respuesta rápida a la pregunta de otro usuario (Más en su hilo, texto, Responder)
+        ''' escribe una fila, dirigida a ese usuario; vacía no escribe nada.</summary>
+        <Fact>
+        Public Sub BandejaDeComentarios_RespuestaRapidaEscribeUnaFilaParaElOtroUsuario()
+            Dim l_str_comentario As String = "comentario " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_str_pregunta As String = "pregunta " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_intV As Integer() = f_intV_hilo(l_str_comentario, l_str_pregunta)
+            Dim l_str_respuesta As String = "respuesta " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Const RUTA As String = "/forms/doc/documentoComentario.aspx"
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                    ' Más en la fila del comentario del hilo (el último botón Más antes de su texto)
+                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html.Substring(0, l_str_html.IndexOf(l_str_comentario)), "name=""([^""]*\$bti_mas)""", RegularExpressions.RegexOptions.RightToLeft)
+                    Assert.True(l_obj_m.Success, "sin el botón Más")
+                    l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value & ".x", "5"}, {l_obj_m.Groups(1).Value & ".y", "5"}})
+                    For Each l_str_texto As String In {"", l_str_respuesta}
+                        ' la fila de la pregunta: su caja de respuesta rápida y su botón, que envía el formulario una vez (solo el botón:
+                        ' el ImageButton de Mono también lo enviaba desde su clic, clientSubmit en true, y la respuesta se escribía dos veces)
+                        Dim l_str_fila As String = f_str_nombreControl(l_str_html.Substring(l_str_html.IndexOf(l_str_pregunta)), "$txt_rapido").Replace("txt_rapido", "")
+                        Dim l_str_boton As String = RegularExpressions.Regex.Match(l_str_html, "<input[^>]*name=""" & RegularExpressions.Regex.Escape(l_str_fila & "imb_respuestaRapida") & """[^>]*>").Value
+                        Assert.NotEqual("", l_str_boton)
+                        Assert.DoesNotMatch("WebForm_DoPostback\(([^,]*,){6}true", WebUtility.HtmlDecode(l_str_boton))
+                        l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                            {l_str_fila & "txt_rapido", l_str_texto}, {l_str_fila & "imb_respuestaRapida.x", "5"}, {l_str_fila & "imb_respuestaRapida.y", "5"}})
+                        Assert.Equal(If(l_str_texto = "", 0L, 1L), CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documentoComentario = @r and id_usuario_creo = 1", "@r", l_intV(2))))
+                    Next
+                End Using
+                Assert.Equal(l_intV(0), CInt(f_obj_sql("select id_usuario from doc_documentoComentario where active = 1 and id_documentoComentario = @r and comentario = @t", "@r", l_intV(2), "@t", l_str_respuesta)))
+            Finally
+                f_obj_sql("update doc_documentoComentario set active = 0 where id_documento = @d; update seg_usuario set active = 0 where id = @u", "@d", l_intV(1), "@u", l_intV(0))
+            End Try
+        End Sub
+
         ''' <summary>La pestaña Comentarios de una OT (inc_comentarios) lista el comentario del documento.</summary>
         <Fact>
         Public Sub PestanaComentarios_ListaElComentarioDelDocumento()
