@@ -417,6 +417,28 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: la familia elegida en el árbol muestra su familia hija, y la hija elegida se abre para editar. El nodo que se
+        ' abre después de la página llegaba sin las familias de s_enlazar: 'DataTable must be set prior to using DataView'.
+        <Fact>
+        Public Sub Familia_ElegirNodoDelArbol_MuestraYAbreSuHija()
+            Const RUTA As String = "/forms/gen/gen_familia.aspx"
+            Dim l_str_padre As String = FormularioSitio.f_str_unico("FP")
+            ClienteSitio.f_obj_escalar("insert into gen_familia (eid, uid, active, familia, familia_codigo, id_familia) values ('01', '', 1, @v, @v, 0)", "@v", l_str_padre)
+            ClienteSitio.f_obj_escalar("insert into gen_familia (eid, uid, active, familia, familia_codigo, id_familia) select '01', '', 1, concat(familia, 'H'), concat(familia_codigo, '-H'), id from gen_familia where familia = @v", "@v", l_str_padre)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                For Each l_str_familia As String In {l_str_padre, l_str_padre & "H"}
+                    Dim l_obj_nodo As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$fam_familia\$trv)&#39;,&#39;(sel\|[0-9_]+)&#39;\)"">" & l_str_familia & "\(")
+                    Assert.True(l_obj_nodo.Success, "sin la familia en el árbol: " & l_str_familia)
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, "", New Dictionary(Of String, String) From {
+                        {"__EVENTTARGET", l_obj_nodo.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_nodo.Groups(2).Value}})
+                Next
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), FormularioSitio.f_str_estadoFormulario(l_str_html))
+                Assert.Equal(l_str_padre & "H", FormularioSitio.f_str_valorCampo(l_str_html, "$txt_familia"))
+            End Using
+        End Sub
+
         Private Const TERCERO As String = "/forms/ter/ter_tercero.aspx"
         Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
 

@@ -72,6 +72,8 @@ Partial Class controles_gen_inc_familia
     End Sub
 
     Protected Sub s_enlazarNodo(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.TreeNodeEventArgs) Handles trv.TreeNodePopulate
+        ' Un nodo que se abre después (en un envío) llega sin las familias que cargó s_enlazar: se leen todas, pues lista todas sus hijas sea cual sea el filtro.
+        If m_dtt_familia Is Nothing Then m_dtt_familia = capadatos.samm_datos.gen_familia.f_dttgen_familias("", "", "id, familia, familia_codigo, id_familia,gen_familia_padre_familia_codigo", IIf(samm_logica.Aplicacion.f_bol_tablaMultiempresa("gen_familia"), web.f_str_empresaActual, ""))
         s_crearNodos(e.Node.ChildNodes, e.Node.Value)
     End Sub
 #End Region
