@@ -91,7 +91,10 @@
             If Not String.IsNullOrEmpty(p_str_eid) Then l_str_sql &= "eid = @eid and "
             l_str_sql &= "(" & l_str_filtro & ")"
             If Not String.IsNullOrEmpty(p_str_orden) Then l_str_sql &= " order by " & p_str_orden
-            Return f_dtt_consultar(l_str_sql, "@eid", p_str_eid)
+            Dim l_dtt As DataTable = f_dtt_consultar(l_str_sql, "@eid", p_str_eid)
+            ' la tabla lleva el nombre de la tabla consultada (cat_catalogo.otro): las búsquedas sacan de él los títulos de sus columnas
+            l_dtt.TableName = CStr(p_str_tabla)
+            Return l_dtt
         End Function
         ''' <summary>Nombre de tabla de una referencia: id de _tablas, nombre de columna de vista (gen_zona_zona) o tabla.</summary>
         Public Shared Function f_str_nombreTabla(ByVal p_str_referencia As String) As String

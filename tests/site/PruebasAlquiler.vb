@@ -249,12 +249,15 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' G5: en la configuración, el enlace de tarifa de la línea del equipo abre sus tarifas; se busca la tarifa (ítem
-        ''' "otro" de periodo diario), se escriben las horas incluidas y se guarda: queda en alq_tarifa, la grilla la muestra
-        ''' al abrirla de nuevo y su botón eliminar la inactiva.
+        ''' "otro" de periodo diario; con otra tarifa la búsqueda lista los nombres junto a los ids y se elige por el nombre),
+        ''' se escriben las horas incluidas y se guarda: queda en alq_tarifa, la grilla la muestra al abrirla de nuevo y su
+        ''' botón eliminar la inactiva.
         ''' </summary>
         <Fact>
         Public Sub Configuracion_TarifaDeLaLinea_SeGuardaSeMuestraYSeElimina()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            Dim l_str_otra As String = f_str_unico("TarifaAlq")
+            s_insertarConId("cat_catalogo.otro", f_int_insertar("cat_catalogo", "catalogo", l_str_otra, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0), "periodoAlquiler", 2, "catalogo.otro", l_str_otra)
             Dim l_str_ruta As String = "/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler
             Dim l_dic_tarifa As New Dictionary(Of String, String) From {{"__EVENTTARGET", "ctl00$cph_general$grv_resumenAlquiler$ctl02$lnk_tarifa"}, {"__EVENTARGUMENT", ""}}
             Const SQL As String = "SELECT COUNT(*) FROM alq_tarifa t INNER JOIN doc_itemDocumento i ON i.id = t.id_itemdocumento WHERE t.active = @p0 AND t.id_detallealquiler = @p1 AND i.id_catalogo = @p2 AND t.horasincluidas = '6'"
@@ -265,6 +268,7 @@ Namespace sitio_pruebas.alquiler
                 ' la búsqueda de tarifas: con un solo resultado lo agrega a la grilla; si hay más, se filtra por el nombre
                 Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "bus_tarifa$bti_busqueda")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                Assert.Contains("<td>" & l_str_otra & "</td>", l_str_html.Substring(l_str_html.IndexOf("bus_tarifa_grd_busquedaMultiple""")))
                 If Not ClienteSitio.f_bol_contieneTexto(l_str_html, "grv_tarifa$ctl02$") Then l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_tarifa", CStr(l_obj_alq.a_int_tarifa), l_obj_alq.a_str_tarifa)
                 Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardartarifa")
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
