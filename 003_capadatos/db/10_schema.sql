@@ -7877,7 +7877,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('seg_usuario', 'habilitado', 'bit', 1, 0, '', 1, 20, '', 0, 0),
   ('seg_usuario', 'sexo', 'bit', 1, 0, '', 1, 21, '', 0, 0),
   ('seg_usuario', 'preferencias', 'image', 0, 0, '', 1, 22, '', 0, 1),
-  ('seg_usuario', 'clave', 'varchar', 255, 0, '', 1, 23, '', 0, 0),
+  ('seg_usuario', 'clave', 'varchar', 255, 0, '', 0, 23, '', 0, 0),
   ('seg_usuario', 'profesion', 'varchar', 255, 0, '', 1, 24, '', 0, 0),
   ('seg_usuario', 'costoHora', 'float', 8, 0, '', 1, 25, '', 0, 0),
   ('seg_usuario', 'porcentajeComision', 'float', 8, 0, '', 1, 26, '', 0, 0),
