@@ -574,6 +574,7 @@ Namespace sitio_pruebas.alquiler
             f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_salida)
             Dim l_str_cliente As String = f_str_unico("ClienteAgil")
             Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
+            f_int_insertar("ter_tercero", "tercero", l_str_cliente & "B", "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
             Dim l_str_obra As String = f_str_unico("ObraAgil")
             Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
             Dim l_str_patio As String = f_str_unico("Patio")
@@ -585,9 +586,21 @@ Namespace sitio_pruebas.alquiler
                                                          "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
             Const RUTA As String = "/forms/alq/despachoagil.aspx"
 
+            ' con más clientes que los que caben en la lista (cfg_maxRegistrosAutocomplete), el cliente se busca en la ventana
+            Dim l_obj_maximo As Object = f_obj_escalar("SELECT valor FROM gen_config WHERE config = 'cfg_maxRegistrosAutocomplete'")
+            s_ejecutar("UPDATE gen_config SET valor = '1' WHERE config = 'cfg_maxRegistrosAutocomplete'")
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(RUTA)
-                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_cliente", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                s_ejecutar("UPDATE gen_config SET valor = @p0 WHERE config = 'cfg_maxRegistrosAutocomplete'", l_obj_maximo) ' la sesión ya lo leyó
+                Dim l_str_buscarCliente As String = f_str_nombreControl(l_str_html, "bus_cliente$imb_buscar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "bus_cliente$grd_buscar$ctl02$txt_buscar"), l_str_cliente}, {l_str_buscarCliente & ".x", "2"}, {l_str_buscarCliente & ".y", "2"}}))
+                ' lista los dos clientes hallados; el botón elegir de la fila envía el formulario una vez (sin el script que, con
+                ' validadores en la página, lo enviaba también)
+                Dim l_obj_elegir As Match = Regex.Match(l_str_html, "lblId"">" & l_int_cliente & "</span></td><td[^>]*>(<input[^>]*name=""([^""]*\$imb_seleccionar)""[^>]*>)")
+                Assert.True(l_obj_elegir.Success, "la ventana no lista al cliente")
+                Assert.DoesNotMatch("WebForm_DoPostback\(([^,]*,){6}true", l_obj_elegir.Groups(1).Value)
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_obj_elegir.Groups(2).Value & ".x", "2"}, {l_obj_elegir.Groups(2).Value & ".y", "2"}}))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 ' búsqueda múltiple de equipos: con un solo resultado lo elige; si hay más, se filtra por el nombre

@@ -29,7 +29,7 @@
       <asp:GridView ID="grvLista" runat="server" AutoGenerateColumns="False" AllowPaging="True" AllowSorting="True" GridLines="None" CellPadding="2" CellSpacing="0">
         <Columns>
           <asp:TemplateField HeaderStyle-CssClass="oculto" ItemStyle-CssClass="oculto"><ItemTemplate><asp:Label ID="lblId" runat="server" Text='<%# If(CType(Container.DataItem, System.Data.DataRowView).Row.Table.Columns.Contains("id"), Eval("id"), "0") %>'></asp:Label></ItemTemplate></asp:TemplateField>
-          <asp:TemplateField Visible="False"><ItemTemplate><asp:ImageButton ID="imb_seleccionar" runat="server" CommandName="Select" ImageUrl="~/images/botones/aceptar.png" /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField Visible="False"><ItemTemplate><asp:ImageButton ID="imb_seleccionar" runat="server" CausesValidation="false" CommandName="Select" ImageUrl="~/images/botones/aceptar.png" /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:Image ID="img_prioridad" runat="server" ImageUrl='<%# "~/images/iconos/" & Eval("ico_prioridad").ToString() & ".gif" %>' ToolTip='<%# Eval("tool_prioridad").ToString() %>' Visible='<%# Eval("ico_prioridad").ToString() <> "spacer" %>' /></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate><asp:Image ID="img_garantia" runat="server" ImageUrl="~/images/iconos/garantia.gif" Visible='<%# CBool(Eval("ico_garantia")) %>' /></ItemTemplate></asp:TemplateField>
         </Columns>

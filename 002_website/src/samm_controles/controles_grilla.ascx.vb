@@ -291,6 +291,7 @@ Public Class controles_grilla
                         If lnk_ordenar.Text = Resources.res_campoGrilla.seg_usuario_sexo Then ''  Verificar si es Sexo
                             m_int_sexo = i
                         End If
+                        If a_bln_mostrarSeleccionador Then Exit For ' Text vació los controles de la celda: el recorrido de Mono fallaba con "List has changed"
                     End If
                 Next
             Next
