@@ -688,6 +688,8 @@ Namespace sitio_pruebas.documentos
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 Dim l_obj_boton As Match = Regex.Match(l_str_html, "name=""([^""]*\$imbSerial)""")
                 Assert.True(l_obj_boton.Success, "la línea del equipo no muestra el botón de seriales")
+                ' su clic envía el formulario una vez: sin el script que, con validadores en la página, lo enviaba también (dos POST)
+                Assert.DoesNotMatch("WebForm_DoPostback\(([^,]*,){6}true", Regex.Match(l_str_html, "<input[^>]*\$imbSerial""[^>]*>").Value)
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(l_obj_boton.Groups(1).Value))
                 l_str_html = f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, POP & "bus_equipo$", l_str_modelo, New List(Of Integer) From {l_int_equipo})
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(POP & "bti_aceptar"))

@@ -103,7 +103,7 @@
           <asp:TemplateField><ItemTemplate></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate></ItemTemplate></asp:TemplateField>
           <asp:TemplateField><ItemTemplate></ItemTemplate><FooterTemplate><asp:Label ID="lbl_TOTdtoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoPlaneado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTdtoEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTsubTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTivaEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTTotalEjecutado" runat="server"></asp:Label> <asp:Label ID="lbl_TOTcostoEjecutado" runat="server"></asp:Label></FooterTemplate></asp:TemplateField>
-          <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbSerial" runat="server" Visible="false" CommandName="serial" CommandArgument='<%# Eval("id") %>' /></ItemTemplate></asp:TemplateField>
+          <asp:TemplateField><ItemTemplate><asp:ImageButton ID="imbSerial" runat="server" CausesValidation="false" Visible="false" CommandName="serial" CommandArgument='<%# Eval("id") %>' /></ItemTemplate></asp:TemplateField>
         </Columns></asp:GridView>
         <samm:BotonImagen ID="bti_actualizarGrilla" runat="server" SkinID="Actualizar" />
         <samm:BotonImagen ID="bti_guardarYVolver" runat="server" SkinID="Guardar" />
