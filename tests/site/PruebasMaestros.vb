@@ -343,11 +343,14 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' C1: "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
-        ' tasa de cambio de la orden de compra al elegir moneda): sus validadores llegan apagados, o el navegador no envía.
+        ' tasa de cambio de la orden de compra al elegir moneda) ni el documento de la entrada, la salida y la requisición, que
+        ' la semilla no pide (_columnas.requerido 0): sus validadores llegan apagados, o el navegador no envía.
         <Theory>
         <InlineData("/forms/gas/gas_gasto.aspx", "rfv_numero")>
-        <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total")>
+        <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total,rfv_documento_requisicion")>
         <InlineData("/forms/doc/doc_documento_ordenCompra.aspx", "rfv_cot_trm")>
+        <InlineData("/forms/doc/doc_documento_entrada.aspx", "rfv_documento_entrada")>
+        <InlineData("/forms/doc/doc_documento_salida.aspx", "rfv_documento_salida")>
         <InlineData("/forms/gen/gen_zona.aspx", "rfv_nivel")>
         Public Sub Nuevo_NoExigeLosCamposQueLlenaElPrograma(ByVal p_str_ruta As String, ByVal p_str_validadores As String)
             ' el gasto nuevo lee el tipo elegido en su lista, que tiene el tipo sembrado (REG)

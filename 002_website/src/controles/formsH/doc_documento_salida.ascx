@@ -128,7 +128,7 @@
       <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_documento_salida" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_salida" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_documento_salida" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_salida"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_documento_salida" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_documento_salida"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_telefonoEntrega" runat="server"></asp:Label>
       <asp:TextBox ID="txt_telefonoEntrega" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_telefonoEntrega" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_telefonoEntrega"></asp:RequiredFieldValidator>

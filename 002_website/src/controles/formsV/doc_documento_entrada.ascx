@@ -135,7 +135,7 @@
   <tr><td><uc:controles_general_textoAvanzado ID="txt_direccionEntrega" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_entrada" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_entrada" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_entrada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_entrada"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_entrada" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_documento_entrada"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_asunto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_asunto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_asunto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_asunto"></asp:RequiredFieldValidator></td></tr>

@@ -35,7 +35,7 @@
   <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_requisicion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_requisicion" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_requisicion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_requisicion"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_documento_requisicion" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_documento_requisicion"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_telefonoEntrega" runat="server"></asp:Label></td></tr>
