@@ -191,6 +191,8 @@ Namespace sitio_pruebas.seguimiento
                     Dim l_str_html As String = l_obj.f_str_get("/forms/doc/documentoComentario.aspx")
                     Assert.Equal("/forms/doc/documentoComentario.aspx", l_obj.f_str_rutaFinal())
                     Assert.Contains(l_str_texto, l_str_html)
+                    ' una sola columna por hilo: ni el html de detalle ni las demás columnas de la consulta
+                    Assert.DoesNotContain(">detalle</th>", l_str_html)
                     ' el botón Más de la fila del recordatorio (el último antes de su texto)
                     Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html.Substring(0, l_str_html.IndexOf(l_str_texto)), "name=""([^""]*\$bti_mas)""", RegularExpressions.RegexOptions.RightToLeft)
                     Assert.True(l_obj_m.Success, "sin el botón Más")
