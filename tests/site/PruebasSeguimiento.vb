@@ -303,6 +303,9 @@ Namespace sitio_pruebas.seguimiento
                     l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
                     Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
                     Assert.Contains(l_str_texto, l_str_html)
+                    ' el comentario sin historial no muestra botón de historial (ni los del hilo padre), ni columnas de la consulta
+                    Assert.DoesNotContain("imb_detallehistorico", l_str_html)
+                    Assert.DoesNotContain(">id_usuario</th>", l_str_html)
                 End Using
             Finally
                 f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
@@ -331,6 +334,8 @@ Namespace sitio_pruebas.seguimiento
                     Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
                     Assert.Contains("inc_comentariosAnt_gri_motivos", l_str_html)
                     Assert.Contains(l_str_texto, l_str_html)
+                    ' el comentario sin historial no muestra botón de historial (ni los del hilo padre)
+                    Assert.DoesNotContain("imb_detallehistorico", l_str_html)
                 End Using
             Finally
                 f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "True")
