@@ -370,6 +370,23 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ' La cotización abre en búsqueda: su Guardar busca, y la búsqueda lee el código recursivo de la sucursal elegida (ninguna,
+        ' id 0, o una sin código), que fallaba con NullReferenceException cuando la lista de sucursales tenía alguna.
+        <Fact>
+        Public Sub Cotizacion_GuardarAlAbrir_BuscaSinErrorConSucursalesSinCodigoRecursivo()
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, uid, active, tercero, esCliente, id_estadoTercero, id_zona) values ('01', '', 1, @t, 1, 1, 0)", "@t", l_str_cliente)
+            f_obj_consultar("insert into ter_sucursal (eid, uid, active, sucursal, sucursal_codigo, id_tercero, id_sucursal, id_zona) select '01', '', 1, @t, @t, id, 0, 0 from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            Const RUTA As String = "/forms/doc/doc_documento_cotizacion.aspx"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), f_dic_boton("ctl00$cph_general$doc_documento_cotizacion$imbGuardar"))
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+            End Using
+        End Sub
+
         <Fact>
         Public Sub OrdenCompra_NuevoYGuardar_CreaLaOrdenNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(ORDEN_COMPRA, 1, True)

@@ -87,7 +87,8 @@ Namespace samm_datos
         End Function
 
         Public Property a_int_id_estadoTercero As Integer
-        Public Property a_str_codigorecursiva As String
+        ' Sin código recursivo (sucursal sin él o ninguna elegida, id 0) es "": las búsquedas de documentos lo comparan con .Equals("").
+        Public Property a_str_codigorecursiva As String = ""
         Public Property a_int_id_tercero As Integer
         Public Property a_str_Direccion As String
         Public Property a_str_telefono As String
