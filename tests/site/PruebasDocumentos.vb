@@ -356,6 +356,8 @@ Namespace sitio_pruebas.documentos
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_cotizacion", "txt_documento_numero"))
+                ' la validez (días, un entero) solo admite cifras: "15 días" hacía fallar el guardar al convertirla
+                Assert.Contains("txt_validez"");if(!t||t.__ajxFiltro)return;t.__ajxFiltro=1;var tipo=2,", l_str_html)
                 Assert.Equal(l_str_contacto, CStr(f_obj_consultar("select contacto from `doc_documento.cotizacion` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
 

@@ -28,7 +28,7 @@
       <asp:TextBox ID="txt_validez_bus" runat="server" />
       <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_validez_bus"></asp:RequiredFieldValidator>
       <asp:RequiredFieldValidator ID="rfv_validez" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_validez"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" TargetControlID="txt_validez" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" FilterType="Numbers" TargetControlID="txt_validez" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" TargetControlID="txt_validez_bus" />
       <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_usuarioAsignado" a_str_tabla="seg_usuario" runat="server" />
