@@ -528,3 +528,8 @@ INSERT INTO `equ_tipoAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `
   (19, '01', '', 1, '2026-01-01 00:00:00', 1, 'Fotografía', 'FOT'),
   (25, '01', '', 1, '2026-01-01 00:00:00', 1, 'Área', 'ARE'),
   (44, '01', '', 1, '2026-01-01 00:00:00', 1, 'Texto sugerido', 'TSU');
+
+-- Estado de tercero 1, el activo (samm_logica.enu_estadoTercero.activo, que el despacho ágil pide a sus clientes): la
+-- búsqueda de proveedores de los documentos solo lista los terceros con un estado marcado activo.
+INSERT INTO `ter_estadoTercero` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `estadoTercero`, `estadoTercero_codigo`, `activo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Activo', 'ACT', 1);

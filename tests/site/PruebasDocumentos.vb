@@ -411,6 +411,8 @@ Namespace sitio_pruebas.documentos
             Dim l_int_estado As Integer = f_int_estado(ENTRADA, 1, True)
             Dim l_int_subtipo As Integer = f_int_subtipo(ENTRADA, 0, l_int_estado)
             Dim l_str_asunto As String = "Entrada " & f_str_unico()
+            Dim l_str_proveedor As String = "Proveedor " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, uid, active, tercero, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @t, 1, @e, 0)", "@t", l_str_proveedor, "@e", CInt(samm_logica.enu_estadoTercero.activo))
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
                 Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_entrada", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_asunto", l_str_asunto}})
@@ -418,6 +420,9 @@ Namespace sitio_pruebas.documentos
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_entrada", "txt_documento_numero"))
+                ' la búsqueda de proveedores solo lista los de estado marcado activo: la lista ofrece al del estado activo (1)
+                Assert.Matches("bus_tercero_proveedor\$drpListado""(?:(?!</select>)[\s\S])*>" & Regex.Escape(l_str_proveedor) & "</option>", l_str_html)
+                f_obj_consultar("update ter_tercero set active = 0 where tercero = @t", "@t", l_str_proveedor)
                 Assert.Equal(l_str_asunto, CStr(f_obj_consultar("select asunto from `doc_documento.entrada` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
             End Using
