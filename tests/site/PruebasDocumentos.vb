@@ -356,6 +356,8 @@ Namespace sitio_pruebas.documentos
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_cotizacion", "txt_documento_numero"))
+                ' la validez (días, un entero) solo admite cifras: "15 días" hacía fallar el guardar al convertirla
+                Assert.Contains("txt_validez"");if(!t||t.__ajxFiltro)return;t.__ajxFiltro=1;var tipo=2,", l_str_html)
                 Assert.Equal(l_str_contacto, CStr(f_obj_consultar("select contacto from `doc_documento.cotizacion` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
 
@@ -367,6 +369,23 @@ Namespace sitio_pruebas.documentos
                 l_dic(FORM & "bus_subtipoDocumento$hdi_drpselect") = CStr(l_int_subtipo)
                 f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
                 s_verificarDocumento(f_int_documento(l_int_subtipo), l_int_subtipo, 2, l_int_estado)
+            End Using
+        End Sub
+
+        ' La cotización abre en búsqueda: su Guardar busca, y la búsqueda lee el código recursivo de la sucursal elegida (ninguna,
+        ' id 0, o una sin código), que fallaba con NullReferenceException cuando la lista de sucursales tenía alguna.
+        <Fact>
+        Public Sub Cotizacion_GuardarAlAbrir_BuscaSinErrorConSucursalesSinCodigoRecursivo()
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, uid, active, tercero, esCliente, id_estadoTercero, id_zona) values ('01', '', 1, @t, 1, 1, 0)", "@t", l_str_cliente)
+            f_obj_consultar("insert into ter_sucursal (eid, uid, active, sucursal, sucursal_codigo, id_tercero, id_sucursal, id_zona) select '01', '', 1, @t, @t, id, 0, 0 from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            Const RUTA As String = "/forms/doc/doc_documento_cotizacion.aspx"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), f_dic_boton("ctl00$cph_general$doc_documento_cotizacion$imbGuardar"))
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
             End Using
         End Sub
 
@@ -392,6 +411,8 @@ Namespace sitio_pruebas.documentos
             Dim l_int_estado As Integer = f_int_estado(ENTRADA, 1, True)
             Dim l_int_subtipo As Integer = f_int_subtipo(ENTRADA, 0, l_int_estado)
             Dim l_str_asunto As String = "Entrada " & f_str_unico()
+            Dim l_str_proveedor As String = "Proveedor " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, uid, active, tercero, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @t, 1, @e, 0)", "@t", l_str_proveedor, "@e", CInt(samm_logica.enu_estadoTercero.activo))
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
                 Dim l_str_html As String = f_str_crearDocumento(l_obj, "doc_documento_entrada", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_asunto", l_str_asunto}})
@@ -399,6 +420,9 @@ Namespace sitio_pruebas.documentos
                 Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_entrada", "txt_documento_numero"))
+                ' la búsqueda de proveedores solo lista los de estado marcado activo: la lista ofrece al del estado activo (1)
+                Assert.Matches("bus_tercero_proveedor\$drpListado""(?:(?!</select>)[\s\S])*>" & Regex.Escape(l_str_proveedor) & "</option>", l_str_html)
+                f_obj_consultar("update ter_tercero set active = 0 where tercero = @t", "@t", l_str_proveedor)
                 Assert.Equal(l_str_asunto, CStr(f_obj_consultar("select asunto from `doc_documento.entrada` where id = @d", "@d", l_int_doc)))
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
             End Using
