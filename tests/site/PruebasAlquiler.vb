@@ -601,6 +601,8 @@ Namespace sitio_pruebas.alquiler
                 Assert.True(l_obj_elegir.Success, "la ventana no lista al cliente")
                 Assert.DoesNotMatch("WebForm_DoPostback\(([^,]*,){6}true", l_obj_elegir.Groups(1).Value)
                 l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_obj_elegir.Groups(2).Value & ".x", "2"}, {l_obj_elegir.Groups(2).Value & ".y", "2"}}))
+                ' y el cuadro de la búsqueda muestra al cliente elegido (estaba dentro de la ventana, que se cierra al elegir)
+                Assert.Equal(l_str_cliente, maestros.FormularioSitio.f_str_valorCampo(l_str_html, "bus_cliente$txt_busqueda"))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 ' búsqueda múltiple de equipos: con un solo resultado lo elige; si hay más, se filtra por el nombre

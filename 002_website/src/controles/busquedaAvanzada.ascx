@@ -29,28 +29,6 @@
                     <tr>
                       <td>
                         <asp:TreeView ID="trv" runat="server"></asp:TreeView>
-                        <asp:Label ID="lbl_path" runat="server"></asp:Label>
-                        <asp:Label ID="lbl_buscado" runat="server"></asp:Label>
-                        <samm:ListaDesplegable ID="drpListado" runat="server" AutoPostBack="true"></samm:ListaDesplegable>
-                        <samm:BotonImagen ID="imb_nuevoDRP" runat="server" SkinID="Nuevo" />
-                        <samm:BotonImagen ID="imb_editaDRP" runat="server" SkinID="Editar" />
-                        <asp:Label ID="lbl" runat="server"></asp:Label>
-                        <asp:RequiredFieldValidator ID="rfvListado" runat="server" Display="Dynamic" Text="*" ControlToValidate="drpListado"></asp:RequiredFieldValidator>
-                        <asp:DropDownList ID="drp_aux" runat="server"></asp:DropDownList>
-                        <asp:DropDownList ID="drp_auxFecha" runat="server"></asp:DropDownList>
-                        <asp:DropDownList ID="drp_auxHora" runat="server"></asp:DropDownList>
-                        <asp:TextBox ID="txt_busqueda" runat="server" />
-                        <asp:TextBox ID="txt_buscado" runat="server" />
-                        <samm:BotonImagen ID="imb_busqueda" runat="server" CausesValidation="false" SkinID="Buscar" />
-                        <samm:BotonImagen ID="imb_busquedaArbol" runat="server" CausesValidation="false" SkinID="Buscar" />
-                        <samm:BotonImagen ID="imb_edita" runat="server" SkinID="Editar" />
-                        <asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator>
-                        <asp:HiddenField ID="hddPosicionScroll" runat="server" />
-                        <asp:LinkButton ID="lnk_nuevoDrp" runat="server"></asp:LinkButton>
-                        <asp:HiddenField ID="hdd_id" runat="server" />
-                        <asp:HiddenField ID="hdd_tbl_posX" runat="server" />
-                        <asp:HiddenField ID="hdd_tbl_posY" runat="server" />
-                        <asp:HiddenField ID="hdd_tbl_visible" runat="server" />
                       </td>
                     </tr>
                   </table>
@@ -60,6 +38,33 @@
           </td>
         </tr>
       </table>
+    </td>
+  </tr>
+  <%-- El cuadro de búsqueda (o la lista) queda fuera de la ventana: s_aceptar la oculta al elegir y el cuadro muestra lo elegido --%>
+  <tr>
+    <td>
+      <asp:Label ID="lbl_path" runat="server"></asp:Label>
+      <asp:Label ID="lbl_buscado" runat="server"></asp:Label>
+      <samm:ListaDesplegable ID="drpListado" runat="server" AutoPostBack="true"></samm:ListaDesplegable>
+      <samm:BotonImagen ID="imb_nuevoDRP" runat="server" SkinID="Nuevo" />
+      <samm:BotonImagen ID="imb_editaDRP" runat="server" SkinID="Editar" />
+      <asp:Label ID="lbl" runat="server"></asp:Label>
+      <asp:RequiredFieldValidator ID="rfvListado" runat="server" Display="Dynamic" Text="*" ControlToValidate="drpListado"></asp:RequiredFieldValidator>
+      <asp:DropDownList ID="drp_aux" runat="server"></asp:DropDownList>
+      <asp:DropDownList ID="drp_auxFecha" runat="server"></asp:DropDownList>
+      <asp:DropDownList ID="drp_auxHora" runat="server"></asp:DropDownList>
+      <asp:TextBox ID="txt_busqueda" runat="server" />
+      <asp:TextBox ID="txt_buscado" runat="server" />
+      <samm:BotonImagen ID="imb_busqueda" runat="server" CausesValidation="false" SkinID="Buscar" />
+      <samm:BotonImagen ID="imb_busquedaArbol" runat="server" CausesValidation="false" SkinID="Buscar" />
+      <samm:BotonImagen ID="imb_edita" runat="server" SkinID="Editar" />
+      <asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator>
+      <asp:HiddenField ID="hddPosicionScroll" runat="server" />
+      <asp:LinkButton ID="lnk_nuevoDrp" runat="server"></asp:LinkButton>
+      <asp:HiddenField ID="hdd_id" runat="server" />
+      <asp:HiddenField ID="hdd_tbl_posX" runat="server" />
+      <asp:HiddenField ID="hdd_tbl_posY" runat="server" />
+      <asp:HiddenField ID="hdd_tbl_visible" runat="server" />
     </td>
   </tr>
 </table>
