@@ -343,6 +343,22 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>La ventana Nuevo de la pestaña de comentarios (formNuevo nc=doc_documentoComentario) guarda el comentario
+        ''' del documento en la instalación sin recordatorios: Guardar lee su rbl_opcionRecordar (0, "no").</summary>
+        <Fact>
+        Public Sub VentanaNuevoComentario_SinRecordatorios_GuardaElComentarioDelDocumento()
+            Dim l_int_doc As Integer = f_int_documento(2)
+            Dim l_str_texto As String = "nuevo " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=doc_documentoComentario&d=" & l_int_doc
+            Const FRM As String = "ctl00$cph_general$doc_documentoComentario$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {FRM & "txt_documentoComentario", "Tema"}, {FRM & "txt_comentario$txt_texto", l_str_texto}, {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
+            End Using
+            Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documento = @d and comentario = @t", "@d", l_int_doc, "@t", l_str_texto)))
+        End Sub
+
         ''' <summary>Sin hilos de conversación (documentos/UsarHilosConversacion False) la pestaña Comentarios de la OT es la de
         ''' comentarios anteriores (inc_comentariosAnt), que lista el comentario del documento.</summary>
         <Fact>

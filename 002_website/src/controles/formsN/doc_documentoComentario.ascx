@@ -26,7 +26,7 @@
   <tr id="tr_opcionRecordar" runat="server">
     <td>
       <asp:Label ID="lbl_siguienteDocumento" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_opcionRecordar" runat="server"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_opcionRecordar" runat="server"><asp:ListItem Value="1">Sí</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList>
     </td>
   </tr>
   <tr id="tr_fechaRecordar" runat="server">
