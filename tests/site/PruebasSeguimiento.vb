@@ -283,12 +283,13 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>La pestaña Comentarios de una OT (inc_comentarios) lista el comentario del documento.</summary>
+        ''' <summary>La pestaña Comentarios de una OT (inc_comentarios) lista el comentario del documento; un clic en su fila lo
+        ''' elige: Editar abre ese comentario y Eliminar lo borra.</summary>
         <Fact>
-        Public Sub PestanaComentarios_ListaElComentarioDelDocumento()
+        Public Sub PestanaComentarios_ListaElComentarioDelDocumentoYLaFilaLoElige()
             Dim l_int_doc As Integer = f_int_documento(2)
             Dim l_str_texto As String = "comentario " & Guid.NewGuid().ToString("N").Substring(0, 8)
-            f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+            Dim l_int_comentario As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
                       " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
             ' la pestaña de comentarios de la pantalla de OT, como la configura una instalación (con permiso del administrador)
             Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
@@ -306,29 +307,6 @@ Namespace sitio_pruebas.seguimiento
                     ' el comentario sin historial no muestra botón de historial (ni los del hilo padre), ni columnas de la consulta
                     Assert.DoesNotContain("imb_detallehistorico", l_str_html)
                     Assert.DoesNotContain(">id_usuario</th>", l_str_html)
-                End Using
-            Finally
-                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
-            End Try
-        End Sub
-
-        ''' <summary>En la pestaña Comentarios de una OT, un clic en la fila de un comentario propio lo elige: Editar abre ese
-        ''' comentario y Eliminar lo borra.</summary>
-        <Fact>
-        Public Sub PestanaComentarios_ClicEnLaFilaDeUnComentarioPropio_EditarLoAbreYEliminarLoBorra()
-            Dim l_int_doc As Integer = f_int_documento(2)
-            Dim l_str_texto As String = "propio " & Guid.NewGuid().ToString("N").Substring(0, 8)
-            Dim l_int_comentario As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
-                      " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
-            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
-                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
-            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
-                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
-                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
                     ' la celda del texto del comentario elige la fila (Select$ de gri_motivos; los botones de la fila van en las 4 últimas columnas)
                     l_obj_m = RegularExpressions.Regex.Match(l_str_html.Substring(0, l_str_html.IndexOf(l_str_texto)), "<td onclick=""javascript:__doPostBack\(&#39;([^&]*\$gri_motivos)&#39;,&#39;(Select\$\d+)&#39;\)"">[^<]*<span[^>]*>$")
                     Assert.True(l_obj_m.Success, "la celda del comentario no elige la fila")
