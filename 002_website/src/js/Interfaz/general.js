@@ -56,15 +56,15 @@ function consumirWSRest(url, metodo, datos, asincrono) {
     }
 }
 
-// Solo deja pasar dígitos (y el separador decimal si se permite) en una caja de texto; las cajas de fecha (fechaAvanzada,
-// fechaMobile), que no dan separador (''), dejan pasar además la barra de dd/mm/aaaa.
+// Solo deja pasar dígitos (y el separador decimal si se permite) en una caja de texto; las cajas de fecha (txt_fecha de
+// fechaAvanzada y fechaMobile, que no dan separador '') dejan pasar además la barra de dd/mm/aaaa.
 function pulsaNumero(e, id, permiteNegativo, permiteDecimal, separador) {
     e = e || window.event;
     var c = e.which || e.keyCode;
     if (c < 32) { return true; }
     var ch = String.fromCharCode(c);
     if (ch >= '0' && ch <= '9') { return true; }
-    if (separador === '' && ch === '/') { return true; }
+    if (separador === '' && ch === '/' && /txt_fecha$/.test(id)) { return true; }
     if (permiteDecimal !== false && ch === (separador || ',')) { return true; }
     if (permiteNegativo && ch === '-') { return true; }
     return false;
