@@ -26,7 +26,7 @@
             <asp:Label ID="Label3" runat="server"></asp:Label>
             <uc:controles_general_fechaAvanzada ID="fec_inicioVisitas" runat="server" />
             <asp:Label ID="lbl_frecuencia" runat="server"></asp:Label>
-            <asp:DropDownList ID="drp_frecuencia" runat="server"><asp:ListItem Value="" Text="<%$ Resources:res_controles, seleccione %>" /><asp:ListItem Value="1" Text="<%$ Resources:res_controles, mensual %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_controles, semanal %>" /></asp:DropDownList>
+            <asp:DropDownList ID="drp_frecuencia" runat="server"><asp:ListItem Value="" Text="<%$ Resources:res_controles, seleccione %>" /><asp:ListItem Value="1" Text="<%$ Resources:res_controles, semanal %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_controles, mensual %>" /></asp:DropDownList>
             <asp:RequiredFieldValidator ID="rfv_frecuencia" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_frecuencia"></asp:RequiredFieldValidator>
             <asp:Label ID="lbl_cada" runat="server"></asp:Label>
             <asp:TextBox ID="txt_cada" runat="server" />
