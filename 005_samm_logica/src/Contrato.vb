@@ -202,8 +202,10 @@
         ''' id_equipo): afilia el equipo al contrato si no lo está (con su promedio de horas diarias) y, por cada tempario del
         ''' equipo en la tabla de temparios (id, id_equipo, periodoDias, periodoHoras; sin filas, el tempario dado), crea una
         ''' visita cada periodo (f_dbl_calcularPeriodo: días, o las horas al promedio del equipo; estas visitas son por trabajo y
-        ''' llevan el horómetro esperado) desde la fecha de la afiliación o del contrato hasta el fin del contrato. Las visitas
-        ''' pendientes (sin OT) anteriores de esa afiliación y tempario desde esa fecha se reemplazan. Devuelve "" o el error.
+        ''' llevan el horómetro esperado) desde la fecha de la afiliación o del contrato hasta el fin del contrato; en un plan por
+        ''' período que no es por trabajo (frecuencia > 0), en cambio, una visita por tempario en cada fecha del plan
+        ''' (f_lstDat_fechasPlan). Las visitas pendientes (sin OT) anteriores de esa afiliación y tempario desde esa fecha se
+        ''' reemplazan. Devuelve "" o el error.
         ''' </summary>
         Public Function f_str_generarVisitas(ByVal p_obj_detalle As capadatos.samm_datos.cnt_contratoDetalleVisita, ByVal p_int_tempario As Integer, ByVal p_dtt_promedios As DataTable, ByVal p_dtt_temparios As DataTable, ByVal p_bol_5 As Boolean, ByVal p_int_6 As Integer, ByVal p_dat_7 As Date,
                                              ByVal p_str_eidTempario As String, ByVal p_str_eid As String, ByVal p_str_uid As String, ByVal p_bol_11 As Boolean, ByVal p_int_usuario As Integer, ByVal p_int_13 As Integer, ByVal p_bol_14 As Boolean) As String
@@ -218,6 +220,10 @@
             Next
             Dim l_dat_fin As Date = If(Not IsDBNull(l_drw_detalle("fechaFin_ff")) AndAlso CDate(l_drw_detalle("fechaFin_ff")).Year > 1900, CDate(l_drw_detalle("fechaFin_ff")).Date, l_dat_inicio.AddYears(1))
             If l_dat_fin < l_dat_inicio Then Return "La fecha final del contrato es anterior al inicio de las visitas"
+            Dim l_lstDat_plan As List(Of Date) = Nothing
+            If p_obj_detalle.a_int_frecuencia > 0 AndAlso Not p_obj_detalle.a_bol_porTrabajo Then
+                l_lstDat_plan = f_lstDat_fechasPlan(p_obj_detalle.a_int_frecuencia, CInt(p_obj_detalle.a_dbl_cadaN), p_obj_detalle.a_int_estrategia, p_obj_detalle.a_int_dia, l_dat_inicio, l_dat_fin)
+            End If
             Try
                 For Each l_drw_equipo As DataRow In If(p_dtt_promedios, New DataTable).Rows
                     Dim l_int_equipo As Integer = f_int_valor(l_drw_equipo("id_equipo"))
@@ -251,19 +257,19 @@
                     For Each l_objV As Object() In l_lst
                         Dim l_str_tipo As String = ""
                         Dim l_dbl_dias As Double = f_dbl_calcularPeriodo(l_dtt_equipo.Rows(0)("maneja"), l_objV(1), l_objV(2), l_dbl_promedio, l_str_tipo)
-                        If l_dbl_dias <= 0 Then Continue For
-                        Dim l_bol_porHoras As Boolean = l_str_tipo = "periodohoras"
+                        If l_dbl_dias <= 0 AndAlso l_lstDat_plan Is Nothing Then Continue For
+                        Dim l_bol_porHoras As Boolean = l_lstDat_plan Is Nothing AndAlso l_str_tipo = "periodohoras"
                         f_int_ejecutar("update cnt_visitaFija set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id_contratoEquipo = @ce and `id_catalogo.tempario` = @t and active = 1 and coalesce(`id_documento.ot`, 0) = 0 and fecha_ff >= @desde",
                                        "@ahora", Now, "@u", p_int_usuario, "@ce", l_int_afiliacion, "@t", CInt(l_objV(0)), "@desde", l_dat_inicio)
                         Dim l_int_k As Integer = 1
-                        Dim l_dat_visita As Date = l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias))
+                        Dim l_dat_visita As Date = If(l_lstDat_plan Is Nothing, l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias)), If(l_lstDat_plan.Count > 0, l_lstDat_plan(0), Date.MaxValue))
                         While l_dat_visita <= l_dat_fin
                             f_int_ejecutar("insert into cnt_visitaFija (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_contratoEquipo, `id_catalogo.tempario`, fecha_ff, id_contratoDetalleVisita, esPorTrabajo, horometro, fechaCreada_ff, `id_documento.ot`)" &
                                            " values (@eid, @uid, 1, @ahora, @ahora, @u, @u, @ce, @t, @f, @d, @pt, @h, @hoy, 0)",
                                            "@eid", p_str_eid, "@uid", p_str_uid, "@ahora", Now, "@u", p_int_usuario, "@ce", l_int_afiliacion, "@t", CInt(l_objV(0)), "@f", l_dat_visita, "@d", p_obj_detalle.a_int_id,
                                            "@pt", l_bol_porHoras, "@h", If(l_bol_porHoras, CDbl(l_dtt_equipo.Rows(0)("horometro")) + l_int_k * f_dbl_numeroContrato(l_objV(2)), 0.0), "@hoy", Today)
                             l_int_k += 1
-                            l_dat_visita = l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias * l_int_k))
+                            l_dat_visita = If(l_lstDat_plan Is Nothing, l_dat_inicio.AddDays(Math.Ceiling(l_dbl_dias * l_int_k)), If(l_lstDat_plan.Count >= l_int_k, l_lstDat_plan(l_int_k - 1), Date.MaxValue))
                         End While
                     Next
                 Next
@@ -271,6 +277,42 @@
             Catch ex As Exception
                 Return ex.Message
             End Try
+        End Function
+        ''' <summary>
+        ''' Fechas de un plan de visitas por período entre el inicio y el fin (incluidos), como las fechas de pago del plan de
+        ''' alquiler: frecuencia 1 (semanal), el primer día de la semana p_int_dia (1 a 7, lunes a domingo) y luego cada N
+        ''' semanas; las demás (mensual), cada N meses el día del mes (estrategia 0; en los meses más cortos, su último día) o
+        ''' el 1ro a 4to (estrategias 1 a 4) o el último (5) día de la semana p_int_dia del mes.
+        ''' </summary>
+        Private Shared Function f_lstDat_fechasPlan(ByVal p_int_frecuencia As Integer, ByVal p_int_cadaN As Integer, ByVal p_int_estrategia As Integer, ByVal p_int_dia As Integer, ByVal p_dat_inicio As Date, ByVal p_dat_fin As Date) As List(Of Date)
+            Dim l_lstDat As New List(Of Date)
+            If p_int_cadaN <= 0 Then Return l_lstDat
+            ' primer día de la semana p_int_dia desde la fecha dada (DayOfWeek: domingo 0)
+            Dim l_fun_primerDia As Func(Of Date, Date) = Function(p_dat As Date) p_dat.AddDays((p_int_dia Mod 7 - CInt(p_dat.DayOfWeek) + 7) Mod 7)
+            If p_int_frecuencia = 1 Then
+                Dim l_dat As Date = l_fun_primerDia(p_dat_inicio)
+                While l_dat <= p_dat_fin
+                    l_lstDat.Add(l_dat)
+                    l_dat = l_dat.AddDays(7 * p_int_cadaN)
+                End While
+                Return l_lstDat
+            End If
+            ' fecha del plan en el mes que empieza en la fecha dada
+            Dim l_fun_fechaMes As Func(Of Date, Date) = Function(p_dat_mes As Date)
+                                                             Dim l_int_diasMes As Integer = Date.DaysInMonth(p_dat_mes.Year, p_dat_mes.Month)
+                                                             If p_int_estrategia = 0 Then Return p_dat_mes.AddDays(Math.Min(Math.Max(p_int_dia, 1), l_int_diasMes) - 1)
+                                                             Dim l_dat_primero As Date = l_fun_primerDia(p_dat_mes)
+                                                             If p_int_estrategia = 5 Then Return l_dat_primero.AddDays(7 * ((l_int_diasMes - l_dat_primero.Day) \ 7))
+                                                             Return l_dat_primero.AddDays(7 * (p_int_estrategia - 1))
+                                                         End Function
+            Dim l_dat_mes As New Date(p_dat_inicio.Year, p_dat_inicio.Month, 1)
+            ' si la fecha del primer mes ya pasó, el plan empieza el mes siguiente
+            If l_fun_fechaMes(l_dat_mes) < p_dat_inicio Then l_dat_mes = l_dat_mes.AddMonths(1)
+            While l_fun_fechaMes(l_dat_mes) <= p_dat_fin
+                l_lstDat.Add(l_fun_fechaMes(l_dat_mes))
+                l_dat_mes = l_dat_mes.AddMonths(p_int_cadaN)
+            End While
+            Return l_lstDat
         End Function
         ''' <summary>Ajusta por horómetro (s_ajustarCronograma) las visitas de todas las afiliaciones activas del contrato.</summary>
         Public Shared Sub s_ajustarCronogramaXContrato(ByVal p_obj_contrato As capadatos.samm_datos.cnt_contrato, ByVal p_bol_ajustarManuales As Boolean, ByVal p_int_tipoFecha As Integer, ByVal p_str_eid As String, ByVal p_str_eidTempario As String, ByVal p_str_eidEquipo As String, ByVal p_str_uid As String, ByVal p_int_usuario As Integer)

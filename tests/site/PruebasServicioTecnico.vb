@@ -318,13 +318,16 @@ Namespace sitio_pruebas.seguimiento
                                        "@c", l_int_contrato, "@e", l_int_equipo, "@t", l_int_tempario)) > 0)
         End Sub
 
-        <Fact>
-        Public Sub PlanDeVisitasPorPeriodo_GuardaFrecuenciaEstrategiaYDiaYGeneraLasVisitasDeDosEquipos()
+        ''' <summary>
+        ''' Asistente del plan por período de un contrato de 2027 con dos equipos de un modelo con un tempario de 60 días: guarda el
+        ''' plan con los campos dados (sin fecha de inicio: las visitas empiezan con el contrato), afilia los dos equipos y genera.
+        ''' Devuelve el contrato.
+        ''' </summary>
+        Private Shared Function f_int_planPorPeriodo(ByVal p_dic_plan As Dictionary(Of String, String)) As Integer
             s_configSiFalta("con", "Contratos", "True")
             Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
             Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, fechaInicio_ff, fechaFin_ff)" &
-                                                           " values ('01', '', 1, now(), 1, @c, 'P-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", Today.AddYears(-1), "@hasta", Today.AddYears(1))
-            ' modelo de los dos equipos con un tempario de 60 días que se proyecta
+                                                           " values ('01', '', 1, now(), 1, @c, 'P-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", New Date(2027, 1, 1), "@hasta", New Date(2027, 12, 31))
             Dim l_int_modelo As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "modelo " & l_str_sufijo)
             f_obj_sql("insert into `cat_catalogo.equipo`(id, eid, uid, active, manejaHorometro) values (@id, '01', '', 1, 0)", "@id", l_int_modelo)
             Dim l_int_tempario As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "rutina " & l_str_sufijo)
@@ -336,12 +339,13 @@ Namespace sitio_pruebas.seguimiento
             Const ESTRATEGIA As String = "ctl00$cph_general$inc_estrategia$"
             Const BUSCAR As String = "ctl00$cph_general$inc_buscar$"
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                ' paso 1: por período (la opción con que abre), semanal cada 2, el primer martes
+                ' paso 1: por período (la opción con que abre) con los campos dados
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
-                    {ESTRATEGIA & "chlP", "on"}, {ESTRATEGIA & "drp_frecuencia", "2"}, {ESTRATEGIA & "txt_cada", "2"}, {ESTRATEGIA & "drp_estrategia", "1"}, {ESTRATEGIA & "drp_dias_2", "2"},
-                    {ESTRATEGIA & "bti_aceptar.x", "1"}, {ESTRATEGIA & "bti_aceptar.y", "1"}})
-                Assert.Equal("2|2|1|2", CStr(f_obj_sql("select concat(frecuencia, '|', cadaN, '|', estrategia, '|', dia) from cnt_contratoDetalleVisita where id_contrato = @c", "@c", l_int_contrato)))
+                Dim l_dic_campos As New Dictionary(Of String, String) From {{ESTRATEGIA & "chlP", "on"}, {ESTRATEGIA & "bti_aceptar.x", "1"}, {ESTRATEGIA & "bti_aceptar.y", "1"}}
+                For Each l_par In p_dic_plan
+                    l_dic_campos.Add(ESTRATEGIA & l_par.Key, l_par.Value)
+                Next
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, l_dic_campos)
                 ' paso 2: los dos equipos se agregan a la afiliación
                 Dim l_dic As New Dictionary(Of String, String) From {{BUSCAR & "bti_agregar.x", "1"}, {BUSCAR & "bti_agregar.y", "1"}}
                 For Each l_int_equipo As Integer In l_intV_equipos
@@ -356,9 +360,42 @@ Namespace sitio_pruebas.seguimiento
                 l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_general$inc_equipos$bti_generar.x", "1"}, {"ctl00$cph_general$inc_equipos$bti_generar.y", "1"}})
                 Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria"), l_str_html)
             End Using
-            ' cada equipo tiene sus visitas del tempario
-            Assert.Equal(2L, CLng(f_obj_sql("select count(distinct ce.id_equipo) from cnt_visitaFija v inner join cnt_contratoEquipo ce on ce.id = v.id_contratoEquipo where ce.id_contrato = @c and v.`id_catalogo.tempario` = @t and v.active = 1",
-                                            "@c", l_int_contrato, "@t", l_int_tempario)))
+            Return l_int_contrato
+        End Function
+
+        ''' <summary>Fechas (yyyy-MM-dd, en orden) de las visitas activas del contrato, las mismas para cada uno de sus dos equipos.</summary>
+        Private Shared Function f_strV_fechasVisitas(ByVal p_int_contrato As Integer) As String()
+            Dim l_strV As String() = Enumerable.Range(0, 2).Select(Function(i) CStr(f_obj_sql("select group_concat(date_format(v.fecha_ff, '%Y-%m-%d') order by v.fecha_ff separator ' ') from cnt_visitaFija v" &
+                " inner join cnt_contratoEquipo ce on ce.id = v.id_contratoEquipo where ce.id_contrato = @c and v.active = 1 and ce.id_equipo = (select id_equipo from cnt_contratoEquipo where id_contrato = @c order by id_equipo limit 1 offset " & i & ")",
+                "@c", p_int_contrato))).ToArray()
+            Assert.Equal(l_strV(0), l_strV(1))
+            Return l_strV(0).Split(" "c)
+        End Function
+
+        ' Mensual (frecuencia 2) cada 2 meses el 1er martes: las visitas caen desde el inicio del contrato en esos martes, no
+        ' cada 60 días del tempario.
+        <Fact>
+        Public Sub PlanDeVisitasPorPeriodo_GuardaFrecuenciaEstrategiaYDiaYGeneraLasVisitasDeDosEquipos()
+            Dim l_int_contrato As Integer = f_int_planPorPeriodo(New Dictionary(Of String, String) From {{"drp_frecuencia", "2"}, {"txt_cada", "2"}, {"drp_estrategia", "1"}, {"drp_dias_2", "2"}})
+            Assert.Equal("2|2|1|2", CStr(f_obj_sql("select concat(frecuencia, '|', cadaN, '|', estrategia, '|', dia) from cnt_contratoDetalleVisita where id_contrato = @c", "@c", l_int_contrato)))
+            Assert.Equal({"2027-01-05", "2027-03-02", "2027-05-04", "2027-07-06", "2027-09-07", "2027-11-02"}, f_strV_fechasVisitas(l_int_contrato))
+        End Sub
+
+        ' Semanal (frecuencia 1) cada 2 semanas el martes: el primer martes desde el inicio (1/1/2027, viernes) y luego cada 14 días.
+        <Fact>
+        Public Sub PlanDeVisitasPorPeriodo_Semanal_CaeElDiaDeLaSemanaCadaNSemanas()
+            Dim l_strV As String() = f_strV_fechasVisitas(f_int_planPorPeriodo(New Dictionary(Of String, String) From {{"drp_frecuencia", "1"}, {"txt_cada", "2"}, {"drp_dias_2", "2"}}))
+            Assert.Equal({"2027-01-05", "2027-01-19", "2027-02-02"}, l_strV.Take(3))
+            Assert.Equal(26, l_strV.Length)
+            Assert.Equal("2027-12-21", l_strV.Last())
+        End Sub
+
+        ' Mensual el día calendario 31: en los meses más cortos, su último día.
+        <Fact>
+        Public Sub PlanDeVisitasPorPeriodo_DiaCalendario_EnLosMesesCortosCaeSuUltimoDia()
+            Dim l_strV As String() = f_strV_fechasVisitas(f_int_planPorPeriodo(New Dictionary(Of String, String) From {{"drp_frecuencia", "2"}, {"txt_cada", "1"}, {"drp_estrategia", "0"}, {"drp_dias_1", "31"}}))
+            Assert.Equal({"2027-01-31", "2027-02-28", "2027-03-31", "2027-04-30"}, l_strV.Take(4))
+            Assert.Equal(12, l_strV.Length)
         End Sub
 
         <Fact>
