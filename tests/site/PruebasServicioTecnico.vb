@@ -319,22 +319,23 @@ Namespace sitio_pruebas.seguimiento
         End Sub
 
         ''' <summary>
-        ''' Asistente del plan por período de un contrato de 2027 con dos equipos de un modelo con un tempario de 60 días: guarda el
-        ''' plan con los campos dados (sin fecha de inicio: las visitas empiezan con el contrato), afilia los dos equipos y genera.
-        ''' Devuelve el contrato.
+        ''' Asistente del plan por período de un contrato de 2027 con dos equipos de su cliente, de un modelo con un tempario de
+        ''' 60 días: guarda el plan con los campos dados (sin fecha de inicio: las visitas empiezan con el contrato), afilia los dos
+        ''' equipos y genera. Devuelve el contrato.
         ''' </summary>
         Private Shared Function f_int_planPorPeriodo(ByVal p_dic_plan As Dictionary(Of String, String)) As Integer
             s_configSiFalta("con", "Contratos", "True")
             Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
-            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, fechaInicio_ff, fechaFin_ff)" &
-                                                           " values ('01', '', 1, now(), 1, @c, 'P-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", New Date(2027, 1, 1), "@hasta", New Date(2027, 12, 31))
+            Dim l_int_tercero As Integer = f_int_insertar("insert into ter_tercero(eid, uid, active, fechaCreacion, id_usuario_creo, tercero, tercero_nombreCorto) values ('01', '', 1, now(), 1, @n, @n)", "@n", "cliente " & l_str_sufijo)
+            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, id_tercero, fechaInicio_ff, fechaFin_ff)" &
+                                                           " values ('01', '', 1, now(), 1, @c, 'P-1', @t, @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@t", l_int_tercero, "@desde", New Date(2027, 1, 1), "@hasta", New Date(2027, 12, 31))
             Dim l_int_modelo As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "modelo " & l_str_sufijo)
             f_obj_sql("insert into `cat_catalogo.equipo`(id, eid, uid, active, manejaHorometro) values (@id, '01', '', 1, 0)", "@id", l_int_modelo)
             Dim l_int_tempario As Integer = f_int_insertar("insert into cat_catalogo(eid, uid, active, fechaCreacion, id_usuario_creo, catalogo, catalogo_codigo) values ('01', '', 1, now(), 1, @n, @n)", "@n", "rutina " & l_str_sufijo)
             f_obj_sql("insert into `cat_catalogo.tempario`(id, eid, uid, active, periodoDias, periodoHoras, esCiclico, proyectar) values (@id, '01', '', 1, 60, 0, 0, 1)", "@id", l_int_tempario)
             f_obj_sql("insert into `cat_catalogo.equipo_catalogo.tempario`(eid, uid, active, `id_catalogo.equipo`, `id_catalogo.tempario`) values ('01', '', 1, @m, @t)", "@m", l_int_modelo, "@t", l_int_tempario)
-            Dim l_intV_equipos As Integer() = Enumerable.Range(1, 2).Select(Function(i) f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial, `id_catalogo.equipo`) values ('01', '', 1, now(), 1, 0, 'montacargas', @s, @m)",
-                                                                                                        "@s", "SER-" & i & "-" & l_str_sufijo, "@m", l_int_modelo)).ToArray()
+            Dim l_intV_equipos As Integer() = Enumerable.Range(1, 2).Select(Function(i) f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial, `id_catalogo.equipo`, id_tercero) values ('01', '', 1, now(), 1, 0, 'montacargas', @s, @m, @t)",
+                                                                                                        "@s", "SER-" & i & "-" & l_str_sufijo, "@m", l_int_modelo, "@t", l_int_tercero)).ToArray()
             Dim l_str_ruta As String = "/forms/cnt/cnt_contratoDetalleVisita.aspx?c=" & l_int_contrato
             Const ESTRATEGIA As String = "ctl00$cph_general$inc_estrategia$"
             Const BUSCAR As String = "ctl00$cph_general$inc_buscar$"
