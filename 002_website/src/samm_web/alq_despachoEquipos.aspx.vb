@@ -86,11 +86,11 @@ Partial Public Class forms_alq_alq_despachoEquipos
     End Sub
 
     ''' <summary>
-    ''' The argument has the form "id_detallealquiler|id_equipo". If no row matches, indexing the
+    ''' The argument has the form "idDetalleAlquiler|id_equipo". If no row matches, indexing the
     ''' empty Select result throws.
     ''' </summary>
     Private Sub s_eliminardetalleequipo(p_str_iddetalle As String)
-        a_dtt_equipos.Rows.Remove(a_dtt_equipos.Select("id_detallealquiler=" & p_str_iddetalle.Split("|")(0) & " and id_equipo= " & p_str_iddetalle.Split("|")(1))(0))
+        a_dtt_equipos.Rows.Remove(a_dtt_equipos.Select("idDetalleAlquiler=" & p_str_iddetalle.Split("|")(0) & " and id_equipo= " & p_str_iddetalle.Split("|")(1))(0))
         grv_equipos.DataSource = a_dtt_equipos
         grv_equipos.DataBind()
     End Sub
@@ -310,7 +310,7 @@ Partial Public Class forms_alq_alq_despachoEquipos
                 lt_obj_equipo = New capadatos.samm_datos.equ_equipo(CInt(lt_id), -1)
 
                 a_dtt_equipos.Rows.Add(a_dtt_equipos.NewRow())
-                a_dtt_equipos.Rows(a_dtt_equipos.Rows.Count - 1)("id_detallealquiler") = 0
+                a_dtt_equipos.Rows(a_dtt_equipos.Rows.Count - 1)("idDetalleAlquiler") = 0
                 a_dtt_equipos.Rows(a_dtt_equipos.Rows.Count - 1)("id_equipo") = lt_obj_equipo.a_int_id
                 a_dtt_equipos.Rows(a_dtt_equipos.Rows.Count - 1)("equipo") = lt_obj_equipo.a_str_equipo
                 a_dtt_equipos.Rows(a_dtt_equipos.Rows.Count - 1)("serial") = lt_obj_equipo.a_str_equipo_serial

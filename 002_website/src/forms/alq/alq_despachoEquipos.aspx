@@ -36,6 +36,7 @@
             <ItemTemplate>
               <asp:CheckBox ID="chb_seleccionar" runat="server" />
               <asp:CheckBox ID="chk_despacharEquipos" runat="server" Visible="false" />
+              <asp:ImageButton ID="imb_eliminar" runat="server" CausesValidation="false" SkinID="Eliminar" CommandName="eliminar" CommandArgument='<%# Eval("idDetalleAlquiler") & "|" & Eval("id_equipo") %>' />
               <asp:Label ID="lbl_idpadre" runat="server" CssClass="oculto" Text='<%# If(IsDBNull(Eval("id_equipoPadre")), "0", Eval("id_equipoPadre")) %>'></asp:Label>
               <asp:Label ID="lbl_idequipo" runat="server" CssClass="oculto" Text='<%# Eval("id_equipo") %>'></asp:Label>
               <asp:Label ID="lbl_idDetalleAlquiler" runat="server" CssClass="oculto" Text='<%# Eval("idDetalleAlquiler") %>'></asp:Label>
@@ -70,6 +71,7 @@
           <asp:TemplateField>
             <ItemTemplate>
               <asp:CheckBox ID="chk_despacharEquipos" runat="server" /> <asp:CheckBox ID="chk_despacharrepuestos" runat="server" />
+              <asp:ImageButton ID="imb_eliminar" runat="server" CausesValidation="false" SkinID="Eliminar" CommandName="eliminarRepu" CommandArgument='<%# Eval("id_catalogo") & "|" & Eval("id_detalleAlquiler") %>' />
               <asp:Label ID="lbl_idDetalle" runat="server" CssClass="oculto" Text='<%# Eval("id_detalleAlquiler") %>'></asp:Label>
               <asp:Label ID="lbl_idcatalogo" runat="server" CssClass="oculto" Text='<%# Eval("id_catalogo") %>'></asp:Label>
               <asp:HiddenField ID="bloqueadespacho_repuesto" runat="server" Value='<%# If(IsDBNull(Eval("bloquearDespacho")), "False", CStr(CBool(Eval("bloquearDespacho")))) %>' />
