@@ -22,7 +22,7 @@
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:LinkButton ID="lnk_grupo" runat="server" CommandName='<%# Eval("detalle") %>' Text='<%# Eval("texto") %>'></asp:LinkButton></td>
             <td><asp:Label ID="lbl_valorgrupo" runat="server"></asp:Label></td>
-            <td><samm:BotonImagen ID="btn_detalle" runat="server" SkinID="Detalle" /> <samm:BotonImagen ID="btn_detalleSerializado" runat="server" SkinID="Detalle" /></td></tr>
+            <td><samm:BotonImagen ID="btn_detalle" runat="server" SkinID="Detalle" CommandName="verDetalle" /> <samm:BotonImagen ID="btn_detalleSerializado" runat="server" SkinID="Detalle" CommandName="verDetalleSer" /></td></tr>
         <tr><td id="td_detalle" runat="server" colspan="3">
         <asp:GridView ID="grd_equipo" runat="server" AutoGenerateColumns="false" OnRowDataBound="grd_detalles_RowDataBound" OnRowCommand="grd_detalles_RowCommand"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate>
           <asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' />
