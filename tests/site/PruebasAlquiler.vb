@@ -286,6 +286,51 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G5: en la configuración, los botones y enlaces de cada fila abren su ventana con los datos de la fila: del equipo,
+        ''' movimientos, servicios (título con el equipo) y lo liquidado (3700); del repuesto, movimientos, tarifa y lo
+        ''' liquidado (1200). La tarifa del equipo busca con el modelo: trae sola la tarifa ligada a él y se guarda con el
+        ''' tipo del vínculo (Produccion).
+        ''' </summary>
+        <Fact>
+        Public Sub Configuracion_BotonesDeLasFilas_AbrenSusVentanas()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            Dim l_int_modelo As Integer = CInt(f_obj_escalar("SELECT `id_catalogo.equipo` FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo))
+            f_int_insertar("cat_tarifaCatalogo", "id_catalogo_elemento", l_int_modelo, "id_catalogo_tarifa", l_obj_alq.a_int_tarifa, "id_tipotarifa", 2)
+            Dim l_str_otra As String = f_str_unico("TarifaAlq")
+            s_insertarConId("cat_catalogo.otro", f_int_insertar("cat_catalogo", "catalogo", l_str_otra, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0), "periodoAlquiler", 2, "catalogo.otro", l_str_otra)
+            Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioAlq"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "id_catalogo", l_int_repuesto,
+                                                             "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", "Alquilado", "cantidadSolicitada", 4, "cantidadalquilada", "4")
+            Dim l_int_liquidacion As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 4, "prefijo", "LIQ", "documento_numero", 1, "id_documento", l_obj_alq.a_int_alquiler, "fecha_fh", Now)
+            For Each l_intV As Integer() In {New Integer() {l_obj_alq.a_int_detalle, 3700}, New Integer() {l_int_detalleRep, 1200}}
+                f_int_insertar("alq_detalleLiquidacion", "id_detalleAlquiler", l_intV(0), "id_itemDocumento", f_int_insertar("doc_itemDocumento", "id_documento", l_int_liquidacion, "id_catalogo", l_obj_alq.a_int_tarifa, "itemdocumento", "Liquidado", "totalPlaneado", l_intV(1)),
+                               "fechaInicio_fh", Today.AddDays(-30), "fechaFin_fh", Today, "dias", 30, "cantidad", 1)
+            Next
+            Dim l_str_ruta As String = "/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler
+            Const EQUIPO As String = "ctl00$cph_general$grv_resumenAlquiler$ctl02$", REPUESTO As String = "ctl00$cph_general$grv_repuestos$ctl02$"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.StartsWith(">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_alq", "movimientoequipo") & "<", f_str_ventana(l_obj, l_str_ruta, l_str_html, EQUIPO & "imb_movimientos"))
+                Assert.StartsWith(">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_alq", "servicios") & l_obj_alq.a_str_equipo & "<", f_str_ventana(l_obj, l_str_ruta, l_str_html, EQUIPO & "lnk_servicios"))
+                Assert.Contains(">3700<", f_str_ventana(l_obj, l_str_ruta, l_str_html, EQUIPO & "lnk_liquidacion"))
+                Assert.StartsWith(">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_alq", "movimientorepuesto") & "<", f_str_ventana(l_obj, l_str_ruta, l_str_html, REPUESTO & "imb_movimientos"))
+                Assert.Contains("$bus_tarifa$", f_str_ventana(l_obj, l_str_ruta, l_str_html, REPUESTO & "lnk_tarifa"))
+                Assert.Contains(">1200<", f_str_ventana(l_obj, l_str_ruta, l_str_html, REPUESTO & "lnk_liquidacion"))
+
+                ' con una sola tarifa hallada, la búsqueda la agrega a la grilla con el tipo del vínculo, y se guarda
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", EQUIPO & "lnk_tarifa"}, {"__EVENTARGUMENT", ""}}))
+                Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "bus_tarifa$bti_busqueda")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardartarifa")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+            End Using
+
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tarifa t INNER JOIN doc_itemDocumento i ON i.id = t.id_itemdocumento WHERE t.active = 1 AND t.id_detallealquiler = @p0 AND i.id_catalogo = @p1 AND t.id_tipotarifa = 2",
+                                               l_obj_alq.a_int_detalle, l_obj_alq.a_int_tarifa)))
+        End Sub
+
+        ''' <summary>
         ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
         ''' equipo pasa a la sucursal.
@@ -537,7 +582,8 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' G8: la liquidación del alquiler muestra en el grupo de equipos la línea despachada con los días del periodo por
-        ''' liquidar (mes vencido: del inicio de facturación a hoy) y su total a la tarifa diaria.
+        ''' liquidar (mes vencido: del inicio de facturación a hoy) y su total a la tarifa diaria. Los botones Detalle de los
+        ''' grupos abren el historial de movimientos: el de repuestos lista la línea del repuesto.
         ''' </summary>
         <Fact>
         Public Sub Liquidacion_MuestraLaLineaConSusDiasPorLiquidar()
@@ -545,13 +591,22 @@ Namespace sitio_pruebas.alquiler
             s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
             s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
             f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            Dim l_str_repuesto As String = f_str_unico("AndamioLiq")
+            f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "esSerializado", 0, "estadoalquiler", 2, "cantidadSolicitada", 3, "cantidadalquilada", "3",
+                           "id_catalogo", f_int_insertar("cat_catalogo", "catalogo", l_str_repuesto, "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0), "fechaDespacho_ff", Today.AddDays(-9), "fechaInicioFactura_fh", Today.AddDays(-9), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            Dim l_str_ruta As String = "/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
 
                 Assert.Equal("/forms/alq/liquidacionAlquiler.aspx", l_obj.f_str_rutaFinal())
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
                 Assert.Matches("grd_equipo_ctl02_lbl_diascalculo"">10<", l_str_html)
+                Dim l_str_historial As String = ">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_alq", "historialMovimientos") & "<"
+                Assert.StartsWith(l_str_historial, f_str_ventana(l_obj, l_str_ruta, l_str_html, f_str_nombreControl(l_str_html, "$btn_detalleSerializado")))
+                Dim l_str_repuestos As String = f_str_ventana(l_obj, l_str_ruta, l_str_html, f_str_nombreControl(l_str_html, "$btn_detalle"))
+                Assert.StartsWith(l_str_historial, l_str_repuestos)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_repuestos, l_str_repuesto))
             End Using
         End Sub
 
@@ -641,6 +696,7 @@ Namespace sitio_pruebas.alquiler
         ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
         ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
         ''' remisión de salida del alquiler, la línea despachada con la fecha de hoy y, del repuesto reservado, las unidades escritas.
+        ''' Antes, el botón Eliminar de la segunda fila de cada grilla la saca del despacho: esas líneas quedan como estaban.
         ''' </summary>
         <Fact>
         Public Sub DespacharEquipos_EquipoDeLaObra_CreaLaRemisionDeSalida()
@@ -672,12 +728,27 @@ Namespace sitio_pruebas.alquiler
             Dim l_int_repuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioDesp"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
             Dim l_int_detalleRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_repuesto,
                                                              "esSerializado", 0, "estadoalquiler", 1, "id_tercero", l_int_cliente, "cantidadSolicitada", 5, "cantidadalquilada", "0")
+            ' y las segundas filas (nombres que ordenan detrás), que se eliminan del despacho
+            Dim l_str_serialOtro As String = f_str_unico("SDE")
+            Dim l_int_otroEquipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("ZEquipoDesp"), "equipo_serial", l_str_serialOtro,
+                                                             "id_sucursal", 0, "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
+            Dim l_int_detalleOtro As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_otroEquipo, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", 0,
+                                                              "esSerializado", 1, "estadoalquiler", 1, "id_tercero", l_int_cliente, "fechaDespacho_ff", New Date(1900, 1, 1), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            Dim l_str_otroRepuesto As String = f_str_unico("ZAndamioDesp")
+            Dim l_int_otroRepuesto As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_otroRepuesto, "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalleOtroRep As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_int_alquiler, "id_sucursal", l_int_obra, "id_catalogo", l_int_otroRepuesto,
+                                                                 "esSerializado", 0, "estadoalquiler", 1, "id_tercero", l_int_cliente, "cantidadSolicitada", 2, "cantidadalquilada", "0")
             Dim l_str_ruta As String = "/forms/alq/alq_despachoEquipos.aspx?id=" & l_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial), l_obj.a_str_urlFinal)
+                For Each l_str_eliminar As String In {f_str_nombreControl(l_str_html, "grv_equipos$ctl03$imb_eliminar"), f_str_nombreControl(l_str_html, "grv_repuestos$ctl03$imb_eliminar")}
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "2"}, {l_str_eliminar & ".y", "2"}}))
+                Next
+                Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serialOtro) OrElse ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_otroRepuesto))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial))
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_bodega", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_subtipo", CStr(l_int_salida), l_str_salida, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Dim l_str_despachar As String = f_str_nombreControl(l_str_html, "$btn_despachar")
@@ -695,6 +766,8 @@ Namespace sitio_pruebas.alquiler
             ' y del repuesto salen las 3 unidades, en un ítem de la remisión
             Assert.Equal("3", CStr(f_obj_escalar("SELECT cantidadalquilada FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_salida, l_int_repuesto)))
+            ' las filas eliminadas no salen: su equipo sigue reservado y del repuesto no se despacha nada
+            Assert.Equal("1|0", CStr(f_obj_escalar("SELECT CONCAT((SELECT estadoalquiler FROM equ_detalleAlquiler WHERE id = @p0), '|', (SELECT cantidadalquilada FROM equ_detalleAlquiler WHERE id = @p1))", l_int_detalleOtro, l_int_detalleOtroRep)))
         End Sub
 
         ''' <summary>
@@ -769,6 +842,19 @@ Namespace sitio_pruebas.alquiler
         ''' En alq_tarifas.aspx elige para la línea del equipo el tipo (vacío: ninguno), luego la tarifa del documento con las
         ''' horas dadas, y acepta. Devuelve si al elegir la tarifa la página avisó que falta el tipo.
         ''' </summary>
+        ''' <summary>
+        ''' Pulsa el botón (imb_/btn_, imagen) o enlace de nombre p_str_control de la página y devuelve la respuesta desde el
+        ''' título de la ventana que abre (la que tiene título).
+        ''' </summary>
+        Private Shared Function f_str_ventana(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_str_control As String) As String
+            Dim l_dic As New Dictionary(Of String, String) From {{"__EVENTTARGET", p_str_control}, {"__EVENTARGUMENT", ""}}
+            If Regex.IsMatch(p_str_control, "\$(imb|btn)_\w+$") Then l_dic = New Dictionary(Of String, String) From {{p_str_control & ".x", "2"}, {p_str_control & ".y", "2"}}
+            Dim l_str_html As String = f_str_enviar(p_obj, p_str_ruta, p_str_html, f_dic_campos(p_str_html, l_dic))
+            Dim l_obj_titulo As Match = Regex.Match(l_str_html, "lbl_tituloPopup""[^>]*(>[^<]+<)")
+            Assert.True(l_obj_titulo.Success, "no abre ventana " & p_str_control)
+            Return l_str_html.Substring(l_obj_titulo.Groups(1).Index)
+        End Function
+
         Private Shared Function f_bol_asignarTarifa(ByVal p_obj_alq As AlquilerPrueba, ByVal p_str_tipo As String, ByVal p_str_horas As String) As Boolean
             Dim l_str_ruta As String = "/forms/alq/alq_tarifas.aspx?id=" & p_obj_alq.a_int_alquiler
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
