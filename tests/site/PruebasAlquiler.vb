@@ -603,7 +603,9 @@ Namespace sitio_pruebas.alquiler
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
                 Assert.Matches("grd_equipo_ctl02_lbl_diascalculo"">10<", l_str_html)
                 Dim l_str_historial As String = ">" & ClienteSitio.f_str_textoRecurso("res_etiquetas_alq", "historialMovimientos") & "<"
-                Assert.StartsWith(l_str_historial, f_str_ventana(l_obj, l_str_ruta, l_str_html, f_str_nombreControl(l_str_html, "$btn_detalleSerializado")))
+                Dim l_str_equipos As String = f_str_ventana(l_obj, l_str_ruta, l_str_html, f_str_nombreControl(l_str_html, "$btn_detalleSerializado"))
+                Assert.StartsWith(l_str_historial, l_str_equipos)
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_equipos, l_obj_alq.a_str_equipo))
                 Dim l_str_repuestos As String = f_str_ventana(l_obj, l_str_ruta, l_str_html, f_str_nombreControl(l_str_html, "$btn_detalle"))
                 Assert.StartsWith(l_str_historial, l_str_repuestos)
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_repuestos, l_str_repuesto))

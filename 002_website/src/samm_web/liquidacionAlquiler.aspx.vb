@@ -1534,6 +1534,7 @@ Partial Class forms_alq_liquidacionAlquiler
     Private Sub s_verDetalleEquipo()
         Dim dts_detalles As New DataSet
         dts_detalles.Tables.Add(a_dts_detalles.Tables(enu_grupo.movequipos.ToString).Copy)
+        dts_detalles.Tables(0).TableName = "cobroSerializado"
         s_verPop(dts_detalles.GetXml(), "alq/pop_detallecobroserializado.ascx", f_str_textoDesdeArchivoRecurso("res_etiquetas_alq", "historialMovimientos"))
 
     End Sub
