@@ -370,8 +370,9 @@ Partial Public Class controles_seg_doc_documento_ot_N
     Protected Sub bus_subtipoDocumento_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_subtipoDocumento.seleccionar
         ' El prefijo y el filtro de prioridades cambian solo al insertar
         If a_enu_estadoFormulario = enu_estadoFormulario.Insertar Then
-            CType(Page, samm_web.FormularioDocumento).s_setPrefijo(bus_subtipoDocumento, txt_prefijo, False, False)
             If bus_subtipoDocumento.ValorSeleccionado > 0 Then
+                ' El prefijo del subtipo, como s_setPrefijo de FormularioDocumento: la ventana nueva (formNuevo.aspx) no es un FormularioDocumento
+                txt_prefijo.Text = New doc_subtipoDocumento(bus_subtipoDocumento.ValorSeleccionado, -1).a_str_prefijo
                 Dim l_dtt_prioridadesSubtipoDocumento As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", f_str_empresaActual())
                 If l_dtt_prioridadesSubtipoDocumento.Rows.Count > 0 Then
                     bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(l_dtt_prioridadesSubtipoDocumento, "id_prioridadDocumento", ",") & " )"
