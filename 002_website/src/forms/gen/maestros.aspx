@@ -51,17 +51,17 @@
         <tr><td><asp:Label ID="lbl_minutosDisponibles" runat="server"></asp:Label></td></tr>
         <tr><td><asp:Label ID="lbl_minutosDis" runat="server"></asp:Label></td></tr>
         <tr><td><asp:Label ID="lbl_claveExigeMayusculas" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_claveExigeMayusculas" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_claveExigeMayusculas" runat="server"><asp:ListItem Value="1">Sí</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_claveExigeNumeros" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_claveExigeNumeros" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_claveExigeNumeros" runat="server"><asp:ListItem Value="1">Sí</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_claveExigeSimbolos" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_claveExigeSimbolos" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_claveExigeSimbolos" runat="server"><asp:ListItem Value="1">Sí</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_claveObligatorio" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_claveObligatorio" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_claveObligatorio" runat="server"><asp:ListItem Value="1">Sí</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_claveLongitudMinima" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:DropDownList ID="drp_claveLongitudMinima" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:DropDownList ID="drp_claveLongitudMinima" runat="server"><asp:ListItem Value="4">4</asp:ListItem><asp:ListItem Value="5">5</asp:ListItem><asp:ListItem Value="6">6</asp:ListItem><asp:ListItem Value="7">7</asp:ListItem><asp:ListItem Value="8">8</asp:ListItem><asp:ListItem Value="9">9</asp:ListItem><asp:ListItem Value="10">10</asp:ListItem><asp:ListItem Value="11">11</asp:ListItem><asp:ListItem Value="12">12</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_claveDiasExpiracion" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:DropDownList ID="drp_claveDiasExpiracion" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:DropDownList ID="drp_claveDiasExpiracion" runat="server"><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="30">30</asp:ListItem><asp:ListItem Value="60">60</asp:ListItem><asp:ListItem Value="90">90</asp:ListItem><asp:ListItem Value="180">180</asp:ListItem><asp:ListItem Value="365">365</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_minutosSesion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_minutosSesion" runat="server" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_minutosSesion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_minutosSesion"></asp:RequiredFieldValidator></td></tr>
