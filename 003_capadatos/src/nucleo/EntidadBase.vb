@@ -39,6 +39,8 @@ Namespace samm_datos
         Private m_dat_fechaModificacion As Date
         ' Valores leídos de la base (o guardados) por propiedad: f_strActualizar solo escribe lo que cambió desde entonces.
         Private ReadOnly m_dic_originales As New Dictionary(Of String, Object)
+        ' Fila que el objeto escribió por última vez (f_strInsertar / f_strActualizar): m_dic_originales son sus valores.
+        Private m_int_idEscrito As Integer
 
         Public Property a_int_id As Integer
         Public Property a_bol_active As Boolean = True
@@ -319,6 +321,7 @@ Namespace samm_datos
                 Next
             Next
             m_dic_originales("a_bol_active") = a_bol_active
+            m_int_idEscrito = a_int_id
         End Sub
 
         ''' <summary>Inserta el registro (todos los niveles); deja el id nuevo en a_int_id. Devuelve "" o el error.</summary>
@@ -371,6 +374,9 @@ Namespace samm_datos
         ''' <summary>Guarda los valores del objeto en su fila (todos los niveles). Devuelve "" o el error.</summary>
         Public Function f_strActualizar(Optional p_trx As DbTransaction = Nothing) As String
             If a_int_id = 0 Then Return "No existe el registro que se quiere actualizar"
+            ' Un objeto que se guarda y luego se reutiliza para otra fila (otro id) no compara con los valores de la anterior:
+            ' escribe, como un registro en blanco, lo que no está en su valor inicial.
+            If m_int_idEscrito <> 0 AndAlso m_int_idEscrito <> a_int_id Then m_dic_originales.Clear()
             Return f_str_enTransaccion(p_trx,
                 Function(l_trx As DbTransaction) As String
                     For Each l_typ As Type In f_lst_niveles()
