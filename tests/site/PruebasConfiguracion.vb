@@ -73,6 +73,23 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ' D1: la pestaña de seguridad abre (lee los minutos de la licencia de _idae) y guarda cada regla de la clave en su fila,
+        ' también la que repite el valor de la anterior (exigeNumeros 1 tras exigeMayusculas 1).
+        <Fact>
+        Public Sub Parametros_PestanaSeguridad_AbreYGuardaLasReglasDeLaClave()
+            Try
+                Assert.Equal("1", f_str_guardarPestana("lnk_seg", "btn_guardarSeguridad", New Dictionary(Of String, String) From {
+                    {GENERAL & "rbl_claveExigeMayusculas", "1"}, {GENERAL & "rbl_claveExigeNumeros", "1"}, {GENERAL & "rbl_claveExigeSimbolos", "0"},
+                    {GENERAL & "rbl_claveObligatorio", "0"}, {GENERAL & "drp_claveLongitudMinima", "8"}, {GENERAL & "drp_claveDiasExpiracion", "90"},
+                    {GENERAL & "txt_minutosSesion", "45"}}, "seguridad", "exigeNumeros"))
+                Assert.Equal("1|8|90|45", CStr(f_obj_sql("select concat_ws('|', max(case config when 'exigeMayusculas' then valor end), max(case config when 'LongitudMinima' then valor end)," &
+                    " max(case config when 'DiasExpiracion' then valor end), max(case config when 'sesionTiempo' then valor end)) from gen_config where eid = '01' and modulo = 'seguridad'")))
+            Finally
+                f_obj_sql("update gen_config set valor = case config when 'LongitudMinima' then '5' when 'sesionTiempo' then '60' else '0' end" &
+                          " where eid = '01' and modulo = 'seguridad' and config in ('exigeMayusculas', 'exigeNumeros', 'LongitudMinima', 'DiasExpiracion', 'sesionTiempo')")
+            End Try
+        End Sub
+
         ' D1: la pestaña de órdenes de trabajo abre (sus listas tienen opciones) y guarda el costeo de gastos.
         <Fact>
         Public Sub Parametros_PestanaOTs_AbreYGuardaElCosteoDeGastos()

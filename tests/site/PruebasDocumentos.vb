@@ -344,6 +344,42 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ''' <summary>La ventana de OT nueva (formNuevo.aspx): elegir el subtipo pone su prefijo, y la OT del cliente se guarda con él.</summary>
+        <Fact>
+        Public Sub OT_VentanaNueva_ElegirSubtipoPoneSuPrefijoYGuarda()
+            Dim l_int_estado As Integer = f_int_estado(OT, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(OT, 0, l_int_estado)
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, active, tercero, esCliente) values ('01', 1, @t, 1)", "@t", l_str_cliente)
+            Dim l_int_cliente As Integer = f_int_consultar("select id from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            ' la sucursal lleva el id del usuario que entra, como en OT_NuevoYGuardar
+            Dim l_int_sucursal As Integer = f_int_consultar("select id from seg_usuario where usuario = 'admin'")
+            f_obj_consultar("insert into ter_sucursal (id, eid, active, sucursal, id_tercero, id_sucursal) values (@i, '01', 1, @s, @t, 0)" &
+                            " on duplicate key update active = 1, sucursal = @s, id_tercero = @t, id_sucursal = 0", "@i", l_int_sucursal, "@s", l_str_cliente, "@t", l_int_cliente)
+            Const FORM As String = "ctl00$cph_general$doc_documento_ot$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_ruta As String = "/formNuevo.aspx?nc=doc_documento_ot"
+                Dim l_dic As New Dictionary(Of String, String)
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                ' como una persona: subtipo, cliente y sucursal en sus listas (cada una envía el formulario)
+                For Each l_par As String() In {New String() {"bus_subtipoDocumento", CStr(l_int_subtipo)}, New String() {"bus_tercero_cliente", CStr(l_int_cliente)}, New String() {"bus_sucursal", CStr(l_int_sucursal)}}
+                    l_dic(FORM & l_par(0) & "$drpListado") = l_par(1)
+                    l_dic("__EVENTTARGET") = FORM & l_par(0) & "$drpListado" : l_dic("__EVENTARGUMENT") = ""
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                    Assert.Equal(200, l_obj.a_int_estado)
+                    If l_par(0) = "bus_subtipoDocumento" Then Assert.Equal(CStr(f_obj_consultar("select prefijo from doc_subtipoDocumento where id = @s", "@s", l_int_subtipo)), f_str_valorCampo(l_str_html, "doc_documento_ot", "txt_prefijo"))
+                Next
+                l_dic.Remove("__EVENTTARGET")
+                For Each l_par In f_dic_boton(FORM & "imbGuardar")
+                    l_dic(l_par.Key) = l_par.Value
+                Next
+                l_dic(FORM & "txt_documento_ot") = "Falla del compresor" : l_dic(FORM & "txt_contacto") = "Ana Ruiz" : l_dic(FORM & "txt_telefono") = "3001234567"
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+            End Using
+            s_verificarDocumento(f_int_documento(l_int_subtipo), l_int_subtipo, 1, l_int_estado)
+        End Sub
+
         <Fact>
         Public Sub Cotizacion_NuevoYGuardar_CreaLaCotizacionNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(COTIZACION, 1, True)

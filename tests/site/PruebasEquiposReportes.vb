@@ -451,6 +451,33 @@ Namespace sitio_pruebas.alquiler
                 {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_atributosModelo)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}}))
         End Function
 
+        ''' <summary>H: la pestaña Plan de mantenimiento del modelo abre con su buscador de tareas; las dos tareas marcadas quedan en el plan.</summary>
+        <Fact>
+        Public Sub ModeloEquipo_PlanMantenimiento_AgregaLasTareasMarcadas()
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", "", "catalogo_codigo", f_str_unico("MOD"), "id_tipoCatalogo", 0, "precioVenta", 0, "id_impuesto", 0,
+                                                         "id_subTipoCatalogo", 0, "tiempoConsecucion", 0, "id_familia", 0, "esNacional", 0, "bloquearCostear", 0, "id_unidad", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", f_str_unico("Modelo"), "manejaHorometro", 0, "garantiaMeses", 0, "garantiaHoras", 0, "id_marca", 0)
+            Dim l_str_tarea As String = f_str_unico("Cambio")
+            Dim l_lst_tareas As New List(Of Integer)
+            For Each l_str_parte As String In {"aceite", "filtros"}
+                Dim l_int_tarea As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_tarea & " " & l_str_parte, "catalogo_codigo", f_str_unico("TAR"), "id_tipoCatalogo", 0, "precioVenta", 0,
+                                                            "id_impuesto", 0, "id_subTipoCatalogo", 0, "tiempoConsecucion", 0, "id_familia", 0, "esNacional", 0, "bloquearCostear", 0, "id_unidad", 0)
+                s_insertarConId("cat_catalogo.tempario", l_int_tarea, "catalogo.tempario", l_str_tarea & " " & l_str_parte, "duracionEstimada", 1, "esCiclico", 1, "periodoDias", 90,
+                                "periodoHoras", 0, "detieneEquipos", 0, "horasDetencion", 0, "facturaTodo", 0, "porcgarantia", 0, "porcTropicalizacion", 0)
+                l_lst_tareas.Add(l_int_tarea)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_equipo.aspx?id=" & l_int_modelo
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_planMantenimiento)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}}))
+                Dim l_str_buscador As String = f_str_nombreControl(l_str_html, "bumTemparios$bti_busqueda").Replace("bti_busqueda", "")
+                documentos.ModDocumentos.f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, l_str_buscador, l_str_tarea, l_lst_tareas)
+            End Using
+            Assert.Equal(2L, CLng(f_obj_escalar("SELECT COUNT(*) FROM `cat_catalogo.equipo_catalogo.tempario` WHERE active = 1 AND `id_catalogo.equipo` = @p0 AND `id_catalogo.tempario` IN (@p1, @p2)",
+                                                l_int_modelo, l_lst_tareas(0), l_lst_tareas(1))))
+        End Sub
+
         ''' <summary>Pulsa un botón de la página del modelo (de su pestaña de atributos o de la ventana que abre) con los campos dados.</summary>
         Private Function f_str_pulsar(ByVal p_obj As ClienteSitio, ByVal p_int_modelo As Integer, ByVal p_str_html As String, ByVal p_str_boton As String,
                                       ByVal p_dic As Dictionary(Of String, String)) As String
