@@ -534,9 +534,3 @@ INSERT INTO `equ_tipoAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `
 INSERT INTO `ter_estadoTercero` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `estadoTercero`, `estadoTercero_codigo`, `activo`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Activo', 'ACT', 1);
 
--- Valores de la licencia en _idae (samcore.Licencia: k = hash SHA1 del nombre de la llave, v = valor cifrado con la
--- licencia, aquí la del web.config, vacía): los minutos de la licencia que muestra la pestaña Seguridad de maestros.aspx
--- (minutosConsumidos 0, minutosDisponibles -1: sin paquete de minutos, la pestaña oculta los contadores).
-INSERT INTO `_idae` (`k`, `v`, `fechamodificacion`) VALUES
-  ('036BA5729BCF1EE26FF882D1274C3D25AD1EACDD', '074C466F401BCEAE93FBEBFEB8AE1AAF82DCEC339570947A88099ADAE23C0F23', '2026-01-01 00:00:00'),
-  ('FEEC765958630F1E6EC9410A421EF0FEC80865A4', '8A6E5D61DF44CE307410F40ACAD71D93BFB7B1067962DB7A12DC764B35FE215E', '2026-01-01 00:00:00');

@@ -73,10 +73,14 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D1: la pestaña de seguridad abre (lee los minutos de la licencia de _idae) y guarda cada regla de la clave en su fila,
-        ' también la que repite el valor de la anterior (exigeNumeros 1 tras exigeMayusculas 1).
+        ' D1: la pestaña de seguridad abre y guarda cada regla de la clave en su fila, también la que repite el valor de la
+        ' anterior (exigeNumeros 1 tras exigeMayusculas 1). La pestaña lee los minutos de la licencia de _idae, que solo el
+        ' servicio de licencias guarda (su sustituto rechaza): la prueba pone los dos, minutosConsumidos 0 y minutosDisponibles
+        ' -1 (sin paquete de minutos), cifrados con la licencia del web.config de pruebas (vacía), y los quita al terminar.
         <Fact>
         Public Sub Parametros_PestanaSeguridad_AbreYGuardaLasReglasDeLaClave()
+            f_obj_sql("insert into _idae (k, v, fechamodificacion) values ('036BA5729BCF1EE26FF882D1274C3D25AD1EACDD', '074C466F401BCEAE93FBEBFEB8AE1AAF82DCEC339570947A88099ADAE23C0F23', now())," &
+                      " ('FEEC765958630F1E6EC9410A421EF0FEC80865A4', '8A6E5D61DF44CE307410F40ACAD71D93BFB7B1067962DB7A12DC764B35FE215E', now())")
             Try
                 Assert.Equal("1", f_str_guardarPestana("lnk_seg", "btn_guardarSeguridad", New Dictionary(Of String, String) From {
                     {GENERAL & "rbl_claveExigeMayusculas", "1"}, {GENERAL & "rbl_claveExigeNumeros", "1"}, {GENERAL & "rbl_claveExigeSimbolos", "0"},
@@ -87,6 +91,7 @@ Namespace sitio_pruebas.maestros
             Finally
                 f_obj_sql("update gen_config set valor = case config when 'LongitudMinima' then '5' when 'sesionTiempo' then '60' else '0' end" &
                           " where eid = '01' and modulo = 'seguridad' and config in ('exigeMayusculas', 'exigeNumeros', 'LongitudMinima', 'DiasExpiracion', 'sesionTiempo')")
+                f_obj_sql("delete from _idae where k in ('036BA5729BCF1EE26FF882D1274C3D25AD1EACDD', 'FEEC765958630F1E6EC9410A421EF0FEC80865A4')")
             End Try
         End Sub
 
