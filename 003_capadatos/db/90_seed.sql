@@ -533,4 +533,3 @@ INSERT INTO `equ_tipoAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `
 -- búsqueda de proveedores de los documentos solo lista los terceros con un estado marcado activo.
 INSERT INTO `ter_estadoTercero` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `estadoTercero`, `estadoTercero_codigo`, `activo`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Activo', 'ACT', 1);
-
