@@ -73,6 +73,28 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ' D1: la pestaña de seguridad abre y guarda cada regla de la clave en su fila, también la que repite el valor de la
+        ' anterior (exigeNumeros 1 tras exigeMayusculas 1). La pestaña lee los minutos de la licencia de _idae, que solo el
+        ' servicio de licencias guarda (su sustituto rechaza): la prueba pone los dos, minutosConsumidos 0 y minutosDisponibles
+        ' -1 (sin paquete de minutos), cifrados con la licencia del web.config de pruebas (vacía), y los quita al terminar.
+        <Fact>
+        Public Sub Parametros_PestanaSeguridad_AbreYGuardaLasReglasDeLaClave()
+            f_obj_sql("insert into _idae (k, v, fechamodificacion) values ('036BA5729BCF1EE26FF882D1274C3D25AD1EACDD', '074C466F401BCEAE93FBEBFEB8AE1AAF82DCEC339570947A88099ADAE23C0F23', now())," &
+                      " ('FEEC765958630F1E6EC9410A421EF0FEC80865A4', '8A6E5D61DF44CE307410F40ACAD71D93BFB7B1067962DB7A12DC764B35FE215E', now())")
+            Try
+                Assert.Equal("1", f_str_guardarPestana("lnk_seg", "btn_guardarSeguridad", New Dictionary(Of String, String) From {
+                    {GENERAL & "rbl_claveExigeMayusculas", "1"}, {GENERAL & "rbl_claveExigeNumeros", "1"}, {GENERAL & "rbl_claveExigeSimbolos", "0"},
+                    {GENERAL & "rbl_claveObligatorio", "0"}, {GENERAL & "drp_claveLongitudMinima", "8"}, {GENERAL & "drp_claveDiasExpiracion", "90"},
+                    {GENERAL & "txt_minutosSesion", "45"}}, "seguridad", "exigeNumeros"))
+                Assert.Equal("1|8|90|45", CStr(f_obj_sql("select concat_ws('|', max(case config when 'exigeMayusculas' then valor end), max(case config when 'LongitudMinima' then valor end)," &
+                    " max(case config when 'DiasExpiracion' then valor end), max(case config when 'sesionTiempo' then valor end)) from gen_config where eid = '01' and modulo = 'seguridad'")))
+            Finally
+                f_obj_sql("update gen_config set valor = case config when 'LongitudMinima' then '5' when 'sesionTiempo' then '60' else '0' end" &
+                          " where eid = '01' and modulo = 'seguridad' and config in ('exigeMayusculas', 'exigeNumeros', 'LongitudMinima', 'DiasExpiracion', 'sesionTiempo')")
+                f_obj_sql("delete from _idae where k in ('036BA5729BCF1EE26FF882D1274C3D25AD1EACDD', 'FEEC765958630F1E6EC9410A421EF0FEC80865A4')")
+            End Try
+        End Sub
+
         ' D1: la pestaña de órdenes de trabajo abre (sus listas tienen opciones) y guarda el costeo de gastos.
         <Fact>
         Public Sub Parametros_PestanaOTs_AbreYGuardaElCosteoDeGastos()
