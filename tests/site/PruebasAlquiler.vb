@@ -117,6 +117,77 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G6, a todas las líneas: la ventana de bti_agregartodos aceptada sin tarifa avisa y no agrega nada; con la tarifa del
+        ''' documento y el tipo Produccion la agrega a las dos líneas del alquiler y, al aceptar la página, cada una guarda su alq_tarifa.
+        ''' </summary>
+        <Fact>
+        Public Sub Tarifas_AgregarATodas_UnaTarifaEnCadaLinea()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            Dim l_int_andamio As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioAlq"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            Dim l_int_detalle2 As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal,
+                                                           "id_catalogo", l_int_andamio, "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", "Alquilado", "id_tercero", 0,
+                                                           "fechaDespacho_ff", Now.Date.AddDays(-30), "fechaDevolucion_ff", New Date(1900, 1, 1))
+            Dim l_str_ruta As String = "/forms/alq/alq_tarifas.aspx?id=" & l_obj_alq.a_int_alquiler
+            Const POP As String = "pop_adicionartarifas.ascx$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "$bti_agregartodos")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
+                l_str_boton = f_str_nombreControl(l_str_html, POP & "bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "seleccionTipoTarifas")))
+                Assert.DoesNotMatch("grv_tarifas_ctl02_lbl_tarifa", l_str_html)
+
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tipotarifa", "2", "Produccion")
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tarifa", CStr(l_obj_alq.a_int_tarifa), l_obj_alq.a_str_tarifa)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
+                Assert.Equal(2, Regex.Matches(l_str_html, "grv_tarifas_ctl02_lbl_tarifa"">Tarifa<").Count)
+                l_str_boton = f_str_nombreControl(l_str_html, "cph_general$bti_aceptar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
+            End Using
+
+            For Each l_int_detalle As Integer In {l_obj_alq.a_int_detalle, l_int_detalle2}
+                Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tarifa WHERE active = 1 AND id_detallealquiler = @p0 AND id_itemdocumento = @p1 AND id_tipotarifa = 2",
+                                                   l_int_detalle, l_obj_alq.a_int_itemTarifa)))
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Equipos disponibles de los ítems de una solicitud con una línea del modelo del equipo alquilado: de las tres
+        ''' unidades del modelo lista las dos que no están en un alquiler, con su serial y su sucursal.
+        ''' </summary>
+        <Fact>
+        Public Sub Disponibles_ListaLasUnidadesDelModeloQueNoEstanAlquiladas()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_int_modelo As Integer = CInt(f_obj_escalar("SELECT `id_catalogo.equipo` FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo))
+            Dim l_str_alquilado As String = CStr(f_obj_escalar("SELECT equipo_serial FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo))
+            Dim l_lst_libres As New List(Of String) From {f_str_unico("SER"), f_str_unico("SER")}
+            For Each l_str_serial As String In l_lst_libres
+                f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoLibre"), "equipo_serial", l_str_serial, "id_tercero", 0,
+                               "id_sucursal", l_obj_alq.a_int_sucursal, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Next
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 1, "estadoTipoDocumento", f_str_unico("Abierta"), "editaDocumento", 1, "orden", 1)
+            Dim l_int_doc As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 1, "id_subtipoDocumento", 0, "id_estadoTipoDocumento", l_int_estado, "prefijo", "SOL",
+                                                      "documento_numero", 1, "fecha_fh", Now, "id_documento", 0, "id_moneda", 1, "trm", 1)
+            s_insertarConId("doc_documento.solicitud", l_int_doc)
+            Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                ' la línea se agrega en la página y se le pone el modelo
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$bti_agregarItem.x", "3"}, {"ctl00$cph_general$bti_agregarItem.y", "3"}})
+                s_ejecutar("UPDATE doc_itemDocumento SET id_catalogo = @p0 WHERE id_documento = @p1", l_int_modelo, l_int_doc)
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "$bti_disponibles")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
+                Dim l_str_lista As String = Regex.Match(l_str_html, "grv_disponibles"".*?</table>", RegexOptions.Singleline).Value
+                For Each l_str_serial As String In l_lst_libres
+                    Assert.Contains("<td>" & l_str_serial & "</td><td>", l_str_lista)
+                Next
+                Assert.Contains("<td>" & l_obj_alq.a_str_sucursal & "</td>", l_str_lista)
+                Assert.DoesNotContain(l_str_alquilado, l_str_lista)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G10: en afiliar se elige la sucursal donde está el equipo (opción de afiliación COT), se marca el equipo y se
         ''' guarda: queda su línea en equ_detalleAlquiler del alquiler, despachada, con la traza de subida al alquiler.
         ''' </summary>
