@@ -1,4 +1,3 @@
-Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports samcore
 Namespace samm_componentes
