@@ -188,6 +188,37 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' Atributos de un subtipo de documento: en la página de tipos de documento, pestaña Subtipos, el botón de atributos
+        ''' sigue deshabilitado hasta elegir un subtipo; elegido, lista sus dos atributos en su orden y no el del otro subtipo.
+        ''' </summary>
+        <Fact>
+        Public Sub SubtiposDocumento_ListaLosAtributosDelSubtipoElegido()
+            Dim l_int_tipo As Integer = f_int_insertar("doc_tipoDocumento", "tipoDocumento", f_str_unico("TipoAtr"), "tipoDocumento_codigo", f_str_unico("TAT"))
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", l_int_tipo, "subtipoDocumento", f_str_unico("ConAtributos"), "prefijo", "CA", "consecutivo", 1)
+            Dim l_int_otro As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", l_int_tipo, "subtipoDocumento", f_str_unico("Otro"), "prefijo", "OT", "consecutivo", 1)
+            Dim l_strV_atributos() As String = {f_str_unico("Color"), f_str_unico("Peso"), f_str_unico("Voltaje")}
+            For l_int_i As Integer = 0 To 2
+                f_int_insertar("doc_subtipoDocumento_atributo", "id_atributo", f_int_insertar("cat_atributo", "atributo", l_strV_atributos(l_int_i)),
+                               "id_subtipodocumento", If(l_int_i < 2, l_int_subtipo, l_int_otro), "orden", 2 - l_int_i)
+            Next
+            Dim l_str_ruta As String = "/forms/doc/doc_tipoDocumento.aspx?id=" & l_int_tipo
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_subTipoDocumento)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                Assert.Matches("bti_listaAtributos""[^>]*class=""aspNetDisabled""", l_str_html)
+                Dim l_str_fila As String = Regex.Match(l_str_html, "&#39;(Select\$\d+)&#39;\)"">\s*<td class=""oculto""><span[^>]*>" & l_int_subtipo & "<").Groups(1).Value
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$inc_subTipoDocumento$gri_subTipo$grvLista"}, {"__EVENTARGUMENT", l_str_fila}})
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "$bti_listaAtributos")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
+                Dim l_str_lista As String = Regex.Match(l_str_html, "grv_atributos"".*?</table>", RegexOptions.Singleline).Value
+                Assert.Matches("(?s)<td>" & l_strV_atributos(1) & "</td><td>1</td>.*<td>" & l_strV_atributos(0) & "</td><td>2</td>", l_str_lista)
+                Assert.DoesNotContain(l_strV_atributos(2), l_str_lista)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G10: en afiliar se elige la sucursal donde está el equipo (opción de afiliación COT), se marca el equipo y se
         ''' guarda: queda su línea en equ_detalleAlquiler del alquiler, despachada, con la traza de subida al alquiler.
         ''' </summary>
