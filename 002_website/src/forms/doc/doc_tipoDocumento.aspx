@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_grillaFormularioHorizontal.master" CodeBehind="~/samm_web/frm_doc_tipoPendiente.aspx.vb" Inherits="website.samm_web.frm_doc_tipoPendiente" %>
+<%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/master/master/mas_grillaFormularioHorizontal.master" CodeBehind="~/samm_web/frm_doc_tipoDocumento.aspx.vb" Inherits="website.samm_web.frm_doc_tipoDocumento" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Src="~/controles/general/popup.ascx" TagPrefix="uc" TagName="controles_general_popup" %>
 <%@ Register Src="~/controles/grilla.ascx" TagPrefix="uc" TagName="controles_grilla" %>
