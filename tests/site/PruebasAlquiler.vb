@@ -188,12 +188,14 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' Atributos de un subtipo de documento: en la página de tipos de documento, pestaña Subtipos, el botón de atributos
-        ''' sigue deshabilitado hasta elegir un subtipo; elegido, lista sus dos atributos en su orden y no el del otro subtipo.
+        ''' Atributos de un subtipo de documento: la página de tipos de documento muestra el tipo elegido en su panel; en su
+        ''' pestaña Subtipos, el botón de atributos sigue deshabilitado hasta elegir un subtipo; elegido, lista sus dos atributos
+        ''' en su orden y no el del otro subtipo.
         ''' </summary>
         <Fact>
         Public Sub SubtiposDocumento_ListaLosAtributosDelSubtipoElegido()
-            Dim l_int_tipo As Integer = f_int_insertar("doc_tipoDocumento", "tipoDocumento", f_str_unico("TipoAtr"), "tipoDocumento_codigo", f_str_unico("TAT"))
+            Dim l_str_tipo As String = f_str_unico("TipoAtr")
+            Dim l_int_tipo As Integer = f_int_insertar("doc_tipoDocumento", "tipoDocumento", l_str_tipo, "tipoDocumento_codigo", f_str_unico("TAT"))
             Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", l_int_tipo, "subtipoDocumento", f_str_unico("ConAtributos"), "prefijo", "CA", "consecutivo", 1)
             Dim l_int_otro As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", l_int_tipo, "subtipoDocumento", f_str_unico("Otro"), "prefijo", "OT", "consecutivo", 1)
             Dim l_strV_atributos() As String = {f_str_unico("Color"), f_str_unico("Peso"), f_str_unico("Voltaje")}
@@ -204,6 +206,7 @@ Namespace sitio_pruebas.alquiler
             Dim l_str_ruta As String = "/forms/doc/doc_tipoDocumento.aspx?id=" & l_int_tipo
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Contains("<span class='lbl_textoInformacion'>" & l_str_tipo & "</span>", l_str_html)
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
                     {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_subTipoDocumento)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}})
                 Assert.Matches("bti_listaAtributos""[^>]*class=""aspNetDisabled""", l_str_html)
