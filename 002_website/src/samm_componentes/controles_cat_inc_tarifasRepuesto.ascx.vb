@@ -29,7 +29,7 @@ Public Class controles_cat_inc_tarifasRepuesto
 
     Private Sub s_cargargrilla()
         Dim elementotarifas As DataTable =
-            samm_datos.cat_tarifaCatalogo.f_dttcat_tarifaCatalogos("id_catalogo_elemento=" & a_int_idRegistro,
+            samm_datos.cat_tarifaCatalogo.f_dttcat_tarifaCatalogos("active=1 and id_catalogo_elemento=" & a_int_idRegistro,
             "",
             "id,id_catalogo_tarifa as 'id_tarifa',[cat_catalogo_tarifa_catalogo] as 'tarifa', [alq_tipotarifa_tipotarifa] as 'tipotarifa' ,cat_catalogo_tarifa_precioventa as precio, [cat_catalogo_tarifa_CodigoInventario] as 'codigo' ",
             "")

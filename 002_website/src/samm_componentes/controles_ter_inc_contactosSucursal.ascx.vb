@@ -72,7 +72,7 @@ Partial Class controles_ter_inc_contactosSucursal
             If fila.RowType = DataControlRowType.DataRow Then 'Si no es fila vacía de datos
                 Dim chk_seleccion As WebControls.CheckBox = CType(fila.FindControl("chk_actualizar"), WebControls.CheckBox)
                 ' capturar el id del contacto
-                lbl_contacto = CType(fila.FindControl("lbl_id"), WebControls.Label)
+                lbl_contacto = CType(fila.FindControl("lbl_idcontacto"), WebControls.Label)
                 If chk_seleccion.Checked Then
                     contactos += "," & lbl_contacto.Text
                 End If
@@ -314,7 +314,7 @@ Partial Class controles_ter_inc_contactosSucursal
         ' Needs a selected row (-1 means none). The record is set inactive through f_strActivar
         ' rather than removed, and the grid is rebound afterward.
         If grv_contacto.SelectedIndex > -1 Then
-            Dim l_int_idContacto As Integer = CInt(CType(grv_contacto.Rows(grv_contacto.SelectedIndex).FindControl("lbl_idcontacto"), WebControls.Label).Text)
+            Dim l_int_idContacto As Integer = CInt(CType(grv_contacto.Rows(grv_contacto.SelectedIndex).FindControl("lbl_id"), WebControls.Label).Text)
             Dim l_tercerocontactosucursal As New capadatos.samm_datos.ter_contacto_sucursal(l_int_idContacto, web.f_int_usuarioActual)
             l_tercerocontactosucursal.a_bol_active = False
             l_tercerocontactosucursal.f_strActivar(Nothing)

@@ -26,7 +26,7 @@ Namespace samm_controles
             ' before the rows are built.
             s_validarPermisosCosto()
 
-            Dim dtt_catalogos_bodegas As DataTable = cat_catalogo_bodega.f_dttcat_catalogo_bodegas("id_catalogo=" & p_int_idCatalogo & " and active=1", "", "id,gen_bodega_bodega as bodega,existenciaminima,existenciamaxima,localizacion,disponible,existencia,reservado,enordenes,costo," &
+            Dim dtt_catalogos_bodegas As DataTable = cat_catalogo_bodega.f_dttcat_catalogo_bodegas("id_catalogo=" & p_int_idCatalogo & " and active=1", "", "id,id_bodega,gen_bodega_bodega as bodega,existenciaminima,existenciamaxima,localizacion,disponible,existencia,reservado,enordenes,costo," &
                  "(select usaLocalizacion from gen_bodega where id= id_bodega)as 'local'", web.f_str_empresaActual("cat_catalogo"))
             ' Holds text formatted as currency, with the decimal count taken from the general
             ' parameter.

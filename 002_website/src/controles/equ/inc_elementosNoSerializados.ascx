@@ -10,5 +10,5 @@
   <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_actualizar" runat="server" SkinID="Actualizar" /></td></tr>
-  <tr><td><asp:GridView ID="grd_detalle" runat="server"></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_detalle" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_detalle" runat="server" SkinID="Detalle" CausesValidation="false" CommandName="verDetalleNoSer" CommandArgument='<%# Eval("id") %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

@@ -11,5 +11,5 @@
   <tr><td><samm:BotonImagen ID="btn_nuevoUsuario" runat="server" SkinID="Nuevo" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_editar" runat="server" SkinID="Editar" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_actuaCont" runat="server" SkinID="Actualizar" /></td></tr>
-  <tr><td><asp:GridView ID="grv_contacto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_actualizar" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_idcontacto" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grv_contacto" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chk_actualizar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>' style="display:none"></asp:Label> <asp:Label ID="lbl_idcontacto" runat="server" Text='<%# Eval("id_contacto") %>' style="display:none"></asp:Label> <asp:ImageButton ID="imb_editar" runat="server" SkinID="Editar" CausesValidation="false" CommandName="Editar" CommandArgument='<%# Container.RowIndex %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>

@@ -1,7 +1,8 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/ter_inc_listaprecio.ascx.vb" Inherits="website.samm_componentes.controles_ter_inc_listaprecio" %>
+<%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_listaprecio" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_listaprecio" a_str_tabla="cat_listaPrecio" runat="server" /></td></tr>
-  <tr><td><asp:GridView ID="grd_listaprecio" runat="server"></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_listaprecio" runat="server"><Columns><asp:TemplateField><ItemTemplate><samm:BotonImagen ID="imb_eliminar" runat="server" SkinID="Eliminar" CausesValidation="false" CommandName="eliminar" CommandArgument='<%# Eval("id") %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
 </table>
