@@ -43,6 +43,20 @@ Namespace sitio_pruebas.maestros
                 {"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
         End Function
 
+        ''' <summary>Pone la pestaña del control en la página de la tabla (si no está) con el permiso del perfil 1.</summary>
+        Private Shared Sub s_agregarPestana(ByVal p_str_tabla As String, ByVal p_str_control As String)
+            f_obj_sql("insert into gui_funcionalidad (eid, uid, active, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, url)" &
+                      " select '01', '', 1, 1, @c, @c, 0, 0, p.id, 1, 9, @c, @c, '' from gui_funcionalidad p where p.id_tipoFuncionalidad = 3 and p.nombreControl = @t" &
+                      " and not exists (select 1 from gui_funcionalidad f where f.id_funcionalidad = p.id and f.nombreControl = @c)", "@t", p_str_tabla, "@c", p_str_control)
+            f_obj_sql("insert into seg_perfil_funcionalidad (eid, uid, active, id_usuario_creo, id_funcionalidad, id_perfil) select '01', '', 1, 1, f.id, 1 from gui_funcionalidad f" &
+                      " where f.nombreControl = @c and not exists (select 1 from seg_perfil_funcionalidad pf where pf.id_perfil = 1 and pf.id_funcionalidad = f.id)", "@c", p_str_control)
+        End Sub
+
+        ''' <summary>Nombres (name) de los botones de la página cuyo nombre termina en el dado, en su orden.</summary>
+        Private Shared Function f_lst_botones(ByVal p_str_html As String, ByVal p_str_fin As String) As List(Of String)
+            Return Regex.Matches(p_str_html, "name=""([^""]*\$" & p_str_fin & ")""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+        End Function
+
         ''' <summary>Pestañas de 91_pestanas.sql (módulo, tabla, columna de texto de la tabla, control) que abren aquí.</summary>
         Public Shared ReadOnly Property Pestanas As IEnumerable(Of Object())
             Get
@@ -328,6 +342,140 @@ Namespace sitio_pruebas.maestros
                 Assert.False(CBool(f_obj_sql("select active from ter_contacto where id = @id", "@id", CStr(l_int_origen))))
                 Assert.True(CBool(f_obj_sql("select active from ter_contacto where id = @id", "@id", CStr(l_int_destino))))
             End Using
+        End Sub
+
+        ' Issue 32: en un repuesto, el botón de la fila de Tarifas quita esa tarifa (queda inactiva y sale de la lista), y el de
+        ' Inventario, solo en la bodega que usa localizaciones, abre sus localizaciones ("bodega|id"), que se guardan cuando
+        ' suman la existencia de la bodega.
+        <Fact>
+        Public Sub Repuesto_QuitaLaTarifaYAbreLasLocalizacionesDeLaBodega()
+            Dim l_str As String = FormularioSitio.f_str_unico("R")
+            Dim l_int_rep As Integer = CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 2, 0, 0); select last_insert_id()", "@n", l_str))
+            f_obj_sql("insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, peso, garantiaDias, garantiaHoras, vigente, id_marca, codigoInventario) values (@id, '01', '', 1, @n, 0, 0, 0, 1, 0, @n)", "@id", CStr(l_int_rep), "@n", l_str)
+            For Each l_str_t As String In {"Dia", "Mes"}
+                f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo, precioVenta) values ('01', '', 1, @n, @n, @n, 2, 0, 0, 100);" &
+                          " insert into cat_tarifaCatalogo (eid, uid, active, id_catalogo_elemento, id_catalogo_tarifa, id_tipotarifa) values ('01', '', 1, @r, last_insert_id(), 1)", "@n", "Tarifa " & l_str_t & l_str, "@r", CStr(l_int_rep))
+            Next
+            s_agregarPestana("cat_catalogo_repuesto", "inc_inventario")
+            Dim l_int_local As Integer = 0
+            For Each l_int_usa As Integer In {1, 0}
+                Dim l_int_bodega As Integer = CInt(f_obj_sql("insert into gen_bodega (eid, uid, active, bodega, usaLocalizacion, id_sucursal) values ('01', '', 1, @n, @u, 0); select last_insert_id()", "@n", "Bodega " & l_int_usa & l_str, "@u", CStr(l_int_usa)))
+                Dim l_int_cb As Integer = CInt(f_obj_sql("insert into cat_catalogo_bodega (eid, uid, active, id_bodega, id_catalogo, existencia, existenciaMaxima, existenciaMinima, costo, disponible, enOrdenes, reservado, localizacion)" &
+                                                         " values ('01', '', 1, @b, @r, 10, 20, 1, 5, 10, 0, 0, ''); select last_insert_id()", "@b", CStr(l_int_bodega), "@r", CStr(l_int_rep)))
+                If l_int_usa = 1 Then l_int_local = l_int_cb
+            Next
+            f_obj_sql("insert into gen_localizacion (eid, uid, active, localizacion, existencia, existenciaMaxima, id_catalogo_bodega) values ('01', '', 1, @n1, 6, 12, @cb), ('01', '', 1, @n2, 4, 8, @cb)",
+                      "@n1", "Estante 1" & l_str, "@n2", "Estante 2" & l_str, "@cb", CStr(l_int_local))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_repuesto.aspx?id=" & l_int_rep
+
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_tarifasRepuesto")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "grv_tarifas\$ctl02\$imb_eliminar")(0))
+                Assert.DoesNotContain("Tarifa Dia" & l_str, l_str_html)
+                Assert.Contains("Tarifa Mes" & l_str, l_str_html)
+                Assert.Equal("0,1", CStr(f_obj_sql("select group_concat(active order by id) from cat_tarifaCatalogo where id_catalogo_elemento = @r", "@r", CStr(l_int_rep))))
+
+                l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_inventario")
+                Dim l_lst As List(Of String) = f_lst_botones(l_str_html, "imb_local")
+                Assert.Single(l_lst)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_lst(0))
+                Assert.Contains("Estante 1" & l_str, l_str_html)
+                Dim l_lst_cajas As List(Of String) = Regex.Matches(l_str_html, "name=""([^""]*grd_localizaciones\$ctl\d+\$txt_existencia)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+                Assert.Equal(2, l_lst_cajas.Count)
+                Dim l_str_aceptar As String = f_lst_botones(l_str_html, "btnAceptar")(0)
+                ' 5 + 4 no es la existencia (10) de la bodega: no guarda; 5 + 5 sí.
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_aceptar, New Dictionary(Of String, String) From {{l_lst_cajas(0), "5"}, {l_lst_cajas(1), "4"}})
+                Assert.Contains("no coinciden", l_str_html)
+                Assert.Equal("6,4", CStr(f_obj_sql("select group_concat(existencia order by id) from gen_localizacion where id_catalogo_bodega = @cb", "@cb", CStr(l_int_local))))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_aceptar, New Dictionary(Of String, String) From {{l_lst_cajas(0), "5"}, {l_lst_cajas(1), "5"}})
+                Assert.Equal("5,5", CStr(f_obj_sql("select group_concat(existencia order by id) from gen_localizacion where id_catalogo_bodega = @cb", "@cb", CStr(l_int_local))))
+            End Using
+        End Sub
+
+        ' Issue 32: en los contactos de una sucursal, Editar de una fila deja el botón editar abriendo ese contacto, y la
+        ' actualización masiva lleva a los contactos marcados (no a sus vínculos) el teléfono de la sucursal.
+        <Fact>
+        Public Sub Sucursal_Contactos_EditarYActualizarLlevanAlContactoDeLaFila()
+            Dim l_str As String = FormularioSitio.f_str_unico("C")
+            Dim l_int_ter As Integer = CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_str))
+            Dim l_int_suc As Integer = CInt(f_obj_sql("insert into ter_sucursal (eid, uid, active, sucursal, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva, telefono) values ('01', '', 1, @n, @t, 1, 0, 0, '', '999'); select last_insert_id()", "@n", l_str, "@t", CStr(l_int_ter)))
+            Dim l_intV As New List(Of Integer)
+            For Each l_str_c As String In {"Beto", "Ana"}
+                l_intV.Add(CInt(f_obj_sql("insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario, telefono) values ('01', '', 1, @n, @t, 0, '111'); select last_insert_id()", "@n", l_str_c & l_str, "@t", CStr(l_int_ter))))
+            Next
+            ' Vínculos en orden inverso, para que su id no sea el del contacto de la fila.
+            f_obj_sql("insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, @c1, @s), ('01', '', 1, @c0, @s)", "@c1", CStr(l_intV(1)), "@c0", CStr(l_intV(0)), "@s", CStr(l_int_suc))
+            Dim l_int_fila2 As Integer
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/ter/ter_sucursal.aspx?id=" & l_int_suc
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_contactosSucursal")
+                l_int_fila2 = CInt(Regex.Matches(l_str_html, "lbl_idcontacto""[^>]*>(\d+)<")(1).Groups(1).Value)
+                Assert.Contains(l_int_fila2, l_intV)
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "imb_editar")(1))
+                Assert.Matches("inc_contactosSucursal_btn_editar""[^>]*popup_ventanaNuevo\(&#39;ter_contacto&#39;[^>]*&amp;id=" & l_int_fila2 & "&#39;", l_str_html)
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "btn_actuaCont")(0), New Dictionary(Of String, String) From {
+                    {Regex.Match(l_str_html, "name=""([^""]*grv_contacto\$ctl03\$chk_actualizar)""").Groups(1).Value, "on"}})
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "btn_aceptar")(0), New Dictionary(Of String, String) From {
+                    {Regex.Match(l_str_html, "name=""([^""]*\$chk_tel)""").Groups(1).Value, "on"}})
+            End Using
+            Assert.Equal("999", CStr(f_obj_sql("select telefono from ter_contacto where id = @id", "@id", CStr(l_int_fila2))))
+            Assert.Equal("111", CStr(f_obj_sql("select telefono from ter_contacto where id = @id", "@id", CStr(l_intV.First(Function(i) i <> l_int_fila2)))))
+        End Sub
+
+        ' Issue 32: Editar de una variable del equipo abre la ventana de edición con los registros de esa variable.
+        <Fact>
+        Public Sub Equipo_Variables_EditarAbreLosValoresDeLaVariable()
+            Dim l_str As String = FormularioSitio.f_str_unico("V")
+            Dim l_int_mod As Integer = CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 1, 0, 0); select last_insert_id()", "@n", l_str))
+            f_obj_sql("insert into `cat_catalogo.equipo` (id, eid, uid, active, `catalogo.equipo`, id_marca, manejaHorometro) values (@id, '01', '', 1, @n, 0, 0)", "@id", CStr(l_int_mod), "@n", l_str)
+            Dim l_int_equ As Integer = CInt(f_obj_sql("insert into equ_equipo (eid, uid, active, equipo, equipo_serial, id_tercero, id_sucursal, id_equipo, `id_catalogo.equipo`) values ('01', '', 1, @n, @n, 0, 0, 0, @m); select last_insert_id()", "@n", l_str, "@m", CStr(l_int_mod)))
+            For Each l_str_v As String In {"Presion|40", "Temperatura|55"}
+                Dim l_str_a As String = CStr(f_obj_sql("insert into cat_atributo (eid, uid, active, atributo, id_tipoAtributo, esVariable, id_seccionAtributo, ValorMaximo, valorMinimo) values ('01', '', 1, @n, 1, 1, 0, 100, 0); select last_insert_id()", "@n", l_str_v.Split("|"c)(0) & l_str))
+                f_obj_sql("insert into `cat_catalogo.equipo_atributo` (eid, uid, active, id_atributo, `id_catalogo.equipo`, orden) values ('01', '', 1, @a, @m, 1);" &
+                          " insert into equ_equipoAtributo (eid, uid, active, equipoAtributo, id_atributo, id_equipo, fecha_ff) values ('01', '', 1, @v, @a, @e, now() - interval 1 day)",
+                          "@a", l_str_a, "@m", CStr(l_int_mod), "@v", l_str_v.Split("|"c)(1), "@e", CStr(l_int_equ))
+            Next
+            s_agregarPestana("equ_equipo", "inc_variablesEquipo")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equ
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_variablesEquipo")
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "imb_editarVariable")(1))
+                Assert.Equal({"55"}, Regex.Matches(l_str_html, "<input[^>]*value=""([^""]*)""[^>]*grd_variable\$ctl\d+\$txt_valor""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToArray())
+            End Using
+        End Sub
+
+        ' Issue 32: el botón de la fila quita el vínculo tercero-lista de precios, desde la lista (pestaña Terceros) y desde
+        ' el tercero (pestaña Listas); los demás vínculos siguen activos.
+        <Fact>
+        Public Sub TerceroListaPrecio_EliminarDeLaFila_DesactivaSoloEseVinculo()
+            Dim l_str As String = FormularioSitio.f_str_unico("L")
+            Dim l_intL As New List(Of Integer), l_intT As New List(Of Integer)
+            For l_int_i As Integer = 1 To 2
+                l_intL.Add(CInt(f_obj_sql("insert into cat_listaPrecio (eid, uid, active, listaPrecio, listaPrecio_codigo, id_moneda, paraCompra, porcentajeDescuento, esPrivado) values ('01', '', 1, @n, @n, 0, 0, 0, 0); select last_insert_id()", "@n", l_int_i & l_str)))
+                l_intT.Add(CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_int_i & l_str)))
+            Next
+            ' Vínculos (lista 1, tercero 1), (lista 1, tercero 2) y (lista 2, tercero 1).
+            Dim l_str_vinculos As String = CStr(f_obj_sql("insert into ter_tercero_listaprecio (eid, uid, active, id_listaprecio, id_tercero) values ('01', '', 1, @l1, @t1), ('01', '', 1, @l1, @t2), ('01', '', 1, @l2, @t1);" &
+                " select concat(min(id), ',', max(id)) from ter_tercero_listaprecio where id_listaprecio in (@l1, @l2)", "@l1", CStr(l_intL(0)), "@l2", CStr(l_intL(1)), "@t1", CStr(l_intT(0)), "@t2", CStr(l_intT(1))))
+            s_agregarPestana("cat_listaPrecio", "inc_terceros")
+            s_agregarPestana("ter_tercero", "inc_listaprecio")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_listaPrecio.aspx?id=" & l_intL(0)
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_terceros")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "grd_tercero\$ctl03\$imb_eliminar")(0))
+
+                l_str_ruta = "/forms/ter/ter_tercero.aspx?id=" & l_intT(0)
+                l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_listaprecio")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "grd_listaprecio\$ctl02\$imb_eliminar")(0))
+            End Using
+            Assert.Equal("0,0,1", CStr(f_obj_sql("select group_concat(active order by id) from ter_tercero_listaprecio where id between @a and @b", "@a", l_str_vinculos.Split(","c)(0), "@b", l_str_vinculos.Split(","c)(1))))
         End Sub
 
     End Class
