@@ -287,6 +287,42 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' H3, issue 32: con el evento elegido, el historial de estados lista sus dos filas y el botón de una la quita (inactiva)
+        ''' y la saca de la lista.
+        ''' </summary>
+        <Fact>
+        Public Sub Evento_HistorialDeEstados_EliminarQuitaEsaFila()
+            Dim l_str_equipo As String = f_str_unico("EquipoHis")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", l_str_equipo, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_int_evento As Integer = f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", f_str_unico("Parada"), "notas", "", "id_motivoEvento", 0,
+                                                         "fechaHoraInicio_ff", Now.Date.AddHours(8), "duracion_hh", Now.Date.AddHours(12))
+            Dim l_strV_obs As String() = {f_str_unico("Espera"), f_str_unico("Reparando")}
+            f_int_insertar("dis_evento_estadoEvento", "id_evento", l_int_evento, "fechaHoraRegistro_fh", Now.Date.AddHours(8), "evento_estadoEvento", l_strV_obs(0), "afectaCliente", 0, "id_sistema", 0)
+            f_int_insertar("dis_evento_estadoEvento", "id_evento", l_int_evento, "fechaHoraRegistro_fh", Now.Date.AddHours(9), "evento_estadoEvento", l_strV_obs(1), "afectaCliente", 0, "id_sistema", 0)
+            Const RUTA As String = "/forms/dis/evento.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_equipo", CStr(l_int_equipo), l_str_equipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                ' clic en la fila del evento (Select$0 de grd_evento) y en el botón del historial
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$grd_evento)&#39;,&#39;(Select\$0)&#39;\)")
+                Assert.True(l_obj_m.Success, "la fila del evento no se elige")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_m.Groups(2).Value}}))
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "$bti_historicoEstatus")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}}))
+                Assert.Contains(l_strV_obs(0), l_str_html)
+                Assert.Contains(l_strV_obs(1), l_str_html)
+
+                l_str_boton = f_str_nombreControl(l_str_html, "grd_historico$ctl02$imb_eliminar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}}))
+                Assert.DoesNotContain(l_strV_obs(0), l_str_html)
+                Assert.Contains(l_strV_obs(1), l_str_html)
+            End Using
+
+            Assert.Equal("0,1", CStr(f_obj_escalar("SELECT group_concat(active ORDER BY id) FROM dis_evento_estadoEvento WHERE id_evento = @p0", l_int_evento)))
+        End Sub
+
+        ''' <summary>
         ''' H3, regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
         ''' termine (o el otro no tiene fin); uno que empieza justo cuando el otro termina no se cruza.
         ''' </summary>

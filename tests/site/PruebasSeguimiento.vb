@@ -337,6 +337,80 @@ Namespace sitio_pruebas.seguimiento
             Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documento = @d and comentario = @t", "@d", l_int_doc, "@t", l_str_texto)))
         End Sub
 
+        ''' <summary>Issue 32: en la pestaña Comentarios de la OT, el historial de un comentario lista sus dos respuestas no relevantes
+        ''' (una cerrada sin recordatorio, otra abierta); el botón relevante de una la saca del hilo (queda sin padre) y del historial.</summary>
+        <Fact>
+        Public Sub PestanaComentarios_HistorialRelevante_SacaLaRespuestaDelHilo()
+            Dim l_int_doc As Integer = f_int_documento(2)
+            Dim l_strV As String() = {"cerrada " & Guid.NewGuid().ToString("N").Substring(0, 8), "abierta " & Guid.NewGuid().ToString("N").Substring(0, 8)}
+            Dim l_str_insert As String = "insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                                         " values ('01', '', 1, now() - interval @m minute, 1, 1, 1, @doc, @padre, @c, @r, @rel, 0, 0, now() + interval 1 day, now(), now(), @texto, 'Tema')"
+            Dim l_int_raiz As Integer = f_int_insertar(l_str_insert, "@m", 90, "@doc", l_int_doc, "@padre", 0, "@c", 0, "@r", 1, "@rel", 1, "@texto", "raíz")
+            Dim l_int_cerrada As Integer = f_int_insertar(l_str_insert, "@m", 60, "@doc", l_int_doc, "@padre", l_int_raiz, "@c", 1, "@r", 0, "@rel", 0, "@texto", l_strV(0))
+            f_int_insertar(l_str_insert, "@m", 30, "@doc", l_int_doc, "@padre", l_int_raiz, "@c", 0, "@r", 1, "@rel", 0, "@texto", l_strV(1))
+            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
+                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
+            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                    Dim l_str_boton As String = f_str_nombreControl(l_str_html, "$imb_detallehistorico")
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "5"}, {l_str_boton & ".y", "5"}})
+                    Assert.Contains(l_strV(0), l_str_html)
+                    Assert.Contains(l_strV(1), l_str_html)
+                    l_str_boton = f_str_nombreControl(l_str_html.Substring(l_str_html.IndexOf(l_strV(0))), "$imb_relevante")
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "5"}, {l_str_boton & ".y", "5"}})
+                    Dim l_str_historial As String = RegularExpressions.Regex.Match(l_str_html, "grd_historico"".*?</table>", RegularExpressions.RegexOptions.Singleline).Value
+                    Assert.DoesNotContain(l_strV(0), l_str_historial)
+                    Assert.Contains(l_strV(1), l_str_historial)
+                End Using
+                Assert.Equal(0, CInt(f_obj_sql("select id_documentoComentario from doc_documentoComentario where id = @id", "@id", l_int_cerrada)))
+            Finally
+                f_obj_sql("update doc_documentoComentario set active = 0 where id_documento = @d", "@d", l_int_doc)
+                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
+            End Try
+        End Sub
+
+        ''' <summary>Issue 32: con recordatorios (documentos/doc_usar_recordatorios 1), en la ventana Nuevo de la pestaña de comentarios
+        ''' se eligen dos usuarios a recordar y se quita uno con el botón de su fila: el comentario se guarda para el que queda.</summary>
+        <Fact>
+        Public Sub VentanaNuevoComentario_ConRecordatorios_QuitarUnUsuarioNoLoRecuerda()
+            Dim l_int_doc As Integer = f_int_documento(2)
+            Dim l_str_texto As String = "recordar " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_intV As New List(Of Integer)
+            For l_int_i As Integer = 1 To 2
+                l_intV.Add(f_int_insertar("insert into seg_usuario (eid, active, usuario, nombre, id_perfil, habilitado, accesoActivo, cambiarClave) values ('01', 1, @u, @u, 1, 1, 1, 0)", "@u", "tec" & l_int_i & Guid.NewGuid().ToString("N").Substring(0, 8)))
+            Next
+            Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=doc_documentoComentario&d=" & l_int_doc
+            Const FRM As String = "ctl00$cph_general$doc_documentoComentario$"
+            f_obj_sql("update gen_config set valor = '1' where modulo = 'documentos' and config = 'doc_usar_recordatorios'")
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", FRM & "rbl_recordar$0"}, {FRM & "rbl_recordar", "1"}})
+                    For Each l_int_u As Integer In l_intV
+                        l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", FRM & "drp_tecnicos"}, {FRM & "rbl_recordar", "1"}, {FRM & "drp_tecnicos", CStr(l_int_u)}})
+                    Next
+                    ' el botón de la fila del primer usuario elegido (celdas: botón, nombre, id)
+                    Dim l_str_boton As String = RegularExpressions.Regex.Match(l_str_html, "name=""([^""]*grd_tecnicos\$ctl\d+\$imb_eliminar)""[^>]*></td><td>[^<]*</td><td>" & l_intV(0) & "<").Groups(1).Value
+                    Assert.NotEqual("", l_str_boton)
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{FRM & "rbl_recordar", "1"}, {l_str_boton & ".x", "1"}, {l_str_boton & ".y", "1"}})
+                    l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                        {FRM & "rbl_recordar", "1"}, {FRM & "txt_documentoComentario", "Tema"}, {FRM & "txt_comentario$txt_texto", l_str_texto},
+                        {FRM & "fec_fecha_recordatorio$txt_fecha", Format(Today.AddDays(1), "dd/MM/yyyy")}, {FRM & "fec_fecha_recordatorio$txt_hora", "08:00"},
+                        {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
+                End Using
+                Assert.Equal(0L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and comentario = @t and id_usuario = @u", "@t", l_str_texto, "@u", l_intV(0))))
+                Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and comentario = @t and id_usuario = @u", "@t", l_str_texto, "@u", l_intV(1))))
+            Finally
+                f_obj_sql("update gen_config set valor = '0' where modulo = 'documentos' and config = 'doc_usar_recordatorios'")
+                f_obj_sql("update doc_documentoComentario set active = 0 where id_documento = @d; update seg_usuario set active = 0 where id in (@u1, @u2)", "@d", l_int_doc, "@u1", l_intV(0), "@u2", l_intV(1))
+            End Try
+        End Sub
+
         ''' <summary>Sin hilos de conversación (documentos/UsarHilosConversacion False) la pestaña Comentarios de la OT es la de
         ''' comentarios anteriores (inc_comentariosAnt), que lista el comentario del documento.</summary>
         <Fact>
