@@ -244,6 +244,8 @@ Partial Class controles_seg_doc_documentoComentario_N
                 tr_fechaRecordar.Attributes("style") = "display:"
                 tr_usuario.Attributes("style") = "display:"
                 tr_opcionRecordar.Attributes("style") = "display:none"
+                fec_fecha_recordatorio.FechaSeleccionada = ldoc_documentoComentario.a_dat_fechaRecordar_fh
+                fec_fecha_recordatorio.a_bln_obligatorio = True
 
             Else
                 rbl_recordar.SelectedValue = 0
@@ -252,15 +254,14 @@ Partial Class controles_seg_doc_documentoComentario_N
                 tr_usuario.Attributes("style") = "display:none"
 
                 tr_opcionRecordar.Attributes("style") = "display:true"
+                ' Another user's reminder: its date stays hidden and unchecked (Guardar with Recordar 0 writes none).
+                fec_fecha_recordatorio.FechaSeleccionada = Nothing
             End If
             m_bol_edicion = True
             imbGuardar.Enabled = lobj_seguridad.f_bln_tienePermiso("doc_documentoComentario_" & ldoc_documento.a_int_id_tipodocumento, "editar")
 
             imbGuardar.Visible = imbGuardar.Enabled
             a_bln_puedeEditar = imbGuardar.Enabled
-
-            fec_fecha_recordatorio.FechaSeleccionada = ldoc_documentoComentario.a_dat_fechaRecordar_fh
-            fec_fecha_recordatorio.a_bln_obligatorio = True
 
             ldoc_documentoComentario = Nothing
 

@@ -60,6 +60,10 @@
     <td>
       <asp:Label ID="lbl_taxonomia" runat="server"></asp:Label>
       <uc:controles_general_taxonomia ID="tax_taxonomia" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_afectaProduccion" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_afectaProduccion" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList>
       <asp:Label ID="lbl_id_usuario" runat="server"></asp:Label>

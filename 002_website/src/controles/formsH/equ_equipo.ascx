@@ -36,6 +36,10 @@
     <td>
       <asp:Label ID="lbl_id_equipo" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_id_tercero" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_tercero" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label>

@@ -21,6 +21,10 @@
     <td>
       <asp:Label ID="lbl_nombreControl" runat="server"></asp:Label>
       <asp:TextBox ID="txt_nombreControl" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_id_seccionAtributo" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_seccionAtributo" a_str_tabla="cat_seccionAtributo" runat="server" />
       <asp:Label ID="lbl_esVariable" runat="server"></asp:Label>

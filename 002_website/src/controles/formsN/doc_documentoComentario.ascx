@@ -43,6 +43,10 @@
       <span id="lbl_tecnico" runat="server"></span>
       <asp:DropDownList ID="drp_tecnicos" runat="server" AutoPostBack="true"></asp:DropDownList>
       <asp:GridView ID="grd_tecnicos" runat="server"></asp:GridView>
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -44,6 +44,10 @@
       <asp:Label ID="lbl_permisos" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_permisos" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_permisos" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_permisos"></asp:RequiredFieldValidator>
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:Label ID="lbl_descripcion" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_descripcion" runat="server" />
       <asp:Label ID="lbl_sp" runat="server"></asp:Label>

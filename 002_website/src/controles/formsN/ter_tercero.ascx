@@ -75,6 +75,10 @@
     <td>
       <asp:Label ID="lbl_crearCotizacion" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_subtipoCotizacion" a_str_tabla="doc_subtipoDocumento" runat="server" />
+    </td>
+  </tr>
+  <tr>
+    <td>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
