@@ -107,6 +107,21 @@ Namespace sitio_pruebas
             Return p_str_html.Contains(p_str_texto) OrElse p_str_html.Contains(WebUtility.HtmlEncode(p_str_texto))
         End Function
 
+        ''' <summary>El control de id dado se dibuja y ninguna fila abierta alrededor de él lleva display:none.</summary>
+        Friend Shared Function f_bol_visible(ByVal p_str_html As String, ByVal p_str_id As String) As Boolean
+            Dim l_int_pos As Integer = p_str_html.IndexOf("id=""" & p_str_id & """")
+            If l_int_pos < 0 Then Return False
+            Dim l_lst_filas As New List(Of String)
+            For Each l_obj_m As Match In Regex.Matches(p_str_html.Substring(0, l_int_pos), "<tr\b[^>]*>|</tr>", RegexOptions.IgnoreCase)
+                If Not l_obj_m.Value.StartsWith("</") Then
+                    l_lst_filas.Add(l_obj_m.Value)
+                ElseIf l_lst_filas.Count > 0 Then
+                    l_lst_filas.RemoveAt(l_lst_filas.Count - 1)
+                End If
+            Next
+            Return Not l_lst_filas.Any(Function(f) f.Contains("display:none"))
+        End Function
+
         ''' <summary>La cookie de autenticación de formularios (.ASPXAUTH) del sitio, o "".</summary>
         Friend Function f_str_cookieAutenticacion() As String
             Dim l_obj_cookie As Cookie = a_obj_cookies.GetCookies(New Uri(SITIO))(".ASPXAUTH")

@@ -287,6 +287,35 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' H3 y H4: Guardar queda fuera de las filas que la pantalla oculta: la de taxonomía del evento (sin taxonomía, como en la
+        ''' semilla), donde Nuevo y Guardar crean el evento del equipo, y la del equipo padre de un equipo abierto cuyo modelo no es
+        ''' del subtipo 11.
+        ''' </summary>
+        <Fact>
+        Public Sub EventoYEquipo_GuardarFueraDeLasFilasQueOcultan()
+            s_normalizarPadres()
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloFila"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo fila", "manejaHorometro", 0)
+            Dim l_str_equipo As String = f_str_unico("EquipoFila")
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", l_str_equipo, "horometroActual", 0, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_str_evento As String = f_str_unico("Parada")
+            Const RUTA As String = "/forms/dis/dis_evento.aspx", FORM As String = "ctl00$cph_general$dis_evento$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_barraHerramientas$imbNuevo.x", "2"}, {"ctl00$cph_barraHerramientas$imbNuevo.y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_visible(l_str_html, "ctl00_cph_general_dis_evento_imbGuardar"), "Guardar oculto en el evento nuevo")
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_equipo", CStr(l_int_equipo), l_str_equipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {FORM & "txt_evento", l_str_evento}, {FORM & "fec_fechaHoraInicio_ff$txt_fecha", Format(Today, "dd/MM/yyyy")}, {FORM & "fec_fechaHoraInicio_ff$txt_hora", "08:00"},
+                    {FORM & "rbl_tipoEvento", "0"}, {FORM & "rbl_afectaCliente", "0"}, {FORM & "imbGuardar.x", "2"}, {FORM & "imbGuardar.y", "2"}}))
+                Assert.Equal(l_int_equipo, CInt(f_obj_escalar("SELECT id_equipo FROM dis_evento WHERE evento = @p0", l_str_evento)))
+
+                l_str_html = l_obj.f_str_get("/forms/equ/equ_equipo.aspx?id=" & l_int_equipo)
+                Assert.True(ClienteSitio.f_bol_visible(l_str_html, "ctl00_cph_general_equ_equipo_imbGuardar"), "Guardar oculto en el equipo")
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' H3, regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
         ''' termine (o el otro no tiene fin); uno que empieza justo cuando el otro termina no se cruza.
         ''' </summary>

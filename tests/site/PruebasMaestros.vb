@@ -130,6 +130,29 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C2: las ventanas nuevas que ocultan una fila al cargar (el nombre de control del atributo, el subtipo de cotización del
+        ' tercero, los permisos del estado que se edita, el equipo padre de un modelo que no es del subtipo 11) muestran Guardar fuera de
+        ' ella; y tras un envío (elegir el modelo del equipo: la ventana se recarga entera) siguen cargados los scripts que llaman sus
+        ' campos (filtro de números, fecha, fechas del equipo).
+        <Fact>
+        Public Sub VentanasNuevo_GuardarFueraDeLasFilasQueOcultanYScriptsTrasUnEnvio()
+            Dim l_str_modelo As String = CStr(ClienteSitio.f_obj_escalar("insert into cat_catalogo(eid, uid, active, catalogo, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @m, 0, 0, 0);" &
+                " insert into `cat_catalogo.equipo`(id, eid, uid, active, `catalogo.equipo`) values (last_insert_id(), '01', '', 1, @m); select last_insert_id()", "@m", FormularioSitio.f_str_unico("Modelo ")))
+            Dim l_str_estado As String = CStr(ClienteSitio.f_obj_escalar("select min(id) from doc_estadoTipoDocumento where active = 1 and eid = @e", "@e", "01"))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                For Each l_str_ventana As String In {"cat_atributo", "ter_tercero", "doc_estadoTipoDocumento&id=" & l_str_estado}
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/general/formNuevo.aspx?nc=" & l_str_ventana)
+                    Assert.True(ClienteSitio.f_bol_visible(l_str_html, "ctl00_cph_general_" & l_str_ventana.Split("&"c)(0) & "_imbGuardar"), l_str_ventana)
+                Next
+                Const RUTA As String = "/forms/general/formNuevo.aspx?nc=equ_equipo"
+                Dim l_str_equipo As String = l_obj.f_str_post(RUTA, l_obj.f_str_get(RUTA), New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$equ_equipo$bus_catalogo_equipo$drpListado"}, {"ctl00$cph_general$equ_equipo$bus_catalogo_equipo$drpListado", l_str_modelo}})
+                Assert.True(ClienteSitio.f_bol_visible(l_str_equipo, "ctl00_cph_general_equ_equipo_imbGuardar"), "equ_equipo")
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_equipo, "pulsaNumero", "validarFecha", "s_actualizarFechasEquipo"))
+            End Using
+        End Sub
+
         ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
         ' del usuario el orden elegido (cada fila lleva el nombre de su columna en lbl_n_col).
         <Fact>

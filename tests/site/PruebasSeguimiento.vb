@@ -321,20 +321,38 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>La ventana Nuevo de la pestaña de comentarios (formNuevo nc=doc_documentoComentario) guarda el comentario
-        ''' del documento en la instalación sin recordatorios: Guardar lee su rbl_opcionRecordar (0, "no").</summary>
+        ''' <summary>La ventana de comentarios de la pestaña (formNuevo nc=doc_documentoComentario) en la instalación sin recordatorios:
+        ''' Nuevo muestra Guardar (fuera de la fila de usuarios, que oculta) y guarda el comentario del documento (rbl_opcionRecordar 0,
+        ''' "no"); Editar el comentario del administrador a otro usuario, de recordatorio vencido, muestra Guardar, deja vacía la
+        ''' fecha oculta del recordatorio (la que pide desde mañana) y guarda el texto nuevo.</summary>
         <Fact>
-        Public Sub VentanaNuevoComentario_SinRecordatorios_GuardaElComentarioDelDocumento()
+        Public Sub VentanaComentario_SinRecordatorios_GuardaElNuevoYEditaElDeOtroUsuario()
             Dim l_int_doc As Integer = f_int_documento(2)
             Dim l_str_texto As String = "nuevo " & Guid.NewGuid().ToString("N").Substring(0, 8)
             Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=doc_documentoComentario&d=" & l_int_doc
-            Const FRM As String = "ctl00$cph_general$doc_documentoComentario$"
-            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
-                    {FRM & "txt_documentoComentario", "Tema"}, {FRM & "txt_comentario$txt_texto", l_str_texto}, {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
-            End Using
-            Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documento = @d and comentario = @t", "@d", l_int_doc, "@t", l_str_texto)))
+            Const FRM As String = "ctl00$cph_general$doc_documentoComentario$", GUARDAR As String = "ctl00_cph_general_doc_documentoComentario_imbGuardar"
+            Dim l_int_otro As Integer = f_int_insertar("insert into seg_usuario (eid, active, usuario, nombre, id_perfil, habilitado, accesoActivo, cambiarClave) values ('01', 1, @u, @u, 1, 1, 1, 0)",
+                                                       "@u", "otro" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Dim l_int_comentario As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                      " values ('01', '', 1, now(), 1, @otro, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), 'revisar la bomba', 'Tema')", "@otro", l_int_otro, "@doc", l_int_doc, "@fecha", Now.AddDays(-2))
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Assert.True(ClienteSitio.f_bol_visible(l_str_html, GUARDAR), "Guardar oculto en el comentario nuevo")
+                    l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                        {FRM & "txt_documentoComentario", "Tema"}, {FRM & "txt_comentario$txt_texto", l_str_texto}, {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
+                    Dim l_str_editar As String = "/forms/general/formNuevo.aspx?nc=doc_documentoComentario&id=" & l_int_comentario
+                    l_str_html = l_obj.f_str_get(l_str_editar)
+                    Assert.True(ClienteSitio.f_bol_visible(l_str_html, GUARDAR), "Guardar oculto en el comentario a otro usuario")
+                    Assert.DoesNotMatch("fec_fecha_recordatorio\$txt_fecha""[^>]*value=""\d", l_str_html)
+                    l_obj.f_str_post(l_str_editar, l_str_html, New Dictionary(Of String, String) From {
+                        {FRM & "txt_documentoComentario", "Tema"}, {FRM & "txt_comentario$txt_texto", "revisar la bomba y el filtro"}, {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
+                End Using
+                Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documento = @d and comentario = @t", "@d", l_int_doc, "@t", l_str_texto)))
+                Assert.Equal("revisar la bomba y el filtro", CStr(f_obj_sql("select comentario from doc_documentoComentario where id = @id", "@id", l_int_comentario)))
+            Finally
+                f_obj_sql("update seg_usuario set active = 0 where id = @u", "@u", l_int_otro)
+            End Try
         End Sub
 
         ''' <summary>Sin hilos de conversación (documentos/UsarHilosConversacion False) la pestaña Comentarios de la OT es la de

@@ -407,12 +407,13 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
     End Sub
 
     ''' <summary>
-    ''' En la primera carga registra los scripts de documentos y prepara el formulario de creacion.
+    ''' Registra los scripts de documentos en cada carga (cada envío recarga entera la ventana formNuevo) y en la primera
+    ''' prepara el formulario de creacion.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", "../../js/Documento/Documentos.js?" & Aplicacion.f_str_version)
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Envio", "../../js/Documento/EnvioCorreos.js?" & Aplicacion.f_str_version)
         If Not IsPostBack Then
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", "../../js/Documento/Documentos.js?" & Aplicacion.f_str_version)
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Envio", "../../js/Documento/EnvioCorreos.js?" & Aplicacion.f_str_version)
             s_estrategiaDocumento()
             inicializarControles_Comercial()
             s_controlesEdicion()

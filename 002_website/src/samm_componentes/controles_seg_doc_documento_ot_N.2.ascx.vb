@@ -30,9 +30,9 @@ Partial Public Class controles_seg_doc_documento_ot_N
     End Property
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        '27032013 - Se carga dinámicamente el archivo JS de Documentos en el Panel_colectivo para forzar el codigo a actualizarse
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", "../../js/Documento/Documentos.js?" & samm_logica.Aplicacion.f_str_version)
         If Not (IsPostBack) Then
-            '27032013 - Se carga dinámicamente el archivo JS de Documentos en el Panel_colectivo para forzar el codigo a actualizarse
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", "../../js/Documento/Documentos.js?" & samm_logica.Aplicacion.f_str_version)
             s_estrategiaDocumento()
 
             s_inicializarControles()

@@ -11,9 +11,9 @@ Partial Class controles_seg_doc_documento_solicitud_N
         s_inicializarControles()
         s_ocultarCamposXconfiguracion()
 
+        Dim str_url As String = "../../js/Documento/Documentos.js?" & Aplicacion.f_str_version
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", str_url)
         If Not IsPostBack Then
-            Dim str_url As String = "../../js/Documento/Documentos.js?" & Aplicacion.f_str_version
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Documentos", str_url)
 
             'cargar estrategia de prioridad
             s_estrategiaDocumento()

@@ -31,8 +31,8 @@ Partial Class controles_seg_equ_equipo_N
 
 #Region "Inicio"
     Protected Sub Page_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Equipo", "../../js/Equipo/Equipo.js?" & Aplicacion.f_str_version())
         If Not IsPostBack Then
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "Equipo", "../../js/Equipo/Equipo.js?" & Aplicacion.f_str_version())
             s_inicializarControles()
             s_inicializarAjaxSerial()
             If Request.QueryString("id") <> "" Then
