@@ -344,7 +344,7 @@ Namespace sitio_pruebas.seguimiento
                     Dim l_str_editar As String = "/forms/general/formNuevo.aspx?nc=doc_documentoComentario&id=" & l_int_comentario
                     l_str_html = l_obj.f_str_get(l_str_editar)
                     Assert.True(ClienteSitio.f_bol_visible(l_str_html, GUARDAR), "Guardar oculto en el comentario a otro usuario")
-                    Assert.DoesNotMatch("fec_fecha_recordatorio\$txt_fecha""[^>]*value=""\d", l_str_html)
+                    Assert.DoesNotMatch("<input(?=[^>]*fec_fecha_recordatorio\$txt_fecha"")[^>]*value=""\d", l_str_html)
                     l_obj.f_str_post(l_str_editar, l_str_html, New Dictionary(Of String, String) From {
                         {FRM & "txt_documentoComentario", "Tema"}, {FRM & "txt_comentario$txt_texto", "revisar la bomba y el filtro"}, {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
                 End Using
