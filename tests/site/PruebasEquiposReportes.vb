@@ -287,6 +287,26 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' H3, regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
+        ''' termine (o el otro no tiene fin); uno que empieza justo cuando el otro termina no se cruza.
+        ''' </summary>
+        <Fact>
+        Public Sub Evento_CruceConOtroEventoDelEquipo()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCruce"), "id_equipo", 0)
+            Dim l_dat_dia As Date = Now.Date.AddDays(-3)
+            f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", "existente", "id_motivoEvento", 0, "fechaHoraInicio_ff", l_dat_dia.AddHours(10), "duracion_hh", l_dat_dia.AddHours(12))
+
+            Dim l_obj_nuevo As New capadatos.samm_datos.dis_evento(0, 1)
+            l_obj_nuevo.a_int_id_equipo = l_int_equipo
+            l_obj_nuevo.a_dat_fechaHoraInicio_ff = l_dat_dia.AddHours(11)
+            l_obj_nuevo.a_dat_duracion_hh = l_dat_dia.AddHours(13)
+            Assert.Equal("cruceNoDisponibilidad", samm_logica.Produccion.f_str_CruceEvento(l_obj_nuevo, "01"))
+
+            l_obj_nuevo.a_dat_fechaHoraInicio_ff = l_dat_dia.AddHours(12)
+            Assert.Equal("", samm_logica.Produccion.f_str_CruceEvento(l_obj_nuevo, "01"))
+        End Sub
+
+        ''' <summary>
         ''' H3 y H4: Guardar queda fuera de las filas que la pantalla oculta: la de taxonomía del evento (sin taxonomía, como en la
         ''' semilla), donde Nuevo y Guardar crean el evento del equipo, y la del equipo padre de un equipo abierto cuyo modelo no es
         ''' del subtipo 11.
@@ -313,26 +333,6 @@ Namespace sitio_pruebas.alquiler
                 l_str_html = l_obj.f_str_get("/forms/equ/equ_equipo.aspx?id=" & l_int_equipo)
                 Assert.True(ClienteSitio.f_bol_visible(l_str_html, "ctl00_cph_general_equ_equipo_imbGuardar"), "Guardar oculto en el equipo")
             End Using
-        End Sub
-
-        ''' <summary>
-        ''' H3, regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
-        ''' termine (o el otro no tiene fin); uno que empieza justo cuando el otro termina no se cruza.
-        ''' </summary>
-        <Fact>
-        Public Sub Evento_CruceConOtroEventoDelEquipo()
-            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCruce"), "id_equipo", 0)
-            Dim l_dat_dia As Date = Now.Date.AddDays(-3)
-            f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", "existente", "id_motivoEvento", 0, "fechaHoraInicio_ff", l_dat_dia.AddHours(10), "duracion_hh", l_dat_dia.AddHours(12))
-
-            Dim l_obj_nuevo As New capadatos.samm_datos.dis_evento(0, 1)
-            l_obj_nuevo.a_int_id_equipo = l_int_equipo
-            l_obj_nuevo.a_dat_fechaHoraInicio_ff = l_dat_dia.AddHours(11)
-            l_obj_nuevo.a_dat_duracion_hh = l_dat_dia.AddHours(13)
-            Assert.Equal("cruceNoDisponibilidad", samm_logica.Produccion.f_str_CruceEvento(l_obj_nuevo, "01"))
-
-            l_obj_nuevo.a_dat_fechaHoraInicio_ff = l_dat_dia.AddHours(12)
-            Assert.Equal("", samm_logica.Produccion.f_str_CruceEvento(l_obj_nuevo, "01"))
         End Sub
 
         ''' <summary>
