@@ -42,7 +42,7 @@
       <span id="lbl_sectecnicos" runat="server"></span>
       <span id="lbl_tecnico" runat="server"></span>
       <asp:DropDownList ID="drp_tecnicos" runat="server" AutoPostBack="true"></asp:DropDownList>
-      <asp:GridView ID="grd_tecnicos" runat="server"></asp:GridView>
+      <asp:GridView ID="grd_tecnicos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="imb_eliminar" runat="server" SkinID="Eliminar" CausesValidation="false" CommandName="eliminar" CommandArgument='<%# Eval("id") %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
     </td>
   </tr>
   <tr>
