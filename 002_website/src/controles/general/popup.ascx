@@ -1,6 +1,6 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_controles/controles_general_popup.ascx.vb" Inherits="website.samm_controles.controles_general_popup" %>
 <asp:HiddenField ID="hdd_estadoPop" runat="server" Value="0" />
-<div id="divModal" runat="server" class="divModal" style="display:none"></div>
+<div id="divModal" runat="server" class="divModal" style="display:none" EnableViewState="false"></div>
 <table id="tbl_popup" runat="server" class="tbl_popup" visible="false" border="0" cellpadding="0" cellspacing="0">
   <tr id="tr_barratitulo" runat="server" class="tr_barraTitulo">
     <td><asp:Image ID="image" runat="server" ImageUrl="~/images/interfaz/spacer.gif" /></td>
