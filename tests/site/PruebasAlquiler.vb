@@ -331,6 +331,28 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' Ventana del Detalle del equipo cerrada con su X (en el navegador: hdd_estadoPop = 1 en el envío siguiente) y otro
+        ''' envío de la página (Actualizar repuestos): el fondo gris vuelve oculto y sin la ventana; el Detalle la abre de nuevo.
+        ''' </summary>
+        <Fact>
+        Public Sub Configuracion_VentanaCerradaYOtroEnvio_OcultaElFondo()
+            Dim l_str_ruta As String = "/forms/alq/Configuracion.aspx?id=" & AlquilerPrueba.f_obj_crear().a_int_alquiler
+            Const DETALLE As String = "ctl00$cph_general$grv_resumenAlquiler$ctl02$imb_movimientos", FONDO As String = "pop_sucursal_divModal"" class=""divModal"" style=""display:"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{DETALLE & ".x", "2"}, {DETALLE & ".y", "2"}}))
+                Assert.Contains(FONDO & ";""", l_str_html)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                                          {"ctl00$cph_general$pop_sucursal$hdd_estadoPop", "1"}, {"ctl00$cph_general$bti_actualizarRepuesto.x", "2"}, {"ctl00$cph_general$bti_actualizarRepuesto.y", "2"}}))
+                Assert.Contains(FONDO & "none""", l_str_html)
+                Assert.DoesNotContain("pop_sucursal_tbl_popup", l_str_html)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{DETALLE & ".x", "2"}, {DETALLE & ".y", "2"}}))
+                Assert.Contains(FONDO & ";""", l_str_html)
+                Assert.Contains("pop_sucursal_tbl_popup", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
         ''' equipo pasa a la sucursal.
