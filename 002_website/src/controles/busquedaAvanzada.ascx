@@ -49,7 +49,7 @@
       <samm:BotonImagen ID="imb_nuevoDRP" runat="server" SkinID="Nuevo" />
       <samm:BotonImagen ID="imb_editaDRP" runat="server" SkinID="Editar" />
       <asp:Label ID="lbl" runat="server"></asp:Label>
-      <asp:RequiredFieldValidator ID="rfvListado" runat="server" Display="Dynamic" Text="*" ControlToValidate="drpListado"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfvListado" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="drpListado"></asp:RequiredFieldValidator>
       <asp:DropDownList ID="drp_aux" runat="server"></asp:DropDownList>
       <asp:DropDownList ID="drp_auxFecha" runat="server"></asp:DropDownList>
       <asp:DropDownList ID="drp_auxHora" runat="server"></asp:DropDownList>
@@ -58,7 +58,7 @@
       <samm:BotonImagen ID="imb_busqueda" runat="server" CausesValidation="false" SkinID="Buscar" />
       <samm:BotonImagen ID="imb_busquedaArbol" runat="server" CausesValidation="false" SkinID="Buscar" />
       <samm:BotonImagen ID="imb_edita" runat="server" SkinID="Editar" />
-      <asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_buscado"></asp:RequiredFieldValidator>
       <asp:HiddenField ID="hddPosicionScroll" runat="server" />
       <asp:LinkButton ID="lnk_nuevoDrp" runat="server"></asp:LinkButton>
       <asp:HiddenField ID="hdd_id" runat="server" />

@@ -12,7 +12,7 @@
             <asp:TextBox ID="txt_porcTropicalizacion" runat="server" />
             <asp:Label ID="lbl_porc" runat="server"></asp:Label>
             <asp:RequiredFieldValidator ID="rfv_pocTropicalizacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcTropicalizacion"></asp:RequiredFieldValidator>
-            <asp:RangeValidator ID="rgv_porcTropicalizacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcTropicalizacion" Type="String"></asp:RangeValidator>
+            <asp:RangeValidator ID="rgv_porcTropicalizacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcTropicalizacion" Type="Currency" MinimumValue="-100" MaximumValue="100"></asp:RangeValidator>
             <samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" />
             <table id="tbl_historico" runat="server" border="0" cellpadding="2" cellspacing="0">
               <tr>

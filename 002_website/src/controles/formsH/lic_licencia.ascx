@@ -20,7 +20,7 @@
   <tr><td><asp:RequiredFieldValidator ID="rfv_serial" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_licencia_codigo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_clave" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_clave" runat="server" /></td></tr>
-  <tr><td><asp:RequiredFieldValidator ID="rfv_clave" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_clave"></asp:RequiredFieldValidator></td></tr>
+  <tr><td><asp:RequiredFieldValidator ID="rfv_clave" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_clave"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInicio_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInicio_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaInicio_ff_busA" runat="server"></asp:Label></td></tr>

@@ -37,7 +37,7 @@
   <tr><td><asp:Label ID="lbl_email" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_email" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><asp:RegularExpressionValidator ID="rev_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email"></asp:RegularExpressionValidator></td></tr>
+  <tr><td><asp:RegularExpressionValidator ID="rev_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email" ValidationExpression="\w+([-+.']\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*"></asp:RegularExpressionValidator></td></tr>
   <tr><td><asp:Label ID="lbl_direccion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_direccion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_telefono" runat="server"></asp:Label></td></tr>

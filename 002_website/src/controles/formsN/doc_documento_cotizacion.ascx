@@ -223,7 +223,7 @@
       <asp:Label ID="lbl_costo_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_costo" runat="server" />
       <asp:TextBox ID="txt_costo_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" />
     </td>
@@ -247,7 +247,7 @@
       <asp:Label ID="lbl_trm_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_trm" runat="server" />
       <asp:TextBox ID="txt_trm_bus" runat="server" />
-      <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
+      <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
     </td>

@@ -19,7 +19,7 @@
   <tr><td><asp:Label ID="Label6" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtPeriodo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPeriodo"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><asp:RangeValidator ID="RangeValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPeriodo" Type="String"></asp:RangeValidator></td></tr>
+  <tr><td><asp:RangeValidator ID="RangeValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtPeriodo" Type="Integer" MinimumValue="1" MaximumValue="52"></asp:RangeValidator></td></tr>
   <tr id="tr_motivo" runat="server">
     <td>
       <asp:Label ID="Label7" runat="server"></asp:Label>

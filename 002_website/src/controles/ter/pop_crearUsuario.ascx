@@ -21,13 +21,13 @@
     <td>
       <asp:Label ID="lbl_confirmarContraseña" runat="server"></asp:Label>
       <asp:TextBox ID="txt_confirmarContraseña" runat="server" />
-      <asp:CompareValidator ID="cmv_contraseña" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_contraseña"></asp:CompareValidator>
+      <asp:CompareValidator ID="cmv_contraseña" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_contraseña" ControlToCompare="txt_confirmarContraseña"></asp:CompareValidator>
       <asp:RequiredFieldValidator ID="rfvConfirmar" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_confirmarContraseña"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_email" runat="server"></asp:Label>
       <asp:TextBox ID="txt_email" runat="server" />
       <asp:Label ID="lbl_emailinfo" runat="server"></asp:Label>
       <asp:RequiredFieldValidator ID="rfv_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email"></asp:RequiredFieldValidator>
-      <asp:RegularExpressionValidator ID="rev_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email"></asp:RegularExpressionValidator>
+      <asp:RegularExpressionValidator ID="rev_email" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_email" ValidationExpression="\w+([-+.']\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*"></asp:RegularExpressionValidator>
     </td>
   </tr>
   <tr id="tr_chk" runat="server">

@@ -77,17 +77,17 @@
         <tr><td><asp:Label ID="lbl_recargoNocturno" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_recargoNocturno" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_porcentaje1" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_porcentaje1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoNocturno" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_porcentaje1" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoNocturno" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_recargoNocturno" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoNocturno"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_recargoFestivo" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_recargoFestivo" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_porcentaje2" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_porcentaje2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoFestivo" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_porcentaje2" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoFestivo" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_recargoFestivo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoFestivo"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_recargoSabado" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_recargoSabado" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_porcentaje3" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_porcentaje3" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoSabado" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_porcentaje3" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoSabado" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_recargoSabado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_recargoSabado"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_horaInicioNocturno" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_horaInicioNocturno" runat="server" /></td></tr>
@@ -154,7 +154,7 @@
         <tr><td><asp:CheckBoxList ID="cbl_preferenciaDocumento" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_registrosEnCheckList" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_registrosEnCheckList" runat="server" /></td></tr>
-        <tr><td><asp:RegularExpressionValidator ID="validardorchecks" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosEnCheckList"></asp:RegularExpressionValidator></td></tr>
+        <tr><td><asp:RegularExpressionValidator ID="validardorchecks" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosEnCheckList" ValidationExpression="[1-9][0-9]*"></asp:RegularExpressionValidator></td></tr>
         <tr><td><asp:Label ID="lbl_EquiposPorTercerocomprador" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_EquiposPorTercerocomprador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_enlazarSugeridosOTOrigen" runat="server"></asp:Label></td></tr>
@@ -172,22 +172,22 @@
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_diasAlarmaCotizaciones" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_diasAlarmaCotizaciones" runat="server" /></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_diasAlarmaCotizaciones" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaCotizaciones" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_diasAlarmaCotizaciones" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaCotizaciones" Type="Integer" MinimumValue="0" MaximumValue="365"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_diasAlarmaCotizaciones" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaCotizaciones"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_porcentajeAdministracion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_porcentajeAdministracion" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_porcentaje4" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_porcentajeAdministracion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeAdministracion" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_porcentajeAdministracion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeAdministracion" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeAdministracion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeAdministracion"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_porcentajeImprevistos" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_porcentajeImprevistos" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_porcentaje5" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_porcentajeImprevistos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeImprevistos" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_porcentajeImprevistos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeImprevistos" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeImprevistos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeImprevistos"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_porcentajeUtilidad" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_porcentajeUtilidad" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_porcentaje6" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_costearValorIngreso" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_costearValorIngreso" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
@@ -238,7 +238,7 @@
         <tr><td><asp:RadioButtonList ID="rbl_equipomascontrato" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_diasAlarmaContratos" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_diasAlarmaContratos" runat="server" /></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_diasAlarmaContratos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaContratos" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_diasAlarmaContratos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaContratos" Type="Integer" MinimumValue="0" MaximumValue="365"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_diasAlarmaContratos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaContratos"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_actualizarVisitas" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="chb_actualizarVisitas" runat="server"></asp:CheckBoxList></td></tr>
@@ -273,7 +273,7 @@
         <tr><td><asp:Label ID="lbl_registrosDrop" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_registrosDrop" runat="server" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_registrosDrop" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosDrop"></asp:RequiredFieldValidator></td></tr>
-        <tr><td><asp:RangeValidator ID="rgv_registrosDrop" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosDrop" Type="String"></asp:RangeValidator></td></tr>
+        <tr><td><asp:RangeValidator ID="rgv_registrosDrop" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosDrop" Type="Integer" MinimumValue="1" MaximumValue="1000"></asp:RangeValidator></td></tr>
         <tr><td><asp:Label ID="lbl_correoServidor" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_correoServidor" runat="server" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_correoServidor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_correoServidor"></asp:RequiredFieldValidator></td></tr>
