@@ -95,6 +95,57 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ''' <summary>La marca (span) del validador queda a la vista en la página que devuelve el envío (el servidor la valida como el navegador).</summary>
+        Friend Shared Function f_bol_marcaVisible(ByVal p_str_html As String, ByVal p_str_validador As String) As Boolean
+            Dim l_obj_m As Match = Regex.Match(p_str_html, "<span id=""[^""]*_" & p_str_validador & """([^>]*)>")
+            Return l_obj_m.Success AndAlso Not l_obj_m.Groups(1).Value.Contains("display:none")
+        End Function
+
+        ' Issue 35: cada validador de las pestañas de parámetros admite el valor que su campo significa (y se guarda) y marca uno
+        ' errado; la pestaña Mobile, cuyas listas de formatos el código no llena, guarda sin pedirlas.
+        <Fact>
+        Public Sub Parametros_ValidadoresDeLasPestanas_AdmitenElValorDelCampoYMarcanElErrado()
+            f_obj_sql("update gen_config set descripcion = '' where eid = '01' and descripcion is null")
+            ' pestaña, botón, campo, validador, valor admitido, valor errado, módulo y parámetro de gen_config
+            Dim l_strV_casos As String()() = {
+                New String() {"lnk_ort", "btn_guardarOTS", "txt_recargoNocturno", "rgv_porcentaje1", "35", "150", "ots", "recargoNocturno"},
+                New String() {"lnk_ort", "btn_guardarOTS", "txt_registrosEnCheckList", "validardorchecks", "15", "0", "ots", "registrosEnCheckList"},
+                New String() {"lnk_doc", "btn_guardarDocumentos", "txt_porcentajeUtilidad", "rgv_porcentajeUtilidad", "12,5", "101", "documentos", "prf_cot_por_util"},
+                New String() {"lnk_doc", "btn_guardarDocumentos", "txt_diasAlarmaCotizaciones", "rgv_diasAlarmaCotizaciones", "5", "400", "documentos", "prf_cot_dias_alrm_fech_lim"},
+                New String() {"lnk_con", "btn_guardarContrato", "txt_diasAlarmaContratos", "rgv_diasAlarmaContratos", "30", "x", "con", "diasAlarmaContratos"},
+                New String() {"lnk_otros", "btn_guardarOtros", "txt_registrosDrop", "rgv_registrosDrop", "25", "0", "otros", "cantidadRegistrosDrop"}}
+            Dim l_dic_antes As New Dictionary(Of String, String)
+            For Each l_strV In l_strV_casos
+                l_dic_antes(l_strV(7)) = CStr(f_obj_sql("select valor from gen_config where eid = '01' and config = @c", "@c", l_strV(7)))
+            Next
+            Try
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    Dim l_str_ruta As String = "/forms/gen/maestros.aspx"
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    For Each l_strV In l_strV_casos
+                        l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "",
+                            New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$" & l_strV(0)}, {"__EVENTARGUMENT", ""}})
+                        l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & l_strV(1), New Dictionary(Of String, String) From {{GENERAL & l_strV(2), l_strV(4)}})
+                        Assert.False(f_bol_marcaVisible(l_str_html, l_strV(3)), l_strV(3) & " marca " & l_strV(4))
+                        Assert.Equal(l_strV(4), CStr(f_obj_sql("select valor from gen_config where eid = '01' and modulo = @m and config = @c", "@m", l_strV(6), "@c", l_strV(7))))
+                        l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & l_strV(1), New Dictionary(Of String, String) From {{GENERAL & l_strV(2), l_strV(5)}})
+                        Assert.True(f_bol_marcaVisible(l_str_html, l_strV(3)), l_strV(3) & " no marca " & l_strV(5))
+                    Next
+                    f_obj_sql("delete from gen_config where eid = '01' and modulo = 'mobile'")
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "",
+                        New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$lnk_mob"}, {"__EVENTARGUMENT", ""}})
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "btn_guardarMobile")
+                    Assert.False(f_bol_marcaVisible(l_str_html, "bus_formatoSol_rfvListado") OrElse f_bol_marcaVisible(l_str_html, "bus_formatoOt_rfvListado"))
+                    Assert.NotNull(f_obj_sql("select valor from gen_config where eid = '01' and modulo = 'mobile' and config = 'formatoOT'"))
+                End Using
+            Finally
+                For Each l_par In l_dic_antes
+                    f_obj_sql("update gen_config set valor = @v where eid = '01' and config = @c", "@v", l_par.Value, "@c", l_par.Key)
+                Next
+            End Try
+        End Sub
+
         ' D1: los campos de la OT que la pestaña de parámetros deja sin marcar no se ofrecen en el editor de columnas de la OT.
         <Fact>
         Public Sub Parametros_CamposOT_ElEditorDeColumnasDeLaOTQuitaLosNoMarcados()
