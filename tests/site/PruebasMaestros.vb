@@ -130,6 +130,25 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 35: la tasa del impuesto (rgvImpuesto, sobre el valor y no sobre el nombre) admite un porcentaje, que se guarda,
+        ' y marca uno mayor que 100.
+        <Fact>
+        Public Sub Impuesto_Tasa_AdmiteElPorcentajeYMarcaUnoMayorQue100()
+            Const RUTA As String = "/forms/gen/gen_impuesto.aspx"
+            Const FORM As String = "ctl00$cph_general$gen_impuesto$"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                For Each l_strV In {New String() {"19,5", "False"}, New String() {"150", "True"}}
+                    Dim l_str_impuesto As String = FormularioSitio.f_str_unico("IVA ")
+                    Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar",
+                        New Dictionary(Of String, String) From {{FORM & "txt_impuesto", l_str_impuesto}, {FORM & "txt_valor", l_strV(0)}})
+                    Assert.Equal(CBool(l_strV(1)), PruebasConfiguracion.f_bol_marcaVisible(l_str_html, "rgvImpuesto"))
+                    If l_strV(1) = "False" Then Assert.Equal(19.5, CDbl(ClienteSitio.f_obj_escalar("select valor from gen_impuesto where impuesto = @i", "@i", l_str_impuesto)))
+                Next
+            End Using
+        End Sub
+
         ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
         ' del usuario el orden elegido (cada fila lleva el nombre de su columna en lbl_n_col).
         <Fact>
