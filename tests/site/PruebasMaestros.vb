@@ -149,6 +149,25 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 35: el correo del usuario (rev_email) admite una dirección, y el usuario (sin acceso: el activo pide la licencia)
+        ' se guarda; marca un correo sin dominio.
+        <Fact>
+        Public Sub Usuario_Correo_AdmiteLaDireccionYMarcaUnaSinDominio()
+            Const RUTA As String = "/forms/seg/seg_usuario.aspx"
+            Const FORM As String = "ctl00$cph_general$seg_usuario$"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                For Each l_strV In {New String() {"@prueba.co", "False"}, New String() {"@prueba", "True"}}
+                    Dim l_str_usuario As String = FormularioSitio.f_str_unico("u")
+                    Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                        {FORM & "txt_usuario", l_str_usuario}, {FORM & "txt_nombre", l_str_usuario}, {FORM & "txt_email", l_str_usuario & l_strV(0)}, {FORM & "rbl_accesoActivo", "0"}})
+                    Assert.Equal(CBool(l_strV(1)), PruebasConfiguracion.f_bol_marcaVisible(l_str_html, "rev_email"))
+                    If l_strV(1) = "False" Then Assert.Equal(l_str_usuario & l_strV(0), CStr(ClienteSitio.f_obj_escalar("select email from seg_usuario where usuario = @u", "@u", l_str_usuario)))
+                Next
+            End Using
+        End Sub
+
         ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
         ' del usuario el orden elegido (cada fila lleva el nombre de su columna en lbl_n_col).
         <Fact>
