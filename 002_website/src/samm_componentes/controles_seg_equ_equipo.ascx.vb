@@ -980,7 +980,8 @@ Partial Class controles_seg_equ_equipo
                     ' Without a movement, the equipment's trace rows are read in id order. If none
                     ' exist yet, an initial row is created from the commissioning date, the
                     ' current reading and the first active hour-meter cycle. The cycle is 0 when
-                    ' no cycle exists.
+                    ' no cycle exists. A new equipment is inserted first, so that row is its own.
+                    If a_data_elemento.a_int_id = 0 Then a_str_error = a_data_elemento.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual("equ_equipo"))
                     Dim dtt_movs As DataTable = capadatos.samm_datos.equ_trazabilidad.f_dttequ_trazabilidades(" id_equipo = " & a_data_elemento.a_int_id, "", " id ", samm_web.web.f_str_empresaActual)
                     If dtt_movs.Rows.Count > 0 Then
                         Dim a_int_idTrazainicial As Integer = dtt_movs.Rows(0)("id").ToString

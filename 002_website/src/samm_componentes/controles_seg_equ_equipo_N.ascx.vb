@@ -682,7 +682,7 @@ Partial Class controles_seg_equ_equipo_N
                     s_almacenarCMM(l_obj_equ_equipo, l_str_result)
 
                 Else
-                    l_str_result = l_obj_equ_equipo.f_strActualizar(Nothing)
+                    l_str_result = If(l_obj_equ_equipo.a_int_id = 0, l_obj_equ_equipo.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual("equ_equipo")), l_obj_equ_equipo.f_strActualizar(Nothing))
                     s_almacenarCMM(l_obj_equ_equipo, l_str_result)
 
 
