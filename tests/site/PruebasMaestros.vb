@@ -133,11 +133,13 @@ Namespace sitio_pruebas.maestros
         ' C2: las ventanas nuevas que ocultan una fila al cargar (el nombre de control del atributo, el subtipo de cotización del
         ' tercero, los permisos del estado que se edita, el equipo padre de un modelo que no es del subtipo 11) muestran Guardar fuera de
         ' ella; y tras un envío (elegir el modelo del equipo: la ventana se recarga entera) siguen cargados los scripts que llaman sus
-        ' campos (filtro de números, fecha, fechas del equipo).
+        ' campos (filtro de números, fecha, fechas del equipo). El equipo nuevo con serial, sucursal y lectura se guarda con su traza inicial.
         <Fact>
         Public Sub VentanasNuevo_GuardarFueraDeLasFilasQueOcultanYScriptsTrasUnEnvio()
             Dim l_str_modelo As String = CStr(ClienteSitio.f_obj_escalar("insert into cat_catalogo(eid, uid, active, catalogo, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @m, 0, 0, 0);" &
-                " insert into `cat_catalogo.equipo`(id, eid, uid, active, `catalogo.equipo`) values (last_insert_id(), '01', '', 1, @m); select last_insert_id()", "@m", FormularioSitio.f_str_unico("Modelo ")))
+                " insert into `cat_catalogo.equipo`(id, eid, uid, active, `catalogo.equipo`, manejaHorometro) values (last_insert_id(), '01', '', 1, @m, 1); select last_insert_id()", "@m", FormularioSitio.f_str_unico("Modelo ")))
+            Dim l_str_serial As String = FormularioSitio.f_str_unico("Serie ")
+            Dim l_str_sucursal As String = CStr(ClienteSitio.f_obj_escalar("insert into ter_sucursal (eid, active, sucursal, id_tercero, id_sucursal) values ('01', 1, @s, 0, 0); select last_insert_id()", "@s", l_str_serial))
             Dim l_str_estado As String = CStr(ClienteSitio.f_obj_escalar("select min(id) from doc_estadoTipoDocumento where active = 1 and eid = @e", "@e", "01"))
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
@@ -150,6 +152,11 @@ Namespace sitio_pruebas.maestros
                     {"__EVENTTARGET", "ctl00$cph_general$equ_equipo$bus_catalogo_equipo$drpListado"}, {"ctl00$cph_general$equ_equipo$bus_catalogo_equipo$drpListado", l_str_modelo}})
                 Assert.True(ClienteSitio.f_bol_visible(l_str_equipo, "ctl00_cph_general_equ_equipo_imbGuardar"), "equ_equipo")
                 Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_equipo, "pulsaNumero", "validarFecha", "s_actualizarFechasEquipo"))
+                l_str_equipo = alquiler.f_str_elegir(l_obj, RUTA, l_str_equipo, "bus_sucursal", l_str_sucursal, l_str_serial, alquiler.f_dic_campos(l_str_equipo, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$equ_equipo$txt_equipo_serial", l_str_serial}, {"ctl00$cph_general$equ_equipo$txt_equipo_codigo", l_str_serial}, {"ctl00$cph_general$equ_equipo$txt_horometroActual", "1250"}}))
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_equipo, "ctl00$cph_general$equ_equipo$imbGuardar")
+                Assert.Equal(l_str_sucursal & "|1250|trazainicial|1250", CStr(ClienteSitio.f_obj_escalar("select concat(e.id_sucursal, '|', e.horometroActual, '|', t.trazabilidad, '|', t.horometro)" &
+                    " from equ_equipo e inner join equ_trazabilidad t on t.id_equipo = e.id where e.equipo_serial = @s", "@s", l_str_serial)))
             End Using
         End Sub
 
