@@ -191,6 +191,38 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Pestaña Generar clave de un usuario (perfil que no es el de superadministrador, que solo cambia su propia clave): Guardar
+        ' con las dos claves iguales guarda el hash con que compara el login; distintas, marca cmv_contraseña y no guarda; la clave
+        ' aleatoria la cambia y avisa lo que dijo el correo.
+        <Fact>
+        Public Sub Usuario_GenerarClave_GuardaLaClaveYMarcaLaConfirmacionDistinta()
+            Const RUTA As String = "/forms/seg/seg_usuario.aspx?id="
+            Const FORM As String = "ctl00$cph_general$inc_usuarioGenerarClave$"
+            Dim l_str_usuario As String = FormularioSitio.f_str_unico("gc")
+            ClienteSitio.f_obj_escalar("insert into seg_perfil (id, eid, uid, active, perfil) select max(id) + 1, '01', '', 1, @u from seg_perfil", "@u", l_str_usuario)
+            ClienteSitio.f_obj_escalar("insert into seg_usuario (id, eid, uid, active, nombre, usuario, usuario_codigo, email, id_perfil, clave) select max(id) + 1, '01', '', 1," &
+                " @u, @u, @u, concat(@u, '@prueba.co'), (select id from seg_perfil where perfil = @u), 'X' from seg_usuario", "@u", l_str_usuario)
+            Dim l_str_id As String = CStr(ClienteSitio.f_obj_escalar("select id from seg_usuario where usuario = @u", "@u", l_str_usuario))
+            Dim l_fun_clave As Func(Of String) = Function() CStr(ClienteSitio.f_obj_escalar("select clave from seg_usuario where usuario = @u", "@u", l_str_usuario))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(RUTA & l_str_id)
+                Dim l_str_pestana As String = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_usuarioGenerarClave)&#39;").Groups(1).Value
+                l_str_html = l_obj.f_str_post(RUTA & l_str_id, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_str_pestana}, {"__EVENTARGUMENT", ""}})
+                Dim l_str_distinta As String = FormularioSitio.f_str_enviar(l_obj, RUTA & l_str_id, l_str_html, FORM & "btn_guardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_contraseña", "Nueva123"}, {FORM & "txt_confirmarContraseña", "Nueva124"}})
+                Assert.True(PruebasConfiguracion.f_bol_marcaVisible(l_str_distinta, "cmv_contraseña"))
+                Assert.Equal("X", l_fun_clave())
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA & l_str_id, l_str_html, FORM & "btn_guardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_contraseña", "Nueva123"}, {FORM & "txt_confirmarContraseña", "Nueva123"}})
+                Assert.True(samcore.FabricaCriptografia.f_obj_obtenerCriptografia().f_bol_esIgualTextoHASH("Nueva123", l_fun_clave()))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")))
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA & l_str_id, l_str_html, FORM & "btn_contraseñaAleatoria")
+                Assert.False(samcore.FabricaCriptografia.f_obj_obtenerCriptografia().f_bol_esIgualTextoHASH("Nueva123", l_fun_clave()))
+                Assert.Matches("_lblMensaje"">[^<]+<", l_str_html)
+            End Using
+        End Sub
+
         ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
         ' del usuario el orden elegido (cada fila lleva el nombre de su columna en lbl_n_col).
         <Fact>
