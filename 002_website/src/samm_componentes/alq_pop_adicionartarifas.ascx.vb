@@ -8,14 +8,6 @@ Namespace samm_componentes
 ''' </summary>
 Partial Public Class controles_alq_pop_adicionartarifas
     Inherits Componente
-    Private Property a_int_idalquiler As Integer
-        Get
-            Return CInt(ViewState("a_int_idalquiler"))
-        End Get
-        Set(ByVal p_Value As Integer)
-            ViewState("a_int_idalquiler") = p_Value
-        End Set
-    End Property
     ''' <summary>
     ''' El parámetro es el id del alquiler. Las tarifas son los ítems "otro" con periodo de alquiler, como en la
     ''' búsqueda de tarifas de cada línea de la página.
@@ -23,7 +15,6 @@ Partial Public Class controles_alq_pop_adicionartarifas
     Public Overrides Sub s_establecerParametro(p_str As String)
         MyBase.s_establecerParametro(p_str)
         a_obj_pop.a_str_parametro = p_str
-        a_int_idalquiler = CInt(p_str)
         bus_tarifa.ValorSeleccionado = 0
         bus_tarifa.a_str_filtroTemporal = "periodoalquiler>0"
         bus_tarifa.s_enlazar()
