@@ -44,10 +44,12 @@
           <asp:CheckBox ID="chb_seleccionar" runat="server" Checked='<%# Eval("checked") %>' />
           <asp:HiddenField ID="hdd_iddetalle" runat="server" Value='<%# Eval("id_detalle") %>' /><asp:HiddenField ID="hdd_iditem" runat="server" Value='<%# Eval("id_itemtarifa") %>' />
           <asp:Label ID="lbl_idcatalogo" runat="server" Text='<%# Eval("id_catalogo") %>' style="display:none"></asp:Label> <asp:Label ID="lbl_detalle" runat="server" Text='<%# Eval("detalle") %>'></asp:Label>
+          <asp:Label ID="lbl_despacho" runat="server" Text='<%# Eval("despacho", "{0:dd/MM/yyyy}") %>'></asp:Label> <asp:Label ID="lbl_devolucion" runat="server" Text='<%# Eval("devolucion", "{0:dd/MM/yyyy}") %>'></asp:Label>
           <uc:controles_general_fechaAvanzada ID="fec_ultimaFactura" runat="server" FechaSeleccionada='<%# Eval("fechaUltimaFactura_fh") %>' /> <uc:controles_general_fechaAvanzada ID="fec_facturar" runat="server" FechaSeleccionada='<%# Eval("fechaAFacturar") %>' /> <asp:DropDownList ID="drp_periodoAlquiler" runat="server" /> <asp:Label ID="lbl_periodoalquiler" runat="server" Text='<%# Eval("periodoalquiler") %>' style="display:none"></asp:Label>
           <asp:TextBox ID="txt_valor" runat="server" Columns="8" Text='<%# Eval("valor") %>' /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" TargetControlID="txt_valor" FilterType="Numbers, Custom" />
           <asp:TextBox ID="txt_descuento" runat="server" Columns="4" Text='<%# Eval("porcdto") %>' />
           <asp:TextBox ID="txt_multa" runat="server" Columns="8" Text='<%# Eval("valormulta") %>' /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_multa" runat="server" TargetControlID="txt_multa" FilterType="Numbers, Custom" />
+          <asp:TextBox ID="txt_standBy" runat="server" Columns="4" Text='<%# Eval("standby") %>' />
           <asp:TextBox ID="txt_cantidad" runat="server" Columns="4" Text='<%# Eval("cantidad") %>' /><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" TargetControlID="txt_cantidad" FilterType="Numbers, Custom" />
           <asp:Label ID="lbl_cantidadAlquilada" runat="server" Text='<%# Eval("cantidad") %>'></asp:Label>
           <asp:Label ID="lbl_diascalculo" runat="server" Text='<%# Eval("diascalculo") %>'></asp:Label> <asp:Label ID="lbl_total" runat="server" Text='<%# Eval("total", "{0:N2}") %>'></asp:Label> <asp:Label ID="lbl_totalfac" runat="server"></asp:Label>
