@@ -1527,6 +1527,7 @@ Partial Class forms_alq_liquidacionAlquiler
         Dim dts_detalles As New DataSet
         dts_detalles.Tables.Add(a_dts_detalles.Tables(enu_grupo.repuesto.ToString).Copy)
         dts_detalles.Tables.Add(a_dts_detalles.Tables(enu_grupo.movrepuestos.ToString).Copy)
+        dts_detalles.Tables(1).TableName = "cobro"
         s_verPop(dts_detalles.GetXml(), "alq/pop_detallecobro.ascx", f_str_textoDesdeArchivoRecurso("res_etiquetas_alq", "historialMovimientos"))
 
     End Sub
