@@ -54,6 +54,7 @@ Public Interface ITarifa
     Function f_str_crearTarifas(ByVal p_dtt_tarifas As DataTable, ByVal p_int_idAlquiler As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
     Function f_str_crearTarifasXDefecto(ByVal p_dtt_valores As DataTable, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As String
     Function f_str_eliminarTarifa(ByVal p_int_idTarifa As Integer, ByVal p_int_usuario As Integer) As String
+    Function f_int_crearItemTarifa(ByVal p_int_idAlquiler As Integer, ByVal p_int_idCatalogo As Integer, ByVal p_dbl_valor As Double, ByVal p_dbl_descuento As Double, ByVal p_dbl_iva As Double, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As Integer
     Sub s_calcularValorTarifa(ByVal p_int_idAlquiler As Integer, ByVal p_int_idCatalogo As Integer, ByVal p_int_idTipoCatalogo As Integer, ByVal p_int_idDetalle As Integer, ByRef p_dbl_valor As Double, ByRef p_dbl_descuento As Double)
 End Interface
 
@@ -1494,11 +1495,9 @@ Public Class Tarifa
                 Dim l_int_item As Integer = f_int_valor(l_drw("id_itemdocumento"))
                 Dim l_int_catalogo As Integer = f_int_valor(l_drw("id_catalogo"))
                 Dim l_objV_item() As Object = {"@documento", p_int_idAlquiler, "@catalogo", l_int_catalogo, "@valor", f_dbl_valor(l_drw("valor")), "@descuento", f_dbl_valor(l_drw("descuento")),
-                                               "@iva", f_dbl_valor(l_drw("iva")), "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario, "@id", l_int_item,
-                                               "@item", f_str_valor(f_obj_escalar("select catalogo from cat_catalogo where id = @id", "@id", l_int_catalogo))}
+                                               "@iva", f_dbl_valor(l_drw("iva")), "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario, "@id", l_int_item}
                 If l_int_item = 0 Then
-                    l_int_item = f_int_insertar("insert into doc_itemDocumento (id_documento, id_catalogo, itemDocumento, cantidadPlaneado, valorUnitarioPlaneado, porcdto, porciva, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                                                "values (@documento, @catalogo, @item, 1, @valor, @descuento, @iva, @eid, 1, @fecha, @fecha, @usuario, @usuario)", l_objV_item)
+                    l_int_item = f_int_crearItemTarifa(p_int_idAlquiler, l_int_catalogo, f_dbl_valor(l_drw("valor")), f_dbl_valor(l_drw("descuento")), f_dbl_valor(l_drw("iva")), p_int_usuario, p_str_eid)
                 Else
                     f_int_ejecutar("update doc_itemDocumento set valorUnitarioPlaneado = @valor, porcdto = @descuento, porciva = @iva, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id", l_objV_item)
                 End If
@@ -1515,6 +1514,14 @@ Public Class Tarifa
         Catch ex As Exception
             Return respuesta.fallo.ToString() & "|" & ex.Message
         End Try
+    End Function
+
+    ''' <summary>Ítem del documento de alquiler con el catálogo de la tarifa (su nombre, cantidad 1, valor, descuento e iva). Devuelve su id.</summary>
+    Public Function f_int_crearItemTarifa(ByVal p_int_idAlquiler As Integer, ByVal p_int_idCatalogo As Integer, ByVal p_dbl_valor As Double, ByVal p_dbl_descuento As Double, ByVal p_dbl_iva As Double, ByVal p_int_usuario As Integer, ByVal p_str_eid As String) As Integer Implements ITarifa.f_int_crearItemTarifa
+        Return f_int_insertar("insert into doc_itemDocumento (id_documento, id_catalogo, itemDocumento, cantidadPlaneado, valorUnitarioPlaneado, porcdto, porciva, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                              "values (@documento, @catalogo, @item, 1, @valor, @descuento, @iva, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
+                              "@documento", p_int_idAlquiler, "@catalogo", p_int_idCatalogo, "@item", f_str_valor(f_obj_escalar("select catalogo from cat_catalogo where id = @id", "@id", p_int_idCatalogo)),
+                              "@valor", p_dbl_valor, "@descuento", p_dbl_descuento, "@iva", p_dbl_iva, "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario)
     End Function
 
     ''' <summary>

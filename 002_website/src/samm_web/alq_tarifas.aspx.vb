@@ -249,6 +249,18 @@ Partial Public Class forms_alq_alq_tarifas
     Private Sub s_registrarTarifas()
         lbl_mensaje.Text = ""
         Dim dt_tarifas As DataTable
+        ' Una tarifa que aún no es ítem del alquiler (id_itemdocumento 0) lo es primero, como en la ventana de tarifas de la
+        ' configuración: un ítem por catálogo, con el valor mostrado y el iva del catálogo, para todas las líneas que la llevan.
+        For Each l_row As DataRow In a_dtt_tarifas.Select("id_itemdocumento=0")
+            If CInt(l_row("id_itemdocumento")) = 0 Then
+                Dim l_cat As New cat_catalogo_otro(CInt(l_row("id_catalogo")), -1)
+                Dim l_int_item As Integer = samcore.FabricaTarifa.f_obj_obtenerTarifas.f_int_crearItemTarifa(a_int_alquiler, l_cat.a_int_id, CDbl(l_row("doc_itemdocumento_valorunitarioplaneado")), 0,
+                                                                                                              New gen_impuesto(l_cat.a_int_id_impuesto, -1).a_dbl_valor, f_int_usuarioActual, f_str_empresaActual)
+                For Each l_row_catalogo As DataRow In a_dtt_tarifas.Select("id_itemdocumento=0 and id_catalogo=" & l_cat.a_int_id)
+                    l_row_catalogo("id_itemdocumento") = l_int_item
+                Next
+            End If
+        Next
         dt_tarifas = f_dtt_tarifas()
         ' The whole table is sent at once. Rows that come back with a non-empty "error" column are
         ' listed in the message, one per line.
