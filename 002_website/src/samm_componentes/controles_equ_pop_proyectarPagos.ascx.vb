@@ -113,9 +113,10 @@ Partial Class controles_equ_pop_proyectarPagos
             End If
         End If
         ' The selected values and txt_cada.Text are converted implicitly to Integer, so they must
-        ' hold numbers. An empty string throws on conversion.
+        ' hold numbers. An empty string throws on conversion; the strategy, which a weekly plan
+        ' leaves empty (its list is hidden), goes as 0.
         str_mensaje = f_str_programarPagos(a_int_idRegistro, f_dtt_informacionEquipos(), fec_inicioVisitas.FechaSeleccionada, _
-                                           drp_frecuencia.SelectedValue, drp_estrategia.SelectedValue, txt_cada.Text, int_dia, _
+                                           drp_frecuencia.SelectedValue, Val(drp_estrategia.SelectedValue), txt_cada.Text, int_dia, _
                                            f_int_usuarioActual())
         ' An empty message means no insert returned an error text.
         If str_mensaje = "" Then
@@ -194,6 +195,10 @@ Partial Class controles_equ_pop_proyectarPagos
         Dim datV_fechas As New ArrayList
         Dim str_mensaje As String = ""
         dat_fechaTemp = p_dat_fechaInicio
+        ' The weekday list uses 7 for Sunday, while DayOfWeek uses 0.
+        If p_int_dia = 7 Then
+            p_int_dia = 0
+        End If
         'se itera hasta encontrar el primer dia igual al que se seleccionó
         For i As Integer = 1 To 7
             If dat_fechaTemp.DayOfWeek = p_int_dia Then

@@ -3,7 +3,7 @@
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
-  <tr><td><asp:GridView ID="grd_detalleAlquiler" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /> <asp:TextBox ID="txt_valor" runat="server" /> <asp:Label ID="lbl_id" runat="server"></asp:Label> <asp:Label ID="lbl_periodo" runat="server"></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server"></asp:Label> <asp:Label ID="lbl_fechaUltimaFactura" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+  <tr><td><asp:GridView ID="grd_detalleAlquiler" runat="server"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /> <asp:TextBox ID="txt_valor" runat="server" Text='<%# Eval("valorPeriodo") %>' /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label> <asp:Label ID="lbl_periodo" runat="server" Text='<%# Eval("periodo") %>'></asp:Label> <asp:Label ID="lbl_idEquipo" runat="server" Text='<%# Eval("id_equipo") %>'></asp:Label> <asp:Label ID="lbl_fechaUltimaFactura" runat="server" Text='<%# Eval("fechaultimafactura_fh") %>'></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
   <tr>
     <td>
       <table id="tbl_periodo" runat="server" border="0" cellpadding="2" cellspacing="0">
@@ -12,7 +12,7 @@
             <asp:Label ID="Label3" runat="server"></asp:Label>
             <uc:controles_general_fechaAvanzada ID="fec_inicioVisitas" runat="server" />
             <asp:Label ID="lbl_frecuencia" runat="server"></asp:Label>
-            <asp:DropDownList ID="drp_frecuencia" runat="server"></asp:DropDownList>
+            <asp:DropDownList ID="drp_frecuencia" runat="server"><asp:ListItem Value="" Text="<%$ Resources:res_controles, seleccione %>" /><asp:ListItem Value="1" Text="<%$ Resources:res_controles, semanal %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_controles, mensual %>" /></asp:DropDownList>
             <asp:RequiredFieldValidator ID="rfv_frecuencia" runat="server" Display="Dynamic" Text="*" ControlToValidate="drp_frecuencia"></asp:RequiredFieldValidator>
             <asp:Label ID="lbl_cada" runat="server"></asp:Label>
             <asp:TextBox ID="txt_cada" runat="server" />
