@@ -117,12 +117,16 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G6, a todas las líneas: la ventana de bti_agregartodos aceptada sin tarifa avisa y no agrega nada; con la tarifa del
-        ''' documento y el tipo Produccion la agrega a las dos líneas del alquiler y, al aceptar la página, cada una guarda su alq_tarifa.
+        ''' G6, a todas las líneas: la ventana de bti_agregartodos aceptada sin tarifa avisa y no agrega nada; con una tarifa
+        ''' general que aún no es ítem del alquiler y el tipo Produccion la agrega a las dos líneas y, al aceptar la página,
+        ''' queda como un ítem nuevo del alquiler, con una alq_tarifa de cada línea ligada a él.
         ''' </summary>
         <Fact>
         Public Sub Tarifas_AgregarATodas_UnaTarifaEnCadaLinea()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            Dim l_str_general As String = f_str_unico("TarifaAlq")
+            Dim l_int_general As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_general, "precioVenta", 800, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.otro", l_int_general, "periodoAlquiler", 2, "catalogo.otro", l_str_general)
             Dim l_int_andamio As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("AndamioAlq"), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
             Dim l_int_detalle2 As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal,
                                                            "id_catalogo", l_int_andamio, "esSerializado", 0, "estadoalquiler", 2, "detalleAlquiler_codigo", "Alquilado", "id_tercero", 0,
@@ -139,16 +143,18 @@ Namespace sitio_pruebas.alquiler
                 Assert.DoesNotMatch("grv_tarifas_ctl02_lbl_tarifa", l_str_html)
 
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tipotarifa", "2", "Produccion")
-                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tarifa", CStr(l_obj_alq.a_int_tarifa), l_obj_alq.a_str_tarifa)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tarifa", CStr(l_int_general), l_str_general)
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
-                Assert.Equal(2, Regex.Matches(l_str_html, "grv_tarifas_ctl02_lbl_tarifa"">Tarifa<").Count)
+                Assert.Equal(2, Regex.Matches(l_str_html, "grv_tarifas_ctl02_lbl_tarifa"">" & l_str_general & "<").Count)
                 l_str_boton = f_str_nombreControl(l_str_html, "cph_general$bti_aceptar")
                 f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
             End Using
 
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento WHERE id_documento = @p0 AND id_catalogo = @p1", l_obj_alq.a_int_alquiler, l_int_general)))
+            Dim l_int_item As Integer = CInt(f_obj_escalar("SELECT id FROM doc_itemDocumento WHERE id_documento = @p0 AND id_catalogo = @p1", l_obj_alq.a_int_alquiler, l_int_general))
             For Each l_int_detalle As Integer In {l_obj_alq.a_int_detalle, l_int_detalle2}
                 Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tarifa WHERE active = 1 AND id_detallealquiler = @p0 AND id_itemdocumento = @p1 AND id_tipotarifa = 2",
-                                                   l_int_detalle, l_obj_alq.a_int_itemTarifa)))
+                                                   l_int_detalle, l_int_item)))
             Next
         End Sub
 
@@ -709,18 +715,29 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' G8: la liquidación del alquiler muestra en el grupo de equipos la línea despachada con los días del periodo por
-        ''' liquidar (mes vencido: del inicio de facturación a hoy) y su total a la tarifa diaria. Los botones Detalle de los
-        ''' grupos abren el historial de movimientos: el de repuestos lista la línea del repuesto.
+        ''' liquidar (mes vencido: del inicio de facturación a hoy) y su total a la tarifa diaria (ítem "otro" del documento,
+        ''' que las dos líneas de repuestos también tienen). Los botones Detalle de los grupos abren el historial de
+        ''' movimientos: el de repuestos lista cada línea con su periodo cobrado. Marcadas las dos líneas de repuestos, con
+        ''' una liquidación nueva de su subtipo y la sucursal del cliente, Liquidar deja el periodo liquidado de cada una.
         ''' </summary>
         <Fact>
         Public Sub Liquidacion_MuestraLaLineaConSusDiasPorLiquidar()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
             s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
+            s_ejecutar("UPDATE cat_catalogo SET id_tipoCatalogo = @p0 WHERE id = @p1", CInt(samm_logica.enu_tipoCatalogo.Otro), l_obj_alq.a_int_tarifa)
             s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
             f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
-            Dim l_str_repuesto As String = f_str_unico("AndamioLiq")
-            f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "esSerializado", 0, "estadoalquiler", 2, "cantidadSolicitada", 3, "cantidadalquilada", "3",
-                           "id_catalogo", f_int_insertar("cat_catalogo", "catalogo", l_str_repuesto, "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0), "fechaDespacho_ff", Today.AddDays(-9), "fechaInicioFactura_fh", Today.AddDays(-9), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            Dim l_strV_repuestos() As String = {f_str_unico("AndamioLiq"), f_str_unico("PuntalLiq")}
+            Dim l_lst_lineas As New List(Of Integer)
+            For l_int_i As Integer = 0 To 1
+                l_lst_lineas.Add(f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "esSerializado", 0, "estadoalquiler", 2, "cantidadSolicitada", 3, "cantidadalquilada", "3",
+                               "id_catalogo", f_int_insertar("cat_catalogo", "catalogo", l_strV_repuestos(l_int_i), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0), "fechaDespacho_ff", Today.AddDays(-9 + 5 * l_int_i),
+                               "fechaInicioFactura_fh", Today.AddDays(-9 + 5 * l_int_i), "fechaUltimaFactura_fh", New Date(1900, 1, 1)))
+                f_int_insertar("alq_tarifa", "id_detallealquiler", l_lst_lineas(l_int_i), "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            Next
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 4, "tipoDocumento", "Cotización", "tipoDocumento_codigo", "COT")
+            Dim l_str_subtipo As String = f_str_unico("Liquidacion")
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 4, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "LIQ", "consecutivo", 1)
             Dim l_str_ruta As String = "/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -735,8 +752,24 @@ Namespace sitio_pruebas.alquiler
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_equipos, l_obj_alq.a_str_equipo))
                 Dim l_str_repuestos As String = f_str_ventana(l_obj, l_str_ruta, l_str_html, f_str_nombreControl(l_str_html, "$btn_detalle"))
                 Assert.StartsWith(l_str_historial, l_str_repuestos)
-                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_repuestos, l_str_repuesto))
+                For l_int_i As Integer = 0 To 1
+                    Assert.Matches("(?s)_grd_detalle""[^>]*>((?!</table>).)*<td>" & l_lst_lineas(l_int_i) & "</td><td>0</td><td>" & l_strV_repuestos(l_int_i) & "</td>", l_str_repuestos)
+                Next
+
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", f_str_nombreControl(l_str_html, "$drp_preliquidaciones")}, {"__EVENTARGUMENT", ""}, {f_str_nombreControl(l_str_html, "$drp_preliquidaciones"), "-1"}}))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_succliente", CStr(l_obj_alq.a_int_sucursal), l_obj_alq.a_str_sucursal, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_liquidar As String = f_str_nombreControl(l_str_html, "$btn_liquidar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grd_repuesto$ctl02$chb_seleccionar"), "on"}, {f_str_nombreControl(l_str_html, "grd_repuesto$ctl03$chb_seleccionar"), "on"},
+                    {l_str_liquidar & ".x", "2"}, {l_str_liquidar & ".y", "2"}}))
+                Assert.Contains(ClienteSitio.f_str_textoRecurso("res_etiquetas_alq", "liquidacioncreada"), l_str_html)
             End Using
+
+            For l_int_i As Integer = 0 To 1
+                Assert.Equal(Today.AddDays(-9 + 5 * l_int_i), CDate(f_obj_escalar("SELECT fechaInicio_fh FROM alq_detalleLiquidacion WHERE active = 1 AND id_detalleAlquiler = @p0", l_lst_lineas(l_int_i))))
+            Next
         End Sub
 
         ''' <summary>
