@@ -96,6 +96,7 @@ Partial Public Class forms_gen_maestros
                         lbl_urlPbi.ToolTip = str_descripcion
 
                     Case enu_config.textoMapearMime.ToString()
+                        rbl_mapeoMimeRegistro.SelectedValue = str_valor
 
                 End Select
             Next

@@ -201,6 +201,10 @@ Partial Class forms_gen_maestros
                 End If
             Next
         End If
+        ' Bound with the tab, after the stored formats are set, as s_cargarAlquiler binds its warehouse: the tab
+        ' was hidden when the page first loaded, so the controls did not bind themselves.
+        bus_formatoSol.s_enlazar()
+        bus_formatoOt.s_enlazar()
     End Sub
 
     Sub s_inicializarControlesMobile()

@@ -12,7 +12,7 @@
   <tr><td><asp:Label ID="lblPrueba" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="busPrueba" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblTipoDetalleActividad" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rblTipoDetalle" runat="server" AutoPostBack="true"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rblTipoDetalle" runat="server" AutoPostBack="true"><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, repuesto %>" /><asp:ListItem Value="1" Text="<%$ Resources:res_campoGrilla, cat_soporteactividad_id_cargo %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lblCargo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="busCargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblRepuestoActividad" runat="server"></asp:Label></td></tr>

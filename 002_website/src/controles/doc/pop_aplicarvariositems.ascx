@@ -19,7 +19,7 @@
   <tr><td><asp:Label ID="lbl_incoterm" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_incoterm" a_str_tabla="doc_incoterm" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_costear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>

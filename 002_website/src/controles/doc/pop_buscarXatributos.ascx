@@ -55,7 +55,7 @@
   <tr><td><asp:Label ID="lbl_zona" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_taller" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rdl_taller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rdl_taller" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_catalogo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo" a_str_tabla="cat_catalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_proveedor" runat="server"></asp:Label></td></tr>

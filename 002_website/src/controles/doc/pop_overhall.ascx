@@ -5,10 +5,10 @@
 <%@ Register Src="~/controles/general/textoAvanzado.ascx" TagPrefix="uc" TagName="controles_general_textoAvanzado" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lbl_reparar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_reparar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_reparar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfvRepara" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_reparar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_reiniciar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_reiniciar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_reiniciar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfvReiniciar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_reiniciar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_nuevoHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nuevoHorometro" runat="server" /></td></tr>

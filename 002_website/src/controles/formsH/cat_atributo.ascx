@@ -16,10 +16,10 @@
   <tr><td><asp:Label ID="lbl_id_seccionAtributo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_seccionAtributo" a_str_tabla="cat_seccionAtributo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esVariable" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esVariable" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esVariable" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esVariable" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esVariable"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_resaltado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_resaltado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_resaltado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_resaltado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_resaltado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_valorMinimo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorMinimo_busDesde" runat="server"></asp:Label></td></tr>
@@ -44,7 +44,7 @@
       <asp:Label ID="lbl_nombreControl" runat="server"></asp:Label>
       <asp:TextBox ID="txt_nombreControl" runat="server" />
       <asp:Label ID="lbl_esObligatorio" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esObligatorio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esObligatorio"></asp:RequiredFieldValidator>
     </td>
   </tr>

@@ -30,7 +30,7 @@
   <tr><td><asp:TextBox ID="txt_dias_garantia" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_dias_garantia" /></td></tr>
   <tr><td><asp:Label ID="lbl_esProductiva" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esProductiva" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esProductiva" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_duracionEstimada" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_duracionEstimada_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_duracionEstimada_busA" runat="server"></asp:Label></td></tr>
@@ -50,7 +50,7 @@
   <tr><td><asp:Label ID="lbl_descripcion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_descripcion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_bloquearCostear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -41,12 +41,12 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" TargetControlID="txt_tiempoConsecucion" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" TargetControlID="txt_tiempoConsecucion_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esNacional" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esNacional" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esNacional"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_descripcion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_descripcion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_bloquearCostear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -34,10 +34,10 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_enTaller" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_detieneEquipos" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_detieneEquipos" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_detieneEquipos" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_detieneEquipos" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_detieneEquipos"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_horasDetencion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_horasDetencion_busDesde" runat="server"></asp:Label></td></tr>
@@ -67,17 +67,17 @@
   <tr id="Tr2" runat="server">
     <td>
       <asp:Label ID="lbl_esNacional" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esNacional" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esNacional"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_facturaTodo" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_facturaTodo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_facturaTodo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_facturaTodo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_facturaTodo"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_descripcion" runat="server"></asp:Label>
       <uc:controles_general_textoAvanzado ID="txt_descripcion" runat="server" />
       <asp:Label ID="lbl_bloquearCostear" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_bloquearCostear" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:Label ID="lbl_proyectar" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_proyectar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_proyectar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_proyectar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_proyectar"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_periodoDias" runat="server"></asp:Label>
       <asp:Label ID="lbl_periodoDias_busDesde" runat="server"></asp:Label>
@@ -96,9 +96,9 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" TargetControlID="txt_periodoHoras" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" TargetControlID="txt_periodoHoras_bus" />
       <asp:Label ID="lbl_esCiclico" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esCiclico" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esCiclico" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:Label ID="lbl_incluirMenores" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_incluirMenores" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_incluirMenores" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:Label ID="lbl_modoAjuste" runat="server"></asp:Label>
       <asp:DropDownList ID="drp_modoAjuste" runat="server"></asp:DropDownList>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />

@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_tarifa_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tarifa_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_estrategia" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:DropDownList ID="drp_estrategia" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_estrategia" runat="server" AutoPostBack="true"><asp:ListItem Value="0" Text="<%$ Resources:res_controles, seleccione %>" /><asp:ListItem Value="1" Text="<%$ Resources:res_controles, capacidad %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_controles, hora %>" /></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_id_cargo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_atributo" runat="server"></asp:Label></td></tr>
@@ -30,11 +30,11 @@
   <tr><td><asp:Label ID="lbl_id_catalogo_equipo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_incluyeRepuestos" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_incluyeRepuestos" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_incluyeRepuestos" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_externo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_externo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_externo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_taller" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_taller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_taller" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_precio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precio_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precio_busA" runat="server"></asp:Label></td></tr>
@@ -44,7 +44,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precio" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio_bus" runat="server" TargetControlID="txt_precio_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorPorUnidad" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_valorPorUnidad" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_valorPorUnidad" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valorPorUnidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_valorPorUnidad"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_minimo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_minimo_busDesde" runat="server"></asp:Label></td></tr>

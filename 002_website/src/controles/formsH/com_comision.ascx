@@ -32,7 +32,7 @@
   <tr><td><asp:Label ID="lbl_id_subTipoCatalogo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipoCatalogo" a_str_tabla="cat_subTipoCatalogo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_costear" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_costear" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_costear" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_costear"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_nivelNegocio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_nivelNegocio_busDesde" runat="server"></asp:Label></td></tr>

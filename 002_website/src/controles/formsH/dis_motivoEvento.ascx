@@ -13,13 +13,13 @@
   <tr><td><asp:Label ID="lbl_motivoEvento_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_motivoEvento_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_responsableServicio" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_responsableServicio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_responsableServicio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_responsableServicio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_responsableServicio"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_VaradaProduccion" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_VaradaProduccion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_VaradaProduccion" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_VaradaProduccion" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_VaradaProduccion"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esFalla" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esFalla" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esFalla" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esFalla" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esFalla"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -58,9 +58,9 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante" runat="server" TargetControlID="txt_porcentajeFabricante" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante_bus" runat="server" TargetControlID="txt_porcentajeFabricante_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_segunTempario" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_segunTempario" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_segunTempario" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_distribuyeCentros" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_distribuyeCentros" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_distribuyeCentros" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_id_motivoCancelacion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_motivoCancelacion" a_str_tabla="ort_motivoCancelacion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label></td></tr>
@@ -167,7 +167,7 @@
       <asp:TextBox ID="txt_duracionEstimada" runat="server" />
       <asp:TextBox ID="txt_reclamacionFabrica" runat="server" />
       <uc:controles_busquedaAvanzada ID="bus_contrato" a_str_tabla="cnt_contrato" runat="server" />
-      <asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:Label ID="lbl_documento_codigo" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_departamentoSolicitud" runat="server"></asp:Label>

@@ -47,7 +47,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias" runat="server" TargetControlID="txt_dias" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias_bus" runat="server" TargetControlID="txt_dias_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_consignado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_consignado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_consignado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_consignado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_consignado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_concepto" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_concepto" runat="server" /></td></tr>

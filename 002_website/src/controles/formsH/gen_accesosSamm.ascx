@@ -16,13 +16,13 @@
   <tr><td><asp:TextBox ID="txt_direccionIP" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_direccionIP" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_direccionIP"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esHijo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esHijo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esHijo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esHijo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esHijo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esSalida" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esSalida" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esSalida" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esSalida" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esSalida"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_edita" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_edita" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_edita" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_edita" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_edita"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

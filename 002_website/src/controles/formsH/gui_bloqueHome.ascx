@@ -34,13 +34,13 @@
   <tr><td><asp:TextBox ID="txt_colorModulo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_colorModulo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_colorModulo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esGenerico" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esGenerico" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esGenerico" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esGenerico" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esGenerico"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje_estrategia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_filtro" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_filtro" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_actualizacion" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_actualizacion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_actualizacion" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

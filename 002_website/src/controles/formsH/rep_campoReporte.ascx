@@ -24,10 +24,10 @@
   <tr><td><asp:TextBox ID="txt_valorDefecto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valorDefecto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valorDefecto"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esParametro" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esParametro" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esParametro" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esParametro" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esParametro"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esSerie" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esSerie" runat="server"></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esSerie" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esSerie" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esSerie"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

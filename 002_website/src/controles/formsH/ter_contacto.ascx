@@ -34,7 +34,7 @@
   <tr><td><asp:Label ID="lbl_telefonoMovil" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_telefonoMovil" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_accesoActivo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_accesoActivo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_accesoActivo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -28,10 +28,10 @@
       <asp:Label ID="lbl_id_seccionAtributo" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_seccionAtributo" a_str_tabla="cat_seccionAtributo" runat="server" />
       <asp:Label ID="lbl_esVariable" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esVariable" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esVariable" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esVariable" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esVariable"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_resaltado" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_resaltado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_resaltado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_resaltado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_resaltado"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_valorMinimo" runat="server"></asp:Label>
       <asp:Label ID="lbl_valorMinimo_busDesde" runat="server"></asp:Label>
@@ -48,7 +48,7 @@
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_ValorMaximo" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo_bus" runat="server" TargetControlID="txt_ValorMaximo_bus" />
       <asp:Label ID="lbl_esObligatorio" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esObligatorio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esObligatorio"></asp:RequiredFieldValidator>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />

@@ -33,10 +33,10 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionEstimada_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionEstimada_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_enTaller" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_detieneEquipos" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_detieneEquipos" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_detieneEquipos" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_detieneEquipos" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_detieneEquipos"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_horasDetencion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_horasDetencion_busDesde" runat="server"></asp:Label></td></tr>
@@ -53,10 +53,10 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precioVenta_bus" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precioVenta_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_facturaTodo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_facturaTodo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_facturaTodo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_facturaTodo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_facturaTodo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_proyectar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_proyectar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_proyectar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_proyectar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_proyectar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_periodoDias" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_periodoDias_busDesde" runat="server"></asp:Label></td></tr>
@@ -75,9 +75,9 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" TargetControlID="txt_periodoHoras" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" TargetControlID="txt_periodoHoras_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esCiclico" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esCiclico" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esCiclico" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_incluirMenores" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_incluirMenores" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_incluirMenores" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_modoAjuste" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_modoAjuste" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>

@@ -22,7 +22,7 @@
   <tr><td><asp:Label ID="lbl_contacto" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_contacto" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_recordar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_recordar" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_recordar" runat="server" AutoPostBack="true"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr id="tr_opcionRecordar" runat="server">
     <td>
       <asp:Label ID="lbl_siguienteDocumento" runat="server"></asp:Label>

@@ -181,7 +181,7 @@
                   <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
                   <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
                   <asp:Label ID="lbl_solucionTelefonica" runat="server"></asp:Label>
-                  <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"></asp:RadioButtonList>
+                  <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
                   <asp:Label ID="lbl_estados" runat="server"></asp:Label>
                   <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
                   <asp:ValidationSummary ID="vlsFormulario" runat="server" />

@@ -18,10 +18,10 @@
   <tr><td><asp:Label ID="lbl_id_tipoDocumento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_afectaIndicador" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_afectaIndicador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_afectaIndicador" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_afectaIndicador" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_afectaIndicador"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_editaDocumento" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_editaDocumento" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_editaDocumento" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_editaDocumento" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_editaDocumento"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_Orden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_Orden_busDesde" runat="server"></asp:Label></td></tr>
@@ -32,17 +32,17 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Orden" runat="server" TargetControlID="txt_Orden" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Orden_bus" runat="server" TargetControlID="txt_Orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_puedeRegresar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_puedeRegresar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_puedeRegresar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_puedeRegresar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_puedeRegresar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_color" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_paletaColores ID="paleta_color" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_afectaInventario" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_afectaInventario" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_afectaInventario" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_afectaInventario" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_afectaInventario"></asp:RequiredFieldValidator></td></tr>
   <tr id="tr_permisos" runat="server">
     <td>
       <asp:Label ID="lbl_permisos" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_permisos" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_permisos" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_permisos" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_permisos"></asp:RequiredFieldValidator>
     </td>
   </tr>
@@ -57,10 +57,10 @@
       <asp:Label ID="lbl_tiempoEjecucion" runat="server"></asp:Label>
       <asp:TextBox ID="txt_tiempoEjecucion" runat="server" />
       <asp:Label ID="lbl_observacionesObligatorio" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_observacionesObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_observacionesObligatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_observacionesObligatorio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_observacionesObligatorio"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_motivosObligatorio" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_motivosObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_motivosObligatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
       <samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" />
       <asp:HiddenField ID="hddEstadoFormulario" runat="server" />

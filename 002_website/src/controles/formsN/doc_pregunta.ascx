@@ -22,7 +22,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_activa" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_activa" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_activa" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_activa" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_activa"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_valor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valor_busDesde" runat="server"></asp:Label></td></tr>

@@ -13,7 +13,7 @@
   <tr><td><asp:Label ID="lbl_tipoServicio_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tipoServicio_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_tieneGarantia" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_tieneGarantia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_tieneGarantia" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_diasGarantia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_diasGarantia_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_diasGarantia_busA" runat="server"></asp:Label></td></tr>

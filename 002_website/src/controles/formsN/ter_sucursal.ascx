@@ -44,13 +44,13 @@
   <tr><td><asp:Label ID="lbl_sucursales" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_paraVenta" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_paraVenta" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_paraVenta" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_paraVenta" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraVenta"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_paraSoporte" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_paraSoporte" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_paraSoporte" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_paraSoporte" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraSoporte"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_paraAlquiler" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_paraAlquiler" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_paraAlquiler" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_paraAlquiler" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraAlquiler"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

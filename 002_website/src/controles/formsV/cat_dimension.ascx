@@ -13,13 +13,13 @@
   <tr><td><asp:Label ID="lbl_dimension_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_dimension_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_aplicaEnX" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnX" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnX" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaEnX" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaEnX"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_aplicaEnY" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnY" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnY" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaEnY" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaEnY"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_aplicaEnZ" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnZ" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_aplicaEnZ" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_aplicaEnZ" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_aplicaEnZ"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_listaPrecio_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_listaPrecio_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esPrivado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esPrivado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esPrivado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esPrivado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esPrivado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_moneda_listaprecio" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_moneda_listaprecio" a_str_tabla="gen_moneda" runat="server" /></td></tr>
@@ -25,7 +25,7 @@
   <tr><td><asp:TextBox ID="txt_porcentajeDescuento_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeDescuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeDescuento"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_paraCompra" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_paraCompra" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_paraCompra" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_paraCompra" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraCompra"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

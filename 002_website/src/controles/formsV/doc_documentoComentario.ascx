@@ -17,7 +17,7 @@
   <tr><td><asp:Label ID="lbl_comentario" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_comentario" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_recordar" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_recordar" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_recordar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_recordar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_recordar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_documento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" /></td></tr>

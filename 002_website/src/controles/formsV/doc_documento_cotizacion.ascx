@@ -48,7 +48,7 @@
   <tr id="tr_esAIU" runat="server">
     <td>
       <asp:Label ID="lbl_esAIU" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_esAIU" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_esAIU" runat="server" AutoPostBack="true"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esAIU" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esAIU"></asp:RequiredFieldValidator>
     </td>
   </tr>

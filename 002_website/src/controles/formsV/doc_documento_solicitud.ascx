@@ -91,7 +91,7 @@
       <uc:controles_general_textoAvanzado ID="txt_notas" runat="server" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
-      <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_solucionTelefonica" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:Panel ID="pan_formulario" runat="server"></asp:Panel>
       <ajaxToolkit:ToggleButtonExtender ID="ToggleButtonExtender1" runat="server" TargetControlID="chb_ayudaCampo" ImageWidth="16" ImageHeight="16" />
       <asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label>

@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_evaluacion_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_evaluacion_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_activa" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_activa" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_activa" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_activa" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_activa"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_subTipodocumento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_subTipodocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>

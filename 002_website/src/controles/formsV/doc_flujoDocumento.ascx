@@ -14,7 +14,7 @@
   <tr><td><asp:Label ID="lbl_flujoDocumento_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_flujoDocumento_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_restrictivo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_restrictivo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_restrictivo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_restrictivo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_restrictivo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento_origen" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento_origen" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
@@ -25,13 +25,13 @@
   <tr><td><asp:Label ID="lbl_id_estadoTipoDocumento_resultado" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_estadoTipoDocumento_resultado" a_str_tabla="doc_estadoTipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_replicarItems" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:DropDownList ID="drp_replicarItems" runat="server"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_replicarItems" runat="server"><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas_doc, ninguno %>" /><asp:ListItem Value="1">Actividades e ítems: ejecución</asp:ListItem><asp:ListItem Value="2">Actividades: ejecución; ítems: plan</asp:ListItem><asp:ListItem Value="3">Actividades e ítems: plan</asp:ListItem><asp:ListItem Value="4">Actividades: plan; ítems: ejecución</asp:ListItem></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_replicarItemsActividades" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:DropDownList ID="drp_replicarItemsActividades" runat="server"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drp_replicarItemsActividades" runat="server"><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas_doc, ninguno %>" /><asp:ListItem Value="1">Actividades e ítems: ejecución</asp:ListItem><asp:ListItem Value="2">Actividades: ejecución; ítems: plan</asp:ListItem><asp:ListItem Value="3">Actividades e ítems: plan</asp:ListItem><asp:ListItem Value="4">Actividades: plan; ítems: ejecución</asp:ListItem></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_replicaComentario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_comentario" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:Label ID="lbl_replicarAtributos" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_replicarAtributos" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_replicarAtributos" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_replicarAtributos" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_replicarAtributos"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -14,12 +14,12 @@
   <tr><td><asp:Label ID="lbl_bodega_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_bodega_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_salidaEnRojo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_salidaEnRojo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_salidaEnRojo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_salidasEnRojo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_salidaEnRojo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_localizacion" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_localizacion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_localizacion" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_localizacion"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -29,7 +29,7 @@
   <tr><td><asp:Label ID="lbl_toolTip" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_toolTip" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esMenu" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esMenu" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esMenu" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esMenu" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esMenu"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_nombreControl" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nombreControl" runat="server" /></td></tr>
@@ -44,7 +44,7 @@
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esMVC" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rdl_esmvc" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rdl_esmvc" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esmevc" runat="server" Display="Dynamic" Text="*" ControlToValidate="rdl_esmvc"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -13,7 +13,7 @@
   <tr><td><asp:Label ID="lbl_departamentoSolicitud_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_departamentoSolicitud_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_recibeSolicitudes" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_recibeSolicitudes" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_recibeSolicitudes" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_recibeSolicitudes" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_recibeSolicitudes"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

@@ -13,7 +13,7 @@
   <tr><td><asp:Label ID="lbl_motivoCancelacion_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_motivoCancelacion_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_responsableServicio" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_responsableServicio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_responsableServicio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_tipoProgramacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_disponible_tipoProgramacion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chk_disponible_tipoProgramacion" runat="server" /></td></tr>

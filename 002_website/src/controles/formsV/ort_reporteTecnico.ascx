@@ -22,7 +22,7 @@
   <tr id="tr_tecnicos" runat="server">
     <td>
       <asp:Label ID="lblTecnicos" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" OnSelectedIndexChanged="rblFiltroTecnicos_SelectedIndexChanged" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" OnSelectedIndexChanged="rblFiltroTecnicos_SelectedIndexChanged" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="3">3</asp:ListItem></asp:RadioButtonList>
       <asp:CheckBoxList ID="cbl_tecnicos" runat="server"></asp:CheckBoxList>
       <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" a_str_tabla="seg_usuario" runat="server" />
     </td>

@@ -13,13 +13,13 @@
   <tr><td><asp:Label ID="lbl_cargo_codigo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_cargo_codigo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esTecnico" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esTecnico" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esTecnico" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_esComercial" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esComercial" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esComercial" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_esCoordinador" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esCoordinador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esCoordinador" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_esAdministrativo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esAdministrativo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esAdministrativo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_valorHora" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorHora_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorHora_busA" runat="server"></asp:Label></td></tr>

@@ -18,13 +18,13 @@
   <tr><td><asp:Label ID="lbl_subtipo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busm_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mostrarBotones" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_mostrarBotones" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_mostrarBotones" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_mostrarBotones" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_mostrarBotones"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_paraCliente" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_paraCliente" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_paraCliente" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_paraCliente" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraCliente"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_paraProveedor" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_paraProveedor" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_paraProveedor" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_paraProveedor" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraProveedor"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

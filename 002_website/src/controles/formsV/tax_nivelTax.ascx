@@ -25,7 +25,7 @@
   <tr><td><asp:TextBox ID="txt_columnaPrincipal" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_columnaPrincipal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_columnaPrincipal"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esEquipo" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esEquipo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esEquipo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esEquipo" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esEquipo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

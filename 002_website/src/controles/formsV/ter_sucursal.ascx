@@ -42,21 +42,21 @@
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_paraVenta" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_paraVenta" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_paraVenta" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_paraVenta" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraVenta"></asp:RequiredFieldValidator>
     </td>
   </tr>
   <tr id="Tr2" runat="server">
     <td>
       <asp:Label ID="lbl_paraSoporte" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_paraSoporte" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_paraSoporte" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_paraSoporte" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraSoporte"></asp:RequiredFieldValidator>
     </td>
   </tr>
   <tr id="Tr3" runat="server">
     <td>
       <asp:Label ID="lbl_paraAlquiler" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rbl_paraAlquiler" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rbl_paraAlquiler" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_paraAlquiler" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_paraAlquiler"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_id_estadoTercero" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_estadoTercero" a_str_tabla="ter_estadoTercero" runat="server" />

@@ -11,7 +11,7 @@
   <tr><td><asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" /></td></tr>
   <tr><td><asp:Label ID="lbl_esProspecto" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esProspecto" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esProspecto" runat="server" AutoPostBack="true"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esProspecto" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esProspecto"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_tercero" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tercero" runat="server" /></td></tr>
@@ -42,19 +42,19 @@
   <tr><td><asp:Label ID="lbl_id_sector" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_sector" a_str_tabla="ter_sector" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_esCliente" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esCliente" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esCliente" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esCliente" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esCliente"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esProveedor" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esProveedor" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esProveedor" runat="server" AutoPostBack="true"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esProveedor" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esProveedor"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esTransportador" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esTransportador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esTransportador" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esTransportador" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esTransportador"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esFabricante" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esFabricante" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esFabricante" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esFabricante" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esFabricante"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_esEmpresaPropia" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_esEmpresaPropia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_esEmpresaPropia" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esEmpresaPropia" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esEmpresaPropia"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_direccion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_direccion" runat="server" /></td></tr>

@@ -15,7 +15,7 @@
     <tr><td><asp:RadioButtonList ID="rbl_porcentajeOrValor" runat="server" AutoPostBack="true"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
     <tr><td><asp:Label ID="lbl_salariominimo" runat="server"></asp:Label></td></tr>
     <tr><td><asp:TextBox ID="txt_salariominimo" runat="server" /></td></tr>
-    <tr><td><asp:DropDownList ID="drp_columna" runat="server"></asp:DropDownList></td></tr>
+    <tr><td><asp:DropDownList ID="drp_columna" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_controles, cliente %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_controles, proveedor %>" /><asp:ListItem Value="3" Text="<%$ Resources:res_controles, otros %>" /></asp:DropDownList></td></tr>
     <tr><td><samm:BotonImagen ID="bti_autocompletar" runat="server" SkinID="Aplicar" /></td></tr>
     <tr><td><asp:Panel ID="Panel1" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_centroCosto" runat="server"></asp:Label></td></tr>

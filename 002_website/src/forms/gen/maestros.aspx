@@ -18,9 +18,9 @@
         <tr><td><asp:Label ID="lbl_nivelXDefecto" runat="server"></asp:Label></td></tr>
         <tr><td><asp:DropDownList ID="drp_nivelXDefecto" runat="server"></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_decimalesPrecio" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:DropDownList ID="drp_decimalesPrecio" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:DropDownList ID="drp_decimalesPrecio" runat="server"><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="3">3</asp:ListItem><asp:ListItem Value="4">4</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_decimalesFloat" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:DropDownList ID="drp_decimalesFloat" runat="server"></asp:DropDownList></td></tr>
+        <tr><td><asp:DropDownList ID="drp_decimalesFloat" runat="server"><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="2">2</asp:ListItem><asp:ListItem Value="3">3</asp:ListItem><asp:ListItem Value="4">4</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_sincronizacion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_sincronizacion" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_validacionNit" runat="server"></asp:Label></td></tr>
@@ -30,10 +30,10 @@
         <tr><td><asp:Label ID="lbl_calidad" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_calidad" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_arhivosEnBD" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_arhivosEnBD" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_arhivosEnBD" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:LinkButton ID="lnkMigrar" runat="server"></asp:LinkButton></td></tr>
         <tr><td><asp:Label ID="lbl_mapeoMimesRegistro" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_mapeoMimeRegistro" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_mapeoMimeRegistro" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_horaServidor" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_horaServidor" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_urlPbi" runat="server"></asp:Label></td></tr>
@@ -102,7 +102,7 @@
         <tr><td><asp:Label ID="lbl_reportesNumerados" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_reportesNumerados" runat="server"></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_cierreEvaluacion" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_cierreEvaluacion" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_cierreEvaluacion" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_horaInicioProgramacion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_horaInicioProgramacion" runat="server" /></td></tr>
         <tr><td><ajaxToolkit:MaskedEditValidator ID="mev_horaInicioProgramacion" runat="server" ControlToValidate="txt_horaInicioProgramacion" ControlExtender="mee_horaInicioProgramacion" /></td></tr>
@@ -114,7 +114,7 @@
         <tr><td><ajaxToolkit:MaskedEditExtender ID="mee_horaFinProgramacion" runat="server" TargetControlID="txt_horaFinProgramacion" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_horaFinProgramacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horaFinProgramacion"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_cobroActividadHora" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_cobroActividadHora" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_cobroActividadHora" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionCliente" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_preliquidacionCliente" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_subtipoPreliquidacionDistribuidor" runat="server"></asp:Label></td></tr>
@@ -126,7 +126,7 @@
         <tr><td><asp:Label ID="lbl_peso" runat="server"></asp:Label></td></tr>
         <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
         <tr><td><asp:Label ID="lbl_aprobarAlCrearOT" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_aprobarAlCrearOT" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_aprobarAlCrearOT" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_costeoGastos" runat="server"></asp:Label></td></tr>
         <tr><td><asp:DropDownList ID="drp_costeogastos" runat="server"><asp:ListItem Value="0">0</asp:ListItem><asp:ListItem Value="1">1</asp:ListItem></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_consolidaPreliquidacion" runat="server"></asp:Label></td></tr>
@@ -139,13 +139,13 @@
         <tr><td><asp:Label ID="lbl_cerrarOT" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_cerrarOT" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_taxonomia" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_usarTaxonomia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_usarTaxonomia" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_canOtHome" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_canOtHome" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_controldeTiempos" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_usarControlTiempo" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_usarControlTiempo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_textoEnriquecido" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_textoEnriquecido" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_textoEnriquecido" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_campoTecnico" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_campoTecnico" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_seccionesreporte" runat="server"></asp:Label></td></tr>
@@ -156,9 +156,9 @@
         <tr><td><asp:TextBox ID="txt_registrosEnCheckList" runat="server" /></td></tr>
         <tr><td><asp:RegularExpressionValidator ID="validardorchecks" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_registrosEnCheckList" ValidationExpression="[1-9][0-9]*"></asp:RegularExpressionValidator></td></tr>
         <tr><td><asp:Label ID="lbl_EquiposPorTercerocomprador" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_EquiposPorTercerocomprador" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_EquiposPorTercerocomprador" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_enlazarSugeridosOTOrigen" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_enlazarSugeridosOTOrigen" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_enlazarSugeridosOTOrigen" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_variablesSeccion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_campoVariables" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_motivoCancelacionObligatorio" runat="server"></asp:Label></td></tr>
@@ -190,25 +190,25 @@
         <tr><td><asp:RangeValidator ID="rgv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeUtilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeUtilidad"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_costearValorIngreso" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_costearValorIngreso" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_costearValorIngreso" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_archivositemsCotizados" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_archivositemsCotizados" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_archivositemsCotizados" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_CotClientesAsociados" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_CotClientesAsociados" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_CotClientesAsociados" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_administrarContactosXJerarquia" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_administrarContactosXJerarquia" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_administrarContactosXJerarquia" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_crearDocAtributoObligatorio" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rdb_crearDocAtributoObligatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rdb_crearDocAtributoObligatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_encabezadoPreliquidacion" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_textoAvanzado ID="txt_encabezadoPreliquidacion" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_validezCOT" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_validezCOT" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_devolverElemento" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rdb_devolverElemento" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rdb_devolverElemento" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_recordatorio" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rdb_recordatorio" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rdb_recordatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_usarSoporteItem" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_usarSoporteItem" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_usarSoporteItem" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_servicioProspecto" runat="server"></asp:Label></td></tr>
         <tr><td><asp:RadioButtonList ID="rbl_servicioProspecto" runat="server"><asp:ListItem Value="True">True</asp:ListItem><asp:ListItem Value="False">False</asp:ListItem></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_hilosConversacion" runat="server"></asp:Label></td></tr>
@@ -224,7 +224,7 @@
         <tr><td><asp:Label ID="lbl_estrategiaCosto" runat="server"></asp:Label></td></tr>
         <tr><td><asp:DropDownList ID="drp_estrategiaCosto" runat="server"></asp:DropDownList></td></tr>
         <tr><td><asp:Label ID="lbl_manejaAlmacen" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_manejaAlmacen" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_manejaAlmacen" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_facturaTodo" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_facturaTodo" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_camposActividades" runat="server"></asp:Label></td></tr>
@@ -235,7 +235,7 @@
     <asp:View ID="svw_con" runat="server">
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_equipomascontrato" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_equipomascontrato" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_equipomascontrato" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_diasAlarmaContratos" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_diasAlarmaContratos" runat="server" /></td></tr>
         <tr><td><asp:RangeValidator ID="rgv_diasAlarmaContratos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_diasAlarmaContratos" Type="Integer" MinimumValue="0" MaximumValue="365"></asp:RangeValidator></td></tr>
@@ -245,11 +245,11 @@
         <tr><td><asp:Label ID="lbl_diasDisponibles" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="chb_diasDisponibles" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_vistaContrato" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:CheckBoxList ID="chl_opcioncontrato" runat="server"></asp:CheckBoxList></td></tr>
+        <tr><td><asp:CheckBoxList ID="chl_opcioncontrato" runat="server"><asp:ListItem Value="1" /><asp:ListItem Value="2" /><asp:ListItem Value="3" /></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_crearUsuarioCon" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBox ID="chk_crearUsuarioCon" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_bloquarCamposOT" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_bloquarCamposOT" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_bloquarCamposOT" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarContrato" runat="server" SkinID="Guardar" /></td></tr>
         <tr><td><asp:ValidationSummary ID="vls_con" runat="server" /></td></tr>
       </table>
@@ -281,7 +281,7 @@
         <tr><td><asp:TextBox ID="txt_correoRemitente" runat="server" /></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_correoRemitente" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_correoRemitente"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_correoCertificado" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_correoCertificado" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_correoCertificado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:RequiredFieldValidator ID="rfv_correoCertificado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_correoCertificado"></asp:RequiredFieldValidator></td></tr>
         <tr><td><asp:Label ID="lbl_correoPuerto" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_correoPuerto" runat="server" /></td></tr>
@@ -309,9 +309,9 @@
     <asp:View ID="svw_mobile" runat="server">
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_recordarComentarios" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rad_recordarComentarios" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rad_recordarComentarios" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_recordarRecomendaciones" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rad_recordarRecomendaciones" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rad_recordarRecomendaciones" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_formatoSolicitud" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_busquedaAvanzada ID="bus_formatoSol" a_str_tabla="rep_reporte" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_formatoOt" runat="server"></asp:Label></td></tr>
@@ -322,11 +322,11 @@
     <asp:View ID="svm_alquiler" runat="server">
       <table border="0" cellpadding="2" cellspacing="0">
         <tr><td><asp:Label ID="lbl_reservarequalq" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_reservarequalq" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_reservarequalq" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_efectuarAlquiler" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_efectuarAlquiler" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_efectuarAlquiler" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_detalleliquidacion" runat="server"></asp:Label></td></tr>
-        <tr><td><asp:RadioButtonList ID="rbl_detalleliquidaicon" runat="server"></asp:RadioButtonList></td></tr>
+        <tr><td><asp:RadioButtonList ID="rbl_detalleliquidaicon" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
         <tr><td><asp:Label ID="lbl_bodegaperdidos" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_bodegaPerdidos" a_str_tabla="gen_bodega" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="btn_alquiler" runat="server" SkinID="Guardar" /></td></tr>
