@@ -124,7 +124,7 @@ Namespace sitio_pruebas.maestros
         End Function
 
         ' Issue 35: cada validador de las pestañas de parámetros admite el valor que su campo significa (y se guarda) y marca uno
-        ' errado; la pestaña Mobile, cuyas listas de formatos el código no llena, guarda sin pedirlas.
+        ' errado; la pestaña Mobile guarda sin pedir sus formatos.
         <Fact>
         Public Sub Parametros_ValidadoresDeLasPestanas_AdmitenElValorDelCampoYMarcanElErrado()
             f_obj_sql("update gen_config set descripcion = '' where eid = '01' and descripcion is null")
@@ -165,6 +165,46 @@ Namespace sitio_pruebas.maestros
                 For Each l_par In l_dic_antes
                     f_obj_sql("update gen_config set valor = @v where eid = '01' and config = @c", "@v", l_par.Value, "@c", l_par.Key)
                 Next
+            End Try
+        End Sub
+
+        ' Issue 39: las listas de cada pestaña de los parámetros (Sí/No, decimales, vistas del contrato, formatos del móvil) guardan
+        ' lo elegido, "1"/"0" en las de Sí/No, y la pestaña lo vuelve a mostrar. La de "otros" pide además sus campos obligatorios.
+        <Fact>
+        Public Sub Parametros_ListasDeLasPestanas_GuardanYVuelvenAMostrarLoElegido()
+            Dim l_str_formato As String = CStr(f_obj_sql("select min(id) from rep_reporte where active = 1 and eid = '01'"))
+            ' pestaña, botón, campos elegidos; módulo, parámetro y valor que queda en gen_config
+            Dim l_strV_casos As String()() = {
+                New String() {"lnk_gen", "btn_guardarGeneral", "rbl_mapeoMimeRegistro=1&drp_decimalesPrecio=3&drp_decimalesFloat=1", "general", "textoMapearMime", "1"},
+                New String() {"lnk_cat", "btn_guardarCatalogo", "rbl_manejaAlmacen=1", "catalogo", "prf_maneja_almacen", "1"},
+                New String() {"lnk_con", "btn_guardarContrato", "rbl_equipomascontrato=1&chl_opcioncontrato$2=3", "con", "contratoVista", "3"},
+                New String() {"lnk_otros", "btn_guardarOtros", "rbl_correoCertificado=1&txt_rendirViewState=5&txt_correoServidor=smtp.prueba.co&txt_correoRemitente=samm@prueba.co", "otros", "correoCertificado", "1"},
+                New String() {"lnk_mob", "btn_guardarMobile", "rad_recordarComentarios=1&rad_recordarRecomendaciones=0&bus_formatoSol$drpListado=" & l_str_formato, "mobile", "kionAndroidRecomendaciones", "0"},
+                New String() {"lnk_alquiler", "btn_alquiler", "rbl_reservarequalq=1&rbl_efectuarAlquiler=1&rbl_detalleliquidaicon=0", "alq", "efectuarAlquiler", "1"}}
+            Dim l_str_modulos As String = "'general', 'catalogo', 'con', 'otros', 'mobile', 'alq'"
+            f_obj_sql("drop table if exists prueba_genConfig39")
+            f_obj_sql("create table prueba_genConfig39 as select id, valor from gen_config where eid = '01' and modulo in (" & l_str_modulos & ")")
+            Try
+                For Each l_strV In l_strV_casos
+                    Dim l_dic As New Dictionary(Of String, String)
+                    For Each l_str_par As String In l_strV(2).Split("&"c)
+                        l_dic(GENERAL & l_str_par.Split("="c)(0)) = l_str_par.Split("="c)(1)
+                    Next
+                    Assert.Equal(l_strV(5), f_str_guardarPestana(l_strV(0), l_strV(1), l_dic, l_strV(3), l_strV(4)))
+                    Using l_obj As New ClienteSitio()
+                        Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                        Dim l_dic_pestana As Dictionary(Of String, String) = FormularioSitio.f_dic_campos(FormularioSitio.f_str_enviar(l_obj, "/forms/gen/maestros.aspx", l_obj.f_str_get("/forms/gen/maestros.aspx"), "",
+                            New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$" & l_strV(0)}, {"__EVENTARGUMENT", ""}}))
+                        For Each l_par In l_dic
+                            Assert.True(l_dic_pestana.ContainsKey(l_par.Key) AndAlso l_dic_pestana(l_par.Key) = l_par.Value, l_par.Key & " no vuelve con " & l_par.Value)
+                        Next
+                    End Using
+                Next
+            Finally
+                ' las demás pruebas leen los parámetros de la semilla: vuelven los valores y se quitan las filas nuevas
+                f_obj_sql("update gen_config g inner join prueba_genConfig39 c on c.id = g.id set g.valor = c.valor")
+                f_obj_sql("delete from gen_config where eid = '01' and modulo in (" & l_str_modulos & ") and id not in (select id from prueba_genConfig39)")
+                f_obj_sql("drop table prueba_genConfig39")
             End Try
         End Sub
 

@@ -410,6 +410,8 @@ Namespace sitio_pruebas.maestros
         ' C1: en las páginas de tabla cuyos formularios leen el estado con otros nombres (o números) que los que pone la página,
         ' "nuevo" y "duplicar" de la barra, con guardar, crean cada uno su registro. gas_gasto pide un tipo de gasto;
         ' gen_envioCorreo, el caso de la regla (4: cambio de estado del documento), que guarda al frente del código.
+        ' Issue 39: la tarifa, el flujo de documentos y el campo de reporte guardan las opciones de las listas que lee su código
+        ' (estrategia, réplica de ítems, Sí/No; p_str_condicion), y el duplicado las vuelve a cargar y guardar.
         <Theory>
         <InlineData("/forms/gas/gas_gasto.aspx", "gasto", "")>
         <InlineData("/forms/gen/gen_envioCorreo.aspx", "envioCorreo", "drp_envioCorreo_codigo=4-estadoDocumento")>
@@ -418,12 +420,17 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/equ/equ_estadoEquipo.aspx", "estadoEquipo", "")>
         <InlineData("/forms/gen/gen_zona.aspx", "zona", "")>
         <InlineData("/forms/dis/dis_estadoEvento.aspx", "estadoEvento", "")>
-        Public Sub PaginaTabla_NuevoYDuplicar_GuardanCadaRegistro(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_otro As String)
+        <InlineData("/forms/cat/cat_tarifa.aspx", "tarifa", "drp_estrategia=2&txt_precio=150&txt_prioridad=1&rbl_valorPorUnidad=1", " and estrategia = 2")>
+        <InlineData("/forms/doc/doc_flujoDocumento.aspx", "flujoDocumento", "drp_replicarItems=1&drp_replicarItemsActividades=3&rbl_restrictivo=1&rbl_replicarAtributos=0", " and replicarItems = 1 and replicarItemsActividades = 3")>
+        <InlineData("/forms/rep/rep_campoReporte.aspx", "campoReporte", "txt_tabla=ter_tercero&txt_valorDefecto=0&rbl_esParametro=1&rbl_esSerie=0", " and esParametro = 1 and esSerie = 0")>
+        Public Sub PaginaTabla_NuevoYDuplicar_GuardanCadaRegistro(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_otro As String, Optional ByVal p_str_condicion As String = "")
             Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
             Dim l_str_form As String = "ctl00$cph_general$" & l_str_tabla & "$"
             Dim l_str_nuevo As String = FormularioSitio.f_str_unico("N"), l_str_copia As String = FormularioSitio.f_str_unico("D")
             Dim l_dic As New Dictionary(Of String, String) From {{l_str_form & "txt_" & p_str_campo, l_str_nuevo}}
-            If p_str_otro <> "" Then l_dic(l_str_form & p_str_otro.Split("="c)(0)) = p_str_otro.Split("="c)(1)
+            For Each l_str_par As String In p_str_otro.Split({"&"c}, StringSplitOptions.RemoveEmptyEntries)
+                l_dic(l_str_form & l_str_par.Split("="c)(0)) = l_str_par.Split("="c)(1)
+            Next
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_html As String = l_obj.f_str_get(p_str_ruta)
@@ -437,14 +444,15 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), documentos.f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
             End Using
             For Each l_str_valor As String In {l_str_nuevo, l_str_copia}
-                Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from " & l_str_tabla & " where active = 1 and " & p_str_campo & " = @v", "@v", l_str_valor)))
+                Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from " & l_str_tabla & " where active = 1 and " & p_str_campo & " = @v" & p_str_condicion, "@v", l_str_valor)))
             Next
-            If p_str_otro <> "" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
+            If l_str_tabla = "gen_envioCorreo" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
         End Sub
 
         ' C1: "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
         ' tasa de cambio de la orden de compra al elegir moneda) ni el documento de la entrada, la salida y la requisición, que
-        ' la semilla no pide (_columnas.requerido 0): sus validadores llegan apagados, o el navegador no envía.
+        ' la semilla no pide (_columnas.requerido 0): sus validadores llegan apagados, o el navegador no envía. Tampoco "es salida"
+        ' del tipo de documento, que el código deshabilita al crear y editar.
         <Theory>
         <InlineData("/forms/gas/gas_gasto.aspx", "rfv_numero")>
         <InlineData("/forms/doc/doc_documento_requisicion.aspx", "rfv_subtotal,rfv_descuento,rfv_iva,rfv_total,rfv_documento_requisicion")>
@@ -452,6 +460,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/doc/doc_documento_entrada.aspx", "rfv_documento_entrada")>
         <InlineData("/forms/doc/doc_documento_salida.aspx", "rfv_documento_salida")>
         <InlineData("/forms/gen/gen_zona.aspx", "rfv_nivel")>
+        <InlineData("/forms/doc/doc_tipoDocumento.aspx", "rfv_esSalida")>
         Public Sub Nuevo_NoExigeLosCamposQueLlenaElPrograma(ByVal p_str_ruta As String, ByVal p_str_validadores As String)
             ' el gasto nuevo lee el tipo elegido en su lista, que tiene el tipo sembrado (REG)
             Using l_obj As New ClienteSitio()
@@ -588,6 +597,22 @@ Namespace sitio_pruebas.maestros
                 l_lst_grilla.Sort()
                 Assert.Equal(l_lst_ids, l_lst_grilla)
             End Using
+        End Sub
+
+        ' Issue 39: la ventana nueva del tercero (formsN) guarda si es empresa propia con el valor Sí/No que lee su código.
+        <Fact>
+        Public Sub VentanaTercero_EmpresaPropia_GuardaLaEleccion()
+            Const RUTA As String = "/forms/general/formNuevo.aspx?nc=ter_tercero"
+            Dim l_str_nombre As String = FormularioSitio.f_str_unico("Propia ")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_dic As New Dictionary(Of String, String) From {
+                    {"txt_tercero", l_str_nombre}, {"txt_tercero_nit", l_str_nombre.Substring(7)}, {"txt_tercero_nombreCorto", "P"}, {"txt_direccion", "Calle 1"},
+                    {"txt_contacto", "Ana"}, {"txt_telefono", "555"}, {"txt_notas$txt_texto", "nota"}, {"rbl_esProspecto", "0"}, {"rbl_esCliente", "0"},
+                    {"rbl_esProveedor", "0"}, {"rbl_esTransportador", "0"}, {"rbl_esFabricante", "0"}, {"rbl_esEmpresaPropia", "1"}}
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), FORM_TERCERO & "imbGuardar", l_dic.ToDictionary(Function(p) FORM_TERCERO & p.Key, Function(p) p.Value))
+            End Using
+            Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from ter_tercero where esEmpresaPropia = 1 and tercero = @t", "@t", l_str_nombre)))
         End Sub
 
         ' Terceros: en la pestaña Contactos, los contactos marcados toman la dirección del tercero (pop_actualizarContactos
