@@ -63,8 +63,8 @@ Partial Class controles_cnt_inc_sucursales
 
         For Each r_row As GridViewRow In grd_sucursal.Rows
             Dim l_lbl_id As Label = CType(r_row.FindControl("lbl_id"), Label)
-            ' Each row reloads its record from the id in lbl_id, then overwrites both prices
-            ' before saving.
+            ' Each row reloads its record from the id in lbl_id, then overwrites both prices and
+            ' the budget before saving.
             Dim l_cnt_contrato_sucursal As New cnt_contrato_sucursal(CInt(l_lbl_id.Text), l_int_usuario)
             Dim l_txt_visita As System.Web.UI.WebControls.TextBox = CType(r_row.FindControl("txt_visita"), System.Web.UI.WebControls.TextBox)
             ' CDbl parses with the current culture, the same decimal separator the keypress filter
@@ -73,6 +73,7 @@ Partial Class controles_cnt_inc_sucursales
             l_txt_visita = CType(r_row.FindControl("txt_servicio"), System.Web.UI.WebControls.TextBox)
             l_cnt_contrato_sucursal.a_dbl_precioServicio = CDbl(l_txt_visita.Text)
             l_txt_visita = CType(r_row.FindControl("txt_presupuesto"), System.Web.UI.WebControls.TextBox)
+            l_cnt_contrato_sucursal.a_str_presupuesto = l_txt_visita.Text
             l_cnt_contrato_sucursal.f_strActualizar(Nothing)
         Next
 

@@ -417,6 +417,7 @@ Namespace samm_datos
 
         Public Property a_dbl_precioServicio As Double
         Public Property a_dbl_precioVisita As Double
+        Public Property a_str_presupuesto As String
 
     End Class
 
