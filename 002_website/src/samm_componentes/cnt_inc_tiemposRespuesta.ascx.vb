@@ -51,7 +51,7 @@ Partial Class controles_cnt_inc_tiemposRespuesta
     Private Sub s_cargarGrilla()
         Dim _dtt_datos As DataTable
 
-        _dtt_datos = samm_datos.cnt_tiempoRespuesta.f_dttcnt_tiempoRespuestas("id_contrato=" & Me.a_int_idRegistro, "", "id,doc_prioridadDocumento_prioridadDocumento,tiempolimite,doc_estrategiaPrioridad_estrategiaPrioridad", web.f_str_empresaActual("cnt_tiempoRespuesta"))
+        _dtt_datos = samm_datos.cnt_tiempoRespuesta.f_dttcnt_tiempoRespuestas("active=1 and id_contrato=" & Me.a_int_idRegistro, "", "id,doc_prioridadDocumento_prioridadDocumento,tiempolimite,doc_estrategiaPrioridad_estrategiaPrioridad", web.f_str_empresaActual("cnt_tiempoRespuesta"))
         gri_repuestos.s_enlazar(_dtt_datos, False)
     End Sub
 

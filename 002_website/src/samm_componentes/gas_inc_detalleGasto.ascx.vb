@@ -102,7 +102,7 @@ Partial Public Class controles_gas_inc_detalleGasto
     Private Sub s_cargarGrilla()
 
         Dim ldtt_detallesGasto As DataTable
-        ldtt_detallesGasto = gas_detalleGasto.f_dttgas_detalleGastos("id_gasto=" & a_int_idRegistro, "", "id,cat_catalogo_codigoInventario,detalleGasto,fecha_ff,valor,cantidad", web.f_str_empresaActual("gas_detalleGasto"))
+        ldtt_detallesGasto = gas_detalleGasto.f_dttgas_detalleGastos("active=1 and id_gasto=" & a_int_idRegistro, "", "id,cat_catalogo_codigoInventario,detalleGasto,fecha_ff,valor,cantidad", web.f_str_empresaActual("gas_detalleGasto"))
         ldtt_detallesGasto.Columns.Add("doc_documento_ot_documento_ot")
         Dim ldtt_dot_detallesEnOt As DataTable
         ' The filter closes the WHERE clause and appends a GROUP BY, so each active combination of
