@@ -21,20 +21,20 @@
             <asp:Label ID="lbl_horometro_h" runat="server"></asp:Label>
             <asp:TextBox ID="txt_horometro" runat="server" />
             <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" />
-            <table id="tblFecha" runat="server" border="0" cellpadding="2" cellspacing="0">
-              <tr>
-                <td>
-                  <asp:Label ID="Label3" runat="server"></asp:Label>
-                  <uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" />
-                  <samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" />
-                  <asp:ValidationSummary ID="vlsFormulario" runat="server" />
-                  <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-                </td>
-              </tr>
-            </table>
+          </td>
+        </tr>
+      </table>
+      <table id="tblFecha" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <asp:Label ID="Label3" runat="server"></asp:Label>
+            <uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" />
           </td>
         </tr>
       </table>
     </td>
   </tr>
+  <tr><td><samm:BotonImagen ID="bti_guardar" runat="server" SkinID="Guardar" /></td></tr>
+  <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
 </table>
