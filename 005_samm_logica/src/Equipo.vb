@@ -240,16 +240,18 @@
         ''' Equipos de la campaña: los equipos activos cuyo modelo lleva el tempario de la campaña (y del tercero de la campaña,
         ''' si tiene). Con p_bol_pendientes, los que aún no tienen orden de trabajo de la campaña (equ_campana_documento.OT); si
         ''' no, los ya atendidos. p_str_idTercero (si se da) filtra por cliente. Columnas id, equipo, equipo_serial, id_tercero,
-        ''' id_sucursal.
+        ''' id_sucursal, en una tabla equ_equipo (con ese nombre la grilla titula equipo y equipo_serial).
         ''' </summary>
         Public Shared Function f_dtt_equiposCampana(ByVal p_int_idCampana As Integer, ByVal p_bol_pendientes As Boolean, ByVal p_str_eid As String, ByVal p_str_idTercero As String) As DataTable
-            Return f_dtt_consultar("select e.id, e.equipo, e.equipo_serial, e.id_tercero, e.id_sucursal from equ_campana ca" &
+            Dim l_dtt As DataTable = f_dtt_consultar("select e.id, e.equipo, e.equipo_serial, e.id_tercero, e.id_sucursal from equ_campana ca" &
                 " inner join `cat_catalogo.equipo_catalogo.tempario` mt on mt.`id_catalogo.tempario` = ca.`id_catalogo.tempario` and mt.active = 1" &
                 " inner join equ_equipo e on e.`id_catalogo.equipo` = mt.`id_catalogo.equipo` and e.active = 1" &
                 " where ca.id = @c and (coalesce(ca.id_tercero, 0) = 0 or e.id_tercero = ca.id_tercero) and (@t = 0 or e.id_tercero = @t)" &
                 " and (case when exists (select 1 from `equ_campana_documento.OT` co inner join `doc_documento.ot` o on o.id = co.`id_documento.ot`" &
                 "   where co.id_campana = ca.id and co.active = 1 and o.id_equipo = e.id) then 0 else 1 end) = @pend order by e.equipo",
                 "@c", p_int_idCampana, "@t", f_int_valor(p_str_idTercero), "@pend", If(p_bol_pendientes, 1, 0))
+            l_dtt.TableName = "equ_equipo"
+            Return l_dtt
         End Function
         ''' <summary>
         ''' El equipo se puede montar en otro: "" si está libre; si no, el nombre del estado que lo impide: EnMontaje (ya está
