@@ -873,38 +873,21 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' Pestaña del control bajo la página de la tabla, como la configura una instalación (fila tipo 1 con el permiso del
-        ''' administrador); devuelve su id para quitarla con s_quitarPestanas.
-        ''' </summary>
-        Private Function f_int_pestana(ByVal p_str_tabla As String, ByVal p_str_control As String) As Integer
-            Dim l_int_tab As Integer = f_int_insertar("gui_funcionalidad", "funcionalidad", p_str_control, "nombreControl", p_str_control, "nombreComando", p_str_control, "id_tipoFuncionalidad", 1, "orden", 9, "esMenu", 0, "esMvc", 0,
-                                                      "funcionalidad_codigo", p_str_control, "colorModulo", "", "url", "", "targetUrl", "", "toolTip", "", "urlFormulario", "", "urlImagen", "",
-                                                      "id_funcionalidad", CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = 3 AND nombreControl = @p0", p_str_tabla)))
-            f_int_insertar("seg_perfil_funcionalidad", "id_funcionalidad", l_int_tab, "id_perfil", 1)
-            Return l_int_tab
-        End Function
-
-        Private Sub s_quitarPestanas(ByVal ParamArray p_intV_tabs As Integer())
-            For Each l_int_tab As Integer In p_intV_tabs
-                s_ejecutar("DELETE FROM seg_perfil_funcionalidad WHERE id_funcionalidad = @p0; DELETE FROM gui_funcionalidad WHERE id = @p0", l_int_tab)
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' Contrato con un equipo y dos visitas manuales, con las pestañas de equipos y visitas del contrato (inc_equipos,
-        ''' inc_visitas); devuelve el id del contrato y deja en p_intV_ids la línea del equipo, las visitas y las pestañas.
+        ''' Contrato con dos equipos, el primero con dos visitas manuales; devuelve el id del contrato y deja en p_intV_ids la
+        ''' línea del primer equipo y sus visitas.
         ''' </summary>
         Private Function f_int_contratoConPestanas(ByRef p_intV_ids As Integer()) As Integer
             s_normalizarPadres()
-            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCE"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
             Dim l_int_contrato As Integer = f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "id_tercero", 0, "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(300))
-            Dim l_int_linea As Integer = f_int_insertar("cnt_contratoEquipo", "id_contrato", l_int_contrato, "id_equipo", l_int_equipo, "precioVisita", 10, "precioServicio", 20, "id_contratodetallevisita", 0, "fecha_ff", Today)
-            Dim l_lst As New List(Of Integer) From {l_int_linea}
-            For Each l_dat_visita As Date In {Today.AddDays(1), Today.AddDays(3)}
-                l_lst.Add(f_int_insertar("cnt_visitaFija", "fecha_ff", l_dat_visita, "id_contratoEquipo", l_int_linea, "id_documento.ot", 0, "id_catalogo.tempario", 0, "horometro", 0, "esPorTrabajo", 0, "id_contratoDetalleVisita", 0))
+            Dim l_intV_lineas(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoCE"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0, "id_tercero", 0, "id_sucursal", 0)
+                l_intV_lineas(l_int_i) = f_int_insertar("cnt_contratoEquipo", "id_contrato", l_int_contrato, "id_equipo", l_int_equipo, "precioVisita", 10, "precioServicio", 20, "id_contratodetallevisita", 0, "fecha_ff", Today)
             Next
-            l_lst.Add(f_int_pestana("cnt_contrato", "inc_equipos"))
-            l_lst.Add(f_int_pestana("cnt_contrato", "inc_visitas"))
+            Dim l_lst As New List(Of Integer) From {l_intV_lineas(0)}
+            For Each l_dat_visita As Date In {Today.AddDays(1), Today.AddDays(3)}
+                l_lst.Add(f_int_insertar("cnt_visitaFija", "fecha_ff", l_dat_visita, "id_contratoEquipo", l_intV_lineas(0), "id_documento.ot", 0, "id_catalogo.tempario", 0, "horometro", 0, "esPorTrabajo", 0, "id_contratoDetalleVisita", 0))
+            Next
             p_intV_ids = l_lst.ToArray()
             Return l_int_contrato
         End Function
@@ -925,18 +908,15 @@ Namespace sitio_pruebas.alquiler
         Public Sub Contrato_PestanaEquipos_GuardaElPrecioDeLaVisita()
             Dim l_intV_ids As Integer() = Nothing
             Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_equipos")
-                    Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "inc_equipos$bti_aceptar")
-                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
-                        {f_str_nombreControl(l_str_html, "grd_equipo$ctl02$txt_visita"), "15"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
-                    Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
-                End Using
-                Assert.Equal(15.0, CDbl(f_obj_escalar("SELECT precioVisita FROM cnt_contratoEquipo WHERE id = @p0", l_intV_ids(0))))
-            Finally
-                s_quitarPestanas(l_intV_ids(3), l_intV_ids(4))
-            End Try
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_equipos")
+                Assert.Equal(2, Regex.Matches(l_str_html, "\$grd_equipo\$ctl\d+\$txt_visita""").Count)
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "inc_equipos$bti_aceptar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grd_equipo$ctl02$txt_visita"), "15"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+            End Using
+            Assert.Equal(15.0, CDbl(f_obj_escalar("SELECT precioVisita FROM cnt_contratoEquipo WHERE id = @p0", l_intV_ids(0))))
         End Sub
 
         ''' <summary>
@@ -947,60 +927,191 @@ Namespace sitio_pruebas.alquiler
         Public Sub Contrato_PestanaVisitas_EliminaLaVisitaElegida()
             Dim l_intV_ids As Integer() = Nothing
             Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_visitas")
-                    For Each l_str_boton As String In {"inc_visitas$bti_aceptar", "", "inc_visitas$bti_eliminar", "pop_eliminarVisita.ascx$bti_eliminar"}
-                        Dim l_dic As Dictionary(Of String, String)
-                        If l_str_boton = "" Then
-                            l_dic = New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(l_str_html, "([\w$]+\$grd_visitas)&#39;,&#39;Select\$0").Groups(1).Value}, {"__EVENTARGUMENT", "Select$0"}}
-                        Else
-                            Dim l_str_nombre As String = f_str_nombreControl(l_str_html, l_str_boton)
-                            l_dic = New Dictionary(Of String, String) From {{l_str_nombre & ".x", "2"}, {l_str_nombre & ".y", "2"}}
-                        End If
-                        l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
-                        Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
-                    Next
-                End Using
-                Assert.False(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(1))))
-                Assert.True(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(2))))
-            Finally
-                s_quitarPestanas(l_intV_ids(3), l_intV_ids(4))
-            End Try
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_visitas")
+                For Each l_str_boton As String In {"inc_visitas$bti_aceptar", "", "inc_visitas$bti_eliminar", "pop_eliminarVisita.ascx$bti_eliminar"}
+                    Dim l_dic As Dictionary(Of String, String)
+                    If l_str_boton = "" Then
+                        l_dic = New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(l_str_html, "&#39;([\w$]+\$grd_visitas)&#39;,&#39;Select\$0").Groups(1).Value}, {"__EVENTARGUMENT", "Select$0"}}
+                    Else
+                        Dim l_str_nombre As String = f_str_nombreControl(l_str_html, l_str_boton)
+                        l_dic = New Dictionary(Of String, String) From {{l_str_nombre & ".x", "2"}, {l_str_nombre & ".y", "2"}}
+                    End If
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
+                    Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                Next
+            End Using
+            Assert.False(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(1))))
+            Assert.True(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(2))))
         End Sub
 
         ''' <summary>
-        ''' Pestañas de la obra y del evento (inc_cantidades bajo dis_obra, inc_detalle bajo dis_evento, como las configura una
-        ''' instalación): en la obra se guarda la cantidad escrita para su concepto (la fila lleva su id); en un evento del
-        ''' equipo de la obra, el concepto de la obra con cantidad y valor queda como concepto del evento (la fila lleva el
+        ''' Pestañas del contrato con dos filas de cada clase: tipos de servicio, tiempos de respuesta, sucursales, repuestos y
+        ''' pagos listan las del contrato (no la de un tiempo eliminado, inactivo); configuración muestra su tipo de servicio; en
+        ''' sucursales, aceptar guarda el presupuesto escrito en la primera (la fila lleva su id).
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_PestanasDelContrato_ListanSusFilas()
+            s_normalizarPadres()
+            Dim l_int_tercero As Integer = f_int_insertar("ter_tercero", "tercero", f_str_unico("ClienteCT"), "esCliente", 1, "id_zona", 0)
+            Dim l_int_lista As Integer = f_int_insertar("cat_listaPrecio", "listaPrecio", f_str_unico("Lista"), "porcentajeDescuento", 0)
+            Dim l_int_contrato As Integer = f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "id_tercero", l_int_tercero, "fechaInicio_ff", Today.AddDays(-30), "fechaFin_ff", Today.AddDays(300))
+            Dim l_dic_filas As New Dictionary(Of String, List(Of String))
+            Dim l_intV_sucursales(1) As Integer
+            For Each l_str_control As String In {"inc_tiposServicio", "inc_tiemposRespuesta", "inc_sucursales", "inc_repuestos", "inc_pagos"}
+                l_dic_filas(l_str_control) = New List(Of String)
+                For l_int_i As Integer = 0 To 1
+                    Dim l_str_nombre As String = f_str_unico(l_str_control.Substring(4))
+                    l_dic_filas(l_str_control).Add(l_str_nombre)
+                    Select Case l_str_control
+                        Case "inc_tiposServicio"
+                            f_int_insertar("cnt_contrato_tipoServicio", "id_contrato", l_int_contrato, "id_listaprecio", l_int_lista,
+                                           "id_tiposervicio", f_int_insertar("gen_tipoServicio", "tipoServicio", l_str_nombre, "tieneGarantia", 0, "diasGarantia", 0))
+                        Case "inc_tiemposRespuesta"
+                            f_int_insertar("cnt_tiempoRespuesta", "id_contrato", l_int_contrato, "tiempoLimite", 4, "id_estrategiaPrioridad", 0,
+                                           "id_prioridadDocumento", f_int_insertar("doc_prioridadDocumento", "prioridadDocumento", l_str_nombre, "id_tipoDocumento", 2))
+                        Case "inc_sucursales"
+                            l_intV_sucursales(l_int_i) = f_int_insertar("cnt_contrato_sucursal", "id_contrato", l_int_contrato, "precioVisita", 5, "precioServicio", 6, "presupuesto", "100",
+                                                                 "id_sucursal", f_int_insertar("ter_sucursal", "id_tercero", l_int_tercero, "sucursal", l_str_nombre, "id_sucursal", 0, "id_zona", 0))
+                        Case "inc_repuestos"
+                            f_int_insertar("cnt_contrato_catalogo", "id_contrato", l_int_contrato, "incluida", 3, "consumida", 1, "saldo", 2, "precioventa", 9, "notas", "",
+                                           "id_catalogo", f_int_insertar("cat_catalogo", "catalogo", l_str_nombre, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0))
+                        Case Else
+                            f_int_insertar("cnt_pagosContrato", "id_contrato", l_int_contrato, "pagosContrato", l_str_nombre, "valor", 100, "fecha_ff", Today)
+                    End Select
+                Next
+            Next
+            Dim l_str_eliminado As String = f_str_unico("Eliminado")
+            s_ejecutar("UPDATE cnt_tiempoRespuesta SET active = 0 WHERE id = @p0", f_int_insertar("cnt_tiempoRespuesta", "id_contrato", l_int_contrato, "tiempoLimite", 8, "id_estrategiaPrioridad", 0,
+                       "id_prioridadDocumento", f_int_insertar("doc_prioridadDocumento", "prioridadDocumento", l_str_eliminado, "id_tipoDocumento", 2)))
+            s_ejecutar("UPDATE cnt_contrato SET id_tipoServicio = (SELECT id FROM gen_tipoServicio WHERE tipoServicio = @p0) WHERE id = @p1", l_dic_filas("inc_tiposServicio")(0), l_int_contrato)
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & l_int_contrato
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                For Each l_par As KeyValuePair(Of String, List(Of String)) In l_dic_filas
+                    Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, l_par.Key)
+                    Assert.All(l_par.Value, Sub(p_str) Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, p_str), l_par.Key & ": " & p_str))
+                    Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_eliminado), l_par.Key)
+                    If l_par.Key = "inc_sucursales" Then
+                        Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "inc_sucursales$bti_aceptar")
+                        f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                            {f_str_nombreControl(l_str_html, "grd_sucursal$ctl02$txt_presupuesto"), "2500"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                        Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
+                    End If
+                Next
+                Dim l_str_configuracion As String = f_str_pestana(l_obj, l_str_ruta, "inc_configuracion")
+                Assert.Matches("<option selected=""selected"" value=""" & f_obj_escalar("SELECT id_tipoServicio FROM cnt_contrato WHERE id = @p0", l_int_contrato).ToString() & """>", l_str_configuracion)
+            End Using
+            Assert.Equal("2500", CStr(f_obj_escalar("SELECT presupuesto FROM cnt_contrato_sucursal WHERE id = @p0", l_intV_sucursales(0))))
+        End Sub
+
+        ''' <summary>Pestaña de familias de la falla: marca las dos familias de la falla y deja sin marcar otra.</summary>
+        <Fact>
+        Public Sub Falla_PestanaFamilias_MarcaLasFamiliasDeLaFalla()
+            s_normalizarPadres()
+            Dim l_int_falla As Integer = f_int_insertar("equ_falla", "falla", f_str_unico("Falla"), "id_falla", 0, "id_tipoFalla", 0)
+            Dim l_strV_familias As String() = {f_str_unico("Motores"), f_str_unico("Frenos"), f_str_unico("Luces")}
+            For l_int_i As Integer = 0 To 2
+                Dim l_int_familia As Integer = f_int_insertar("gen_familia", "familia", l_strV_familias(l_int_i), "familia_codigo", l_strV_familias(l_int_i), "id_familia", 0)
+                If l_int_i < 2 Then f_int_insertar("equ_familia_falla", "id_falla", l_int_falla, "id_familia", l_int_familia)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_pestana(l_obj, "/forms/equ/equ_falla.aspx?id=" & l_int_falla, "inc_familiasFalla")
+                For l_int_i As Integer = 0 To 2
+                    Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_strV_familias(l_int_i)), l_strV_familias(l_int_i))
+                    Assert.Equal(l_int_i < 2, Regex.IsMatch(l_str_html, "checked=""checked""[^>]*>\s*<span[^>]*>" & l_strV_familias(l_int_i) & "<"))
+                Next
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Pestañas de la campaña: modelos lista los dos modelos de su tempario; atendidos, los dos equipos con orden de trabajo
+        ''' de la campaña; pendientes, los dos que aún no la tienen.
+        ''' </summary>
+        <Fact>
+        Public Sub Campana_PestanasAtendidosPendientesYModelos_ListanSusFilas()
+            Dim l_int_tempario As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Tempario"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.tempario", l_int_tempario, "catalogo.tempario", "Tempario campaña")
+            Dim l_int_campana As Integer = f_int_insertar("equ_campana", "campana", f_str_unico("Campana"), "id_catalogo.tempario", l_int_tempario, "activo", 1, "id_tercero", 0,
+                                                          "fechaInicio_ff", Today, "fechafin_ff", Today.AddDays(30))
+            Dim l_dic_filas As New Dictionary(Of String, List(Of String)) From {{"inc_modelosCampana", New List(Of String)}, {"inc_atendidosCampana", New List(Of String)}, {"inc_pendientesCampana", New List(Of String)}}
+            For l_int_i As Integer = 0 To 1
+                Dim l_str_modelo As String = f_str_unico("Modelo")
+                Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_modelo, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+                s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", l_str_modelo, "manejaHorometro", 0)
+                f_int_insertar("cat_catalogo.equipo_catalogo.tempario", "id_catalogo.equipo", l_int_modelo, "id_catalogo.tempario", l_int_tempario)
+                l_dic_filas("inc_modelosCampana").Add(l_str_modelo)
+                For Each l_str_pestana As String In {"inc_atendidosCampana", "inc_pendientesCampana"}
+                    Dim l_str_equipo As String = f_str_unico("Equipo")
+                    Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", l_str_equipo, "id_catalogo.equipo", l_int_modelo, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+                    l_dic_filas(l_str_pestana).Add(l_str_equipo)
+                    If l_str_pestana = "inc_atendidosCampana" Then
+                        Dim l_int_ot As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 2)
+                        s_insertarConId("doc_documento.ot", l_int_ot, "id_equipo", l_int_equipo)
+                        f_int_insertar("equ_campana_documento.OT", "id_campana", l_int_campana, "id_documento.ot", l_int_ot)
+                    End If
+                Next
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                For Each l_par As KeyValuePair(Of String, List(Of String)) In l_dic_filas
+                    Dim l_str_html As String = f_str_pestana(l_obj, "/forms/equ/equ_campana.aspx?id=" & l_int_campana, l_par.Key)
+                    Assert.All(l_par.Value, Sub(p_str) Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, p_str), l_par.Key & ": " & p_str))
+                Next
+            End Using
+        End Sub
+
+        ''' <summary>Pestaña de detalle del gasto: lista sus dos líneas y no la eliminada (inactiva).</summary>
+        <Fact>
+        Public Sub Gasto_PestanaDetalle_ListaLasLineasDelGasto()
+            Dim l_int_gasto As Integer = f_int_insertar("gas_gasto", "gasto", f_str_unico("Viaje"), "fecha_ff", Today, "valor", 500, "id_estadoTipoDocumento", 0, "id_tipogasto", 0, "id_usuario_solicitante", 1)
+            Dim l_strV_lineas As String() = {f_str_unico("Hotel"), f_str_unico("Taxi"), f_str_unico("Eliminada")}
+            For Each l_str_linea As String In l_strV_lineas
+                f_int_insertar("gas_detalleGasto", "id_gasto", l_int_gasto, "detalleGasto", l_str_linea, "fecha_ff", Today, "valor", 40, "cantidad", 1, "id_catalogo", 0)
+            Next
+            s_ejecutar("UPDATE gas_detalleGasto SET active = 0 WHERE detalleGasto = @p0", l_strV_lineas(2))
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_pestana(l_obj, "/forms/gas/gas_gasto.aspx?id=" & l_int_gasto, "inc_detalleGasto")
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_strV_lineas(0)) AndAlso ClienteSitio.f_bol_contieneTexto(l_str_html, l_strV_lineas(1)))
+                Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_strV_lineas(2)))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Pestañas de la obra y del evento: en la obra, la de equipos lista sus dos equipos y la de cantidades sus dos conceptos,
+        ''' y guarda la cantidad escrita para el primero (la fila lleva su id); en un evento del primer equipo, la de detalle
+        ''' lista los conceptos de la obra y el que lleva cantidad y valor queda como concepto del evento (la fila lleva el
         ''' catálogo).
         ''' </summary>
         <Fact>
         Public Sub ObraYEvento_PestanasDeConceptos_GuardanLasCantidades()
             s_normalizarPadres()
-            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo", f_str_unico("EquipoObra"), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
             Dim l_int_obra As Integer = f_int_insertar("dis_obra", "obra", f_str_unico("Obra"), "fechaInicial_ff", Today, "fechaFinal_ff", Today.AddDays(30), "id_sucursal", 0)
-            f_int_insertar("dis_obra_equipo", "id_obra", l_int_obra, "id_equipo", l_int_equipo, "promedioEsperado", 0)
-            Dim l_int_catalogo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Cemento"), "precioVenta", 12, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
-            Dim l_int_concepto As Integer = f_int_insertar("dis_obra_catalogo", "id_obra", l_int_obra, "id_catalogo", l_int_catalogo, "cantidad", 2, "valorUnitario", 12, "promedioDia", 1, "valorMinimo", 0, "valorMaximo", 0, "total", 0)
-            Dim l_int_evento As Integer = f_int_insertar("dis_evento", "id_equipo", l_int_equipo, "evento", f_str_unico("Evento"), "notas", "", "id_motivoEvento", 0, "id_estadoEvento", 0,
+            Dim l_strV_equipos As String() = {f_str_unico("EquipoObra"), f_str_unico("EquipoObra")}
+            Dim l_strV_conceptos As String() = {f_str_unico("Cemento"), f_str_unico("Arena")}
+            Dim l_intV_equipos(1), l_intV_conceptos(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                l_intV_equipos(l_int_i) = f_int_insertar("equ_equipo", "equipo", l_strV_equipos(l_int_i), "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+                f_int_insertar("dis_obra_equipo", "id_obra", l_int_obra, "id_equipo", l_intV_equipos(l_int_i), "promedioEsperado", 0)
+                Dim l_int_catalogo As Integer = f_int_insertar("cat_catalogo", "catalogo", l_strV_conceptos(l_int_i), "precioVenta", 12, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+                l_intV_conceptos(l_int_i) = f_int_insertar("dis_obra_catalogo", "id_obra", l_int_obra, "id_catalogo", l_int_catalogo, "cantidad", 2, "valorUnitario", 12, "promedioDia", 1, "valorMinimo", 0, "valorMaximo", 0, "total", 0)
+            Next
+            Dim l_int_evento As Integer = f_int_insertar("dis_evento", "id_equipo", l_intV_equipos(0), "evento", f_str_unico("Evento"), "notas", "", "id_motivoEvento", 0, "id_estadoEvento", 0,
                                                          "fechaHoraInicio_ff", Now, "duracion_hh", Now.AddHours(2))
-            Dim l_intV_tabs As Integer() = {f_int_pestana("dis_obra", "inc_cantidades"), f_int_pestana("dis_evento", "inc_detalle")}
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    For Each l_strV As String() In {New String() {"/forms/dis/dis_obra.aspx?id=" & l_int_obra, "inc_cantidades"}, New String() {"/forms/dis/dis_evento.aspx?id=" & l_int_evento, "inc_detalle"}}
-                        Dim l_str_html As String = f_str_pestana(l_obj, l_strV(0), l_strV(1))
-                        Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, l_strV(1) & "$bti_aceptar")
-                        l_str_html = f_str_enviar(l_obj, l_strV(0), l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
-                            {f_str_nombreControl(l_str_html, "grd_catalogo$ctl02$txt_cantidad"), "7"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
-                        Assert.Equal(l_strV(0).Split("?"c)(0), l_obj.f_str_rutaFinal())
-                    Next
-                End Using
-                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_obra_catalogo WHERE id = @p0", l_int_concepto)))
-                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0 AND id_catalogo = @p1", l_int_evento, l_int_catalogo)))
-            Finally
-                s_quitarPestanas(l_intV_tabs)
-            End Try
+            Dim l_str_obra As String = "/forms/dis/dis_obra.aspx?id=" & l_int_obra
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = f_str_pestana(l_obj, l_str_obra, "inc_equipos")
+                Assert.All(l_strV_equipos, Sub(p_str) Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, p_str), p_str))
+                For Each l_strV As String() In {New String() {l_str_obra, "inc_cantidades"}, New String() {"/forms/dis/dis_evento.aspx?id=" & l_int_evento, "inc_detalle"}}
+                    l_str_html = f_str_pestana(l_obj, l_strV(0), l_strV(1))
+                    Assert.All(l_strV_conceptos, Sub(p_str) Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, p_str), p_str))
+                    Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, l_strV(1) & "$bti_aceptar")
+                    l_str_html = f_str_enviar(l_obj, l_strV(0), l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {f_str_nombreControl(l_str_html, "grd_catalogo$ctl02$txt_cantidad"), "7"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                    Assert.Equal(l_strV(0).Split("?"c)(0), l_obj.f_str_rutaFinal())
+                Next
+            End Using
+            Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_obra_catalogo WHERE id = @p0", l_intV_conceptos(0))))
+            Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0", l_int_evento)))
         End Sub
 
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>
