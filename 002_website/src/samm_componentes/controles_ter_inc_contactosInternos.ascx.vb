@@ -161,7 +161,7 @@ Partial Class controles_ter_inc_contactosInternos
     Public Sub s_enlazarGrilla()
         'NO elimnar seg_usuario_id_perfil<>3 cliente porque se necesita para las evaluaciones
 
-        Dim a_dtt_contactos As DataTable = ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil<>3 and id_usuario>0) and id_tercero=" & Me.a_int_idRegistro, "", "id,id_usuario,contacto,cargo,telefono,fax,email,direccion,telefonomovil,seg_usuario_usuario,(select estecnico from seg_cargo where active=1 and id=seg_usuario_id_cargo)" &
+        Dim a_dtt_contactos As DataTable = ter_contacto.f_dttter_contactos("active=1 and (seg_usuario_id_perfil<>3 and id_usuario>0) and id_tercero=" & Me.a_int_idRegistro, "", "id,id_usuario,contacto,cargo,telefono,fax,email,direccion,telefonomovil,seg_usuario_usuario,(select estecnico from seg_cargo where active=1 and id=seg_usuario_id_cargo)" &
                 " as seg_cargo_esTecnico,(select escomercial from seg_cargo where active=1 and id =seg_usuario_id_cargo) as seg_cargo_esComercial,(select escoordinador from seg_cargo where active=1 and id =seg_usuario_id_cargo) as seg_cargo_esCoordinador, (select esadministrativo from seg_cargo where active=1 and id =seg_usuario_id_cargo)  as seg_cargo_esAdministrativo",
                 web.f_str_empresaActual("ter_contacto"))
 
@@ -305,12 +305,12 @@ Partial Class controles_ter_inc_contactosInternos
             If Me.trv_sucursales.Nodes.Count = 0 Then
                 Dim a_tnd_nodoPrincipal As New TreeNode("sucursal", p_int_idTercero)
                 a_tnd_nodoPrincipal.SelectAction = System.Web.UI.WebControls.TreeNodeSelectAction.Expand
-                ' Children of a new root are loaded through TreeNodePopulate, which is handled by
-                ' s_enlazarNodo.
-                a_tnd_nodoPrincipal.PopulateOnDemand = True
+                ' The branches of a new root are loaded here and shown open, as for a reused root
+                ' below (opened by ExpandAll), so s_enlazarSucursales ticks them on the first selection.
+                a_tnd_nodoPrincipal.PopulateOnDemand = False
                 a_tnd_nodoPrincipal.Expand()
-                a_tnd_nodoPrincipal.Collapse()
                 Me.trv_sucursales.Nodes.Add(a_tnd_nodoPrincipal)
+                s_crearMasSucursales(a_tnd_nodoPrincipal.ChildNodes, p_int_idTercero)
             Else
                 ' The existing root is reused for the new tercero. Its children are rebuilt so
                 ' branches of a previously shown tercero do not remain.

@@ -155,7 +155,7 @@ Partial Class controles_gen_inc_actividades
     ''' </summary>
     Protected Sub chbl_todasActividades_SelectedIndexChanged(sender As Object, e As EventArgs)
         Dim chb_selecionarTodo As CheckBox = Me.grd_items.HeaderRow.FindControl("chb_seleccionar")
-        If (chb_selecionarTodo.Enabled) Then
+        If (chb_selecionarTodo.Checked) Then
             For Each row As GridViewRow In Me.grd_items.Rows
                 Dim chb_seleccionar As CheckBox = row.FindControl("chb_seleccionar")
                 chb_seleccionar.Checked = True

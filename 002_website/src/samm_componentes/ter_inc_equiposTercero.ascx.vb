@@ -151,10 +151,10 @@ Partial Class controles_ter_inc_equiposTercero
         Dim l_str_ordenActual As String
         l_str_ordenActual = website.samm_web.web.f_str_leerPreferencia("samm_orden(equ_equipo)")
 
-        ' An empty stored preference becomes "*", so the text appended after the top clause is
-        ' never empty.
+        ' An empty stored preference takes the columns the equipment page's grid shows, so the text
+        ' appended after the top clause is never empty.
         If l_str_ordenActual = "" Then
-            l_str_ordenActual = "*"
+            l_str_ordenActual = website.samm_web.web.f_str_columnasGrilla("equ_equipo", False, True)
         End If
         Dim l_obj_dtt As DataTable
         ' The party condition always comes first, so any extra filter must begin with " and ". The

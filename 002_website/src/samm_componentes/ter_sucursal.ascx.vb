@@ -104,11 +104,13 @@ Partial Class controles_ter_inc_sucursalSucursales
             trv_sucursales.Nodes.Add(l_trv_sucursal)
 
             s_cargarSucursales(a_int_idRegistro, l_trv_sucursal)
+            ' Abierto desde el servidor: la pestaña llega en una petición parcial y su árbol no se abre con el clic en +.
+            trv_sucursales.ExpandAll()
         End If
     End Sub
     Private Sub s_eliminar()
-        If a_int_idRegistro > 0 Then
-            Dim l_dtt_sucursales As DataTable = samm_datos.ter_sucursal.f_dttter_sucursales("id_sucursal=" & a_int_idRegistro, "", "", "")
+        If a_int_idSucursal > 0 Then
+            Dim l_dtt_sucursales As DataTable = samm_datos.ter_sucursal.f_dttter_sucursales("id_sucursal=" & a_int_idSucursal, "", "", "")
             If l_dtt_sucursales.Rows.Count > 0 Then
                 For Each l_row As DataRow In l_dtt_sucursales.Rows
                     Dim l_str_mensaje As String = ""
@@ -156,7 +158,7 @@ Partial Class controles_ter_inc_sucursalSucursales
 
 
     Private Sub s_cargarSucursales(p_int_sucursal As Integer, p_obj_node As TreeNode)
-        Dim l_dtt_sucursales As DataTable = samm_datos.ter_sucursal.f_dttter_sucursales("id_sucursal=" & p_int_sucursal, "", "", "")
+        Dim l_dtt_sucursales As DataTable = samm_datos.ter_sucursal.f_dttter_sucursales("active=1 and id_sucursal=" & p_int_sucursal, "", "", "")
 
 
         For Each l_row As DataRow In l_dtt_sucursales.Rows

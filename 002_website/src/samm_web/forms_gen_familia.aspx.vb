@@ -48,6 +48,7 @@ Public Class forms_gen_familia
         l_obj_seguridad.s_setPermisos(web.f_str_rolActual())
         Call s_crearViews()
         FindControl("ctl00").FindControl(FORM_NAME).FindControl("cph_general").Controls.Add(m_mvw)
+        tabs.s_enlazar()
     End Sub
     Public Sub s_crearViews()
 

@@ -12,15 +12,15 @@
       <table id="tblNuevoContacto" runat="server" border="0" cellpadding="2" cellspacing="0">
         <tr>
           <td>
-            <asp:Label ID="lbl_nuevoContacto" runat="server"></asp:Label>
+            <asp:Label ID="lbl_nuevoContacto" runat="server" Text="<%$ Resources:res_etiquetas_ter, nuevoContacto %>"></asp:Label>
             <uc:controles_busquedaAvanzada ID="bus_usuario" a_str_tabla="seg_usuario" runat="server" />
-            <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
-            <uc:controles_grilla ID="grd_contacto" runat="server" />
-            <asp:TreeView ID="trv_sucursales" runat="server"></asp:TreeView>
-            <samm:BotonImagen ID="btn_aceptar" runat="server" SkinID="Aceptar" />
           </td>
         </tr>
       </table>
     </td>
   </tr>
+  <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
+  <tr><td><uc:controles_grilla ID="grd_contacto" runat="server" /></td></tr>
+  <tr><td><asp:TreeView ID="trv_sucursales" runat="server" ShowCheckBoxes="All"></asp:TreeView></td></tr>
+  <tr><td><samm:BotonImagen ID="btn_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
 </table>
