@@ -124,6 +124,167 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ''' <summary>Envía la página con el postback (__EVENTTARGET, __EVENTARGUMENT) de un control que no es un botón.</summary>
+        Private Shared Function f_str_postback(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_html As String, ByVal p_str_control As String, ByVal p_str_argumento As String) As String
+            Return FormularioSitio.f_str_enviar(p_obj, p_str_ruta, p_str_html, "", New Dictionary(Of String, String) From {{"__EVENTTARGET", p_str_control}, {"__EVENTARGUMENT", p_str_argumento}})
+        End Function
+
+        ' Issue 38: las pestañas Equipos, Resumen y Contactos internos del tercero listan sus dos equipos (columnas de la grilla de
+        ' equipos), cuentan sus dos sucursales y listan sus dos contactos usuarios; elegido uno, su árbol marca ya su sucursal.
+        <Fact>
+        Public Sub Tercero_EquiposResumenYContactosInternos_MuestranSusDosFilas()
+            Dim l_str As String = FormularioSitio.f_str_unico("T")
+            Dim l_int_ter As Integer = CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_str))
+            Dim l_int_suc As Integer = CInt(f_obj_sql("insert into ter_sucursal (eid, uid, active, sucursal, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva) values ('01', '', 1, @n, @t, 1, 0, 0, ''), ('01', '', 1, @n, @t, 1, 0, 0, ''); select last_insert_id()", "@n", l_str, "@t", CStr(l_int_ter)))
+            For Each l_str_n As String In {"Compresor", "Generador"}
+                f_obj_sql("insert into equ_equipo (eid, uid, active, equipo, equipo_serial, id_tercero, id_sucursal, id_equipo, `id_catalogo.equipo`) values ('01', '', 1, @n, @n, @t, @s, 0, 0)", "@n", l_str_n & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_suc))
+            Next
+            For Each l_str_n As String In {"Ana", "Beto"}
+                f_obj_sql("insert into seg_usuario (id, eid, uid, active, nombre, usuario, usuario_codigo, email, id_perfil, clave) select max(id) + 1, '01', '', 1, @n, @n, @n, '', 1, '' from seg_usuario;" &
+                          " insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario) select '01', '', 1, @n, @t, max(id) from seg_usuario;" &
+                          " insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, last_insert_id(), @s)", "@n", l_str_n & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_suc))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/ter/ter_tercero.aspx?id=" & l_int_ter
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_equiposTercero")
+                Assert.Contains(">Compresor" & l_str & "<", l_str_html)
+                Assert.Contains(">Generador" & l_str & "<", l_str_html)
+                Assert.DoesNotContain(">Fecha modificación</a>", l_str_html)
+
+                l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_resumenTercero")
+                Assert.Matches(">sucursales</td><td><a [^>]*>2</a>", l_str_html)
+
+                l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_contactosInternos")
+                Assert.Contains(">Ana" & l_str & "<", l_str_html)
+                Assert.Contains(">Beto" & l_str & "<", l_str_html)
+                l_str_html = f_str_postback(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_contactosInternos$grd_contacto$grvLista", "Select$0")
+                Assert.Matches("trv_sucursales_cs_0_0""[^>]*checked", l_str_html)
+            End Using
+        End Sub
+
+        ' Issue 38: las pestañas Contactos internos y Sucursales de la sucursal listan sus dos contactos usuarios y sus dos
+        ' sucursales hijas; eliminar una hija (confirmado) desactiva solo esa.
+        <Fact>
+        Public Sub Sucursal_ContactosInternosYSucursales_MuestranSusDosFilasYEliminanSoloLaElegida()
+            Dim l_str As String = FormularioSitio.f_str_unico("S")
+            Dim l_int_ter As Integer = CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_str))
+            Dim l_str_suc As String = "insert into ter_sucursal (eid, uid, active, sucursal, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva) values ('01', '', 1, @n, @t, 1, 0, @p, ''); select last_insert_id()"
+            Dim l_int_suc As Integer = CInt(f_obj_sql(l_str_suc, "@n", l_str, "@t", CStr(l_int_ter), "@p", "0"))
+            Dim l_int_hija As Integer = CInt(f_obj_sql(l_str_suc, "@n", "Bodega" & l_str, "@t", CStr(l_int_ter), "@p", CStr(l_int_suc)))
+            f_obj_sql(l_str_suc, "@n", "Taller" & l_str, "@t", CStr(l_int_ter), "@p", CStr(l_int_suc))
+            For Each l_str_n As String In {"Ana", "Beto"}
+                f_obj_sql("insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario) values ('01', '', 1, @n, @t, 1);" &
+                          " insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, last_insert_id(), @s)", "@n", l_str_n & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_suc))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/ter/ter_sucursal.aspx?id=" & l_int_suc
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_contactosSucursalesIn")
+                Assert.Contains(">Ana" & l_str & "<", l_str_html)
+                Assert.Contains(">Beto" & l_str & "<", l_str_html)
+
+                l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_sucursalSucursales")
+                Assert.Contains(">Bodega" & l_str & "<", l_str_html)
+                Assert.Contains(">Taller" & l_str & "<", l_str_html)
+                l_str_html = f_str_postback(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_sucursalSucursales$trv_sucursales", "sel|0_0")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_sucursalSucursales$btnEliminar")
+                Dim l_obj_aceptar As Match = Regex.Match(l_str_html, "<input type=""image"" name=""(ctl00\$cph_barraHerramientas\$popupInterno\$[^""]*)"" src=""[^""]*aceptar")
+                Assert.True(l_obj_aceptar.Success, "sin botón aceptar en la confirmación")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_obj_aceptar.Groups(1).Value)
+            End Using
+            Assert.Equal("0,1", CStr(f_obj_sql("select group_concat(active order by id) from ter_sucursal where id_sucursal = @s", "@s", CStr(l_int_suc))))
+            Assert.Equal(l_int_hija, CInt(f_obj_sql("select id from ter_sucursal where id_sucursal = @s and active = 0", "@s", CStr(l_int_suc))))
+        End Sub
+
+        ' Issue 38: la pestaña Categorías del reporte marca las dos categorías asignadas y da su ruta.
+        <Fact>
+        Public Sub Reporte_Categorias_MarcaLasDosCategoriasDelReporte()
+            Dim l_int_rep As Integer = f_int_crearFila("rep_reporte", "reporte", FormularioSitio.f_str_unico("Reporte "))
+            Dim l_strV As String() = {FormularioSitio.f_str_unico("Mensual "), FormularioSitio.f_str_unico("Anual ")}
+            For Each l_str_c As String In l_strV
+                f_obj_sql("insert into rep_categoria (eid, uid, active, categoria, id_categoria) values ('01', '', 1, @c, 0);" &
+                          " insert into rep_reporte_categoria (eid, uid, active, id_categoria, id_reporte, reporte_categoria) values ('01', '', 1, last_insert_id(), @r, '')", "@c", l_str_c, "@r", CStr(l_int_rep))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, "/forms/rep/rep_reporte.aspx?id=" & l_int_rep, "inc_categorias")
+                For Each l_str_c As String In l_strV
+                    Assert.Contains(l_str_c & "</br>", l_str_html)
+                    Assert.Matches("checked=""checked""[^>]*>[^<]*<a [^>]*>" & l_str_c & "<", l_str_html)
+                Next
+            End Using
+        End Sub
+
+        ' Issue 38: la pestaña Descuentos del cargo lista cada subtipo de catálogo con los descuentos mínimo y máximo del cargo.
+        <Fact>
+        Public Sub Cargo_Descuentos_MuestraLosSubtiposConSusDescuentos()
+            Dim l_int_cargo As Integer = f_int_crearFila("seg_cargo", "cargo", FormularioSitio.f_str_unico("Cargo "))
+            Dim l_strV As String() = {FormularioSitio.f_str_unico("Filtros "), FormularioSitio.f_str_unico("Correas ")}
+            For l_int_i As Integer = 0 To 1
+                f_obj_sql("insert into cat_subtipoCatalogo (eid, uid, active, subtipoCatalogo, id_tipoCatalogo) values ('01', '', 1, @n, 2);" &
+                          " insert into com_comision (eid, uid, active, id_cargo, id_subTipoCatalogo, descuentoMinimo, descuentoMaximo) values ('01', '', 1, @c, last_insert_id(), @m, 30)",
+                          "@n", l_strV(l_int_i), "@c", CStr(l_int_cargo), "@m", CStr(5 + l_int_i))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, "/forms/seg/seg_cargo.aspx?id=" & l_int_cargo, "inc_descuentos")
+                For l_int_i As Integer = 0 To 1
+                    Assert.Matches(">" & l_strV(l_int_i) & "</td><td><input [^>]*value=""" & (5 + l_int_i) & """[^>]*txt_minimo", l_str_html)
+                Next
+            End Using
+        End Sub
+
+        ' Issue 38: en la pestaña Actividades del tipo de servicio, elegido el tercero, la grilla marca las dos actividades que
+        ' tiene configuradas.
+        <Fact>
+        Public Sub TipoServicio_Actividades_MarcaLasDosActividadesDelTercero()
+            Dim l_str As String = FormularioSitio.f_str_unico("A")
+            Dim l_int_tipo As Integer = f_int_crearFila("gen_tipoServicio", "tipoServicio", l_str)
+            Dim l_int_ter As Integer = CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_str))
+            For Each l_str_a As String In {"Aceite", "Frenos"}
+                f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 3, 0, 0);" &
+                          " insert into `cat_catalogo.actividad` (id, eid, uid, active, `catalogo.actividad`) values (last_insert_id(), '01', '', 1, @n);" &
+                          " insert into gen_configuracionServicio (eid, uid, active, id_catalogo, id_tercero, id_tipoServicio) values ('01', '', 1, last_insert_id(), @t, @s)",
+                          "@n", l_str_a & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_tipo))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/gen/gen_tipoServicio.aspx?id=" & l_int_tipo
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_actividades")
+                l_str_html = alquiler.f_str_elegir(l_obj, l_str_ruta, l_str_html, "inc_actividades$bus_tercero", CStr(l_int_ter), l_str)
+                For Each l_str_a As String In {"Aceite", "Frenos"}
+                    Assert.Matches("checked=""checked""[^>]*>(?:(?!</tr>).)*>" & l_str_a & l_str & "<", l_str_html)
+                Next
+            End Using
+        End Sub
+
+        ' Issue 38: en el árbol de familias, elegida una familia, la pestaña Fallas lista sus dos fallas y la pestaña Resumen
+        ' cuenta sus dos actividades.
+        <Fact>
+        Public Sub Familia_FallasYResumen_MuestranLosDeLaFamiliaElegida()
+            Dim l_str As String = FormularioSitio.f_str_unico("F")
+            Dim l_int_fam As Integer = CInt(f_obj_sql("insert into gen_familia (eid, uid, active, familia, familia_codigo, id_familia) values ('01', '', 1, @n, 'F', 0); select last_insert_id()", "@n", l_str))
+            For Each l_str_n As String In {"Fuga", "Ruido"}
+                f_obj_sql("insert into equ_falla (eid, uid, active, falla, falla_codigo, id_falla) values ('01', '', 1, @n, @n, 0);" &
+                          " insert into equ_familia_falla (eid, uid, active, id_falla, id_familia) values ('01', '', 1, last_insert_id(), @f);" &
+                          " insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, 3, @f, 0)", "@n", l_str_n & l_str, "@f", CStr(l_int_fam))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Const RUTA As String = "/forms/gen/familia.aspx"
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_obj_nodo As Match = Regex.Match(l_str_html, "(sel\|[0-9_]+)(?:'|&#39;)\)""[^>]*>" & l_str & "\(")
+                Assert.True(l_obj_nodo.Success, "sin la familia en el árbol")
+                l_str_html = f_str_postback(l_obj, RUTA, l_str_html, "ctl00$cph_general$inc_familia$trv", l_obj_nodo.Groups(1).Value)
+                Assert.Contains(">Fuga" & l_str & "<", l_str_html)
+                Assert.Contains(">Ruido" & l_str & "<", l_str_html)
+
+                l_str_html = f_str_postback(l_obj, RUTA, l_str_html, "ctl00$cph_general$tabs$lnk_inc_resumenCatalogo", "")
+                Assert.Matches(">Actividad</td><td>2<", l_str_html)
+            End Using
+        End Sub
+
         ' La pestaña Sucursales del tercero se abre como en el navegador, con una petición parcial de upp_detalle: la respuesta
         ' no pide refrescar aparte el panel de su grilla (upp_grilla), que aún no está en la página; el cliente la rechazaría
         ' ("Could not find UpdatePanel with ID ...") y la pestaña no se abriría.
