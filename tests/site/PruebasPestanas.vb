@@ -129,6 +129,15 @@ Namespace sitio_pruebas.maestros
             Return FormularioSitio.f_str_enviar(p_obj, p_str_ruta, p_str_html, "", New Dictionary(Of String, String) From {{"__EVENTTARGET", p_str_control}, {"__EVENTARGUMENT", p_str_argumento}})
         End Function
 
+        ''' <summary>Contactos internos Ana y Beto (sufijo dado) del tercero en la sucursal: cada uno con su usuario (perfil 1).</summary>
+        Private Shared Sub s_crearContactosInternos(ByVal p_str As String, ByVal p_int_tercero As Integer, ByVal p_int_sucursal As Integer)
+            For Each l_str_n As String In {"Ana", "Beto"}
+                f_obj_sql("insert into seg_usuario (id, eid, uid, active, nombre, usuario, usuario_codigo, email, id_perfil, clave) select max(id) + 1, '01', '', 1, @n, @n, @n, '', 1, '' from seg_usuario;" &
+                          " insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario) select '01', '', 1, @n, @t, max(id) from seg_usuario;" &
+                          " insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, last_insert_id(), @s)", "@n", l_str_n & p_str, "@t", CStr(p_int_tercero), "@s", CStr(p_int_sucursal))
+            Next
+        End Sub
+
         ' Issue 38: las pestañas Equipos, Resumen y Contactos internos del tercero listan sus dos equipos (columnas de la grilla de
         ' equipos), cuentan sus dos sucursales y listan sus dos contactos usuarios; elegido uno, su árbol marca ya su sucursal.
         <Fact>
@@ -139,11 +148,7 @@ Namespace sitio_pruebas.maestros
             For Each l_str_n As String In {"Compresor", "Generador"}
                 f_obj_sql("insert into equ_equipo (eid, uid, active, equipo, equipo_serial, id_tercero, id_sucursal, id_equipo, `id_catalogo.equipo`) values ('01', '', 1, @n, @n, @t, @s, 0, 0)", "@n", l_str_n & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_suc))
             Next
-            For Each l_str_n As String In {"Ana", "Beto"}
-                f_obj_sql("insert into seg_usuario (id, eid, uid, active, nombre, usuario, usuario_codigo, email, id_perfil, clave) select max(id) + 1, '01', '', 1, @n, @n, @n, '', 1, '' from seg_usuario;" &
-                          " insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario) select '01', '', 1, @n, @t, max(id) from seg_usuario;" &
-                          " insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, last_insert_id(), @s)", "@n", l_str_n & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_suc))
-            Next
+            s_crearContactosInternos(l_str, l_int_ter, l_int_suc)
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_ruta As String = "/forms/ter/ter_tercero.aspx?id=" & l_int_ter
@@ -173,10 +178,7 @@ Namespace sitio_pruebas.maestros
             Dim l_int_suc As Integer = CInt(f_obj_sql(l_str_suc, "@n", l_str, "@t", CStr(l_int_ter), "@p", "0"))
             Dim l_int_hija As Integer = CInt(f_obj_sql(l_str_suc, "@n", "Bodega" & l_str, "@t", CStr(l_int_ter), "@p", CStr(l_int_suc)))
             f_obj_sql(l_str_suc, "@n", "Taller" & l_str, "@t", CStr(l_int_ter), "@p", CStr(l_int_suc))
-            For Each l_str_n As String In {"Ana", "Beto"}
-                f_obj_sql("insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario) values ('01', '', 1, @n, @t, 1);" &
-                          " insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, last_insert_id(), @s)", "@n", l_str_n & l_str, "@t", CStr(l_int_ter), "@s", CStr(l_int_suc))
-            Next
+            s_crearContactosInternos(l_str, l_int_ter, l_int_suc)
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_ruta As String = "/forms/ter/ter_sucursal.aspx?id=" & l_int_suc
