@@ -535,3 +535,13 @@ INSERT INTO `equ_tipoAtributo` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `
 -- búsqueda de proveedores de los documentos solo lista los terceros con un estado marcado activo.
 INSERT INTO `ter_estadoTercero` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `estadoTercero`, `estadoTercero_codigo`, `activo`) VALUES
   (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Activo', 'ACT', 1);
+
+-- Tipos de tarifa del alquiler (alq_tarifa.id_tipotarifa): los de samm_logica.enu_tipoTarifa que listan las tarifas del alquiler,
+-- y los que leen por id la producción y la devolución (9, tarifas por eventos; 6, faltantes).
+INSERT INTO `alq_tipotarifa` (`id`, `eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `tipotarifa`, `tipotarifa_codigo`) VALUES
+  (1, '01', '', 1, '2026-01-01 00:00:00', 1, 'Hora', '1'),
+  (2, '01', '', 1, '2026-01-01 00:00:00', 1, 'Producción', '2'),
+  (3, '01', '', 1, '2026-01-01 00:00:00', 1, 'Funerario', '3'),
+  (4, '01', '', 1, '2026-01-01 00:00:00', 1, 'Tarifa por hora', '4'),
+  (6, '01', '', 1, '2026-01-01 00:00:00', 1, 'Faltantes', '6'),
+  (9, '01', '', 1, '2026-01-01 00:00:00', 1, 'Eventos', '9');

@@ -21,14 +21,12 @@ Namespace sitio_pruebas.alquiler
         ''' Crea el alquiler (tipo de documento 9, estado que deja editar), su cliente y sucursal, un equipo de un modelo que maneja
         ''' horómetro, la línea de alquiler del equipo (despachado, sin devolver) y una tarifa de periodo p_int_periodo como ítem
         ''' del documento (sin la línea si p_bol_conLinea es falso). La sucursal del cliente es de alquiler solo con
-        ''' p_bol_sucursalAlquiler (las búsquedas de sucursales de alquiler pasan de lista a ventana con más de 20). Asegura los tipos de tarifa de enu_tipoTarifa que el sitio lista.
+        ''' p_bol_sucursalAlquiler (las búsquedas de sucursales de alquiler pasan de lista a ventana con más de 20).
         ''' </summary>
         Friend Shared Function f_obj_crear(Optional ByVal p_int_periodo As Integer = 1, Optional ByVal p_bol_conLinea As Boolean = True, Optional ByVal p_bol_sucursalAlquiler As Boolean = False) As AlquilerPrueba
             Dim l_obj As New AlquilerPrueba()
             s_retirarSobrantes()
             s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
-            s_asegurar("alq_tipotarifa", 1, "tipotarifa", "Hora", "tipotarifa_codigo", "1")
-            s_asegurar("alq_tipotarifa", 2, "tipotarifa", "Produccion", "tipotarifa_codigo", "2")
             Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "editaDocumento", 1, "orden", 1)
             Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", f_str_unico("Alquiler"), "prefijo", "ALQ", "consecutivo", 1)
             ' flujo del subtipo del alquiler a un subtipo de orden de trabajo (las OT que crean afiliación y devolución)
@@ -142,7 +140,7 @@ Namespace sitio_pruebas.alquiler
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "seleccionTipoTarifas")))
                 Assert.DoesNotMatch("grv_tarifas_ctl02_lbl_tarifa", l_str_html)
 
-                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tipotarifa", "2", "Produccion")
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tipotarifa", "2", "Producción")
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, POP & "bus_tarifa", CStr(l_int_general), l_str_general)
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "3"}, {l_str_boton & ".y", "3"}})
                 Assert.Equal(2, Regex.Matches(l_str_html, "grv_tarifas_ctl02_lbl_tarifa"">" & l_str_general & "<").Count)
@@ -576,7 +574,6 @@ Namespace sitio_pruebas.alquiler
         Public Sub Produccion_RegistrarLectura_CreaElEventoDelAlquiler()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
             s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 2 WHERE id = @p0", l_obj_alq.a_int_detalle)
-            If CInt(f_obj_escalar("SELECT COUNT(*) FROM alq_tipotarifa WHERE id = 9")) = 0 Then s_insertarConId("alq_tipotarifa", 9, "tipotarifa", "Eventos", "tipotarifa_codigo", "9")
             f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", 9)
             Dim l_str_codigo As String = f_str_unico("PROD")
             Dim l_str_ruta As String = "/forms/alq/produccion.aspx?id=" & l_obj_alq.a_int_alquiler
