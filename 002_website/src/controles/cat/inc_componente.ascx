@@ -3,7 +3,7 @@
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Panel ID="pnl_componente" runat="server"></asp:Panel></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="bus_componentes" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="bus_componentes" a_str_tabla="cat_catalogo.equipo" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="btn_agregar" runat="server" SkinID="Agregar" /></td></tr>
   <tr>
     <td id="td_grilla" runat="server">
