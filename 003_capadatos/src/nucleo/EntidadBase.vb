@@ -540,15 +540,18 @@ Namespace samm_datos
             p_dtt.Rows.Add(p_str_ventana, p_str_titulo, p_str_titulo, l_str_dato)
         End Sub
 
-        ''' <summary>Para cada id de la lista, crea la fila (columna = id, id_atributo) en la tabla si no está activa. Devuelve "" o el error.</summary>
+        ''' <summary>Para cada elemento "id,orden" de la lista (las páginas lo arman así), deja en la tabla la fila activa (columna = id,
+        ''' id_atributo) con ese orden: la actualiza si está activa y si no la crea. Devuelve "" o el error.</summary>
         Protected Shared Function f_str_asignarAtributo(p_str_tabla As String, p_str_columna As String, p_arl_ids As ArrayList, p_int_idAtributo As Integer, p_int_usuario As Integer, p_str_eid As String, p_str_uid As String) As String
             Try
                 For Each l_obj As Object In p_arl_ids
-                    Dim l_dtt As DataTable = f_dtt_consultaParametros("SELECT COUNT(*) FROM [" & p_str_tabla & "] WHERE [" & p_str_columna & "]=@p_id AND id_atributo=@p_a AND active=1", "@p_id", CInt(l_obj), "@p_a", p_int_idAtributo)
-                    If CInt(l_dtt.Rows(0)(0)) > 0 Then Continue For
-                    f_int_ejecutarParametros(Nothing, "INSERT INTO [" & p_str_tabla & "] ([" & p_str_columna & "], id_atributo, eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                                             "VALUES (@p_id, @p_a, @p_eid, @p_uid, 1, NOW(), NOW(), @p_u, @p_u)",
-                                             "@p_id", CInt(l_obj), "@p_a", p_int_idAtributo, "@p_eid", If(p_str_eid, ""), "@p_uid", If(p_str_uid, ""), "@p_u", p_int_usuario)
+                    Dim l_strV() As String = CStr(l_obj).Split(","c)
+                    Dim l_int_orden As Integer = If(l_strV.Length > 1, CInt(l_strV(1)), 0)
+                    If f_int_ejecutarParametros(Nothing, "UPDATE [" & p_str_tabla & "] SET orden=@p_o, fechaModificacion=NOW(), id_usuario_modifico=@p_u WHERE [" & p_str_columna & "]=@p_id AND id_atributo=@p_a AND active=1",
+                                                "@p_o", l_int_orden, "@p_u", p_int_usuario, "@p_id", CInt(l_strV(0)), "@p_a", p_int_idAtributo) > 0 Then Continue For
+                    f_int_ejecutarParametros(Nothing, "INSERT INTO [" & p_str_tabla & "] ([" & p_str_columna & "], id_atributo, orden, eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                                             "VALUES (@p_id, @p_a, @p_o, @p_eid, @p_uid, 1, NOW(), NOW(), @p_u, @p_u)",
+                                             "@p_id", CInt(l_strV(0)), "@p_a", p_int_idAtributo, "@p_o", l_int_orden, "@p_eid", If(p_str_eid, ""), "@p_uid", If(p_str_uid, ""), "@p_u", p_int_usuario)
                 Next
                 Return ""
             Catch ex As Exception

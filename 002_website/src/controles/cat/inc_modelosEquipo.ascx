@@ -15,31 +15,30 @@
               <tr>
                 <td>
                   <asp:Label ID="lbl0" runat="server"></asp:Label>
-                  <asp:GridView ID="grv_modelos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idModelo" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /> <asp:Label ID="lbl_seleccionar" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-                  <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
+                  <asp:GridView ID="grv_modelos" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idModelo" runat="server" Text='<%# Eval("id_modelo") %>' style="display:none"></asp:Label> <asp:Label ID="lbl_seleccionar" runat="server" Text='<%# Eval("checked") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="modelo" HeaderText="<%$ Resources:res_campoGrilla, cat_catalogo_equipo_catalogo_equipo %>" /><asp:TemplateField HeaderText="<%$ Resources:res_campoGrilla, cat_catalogo_equipo_atributo_orden %>"><ItemTemplate><asp:TextBox ID="txt_orden" runat="server" Text='<%# Eval("orden") %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
                   <samm:BotonImagen ID="bti_guardarModelos" runat="server" SkinID="Guardar" />
-                  <table id="tbl_Documentos" runat="server" border="0" cellpadding="2" cellspacing="0">
+                </td>
+              </tr>
+            </table>
+          </td>
+        </tr>
+      </table>
+      <table id="tbl_Documentos" runat="server" border="0" cellpadding="2" cellspacing="0">
+        <tr>
+          <td>
+            <table id="Table2" runat="server" border="0" cellpadding="2" cellspacing="0">
+              <tr>
+                <td>
+                  <asp:Label ID="lbl_tipo" runat="server"></asp:Label>
+                  <uc:controles_general_busquedaAvanzadaMultiple ID="bum_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" />
+                  <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
+                  <uc:controles_general_busquedaAvanzadaMultiple ID="bum_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
+                  <table id="Table3" runat="server" border="0" cellpadding="2" cellspacing="0">
                     <tr>
                       <td>
-                        <table id="Table2" runat="server" border="0" cellpadding="2" cellspacing="0">
-                          <tr>
-                            <td>
-                              <asp:Label ID="lbl_tipo" runat="server"></asp:Label>
-                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" />
-                              <asp:Label ID="lbl_subtipo" runat="server"></asp:Label>
-                              <uc:controles_general_busquedaAvanzadaMultiple ID="bum_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
-                              <table id="Table3" runat="server" border="0" cellpadding="2" cellspacing="0">
-                                <tr>
-                                  <td>
-                                    <samm:BotonImagen ID="bti_elimiar_subtipodocumentoAtributo" runat="server" SkinID="Eliminar" />
-                                    <asp:GridView ID="grd_subtipos" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idSubtipo" runat="server"></asp:Label> <asp:TextBox ID="txt_orden" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
-                                    <samm:BotonImagen ID="bti_guardarSubtipos" runat="server" SkinID="Guardar" />
-                                  </td>
-                                </tr>
-                              </table>
-                            </td>
-                          </tr>
-                        </table>
+                        <samm:BotonImagen ID="bti_elimiar_subtipodocumentoAtributo" runat="server" SkinID="Eliminar" />
+                        <asp:GridView ID="grd_subtipos" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_idSubtipo" runat="server" Text='<%# Eval("id_subtipoDocumento") %>' style="display:none"></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="doc_subtipoDocumento_subtipoDocumento" HeaderText="<%$ Resources:res_campoGrilla, doc_subtipodocumento_subtipodocumento %>" /><asp:TemplateField HeaderText="<%$ Resources:res_campoGrilla, doc_subtipodocumento_atributo_orden %>"><ItemTemplate><asp:TextBox ID="txt_orden" runat="server" Text='<%# Eval("orden") %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+                        <samm:BotonImagen ID="bti_guardarSubtipos" runat="server" SkinID="Guardar" />
                       </td>
                     </tr>
                   </table>
@@ -49,6 +48,7 @@
           </td>
         </tr>
       </table>
+      <asp:Label ID="lbl_mensaje" runat="server"></asp:Label>
     </td>
   </tr>
 </table>
