@@ -15,6 +15,9 @@ Public Class controles_cat_inc_archivos
         ' Links the attachments to catalog equipment records; set both values before DataBind.
         arc_modelos.a_str_tabla = "cat_catalogo_equipo"
         arc_modelos.DataBind()
+        ' El control llenó su grilla al cargar, antes de tener la tabla y el id: se llena con ellos.
+        arc_modelos.s_bindArchivos()
+        arc_modelos.archivosDB()
 
     End Sub
 End Class
