@@ -57,7 +57,7 @@ Namespace samm_componentes
             Dim dttTab As DataTable
             ' The part is matched in either column, so replacements are listed whichever side it
             ' is on. The most recently modified come first.
-            dttTab = capadatos.samm_datos.cat_reemplazo.f_dttcat_reemplazos("id_tipoReemplazo=" & 1 & " and ([id_catalogo.repuesto]=" & a_int_idRegistro & " or [id_catalogo.repuesto_1]=" & a_int_idRegistro & " )", " fechamodificacion desc ", "id,[cat_catalogo.repuesto_catalogo.repuesto],[cat_catalogo_repuesto_codigoInventario] as cat_catalogo_codigoInventario,[cat_catalogo.repuesto_1_catalogo.repuesto] as cat_reemplazo_reemplazo,[cat_catalogo_repuesto_1_codigoInventario] as cat_reemplazo_reemplazo_codigo", website.samm_web.web.f_str_empresaActual("cat_catalogo.repuesto"))
+            dttTab = capadatos.samm_datos.cat_reemplazo.f_dttcat_reemplazos("active=1 and id_tipoReemplazo=" & 1 & " and ([id_catalogo.repuesto]=" & a_int_idRegistro & " or [id_catalogo.repuesto_1]=" & a_int_idRegistro & " )", " fechamodificacion desc ", "id,[cat_catalogo.repuesto_catalogo.repuesto],[cat_catalogo_repuesto_codigoInventario] as cat_catalogo_codigoInventario,[cat_catalogo.repuesto_1_catalogo.repuesto] as cat_reemplazo_reemplazo,[cat_catalogo_repuesto_1_codigoInventario] as cat_reemplazo_reemplazo_codigo", website.samm_web.web.f_str_empresaActual("cat_catalogo.repuesto"))
             gri_reemplazos.s_enlazar(dttTab, False)
         End Sub
 

@@ -79,6 +79,8 @@ Partial Class controles_seguridad_inc_componente
     End Sub
     Public Overrides Sub s_enlazar(ByVal p_int_idRegistro As Integer)
         MyBase.s_enlazar(p_int_idRegistro)
+        ' La pestaña se abre oculta: el buscador no se llenó al cargar la página (solo lo hace si está visible).
+        bus_componentes.s_enlazar()
         s_establecerParametro(p_int_idRegistro)
     End Sub
 
