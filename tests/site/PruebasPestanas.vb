@@ -356,7 +356,6 @@ Namespace sitio_pruebas.maestros
                 f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo, precioVenta) values ('01', '', 1, @n, @n, @n, 2, 0, 0, 100);" &
                           " insert into cat_tarifaCatalogo (eid, uid, active, id_catalogo_elemento, id_catalogo_tarifa, id_tipotarifa) values ('01', '', 1, @r, last_insert_id(), 1)", "@n", "Tarifa " & l_str_t & l_str, "@r", CStr(l_int_rep))
             Next
-            s_agregarPestana("cat_catalogo_repuesto", "inc_inventario")
             Dim l_int_local As Integer = 0
             For Each l_int_usa As Integer In {1, 0}
                 Dim l_int_bodega As Integer = CInt(f_obj_sql("insert into gen_bodega (eid, uid, active, bodega, usaLocalizacion, id_sucursal) values ('01', '', 1, @n, @u, 0); select last_insert_id()", "@n", "Bodega " & l_int_usa & l_str, "@u", CStr(l_int_usa)))
@@ -377,6 +376,8 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal("0,1", CStr(f_obj_sql("select group_concat(active order by id) from cat_tarifaCatalogo where id_catalogo_elemento = @r", "@r", CStr(l_int_rep))))
 
                 l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_inventario")
+                Assert.Contains("<td>Bodega 0" & l_str & "</td>", l_str_html)
+                Assert.Contains("<td>Bodega 1" & l_str & "</td>", l_str_html)
                 Dim l_lst As List(Of String) = f_lst_botones(l_str_html, "imb_local")
                 Assert.Single(l_lst)
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_lst(0))
@@ -390,6 +391,117 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal("6,4", CStr(f_obj_sql("select group_concat(existencia order by id) from gen_localizacion where id_catalogo_bodega = @cb", "@cb", CStr(l_int_local))))
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_aceptar, New Dictionary(Of String, String) From {{l_lst_cajas(0), "5"}, {l_lst_cajas(1), "5"}})
                 Assert.Equal("5,5", CStr(f_obj_sql("select group_concat(existencia order by id) from gen_localizacion where id_catalogo_bodega = @cb", "@cb", CStr(l_int_local))))
+            End Using
+        End Sub
+
+        ' Issue 38: la pestaña Reemplazos del repuesto lista sus dos reemplazos (el más reciente primero); elegida esa fila,
+        ' Eliminar la quita de la lista.
+        <Fact>
+        Public Sub Repuesto_Reemplazos_ListaLosDosYEliminarQuitaElElegido()
+            Dim l_str As String = FormularioSitio.f_str_unico("R")
+            Dim l_intV As New List(Of Integer)
+            For Each l_str_n As String In {"Filtro ", "Largo ", "Corto "}
+                l_intV.Add(CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 2, 0, 0); select last_insert_id()", "@n", l_str_n & l_str)))
+                f_obj_sql("insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, peso, garantiaDias, garantiaHoras, vigente, id_marca, codigoInventario) values (@id, '01', '', 1, @n, 0, 0, 0, 1, 0, @n)", "@id", CStr(l_intV.Last()), "@n", l_str_n & l_str)
+            Next
+            f_obj_sql("insert into cat_reemplazo (eid, uid, active, fechaModificacion, `id_catalogo.repuesto`, `id_catalogo.repuesto_1`, id_tipoReemplazo) values ('01', '', 1, now(), @r, @l, 1), ('01', '', 1, now() - interval 1 day, @c, @r, 1)",
+                      "@r", CStr(l_intV(0)), "@l", CStr(l_intV(1)), "@c", CStr(l_intV(2)))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_repuesto.aspx?id=" & l_intV(0)
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_reemplazo")
+                Assert.Contains(">Largo " & l_str & "<", l_str_html)
+                Assert.Contains(">Corto " & l_str & "<", l_str_html)
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$inc_reemplazo$gri_reemplazos$grvLista"}, {"__EVENTARGUMENT", "Select$0"}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_reemplazo$bti_eliminar")
+                Assert.DoesNotContain(">Largo " & l_str & "<", l_str_html)
+                Assert.Contains(">Corto " & l_str & "<", l_str_html)
+            End Using
+        End Sub
+
+        ' Issue 38: en un modelo de equipo, la pestaña Archivos lista los dos archivos de su carpeta y la pestaña Posiciones sus dos
+        ' componentes (cat_posicion), y Actualizar guarda el nombre escrito en la posición de la fila.
+        <Fact>
+        Public Sub Modelo_ArchivosYPosiciones_ListanLosDosYGuardanLaPosicion()
+            Dim l_str As String = FormularioSitio.f_str_unico("M")
+            Dim l_intV As New List(Of Integer)
+            For Each l_str_n As String In {"Compresor ", "Motor ", "Bomba "}
+                l_intV.Add(CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 1, 0, 0); select last_insert_id()", "@n", l_str_n & l_str)))
+                f_obj_sql("insert into `cat_catalogo.equipo` (id, eid, uid, active, `catalogo.equipo`, id_marca, manejaHorometro) values (@id, '01', '', 1, @n, 0, 0)", "@id", CStr(l_intV.Last()), "@n", l_str_n & l_str)
+            Next
+            f_obj_sql("insert into cat_posicion (eid, uid, active, `id_catalogo.equipo_equipo`, `id_catalogo.equipo_componente`, id_dimension_x, id_dimension_y, id_dimension_z, posicion) values ('01', '', 1, @m, @a, 0, 0, 0, ''), ('01', '', 1, @m, @b, 0, 0, 0, '')",
+                      "@m", CStr(l_intV(0)), "@a", CStr(l_intV(1)), "@b", CStr(l_intV(2)))
+            Dim l_str_carpeta As String = IO.Path.Combine(acceso.AyudaAcceso.f_str_carpetaSitio(), "archivos", "cat_catalogo_equipo", CStr(l_intV(0)))
+            IO.Directory.CreateDirectory(l_str_carpeta)
+            For Each l_str_archivo As String In {"manual.txt", "garantia.txt"}
+                IO.File.WriteAllText(IO.Path.Combine(l_str_carpeta, l_str_archivo), "texto")
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_equipo.aspx?id=" & l_intV(0)
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_archivos")
+                Assert.Contains(">manual.txt</a>", l_str_html)
+                Assert.Contains(">garantia.txt</a>", l_str_html)
+
+                l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_componente")
+                Assert.Contains("<td>Bomba " & l_str & "</td>", l_str_html)
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "<td>Motor " & l_str & "</td>.*?name=""([^""]*\$txt_posicion)""", RegexOptions.Singleline)
+                Assert.True(l_obj_m.Success, "sin la fila del motor")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_componente$btn_actualizar", New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value, "Lado izquierdo"}})
+            End Using
+            Assert.Equal("Lado izquierdo", CStr(f_obj_sql("select posicion from cat_posicion where `id_catalogo.equipo_componente` = @c", "@c", CStr(l_intV(1)))))
+        End Sub
+
+        ' Issue 38: la pestaña Modelos del atributo, elegida la familia, marca sus dos modelos con su orden; Guardar deja el orden escrito.
+        <Fact>
+        Public Sub Atributo_Modelos_MarcaLosDosDeLaFamiliaYGuardaElOrden()
+            Dim l_str As String = FormularioSitio.f_str_unico("A")
+            Dim l_int_familia As Integer = f_int_crearFila("gen_familia", "familia", "Familia " & l_str)
+            Dim l_int_seccion As Integer = f_int_crearFila("cat_seccionAtributo", "seccionAtributo", "Sección " & l_str)
+            Dim l_int_atributo As Integer = f_int_crearFila("cat_atributo", "atributo", "Atributo " & l_str)
+            ' Los buscadores de la familia y de la sección muestran su código.
+            f_obj_sql("update gen_familia set familia_codigo = familia where id = @f; update cat_seccionAtributo set id_usoSeccionAtributo = 1, seccionAtributo_codigo = seccionAtributo where id = @s;" &
+                      " update cat_atributo set id_seccionAtributo = @s, id_tipoAtributo = 1 where id = @a", "@f", CStr(l_int_familia), "@s", CStr(l_int_seccion), "@a", CStr(l_int_atributo))
+            Dim l_intV As New List(Of Integer)
+            For Each l_str_n As String In {"Uno ", "Dos "}
+                l_intV.Add(CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 1, @f, 0); select last_insert_id()",
+                                          "@n", l_str_n & l_str, "@f", CStr(l_int_familia))))
+                f_obj_sql("insert into `cat_catalogo.equipo` (id, eid, uid, active, `catalogo.equipo`, id_marca, manejaHorometro) values (@id, '01', '', 1, @n, 0, 0);" &
+                          " insert into `cat_catalogo.equipo_atributo` (eid, uid, active, id_atributo, `id_catalogo.equipo`, orden) values ('01', '', 1, @a, @id, @o)",
+                          "@id", CStr(l_intV.Last()), "@n", l_str_n & l_str, "@a", CStr(l_int_atributo), "@o", CStr(l_intV.Count))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_atributo.aspx?id=" & l_int_atributo
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_modelosEquipo")
+                Dim l_str_lista As String = "ctl00$cph_general$inc_modelosEquipo$bus_familia$drpListado"
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_str_lista}, {"__EVENTARGUMENT", ""}, {l_str_lista, CStr(l_int_familia)}})
+                Assert.Equal(2, Regex.Matches(l_str_html, "grv_modelos_ctl0\d_chb_seleccionar""[^>]*checked=""checked""").Count)
+                Assert.Contains("<td>Dos " & l_str & "</td>", l_str_html)
+
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_modelosEquipo$bti_guardarModelos", New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$inc_modelosEquipo$grv_modelos$ctl03$txt_orden", "7"}})
+            End Using
+            Assert.Equal("1,7", CStr(f_obj_sql("select group_concat(orden order by `id_catalogo.equipo`) from `cat_catalogo.equipo_atributo` where active = 1 and id_atributo = @a", "@a", CStr(l_int_atributo))))
+        End Sub
+
+        ' Issue 38: la pestaña Elementos del catálogo del parámetro de licencia lista sus dos elementos (lic_catalogo_parametro).
+        <Fact>
+        Public Sub ParametroLicencia_ElementosDelCatalogo_ListaLosDos()
+            Dim l_str As String = FormularioSitio.f_str_unico("P")
+            Dim l_int_parametro As Integer = f_int_crearFila("lic_parametro", "parametro", "Parámetro " & l_str)
+            For Each l_str_n As String In {"Uno ", "Dos "}
+                f_obj_sql("insert into lic_catalogo_parametro (eid, uid, active, id_catalogo, id_parametro) values ('01', '', 1, @c, @p)",
+                          "@c", CStr(f_int_crearFila("cat_catalogo_otro", "catalogo", l_str_n & l_str)), "@p", CStr(l_int_parametro))
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, "/forms/lic/lic_parametro.aspx?id=" & l_int_parametro, "inc_asignarElemCatalogo")
+                Assert.Contains(">Uno " & l_str & "<", l_str_html)
+                Assert.Contains(">Dos " & l_str & "<", l_str_html)
             End Using
         End Sub
 
@@ -463,16 +575,21 @@ Namespace sitio_pruebas.maestros
             ' Vínculos (lista 1, tercero 1), (lista 1, tercero 2) y (lista 2, tercero 1).
             Dim l_str_vinculos As String = CStr(f_obj_sql("insert into ter_tercero_listaprecio (eid, uid, active, id_listaprecio, id_tercero) values ('01', '', 1, @l1, @t1), ('01', '', 1, @l1, @t2), ('01', '', 1, @l2, @t1);" &
                 " select concat(min(id), ',', max(id)) from ter_tercero_listaprecio where id_listaprecio in (@l1, @l2)", "@l1", CStr(l_intL(0)), "@l2", CStr(l_intL(1)), "@t1", CStr(l_intT(0)), "@t2", CStr(l_intT(1))))
-            s_agregarPestana("cat_listaPrecio", "inc_terceros")
-            s_agregarPestana("ter_tercero", "inc_listaprecio")
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_ruta As String = "/forms/cat/cat_listaPrecio.aspx?id=" & l_intL(0)
                 Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_terceros")
+                ' Las columnas del tercero (no las de la vista del vínculo): nombre de cada uno.
+                Assert.Contains("<td>1" & l_str & "</td>", l_str_html)
+                Assert.Contains("<td>2" & l_str & "</td>", l_str_html)
+                Assert.DoesNotContain(">id_tercero</th>", l_str_html)
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "grd_tercero\$ctl03\$imb_eliminar")(0))
 
                 l_str_ruta = "/forms/ter/ter_tercero.aspx?id=" & l_intT(0)
                 l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_listaprecio")
+                Assert.Contains("<td>1" & l_str & "</td>", l_str_html)
+                Assert.Contains("<td>2" & l_str & "</td>", l_str_html)
+                Assert.DoesNotContain(">id_listaprecio</th>", l_str_html)
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "grd_listaprecio\$ctl02\$imb_eliminar")(0))
             End Using
             Assert.Equal("0,0,1", CStr(f_obj_sql("select group_concat(active order by id) from ter_tercero_listaprecio where id between @a and @b", "@a", l_str_vinculos.Split(","c)(0), "@b", l_str_vinculos.Split(","c)(1))))
