@@ -461,9 +461,9 @@ Namespace sitio_pruebas.maestros
             Dim l_int_familia As Integer = f_int_crearFila("gen_familia", "familia", "Familia " & l_str)
             Dim l_int_seccion As Integer = f_int_crearFila("cat_seccionAtributo", "seccionAtributo", "Sección " & l_str)
             Dim l_int_atributo As Integer = f_int_crearFila("cat_atributo", "atributo", "Atributo " & l_str)
-            ' Los buscadores de la familia y de la sección muestran su código.
+            ' Los buscadores de la familia y de la sección muestran su código; los atributos del modelo leen esVariable.
             f_obj_sql("update gen_familia set familia_codigo = familia where id = @f; update cat_seccionAtributo set id_usoSeccionAtributo = 1, seccionAtributo_codigo = seccionAtributo where id = @s;" &
-                      " update cat_atributo set id_seccionAtributo = @s, id_tipoAtributo = 1 where id = @a", "@f", CStr(l_int_familia), "@s", CStr(l_int_seccion), "@a", CStr(l_int_atributo))
+                      " update cat_atributo set id_seccionAtributo = @s, id_tipoAtributo = 1, esVariable = 0 where id = @a", "@f", CStr(l_int_familia), "@s", CStr(l_int_seccion), "@a", CStr(l_int_atributo))
             Dim l_intV As New List(Of Integer)
             For Each l_str_n As String In {"Uno ", "Dos "}
                 l_intV.Add(CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 1, @f, 0); select last_insert_id()",
