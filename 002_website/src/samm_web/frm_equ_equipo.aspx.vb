@@ -55,6 +55,8 @@ Partial Public Class frm_equ_equipo
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         s_inicializarBotones()
+        'validarIntervaloAtributo, que llama la ventana de edición de variables de la pestaña de variables
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "reporte", "../../js/reporte/reporte.js?" & samm_logica.Aplicacion.f_str_version)
 
         'En la primer carga del formularo, enlaza la grilla
         If Not IsPostBack Then
