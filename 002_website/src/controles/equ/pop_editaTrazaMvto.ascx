@@ -5,11 +5,11 @@
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:Label ID="lblAdvertencia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lblCliente" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busCliente" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busCliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblSucursal" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busSucursal" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busSucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblEquipo" runat="server"></asp:Label></td></tr>
-  <tr><td><uc:controles_busquedaAvanzada ID="busEquipoPadre" runat="server" /></td></tr>
+  <tr><td><uc:controles_busquedaAvanzada ID="busEquipoPadre" a_str_tabla="equ_equipo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lblFecha" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaTraza" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horometro" runat="server"></asp:Label></td></tr>
