@@ -2678,7 +2678,8 @@ CREATE TABLE `equ_trazabilidad` (
   `id_evento` int NULL DEFAULT 0,
   `id_prestamo` int NULL,
   `trazabilidad_codigo` varchar(255) NULL,
-  `id_documento.alquiler` int NULL
+  `id_documento.alquiler` int NULL,
+  `id_posicion` int NULL
 );
 
 CREATE TABLE `gas_detalleGasto` (
@@ -6869,6 +6870,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('equ_trazabilidad', 'id_prestamo', 'int', 4, 0, '', 1, 23, 'prestamo_codigo', 0, 0),
   ('equ_trazabilidad', 'trazabilidad_codigo', 'varchar', 255, 0, '', 1, 24, '', 0, 0),
   ('equ_trazabilidad', 'id_documento.alquiler', 'int', 4, 0, '', 1, 25, 'documento.alquiler_codigo', 0, 0),
+  ('equ_trazabilidad', 'id_posicion', 'int', 4, 0, '', 1, 26, 'posicion_codigo', 0, 0),
   ('gas_detalleGasto', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('gas_detalleGasto', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('gas_detalleGasto', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

@@ -23791,6 +23791,7 @@ CREATE OR REPLACE VIEW `view_equ_trazabilidad` AS SELECT
   t.`id_prestamo` AS `id_prestamo`,
   t.`trazabilidad_codigo` AS `trazabilidad_codigo`,
   t.`id_documento.alquiler` AS `id_documento.alquiler`,
+  t.`id_posicion` AS `id_posicion`,
   j1.`id` AS `equ_equipo_id`,
   j1.`active` AS `equ_equipo_active`,
   j1.`id_catalogo.equipo` AS `equ_equipo_id_catalogo.equipo`,

@@ -1,13 +1,12 @@
     Public Class Equipo
-        ''' <summary>
-        ''' El modelo (cat_catalogo.equipo) lleva horómetro. Por defecto el id es el del modelo; con p_bol_esModelo = False
-        ''' es el de un equipo y se toma su modelo.
-        ''' </summary>
-        Public Shared Function f_bol_manejaHorometro(ByVal p_int_id As Integer, Optional ByVal p_bol_esModelo As Boolean = True) As Boolean
-            Dim l_int_modelo As Integer = p_int_id
-            If Not p_bol_esModelo Then l_int_modelo = f_int_valor(f_obj_escalar("select `id_catalogo.equipo` from equ_equipo where id = @id", "@id", p_int_id))
-            If l_int_modelo <= 0 Then Return False
-            Return f_bol_valor(f_obj_escalar("select manejaHorometro from `cat_catalogo.equipo` where id = @id", "@id", l_int_modelo))
+        ''' <summary>El modelo (cat_catalogo.equipo) lleva horómetro.</summary>
+        Public Shared Function f_bol_manejaHorometro(ByVal p_int_idModelo As Integer) As Boolean
+            If p_int_idModelo <= 0 Then Return False
+            Return f_bol_valor(f_obj_escalar("select manejaHorometro from `cat_catalogo.equipo` where id = @id", "@id", p_int_idModelo))
+        End Function
+        ''' <summary>El modelo del equipo lleva horómetro: con dos argumentos el id es el de un equipo (los llamados dan True o False).</summary>
+        Public Shared Function f_bol_manejaHorometro(ByVal p_int_idEquipo As Integer, ByVal p_bol_2 As Boolean) As Boolean
+            Return f_bol_manejaHorometro(f_int_valor(f_obj_escalar("select `id_catalogo.equipo` from equ_equipo where id = @id", "@id", p_int_idEquipo)))
         End Function
         ''' <summary>
         ''' Registra una lectura de horómetro del equipo (equ_trazabilidad) y, si es la más reciente, la deja como lectura
@@ -147,7 +146,7 @@
         End Function
         ''' <summary>
         ''' Instala el equipo en la sucursal del tercero: traza de instalación con la fecha, el horómetro y el documento, y el
-        ''' equipo queda en esa sucursal. Devuelve "" o el error.
+        ''' equipo queda en esa sucursal, desmontado del equipo en que estaba. Devuelve "" o el error.
         ''' </summary>
         Public Shared Function f_str_registrarMovimientoHaciaSucursal(ByVal p_obj_equipo As capadatos.samm_datos.equ_equipo, ByVal p_obj_idTercero As Object, ByVal p_obj_idSucursal As Object, ByVal p_int_idDocumento As Integer,
                                                                        ByVal p_obj_fecha As Object, ByVal p_str_detalle As String, ByVal p_int_usuario As Integer, ByVal p_dbl_horometro As Double,
@@ -163,6 +162,7 @@
                 .a_int_id_tipoTrazabilidad = enu_tipoTrazabilidad.instalación
                 .a_str_trazabilidad = If(p_str_detalle, "")
             End With
+            p_obj_equipo.a_int_id_equipo = 0
             Dim l_str_resultado As String = f_str_regMovimiento(l_obj_traza, p_obj_equipo, p_obj_equipo.f_str_getUid(), p_obj_equipo.f_str_getEid())
             If l_str_resultado = "" AndAlso p_int_idAlquiler > 0 Then
                 f_int_ejecutar("update equ_trazabilidad set id_alquiler = @alq where id = @id", "@alq", p_int_idAlquiler, "@id", l_obj_traza.a_int_id)
@@ -358,16 +358,17 @@
             Return True
         End Function
         ''' <summary>
-        ''' Características del equipo: los atributos activos de su modelo (cat_catalogo.equipo_atributo, en su orden) con el
-        ''' valor que tiene el equipo (equ_equipoAtributo): id (0 si aún no tiene valor), id_atributo, atributo, obligatorio,
-        ''' valor, valorDefecto (la opción elegida o el valor), id_opcionatributo, sección, tipo de atributo y unidad.
+        ''' Características del equipo: los atributos activos de su modelo (cat_catalogo.equipo_atributo, en su orden) que no
+        ''' son variables (las registra la pestaña de variables) con el valor que tiene el equipo (equ_equipoAtributo): id (0 si
+        ''' aún no tiene valor), id_atributo, atributo, obligatorio, valor, valorDefecto (nulo: el modelo no da valor por
+        ''' defecto), id_opcionatributo, sección, tipo de atributo y unidad.
         ''' </summary>
         Public Shared Function f_dtt_caracteristicas(ByVal p_obj_idEquipo As Object, ByVal p_str_eid As String) As DataTable
             Return f_dtt_consultar("select coalesce(ea.id, 0) as id, a.id as id_atributo, a.atributo, coalesce(a.esObligatorio, 0) as obligatorio, coalesce(ea.equipoAtributo, '') as valor," &
-                " case when coalesce(ea.id_opcionAtributo, 0) > 0 then cast(ea.id_opcionAtributo as char) else ea.equipoAtributo end as valorDefecto, ea.id_opcionAtributo as id_opcionatributo," &
+                " cast(null as char) as valorDefecto, ea.id_opcionAtributo as id_opcionatributo," &
                 " a.id_seccionAtributo as cat_atributo_id_seccionAtributo, a.id_tipoAtributo as cat_atributo_id_tipoAtributo, u.unidad" &
                 " from equ_equipo e inner join `cat_catalogo.equipo_atributo` ma on ma.`id_catalogo.equipo` = e.`id_catalogo.equipo` and ma.active = 1" &
-                " inner join cat_atributo a on a.id = ma.id_atributo and a.active = 1 left join gen_unidad u on u.id = a.id_unidad" &
+                " inner join cat_atributo a on a.id = ma.id_atributo and a.active = 1 and coalesce(a.esVariable, 0) = 0 left join gen_unidad u on u.id = a.id_unidad" &
                 " left join equ_equipoAtributo ea on ea.id = (select max(x.id) from equ_equipoAtributo x where x.id_equipo = e.id and x.id_atributo = a.id and x.active = 1)" &
                 " where e.id = @e order by ma.orden, a.atributo", "@e", f_int_valor(p_obj_idEquipo))
         End Function
@@ -599,9 +600,10 @@
             If p_dat_vencimiento.Year <= 1900 OrElse p_dat_vencimiento.Date < Today Then Return False
             Return Not (p_str_cancelada IsNot Nothing AndAlso (p_str_cancelada = "1" OrElse p_str_cancelada.ToLower() = "true"))
         End Function
-        ''' <summary>El equipo está montado en el equipo dado.</summary>
+        ''' <summary>El equipo está montado en el equipo dado (-1: en cualquier equipo).</summary>
         Public Shared Function f_bol_esComponente(ByVal p_obj_equipo As capadatos.samm_datos.equ_equipo, ByVal p_int_idPadre As Integer) As Boolean
-            Return p_int_idPadre > 0 AndAlso f_int_valor(f_obj_escalar("select id_equipo from equ_equipo where id = @id", "@id", p_obj_equipo.a_int_id)) = p_int_idPadre
+            Dim l_int_padre As Integer = f_int_valor(f_obj_escalar("select id_equipo from equ_equipo where id = @id", "@id", p_obj_equipo.a_int_id))
+            Return If(p_int_idPadre = -1, l_int_padre > 0, p_int_idPadre > 0 AndAlso l_int_padre = p_int_idPadre)
         End Function
         ''' <summary>Fecha del reporte técnico: el inicio de su primera programación o, si no tiene, su fecha de creación.</summary>
         Public Shared Function f_dat_fechaReporte(ByVal p_int_idReporte As Integer) As Date
@@ -668,8 +670,8 @@
         End Function
         ''' <summary>
         ''' Movimientos del equipo: las trazas en orden de fecha, agrupadas mientras no cambian la sucursal ni el equipo en que
-        ''' está montado. Cada fila: idTraza, trazas (ids), fecha, sucursal y equipo de origen y de destino, documento; la más
-        ''' reciente primero.
+        ''' está montado. Cada fila: idTraza, trazas (ids), fecha, sucursal y equipo de origen y de destino, documento
+        ''' (prefijo-número) e idDocumento; la más reciente primero.
         ''' </summary>
         Public Shared Function f_dtt_movimientoEquipo(ByVal p_int_idEquipo As Integer) As DataTable
             Dim l_dtt_trazas As DataTable = f_dtt_consultar("select t.id, t.fecha_ff, coalesce(t.id_sucursal, 0) as id_sucursal, s.sucursal, coalesce(t.id_equipo_padre, 0) as id_padre, p.equipo as padre," &
@@ -677,8 +679,8 @@
                 " from equ_trazabilidad t left join ter_sucursal s on s.id = t.id_sucursal left join equ_equipo p on p.id = t.id_equipo_padre left join doc_documento d on d.id = t.id_documento" &
                 " where t.id_equipo = @e and t.active = 1 order by t.fecha_ff, t.id", "@e", p_int_idEquipo)
             Dim l_dtt As New DataTable
-            For Each l_str As String In {"idTraza", "trazas", "fecha", "sucursal", "equipo", "sucursalDestino", "equipoDestino", "documento", "id_documento"}
-                l_dtt.Columns.Add(l_str)
+            For Each l_str As String In {"idTraza", "trazas", "fecha", "sucursal", "equipo", "sucursalDestino", "equipoDestino", "documento", "idDocumento"}
+                l_dtt.Columns.Add(l_str, If(l_str = "fecha", GetType(Date), GetType(String)))
             Next
             Dim l_drw_ultima As DataRow = Nothing
             Dim l_int_suc As Integer = -1, l_int_padre As Integer = -1
@@ -915,12 +917,12 @@
             Return l_sbd.ToString()
         End Function
         ''' <summary>
-        ''' Elimina (inactiva) la traza del equipo y deja como lectura actual del equipo la de su traza más reciente con
-        ''' horómetro. Devuelve "" o el error.
+        ''' Elimina la traza del equipo (borra la fila: la pestaña de horómetros lista las trazas sin mirar active) y deja como
+        ''' lectura actual del equipo la de su traza más reciente con horómetro. Devuelve "" o el error.
         ''' </summary>
         Public Shared Function f_str_eliminarTraza(ByVal p_int_idTraza As Integer, ByVal p_int_idEquipo As Integer, ByVal p_int_usuario As Integer) As String
             Try
-                f_int_ejecutar("update equ_trazabilidad set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @t", "@ahora", Now, "@u", p_int_usuario, "@t", p_int_idTraza)
+                f_int_ejecutar("delete from equ_trazabilidad where id = @t", "@t", p_int_idTraza)
                 Dim l_dtt As DataTable = f_dtt_consultar("select horometro, fecha_ff from equ_trazabilidad where id_equipo = @e and active = 1 and horometro is not null order by fecha_ff desc, id desc", "@e", p_int_idEquipo)
                 If l_dtt.Rows.Count > 0 Then
                     f_int_ejecutar("update equ_equipo set horometroActual = @h, ultimaLectura_fh = @f, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @e",
@@ -933,9 +935,9 @@
         End Function
         ''' <summary>
         ''' Monta el equipo (componente) en el equipo padre, en el sistema dado: valida que el montaje no forme un ciclo,
-        ''' registra la traza de componente con el padre, su sucursal y tercero, la orden de trabajo y la fecha, y deja el
-        ''' componente montado en el padre. La posición no se guarda (equ_equipo no tiene columna de posición).
-        ''' Devuelve "" o el error.
+        ''' registra la traza de componente con el padre, su sucursal y tercero, la orden de trabajo, la fecha y la posición
+        ''' (la ventana de montaje da por ocupadas las posiciones de las trazas del padre), y deja el componente montado en el
+        ''' padre. Devuelve "" o el error.
         ''' </summary>
         Public Shared Function f_str_registrarMovimientoHaciaEquipo(ByVal p_obj_equipo As capadatos.samm_datos.equ_equipo, ByVal p_int_idPadre As Integer, ByVal p_int_idSistema As Integer, ByVal p_int_idDocumento As Integer,
                                                                     ByVal p_dat_fecha As Date, ByVal p_str_detalle As String, ByVal p_int_usuario As Integer, ByVal p_int_posicion As Integer, ByVal p_int_idReporte As Integer) As String
@@ -946,6 +948,7 @@
             Dim l_obj_traza As New capadatos.samm_datos.equ_trazabilidad(p_int_usuario)
             With l_obj_traza
                 .a_int_id_equipo_padre = p_int_idPadre
+                .a_int_id_posicion = p_int_posicion
                 .a_int_id_sucursal = f_int_valor(l_dtt_padre.Rows(0)("id_sucursal"))
                 .a_int_id_tercero = f_int_valor(l_dtt_padre.Rows(0)("id_tercero"))
                 .a_int_id_documento = p_int_idDocumento

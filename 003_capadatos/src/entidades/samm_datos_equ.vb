@@ -160,6 +160,7 @@ Namespace samm_datos
         Public Property a_bol_esSoporte As Boolean
         Public Property a_int_id_equipo_padre As Integer
         Public Property a_int_id_cicloHorometro As Integer
+        Public Property a_int_id_posicion As Integer
 
         Public Shared Function f_strActivarXID(p_obj_id As Object, p_obj_activo As Object, p_int_usuario As Integer, Optional p_trx As DbTransaction = Nothing) As String
             Return f_str_activarTablaXID(str_tabla, p_obj_id, p_obj_activo, p_int_usuario, p_trx)
