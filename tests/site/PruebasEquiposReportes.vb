@@ -742,7 +742,7 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' Equipo con contrato vigente: su página abre (la información del equipo lista el contrato con su tipo) y su pestaña
-        ''' Contratos (inc_contratosEquipo, como la configura una instalación) lista las visitas del contrato, cuyo proveedor sale de
+        ''' Contratos (inc_contratosEquipo) lista las visitas del contrato, cuyo proveedor sale de
         ''' la configuración del contrato por equipo y tempario (view_cnt_configContrato).
         ''' </summary>
         <Fact>
@@ -756,27 +756,68 @@ Namespace sitio_pruebas.alquiler
                 f_int_insertar("cnt_visitaFija", "fecha_ff", l_dat_visita, "id_contratoEquipo", l_int_contratoEquipo, "id_documento.ot", 0, "id_catalogo.tempario", 0, "horometro", 0)
             Next
             f_int_insertar("cnt_configContrato", "id_contratoEquipo", l_int_contratoEquipo, "id_catalogo.tempario", 0, "id_tercero_proveedor", 0)
-            Dim l_int_tab As Integer = f_int_insertar("gui_funcionalidad", "funcionalidad", "Contratos", "nombreControl", "inc_contratosEquipo", "nombreComando", "inc_contratosEquipo", "id_tipoFuncionalidad", 1, "orden", 9, "esMenu", 0, "esMvc", 0,
-                                                      "funcionalidad_codigo", "inc_contratosEquipo", "colorModulo", "", "url", "", "targetUrl", "", "toolTip", "", "urlFormulario", "", "urlImagen", "",
-                                                      "id_funcionalidad", CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_tipoFuncionalidad = 3 AND nombreControl = 'equ_equipo'")))
-            f_int_insertar("seg_perfil_funcionalidad", "id_funcionalidad", l_int_tab, "id_perfil", 1)
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
-                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                    Assert.Equal("/forms/equ/equ_equipo.aspx", l_obj.f_str_rutaFinal())
-                    Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_contratosEquipo)&#39;")
-                    Assert.True(l_obj_m.Success, "sin la pestaña de contratos")
-                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("/forms/equ/equ_equipo.aspx", l_obj.f_str_rutaFinal())
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_contratosEquipo)&#39;")
+                Assert.True(l_obj_m.Success, "sin la pestaña de contratos")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
 
-                    Assert.Equal("/forms/equ/equ_equipo.aspx", l_obj.f_str_rutaFinal())
-                    Assert.Contains(l_str_contrato, l_str_html)
-                    Assert.Contains("03/02/2027", l_str_html)
-                    Assert.Contains("17/03/2027", l_str_html)
-                End Using
-            Finally
-                s_ejecutar("DELETE FROM seg_perfil_funcionalidad WHERE id_funcionalidad = @p0; DELETE FROM gui_funcionalidad WHERE id = @p0", l_int_tab)
-            End Try
+                Assert.Equal("/forms/equ/equ_equipo.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains(l_str_contrato, l_str_html)
+                Assert.Contains("03/02/2027", l_str_html)
+                Assert.Contains("17/03/2027", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Las pestañas del equipo (91_pestanas.sql) abren sobre un equipo con dos filas de cada una: datos y variables de su
+        ''' modelo, componentes, contactos, lecturas de horómetro (que son también sus movimientos entre dos sucursales),
+        ''' overhauls y el resumen de sus trazas.
+        ''' </summary>
+        <Fact>
+        Public Sub Equipo_Pestanas_MuestranLasFilasDelEquipo()
+            s_normalizarPadres()
+            Dim l_str As String = f_str_unico("PE")
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", "Modelo " & l_str, "id_tipoCatalogo", 1, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo " & l_str, "manejaHorometro", 1)
+            Dim l_int_tercero As Integer = f_int_insertar("ter_tercero", "tercero", "Cliente " & l_str, "esCliente", 1, "id_zona", 0)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", "Equipo " & l_str, "id_tercero", l_int_tercero, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            For l_int_i As Integer = 1 To 2
+                ' un dato (memo) y una variable (número) del modelo, con su valor en el equipo
+                For l_int_variable As Integer = 0 To 1
+                    Dim l_int_atributo As Integer = f_int_insertar("cat_atributo", "atributo", If(l_int_variable = 0, "Dato", "Variable") & l_int_i & l_str, "id_tipoAtributo", 6 - 4 * l_int_variable, "esVariable", l_int_variable, "id_seccionAtributo", 0)
+                    f_int_insertar("cat_catalogo.equipo_atributo", "id_atributo", l_int_atributo, "id_catalogo.equipo", l_int_modelo, "orden", l_int_i)
+                    f_int_insertar("equ_equipoAtributo", "equipoAtributo", "7" & l_int_i & l_int_variable & "3", "id_atributo", l_int_atributo, "id_equipo", l_int_equipo, "fecha_ff", Today)
+                Next
+                f_int_insertar("equ_equipo", "equipo", "Componente" & l_int_i & l_str, "id_equipo", l_int_equipo, "id_estadoEquipo", 0, "id_zona", 0)
+                f_int_insertar("ter_contacto_equipo", "id_equipo", l_int_equipo, "id_contacto", f_int_insertar("ter_contacto", "contacto", "Contacto" & l_int_i & l_str, "id_tercero", l_int_tercero, "id_usuario", 0))
+                Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal", "Sucursal" & l_int_i & l_str, "id_tercero", l_int_tercero, "id_estadoTercero", 1, "id_zona", 0, "id_sucursal", 0)
+                f_int_insertar("equ_trazabilidad", "id_equipo", l_int_equipo, "id_tipoTrazabilidad", 5, "horometro", 3000 + l_int_i, "fecha_ff", Today.AddDays(l_int_i - 5), "id_sucursal", l_int_sucursal, "id_equipo_padre", 0)
+                f_int_insertar("equ_cicloHorometro", "id_equipo", l_int_equipo, "nciclo", l_int_i, "horometroinicial", 0, "horometrofinal", 4000 + l_int_i, "reparacionMayor", 1, "reiniciarHorometro", 0, "afectarProyeccion", 0)
+            Next
+            Dim l_dic As New Dictionary(Of String, String()) From {{"inc_horometroEquipo", {">3001<", ">3002<"}}, {"inc_overhallsEquipo", {">4001<", ">4002<"}},
+                                                                    {"inc_resumenEquipo", {">trazabilidad</td><td>2<"}}}
+            For Each l_str_par As String In {"inc_datosEquipo|Dato", "inc_variablesEquipo|Variable", "inc_subequipos|Componente", "contactoEquipo|Contacto", "inc_movimientos|Sucursal"}
+                l_dic(l_str_par.Split("|"c)(0)) = {l_str_par.Split("|"c)(1) & "1" & l_str, l_str_par.Split("|"c)(1) & "2" & l_str}
+            Next
+            l_dic("inc_datosEquipo") = l_dic("inc_datosEquipo").Concat({"7103", "7203"}).ToArray()
+            l_dic("inc_variablesEquipo") = l_dic("inc_variablesEquipo").Concat({">7113<", ">7213<"}).ToArray()
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                For Each l_par In l_dic
+                    Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_" & l_par.Key & ")&#39;")
+                    Assert.True(l_obj_m.Success, "sin la pestaña " & l_par.Key)
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                    Assert.Matches("Tabs_lnk_" & l_par.Key & """ class=""[^""]*lnk_tab_seleccionado", l_str_html)
+                    For Each l_str_fila As String In l_par.Value
+                        Assert.True(l_str_html.Contains(l_str_fila), l_par.Key & " sin " & l_str_fila)
+                    Next
+                Next
+            End Using
         End Sub
 
         ''' <summary>

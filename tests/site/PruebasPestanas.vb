@@ -439,7 +439,6 @@ Namespace sitio_pruebas.maestros
                           " insert into equ_equipoAtributo (eid, uid, active, equipoAtributo, id_atributo, id_equipo, fecha_ff) values ('01', '', 1, @v, @a, @e, now() - interval 1 day)",
                           "@a", l_str_a, "@m", CStr(l_int_mod), "@v", l_str_v.Split("|"c)(1), "@e", CStr(l_int_equ))
             Next
-            s_agregarPestana("equ_equipo", "inc_variablesEquipo")
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equ

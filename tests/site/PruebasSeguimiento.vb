@@ -494,25 +494,18 @@ Namespace sitio_pruebas.seguimiento
         Public Sub PestanaComponentes_ElegirUnComponenteLoAbreParaEditar()
             Dim l_int_equipo As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo) values ('01', '', 1, now(), 1, 0, 'compresor')")
             Dim l_int_componente As Integer = f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo) values ('01', '', 1, now(), 1, @p, 'motor')", "@p", l_int_equipo)
-            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
-                                                      " select '01', '', 1, now(), 1, 'Componentes', 'inc_subequipos', 0, 0, id, 1, 9, 'inc_subequipos', 'inc_subequipos', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'equ_equipo'")
-            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
-                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_subequipos)&#39;")
-                    Assert.True(l_obj_m.Success, "sin la pestaña de componentes")
-                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
-                    ' la fila del componente (la primera es el título de su sistema)
-                    l_obj_m = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$grdEquipos)&#39;,&#39;(Select\$\d+)&#39;")
-                    Assert.True(l_obj_m.Success, "sin componentes para elegir")
-                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_m.Groups(2).Value}})
-                    Assert.Contains("equ_equipo.aspx?t=11&amp;id=" & l_int_componente & "&#39;", l_str_html)
-                End Using
-            Finally
-                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
-            End Try
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_subequipos)&#39;")
+                Assert.True(l_obj_m.Success, "sin la pestaña de componentes")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                ' la fila del componente (la primera es el título de su sistema)
+                l_obj_m = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$grdEquipos)&#39;,&#39;(Select\$\d+)&#39;")
+                Assert.True(l_obj_m.Success, "sin componentes para elegir")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_m.Groups(2).Value}})
+                Assert.Contains("equ_equipo.aspx?t=11&amp;id=" & l_int_componente & "&#39;", l_str_html)
+            End Using
         End Sub
 
         <Fact>
