@@ -5,9 +5,8 @@
 -- Botones de la barra (tipo 2, esMenu 0): nombreComando = comando, nombreControl = la ventana emergente
 -- ~/controles/<módulo>/<nombreControl>.ascx que abre s_accionBarra (unificar = pop_unificar*).
 -- Sin comandos (tipo 5: crear, editar, eliminar... que Seguridad.f_bln_tienePermiso busca para perfiles que no son el
--- administrador): Seguridad.f_dtt_permisosTAB devuelve todas las hijas de la pantalla, no solo las pestañas, y las páginas que
--- la usan (seg_usuario, ter_sucursal, cat_catalogo_repuesto, equ_equipo, documentos) cargarían cada fila como un control. Por
--- lo mismo esas páginas no llevan aquí botón de unificar.
+-- administrador). Las páginas que leen sus pestañas con Seguridad.f_dtt_permisosTAB (seg_usuario, ter_sucursal,
+-- cat_catalogo_repuesto, equ_equipo, documentos) reciben solo las de tipo 1.
 -- Sin ids: gui_funcionalidad y seg_perfil_funcionalidad son autoincrementales (siguen tras los ids de 90_seed.sql).
 
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)

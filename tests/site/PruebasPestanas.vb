@@ -43,15 +43,6 @@ Namespace sitio_pruebas.maestros
                 {"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
         End Function
 
-        ''' <summary>Pone la pestaña del control en la página de la tabla (si no está) con el permiso del perfil 1.</summary>
-        Private Shared Sub s_agregarPestana(ByVal p_str_tabla As String, ByVal p_str_control As String)
-            f_obj_sql("insert into gui_funcionalidad (eid, uid, active, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, url)" &
-                      " select '01', '', 1, 1, @c, @c, 0, 0, p.id, 1, 9, @c, @c, '' from gui_funcionalidad p where p.id_tipoFuncionalidad = 3 and p.nombreControl = @t" &
-                      " and not exists (select 1 from gui_funcionalidad f where f.id_funcionalidad = p.id and f.nombreControl = @c)", "@t", p_str_tabla, "@c", p_str_control)
-            f_obj_sql("insert into seg_perfil_funcionalidad (eid, uid, active, id_usuario_creo, id_funcionalidad, id_perfil) select '01', '', 1, 1, f.id, 1 from gui_funcionalidad f" &
-                      " where f.nombreControl = @c and not exists (select 1 from seg_perfil_funcionalidad pf where pf.id_perfil = 1 and pf.id_funcionalidad = f.id)", "@c", p_str_control)
-        End Sub
-
         ''' <summary>Nombres (name) de los botones de la página cuyo nombre termina en el dado, en su orden.</summary>
         Private Shared Function f_lst_botones(ByVal p_str_html As String, ByVal p_str_fin As String) As List(Of String)
             Return Regex.Matches(p_str_html, "name=""([^""]*\$" & p_str_fin & ")""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
