@@ -40,7 +40,7 @@
   <tr><td><asp:Panel ID="pnl_grilla" runat="server"></asp:Panel></td></tr>
   <tr><td><asp:Label ID="lbl_numEquipos" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:DropDownList ID="drpNumeroRegistros" runat="server" AutoPostBack="true"></asp:DropDownList></td></tr>
+  <tr><td><asp:DropDownList ID="drpNumeroRegistros" runat="server" AutoPostBack="true"><asp:ListItem Value="10">10</asp:ListItem><asp:ListItem Value="50">50</asp:ListItem><asp:ListItem Value="100">100</asp:ListItem><asp:ListItem Value="500">500</asp:ListItem></asp:DropDownList></td></tr>
   <tr><td><asp:GridView ID="grd_equipo" runat="server" AutoGenerateColumns="False"><Columns><asp:TemplateField><HeaderTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /></HeaderTemplate><ItemTemplate><asp:CheckBox ID="chb_seleccionar" runat="server" /> <asp:Label ID="lbl_id" runat="server" Text='<%# Eval("id") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:BoundField DataField="equipo" /><asp:BoundField DataField="serial" /><asp:BoundField DataField="tercero" /></Columns></asp:GridView></td></tr>
   <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
 </table>

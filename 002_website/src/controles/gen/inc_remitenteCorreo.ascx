@@ -10,7 +10,7 @@
   <tr><td><asp:TextBox ID="txt_correoRemitente" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_correoRemitente" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_correoRemitente"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_correoCertificado" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_correoCertificado" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_correoCertificado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_correoCertificado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_correoCertificado"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_correoPuerto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_correoPuerto" runat="server" /></td></tr>
@@ -18,7 +18,7 @@
   <tr><td><asp:Label ID="lbl_correoCredenciales" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_correoCredenciales" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_correoEsGSuite" runat="server"></asp:Label></td></tr>
-  <tr><td><asp:RadioButtonList ID="rbl_correoEsGSuite" runat="server"><asp:ListItem Value="1">1</asp:ListItem><asp:ListItem Value="0">0</asp:ListItem></asp:RadioButtonList></td></tr>
+  <tr><td><asp:RadioButtonList ID="rbl_correoEsGSuite" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_correroEsGSuite" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_correoEsGSuite"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_correoCuentaCertificado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_correoCuentaCertificado" runat="server" /></td></tr>

@@ -6,7 +6,7 @@
   <tr id="tr_tecnicos" runat="server">
     <td>
       <asp:Label ID="lblTecnicos" runat="server"></asp:Label>
-      <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" AutoPostBack="true"></asp:RadioButtonList>
+      <asp:RadioButtonList ID="rblFiltroTecnicos" runat="server" AutoPostBack="true"><asp:ListItem Value="1" Text="<%$ Resources:res_controles, tecnicosProgramados %>" /><asp:ListItem Value="2" Text="<%$ Resources:res_controles, todos %>" /></asp:RadioButtonList>
       <asp:CheckBoxList ID="cbl_tecnicos" runat="server" AutoPostBack="true"></asp:CheckBoxList>
       <uc:controles_general_busquedaAvanzadaMultiple ID="busTecnicos" a_str_tabla="seg_usuario" runat="server" />
       <samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" />
