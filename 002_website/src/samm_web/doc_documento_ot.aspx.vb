@@ -540,7 +540,7 @@ Public Class frm_doc_documento_ot
 
     Protected Sub s_mostrarTab(p_str_nombreControl As String)
         'INICIO: MODIFICAR PARA ACTIVAR O DESACTIVAR EL TAB DE COMENTARIOS
-        If m_str_tabla <> p_str_nombreControl Then
+        If m_str_tabla <> p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
             Dim str_UsarHilosConversacion As String = capadatos.samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", f_str_empresaActual()).Rows(0)("valor").ToString()
             If str_UsarHilosConversacion <> "" And str_UsarHilosConversacion.Contains("False") Then
                 p_str_nombreControl = "inc_comentariosAnt"

@@ -543,7 +543,7 @@ Partial Class frm_doc_documento_solicitud
     End Function
 
     Protected Sub s_mostrarTab(p_str_nombreControl As String)
-        If m_str_tabla <> p_str_nombreControl Then
+        If m_str_tabla <> p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
             Dim val As String = capadatos.samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", web.f_str_empresaActual()).Rows(0)("valor").ToString()
             If val <> "" And val.Contains("False") Then
                 p_str_nombreControl = "inc_comentariosAnt"

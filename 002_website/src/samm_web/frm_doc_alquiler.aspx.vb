@@ -481,7 +481,7 @@ Public Class frm_doc_alquiler
     End Sub
 
     Protected Sub s_mostrarTab(p_str_nombreControl As String)
-        If (m_str_tabla <> p_str_nombreControl) Then
+        If (m_str_tabla <> p_str_nombreControl) AndAlso p_str_nombreControl = "inc_comentarios" Then
             'valida la preferencia para cargar el hilo de antes
             Dim dttConfiguracion As DataTable = gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", f_str_empresaActual())
             Dim valor As String = dttConfiguracion.Rows(0).Item("valor").ToString

@@ -625,7 +625,7 @@ Partial Class frm_doc_documento_cotizacion
     Protected Sub s_mostrarTab(p_str_nombreControl As String)
         Dim oControl As Object
         'va a pistear para mostrar la conversacion vieja
-        If m_str_tabla <> p_str_nombreControl Then
+        If m_str_tabla <> p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
             Dim strConfiguracion As String
             strConfiguracion = gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", f_str_empresaActual).Rows(0)("valor").ToString()
             If strConfiguracion <> "" And strConfiguracion.Contains("False") Then p_str_nombreControl = "inc_comentariosAnt"

@@ -506,7 +506,7 @@ Public Class frm_doc_documento_entrada
     Protected Sub s_mostrarTab(p_str_nombreControl As String)
         Dim controlFormulario As Object
 
-        If m_str_tabla <> p_str_nombreControl Then
+        If m_str_tabla <> p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
             Dim sti_configuracion As String = samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", f_str_empresaActual).Rows(0)("valor").ToString
             If sti_configuracion <> "" And sti_configuracion.Contains("False") Then
                 p_str_nombreControl = "inc_comentariosAnt"

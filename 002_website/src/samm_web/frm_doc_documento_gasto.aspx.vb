@@ -661,7 +661,7 @@ Partial Public Class frm_doc_doc_documento_gasto
     End Sub
 
     Protected Sub s_mostrarTab(ByVal p_str_nombreControl As String)
-        If Me.m_str_tabla <> p_str_nombreControl Then
+        If Me.m_str_tabla <> p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
             Dim str_usarHilo As String = capadatos.samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", web.f_str_empresaActual).Rows(0)("valor").ToString
             If str_usarHilo <> "" And str_usarHilo.Contains("False") Then
                 p_str_nombreControl = "inc_comentariosAnt"

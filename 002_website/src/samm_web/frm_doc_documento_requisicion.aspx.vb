@@ -413,7 +413,7 @@ Partial Public Class frm_doc_documento_requisicion
 
     Protected Sub s_mostrarTab(ByVal p_str_nombreControl As String)
         Dim lobj_control As Object
-        If Not m_str_tabla = p_str_nombreControl Then
+        If Not m_str_tabla = p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
 
             Dim ld_dttGen_config As DataTable = samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", f_str_empresaActual())
             Dim valor As String = ld_dttGen_config.Rows(0).Item("valor").ToString()

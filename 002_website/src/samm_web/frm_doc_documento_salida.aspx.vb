@@ -341,7 +341,7 @@ Public Class frm_doc_documento_salida
     End Function
 
     Protected Sub s_mostrarTab(ByVal p_str_nombreControl As String)
-        If m_str_tabla <> p_str_nombreControl Then
+        If m_str_tabla <> p_str_nombreControl AndAlso p_str_nombreControl = "inc_comentarios" Then
             'VERIFICAR SI TOCA MOSTRAR LA TAB DE MENSAJES HILOS NUEVOS
             'O LA TAB DE MENSAJES ANTERIOR
             Dim m_str_concepto As String = capadatos.samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", web.f_str_empresaActual).Rows(0)("valor").ToString
