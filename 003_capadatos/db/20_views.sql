@@ -12796,6 +12796,7 @@ CREATE OR REPLACE VIEW `view_doc_documento_ot` AS SELECT
   j25.`id_documento` AS `doc_documento_ot_doc_documento_id_documento`,
   j25.`documento_numero` AS `doc_documento_ot_doc_documento_documento_numero`,
   j25.`prefijo` AS `doc_documento_ot_doc_documento_prefijo`,
+  j25.`documento_numero` AS `doc_documento_ot_doc_documento_padre_documento_numero`,
   j25.`trm` AS `doc_documento_ot_doc_documento_trm`,
   j25.`id_usuario_enUso` AS `doc_documento_ot_doc_documento_id_usuario_enUso`,
   j25.`id_moneda` AS `doc_documento_ot_doc_documento_id_moneda`,
@@ -19087,7 +19088,8 @@ CREATE OR REPLACE VIEW `view_doc_itemDocumento` AS SELECT
   j8.`esPrivado` AS `esPrivado`,
   j9.`opcion` AS `opcion`,
   j9.`opcion_codigo` AS `opcion_codigo`,
-  xpi.`cantidadPlaneado` AS `doc_itemdocumento_padre_cantidadPlaneado`
+  xpi.`cantidadPlaneado` AS `doc_itemdocumento_padre_cantidadPlaneado`,
+  COALESCE(xpi.`id_documento`, 0) AS `doc_itemDocumento_padre_id_documento`
 FROM `doc_itemDocumento` t
 LEFT JOIN `cat_catalogo` j1 ON j1.`id` = t.`id_catalogo`
 LEFT JOIN `doc_documento` j2 ON j2.`id` = t.`id_documento`
@@ -27377,6 +27379,7 @@ CREATE OR REPLACE VIEW `view_ort_reporteTecnico` AS SELECT
   t.`trabajos_enriquecido` AS `trabajos_enriquecido`,
   t.`codigo` AS `codigo`,
   t.`id_documento.ot` AS `id_documento.ot`,
+  t.`id_canalAtencion` AS `id_canalAtencion`,
   j1.`id` AS `gas_gasto_id`,
   j1.`active` AS `gas_gasto_active`,
   j1.`id_estadoTipoDocumento` AS `gas_gasto_id_estadoTipoDocumento`,
@@ -27584,11 +27587,13 @@ CREATE OR REPLACE VIEW `view_ort_reporteTecnico` AS SELECT
   j3.`doc_documento_padre` AS `doc_documento_padre`,
   j3.`generados` AS `generados`,
   j3.`horometro` AS `horometro`,
-  j3.`usuarioAsignado` AS `usuarioAsignado`
+  j3.`usuarioAsignado` AS `usuarioAsignado`,
+  j4.`canalAtencion` AS `ort_canalAtencion_canalAtencion`
 FROM `ort_reporteTecnico` t
 LEFT JOIN `gas_gasto` j1 ON j1.`id` = t.`id_gasto`
 LEFT JOIN `doc_documento.ot` j2 ON j2.`id` = t.`id_documento.ot`
-LEFT JOIN `doc_documento` j3 ON j3.`id` = t.`id_documento.ot`;
+LEFT JOIN `doc_documento` j3 ON j3.`id` = t.`id_documento.ot`
+LEFT JOIN `ort_canalAtencion` j4 ON j4.`id` = t.`id_canalAtencion`;
 
 CREATE OR REPLACE VIEW `view_ort_reporteTecnico_falla` AS SELECT
   t.`id` AS `id`,

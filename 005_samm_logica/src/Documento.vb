@@ -730,12 +730,12 @@
         End Function
         ''' <summary>
         ''' Atributos del documento: los de su subtipo (doc_subtipoDocumento_atributo, por orden) con el valor guardado en el
-        ''' documento (doc_documentoAtributo): id, id_atributo, atributo, obligatorio, valor, valorDefecto, id_opcionatributo,
-        ''' sección, tipo y unidad.
+        ''' documento (doc_documentoAtributo): id, id_atributo, atributo, obligatorio, valor, valorDefecto (vacío: los atributos del subtipo no
+        ''' tienen valor por defecto), id_opcionatributo, sección, tipo y unidad.
         ''' </summary>
         Public Shared Function f_dtt_caracteristicas(ByVal p_int_idDocumento As Integer, ByVal p_str_eid As String) As DataTable
             Return f_dtt_consultar("select coalesce(da.id, 0) as id, a.id as id_atributo, a.atributo, coalesce(a.esObligatorio, 0) as obligatorio, coalesce(da.documentoAtributo, '') as valor," &
-                " case when coalesce(da.id_opcionAtributo, 0) > 0 then cast(da.id_opcionAtributo as char) else da.documentoAtributo end as valorDefecto, da.id_opcionAtributo as id_opcionatributo," &
+                " cast(null as char) as valorDefecto, da.id_opcionAtributo as id_opcionatributo," &
                 " a.id_seccionAtributo as cat_atributo_id_seccionAtributo, a.id_tipoAtributo as cat_atributo_id_tipoAtributo, u.unidad" &
                 " from doc_documento d inner join doc_subtipoDocumento_atributo sa on sa.id_subtipodocumento = d.id_subtipoDocumento and sa.active = 1" &
                 " inner join cat_atributo a on a.id = sa.id_atributo and a.active = 1 left join gen_unidad u on u.id = a.id_unidad" &

@@ -88,9 +88,15 @@
                 Return ex.Message
             End Try
         End Function
-        ''' <summary>Filas con valores distintos de un campo (una columna).</summary>
+        ''' <summary>La primera fila de cada valor distinto de un campo, con todas sus columnas (los trabajos de la OT leen el nombre
+        ''' del técnico o de la actividad de cada id distinto).</summary>
         Public Shared Function f_dtt_distinctxcampo(ByVal p_dtt_datos As DataTable, ByVal p_str_campo As String) As DataTable
-            Return New DataView(p_dtt_datos).ToTable(True, p_str_campo)
+            Dim l_dtt As DataTable = p_dtt_datos.Clone()
+            Dim l_hst_valores As New HashSet(Of String)
+            For Each l_drw As DataRow In p_dtt_datos.Rows
+                If l_hst_valores.Add(f_str_valor(l_drw(p_str_campo))) Then l_dtt.ImportRow(l_drw)
+            Next
+            Return l_dtt
         End Function
         ''' <summary>
         ''' Agrega una programación del técnico (desde la fecha, con la duración en horas dada como texto) para la OT, con el

@@ -201,8 +201,9 @@ Partial Class controles_doc_inc_subDocumentos
         Dim documento As New capadatos.samm_datos.doc_documento(a_int_idRegistro, web.f_int_usuarioActual)
         Dim dtt_cotizaciones As DataTable
         Dim dtv_cotizaciones As DataView
-        ' Quotations are matched on the current document's number and prefix.
-        dtt_cotizaciones = capadatos.samm_datos.doc_documento_cotizacion.f_dttdoc_documento_cotizaciones("doc_documento_cotizacion_documento_numero =" & documento.a_int_documento_numero & " and doc_documento_cotizacion_prefijo='" & documento.a_str_prefijo & "'", "", "", samm_web.web.f_str_empresaActual("doc_documento_cotizacion"))
+        ' Quotations are matched on the current document's number and prefix. The state column's name is longer than the
+        ' database keeps (64 characters), so it is asked for by name to come back under it.
+        dtt_cotizaciones = capadatos.samm_datos.doc_documento_cotizacion.f_dttdoc_documento_cotizaciones("doc_documento_cotizacion_documento_numero =" & documento.a_int_documento_numero & " and doc_documento_cotizacion_prefijo='" & documento.a_str_prefijo & "'", "", "*, doc_documento_cotizacion_doc_estadotipodocumento_estadotipodocumento", samm_web.web.f_str_empresaActual("doc_documento_cotizacion"))
         dtv_cotizaciones = New DataView(dtt_cotizaciones, "", "", DataViewRowState.CurrentRows)
         Dim dtt_cotizaciones_new As New DataTable
         Dim drf_fila As DataRow
@@ -415,8 +416,9 @@ Partial Class controles_doc_inc_subDocumentos
             For Each str_columna As String In a_arr_columnas
                 If str_columna = "doc_documento_fechaSugerida_fh" Or str_columna = "doc_documento_fechaCierre_ff" Then
                     ' The '' that stands for a 1900 date compares equal to Nothing in Visual
-                    ' Basic, so that cell is left unset instead of failing the Date conversion.
-                    If t_dv(i)(str_columna) <> Nothing Then
+                    ' Basic, so that cell is left unset instead of failing the Date conversion; so is
+                    ' an empty date (NULL, an open document).
+                    If Not IsDBNull(t_dv(i)(str_columna)) AndAlso t_dv(i)(str_columna) <> Nothing Then
                         Dim fecha As Date = CType(t_dv(i)(str_columna), Date)
                         t_dv(i)(str_columna) = fecha
 

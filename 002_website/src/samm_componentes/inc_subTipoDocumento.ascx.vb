@@ -195,7 +195,11 @@ Public Class GridViewMetaColumnGenerator
 
         Next
 
-        Return boundFields
+        ' Mono's GridView shows only the fields a generator returns (.NET puts the grid's own columns first), so the grid's
+        ' own columns (the select link of the sub-documents) go first here.
+        Dim l_arl_campos As New ArrayList(CType(control, GridView).Columns)
+        l_arl_campos.AddRange(boundFields)
+        Return l_arl_campos
 
     End Function
 

@@ -300,12 +300,11 @@ Namespace samm_datos
     End Class
 
     Partial Public Class doc_condicion
-        ''' <summary>Condiciones activas con sus opciones (id_condicion, doc_condicion, opcionCondicion).</summary>
+        ''' <summary>Condiciones activas, una fila por condición (id, condicion, textoLibre): la pestaña de condiciones de la cotización.</summary>
         Public Shared Function f_dttListadoc_condiciones(p_str_eid As String) As DataTable
-            Dim l_str_sql As String = "SELECT c.id AS id_condicion, c.condicion AS doc_condicion, c.textoLibre, o.id AS id_opcionCondicion, o.opcionCondicion " &
-                                      "FROM doc_condicion c LEFT JOIN doc_opcionCondicion o ON o.id_condicion=c.id AND o.active=1 WHERE c.active=1"
-            If String.IsNullOrEmpty(p_str_eid) Then Return f_dtt_consultaParametros(l_str_sql & " ORDER BY c.condicion, o.opcionCondicion")
-            Return f_dtt_consultaParametros(l_str_sql & " AND c.eid=@p_eid ORDER BY c.condicion, o.opcionCondicion", "@p_eid", p_str_eid)
+            Dim l_str_sql As String = "SELECT c.id, c.condicion, c.textoLibre FROM doc_condicion c WHERE c.active=1"
+            If String.IsNullOrEmpty(p_str_eid) Then Return f_dtt_consultaParametros(l_str_sql & " ORDER BY c.condicion")
+            Return f_dtt_consultaParametros(l_str_sql & " AND c.eid=@p_eid ORDER BY c.condicion", "@p_eid", p_str_eid)
         End Function
     End Class
 

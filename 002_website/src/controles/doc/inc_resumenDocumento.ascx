@@ -1,2 +1,2 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_doc_inc_resumenDocumento.ascx.vb" Inherits="website.samm_componentes.controles_doc_inc_resumenDocumento" %>
-<table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:GridView ID="grd" runat="server"></asp:GridView></td></tr></table>
+<table border="0" cellpadding="2" cellspacing="0"><tr><td><asp:GridView ID="grd" runat="server" AutoGenerateColumns="false" ShowHeader="false"><Columns><asp:BoundField DataField="tituloFinal" /><asp:BoundField DataField="descripcion" /><asp:BoundField DataField="dato" /></Columns></asp:GridView></td></tr></table>
