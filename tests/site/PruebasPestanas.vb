@@ -35,7 +35,7 @@ Namespace sitio_pruebas.maestros
         End Function
 
         ''' <summary>Abre la página de la tabla con el registro y pulsa la pestaña del control; devuelve la página.</summary>
-        Private Shared Function f_str_abrirPestana(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_control As String) As String
+        Friend Shared Function f_str_abrirPestana(ByVal p_obj As ClienteSitio, ByVal p_str_ruta As String, ByVal p_str_control As String) As String
             Dim l_str_html As String = p_obj.f_str_get(p_str_ruta)
             Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_" & p_str_control & ")&#39;")
             Assert.True(l_obj_m.Success, "sin la pestaña " & p_str_control)

@@ -291,34 +291,146 @@ Namespace sitio_pruebas.seguimiento
             Dim l_str_texto As String = "comentario " & Guid.NewGuid().ToString("N").Substring(0, 8)
             Dim l_int_comentario As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
                       " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
-            ' la pestaña de comentarios de la pantalla de OT, como la configura una instalación (con permiso del administrador)
-            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
-                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
-            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
-            Try
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
+                Assert.True(l_obj_m.Success, "sin la pestaña de comentarios")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains(l_str_texto, l_str_html)
+                ' el comentario sin historial no muestra botón de historial (ni los del hilo padre), ni columnas de la consulta
+                Assert.DoesNotContain("imb_detallehistorico", l_str_html)
+                Assert.DoesNotContain(">id_usuario</th>", l_str_html)
+                ' la celda del texto del comentario elige la fila (Select$ de gri_motivos; los botones de la fila van en las 4 últimas columnas)
+                l_obj_m = RegularExpressions.Regex.Match(l_str_html.Substring(0, l_str_html.IndexOf(l_str_texto)), "<td onclick=""javascript:__doPostBack\(&#39;([^&]*\$gri_motivos)&#39;,&#39;(Select\$\d+)&#39;\)"">[^<]*<span[^>]*>$")
+                Assert.True(l_obj_m.Success, "la celda del comentario no elige la fila")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_m.Groups(2).Value}})
+                Assert.Matches("<input [^>]*\$bti_editar""[^>]*onclick=""[^""]*popup_ventanaNuevo\(&#39;doc_documentoComentario&#39;[^""]*&amp;id=" & l_int_comentario & "&#39;", l_str_html)
+                Dim l_str_eliminar As String = f_str_nombreControl(l_str_html, "$bti_eliminar")
+                l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "5"}, {l_str_eliminar & ".y", "5"}})
+                Assert.Equal(0L, CLng(f_obj_sql("select active from doc_documentoComentario where id = @c", "@c", l_int_comentario)))
+            End Using
+        End Sub
+
+        ''' <summary>Issue 38: cada página de documentos muestra sus pestañas con las dos filas del documento: dos comentarios, dos documentos
+        ''' hijos, los dos en el resumen, dos tareas y (salvo el alquiler, que no la abre) los dos atributos de su subtipo con su valor.</summary>
+        <Fact>
+        Public Sub PestanasDeLosDocumentos_MuestranLasDosFilasDeCadaUna()
+            Dim l_int_seccion As Integer = f_int_insertar("insert into cat_seccionAtributo(eid, uid, active, seccionAtributo) values ('01', '', 1, 'Llegada')")
+            Dim l_intV_atributos As Integer() = {1, 2}.Select(Function(i) f_int_insertar("insert into cat_atributo(eid, uid, active, atributo, id_seccionAtributo, id_tipoAtributo) values ('01', '', 1, @a, @s, 6)",
+                                                                                          "@a", "atributo " & i, "@s", l_int_seccion)).ToArray()
+            For Each l_str_pagina As String In {"1|doc_documento_solicitud|solicitud", "2|doc_documento_ot|ot", "3|doc_documento_requisicion|requisicion", "4|doc_documento_cotizacion|cotizacion",
+                                                "5|doc_documento_entrada|entrada", "6|doc_documento_salida|salida", "7|doc_documento_ordenCompra|ordencompra", "8|doc_documento_traslado|traslado",
+                                                "9|doc_documento_alquiler|alquiler", "11|doc_doc_documento_gasto|gasto"}
+                Dim l_strV As String() = l_str_pagina.Split("|"c)
+                Dim l_int_subtipo As Integer = f_int_subtipo(CInt(l_strV(0)))
+                Dim l_int_doc As Integer = f_int_documento(CInt(l_strV(0)), l_int_subtipo)
+                f_obj_sql("insert into `doc_documento." & l_strV(2) & "`(id, eid, uid, active) values (@d, '01', '', 1); update doc_documento set trm = 0 where id = @d", "@d", l_int_doc)
+                Dim l_str_unico As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+                Dim l_intV_hijos As New List(Of Integer)
+                For l_int_i As Integer = 1 To 2
+                    f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                              " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, now() + interval 1 day, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@texto", "comentario " & l_int_i & l_str_unico)
+                    l_intV_hijos.Add(f_int_documento(3, f_int_subtipo(3)))
+                    f_obj_sql("update doc_documento set id_documento = @p where id = @h", "@p", l_int_doc, "@h", l_intV_hijos.Last())
+                    f_obj_sql("insert into doc_tarea(eid, uid, active, id_documento, tarea, porcentajeAvance) values ('01', '', 1, @d, @t, 50)", "@d", l_int_doc, "@t", "tarea " & l_int_i & l_str_unico)
+                    f_obj_sql("insert into doc_subtipoDocumento_atributo(eid, uid, active, orden, id_atributo, id_subtipodocumento) values ('01', '', 1, @i, @a, @s);" &
+                              " insert into doc_documentoAtributo(eid, uid, active, id_documento, id_atributo, documentoAtributo) values ('01', '', 1, @d, @a, @v)",
+                              "@i", l_int_i, "@a", l_intV_atributos(l_int_i - 1), "@s", l_int_subtipo, "@d", l_int_doc, "@v", "valor " & l_int_i & l_str_unico)
+                Next
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
-                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
-                    Assert.True(l_obj_m.Success, "sin la pestaña de comentarios")
-                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
-                    Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
-                    Assert.Contains(l_str_texto, l_str_html)
-                    ' el comentario sin historial no muestra botón de historial (ni los del hilo padre), ni columnas de la consulta
-                    Assert.DoesNotContain("imb_detallehistorico", l_str_html)
-                    Assert.DoesNotContain(">id_usuario</th>", l_str_html)
-                    ' la celda del texto del comentario elige la fila (Select$ de gri_motivos; los botones de la fila van en las 4 últimas columnas)
-                    l_obj_m = RegularExpressions.Regex.Match(l_str_html.Substring(0, l_str_html.IndexOf(l_str_texto)), "<td onclick=""javascript:__doPostBack\(&#39;([^&]*\$gri_motivos)&#39;,&#39;(Select\$\d+)&#39;\)"">[^<]*<span[^>]*>$")
-                    Assert.True(l_obj_m.Success, "la celda del comentario no elige la fila")
-                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", l_obj_m.Groups(2).Value}})
-                    Assert.Matches("<input [^>]*\$bti_editar""[^>]*onclick=""[^""]*popup_ventanaNuevo\(&#39;doc_documentoComentario&#39;[^""]*&amp;id=" & l_int_comentario & "&#39;", l_str_html)
-                    Dim l_str_eliminar As String = f_str_nombreControl(l_str_html, "$bti_eliminar")
-                    l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "5"}, {l_str_eliminar & ".y", "5"}})
-                    Assert.Equal(0L, CLng(f_obj_sql("select active from doc_documentoComentario where id = @c", "@c", l_int_comentario)))
+                    Dim l_str_ruta As String = "/forms/doc/" & l_strV(1) & ".aspx?id=" & l_int_doc
+                    Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_comentarios")
+                    Assert.True(l_str_html.Contains("comentario 1" & l_str_unico) AndAlso l_str_html.Contains("comentario 2" & l_str_unico), l_strV(1) & ": sin sus comentarios")
+                    l_str_html = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_subDocumentos")
+                    Assert.True(l_intV_hijos.All(Function(h) l_str_html.Contains(".aspx?id=" & h & """")), l_strV(1) & ": sin sus documentos hijos")
+                    Assert.Matches("<td>comentarios</td><td>2</td>[\s\S]*<td>documentosHijos</td><td>2</td>", sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_resumenDocumento"))
+                    l_str_html = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_tareas")
+                    Assert.True(l_str_html.Contains("tarea 1" & l_str_unico) AndAlso l_str_html.Contains("tarea 2" & l_str_unico), l_strV(1) & ": sin sus tareas")
+                    If l_strV(2) = "alquiler" Then Continue For
+                    l_str_html = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_datosEquipo")
+                    Assert.True(l_str_html.Contains("value=""valor 1" & l_str_unico & """") AndAlso l_str_html.Contains("value=""valor 2" & l_str_unico & """"), l_strV(1) & ": sin sus atributos")
                 End Using
-            Finally
-                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
-            End Try
+            Next
+        End Sub
+
+        ''' <summary>Issue 38: la pestaña Trabajos de una OT y la de su solicitud listan los dos reportes técnicos de la OT.</summary>
+        <Fact>
+        Public Sub PestanasTrabajos_OTYSuSolicitud_ListanLosDosReportes()
+            Dim l_int_solicitud As Integer = f_int_documento(1)
+            Dim l_int_ot As Integer = f_int_ot()
+            f_obj_sql("update doc_documento set id_documento = @s where id = @o", "@s", l_int_solicitud, "@o", l_int_ot)
+            Dim l_strV_trabajos As String() = {"cambio de rodamientos " & l_int_ot, "ajuste de correa " & l_int_ot}
+            For Each l_str_trabajo As String In l_strV_trabajos
+                Dim l_int_reporte As Integer = f_int_insertar("insert into ort_reporteTecnico(eid, uid, active, reporteTecnico_codigo, trabajos, `id_documento.ot`) values ('01', '', 1, 'RT', @t, @o)", "@t", l_str_trabajo, "@o", l_int_ot)
+                f_obj_sql("insert into ort_programacion(eid, uid, active, `id_documento.ot`, id_usuario, desde_fh, duracion, id_reporteTecnico, id_tipoProgramacion) values ('01', '', 1, @o, 1, now(), 1.5, @r, 6)", "@o", l_int_ot, "@r", l_int_reporte)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                For Each l_str_pestana As String In {"doc_documento_ot.aspx?id=" & l_int_ot & "|inc_trabajosOt", "doc_documento_solicitud.aspx?id=" & l_int_solicitud & "|inc_trabajosSol"}
+                    Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/" & l_str_pestana.Split("|"c)(0), l_str_pestana.Split("|"c)(1))
+                    Dim l_str_grilla As String = RegularExpressions.Regex.Match(l_str_html, "grd_trabajos"".*?</table>", RegularExpressions.RegexOptions.Singleline).Value
+                    Assert.True(l_strV_trabajos.All(Function(t) l_str_grilla.Contains(t)), l_str_pestana & ": sin sus reportes")
+                    Assert.Contains("Administrador", l_str_grilla)
+                Next
+            End Using
+        End Sub
+
+        ''' <summary>Issue 38: la pestaña Condiciones de una cotización muestra sus dos condiciones guardadas: la opción elegida y el texto libre.</summary>
+        <Fact>
+        Public Sub PestanaCondiciones_MuestraLasDosCondicionesDeLaCotizacion()
+            Dim l_int_cotizacion As Integer = f_int_documento(4)
+            f_obj_sql("insert into `doc_documento.cotizacion`(id, eid, uid, active) values (@d, '01', '', 1)", "@d", l_int_cotizacion)
+            Dim l_str_unico As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_pago As Integer = f_int_insertar("insert into doc_condicion(eid, uid, active, condicion, textoLibre) values ('01', '', 1, @c, 0)", "@c", "pago " & l_str_unico)
+            Dim l_int_opcion As Integer = f_int_insertar("insert into doc_opcionCondicion(eid, uid, active, id_condicion, opcionCondicion) values ('01', '', 1, @c, @o)", "@c", l_int_pago, "@o", "30 dias " & l_str_unico)
+            Dim l_int_garantia As Integer = f_int_insertar("insert into doc_condicion(eid, uid, active, condicion, textoLibre) values ('01', '', 1, @c, 1)", "@c", "garantia " & l_str_unico)
+            f_obj_sql("insert into `doc_documento.cotizacion_condicion`(eid, uid, active, `id_documento.cotizacion`, id_condicion, id_opcionCondicion, `documento.cotizacion_condicion`, imprimir)" &
+                      " values ('01', '', 1, @d, @p, @o, '', 1), ('01', '', 1, @d, @g, 0, @t, 0)", "@d", l_int_cotizacion, "@p", l_int_pago, "@o", l_int_opcion, "@g", l_int_garantia, "@t", "12 meses " & l_str_unico)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/doc_documento_cotizacion.aspx?id=" & l_int_cotizacion, "inc_condiciones")
+                Assert.Matches("<option selected=""selected"" value=""" & l_int_opcion & """>30 dias " & l_str_unico, l_str_html)
+                Assert.Contains("value=""12 meses " & l_str_unico & """", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>Issue 38: la pestaña Detalle del documento de gasto lista sus dos líneas de gasto.</summary>
+        <Fact>
+        Public Sub PestanaDetalleGasto_ListaLasDosLineasDelDocumento()
+            Dim l_int_gasto As Integer = f_int_documento(11)
+            f_obj_sql("insert into `doc_documento.gasto`(id, eid, uid, active) values (@d, '01', '', 1)", "@d", l_int_gasto)
+            Dim l_strV_lineas As String() = {"almuerzo " & l_int_gasto, "peaje " & l_int_gasto}
+            For Each l_str_linea As String In l_strV_lineas
+                f_obj_sql("insert into gas_detalleGasto(eid, uid, active, `id_documento.gasto`, detalleGasto, valor, cantidad, fecha_ff) values ('01', '', 1, @d, @l, 9000, 1, now())", "@d", l_int_gasto, "@l", l_str_linea)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/doc_doc_documento_gasto.aspx?id=" & l_int_gasto, "inc_detalleGasto")
+                Assert.True(l_strV_lineas.All(Function(l) l_str_html.Contains(">" & l & "</td>")), "sin las líneas del gasto")
+            End Using
+        End Sub
+
+        ''' <summary>Issue 38: la página de tipos de documento muestra en sus pestañas Estados, Motivos y Prioridades los dos de cada uno del tipo;
+        ''' la de encuestas, en Preguntas, las dos preguntas de la encuesta.</summary>
+        <Fact>
+        Public Sub PestanasTipoDocumentoYEncuesta_MuestranSusDosFilas()
+            Dim l_str_unico As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_tipo As Integer = f_int_insertar("insert into doc_tipoDocumento(eid, uid, active, tipoDocumento, tipoDocumento_codigo) values ('01', '', 1, @t, @t)", "@t", "tipo " & l_str_unico)
+            Dim l_int_evaluacion As Integer = f_int_insertar("insert into doc_evaluacion(eid, uid, active, evaluacion) values ('01', '', 1, @e)", "@e", "encuesta " & l_str_unico)
+            For l_int_i As Integer = 1 To 2
+                Dim l_int_estado As Integer = f_int_estado(l_int_tipo, "estado " & l_int_i & l_str_unico, l_int_i)
+                f_obj_sql("insert into doc_motivoestado(eid, uid, active, motivoEstado, id_estadoTipoDocumento) values ('01', '', 1, @m, @e);" &
+                          " insert into doc_prioridadDocumento(eid, uid, active, prioridadDocumento, id_tipoDocumento, tiempoRespuesta) values ('01', '', 1, @p, @t, 4);" &
+                          " insert into doc_pregunta(eid, uid, active, pregunta, id_evaluacion, orden, activa, valor) values ('01', '', 1, @q, @v, @i, 1, 50)",
+                          "@m", "motivo " & l_int_i & l_str_unico, "@e", l_int_estado, "@p", "prioridad " & l_int_i & l_str_unico, "@t", l_int_tipo, "@q", "pregunta " & l_int_i & l_str_unico, "@v", l_int_evaluacion, "@i", l_int_i)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                For Each l_str_pestana As String In {"doc_tipoDocumento|" & l_int_tipo & "|inc_estadoTipoDocumento|estado", "doc_tipoDocumento|" & l_int_tipo & "|inc_motivoCambioEstado|motivo",
+                                                     "doc_tipoDocumento|" & l_int_tipo & "|inc_prioridadTipoDocumento|prioridad", "doc_evaluacion|" & l_int_evaluacion & "|inc_preguntas|pregunta"}
+                    Dim l_strV As String() = l_str_pestana.Split("|"c)
+                    Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/" & l_strV(0) & ".aspx?id=" & l_strV(1), l_strV(2))
+                    Assert.True(l_str_html.Contains(l_strV(3) & " 1" & l_str_unico) AndAlso l_str_html.Contains(l_strV(3) & " 2" & l_str_unico), l_strV(2) & ": sin sus dos filas")
+                Next
+            End Using
         End Sub
 
         ''' <summary>La ventana de comentarios de la pestaña (formNuevo nc=doc_documentoComentario) en la instalación sin recordatorios:
@@ -366,9 +478,6 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_raiz As Integer = f_int_insertar(l_str_insert, "@m", 90, "@doc", l_int_doc, "@padre", 0, "@c", 0, "@r", 1, "@rel", 1, "@texto", "raíz")
             Dim l_int_cerrada As Integer = f_int_insertar(l_str_insert, "@m", 60, "@doc", l_int_doc, "@padre", l_int_raiz, "@c", 1, "@r", 0, "@rel", 0, "@texto", l_strV(0))
             f_int_insertar(l_str_insert, "@m", 30, "@doc", l_int_doc, "@padre", l_int_raiz, "@c", 0, "@r", 1, "@rel", 0, "@texto", l_strV(1))
-            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
-                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
-            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
             Try
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                     Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
@@ -388,7 +497,6 @@ Namespace sitio_pruebas.seguimiento
                 Assert.Equal(0, CInt(f_obj_sql("select id_documentoComentario from doc_documentoComentario where id = @id", "@id", l_int_cerrada)))
             Finally
                 f_obj_sql("update doc_documentoComentario set active = 0 where id_documento = @d", "@d", l_int_doc)
-                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
             End Try
         End Sub
 
@@ -437,9 +545,6 @@ Namespace sitio_pruebas.seguimiento
             Dim l_str_texto As String = "anterior " & Guid.NewGuid().ToString("N").Substring(0, 8)
             f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
                       " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
-            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
-                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
-            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
             f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "False")
             Try
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -456,7 +561,6 @@ Namespace sitio_pruebas.seguimiento
                 End Using
             Finally
                 f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "True")
-                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
             End Try
         End Sub
 
@@ -469,24 +573,17 @@ Namespace sitio_pruebas.seguimiento
             Dim l_str_texto As String = "padre " & Guid.NewGuid().ToString("N").Substring(0, 8)
             f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
                       " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_padre, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
-            Dim l_int_tab As Integer = f_int_insertar("insert into gui_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, funcionalidad, funcionalidad_codigo, esMenu, esMvc, id_funcionalidad, id_tipoFuncionalidad, orden, nombreComando, nombreControl, colorModulo, url, targetUrl, toolTip, urlFormulario, urlImagen)" &
-                                                      " select '01', '', 1, now(), 1, 'Comentarios', 'inc_comentarios', 0, 0, id, 1, 9, 'inc_comentarios', 'inc_comentarios', '', '', '', '', '', '' from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'doc_documento_ot'")
-            f_obj_sql("insert into seg_perfil_funcionalidad(eid, uid, active, fechaCreacion, id_usuario_creo, id_funcionalidad, id_perfil) values ('01', '', 1, now(), 1, @f, 1)", "@f", l_int_tab)
-            Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
-                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                    For Each l_str_enlace As String In {"lnk_inc_comentarios", "lnk_comentarioPadre"}
-                        Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$" & l_str_enlace & ")&#39;")
-                        Assert.True(l_obj_m.Success, "sin " & l_str_enlace)
-                        l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
-                        Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
-                    Next
-                    Assert.Contains(l_str_texto, l_str_html)
-                End Using
-            Finally
-                f_obj_sql("delete from seg_perfil_funcionalidad where id_funcionalidad = @f; delete from gui_funcionalidad where id = @f", "@f", l_int_tab)
-            End Try
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                For Each l_str_enlace As String In {"lnk_inc_comentarios", "lnk_comentarioPadre"}
+                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$" & l_str_enlace & ")&#39;")
+                    Assert.True(l_obj_m.Success, "sin " & l_str_enlace)
+                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                    Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
+                Next
+                Assert.Contains(l_str_texto, l_str_html)
+            End Using
         End Sub
 
         ''' <summary>En la pestaña Componentes de un equipo (inc_subequipos), elegir un componente deja el botón Editar abriendo ese equipo.</summary>
