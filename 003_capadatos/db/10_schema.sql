@@ -7544,7 +7544,7 @@ INSERT INTO `_columnas` (tabla, columna, tipo, tamano, requerido, defecto, mostr
   ('ort_reporteTecnico', 'trabajos_enriquecido', 'varchar', 255, 0, '', 1, 19, '', 0, 0),
   ('ort_reporteTecnico', 'codigo', 'varchar', 255, 0, '', 1, 20, '', 0, 0),
   ('ort_reporteTecnico', 'id_documento.ot', 'int', 4, 0, '', 1, 21, 'documento.ot_codigo', 0, 0),
-  ('ort_reporteTecnico', 'id_canalAtencion', 'int', 4, 0, '', 1, 22, 'canalAtencion_codigo', 0, 0),
+  ('ort_reporteTecnico', 'id_canalAtencion', 'int', 4, 0, '', 0, 22, '', 0, 0),
   ('ort_reporteTecnico_falla', 'id', 'int', 4, 1, '', 0, 0, '', 0, 0),
   ('ort_reporteTecnico_falla', 'eid', 'varchar', 10, 0, '', 0, 1, '', 0, 0),
   ('ort_reporteTecnico_falla', 'uid', 'varchar', 100, 0, '', 0, 2, '', 0, 0),

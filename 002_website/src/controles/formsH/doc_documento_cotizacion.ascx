@@ -234,7 +234,7 @@
       <uc:controles_equ_equ_documentosCurso ID="eqSols" runat="server" />
       <asp:Label ID="lbl_estadoEquipo" runat="server"></asp:Label>
       <asp:Label ID="lbl_id_usuario_asesor" runat="server"></asp:Label>
-      <uc:controles_busquedaAvanzada ID="bus_usuario_asesor" a_str_tabla="seg_usuario" runat="server" />
+      <uc:controles_busquedaAvanzada ID="bus_usuario_asesor" a_str_tabla="seg_usuario" a_str_campo="nombre,usuario" runat="server" />
       <asp:Label ID="lbl_id_documento" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" />
       <asp:Label ID="lbl_documento_cotizacion" runat="server"></asp:Label>
