@@ -1774,7 +1774,7 @@ CREATE TABLE `doc_estrategiaPrioridad` (
   `id_usuario_modifico` int NULL,
   `domingofin_hh` datetime NULL,
   `domingoini_hh` datetime NULL,
-  `estrategiaprioridad` tinyint(1) NULL,
+  `estrategiaprioridad` varchar(255) NULL,
   `estrategiaprioridad_codigo` varchar(255) NULL,
   `festivofin_hh` datetime NULL,
   `festivoini_hh` datetime NULL,
