@@ -339,6 +339,7 @@ Namespace sitio_pruebas.seguimiento
                               " insert into doc_documentoAtributo(eid, uid, active, id_documento, id_atributo, documentoAtributo) values ('01', '', 1, @d, @a, @v)",
                               "@i", l_int_i, "@a", l_intV_atributos(l_int_i - 1), "@s", l_int_subtipo, "@d", l_int_doc, "@v", "valor " & l_int_i & l_str_unico)
                 Next
+                f_obj_sql("insert into doc_tarea(eid, uid, active, id_documento, tarea, porcentajeAvance) values ('01', '', 0, @d, @t, 50)", "@d", l_int_doc, "@t", "tarea borrada" & l_str_unico)
                 Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                     Dim l_str_ruta As String = "/forms/doc/" & l_strV(1) & ".aspx?id=" & l_int_doc
                     Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_comentarios")
@@ -348,6 +349,7 @@ Namespace sitio_pruebas.seguimiento
                     Assert.Matches("<td>comentarios</td><td>2</td>[\s\S]*<td>documentosHijos</td><td>2</td>", sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_resumenDocumento"))
                     l_str_html = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_tareas")
                     Assert.True(l_str_html.Contains("tarea 1" & l_str_unico) AndAlso l_str_html.Contains("tarea 2" & l_str_unico), l_strV(1) & ": sin sus tareas")
+                    Assert.False(l_str_html.Contains("tarea borrada" & l_str_unico), l_strV(1) & ": lista la tarea eliminada")
                     If l_strV(2) = "alquiler" Then Continue For
                     l_str_html = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, l_str_ruta, "inc_datosEquipo")
                     Assert.True(l_str_html.Contains("value=""valor 1" & l_str_unico & """") AndAlso l_str_html.Contains("value=""valor 2" & l_str_unico & """"), l_strV(1) & ": sin sus atributos")
@@ -403,9 +405,11 @@ Namespace sitio_pruebas.seguimiento
             For Each l_str_linea As String In l_strV_lineas
                 f_obj_sql("insert into gas_detalleGasto(eid, uid, active, `id_documento.gasto`, detalleGasto, valor, cantidad, fecha_ff) values ('01', '', 1, @d, @l, 9000, 1, now())", "@d", l_int_gasto, "@l", l_str_linea)
             Next
+            f_obj_sql("insert into gas_detalleGasto(eid, uid, active, `id_documento.gasto`, detalleGasto, valor, cantidad, fecha_ff) values ('01', '', 0, @d, @l, 9000, 1, now())", "@d", l_int_gasto, "@l", "multa " & l_int_gasto)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/doc_doc_documento_gasto.aspx?id=" & l_int_gasto, "inc_detalleGasto")
                 Assert.True(l_strV_lineas.All(Function(l) l_str_html.Contains(">" & l & "</td>")), "sin las líneas del gasto")
+                Assert.DoesNotContain(">multa " & l_int_gasto & "</td>", l_str_html)
             End Using
         End Sub
 
@@ -423,12 +427,14 @@ Namespace sitio_pruebas.seguimiento
                           " insert into doc_pregunta(eid, uid, active, pregunta, id_evaluacion, orden, activa, valor) values ('01', '', 1, @q, @v, @i, 1, 50)",
                           "@m", "motivo " & l_int_i & l_str_unico, "@e", l_int_estado, "@p", "prioridad " & l_int_i & l_str_unico, "@t", l_int_tipo, "@q", "pregunta " & l_int_i & l_str_unico, "@v", l_int_evaluacion, "@i", l_int_i)
             Next
+            f_obj_sql("insert into doc_prioridadDocumento(eid, uid, active, prioridadDocumento, id_tipoDocumento, tiempoRespuesta) values ('01', '', 0, @p, @t, 4)", "@p", "prioridad borrada" & l_str_unico, "@t", l_int_tipo)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 For Each l_str_pestana As String In {"doc_tipoDocumento|" & l_int_tipo & "|inc_estadoTipoDocumento|estado", "doc_tipoDocumento|" & l_int_tipo & "|inc_motivoCambioEstado|motivo",
                                                      "doc_tipoDocumento|" & l_int_tipo & "|inc_prioridadTipoDocumento|prioridad", "doc_evaluacion|" & l_int_evaluacion & "|inc_preguntas|pregunta"}
                     Dim l_strV As String() = l_str_pestana.Split("|"c)
                     Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/" & l_strV(0) & ".aspx?id=" & l_strV(1), l_strV(2))
                     Assert.True(l_str_html.Contains(l_strV(3) & " 1" & l_str_unico) AndAlso l_str_html.Contains(l_strV(3) & " 2" & l_str_unico), l_strV(2) & ": sin sus dos filas")
+                    Assert.False(l_str_html.Contains(l_strV(3) & " borrada" & l_str_unico), l_strV(2) & ": lista la fila eliminada")
                 Next
             End Using
         End Sub

@@ -63,7 +63,7 @@ Public Class controles_doc_inc_prioridadTipoDocumento
 
     Private Sub s_enlazarGrilla()
         Dim dtt_prioridad As DataTable
-        dtt_prioridad = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento=" & Me.a_int_idRegistro, "", "id,prioridaddocumento,tiempoRespuesta,doc_estrategiaPrioridad_estrategiaPrioridad", web.f_str_empresaActual("doc_prioridadDocumento"))
+        dtt_prioridad = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("active=1 and id_tipoDocumento=" & Me.a_int_idRegistro, "", "id,prioridaddocumento,tiempoRespuesta,doc_estrategiaPrioridad_estrategiaPrioridad", web.f_str_empresaActual("doc_prioridadDocumento"))
         gri_prioridad.s_enlazar(dtt_prioridad, False)
         gri_prioridad.a_int_indiceSeleccionado = -1
     End Sub

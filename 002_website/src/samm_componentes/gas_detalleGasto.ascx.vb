@@ -122,7 +122,7 @@ Public Partial Class controles_doc_inc_detalleGasto
 
     Private Sub s_cargarGrilla()
         m_dtt_tableFinal = New DataTable
-        Dim l_dttgastoDetalleGasto = gas_detalleGasto.f_dttgas_detalleGastos("[id_documento.gasto]=" & a_int_idRegistro, "", "id,cat_catalogo_codigoInventario,detalleGasto,fecha_ff,valor,cantidad", samm_web.web.f_str_empresaActual("gas_detalleGasto"))
+        Dim l_dttgastoDetalleGasto = gas_detalleGasto.f_dttgas_detalleGastos("active=1 and [id_documento.gasto]=" & a_int_idRegistro, "", "id,cat_catalogo_codigoInventario,detalleGasto,fecha_ff,valor,cantidad", samm_web.web.f_str_empresaActual("gas_detalleGasto"))
         l_dttgastoDetalleGasto.Columns.Add("doc_documento_ot_documento_ot")
         l_dttgastoDetalleGasto.Columns.Add("equipo")
 

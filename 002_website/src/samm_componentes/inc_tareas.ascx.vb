@@ -69,7 +69,7 @@ Partial Class controles_doc_inc_tareas
     End Function
 
     Public Function f_dtt_tareas(ByVal p_int_idDoc As Integer) As DataTable
-        Return samm_datos.doc_tarea.f_dttdoc_tareas("id_documento=" & p_int_idDoc, "", "id,tarea,tarea_codigo,cat_catalogo_catalogo,seg_cargo_cargo,fechaPlaneada_fh,porcentajeAvance", samm_web.web.f_str_empresaActual("doc_documento"))
+        Return samm_datos.doc_tarea.f_dttdoc_tareas("active=1 and id_documento=" & p_int_idDoc, "", "id,tarea,tarea_codigo,cat_catalogo_catalogo,seg_cargo_cargo,fechaPlaneada_fh,porcentajeAvance", samm_web.web.f_str_empresaActual("doc_documento"))
     End Function
 
 #End Region
