@@ -368,11 +368,14 @@ Namespace sitio_pruebas.seguimiento
                 Dim l_int_reporte As Integer = f_int_insertar("insert into ort_reporteTecnico(eid, uid, active, reporteTecnico_codigo, trabajos, `id_documento.ot`) values ('01', '', 1, 'RT', @t, @o)", "@t", l_str_trabajo, "@o", l_int_ot)
                 f_obj_sql("insert into ort_programacion(eid, uid, active, `id_documento.ot`, id_usuario, desde_fh, duracion, id_reporteTecnico, id_tipoProgramacion) values ('01', '', 1, @o, 1, now(), 1.5, @r, 6)", "@o", l_int_ot, "@r", l_int_reporte)
             Next
+            Dim l_int_borrado As Integer = f_int_insertar("insert into ort_reporteTecnico(eid, uid, active, reporteTecnico_codigo, trabajos, `id_documento.ot`) values ('01', '', 0, 'RT', @t, @o)", "@t", "reporte borrado " & l_int_ot, "@o", l_int_ot)
+            f_obj_sql("insert into ort_programacion(eid, uid, active, `id_documento.ot`, id_usuario, desde_fh, duracion, id_reporteTecnico, id_tipoProgramacion) values ('01', '', 0, @o, 1, now(), 1.5, @r, 6)", "@o", l_int_ot, "@r", l_int_borrado)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 For Each l_str_pestana As String In {"doc_documento_ot.aspx?id=" & l_int_ot & "|inc_trabajosOt", "doc_documento_solicitud.aspx?id=" & l_int_solicitud & "|inc_trabajosSol"}
                     Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/" & l_str_pestana.Split("|"c)(0), l_str_pestana.Split("|"c)(1))
                     Dim l_str_grilla As String = RegularExpressions.Regex.Match(l_str_html, "grd_trabajos"".*?</table>", RegularExpressions.RegexOptions.Singleline).Value
                     Assert.True(l_strV_trabajos.All(Function(t) l_str_grilla.Contains(t)), l_str_pestana & ": sin sus reportes")
+                    Assert.DoesNotContain("reporte borrado " & l_int_ot, l_str_grilla)
                     Assert.Contains("Administrador", l_str_grilla)
                 Next
             End Using

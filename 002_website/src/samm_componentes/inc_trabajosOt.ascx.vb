@@ -132,7 +132,7 @@ Public Class controles_ort_inc_trabajosOt
         Dim str_filtro As String
         Dim str_consulta As String
 
-        str_filtro = " id_tipoprogramacion=6 and [id_documento.ot]=" & a_int_idRegistro
+        str_filtro = " active=1 and id_tipoprogramacion=6 and [id_documento.ot]=" & a_int_idRegistro
         str_consulta = ""
 
         If (bus_actividades.ValorSeleccionado <> "") Then

@@ -162,7 +162,7 @@ Partial Class controles_ort_inc_trabajosSol
 
         '-INICIO- 21_03_17 
         'Se esta buscando para el componente los reportes técnico que se programaron con los que se relacionaron, es lo mismo que estaba haciendo en el componente controles_ort_programacion, se tiene que hacer de otra forma
-        Dim vl_dtv_rep As New DataView(samm_datos.ort_programacion.f_dttort_programaciones("([id_documento.ot] in (select id from doc_documento where id_documento = " & Me.a_int_idRegistro & ") or ort_reporteTecnico_reporteTecnico_codigo='Reporte " & f_str_prefijoNumero().Replace("'", "''") & "') and id_reporteTecnico>0", "desde_fh", "id,id_reporteTecnico,id_usuario,seg_usuario_nombre as nombre,desde_fh,duracion,'' as geo", web.f_str_empresaActual("ort_programacion")))
+        Dim vl_dtv_rep As New DataView(samm_datos.ort_programacion.f_dttort_programaciones("active=1 and ([id_documento.ot] in (select id from doc_documento where id_documento = " & Me.a_int_idRegistro & ") or ort_reporteTecnico_reporteTecnico_codigo='Reporte " & f_str_prefijoNumero().Replace("'", "''") & "') and id_reporteTecnico>0", "desde_fh", "id,id_reporteTecnico,id_usuario,seg_usuario_nombre as nombre,desde_fh,duracion,'' as geo", web.f_str_empresaActual("ort_programacion")))
 
 
         Dim vl_str_repUnicos As String = f_str_IdsUnicos(vl_dtv_rep.Table) ' ------ Viene de la función que saca los repotes unicos.
