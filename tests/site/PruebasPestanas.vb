@@ -575,7 +575,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 38: en un modelo de equipo, la pestaña Archivos lista los dos archivos de su carpeta y la pestaña Posiciones sus dos
+        ' Issue 38: en un modelo de equipo, la pestaña Archivos lista los dos archivos de su carpeta (Eliminar quita uno) y la pestaña Posiciones sus dos
         ' componentes (cat_posicion), y Actualizar guarda el nombre escrito en la posición de la fila.
         <Fact>
         Public Sub Modelo_ArchivosYPosiciones_ListanLosDosYGuardanLaPosicion()
@@ -598,6 +598,13 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_archivos")
                 Assert.Contains(">manual.txt</a>", l_str_html)
                 Assert.Contains(">garantia.txt</a>", l_str_html)
+                ' Eliminar en la fila de manual.txt, como lo envía el navegador (parcial de upp_archivos): la respuesta trae la grilla sin él.
+                Dim l_str_eliminar As String = Regex.Match(l_str_html, ">manual.txt</a>.*?name=""([^""]*\$imbEliminar)""", RegexOptions.Singleline).Groups(1).Value
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"ctl00$scm_general", "ctl00$cph_general$inc_archivos$upp_archivos|" & l_str_eliminar},
+                                              {l_str_eliminar & ".x", "5"}, {l_str_eliminar & ".y", "5"}, {"__ASYNCPOST", "true"}}, True)
+                Assert.DoesNotContain(">manual.txt</a>", l_str_html)
+                Assert.Contains(">garantia.txt</a>", l_str_html)
+                Assert.False(IO.File.Exists(IO.Path.Combine(l_str_carpeta, "manual.txt")))
 
                 l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_componente")
                 Assert.Contains("<td>Bomba " & l_str & "</td>", l_str_html)

@@ -40,6 +40,10 @@ Partial Class controles_general_archivos
 
     Protected Sub grvArchivos_RowEditing(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewEditEventArgs) Handles grvArchivos.RowEditing
         s_marcarArchivoComoPrincipalLogo(e.NewEditIndex)
+        s_bindArchivos()
+        s_bindArchivosLogo()
+        archivosDB()
+        s_actualizarPanel()
     End Sub
 
     Protected Sub bti_guardar_ClickByVal(sender As Object, e As ImageClickEventArgs) Handles imbGuardar.Click
@@ -146,6 +150,10 @@ Partial Class controles_general_archivos
 
     Protected Sub grvArchivos_SelectedIndexChanging(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSelectEventArgs) Handles grvArchivos.SelectedIndexChanging
         s_marcarArchivoComoPrincipal(e.NewSelectedIndex)
+        s_bindArchivos()
+        s_bindArchivosLogo()
+        archivosDB()
+        s_actualizarPanel()
     End Sub
 
     Protected Sub ibtAceptar_Click(sender As Object, e As ImageClickEventArgs) Handles ibtAceptar.Click
@@ -180,12 +188,23 @@ Partial Class controles_general_archivos
         End If
     End Sub
 
+    ''' <summary>Refresca los UpdatePanel que contienen el control: Mono no refresca solo el panel del botón del envío (.NET sí), ni
+    ''' un panel dentro de otro que no se refresca.</summary>
+    Private Sub s_actualizarPanel()
+        Dim l_ctl As Control = Me.Parent
+        While l_ctl IsNot Nothing
+            If TypeOf l_ctl Is UpdatePanel AndAlso CType(l_ctl, UpdatePanel).UpdateMode = UpdatePanelUpdateMode.Conditional Then CType(l_ctl, UpdatePanel).Update()
+            l_ctl = l_ctl.Parent
+        End While
+    End Sub
+
     Protected Sub grvArchivos_RowDeleting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewDeleteEventArgs) Handles grvArchivos.RowDeleting
 
         s_eliminarArchivos(CType(grvArchivos.Rows(e.RowIndex).FindControl("lbl_id"), Label).Text, e.RowIndex)
         s_bindArchivos()
         s_bindArchivosLogo()
         archivosDB()
+        s_actualizarPanel()
     End Sub
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -195,9 +214,13 @@ Partial Class controles_general_archivos
         grvArchivos.Columns(2).Visible = trCargar.Visible  'Si se puede subir datos se muestran las columnas
         grvArchivos.Columns(3).Visible = trCargar.Visible
         s_inicializarControles()
-        s_bindArchivos()
-        s_bindArchivosLogo()
-        archivosDB()
+        ' En un envío la grilla vuelve del ViewState: llenarla aquí, antes de sus eventos, los pierde (eliminar, principal);
+        ' quien la cambia la vuelve a llenar.
+        If Not IsPostBack Then
+            s_bindArchivos()
+            s_bindArchivosLogo()
+            archivosDB()
+        End If
         If grvArchivos.Rows.Count > 0 Then
             Dim chb_habilitar As CheckBox = grvArchivos.HeaderRow.FindControl("chb_habilitar")
             chb_habilitar.Attributes("onclick") = "habilitarTodos(this,'" & grvArchivos.ClientID & "'," & grvArchivos.Rows.Count & ")"
