@@ -919,12 +919,12 @@
             Return l_sbd.ToString()
         End Function
         ''' <summary>
-        ''' Elimina la traza del equipo (borra la fila: la pestaña de horómetros lista las trazas sin mirar active) y deja como
-        ''' lectura actual del equipo la de su traza más reciente con horómetro. Devuelve "" o el error.
+        ''' Elimina (inactiva) la traza del equipo y deja como lectura actual del equipo la de su traza más reciente con
+        ''' horómetro. Devuelve "" o el error.
         ''' </summary>
         Public Shared Function f_str_eliminarTraza(ByVal p_int_idTraza As Integer, ByVal p_int_idEquipo As Integer, ByVal p_int_usuario As Integer) As String
             Try
-                f_int_ejecutar("delete from equ_trazabilidad where id = @t", "@t", p_int_idTraza)
+                f_int_ejecutar("update equ_trazabilidad set active = 0, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @t", "@ahora", Now, "@u", p_int_usuario, "@t", p_int_idTraza)
                 Dim l_dtt As DataTable = f_dtt_consultar("select horometro, fecha_ff from equ_trazabilidad where id_equipo = @e and active = 1 and horometro is not null order by fecha_ff desc, id desc", "@e", p_int_idEquipo)
                 If l_dtt.Rows.Count > 0 Then
                     f_int_ejecutar("update equ_equipo set horometroActual = @h, ultimaLectura_fh = @f, fechaModificacion = @ahora, id_usuario_modifico = @u where id = @e",

@@ -797,6 +797,8 @@ Namespace sitio_pruebas.alquiler
                 f_int_insertar("equ_trazabilidad", "id_equipo", l_int_equipo, "id_tipoTrazabilidad", 5, "horometro", 3000 + l_int_i, "fecha_ff", Today.AddDays(l_int_i - 5), "id_sucursal", l_int_sucursal, "id_equipo_padre", 0)
                 f_int_insertar("equ_cicloHorometro", "id_equipo", l_int_equipo, "nciclo", l_int_i, "horometroinicial", 0, "horometrofinal", 4000 + l_int_i, "reparacionMayor", 1, "reiniciarHorometro", 0, "afectarProyeccion", 0)
             Next
+            ' una lectura eliminada (inactiva) no se lista
+            s_ejecutar("UPDATE equ_trazabilidad SET active = 0 WHERE id = @p0", f_int_insertar("equ_trazabilidad", "id_equipo", l_int_equipo, "id_tipoTrazabilidad", 5, "horometro", 3009, "fecha_ff", Today, "id_equipo_padre", 0))
             Dim l_dic As New Dictionary(Of String, String()) From {{"inc_horometroEquipo", {">3001<", ">3002<"}}, {"inc_overhallsEquipo", {">4001<", ">4002<"}},
                                                                     {"inc_resumenEquipo", {">trazabilidad</td><td>2<"}}}
             For Each l_str_par As String In {"inc_datosEquipo|Dato", "inc_variablesEquipo|Variable", "inc_subequipos|Componente", "contactoEquipo|Contacto", "inc_movimientos|Sucursal"}
@@ -816,6 +818,7 @@ Namespace sitio_pruebas.alquiler
                     For Each l_str_fila As String In l_par.Value
                         Assert.True(l_str_html.Contains(l_str_fila), l_par.Key & " sin " & l_str_fila)
                     Next
+                    If l_par.Key = "inc_horometroEquipo" Then Assert.DoesNotContain(">3009<", l_str_html)
                 Next
             End Using
         End Sub

@@ -276,7 +276,7 @@ Public Class controles_equ_inc_horometroEquipo
             .AllowPaging = True
             .PageSize = f_int_numeroRegistrosGrilla()
 
-            Dim dtt_OverhaulsGenerador As DataTable = equ_trazabilidad.f_dttequ_trazabilidades(p_str_filtro & " id_tipoTrazabilidad not in (0,3) and id_equipo=" & a_int_idRegistro, "equ_cicloHorometro_Nciclo desc, fecha_ff  desc ,horometro desc", _
+            Dim dtt_OverhaulsGenerador As DataTable = equ_trazabilidad.f_dttequ_trazabilidades(p_str_filtro & " active=1 and id_tipoTrazabilidad not in (0,3) and id_equipo=" & a_int_idRegistro, "equ_cicloHorometro_Nciclo desc, fecha_ff  desc ,horometro desc", _
                                                                                                  "id, id_tipoTrazabilidad,fecha_ff as fecha, horometro,[id_documento.alquiler] as 'id_alquiler',id_prestamo,id_reportetecnico,id_evento,id_documento,equ_cicloHorometro_Nciclo as ciclo,id_estadoEquipo", f_str_empresaActual("equ_equipo"))
 
             .DataSource = dtt_OverhaulsGenerador
