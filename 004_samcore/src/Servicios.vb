@@ -498,8 +498,8 @@ Public Class DiarioTecnico
         Dim l_str_actual As String = f_str_valor(l_drw("estadoTipoDocumento_codigo")).ToUpperInvariant()
         If l_str_actual = "CER" OrElse l_str_actual = "CAN" Then Return ""
         Dim l_dtt_destino As DataTable = f_dtt_consultar("select e.id, e.estadoTipoDocumento_codigo from doc_estadoTipoDocumento_subtipoDocumento x " &
-                                                         "inner join doc_estadoTipoDocumento e on e.id = x.id_estadotipodocumento and e.active = 1 " &
-                                                         "where x.active = 1 and x.id_subtipodocumento = @subtipo and x.id_estadoTipoDocumento_origen = @actual " &
+                                                         "inner join doc_estadoTipoDocumento e on e.id = x.id_estadotipodocumento_destino and e.active = 1 " &
+                                                         "where x.active = 1 and x.id_subtipodocumento = @subtipo and x.id_estadotipodocumento = @actual " &
                                                          "and upper(coalesce(e.estadoTipoDocumento_codigo, '')) not in ('CER', 'CAN') and e.id <> @actual order by e.orden, e.id",
                                                          "@subtipo", f_int_valor(l_drw("id_subtipoDocumento")), "@actual", f_int_valor(l_drw("id_estadoTipoDocumento")))
         If l_dtt_destino.Rows.Count = 0 AndAlso f_int_valor(f_obj_escalar("select count(*) from doc_estadoTipoDocumento_subtipoDocumento where active = 1 and id_subtipodocumento = @subtipo",

@@ -173,14 +173,14 @@
             Return f_int_reporteXCategoria(l_str_codigo)
         End Function
         ''' <summary>
-        ''' Estados a los que puede pasar el documento: los de su tipo (solo los asignados a su subtipo si tiene asignados),
-        ''' distintos del actual y permitidos al perfil (-1: sin filtrar por perfil), por orden.
+        ''' Estados a los que puede pasar el documento: los de su tipo (si su subtipo tiene transiciones, solo los destinos de
+        ''' las que salen de su estado actual: id_estadotipodocumento -> id_estadotipodocumento_destino), distintos del actual y permitidos al perfil (-1: sin filtrar por perfil), por orden.
         ''' </summary>
         Public Shared Function f_dtt_estadosDocumentoActual(ByVal p_int_idDocumento As Integer, ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_obj_perfil As Object) As DataTable
             Dim l_dtt As DataTable = f_dtt_consultar("select e.id, e.estadoTipoDocumento, e.estadoTipoDocumento_codigo, e.estadoTipoDocumento as estado, e.estadoTipoDocumento_codigo as codigo, e.orden, e.color, e.descripcion, e.afectaInventario, e.observacionesObligatorio, e.motivoObligatorio from doc_estadoTipoDocumento e inner join doc_documento d on d.id_tipoDocumento = e.id_tipoDocumento" &
                 " where d.id = @doc and e.active = 1 and e.id <> coalesce(d.id_estadoTipoDocumento, 0)" &
                 " and (not exists (select 1 from doc_estadoTipoDocumento_subtipoDocumento es where es.id_subtipoDocumento = d.id_subtipoDocumento and es.active = 1)" &
-                " or e.id in (select es.id_estadoTipoDocumento from doc_estadoTipoDocumento_subtipoDocumento es where es.id_subtipoDocumento = d.id_subtipoDocumento and es.active = 1))" &
+                " or e.id in (select es.id_estadotipodocumento_destino from doc_estadoTipoDocumento_subtipoDocumento es where es.id_subtipoDocumento = d.id_subtipoDocumento and es.id_estadoTipoDocumento = d.id_estadoTipoDocumento and es.active = 1))" &
                 " order by e.orden, e.id", "@doc", p_int_idDocumento)
             Dim l_int_perfil As Integer = f_int_valor(p_obj_perfil)
             If l_int_perfil <= 0 OrElse l_int_perfil = enu_useType.Administrador Then Return l_dtt
@@ -869,6 +869,13 @@
             Try
                 If l_obj_doc.a_int_documento_numero <= 0 AndAlso l_obj_doc.a_int_id_subtipoDocumento > 0 Then
                     f_int_ejecutar("update doc_documento set documento_numero = @n where id = @d", "@n", f_int_siguienteNumero(l_obj_doc.a_int_id_subtipoDocumento), "@d", p_int_idDocumento)
+                End If
+                ' El estado con que nace queda en su histórico de estados, como cada cambio, con la fecha del documento (la solución
+                ' telefónica no cierra antes del último estado).
+                If l_obj_doc.a_int_id_estadoTipoDocumento > 0 Then
+                    f_int_ejecutar("insert into doc_documento_estadoTipoDocumento (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_documento, id_estadoTipoDocumento, notas)" &
+                                   " values (@eid, @uid, 1, @fecha, @ahora, @u, @u, @d, @e, '')", "@eid", p_str_eid, "@uid", p_str_uid, "@fecha", If(l_obj_doc.a_dat_fecha_fh = Date.MinValue, Now, l_obj_doc.a_dat_fecha_fh),
+                                   "@ahora", Now, "@u", p_int_usuario, "@d", p_int_idDocumento, "@e", l_obj_doc.a_int_id_estadoTipoDocumento)
                 End If
                 If p_int_idDuplicar > 0 AndAlso p_int_idDuplicar <> p_int_idDocumento Then
                     Dim l_str_error As String = f_str_replicarItems(p_int_idDuplicar, p_int_idDocumento, enu_replicarItems.xActividadesPlan, p_int_usuario, p_str_eid, p_str_uid)

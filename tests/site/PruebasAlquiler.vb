@@ -226,6 +226,40 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' Issue 46: las transiciones de estado de un subtipo (ventana Estados de la pestaña Subtipos) vuelven marcadas al
+        ''' reabrirla, y Actualizar otra vez las conserva (origen id_estadotipodocumento, destino id_estadotipodocumento_destino).
+        ''' </summary>
+        <Fact>
+        Public Sub SubtiposDocumento_TransicionesDeEstado_VuelvenMarcadasYSeConservan()
+            Dim l_int_tipo As Integer = f_int_insertar("doc_tipoDocumento", "tipoDocumento", f_str_unico("TipoEst"), "tipoDocumento_codigo", f_str_unico("TES"))
+            Dim l_intV As Integer() = {1, 2, 3}.Select(Function(i) f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", l_int_tipo, "estadoTipoDocumento", f_str_unico("Estado"), "orden", i)).ToArray()
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", l_int_tipo, "subtipoDocumento", f_str_unico("ConEstados"), "prefijo", "CE", "consecutivo", 1)
+            Dim l_strV_marcas As String() = {l_intV(0) & "-" & l_intV(1), l_intV(1) & "-" & l_intV(2)}
+            Dim l_str_ruta As String = "/forms/doc/doc_tipoDocumento.aspx?id=" & l_int_tipo
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_subTipoDocumento)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", "ctl00$cph_general$inc_subTipoDocumento$gri_subTipo$grvLista"},
+                    {"__EVENTARGUMENT", Regex.Match(l_str_html, "&#39;(Select\$\d+)&#39;\)"">\s*<td class=""oculto""><span[^>]*>" & l_int_subtipo & "<").Groups(1).Value}})
+                Dim l_str_estados As String = f_str_nombreControl(l_str_html, "$bti_estados")
+                For l_int_vez As Integer = 1 To 2
+                    ' abre la ventana y pulsa Actualizar con las casillas marcadas: la primera vez las dos transiciones, la segunda las que trae marcadas
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_estados & ".x", "3"}, {l_str_estados & ".y", "3"}})
+                    Dim l_lst_marcadas As List(Of String) = Regex.Matches(l_str_html, "<input(?=[^>]*checked)[^>]*name=""([^""]*\$(\d+-\d+))""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+                    If l_int_vez = 1 Then l_lst_marcadas = l_strV_marcas.Select(Function(m) f_str_nombreControl(l_str_html, "$" & m)).ToList()
+                    Assert.Equal(l_strV_marcas, l_lst_marcadas.Select(Function(n) n.Substring(n.LastIndexOf("$"c) + 1)).ToArray())
+                    Dim l_dic As Dictionary(Of String, String) = l_lst_marcadas.ToDictionary(Function(n) n, Function(n) "on")
+                    Dim l_str_actualizar As String = f_str_nombreControl(l_str_html, "pop_configEstados.ascx$bti_actualizar")
+                    l_dic(l_str_actualizar & ".x") = "3" : l_dic(l_str_actualizar & ".y") = "3"
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                Next
+            End Using
+            Assert.Equal(2, CInt(f_obj_escalar("select count(*) from doc_estadoTipoDocumento_subtipoDocumento where active = 1 and id_subtipodocumento = @p0 and (id_estadotipodocumento, id_estadotipodocumento_destino) in ((@p1, @p2), (@p2, @p3))",
+                                               l_int_subtipo, l_intV(0), l_intV(1), l_intV(2))))
+        End Sub
+
+        ''' <summary>
         ''' G10: en afiliar se elige la sucursal donde está el equipo (opción de afiliación COT), se marca el equipo y se
         ''' guarda: queda su línea en equ_detalleAlquiler del alquiler, despachada, con la traza de subida al alquiler.
         ''' </summary>

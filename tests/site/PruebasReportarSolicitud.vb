@@ -125,32 +125,34 @@ Namespace sitio_pruebas
             Assert.Equal(l_obj_esc.a_int_estadoSolNueva, f_int_sql("select id_estadoTipoDocumento from doc_documento where id = @d", "@d", l_obj_esc.a_int_solicitud))
         End Sub
 
-        ' Solución telefónica: el botón solTel de la barra abre doc/pop_solTel; con su comentario la solicitud queda solucionada
-        ' por teléfono, en el estado CER de las solicitudes, con el comentario.
+        ' Solución telefónica: la solicitud recién creada en su página (que deja su estado inicial en el histórico) se soluciona
+        ' enseguida: el botón solTel de la barra abre doc/pop_solTel; con su comentario queda solucionada por teléfono, en el
+        ' estado CER de las solicitudes, con el comentario.
         <Fact>
         Public Sub SolucionTelefonica_CierraLaSolicitudConSuComentario()
-            Dim l_obj_esc As Escenario = f_obj_escenario()
-            ' el estado CER de las solicitudes, en el subtipo de la solicitud (sin él la página deshabilita el botón: no se puede cerrar)
             Dim l_int_cerrada As Integer = f_int_sql("select coalesce(max(id), 0) from doc_estadoTipoDocumento where id_tipoDocumento = 1 and estadoTipoDocumento_codigo = 'CER' and active = 1")
             If l_int_cerrada = 0 Then l_int_cerrada = f_int_estado(1, "CER", 9)
-            f_obj_sql("insert into doc_estadoTipoDocumento_subtipoDocumento (eid, active, id_estadoTipoDocumento, id_subtipoDocumento) select '01', 1, @e, id_subtipoDocumento from doc_documento where id = @d",
-                      "@e", l_int_cerrada, "@d", l_obj_esc.a_int_solicitud)
-            ' el histórico de estados que deja la solicitud al crearse (la ventana no cierra antes de su último estado)
-            f_obj_sql("insert into doc_documento_estadoTipoDocumento (eid, active, fechaCreacion, id_documento, id_estadoTipoDocumento) values ('01', 1, now() - interval 1 hour, @d, @e)",
-                      "@d", l_obj_esc.a_int_solicitud, "@e", l_obj_esc.a_int_estadoSolNueva)
+            Dim l_int_nueva As Integer = f_int_estado(1, "SN" & f_str_unico(), 1)
+            Dim l_int_subtipo As Integer = f_int_subtipo(1)
+            ' la transición del subtipo de la nueva a CER (sin ella la página deshabilita el botón: no se puede cerrar)
+            f_obj_sql("insert into doc_estadoTipoDocumento_subtipoDocumento (eid, active, id_estadotipodocumento, id_estadotipodocumento_destino, id_subtipodocumento) values ('01', 1, @n, @c, @s)",
+                      "@n", l_int_nueva, "@c", l_int_cerrada, "@s", l_int_subtipo)
             Const SOLTEL As String = "ctl00$cph_barraHerramientas$popupInterno$doc/pop_solTel.ascx$"
+            Dim l_int_solicitud As Integer
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_html As String = l_obj.f_str_get(PAGINA & l_obj_esc.a_int_solicitud)
-                l_str_html = f_str_enviar(l_obj, l_obj_esc.a_int_solicitud, l_str_html, New Dictionary(Of String, String) From {
+                documentos.ModDocumentos.f_str_crearDocumento(l_obj, "doc_documento_solicitud", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_solicitante", "Ana"}})
+                l_int_solicitud = f_int_sql("select id from doc_documento where id_subtipoDocumento = @s", "@s", l_int_subtipo)
+                Dim l_str_html As String = l_obj.f_str_get(PAGINA & l_int_solicitud)
+                l_str_html = f_str_enviar(l_obj, l_int_solicitud, l_str_html, New Dictionary(Of String, String) From {
                     {"ctl00$cph_botones$barraHerramientas$imb_solTel.x", "5"}, {"ctl00$cph_botones$barraHerramientas$imb_solTel.y", "5"}})
-                f_str_enviar(l_obj, l_obj_esc.a_int_solicitud, l_str_html, New Dictionary(Of String, String) From {
+                f_str_enviar(l_obj, l_int_solicitud, l_str_html, New Dictionary(Of String, String) From {
                     {SOLTEL & "txtComentario", "resuelta por teléfono"}, {SOLTEL & "imbGuardar.x", "5"}, {SOLTEL & "imbGuardar.y", "5"}})
             End Using
 
-            Assert.Equal(1, f_int_sql("select count(*) from `doc_documento.solicitud` where id = @d and solucionTelefonica = 1", "@d", l_obj_esc.a_int_solicitud))
-            Assert.Equal("CER", CStr(f_obj_sql("select e.estadoTipoDocumento_codigo from doc_documento d inner join doc_estadoTipoDocumento e on e.id = d.id_estadoTipoDocumento where d.id = @d", "@d", l_obj_esc.a_int_solicitud)))
-            Assert.Equal(1, f_int_sql("select count(*) from doc_documentoComentario where id_documento = @d and comentario = 'resuelta por teléfono'", "@d", l_obj_esc.a_int_solicitud))
+            Assert.Equal(1, f_int_sql("select count(*) from `doc_documento.solicitud` where id = @d and solucionTelefonica = 1", "@d", l_int_solicitud))
+            Assert.Equal("CER", CStr(f_obj_sql("select e.estadoTipoDocumento_codigo from doc_documento d inner join doc_estadoTipoDocumento e on e.id = d.id_estadoTipoDocumento where d.id = @d", "@d", l_int_solicitud)))
+            Assert.Equal(1, f_int_sql("select count(*) from doc_documentoComentario where id_documento = @d and comentario = 'resuelta por teléfono'", "@d", l_int_solicitud))
         End Sub
 
 #Region "ayudas"

@@ -357,6 +357,24 @@ Namespace sitio_pruebas.seguimiento
             Next
         End Sub
 
+        ''' <summary>Issue 46: la pestaña Subdocumentos de una solicitud lista sus dos OT con su número, código y fecha, no el número del
+        ''' contrato de la OT ni el código y la fecha de la solicitud.</summary>
+        <Fact>
+        Public Sub PestanaSubdocumentos_SolicitudConDosOTs_ListaSuNumeroCodigoYFecha()
+            Dim l_int_solicitud As Integer = f_int_documento(1, f_int_subtipo(1))
+            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, contrato, numero) values ('01', '', 1, 'contrato de la OT', 99)")
+            Dim l_str_unico As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            For l_int_i As Integer = 1 To 2
+                f_obj_sql("update doc_documento set id_documento = @s, prefijo = 'OS', documento_numero = @i, documento_codigo = @c, fecha_fh = @f where id = @o; update `doc_documento.ot` set id_contrato = @k where id = @o",
+                          "@s", l_int_solicitud, "@i", l_int_i, "@c", "codigo " & l_int_i & l_str_unico, "@f", New Date(2026, 3, l_int_i, 8, 0, 0), "@o", f_int_ot(f_int_subtipo(2)), "@k", l_int_contrato)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = sitio_pruebas.maestros.PruebasPestanas.f_str_abrirPestana(l_obj, "/forms/doc/doc_documento_solicitud.aspx?id=" & l_int_solicitud, "inc_subDocumentos")
+                For l_int_i As Integer = 1 To 2
+                    Assert.Matches(">OS-" & l_int_i & "</a>[\s\S]*?codigo " & l_int_i & l_str_unico & "[\s\S]*?0" & l_int_i & "/03/2026 08:00", l_str_html)
+                Next
+            End Using
+        End Sub
         ''' <summary>Issue 38: la pestaña Trabajos de una OT y la de su solicitud listan los dos reportes técnicos de la OT.</summary>
         <Fact>
         Public Sub PestanasTrabajos_OTYSuSolicitud_ListanLosDosReportes()

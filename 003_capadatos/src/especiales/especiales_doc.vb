@@ -282,7 +282,7 @@ Namespace samm_datos
                 Dim l_ent As DictionaryEntry = CType(l_obj, DictionaryEntry)
                 l_lst.Add(New Object() {CInt(l_ent.Key), CInt(l_ent.Value)})
             Next
-            Return f_str_reemplazarRelacion("id_subtipodocumento", p_int_idSubtipo, New String() {"id_estadoTipoDocumento_origen", "id_estadotipodocumento"}, l_lst, p_str_eid, p_str_uid)
+            Return f_str_reemplazarRelacion("id_subtipodocumento", p_int_idSubtipo, New String() {"id_estadotipodocumento", "id_estadotipodocumento_destino"}, l_lst, p_str_eid, p_str_uid)
         End Function
     End Class
 
