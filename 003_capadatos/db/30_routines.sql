@@ -53,10 +53,10 @@ BEGIN
   RETURN DATE_ADD(l_lunes, INTERVAL 6 DAY);
 END //
 
--- Horómetro registrado al cerrar la OT: el de la trazabilidad del equipo de la OT ligada a ella (0 si no hay).
+-- Horómetro registrado al cerrar la OT: el de la trazabilidad del equipo de la OT ligada a ella (0 si no hay, o sin OT).
 CREATE FUNCTION `f_horometroservicio`(p_id_ot INT) RETURNS DOUBLE READS SQL DATA
 BEGIN
-  RETURN COALESCE((SELECT t.horometro FROM equ_trazabilidad t WHERE t.id_documento = p_id_ot AND t.active = 1 ORDER BY t.fecha_ff DESC, t.id DESC LIMIT 1), 0);
+  RETURN COALESCE((SELECT t.horometro FROM equ_trazabilidad t WHERE p_id_ot > 0 AND t.id_documento = p_id_ot AND t.active = 1 ORDER BY t.fecha_ff DESC, t.id DESC LIMIT 1), 0);
 END //
 
 -- Horómetro de una visita fija: el de la visita, o el de la OT que la atendió.

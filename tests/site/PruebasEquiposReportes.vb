@@ -965,12 +965,14 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' Pestaña de visitas del contrato: busca las visitas de la semana, elegir la primera (fila que lleva su id) habilita
-        ''' eliminarla, y su ventana la elimina sin tocar la otra.
+        ''' eliminarla, y su ventana la elimina sin tocar la otra, que queda sola en la lista con horómetro 0 (no tiene OT; otro
+        ''' equipo tiene una lectura sin documento).
         ''' </summary>
         <Fact>
         Public Sub Contrato_PestanaVisitas_EliminaLaVisitaElegida()
             Dim l_intV_ids As Integer() = Nothing
             Dim l_str_ruta As String = "/forms/cnt/cnt_contrato.aspx?id=" & f_int_contratoConPestanas(l_intV_ids)
+            f_int_insertar("equ_trazabilidad", "id_equipo", f_int_insertar("equ_equipo", "equipo", f_str_unico("OtroCE")), "horometro", 777, "fecha_ff", Today, "id_documento", 0)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_visitas")
                 For Each l_str_boton As String In {"inc_visitas$bti_aceptar", "", "inc_visitas$bti_eliminar", "pop_eliminarVisita.ascx$bti_eliminar"}
@@ -984,6 +986,7 @@ Namespace sitio_pruebas.alquiler
                     l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
                     Assert.Equal("/forms/cnt/cnt_contrato.aspx", l_obj.f_str_rutaFinal())
                 Next
+                Assert.Equal({CStr(l_intV_ids(2))}, Regex.Matches(l_str_html, "_lbl_id""[^>]*>(\d+)</span></td><td>[^<]*</td><td>0</td>").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
             End Using
             Assert.False(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(1))))
             Assert.True(CBool(f_obj_escalar("SELECT active FROM cnt_visitaFija WHERE id = @p0", l_intV_ids(2))))

@@ -650,19 +650,23 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' Issue 38: la pestaña Elementos del catálogo del parámetro de licencia lista sus dos elementos (lic_catalogo_parametro).
+        ' Issue 47: un tercero elegido en su búsqueda se suma a los dos (no los reemplaza), en columnas de catálogo legibles.
         <Fact>
-        Public Sub ParametroLicencia_ElementosDelCatalogo_ListaLosDos()
+        Public Sub ParametroLicencia_ElementosDelCatalogo_ListaLosDosYSumaElTercero()
             Dim l_str As String = FormularioSitio.f_str_unico("P")
             Dim l_int_parametro As Integer = f_int_crearFila("lic_parametro", "parametro", "Parámetro " & l_str)
             For Each l_str_n As String In {"Uno ", "Dos "}
                 f_obj_sql("insert into lic_catalogo_parametro (eid, uid, active, id_catalogo, id_parametro) values ('01', '', 1, @c, @p)",
                           "@c", CStr(f_int_crearFila("cat_catalogo_otro", "catalogo", l_str_n & l_str)), "@p", CStr(l_int_parametro))
             Next
+            Dim l_int_tercero As Integer = f_int_crearFila("cat_catalogo_otro", "catalogo", "Tres " & l_str)
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_html As String = f_str_abrirPestana(l_obj, "/forms/lic/lic_parametro.aspx?id=" & l_int_parametro, "inc_asignarElemCatalogo")
-                Assert.Contains(">Uno " & l_str & "<", l_str_html)
-                Assert.Contains(">Dos " & l_str & "<", l_str_html)
+                Dim l_str_ruta As String = "/forms/lic/lic_parametro.aspx?id=" & l_int_parametro
+                Dim l_str_html As String = sitio_pruebas.documentos.f_str_buscarYMarcar(l_obj, l_str_ruta, f_str_abrirPestana(l_obj, l_str_ruta, "inc_asignarElemCatalogo"), "ctl00$cph_general$inc_asignarElemCatalogo$bus_bumElmCata$", "Tres " & l_str, New List(Of Integer) From {l_int_tercero})
+                l_str_html = l_str_html.Substring(l_str_html.IndexOf("gri_catalogos_grvLista"))
+                Assert.Matches(">Catálogo</a></th><th[^>]*><a[^>]*>Código de catálogo</a></th><th[^>]*><a[^>]*>Código inventario</a></th>\s*</tr>", l_str_html)
+                Assert.True({"Uno ", "Dos ", "Tres "}.All(Function(n) l_str_html.Contains(">" & n & l_str & "</td>")), "sin los tres elementos")
             End Using
         End Sub
 

@@ -416,8 +416,8 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ''' <summary>Issue 38: la página de tipos de documento muestra en sus pestañas Estados, Motivos y Prioridades los dos de cada uno del tipo;
-        ''' la de encuestas, en Preguntas, las dos preguntas de la encuesta.</summary>
+        ''' <summary>Issue 38: la página de tipos de documento muestra en sus pestañas Estados, Motivos y Prioridades los dos de cada uno del tipo
+        ''' (no el motivo ni la prioridad eliminados); la de encuestas, en Preguntas, las dos preguntas de la encuesta.</summary>
         <Fact>
         Public Sub PestanasTipoDocumentoYEncuesta_MuestranSusDosFilas()
             Dim l_str_unico As String = Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -430,7 +430,9 @@ Namespace sitio_pruebas.seguimiento
                           " insert into doc_pregunta(eid, uid, active, pregunta, id_evaluacion, orden, activa, valor) values ('01', '', 1, @q, @v, @i, 1, 50)",
                           "@m", "motivo " & l_int_i & l_str_unico, "@e", l_int_estado, "@p", "prioridad " & l_int_i & l_str_unico, "@t", l_int_tipo, "@q", "pregunta " & l_int_i & l_str_unico, "@v", l_int_evaluacion, "@i", l_int_i)
             Next
-            f_obj_sql("insert into doc_prioridadDocumento(eid, uid, active, prioridadDocumento, id_tipoDocumento, tiempoRespuesta) values ('01', '', 0, @p, @t, 4)", "@p", "prioridad borrada" & l_str_unico, "@t", l_int_tipo)
+            f_obj_sql("insert into doc_prioridadDocumento(eid, uid, active, prioridadDocumento, id_tipoDocumento, tiempoRespuesta) values ('01', '', 0, @p, @t, 4);" &
+                      " insert into doc_motivoestado(eid, uid, active, motivoEstado, id_estadoTipoDocumento) values ('01', '', 0, @m, (select max(id) from doc_estadoTipoDocumento where id_tipoDocumento = @t))",
+                      "@p", "prioridad borrada" & l_str_unico, "@m", "motivo borrada" & l_str_unico, "@t", l_int_tipo)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 For Each l_str_pestana As String In {"doc_tipoDocumento|" & l_int_tipo & "|inc_estadoTipoDocumento|estado", "doc_tipoDocumento|" & l_int_tipo & "|inc_motivoCambioEstado|motivo",
                                                      "doc_tipoDocumento|" & l_int_tipo & "|inc_prioridadTipoDocumento|prioridad", "doc_evaluacion|" & l_int_evaluacion & "|inc_preguntas|pregunta"}

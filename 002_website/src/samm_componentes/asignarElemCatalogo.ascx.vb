@@ -21,7 +21,7 @@ Public Class controles_cat_inc_asignarElemCatalogo
 
     Private Sub s_enlazarGrilla()
 
-        Dim l_dttCatalogos As DataTable = lic_catalogo_parametro.f_dttlic_catalogo_parametros("id_parametro=" & Me.a_int_idRegistro, "", "*", web.f_str_empresaActual("lic_catalogo_parametro"))
+        Dim l_dttCatalogos As DataTable = lic_catalogo_parametro.f_dttlic_catalogo_parametros("id_parametro=" & Me.a_int_idRegistro, "", "id,cat_catalogo_catalogo,cat_catalogo_catalogo_codigo,cat_catalogo_codigoInventario", web.f_str_empresaActual("lic_catalogo_parametro"))
         gri_catalogos.s_enlazar(l_dttCatalogos, False)
 
     End Sub
@@ -33,8 +33,9 @@ Public Class controles_cat_inc_asignarElemCatalogo
     Protected Sub bus_bumElmCata_seleccionar(ByVal sender As Object, ByVal e As EventArgs) Handles bus_bumElmCata.seleccionar
         If bus_bumElmCata.ValorSeleccionado <> "" Then
             Dim l_lic_catalogo_parametro As New lic_catalogo_parametro(Nothing, web.f_int_usuarioActual)
-
-            l_lic_catalogo_parametro.f_str_actualizarXparametro(Miscelanea.f_intV_crearLista(bus_bumElmCata.ValorSeleccionado), Me.a_int_idRegistro, web.f_str_empresaActual("cat_catalogo.tempario"), web.f_str_licencia(True))
+            ' f_str_actualizarXparametro leaves only the listed elements, so the list also takes the ones the parameter has.
+            Dim l_dtt_actuales As DataTable = lic_catalogo_parametro.f_dttlic_catalogo_parametros("id_parametro=" & Me.a_int_idRegistro, "", "id_catalogo", web.f_str_empresaActual("lic_catalogo_parametro"))
+            l_lic_catalogo_parametro.f_str_actualizarXparametro(Miscelanea.f_intV_crearLista(bus_bumElmCata.ValorSeleccionado).Union(l_dtt_actuales.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("id_catalogo")))).ToArray(), Me.a_int_idRegistro, web.f_str_empresaActual("cat_catalogo.tempario"), web.f_str_licencia(True))
             Me.s_enlazar(Me.a_int_idRegistro)
         End If
     End Sub

@@ -94,7 +94,7 @@ Partial Class controles_cnt_inc_visitas
     End Sub
 
     Private Function f_str_filtro() As String
-        Dim l_str_filtro As String = "1=1"
+        Dim l_str_filtro As String = "active=1"
 
         If fec_fecha_ff.Texto <> "" Then
             ' Style 103 in convert reads dd/mm/yyyy, so this format string must stay in step with

@@ -63,8 +63,8 @@ Partial Class controles_doc_inc_motivoCambioEstado
 
     Private Sub s_enlazarGrilla()
         Dim dtt_motivos As DataTable
-        ' Only reasons for states of this document type in the current company are listed.
-        dtt_motivos = doc_motivoestado.f_dttdoc_motivoestados("doc_estadoTipoDocumento_id_tipoDocumento=" & a_int_idRegistro, , "id,motivoEstado,doc_estadoTipoDocumento_estadoTipoDocumento", web.f_str_empresaActual)
+        ' Only active reasons for states of this document type in the current company are listed.
+        dtt_motivos = doc_motivoestado.f_dttdoc_motivoestados("active=1 and doc_estadoTipoDocumento_id_tipoDocumento=" & a_int_idRegistro, , "id,motivoEstado,doc_estadoTipoDocumento_estadoTipoDocumento", web.f_str_empresaActual)
         gri_motivos.s_enlazar(dtt_motivos, False)
     End Sub
 
