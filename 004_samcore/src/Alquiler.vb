@@ -240,8 +240,8 @@ Public Class ConfiguracionAlquiler
             Return respuesta.incorrecto.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "fechadevmenorades")
         End If
         Try
-            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, estadoalquiler, detalleAlquiler_codigo, detalleAlquiler, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                           "values (@alquiler, 0, @catalogo, @sucursal, @cantidad, @estado, @codigo, (select catalogo from cat_catalogo where id = @catalogo), @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
+            f_int_insertar("insert into equ_detalleAlquiler (`id_documento.alquiler`, id_equipo, id_catalogo, id_sucursal, cantidadSolicitada, esSerializado, cantidadalquilada, estadoalquiler, detalleAlquiler_codigo, detalleAlquiler, fechaDespacho_ff, fechaDevolucion_ff, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                           "values (@alquiler, 0, @catalogo, @sucursal, @cantidad, 0, 0, @estado, @codigo, (select catalogo from cat_catalogo where id = @catalogo), @despacho, @devolucion, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
                            "@alquiler", f_int_valor(p_int_idAlquiler), "@catalogo", f_int_valor(p_int_idCatalogo), "@sucursal", p_int_idSucursal, "@cantidad", CInt(Math.Round(l_dbl_cantidad)),
                            "@estado", CInt(enu_estadoDetalleAlquiler.reservado), "@codigo", c_str_codigoDisponible, "@despacho", CDate(p_dat_fechaDespacho), "@devolucion", CDate(p_dat_fechaDevolucion), "@eid", p_str_eid, "@fecha", Now, "@usuario", p_int_usuario)
             Return respuesta.correcto.ToString() & "|"
@@ -403,11 +403,9 @@ Public Class LiquidacionAlquiler
     Private Shared ReadOnly m_dat_vacia As New Date(1900, 1, 1)
     Private m_dtt_equiposDespachados As DataTable
 
-    ''' <summary>Tipos de tarifa (alq_tarifa.id_tipotarifa).</summary>
+    ''' <summary>Tipo de tarifa por eventos (alq_tarifa.id_tipotarifa 9, el que lee la producción); los demás tipos que escriben las tarifas (samm_logica.enu_tipoTarifa) se liquidan por días.</summary>
     Friend Enum enu_tipoTarifa
-        eventos = 1
-        contrato = 2
-        equipos = 3
+        eventos = 9
     End Enum
 
     ''' <summary>Periodo de cobro del catálogo de la tarifa (cat_catalogo.otro.periodoAlquiler).</summary>
@@ -1063,8 +1061,8 @@ Public Class LiquidacionAlquiler
     End Function
 
     ''' <summary>
-    ''' Liquida los alquileres elegidos (columna id) hasta el corte: todas sus líneas de equipos (tarifa de equipos o
-    ''' contrato) y repuestos, sus adicionales pendientes y sus eventos. p_str_generacion (enu_tipoAgrupacionPRE):
+    ''' Liquida los alquileres elegidos (columna id) hasta el corte: todas sus líneas de equipos (tarifa que no es
+    ''' por eventos) y repuestos, sus adicionales pendientes y sus eventos. p_str_generacion (enu_tipoAgrupacionPRE):
     ''' 0 = un documento por alquiler, 1 = uno por cliente, 2 = uno por sucursal. Devuelve el texto con los documentos
     ''' creados y, por alquiler, lo que no se pudo liquidar.
     ''' </summary>
@@ -1117,8 +1115,8 @@ Public Class LiquidacionAlquiler
     End Function
 
     ''' <summary>
-    ''' Lo que se liquida de un alquiler hasta el corte, en las tablas que recibe el registro: equipos con tarifa de
-    ''' equipos o contrato y repuestos con total mayor que cero, adicionales pendientes y eventos del periodo.
+    ''' Lo que se liquida de un alquiler hasta el corte, en las tablas que recibe el registro: equipos con tarifa que no
+    ''' es por eventos y repuestos con total mayor que cero, adicionales pendientes y eventos del periodo.
     ''' </summary>
     Private Function f_dts_liquidacionAlCorte(ByVal p_int_idAlquiler As Integer, ByVal p_dat_corte As Date) As DataSet
         Dim l_dts_datos As DataSet = f_ds_obtenerdatosAlquiler(p_int_idAlquiler)
@@ -1131,7 +1129,7 @@ Public Class LiquidacionAlquiler
                 l_dtt_registro.Columns.Add(l_str)
             Next
             For Each l_drw As DataRow In l_dtt_lineas.Rows
-                If l_str_tabla = "equipo" AndAlso f_int_valor(l_drw("tipotarifa")) <> enu_tipoTarifa.equipos AndAlso f_int_valor(l_drw("tipotarifa")) <> enu_tipoTarifa.contrato Then Continue For
+                If l_str_tabla = "equipo" AndAlso f_int_valor(l_drw("tipotarifa")) = enu_tipoTarifa.eventos Then Continue For
                 l_drw("fechaAFacturar") = p_dat_corte
                 Dim l_dtt_linea As DataTable = l_dtt_lineas.Clone()
                 l_dtt_linea.ImportRow(l_drw)
@@ -1223,8 +1221,8 @@ Public Class Despacho
                     f_int_ejecutar("update equ_equipo set id_tercero = @cliente, id_sucursal = @sucursal, horometroActual = case when @horometro > coalesce(horometroActual, 0) then @horometro else horometroActual end, " &
                                    "ultimaLectura_fh = @fecha, fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
                                    "@cliente", l_int_cliente, "@sucursal", l_int_sucursal, "@horometro", l_dbl_horometro, "@fecha", p_dat_fecha, "@ahora", Now, "@usuario", p_int_usuario, "@id", l_int_equipo)
-                    f_int_ejecutar("insert into equ_trazabilidad (fecha_ff, id_equipo, horometro, id_sucursal, id_tercero, id_tipoTrazabilidad, trazabilidad, id_documento, id_alquiler, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                                   "values (@fecha, @equipo, @horometro, @sucursal, @cliente, @tipo, @texto, @salida, @alquiler, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
+                    f_int_ejecutar("insert into equ_trazabilidad (fecha_ff, id_equipo, horometro, id_sucursal, id_tercero, id_tipoTrazabilidad, trazabilidad, id_documento, id_alquiler, `id_documento.alquiler`, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                                   "values (@fecha, @equipo, @horometro, @sucursal, @cliente, @tipo, @texto, @salida, @alquiler, @alquiler, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
                                    "@fecha", p_dat_fecha, "@equipo", l_int_equipo, "@horometro", l_dbl_horometro, "@sucursal", l_int_sucursal, "@cliente", l_int_cliente,
                                    "@tipo", c_int_trazabilidadAlquiler, "@texto", Aplicacion.f_str_textoRecurso("res_mensajes", "despachoAlquiler"), "@salida", l_int_salida,
                                    "@alquiler", p_int_idAlquiler, "@eid", f_str_valor(f_obj_escalar("select eid from doc_documento where id = @id", "@id", l_int_salida)), "@ahora", Now, "@usuario", p_int_usuario)
@@ -1286,7 +1284,8 @@ Public Class Despacho
                 If l_dbl_cantidad <= 0 Then Continue For
                 Dim l_int_item As Integer = f_int_crearItem(l_int_salida, f_int_valor(l_drw("id_catalogo")), f_str_valor(l_drw("repuesto")), l_dbl_cantidad, 0, l_objV_comun)
                 s_ligarDetalle(f_int_valor(l_drw("id_detalleAlquiler")), l_int_item, l_objV_comun)
-                f_int_ejecutar("update equ_detalleAlquiler set cantidadalquilada = coalesce(cantidadalquilada, 0) + @cantidad, estadoalquiler = @estado, detalleAlquiler_codigo = @codigo, fechaDespacho_ff = coalesce(fechaDespacho_ff, @despacho), " &
+                ' La línea reservada toma la fecha del despacho (la de la reserva era la planeada); un despacho parcial posterior la deja.
+                f_int_ejecutar("update equ_detalleAlquiler set fechaDespacho_ff = case when coalesce(cantidadalquilada, 0) = 0 then @despacho else fechaDespacho_ff end, cantidadalquilada = coalesce(cantidadalquilada, 0) + @cantidad, estadoalquiler = @estado, detalleAlquiler_codigo = @codigo, " &
                                "fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
                                l_objV_comun.Concat({"@cantidad", l_dbl_cantidad, "@estado", CInt(enu_estadoDetalleAlquiler.despachado), "@codigo", c_str_codigoAlquilado, "@despacho", p_dat_fecha, "@id", f_int_valor(l_drw("id_detalleAlquiler"))}).ToArray())
             Next
@@ -1419,8 +1418,8 @@ Public Class Devolucion
                                "horometroActual = case when @horometro > coalesce(horometroActual, 0) then @horometro else horometroActual end, " &
                                "ultimaLectura_fh = case when @horometro > 0 then @devolucion else ultimaLectura_fh end, fechaModificacion = @ahora, id_usuario_modifico = @usuario where id = @id",
                                l_objV_comun.Concat({"@sucursal", l_int_sucursal, "@horometro", l_dbl_horometro, "@devolucion", l_dat_devolucion, "@id", l_int_equipo}).ToArray())
-                f_int_ejecutar("insert into equ_trazabilidad (fecha_ff, id_equipo, horometro, id_sucursal, id_tipoTrazabilidad, trazabilidad, id_documento, id_alquiler, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
-                               "values (@devolucion, @equipo, @horometro, @sucursal, @tipo, @texto, @entrada, @alquiler, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
+                f_int_ejecutar("insert into equ_trazabilidad (fecha_ff, id_equipo, horometro, id_sucursal, id_tipoTrazabilidad, trazabilidad, id_documento, id_alquiler, `id_documento.alquiler`, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
+                               "values (@devolucion, @equipo, @horometro, @sucursal, @tipo, @texto, @entrada, @alquiler, @alquiler, @eid, 1, @ahora, @ahora, @usuario, @usuario)",
                                l_objV_comun.Concat({"@devolucion", l_dat_devolucion, "@equipo", l_int_equipo, "@horometro", l_dbl_horometro, "@sucursal", l_int_sucursal, "@tipo", c_int_trazabilidadAlquiler,
                                                     "@texto", Aplicacion.f_str_textoRecurso("res_mensajes", "devolucionAlquiler"), "@entrada", l_int_entrada, "@alquiler", p_int_idAlquiler}).ToArray())
             Next

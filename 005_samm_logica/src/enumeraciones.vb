@@ -1201,10 +1201,9 @@
         [ots] = 1
     End Enum
 
+    ''' <summary>Tarifa por eventos de alq_tipotarifa (9); los tipos de enu_tipoTarifa se liquidan en el grupo de equipos.</summary>
     Public Enum enu_tarifaAlquiler
-        [Eventos] = 1
-        [Contrato] = 2
-        [Equipos] = 3
+        [Eventos] = 9
     End Enum
 
     Public Enum enu_diaHabil

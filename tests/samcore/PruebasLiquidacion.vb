@@ -182,7 +182,7 @@ Namespace samcore_pruebas
         Public Sub Produccion_ElEventoRegistradoSeLiquidaUnaSolaVez()
             Dim l_int_alquiler As Integer = f_int_crearAlquiler(0)
             Dim l_int_item As Integer = f_int_crearItemTarifa(l_int_alquiler, 2, 0, 0)
-            Dim l_int_linea As Integer = f_int_crearLineaEquipo(l_int_alquiler, l_int_item, 1)
+            Dim l_int_linea As Integer = f_int_crearLineaEquipo(l_int_alquiler, l_int_item, 9)
             Dim l_int_catalogo As Integer = f_int_insertar("insert into cat_catalogo (eid, active, catalogo) values ('01', 1, @c)", "@c", f_str_unico("SERV"))
             Dim l_dtt_detalle As New DataTable
             For Each l_str As String In {"id_catalogo", "precio", "cantidad"}

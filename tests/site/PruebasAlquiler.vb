@@ -157,6 +157,32 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G6: las tarifas del alquiler nombran cada línea de equipo por su equipo aunque la reserva guarde en ella el modelo, y
+        ''' la línea sigue ofreciendo la tarifa ligada al modelo.
+        ''' </summary>
+        <Fact>
+        Public Sub Tarifas_DosEquiposDeUnModelo_CadaLineaConSuEquipo()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_int_modelo As Integer = CInt(f_obj_escalar("SELECT `id_catalogo.equipo` FROM equ_equipo WHERE id = @p0", l_obj_alq.a_int_equipo))
+            f_int_insertar("cat_tarifaCatalogo", "id_catalogo_elemento", l_int_modelo, "id_catalogo_tarifa", l_obj_alq.a_int_tarifa, "id_tipotarifa", 1)
+            Dim l_str_otro As String = f_str_unico("EquipoAlq")
+            Dim l_int_otro As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", l_str_otro, "equipo_serial", f_str_unico("SER"), "id_tercero", l_obj_alq.a_int_cliente,
+                                                       "id_sucursal", l_obj_alq.a_int_sucursal, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            ' las dos líneas con el modelo, como las deja la reserva
+            s_ejecutar("UPDATE equ_detalleAlquiler SET id_catalogo = @p0 WHERE id = @p1", l_int_modelo, l_obj_alq.a_int_detalle)
+            f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_otro, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "id_catalogo", l_int_modelo, "esSerializado", 1, "estadoalquiler", 1)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/alq_tarifas.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                For Each l_str As String In {l_obj_alq.a_str_equipo, l_str_otro}
+                    Assert.Contains("_lbl_detalle"">" & l_str & "<", l_str_html)
+                Next
+                Assert.Matches("(?s)grd_detalles\$ctl02\$bus_tarifas\$drpListado""((?!</select>).)*<option value=""" & l_obj_alq.a_int_tarifa & """", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' Equipos disponibles de los ítems de una solicitud con una línea del modelo del equipo alquilado: de las tres
         ''' unidades del modelo lista las dos que no están en un alquiler, con su serial y su sucursal.
         ''' </summary>
@@ -462,6 +488,26 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G5: en la configuración, elegida la bodega, la búsqueda de repuestos lista solo el que tiene existencia en ella (no
+        ''' otro repuesto sin existencia), y el elegido queda reservado con su cantidad.
+        ''' </summary>
+        <Fact>
+        Public Sub Configuracion_BodegaElegida_AcotaLosRepuestosYReservaElElegido()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_str_bodega As String = f_str_unico("BodegaConf")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", 0)
+            Dim l_str_repuesto As String = f_str_unico("AndamioConf")
+            Dim l_int_repuesto As Integer = f_int_crearRepuesto(l_str_repuesto, l_int_bodega, 20)
+            f_int_crearRepuesto(f_str_unico("PuntalConf"), 0, 0)
+
+            Dim l_str_lista As String = f_str_reservarRepuesto(l_obj_alq.a_int_alquiler, l_int_bodega, l_str_bodega, "4")
+
+            Assert.Equal(1, Regex.Matches(l_str_lista, "_lbl_id""").Count)
+            Assert.Contains(">" & l_str_repuesto & "<", l_str_lista)
+            Assert.Equal(4, CInt(f_obj_escalar("SELECT cantidadSolicitada FROM equ_detalleAlquiler WHERE active = 1 AND `id_documento.alquiler` = @p0 AND id_catalogo = @p1", l_obj_alq.a_int_alquiler, l_int_repuesto)))
+        End Sub
+
+        ''' <summary>
         ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
         ''' equipo pasa a la sucursal.
@@ -647,14 +693,14 @@ Namespace sitio_pruebas.alquiler
         ''' <summary>
         ''' G8, regla del periodo a liquidar (la que carga liquidacionAlquiler.aspx): con una factura anterior, el periodo empieza
         ''' el día siguiente a ella (no en el inicio de facturación) y en mes vencido llega a hoy, ambos días incluidos, a la
-        ''' tarifa diaria del ítem del documento (tarifa de equipos).
+        ''' tarifa diaria del ítem del documento (tarifa Producción).
         ''' </summary>
         <Fact>
         Public Sub Liquidacion_ConFacturaAnterior_ElPeriodoEmpiezaAlDiaSiguiente()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
             s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
             s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
-            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
             s_ejecutar("UPDATE equ_detalleAlquiler SET fechaUltimaFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-5), l_obj_alq.a_int_detalle)
             Dim l_obj_liquidacion As samcore.ILiquidacionAlquiler = samcore.FabricaLiquidacionAlquiler.f_obj_liquidacionAlquiler()
 
@@ -672,7 +718,7 @@ Namespace sitio_pruebas.alquiler
         <Fact>
         Public Sub DetalleAlquiler_ListaElEquipoConElEnlaceASuHojaDeVida()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
-            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
             ' los valores de la línea como los escribe la aplicación (la línea de prueba los deja nulos)
             s_ejecutar("UPDATE equ_detalleAlquiler SET valorPeriodo = 1000, valorHoraStandBy = 0 WHERE id = @p0", l_obj_alq.a_int_detalle)
             ' otro ítem del alquiler, sin tarifa de una línea: va a la grilla de otros elementos por facturar
@@ -723,14 +769,14 @@ Namespace sitio_pruebas.alquiler
             s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
             s_ejecutar("UPDATE cat_catalogo SET id_tipoCatalogo = @p0 WHERE id = @p1", CInt(samm_logica.enu_tipoCatalogo.Otro), l_obj_alq.a_int_tarifa)
             s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
-            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
             Dim l_strV_repuestos() As String = {f_str_unico("AndamioLiq"), f_str_unico("PuntalLiq")}
             Dim l_lst_lineas As New List(Of Integer)
             For l_int_i As Integer = 0 To 1
                 l_lst_lineas.Add(f_int_insertar("equ_detalleAlquiler", "id_equipo", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "esSerializado", 0, "estadoalquiler", 2, "cantidadSolicitada", 3, "cantidadalquilada", "3",
                                "id_catalogo", f_int_insertar("cat_catalogo", "catalogo", l_strV_repuestos(l_int_i), "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0), "fechaDespacho_ff", Today.AddDays(-9 + 5 * l_int_i),
                                "fechaInicioFactura_fh", Today.AddDays(-9 + 5 * l_int_i), "fechaUltimaFactura_fh", New Date(1900, 1, 1)))
-                f_int_insertar("alq_tarifa", "id_detallealquiler", l_lst_lineas(l_int_i), "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tarifaAlquiler.Equipos))
+                f_int_insertar("alq_tarifa", "id_detallealquiler", l_lst_lineas(l_int_i), "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
             Next
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 4, "tipoDocumento", "Cotización", "tipoDocumento_codigo", "COT")
             Dim l_str_subtipo As String = f_str_unico("Liquidacion")
@@ -767,6 +813,30 @@ Namespace sitio_pruebas.alquiler
             For l_int_i As Integer = 0 To 1
                 Assert.Equal(Today.AddDays(-9 + 5 * l_int_i), CDate(f_obj_escalar("SELECT fechaInicio_fh FROM alq_detalleLiquidacion WHERE active = 1 AND id_detalleAlquiler = @p0", l_lst_lineas(l_int_i))))
             Next
+        End Sub
+
+        ''' <summary>
+        ''' G8: las tarifas se liquidan con el tipo que escriben las pantallas: un equipo con tarifa Hora y otro con tarifa
+        ''' Producción quedan ambos en el grupo de equipos con sus diez días por liquidar.
+        ''' </summary>
+        <Fact>
+        Public Sub Liquidacion_EquiposConTarifaHoraYProduccion_SeLiquidanAmbos()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", 0, "equipo", f_str_unico("EquipoAlq"), "equipo_serial", f_str_unico("SER"), "id_tercero", l_obj_alq.a_int_cliente,
+                                                         "id_sucursal", l_obj_alq.a_int_sucursal, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_int_detalle As Integer = f_int_insertar("equ_detalleAlquiler", "id_equipo", l_int_equipo, "id_documento.alquiler", l_obj_alq.a_int_alquiler, "id_sucursal", l_obj_alq.a_int_sucursal, "id_catalogo", 0,
+                                                          "esSerializado", 1, "estadoalquiler", 2, "id_tercero", 0, "fechaDevolucion_ff", New Date(1900, 1, 1), "fechaUltimaFactura_fh", New Date(1900, 1, 1))
+            s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id IN (@p1, @p2)", Today.AddDays(-9), l_obj_alq.a_int_detalle, l_int_detalle)
+            For Each l_intV As Integer() In {New Integer() {l_obj_alq.a_int_detalle, CInt(samm_logica.enu_tipoTarifa.Hora)}, New Integer() {l_int_detalle, CInt(samm_logica.enu_tipoTarifa.Produccion)}}
+                f_int_insertar("alq_tarifa", "id_detallealquiler", l_intV(0), "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", l_intV(1))
+            Next
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler)
+
+                Assert.Equal(2, Regex.Matches(l_str_html, "grd_equipo_ctl0\d_lbl_diascalculo"">10<").Count)
+            End Using
         End Sub
 
         ''' <summary>
@@ -930,6 +1000,50 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G1, desde la configuración: el repuesto reservado allí (5 unidades, despacho esperado hace tres días) se lista con el
+        ''' equipo reservado al elegir la sucursal del cliente, y la tarifa del alquiler no está entre los adicionales. Despachados,
+        ''' la ventana de movimientos del equipo en la configuración lista la remisión y la liquidación (mes vencido) cobra el
+        ''' repuesto desde el despacho de hoy: un día.
+        ''' </summary>
+        <Fact>
+        Public Sub DespacharEquipos_ReservadosEnLaConfiguracion_SeDespachanYSeLiquidanDesdeHoy()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 1 WHERE id = @p0", l_obj_alq.a_int_detalle)
+            s_ejecutar("UPDATE `doc_documento.alquiler` SET mesVencido = 1 WHERE id = @p0", l_obj_alq.a_int_alquiler)
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
+            s_ejecutar("UPDATE doc_itemDocumento SET porcdto = 0 WHERE id = @p0", l_obj_alq.a_int_itemTarifa)
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1, "afectaInventario", 1)
+            Dim l_str_salida As String = f_str_unico("SalConf")
+            Dim l_int_salida As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", l_str_salida, "subtipoDocumento_codigo", l_str_salida, "prefijo", "SCF", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", CInt(f_obj_escalar("SELECT id_subtipoDocumento FROM doc_documento WHERE id = @p0", l_obj_alq.a_int_alquiler)),
+                           "id_subtipoDocumento_destino", l_int_salida)
+            Dim l_str_bodega As String = f_str_unico("BodegaConf")
+            Dim l_int_bodega As Integer = f_int_insertar("gen_bodega", "bodega", l_str_bodega, "bodega_codigo", l_str_bodega, "salidasEnRojo", 1, "id_sucursal", 0)
+            Dim l_str_repuesto As String = f_str_unico("AndamioConf")
+            f_int_crearRepuesto(l_str_repuesto, l_int_bodega, 20)
+            f_str_reservarRepuesto(l_obj_alq.a_int_alquiler, l_int_bodega, l_str_bodega, "5")
+            Dim l_str_ruta As String = "/forms/alq/alq_despachoEquipos.aspx?id=" & l_obj_alq.a_int_alquiler
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_sucursal", CStr(l_obj_alq.a_int_sucursal), l_obj_alq.a_str_sucursal, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Assert.Equal("5", maestros.FormularioSitio.f_str_valorCampo(l_str_html, "grv_repuestos$ctl02$txt_cantidadDespacho"))
+                Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_tarifa))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_bodega", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_subtipo", CStr(l_int_salida), l_str_salida, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_despachar As String = f_str_nombreControl(l_str_html, "$btn_despachar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grv_equipos$ctl02$chb_seleccionar"), "on"}, {l_str_despachar & ".x", "2"}, {l_str_despachar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+                Dim l_str_config As String = "/forms/alq/Configuracion.aspx?id=" & l_obj_alq.a_int_alquiler
+                Assert.Contains("<td>" & CStr(f_obj_escalar("SELECT CONCAT(prefijo, '-', documento_numero) FROM doc_documento WHERE id_subtipoDocumento = @p0", l_int_salida)) & "</td>",
+                                f_str_ventana(l_obj, l_str_config, l_obj.f_str_get(l_str_config), "ctl00$cph_general$grv_resumenAlquiler$ctl02$imb_movimientos"))
+                Assert.Matches("grd_repuesto_ctl02_lbl_diascalculo"">1<", l_obj.f_str_get("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler))
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
         ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas (la línea sigue alquilada).
@@ -970,12 +1084,17 @@ Namespace sitio_pruebas.alquiler
             Dim l_int_salida As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 6, "id_tercero_cliente", l_int_cliente, "prefijo", "SDV", "documento_numero", 1, "fecha_fh", Today.AddDays(-10), "id_documento", l_int_alquiler)
             s_insertarConId("doc_documento.salida", l_int_salida, "id_sucursal", l_int_obra)
             f_int_insertar("doc_itemDocumento", "id_documento", l_int_salida, "id_catalogo", l_int_repuesto, "cantidadPlaneado", 4, "cantidadEjecutado", 4)
+            ' y la tarifa del alquiler ligada a la línea del equipo, que no es un adicional por devolver
+            Dim l_str_tarifa As String = f_str_unico("TarifaAlq")
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_int_detalle, "id_tipotarifa", 2, "id_itemdocumento", f_int_insertar("doc_itemDocumento", "id_documento", l_int_alquiler, "itemdocumento", l_str_tarifa, "valorunitarioplaneado", 1000, "porcdto", 0,
+                           "id_catalogo", f_int_insertar("cat_catalogo", "catalogo", l_str_tarifa, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)))
             Dim l_str_ruta As String = "/forms/alq/alq_DevolucionEquipos.aspx?id=" & l_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_succliente", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial), l_obj.a_str_urlFinal)
+                Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_tarifa))
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_bodegadev", CStr(l_int_bodega), l_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_subtipo", CStr(l_int_entrada), l_str_entrada, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Dim l_str_devolver As String = f_str_nombreControl(l_str_html, "$btn_devolver")
@@ -988,6 +1107,10 @@ Namespace sitio_pruebas.alquiler
                 l_str_html = l_obj.f_str_get(l_str_ruta)
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_succliente", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 Assert.False(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_serial))
+                ' la ventana de movimientos del equipo en la configuración lista la entrada
+                Dim l_str_config As String = "/forms/alq/Configuracion.aspx?id=" & l_int_alquiler
+                Assert.Contains("<td>" & CStr(f_obj_escalar("SELECT CONCAT(prefijo, '-', documento_numero) FROM doc_documento WHERE id_subtipoDocumento = @p0", l_int_entrada)) & "</td>",
+                                f_str_ventana(l_obj, l_str_config, l_obj.f_str_get(l_str_config), "ctl00$cph_general$grv_resumenAlquiler$ctl02$imb_movimientos"))
             End Using
 
             Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_documento WHERE id_subtipoDocumento = @p0 AND id_documento = @p1", l_int_entrada, l_int_alquiler)))
@@ -996,6 +1119,34 @@ Namespace sitio_pruebas.alquiler
             ' la línea del repuesto sigue alquilada con la unidad que falta por volver
             Assert.Equal("3|" & CInt(samm_logica.enu_estadosAlquiler.Alquilado), CStr(f_obj_escalar("SELECT CONCAT(cantidaddevuelta, '|', estadoalquiler) FROM equ_detalleAlquiler WHERE id = @p0", l_int_detalleRep)))
         End Sub
+
+        ''' <summary>
+        ''' En la configuración del alquiler elige la bodega y busca en la ventana de repuestos: con un solo resultado (el de
+        ''' existencia en la bodega) queda elegido y se reserva para la sucursal del cliente con la cantidad dada, despacho
+        ''' esperado hace tres días. Devuelve la grilla de la búsqueda.
+        ''' </summary>
+        Private Shared Function f_str_reservarRepuesto(ByVal p_int_alquiler As Integer, ByVal p_int_bodega As Integer, ByVal p_str_bodega As String, ByVal p_str_cantidad As String) As String
+            Dim l_str_ruta As String = "/forms/alq/Configuracion.aspx?id=" & p_int_alquiler
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "$bus_bodega", CStr(p_int_bodega), p_str_bodega, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "bus_repuesto$imb_buscar")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}}))
+                l_str_boton = f_str_nombreControl(l_str_html, "$btn_aceptarRepuesto")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$txt_cantidad"), p_str_cantidad}, {f_str_nombreControl(l_str_html, "fechadespachoR$txt_fecha"), Today.AddDays(-3).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)},
+                    {f_str_nombreControl(l_str_html, "fechadevolucionR$txt_fecha"), Today.AddDays(30).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)}, {l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}}))
+                Return Regex.Match(l_str_html, "bus_repuesto_grd_busquedaMultiple"".*?</table>", RegexOptions.Singleline).Value
+            End Using
+        End Function
+
+        ''' <summary>Un repuesto (catálogo de repuesto) con la existencia dada en la bodega (sin bodega si es 0).</summary>
+        Private Shared Function f_int_crearRepuesto(ByVal p_str_repuesto As String, ByVal p_int_bodega As Integer, ByVal p_int_existencia As Integer) As Integer
+            Dim l_int As Integer = f_int_insertar("cat_catalogo", "catalogo", p_str_repuesto, "id_tipoCatalogo", 2, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.repuesto", l_int, "catalogo.repuesto", p_str_repuesto)
+            If p_int_bodega > 0 Then f_int_insertar("cat_catalogo_bodega", "id_catalogo", l_int, "id_bodega", p_int_bodega, "existencia", p_int_existencia)
+            Return l_int
+        End Function
 
         ''' <summary>
         ''' En alq_tarifas.aspx elige para la línea del equipo el tipo (vacío: ninguno), luego la tarifa del documento con las

@@ -232,7 +232,7 @@ Partial Public Class forms_alq_alq_tarifas
         CType(sender, GridView).DataBind()
     End Sub
     Private Sub s_cargardetalles()
-        Dim dt_detalles As DataTable = equ_detalleAlquiler.f_dttequ_detalleAlquileres("[id_documento.alquiler]=" & a_int_alquiler & f_str_filtro, "", "id,(case when id_catalogo>0 then cat_catalogo_catalogo else equ_equipo_equipo end) detallealquiler,fechadespacho_ff,fechadevolucion_ff,cantidadalquilada,id_catalogo", f_str_empresaActual)
+        Dim dt_detalles As DataTable = equ_detalleAlquiler.f_dttequ_detalleAlquileres("[id_documento.alquiler]=" & a_int_alquiler & f_str_filtro, "", "id,(case when id_equipo>0 then equ_equipo_equipo else cat_catalogo_catalogo end) detallealquiler,fechadespacho_ff,fechadevolucion_ff,cantidadalquilada,id_catalogo", f_str_empresaActual)
         a_dtt_tarifas = alq_tarifa.f_dttalq_tarifas("[equ_detallealquiler_id_documento.alquiler]=" & a_int_alquiler, "", "id,id_detallealquiler as'id_detalle',id_itemdocumento,doc_itemdocumento_itemdocumento,doc_itemdocumento_valorunitarioplaneado ,alq_tipotarifa_tipotarifa,id_tipotarifa,horasincluidas,doc_itemdocumento_id_catalogo as 'id_catalogo',cantidadincluida", f_str_empresaActual)
 
         ' These are document items whose catalog is an active rental catalog. s_adicionartarifas
@@ -386,7 +386,7 @@ Partial Public Class forms_alq_alq_tarifas
     ''' row for that rate updated or gets a new row.
     ''' </summary>
     Private Sub s_adicionartodos(ByVal p_int_catalogo As Integer, ByVal p_int_tipotarifa As enu_tipoTarifa, ByVal p_dbl_horasincluidas As Double, ByVal p_dbl_cantidad As Double)
-        Dim dt_detalles As DataTable = equ_detalleAlquiler.f_dttequ_detalleAlquileres("[id_documento.alquiler]=" & a_int_alquiler & f_str_filtro, "", "id,(case when id_catalogo>0 then cat_catalogo_catalogo else equ_equipo_equipo end) detallealquiler,fechadespacho_ff,fechadevolucion_ff,cantidadalquilada", f_str_empresaActual)
+        Dim dt_detalles As DataTable = equ_detalleAlquiler.f_dttequ_detalleAlquileres("[id_documento.alquiler]=" & a_int_alquiler & f_str_filtro, "", "id,(case when id_equipo>0 then equ_equipo_equipo else cat_catalogo_catalogo end) detallealquiler,fechadespacho_ff,fechadevolucion_ff,cantidadalquilada", f_str_empresaActual)
         For Each l_row As DataRow In dt_detalles.Rows
 
             s_adicionartarifas(l_row.Item("id"), p_int_catalogo, p_int_tipotarifa, p_dbl_horasincluidas, p_dbl_cantidad)

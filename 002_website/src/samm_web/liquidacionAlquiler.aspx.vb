@@ -136,7 +136,7 @@ Partial Class forms_alq_liquidacionAlquiler
                     btn_detalle = CType(e.Row.FindControl("btn_detalleSerializado"), controles.BotonImagen)
                     btn_detalle.Visible = True
                     grd_detalles = CType(e.Row.FindControl("grd_" & enu_grupos.equipo.ToString), GridView)
-                    a_dts_detalles.Tables(enu_grupos.equipo.ToString).DefaultView.RowFilter = "tipotarifa in (" & enu_tarifaAlquiler.Equipos & "," & enu_tarifaAlquiler.Contrato & ")"
+                    a_dts_detalles.Tables(enu_grupos.equipo.ToString).DefaultView.RowFilter = "tipotarifa not in (0, " & enu_tarifaAlquiler.Eventos & ")"
                     grd_detalles.DataSource = a_dts_detalles.Tables(enu_grupos.equipo.ToString).DefaultView.ToTable
                     lbl_valor.Text = FormatCurrency(0.0, 2)
                     If a_dts_detalles.Tables(enu_grupos.equipo.ToString).Rows.Count > 0 Then

@@ -100,10 +100,12 @@ Namespace samm_datos
 
     Partial Public Class doc_documento_alquiler
 
-        ''' <summary>Ítems adicionales (que no son equipos) del alquiler, para despacharlos con él.</summary>
+        ''' <summary>Ítems adicionales del alquiler (ni equipos ni de una línea de alquiler o de una tarifa), para despacharlos con él.</summary>
         Public Shared Function f_dtt_obtenerAdicionalesDespacho(p_int_idAlquiler As Integer) As DataTable
             Return f_dtt_consultaParametros("SELECT i.id, i.id_catalogo, c.catalogo, c.catalogo_codigo, i.cantidadPlaneado, i.cantidadEjecutado, i.detalle FROM doc_itemDocumento i " &
                                             "INNER JOIN cat_catalogo c ON c.id=i.id_catalogo WHERE i.id_documento=@p_id AND i.active=1 " &
+                                            "AND NOT EXISTS (SELECT 1 FROM alq_detallealquiler_itemdocumento x WHERE x.active=1 AND x.id_itemdocumento=i.id) " &
+                                            "AND NOT EXISTS (SELECT 1 FROM alq_tarifa t WHERE t.active=1 AND t.id_itemdocumento=i.id) " &
                                             "AND i.id_catalogo NOT IN (SELECT id FROM [cat_catalogo.equipo]) ORDER BY i.id", "@p_id", p_int_idAlquiler)
         End Function
 

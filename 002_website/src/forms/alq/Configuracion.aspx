@@ -19,8 +19,8 @@
     <tr><td><img id="imb_extequipo" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
     <tr><td><asp:Panel ID="pnl_equipo" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_equipodisponible" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" runat="server" /></td></tr>
-    <tr><td><asp:CheckBox ID="chk_modelocotizado" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_sucursal" a_str_tabla="ter_sucursal" a_bol_postBack="true" OnSeleccionar="s_filtroseleccionado" runat="server" /></td></tr>
+    <tr><td><asp:CheckBox ID="chk_modelocotizado" AutoPostBack="true" OnCheckedChanged="s_filtroseleccionado" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tequipobus" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_equipo" a_str_tabla="equ_equipo" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tsucursal" runat="server"></asp:Label></td></tr>
@@ -38,8 +38,8 @@
     <tr><td><img id="img_extrepuesto" runat="server" src="~/images/interfaz/spacer.gif" alt="" /></td></tr>
     <tr><td><asp:Panel ID="pnl_repuesto" runat="server"></asp:Panel></td></tr>
     <tr><td><asp:Label ID="lbl_existenciaen" runat="server"></asp:Label></td></tr>
-    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" runat="server" /></td></tr>
-    <tr><td><asp:CheckBox ID="chk_respuestocotizado" runat="server" /></td></tr>
+    <tr><td><uc:controles_busquedaAvanzada ID="bus_bodega" a_str_tabla="gen_bodega" a_bol_postBack="true" OnSeleccionar="s_filtroseleccionado" runat="server" /></td></tr>
+    <tr><td><asp:CheckBox ID="chk_respuestocotizado" AutoPostBack="true" OnCheckedChanged="s_filtroseleccionado" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_trepuestobus" runat="server"></asp:Label></td></tr>
     <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lbl_tcantidad" runat="server"></asp:Label></td></tr>
