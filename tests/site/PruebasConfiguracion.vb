@@ -117,6 +117,34 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ' Issue 46: la pestaña Sucursales, con un tercero agregado como empresa propia, lista sus dos sucursales con las casillas
+        ' de alquiler, venta y soporte, y guarda las marcadas de cada una.
+        <Fact>
+        Public Sub Parametros_PestanaSucursales_GuardaLasMarcasDeDosSucursales()
+            Dim l_str_tercero As String = FormularioSitio.f_str_unico("Propia ")
+            f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, id_zona) values ('01', '', 1, @t, 0)", "@t", l_str_tercero)
+            Dim l_str_idTercero As String = CStr(f_obj_sql("select id from ter_tercero where tercero = @t", "@t", l_str_tercero))
+            f_obj_sql("insert into ter_sucursal (eid, uid, active, sucursal, id_tercero, id_sucursal) values ('01', '', 1, concat(@t, ' A'), @i, 0), ('01', '', 1, concat(@t, ' B'), @i, 0)", "@t", l_str_tercero, "@i", l_str_idTercero)
+            Const RUTA As String = "/forms/gen/maestros.aspx"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), "",
+                    New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$lnk_suc"}, {"__EVENTARGUMENT", ""}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, GENERAL & "bti_agregar", New Dictionary(Of String, String) From {{GENERAL & "bus_terceros$drpListado", l_str_idTercero}})
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                ' A: alquiler y soporte; B: venta
+                Dim l_dic As New Dictionary(Of String, String)
+                For Each l_str_marca As String In {"A|chk_paraAlquiler", "A|chk_paraSoporte", "B|chk_paraVenta"}
+                    Dim l_obj_m As Match = Regex.Match(l_str_html, "grd_sucursales_(ctl\d+)_lbl_sucursal"">" & l_str_tercero & " " & l_str_marca.Split("|"c)(0) & "<")
+                    Assert.True(l_obj_m.Success, "sin la sucursal " & l_str_marca)
+                    l_dic(GENERAL & "grd_sucursales$" & l_obj_m.Groups(1).Value & "$" & l_str_marca.Split("|"c)(1)) = "on"
+                Next
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, GENERAL & "btn_guardarSucursal", l_dic)
+            End Using
+            Assert.Equal("A 1 0 1|B 0 1 0", CStr(f_obj_sql("select group_concat(concat(right(sucursal, 1), ' ', ifnull(paraAlquiler, 0), ' ', ifnull(paraVenta, 0), ' ', ifnull(paraSoporte, 0)) order by sucursal separator '|')" &
+                                                            " from ter_sucursal where id_tercero = @i", "@i", l_str_idTercero)))
+        End Sub
+
         ''' <summary>La marca (span) del validador queda a la vista en la página que devuelve el envío (el servidor la valida como el navegador).</summary>
         Friend Shared Function f_bol_marcaVisible(ByVal p_str_html As String, ByVal p_str_validador As String) As Boolean
             Dim l_obj_m As Match = Regex.Match(p_str_html, "<span id=""[^""]*_" & p_str_validador & """([^>]*)>")

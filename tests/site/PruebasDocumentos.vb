@@ -375,7 +375,8 @@ Namespace sitio_pruebas.documentos
                     l_dic(l_par.Key) = l_par.Value
                 Next
                 l_dic(FORM & "txt_documento_ot") = "Falla del compresor" : l_dic(FORM & "txt_contacto") = "Ana Ruiz" : l_dic(FORM & "txt_telefono") = "3001234567"
-                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+                ' el validador de "en taller" va con su lista, en la fila de taxonomía que el código oculta: no marca el guardar
+                Assert.False(sitio_pruebas.maestros.PruebasConfiguracion.f_bol_marcaVisible(f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic), "rfv_enTaller"))
             End Using
             s_verificarDocumento(f_int_documento(l_int_subtipo), l_int_subtipo, 1, l_int_estado)
         End Sub

@@ -546,31 +546,50 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>Sin hilos de conversación (documentos/UsarHilosConversacion False) la pestaña Comentarios de la OT es la de
-        ''' comentarios anteriores (inc_comentariosAnt), que lista el comentario del documento.</summary>
+        ''' <summary>Sin hilos de conversación (documentos/UsarHilosConversacion False) la pestaña Comentarios de la OT y la del
+        ''' documento de gasto es la de comentarios anteriores (inc_comentariosAnt), que lista el comentario del documento.</summary>
         <Fact>
         Public Sub PestanaComentariosAnteriores_ListaElComentarioDelDocumento()
-            Dim l_int_doc As Integer = f_int_documento(2)
-            Dim l_str_texto As String = "anterior " & Guid.NewGuid().ToString("N").Substring(0, 8)
-            f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
-                      " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
             f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "False")
             Try
-                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                    Dim l_str_ruta As String = "/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc
-                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
-                    Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
-                    Assert.True(l_obj_m.Success, "sin la pestaña de comentarios")
-                    l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
-                    Assert.Equal("/forms/doc/doc_documento_ot.aspx", l_obj.f_str_rutaFinal())
-                    Assert.Contains("inc_comentariosAnt_gri_motivos", l_str_html)
-                    Assert.Contains(l_str_texto, l_str_html)
-                    ' el comentario sin historial no muestra botón de historial (ni los del hilo padre)
-                    Assert.DoesNotContain("imb_detallehistorico", l_str_html)
-                End Using
+                For Each l_str_pagina As String In {"2|doc_documento_ot", "11|doc_doc_documento_gasto"}
+                    Dim l_int_doc As Integer = f_int_documento(CInt(l_str_pagina.Split("|"c)(0)))
+                    If l_str_pagina.StartsWith("11|") Then f_obj_sql("insert into `doc_documento.gasto`(id, eid, uid, active) values (@d, '01', '', 1)", "@d", l_int_doc)
+                    Dim l_str_texto As String = "anterior " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                    f_obj_sql("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_usuarioOriginal, id_documento, id_documentoComentario, cerrada, recordar, relevante, conRespuesta, finalizado, fechaRecordar_fh, fechaOriginal, fechaOrden, comentario, documentoComentario)" &
+                              " values ('01', '', 1, now(), 1, 1, 1, @doc, 0, 0, 1, 1, 0, 0, @fecha, now(), now(), @texto, 'Tema')", "@doc", l_int_doc, "@fecha", Now.AddDays(1), "@texto", l_str_texto)
+                    Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                        Dim l_str_ruta As String = "/forms/doc/" & l_str_pagina.Split("|"c)(1) & ".aspx?id=" & l_int_doc
+                        Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                        Dim l_obj_m As RegularExpressions.Match = RegularExpressions.Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_comentarios)&#39;")
+                        Assert.True(l_obj_m.Success, "sin la pestaña de comentarios")
+                        l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                        Assert.Equal(l_str_ruta.Split("?"c)(0), l_obj.f_str_rutaFinal())
+                        Assert.Contains("inc_comentariosAnt_gri_motivos", l_str_html)
+                        Assert.Contains(l_str_texto, l_str_html)
+                        ' el comentario sin historial no muestra botón de historial (ni los del hilo padre)
+                        Assert.DoesNotContain("imb_detallehistorico", l_str_html)
+                    End Using
+                Next
             Finally
                 f_obj_sql("update gen_config set valor = @v where modulo = 'documentos' and config = 'UsarHilosConversacion'", "@v", "True")
             End Try
+        End Sub
+
+        ''' <summary>Issue 46: la ventana de tarea nueva filtra el porcentaje de avance (un entero que el guardar convierte) a
+        ''' cifras, y guarda la tarea con el avance escrito.</summary>
+        <Fact>
+        Public Sub VentanaTarea_PorcentajeAvanceSoloAdmiteCifrasYGuarda()
+            Const RUTA As String = "/forms/general/formNuevo.aspx?nc=doc_tarea"
+            Const FORM As String = "ctl00$cph_general$doc_tarea$"
+            Dim l_str_tarea As String = "tarea " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Assert.Contains("txt_porcentajeAvance"");if(!t||t.__ajxFiltro)return;t.__ajxFiltro=1;var tipo=2,", l_str_html)
+                sitio_pruebas.maestros.FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar",
+                    New Dictionary(Of String, String) From {{FORM & "txt_tarea", l_str_tarea}, {FORM & "txt_porcentajeAvance", "45"}})
+            End Using
+            Assert.Equal(45L, CLng(f_obj_sql("select porcentajeAvance from doc_tarea where tarea = @t", "@t", l_str_tarea)))
         End Sub
 
         ''' <summary>En la pestaña Comentarios de una OT, "Comentarios padre" lista el documento padre con sus comentarios.</summary>

@@ -318,6 +318,32 @@ Namespace sitio_pruebas.seguimiento
                                        "@c", l_int_contrato, "@e", l_int_equipo, "@t", l_int_tempario)) > 0)
         End Sub
 
+        ' Issue 46: la búsqueda de equipos del plan de visitas pagina de a 10 (el tamaño de su lista): 12 equipos dejan 2 en la página 2.
+        <Fact>
+        Public Sub PlanDeVisitasDelContrato_BusquedaDeEquiposPaginaDeADiez()
+            s_configSiFalta("con", "Contratos", "True")
+            Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim l_int_contrato As Integer = f_int_insertar("insert into cnt_contrato(eid, uid, active, fechaCreacion, id_usuario_creo, contrato, numero, fechaInicio_ff, fechaFin_ff)" &
+                                                           " values ('01', '', 1, now(), 1, @c, 'P-1', @desde, @hasta)", "@c", "contrato " & l_str_sufijo, "@desde", Today.AddYears(-1), "@hasta", Today.AddYears(1))
+            For l_int_i As Integer = 1 To 12
+                f_int_insertar("insert into equ_equipo(eid, uid, active, fechaCreacion, id_usuario_creo, id_equipo, equipo, equipo_serial) values ('01', '', 1, now(), 1, 0, @e, @e)", "@e", "bomba " & l_str_sufijo & " " & l_int_i)
+            Next
+            Dim l_str_ruta As String = "/forms/cnt/cnt_contratoDetalleVisita.aspx?c=" & l_int_contrato
+            Const ESTRATEGIA As String = "ctl00$cph_general$inc_estrategia$"
+            Const BUSCAR As String = "ctl00$cph_general$inc_buscar$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", ESTRATEGIA & "chlT"}, {ESTRATEGIA & "chlT", "on"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {ESTRATEGIA & "chlT", "on"}, {ESTRATEGIA & "chlA", "on"}, {ESTRATEGIA & "bti_aceptar.x", "1"}, {ESTRATEGIA & "bti_aceptar.y", "1"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {BUSCAR & "txt_equipo", "bomba " & l_str_sufijo}, {BUSCAR & "bti_buscar.x", "1"}, {BUSCAR & "bti_buscar.y", "1"}})
+                Assert.Equal(10, Text.RegularExpressions.Regex.Matches(l_str_html, "grd_equipo_ctl\d+_lbl_id""").Count)
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", BUSCAR & "grd_equipo"}, {"__EVENTARGUMENT", "Page$2"}})
+                Assert.Equal(2, Text.RegularExpressions.Regex.Matches(l_str_html, "grd_equipo_ctl\d+_lbl_id""").Count)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' Asistente del plan por período de un contrato de 2027 con dos equipos de su cliente, de un modelo con un tempario de
         ''' 60 días: guarda el plan con los campos dados (sin fecha de inicio: las visitas empiezan con el contrato), afilia los dos

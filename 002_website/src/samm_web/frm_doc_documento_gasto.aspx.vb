@@ -161,6 +161,7 @@ Partial Public Class frm_doc_doc_documento_gasto
                     If str_nombreComponente = "inc_comentarios" Then
                         Dim str_usarHilo As String = capadatos.samm_datos.gen_config.f_dttgen_configes("modulo = 'documentos' and config = 'UsarHilosConversacion'", "eid", "id, config,valor", web.f_str_empresaActual).Rows(0)("valor").ToString
                         If str_usarHilo <> "" And str_usarHilo.Contains("False") Then
+                            str_nombreComponente = "inc_comentariosAnt"
                             newView.ID = "svw_inc_comentariosAnt"
                         End If
                     End If

@@ -8,7 +8,7 @@
   <tr><td><asp:Label ID="lbl_cantidadConformar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadConformar" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_maximo" runat="server"></asp:Label></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" TargetControlID="txt_cantidadConformar" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" FilterType="Numbers" TargetControlID="txt_cantidadConformar" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadConformar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><samm:BotonImagen ID="bti_aceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>

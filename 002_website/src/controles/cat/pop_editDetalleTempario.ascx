@@ -28,7 +28,7 @@
   <tr><td><asp:Label ID="lblorden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtOrden" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="RequiredFieldValidator3" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtOrden"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftbOrden" runat="server" TargetControlID="txtOrden" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftbOrden" runat="server" FilterType="Numbers" TargetControlID="txtOrden" /></td></tr>
   <tr><td><samm:BotonImagen ID="btiAceptar" runat="server" SkinID="Aceptar" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="ValidationSummary1" runat="server" /></td></tr>

@@ -31,7 +31,7 @@
             <asp:Label ID="lbl_cada" runat="server"></asp:Label>
             <asp:TextBox ID="txt_cada" runat="server" />
             <asp:RequiredFieldValidator ID="rfv_cada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cada"></asp:RequiredFieldValidator>
-            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_cada" runat="server" TargetControlID="txt_cada" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_cada" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_cada" />
             <asp:RangeValidator ID="rgv_cada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cada" Type="Double" MinimumValue="1" MaximumValue="999"></asp:RangeValidator>
             <asp:Label ID="lbl_estrategia" runat="server"></asp:Label>
             <asp:DropDownList ID="drp_estrategia" runat="server"></asp:DropDownList>
@@ -59,7 +59,7 @@
             <asp:Label ID="lbl_tolerancia" runat="server"></asp:Label>
             <asp:TextBox ID="txt_tolerancia" runat="server" Text="0" />
             <asp:RequiredFieldValidator ID="rfv_tolerancia" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tolerancia"></asp:RequiredFieldValidator>
-            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tolerancia" runat="server" TargetControlID="txt_tolerancia" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tolerancia" runat="server" FilterType="Numbers" TargetControlID="txt_tolerancia" />
           </td>
         </tr>
       </table>

@@ -20,7 +20,7 @@
           <td>
             <asp:Label ID="lbl_horometro_h" runat="server"></asp:Label>
             <asp:TextBox ID="txt_horometro" runat="server" />
-            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_horometro" />
           </td>
         </tr>
       </table>

@@ -79,7 +79,7 @@
               <asp:Label ID="lbl_promedio" runat="server"></asp:Label>
               <asp:TextBox ID="txt_promedio" runat="server" />
               <asp:RequiredFieldValidator ID="rfv_promedio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_promedio"></asp:RequiredFieldValidator>
-              <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" TargetControlID="txt_promedio" />
+              <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_promedio" />
             </td>
           </tr>
         </table>

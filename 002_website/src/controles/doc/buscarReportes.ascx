@@ -9,9 +9,9 @@
   <tr><td><asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" /></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_sucursal" runat="server"></asp:Label></td></tr>

@@ -9,7 +9,7 @@
   <tr><td><asp:TextBox ID="txt_prefijo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_separador" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaC" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fechaCierre" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaC_a" runat="server"></asp:Label></td></tr>

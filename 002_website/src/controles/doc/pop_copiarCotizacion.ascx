@@ -17,8 +17,8 @@
             <asp:TextBox ID="txt_documento_numero" runat="server" />
             <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
             <asp:RequiredFieldValidator ID="rfv_documento_numero" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_numero"></asp:RequiredFieldValidator>
-            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
-            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
             <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>
             <asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label>
             <asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label>

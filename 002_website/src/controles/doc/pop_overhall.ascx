@@ -12,13 +12,13 @@
   <tr><td><asp:RequiredFieldValidator ID="rfvReiniciar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_reiniciar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><asp:Label ID="lbl_nuevoHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nuevoHorometro" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nuevoHorometro" runat="server" TargetControlID="txt_nuevoHorometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nuevoHorometro" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_nuevoHorometro" /></td></tr>
   <tr><td><asp:Label ID="lbl_ultimalectura" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horometroactual" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometro" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_horometro" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_horometro"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" TargetControlID="txt_horometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_horometro" /></td></tr>
   <tr><td><asp:Label ID="lbl_observaciones" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_textoAvanzado ID="txt_observaciones" runat="server" /></td></tr>
   <tr><td><asp:CheckBox ID="chb_proyeccion" runat="server" /></td></tr>

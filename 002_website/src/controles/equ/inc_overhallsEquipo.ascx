@@ -12,7 +12,7 @@
   <tr><td><asp:Label ID="Label2" runat="server" Text="Horómetro"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txtNuevoHorometro" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfvHorometro" runat="server" Display="Dynamic" Text="*" ControlToValidate="txtNuevoHorometro"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro1" runat="server" TargetControlID="txtNuevoHorometro" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro1" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txtNuevoHorometro" /></td></tr>
   <tr><td><asp:Label ID="lbl_reiniciar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_reiniciar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfvReiniciar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_reiniciar"></asp:RequiredFieldValidator></td></tr>

@@ -21,7 +21,7 @@
   <tr><td><uc:controles_general_fechaAvanzada ID="fec_fecha" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_horometroFuturo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_horometroFuturo" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroFuturo" runat="server" TargetControlID="txt_horometroFuturo" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroFuturo" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_horometroFuturo" /></td></tr>
   <tr><td><asp:Label ID="lbl_promedio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_promedio" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_promedio" /></td></tr>

@@ -17,7 +17,7 @@
             <asp:Label ID="lbl_cada" runat="server"></asp:Label>
             <asp:TextBox ID="txt_cada" runat="server" />
             <asp:RequiredFieldValidator ID="rfv_cada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cada"></asp:RequiredFieldValidator>
-            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_cada" runat="server" TargetControlID="txt_cada" />
+            <ajaxToolkit:FilteredTextBoxExtender ID="ftb_cada" runat="server" FilterType="Numbers" TargetControlID="txt_cada" />
             <asp:RangeValidator ID="rgv_cada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cada" Type="Integer" MinimumValue="1" MaximumValue="999"></asp:RangeValidator>
             <asp:Label ID="lbl_estrategia" runat="server"></asp:Label>
             <asp:DropDownList ID="drp_estrategia" runat="server"></asp:DropDownList>

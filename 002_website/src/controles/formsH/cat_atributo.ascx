@@ -27,14 +27,14 @@
   <tr><td><asp:TextBox ID="txt_valorMinimo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_valorMinimo_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMinimo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorMinimo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMinimo_bus" runat="server" TargetControlID="txt_valorMinimo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMinimo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorMinimo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_ValorMaximo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_ValorMaximo_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_ValorMaximo_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_ValorMaximo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_ValorMaximo_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_ValorMaximo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo_bus" runat="server" TargetControlID="txt_ValorMaximo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_ValorMaximo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoAtributo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoAtributo" a_str_tabla="equ_tipoAtributo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_unidad" runat="server"></asp:Label></td></tr>

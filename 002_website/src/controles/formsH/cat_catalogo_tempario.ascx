@@ -60,8 +60,8 @@
       <asp:Label ID="lbl_tiempoConsecucion_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_tiempoConsecucion" runat="server" />
       <asp:TextBox ID="txt_tiempoConsecucion_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" TargetControlID="txt_tiempoConsecucion" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" TargetControlID="txt_tiempoConsecucion_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoConsecucion" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoConsecucion_bus" />
     </td>
   </tr>
   <tr id="Tr2" runat="server">
@@ -85,16 +85,16 @@
       <asp:TextBox ID="txt_periodoDias" runat="server" />
       <asp:TextBox ID="txt_periodoDias_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_periodoDias" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_periodoDias"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias" runat="server" TargetControlID="txt_periodoDias" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias_bus" runat="server" TargetControlID="txt_periodoDias_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias" runat="server" FilterType="Numbers" TargetControlID="txt_periodoDias" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias_bus" runat="server" FilterType="Numbers" TargetControlID="txt_periodoDias_bus" />
       <asp:Label ID="lbl_periodoHoras" runat="server"></asp:Label>
       <asp:Label ID="lbl_periodoHoras_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_periodoHoras_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_periodoHoras" runat="server" />
       <asp:TextBox ID="txt_periodoHoras_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_periodoHoras" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_periodoHoras"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" TargetControlID="txt_periodoHoras" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" TargetControlID="txt_periodoHoras_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" FilterType="Numbers" TargetControlID="txt_periodoHoras" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" FilterType="Numbers" TargetControlID="txt_periodoHoras_bus" />
       <asp:Label ID="lbl_esCiclico" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_esCiclico" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:Label ID="lbl_incluirMenores" runat="server"></asp:Label>

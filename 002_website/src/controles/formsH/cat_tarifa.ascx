@@ -42,7 +42,7 @@
   <tr><td><asp:TextBox ID="txt_precio_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_precio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_precio"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precio" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio_bus" runat="server" TargetControlID="txt_precio_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_precio_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorPorUnidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_valorPorUnidad" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valorPorUnidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_valorPorUnidad"></asp:RequiredFieldValidator></td></tr>
@@ -52,15 +52,15 @@
   <tr><td><asp:TextBox ID="txt_minimo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_minimo_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_minimo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_minimo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_minimo_bus" runat="server" TargetControlID="txt_minimo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_minimo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_minimo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_prioridad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_prioridad_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_prioridad_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_prioridad" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_prioridad_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_prioridad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_prioridad"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_prioridad" runat="server" TargetControlID="txt_prioridad" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_prioridad_bus" runat="server" TargetControlID="txt_prioridad_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_prioridad" runat="server" FilterType="Numbers" TargetControlID="txt_prioridad" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_prioridad_bus" runat="server" FilterType="Numbers" TargetControlID="txt_prioridad_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

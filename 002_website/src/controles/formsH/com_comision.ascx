@@ -19,14 +19,14 @@
   <tr><td><asp:TextBox ID="txt_descuentoMaximo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_descuentoMaximo_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMaximo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuentoMaximo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMaximo_bus" runat="server" TargetControlID="txt_descuentoMaximo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMaximo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuentoMaximo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_descuentoMinimo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_descuentoMinimo_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_descuentoMinimo_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_descuentoMinimo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_descuentoMinimo_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMinimo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuentoMinimo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMinimo_bus" runat="server" TargetControlID="txt_descuentoMinimo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuentoMinimo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuentoMinimo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_cargo" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_cargo" a_str_tabla="seg_cargo" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subTipoCatalogo" runat="server"></asp:Label></td></tr>
@@ -40,8 +40,8 @@
   <tr><td><asp:TextBox ID="txt_nivelNegocio" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_nivelNegocio_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_nivelNegocio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_nivelNegocio"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivelNegocio" runat="server" TargetControlID="txt_nivelNegocio" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivelNegocio_bus" runat="server" TargetControlID="txt_nivelNegocio_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivelNegocio" runat="server" FilterType="Numbers" TargetControlID="txt_nivelNegocio" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivelNegocio_bus" runat="server" FilterType="Numbers" TargetControlID="txt_nivelNegocio_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_porc_comision" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porc_comision_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porc_comision_busA" runat="server"></asp:Label></td></tr>
@@ -49,7 +49,7 @@
   <tr><td><asp:TextBox ID="txt_porc_comision_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_porc_comision" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porc_comision"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porc_comision" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porc_comision" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porc_comision_bus" runat="server" TargetControlID="txt_porc_comision_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porc_comision_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porc_comision_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_condicion" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_condicion" a_str_tabla="doc_condicion" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_opcionCondicion" runat="server"></asp:Label></td></tr>

@@ -28,7 +28,7 @@
   <tr><td><asp:TextBox ID="txt_costo_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costo_bus" /></td></tr>
   <tr><td><asp:Label ID="Label1" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="busContactos" a_str_tabla="ter_contacto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_documento" runat="server"></asp:Label></td></tr>
@@ -62,7 +62,7 @@
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_subtotal" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_subtotal_bus" />
     </td>
   </tr>
   <tr id="Tr2" runat="server">
@@ -74,7 +74,7 @@
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuento" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuento_bus" />
       <asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label>
       <asp:Label ID="lbl_rentabilidad_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_rentabilidad_busA" runat="server"></asp:Label>
@@ -82,7 +82,7 @@
       <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rentabilidad" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rentabilidad_bus" />
       <asp:Label ID="lbl_trm" runat="server"></asp:Label>
       <asp:Label ID="lbl_trm_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_trm_busA" runat="server"></asp:Label>
@@ -90,7 +90,7 @@
       <asp:TextBox ID="txt_trm_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_trm_bus" />
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_moneda" a_str_tabla="gen_moneda" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />
@@ -101,9 +101,9 @@
       <asp:Label ID="lbl_estadoFormulario" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
       <asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label>
       <uc:controles_general_fechaAvanzada ID="fec_fecha_fh_bus" runat="server" />
@@ -122,12 +122,12 @@
       <asp:Label ID="lbl_iva_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_iva_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_iva_bus" />
       <asp:Label ID="lbl_total_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_total_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_total_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_total" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_total_bus" />
       <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
       <asp:CheckBox ID="chb_ayudaCampo" runat="server" AutoPostBack="true" />
       <asp:TextBox ID="txt_prefijo" runat="server" />

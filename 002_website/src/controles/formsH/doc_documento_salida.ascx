@@ -19,7 +19,7 @@
   <tr><td><asp:TextBox ID="txt_subtotal_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_subtotal" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_subtotal_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_descuento" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_descuento_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_descuento_busA" runat="server"></asp:Label></td></tr>
@@ -27,7 +27,7 @@
   <tr><td><asp:TextBox ID="txt_descuento_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuento" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuento_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_iva" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_iva_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_iva_busA" runat="server"></asp:Label></td></tr>
@@ -35,7 +35,7 @@
   <tr><td><asp:TextBox ID="txt_iva_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_iva" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_iva_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_total" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_total_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_total_busA" runat="server"></asp:Label></td></tr>
@@ -43,7 +43,7 @@
   <tr><td><asp:TextBox ID="txt_total_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_total" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_total_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_costo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_costo_busA" runat="server"></asp:Label></td></tr>
@@ -51,7 +51,7 @@
   <tr><td><asp:TextBox ID="txt_costo_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_rentabilidad_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_rentabilidad_busA" runat="server"></asp:Label></td></tr>
@@ -59,7 +59,7 @@
   <tr><td><asp:TextBox ID="txt_rentabilidad_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rentabilidad" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rentabilidad_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_trm" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_trm_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_trm_busA" runat="server"></asp:Label></td></tr>
@@ -67,7 +67,7 @@
   <tr><td><asp:TextBox ID="txt_trm_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_trm_bus" /></td></tr>
   <tr id="Tr1" runat="server">
     <td>
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>
@@ -90,9 +90,9 @@
       <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_numero" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
       <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>

@@ -79,7 +79,7 @@
       <asp:TextBox ID="txt_horometroActual" runat="server" />
       <asp:TextBox ID="txt_horometroActual_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroActual" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometroActual" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroActual_bus" runat="server" TargetControlID="txt_horometroActual_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometroActual_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_horometroActual_bus" />
       <asp:Label ID="lbl_ultimaLectura_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_ultimaLectura_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_ultimaLectura_fh_busA" runat="server"></asp:Label>
@@ -91,14 +91,14 @@
       <asp:TextBox ID="txt_horasGarantia" runat="server" />
       <asp:TextBox ID="txt_horasGarantia_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasGarantia" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horasGarantia" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasGarantia_bus" runat="server" TargetControlID="txt_horasGarantia_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_horasGarantia_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_horasGarantia_bus" />
       <asp:Label ID="lbl_promedioHoras" runat="server"></asp:Label>
       <asp:Label ID="lbl_promedioHoras_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_promedioHoras_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_promedioHoras" runat="server" />
       <asp:TextBox ID="txt_promedioHoras_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedioHoras" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_promedioHoras" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedioHoras_bus" runat="server" TargetControlID="txt_promedioHoras_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_promedioHoras_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_promedioHoras_bus" />
       <asp:Label ID="lbl_id_estadoEquipo" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_estadoEquipo" a_str_tabla="equ_estadoEquipo" runat="server" />
       <asp:Label ID="lbl_id_centroCosto" runat="server"></asp:Label>

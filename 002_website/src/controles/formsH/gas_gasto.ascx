@@ -16,8 +16,8 @@
   <tr><td><asp:TextBox ID="txt_numero" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_numero_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_numero" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_numero"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero" runat="server" TargetControlID="txt_numero" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero_bus" runat="server" TargetControlID="txt_numero_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero" runat="server" FilterType="Numbers" TargetControlID="txt_numero" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipogasto" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tipogasto" a_str_tabla="gas_tipoGasto" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_gasto" runat="server"></asp:Label></td></tr>
@@ -37,15 +37,15 @@
   <tr><td><asp:TextBox ID="txt_valor_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valor"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" TargetControlID="txt_valor_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_dias" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_dias_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_dias_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_dias" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_dias_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_dias" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_dias"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias" runat="server" TargetControlID="txt_dias" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias_bus" runat="server" TargetControlID="txt_dias_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias" runat="server" FilterType="Numbers" TargetControlID="txt_dias" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_dias_bus" runat="server" FilterType="Numbers" TargetControlID="txt_dias_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_consignado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_consignado" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_consignado" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_consignado"></asp:RequiredFieldValidator></td></tr>

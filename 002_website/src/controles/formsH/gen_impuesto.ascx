@@ -19,7 +19,7 @@
   <tr><td><asp:TextBox ID="txt_valor_bus" runat="server" /></td></tr>
   <tr><td><asp:RangeValidator ID="rgvImpuesto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valor" Type="Currency" MinimumValue="0" MaximumValue="100"></asp:RangeValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" TargetControlID="txt_valor_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valor_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -37,7 +37,7 @@
   <tr><td><asp:TextBox ID="txt_Valor_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_Valor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_Valor"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_Valor" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Valor_bus" runat="server" TargetControlID="txt_Valor_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Valor_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_Valor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensaje" runat="server"></asp:Label></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>

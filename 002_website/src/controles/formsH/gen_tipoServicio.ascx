@@ -19,8 +19,8 @@
   <tr><td><asp:Label ID="lbl_diasGarantia_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_diasGarantia" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_diasGarantia_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia" runat="server" TargetControlID="txt_diasGarantia" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia_bus" runat="server" TargetControlID="txt_diasGarantia_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia" runat="server" FilterType="Numbers" TargetControlID="txt_diasGarantia" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_diasGarantia_bus" runat="server" FilterType="Numbers" TargetControlID="txt_diasGarantia_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

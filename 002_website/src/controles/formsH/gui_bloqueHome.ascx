@@ -28,8 +28,8 @@
   <tr><td><asp:TextBox ID="txt_orden" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_orden_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_orden" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_orden"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" FilterType="Numbers" TargetControlID="txt_orden" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" FilterType="Numbers" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_colorModulo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_colorModulo" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_colorModulo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_colorModulo"></asp:RequiredFieldValidator></td></tr>

@@ -55,7 +55,7 @@
   <tr><td><asp:TextBox ID="txt_porcentajeComision" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeComision_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porcentajeComision" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision_bus" runat="server" TargetControlID="txt_porcentajeComision_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeComision_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_accesoActivo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_cambiarClave" runat="server"></asp:Label></td></tr>

@@ -39,14 +39,14 @@
       <asp:TextBox ID="txt_valorMinimo" runat="server" />
       <asp:TextBox ID="txt_valorMinimo_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMinimo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorMinimo" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMinimo_bus" runat="server" TargetControlID="txt_valorMinimo_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMinimo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorMinimo_bus" />
       <asp:Label ID="lbl_ValorMaximo" runat="server"></asp:Label>
       <asp:Label ID="lbl_ValorMaximo_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_ValorMaximo_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_ValorMaximo" runat="server" />
       <asp:TextBox ID="txt_ValorMaximo_bus" runat="server" />
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_ValorMaximo" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo_bus" runat="server" TargetControlID="txt_ValorMaximo_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorMaximo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_ValorMaximo_bus" />
       <asp:Label ID="lbl_esObligatorio" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_esObligatorio" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
       <asp:RequiredFieldValidator ID="rfv_esObligatorio" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esObligatorio"></asp:RequiredFieldValidator>

@@ -37,22 +37,22 @@
   <tr><td><asp:Label ID="lbl_garantiaDias_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_garantiaDias" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_garantiaDias_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaDias" runat="server" TargetControlID="txt_garantiaDias" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaDias_bus" runat="server" TargetControlID="txt_garantiaDias_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaDias" runat="server" FilterType="Numbers" TargetControlID="txt_garantiaDias" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaDias_bus" runat="server" FilterType="Numbers" TargetControlID="txt_garantiaDias_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_garantiaHoras" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_garantiaHoras_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_garantiaHoras_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_garantiaHoras" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_garantiaHoras_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaHoras" runat="server" TargetControlID="txt_garantiaHoras" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaHoras_bus" runat="server" TargetControlID="txt_garantiaHoras_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaHoras" runat="server" FilterType="Numbers" TargetControlID="txt_garantiaHoras" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_garantiaHoras_bus" runat="server" FilterType="Numbers" TargetControlID="txt_garantiaHoras_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoConsecucion" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoConsecucion_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoConsecucion_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoConsecucion" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoConsecucion_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" TargetControlID="txt_tiempoConsecucion" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" TargetControlID="txt_tiempoConsecucion_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoConsecucion" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoConsecucion_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esNacional" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esNacional" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esNacional"></asp:RequiredFieldValidator></td></tr>

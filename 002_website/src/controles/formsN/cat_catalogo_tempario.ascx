@@ -64,16 +64,16 @@
   <tr><td><asp:TextBox ID="txt_periodoDias" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_periodoDias_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_periodoDias" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_periodoDias"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias" runat="server" TargetControlID="txt_periodoDias" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias_bus" runat="server" TargetControlID="txt_periodoDias_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias" runat="server" FilterType="Numbers" TargetControlID="txt_periodoDias" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoDias_bus" runat="server" FilterType="Numbers" TargetControlID="txt_periodoDias_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_periodoHoras" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_periodoHoras_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_periodoHoras_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_periodoHoras" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_periodoHoras_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_periodoHoras" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_periodoHoras"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" TargetControlID="txt_periodoHoras" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" TargetControlID="txt_periodoHoras_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras" runat="server" FilterType="Numbers" TargetControlID="txt_periodoHoras" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_periodoHoras_bus" runat="server" FilterType="Numbers" TargetControlID="txt_periodoHoras_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esCiclico" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_esCiclico" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_incluirMenores" runat="server"></asp:Label></td></tr>

@@ -19,7 +19,7 @@
   <tr><td><asp:TextBox ID="txt_porcentajeDescuento_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeDescuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeDescuento"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDescuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porcentajeDescuento" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDescuento_bus" runat="server" TargetControlID="txt_porcentajeDescuento_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDescuento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeDescuento_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

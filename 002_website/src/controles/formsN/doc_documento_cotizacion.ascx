@@ -13,8 +13,8 @@
   <tr><td><asp:TextBox ID="txt_validez" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_validez_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_validez" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_validez"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" TargetControlID="txt_validez" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" TargetControlID="txt_validez_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" FilterType="Numbers" TargetControlID="txt_validez" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" FilterType="Numbers" TargetControlID="txt_validez_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_contacto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_contacto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_contacto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_contacto"></asp:RequiredFieldValidator></td></tr>
@@ -55,8 +55,8 @@
       <asp:Label ID="lbl_procentajeA_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_procentajeA" runat="server" />
       <asp:TextBox ID="txt_procentajeA_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA" runat="server" TargetControlID="txt_procentajeA" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA_bus" runat="server" TargetControlID="txt_procentajeA_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeA" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeA_bus" />
     </td>
   </tr>
   <tr id="tr_porcentajeI" runat="server">
@@ -66,8 +66,8 @@
       <asp:Label ID="lbl_procentajeI_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_procentajeI" runat="server" />
       <asp:TextBox ID="txt_procentajeI_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI" runat="server" TargetControlID="txt_procentajeI" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI_bus" runat="server" TargetControlID="txt_procentajeI_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeI" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeI_bus" />
     </td>
   </tr>
   <tr id="tr_porcentajeU" runat="server">
@@ -77,8 +77,8 @@
       <asp:Label ID="lbl_procentajeU_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_procentajeU" runat="server" />
       <asp:TextBox ID="txt_procentajeU_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU" runat="server" TargetControlID="txt_procentajeU" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU_bus" runat="server" TargetControlID="txt_procentajeU_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeU" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeU_bus" />
     </td>
   </tr>
   <tr id="tr_valorA" runat="server">
@@ -88,8 +88,8 @@
       <asp:Label ID="lbl_valorA_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_valorA" runat="server" />
       <asp:TextBox ID="txt_valorA_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA" runat="server" TargetControlID="txt_valorA" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA_bus" runat="server" TargetControlID="txt_valorA_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorA" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorA_bus" />
     </td>
   </tr>
   <tr id="tr_valorI" runat="server">
@@ -105,9 +105,9 @@
       <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_numero" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
     </td>
@@ -120,8 +120,8 @@
       <asp:TextBox ID="txt_version" runat="server" />
       <asp:TextBox ID="txt_version_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_version" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_version"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version" runat="server" TargetControlID="txt_version" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version_bus" runat="server" TargetControlID="txt_version_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version" runat="server" FilterType="Numbers" TargetControlID="txt_version" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version_bus" runat="server" FilterType="Numbers" TargetControlID="txt_version_bus" />
       <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label>
@@ -169,8 +169,8 @@
       <asp:Label ID="lbl_valorI_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_valorI" runat="server" />
       <asp:TextBox ID="txt_valorI_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI" runat="server" TargetControlID="txt_valorI" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI_bus" runat="server" TargetControlID="txt_valorI_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorI" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorI_bus" />
     </td>
   </tr>
   <tr id="tr_valorU" runat="server">
@@ -180,40 +180,40 @@
       <asp:Label ID="lbl_valorU_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_valorU" runat="server" />
       <asp:TextBox ID="txt_valorU_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU" runat="server" TargetControlID="txt_valorU" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU_bus" runat="server" TargetControlID="txt_valorU_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorU" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorU_bus" />
       <asp:Label ID="lbl_subtotal" runat="server"></asp:Label>
       <asp:Label ID="lbl_subtotal_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_subtotal_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_subtotal" runat="server" />
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_subtotal" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_subtotal" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_subtotal_bus" />
       <asp:Label ID="lbl_descuento" runat="server"></asp:Label>
       <asp:Label ID="lbl_descuento_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_descuento_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_descuento" runat="server" />
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" TargetControlID="txt_descuento" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuento" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuento_bus" />
       <asp:Label ID="lbl_iva" runat="server"></asp:Label>
       <asp:Label ID="lbl_iva_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_iva_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_iva" runat="server" />
       <asp:TextBox ID="txt_iva_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" TargetControlID="txt_iva" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_iva" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_iva_bus" />
       <asp:Label ID="lbl_total" runat="server"></asp:Label>
       <asp:Label ID="lbl_total_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_total_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_total" runat="server" />
       <asp:TextBox ID="txt_total_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" TargetControlID="txt_total" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_total" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_total_bus" />
     </td>
   </tr>
   <tr id="Tr2" runat="server">
@@ -224,8 +224,8 @@
       <asp:TextBox ID="txt_costo" runat="server" />
       <asp:TextBox ID="txt_costo_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costo" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costo_bus" />
     </td>
   </tr>
   <tr id="Tr3" runat="server">
@@ -236,8 +236,8 @@
       <asp:TextBox ID="txt_rentabilidad" runat="server" />
       <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" TargetControlID="txt_rentabilidad" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rentabilidad" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rentabilidad_bus" />
     </td>
   </tr>
   <tr id="Tr4" runat="server">
@@ -248,8 +248,8 @@
       <asp:TextBox ID="txt_trm" runat="server" />
       <asp:TextBox ID="txt_trm_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_trm" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_trm_bus" />
     </td>
   </tr>
   <tr id="Tr5" runat="server">

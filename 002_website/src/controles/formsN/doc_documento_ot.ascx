@@ -41,22 +41,22 @@
   <tr><td><asp:Label ID="lbl_porcentajeCliente_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeCliente" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeCliente_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente" runat="server" TargetControlID="txt_porcentajeCliente" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente_bus" runat="server" TargetControlID="txt_porcentajeCliente_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeCliente" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeCliente_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeDistribuidor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeDistribuidor_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeDistribuidor_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeDistribuidor" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeDistribuidor_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor" runat="server" TargetControlID="txt_porcentajeDistribuidor" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor_bus" runat="server" TargetControlID="txt_porcentajeDistribuidor_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeDistribuidor" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeDistribuidor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeFabricante" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeFabricante_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeFabricante_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeFabricante" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeFabricante_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante" runat="server" TargetControlID="txt_porcentajeFabricante" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante_bus" runat="server" TargetControlID="txt_porcentajeFabricante_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeFabricante" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeFabricante_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_segunTempario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_segunTempario" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_distribuyeCentros" runat="server"></asp:Label></td></tr>
@@ -86,9 +86,9 @@
   <tr><td><asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" /></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr id="Tr1" runat="server">
@@ -157,6 +157,7 @@
       <uc:controles_busquedaAvanzada ID="bus_contrato" a_str_tabla="cnt_contrato" runat="server" />
       <asp:Label ID="lbl_enTaller" runat="server"></asp:Label>
       <asp:RadioButtonList ID="rbl_enTaller" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList>
+      <asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator>
       <asp:HyperLink ID="lnk_nuevo" runat="server"></asp:HyperLink>
       <asp:HyperLink ID="lnk_imprimir" runat="server"></asp:HyperLink>
       <asp:HyperLink ID="lnk_editar" runat="server"></asp:HyperLink>
@@ -170,7 +171,6 @@
   <tr id="Tr2" runat="server">
     <td>
       <asp:Label ID="lbl_id_contrato" runat="server"></asp:Label>
-      <asp:RequiredFieldValidator ID="rfv_enTaller" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_enTaller"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_estados" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_estados" a_str_tabla="doc_estadoTipoDocumento" runat="server" />
       <asp:ValidationSummary ID="vlsFormulario" runat="server" />

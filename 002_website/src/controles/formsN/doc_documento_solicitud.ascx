@@ -27,9 +27,9 @@
                   <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
                   <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
                   <asp:TextBox ID="txt_documento_numero" runat="server" />
-                  <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+                  <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
                   <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
-                  <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+                  <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
                   <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
                   <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
                 </td>

@@ -29,8 +29,8 @@
   <tr><td><asp:TextBox ID="txt_Orden" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_Orden_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_Orden" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_Orden"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Orden" runat="server" TargetControlID="txt_Orden" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Orden_bus" runat="server" TargetControlID="txt_Orden_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Orden" runat="server" FilterType="Numbers" TargetControlID="txt_Orden" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_Orden_bus" runat="server" FilterType="Numbers" TargetControlID="txt_Orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_puedeRegresar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_puedeRegresar" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_puedeRegresar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_puedeRegresar"></asp:RequiredFieldValidator></td></tr>

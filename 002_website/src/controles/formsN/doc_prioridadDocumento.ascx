@@ -19,8 +19,8 @@
   <tr><td><asp:TextBox ID="txt_tiempoRespuesta" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoRespuesta_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_tiempoRespuesta" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tiempoRespuesta"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoRespuesta" runat="server" TargetControlID="txt_tiempoRespuesta" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoRespuesta_bus" runat="server" TargetControlID="txt_tiempoRespuesta_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoRespuesta" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoRespuesta" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoRespuesta_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoRespuesta_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tipoDocumento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tipoDocumento" a_str_tabla="doc_tipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_estrategiaPrioridad" runat="server"></asp:Label></td></tr>

@@ -24,8 +24,8 @@
   <tr><td><asp:TextBox ID="txt_consecutivo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_consecutivo_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_consecutivo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_consecutivo"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_consecutivo" runat="server" TargetControlID="txt_consecutivo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_consecutivo_bus" runat="server" TargetControlID="txt_consecutivo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_consecutivo" runat="server" FilterType="Numbers" TargetControlID="txt_consecutivo" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_consecutivo_bus" runat="server" FilterType="Numbers" TargetControlID="txt_consecutivo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_programar" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_programar" runat="server"><asp:ListItem Value="1">res_etiquetas,si</asp:ListItem><asp:ListItem Value="0">res_etiquetas,no</asp:ListItem></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_programar" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_programar"></asp:RequiredFieldValidator></td></tr>

@@ -29,8 +29,8 @@
   <tr><td><asp:TextBox ID="txt_porcentajeAvance" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeAvance_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_porcentajeAvance" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_porcentajeAvance"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeAvance" runat="server" TargetControlID="txt_porcentajeAvance" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeAvance_bus" runat="server" TargetControlID="txt_porcentajeAvance_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeAvance" runat="server" FilterType="Numbers" TargetControlID="txt_porcentajeAvance" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeAvance_bus" runat="server" FilterType="Numbers" TargetControlID="txt_porcentajeAvance_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_documento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_documento" a_str_tabla="doc_documento" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

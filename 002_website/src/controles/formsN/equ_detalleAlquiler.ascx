@@ -42,7 +42,7 @@
   <tr><td><asp:TextBox ID="txt_ValorHoraStandBy_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_ValorHoraStandBy" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_ValorHoraStandBy"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorHoraStandBy" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_ValorHoraStandBy" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorHoraStandBy_bus" runat="server" TargetControlID="txt_ValorHoraStandBy_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_ValorHoraStandBy_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_ValorHoraStandBy_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorPeriodo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorPeriodo_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorPeriodo_busA" runat="server"></asp:Label></td></tr>
@@ -50,7 +50,7 @@
   <tr><td><asp:TextBox ID="txt_valorPeriodo_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valorPeriodo" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valorPeriodo"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorPeriodo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorPeriodo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorPeriodo_bus" runat="server" TargetControlID="txt_valorPeriodo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorPeriodo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorPeriodo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorMulta" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorMulta_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorMulta_busA" runat="server"></asp:Label></td></tr>
@@ -58,7 +58,7 @@
   <tr><td><asp:TextBox ID="txt_valorMulta_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valorMulta" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valorMulta"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMulta" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorMulta" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMulta_bus" runat="server" TargetControlID="txt_valorMulta_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorMulta_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorMulta_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -23,14 +23,14 @@
   <tr><td><asp:TextBox ID="txt_valorPorCobrar_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valorPorCobrar" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valorPorCobrar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorPorCobrar" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorPorCobrar" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorPorCobrar_bus" runat="server" TargetControlID="txt_valorPorCobrar_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorPorCobrar_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorPorCobrar_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_valorFacturado" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorFacturado_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_valorFacturado_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_valorFacturado" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_valorFacturado_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorFacturado" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorFacturado" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorFacturado_bus" runat="server" TargetControlID="txt_valorFacturado_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorFacturado_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorFacturado_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_numeroFactura" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_numeroFactura" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaEsperadaPago_ff" runat="server"></asp:Label></td></tr>

@@ -28,7 +28,7 @@
   <tr><td><asp:TextBox ID="txt_cantidad_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidad" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidad"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_cantidad" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad_bus" runat="server" TargetControlID="txt_cantidad_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidad_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_cantidad_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_detalleGasto" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_detalleGasto" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_detalleGasto" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_detalleGasto"></asp:RequiredFieldValidator></td></tr>
@@ -41,7 +41,7 @@
   <tr><td><asp:TextBox ID="txt_valor_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_valor" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_valor"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valor" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" TargetControlID="txt_valor_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valor_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_ot" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_ot" a_str_tabla="doc_documento.ot" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -36,14 +36,14 @@
   <tr><td><asp:TextBox ID="txt_costoHora" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_costoHora_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costoHora" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costoHora" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costoHora_bus" runat="server" TargetControlID="txt_costoHora_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_costoHora_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costoHora_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeComision" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeComision_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeComision_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeComision" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeComision_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porcentajeComision" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision_bus" runat="server" TargetControlID="txt_porcentajeComision_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeComision_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeComision_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_accesoActivo" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_accesoActivo" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_cambiarClave" runat="server"></asp:Label></td></tr>

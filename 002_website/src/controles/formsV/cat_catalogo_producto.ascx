@@ -38,8 +38,8 @@
   <tr><td><asp:Label ID="lbl_tiempoConsecucion_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoConsecucion" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoConsecucion_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" TargetControlID="txt_tiempoConsecucion" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" TargetControlID="txt_tiempoConsecucion_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoConsecucion" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoConsecucion_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoConsecucion_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esNacional" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_esNacional" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esNacional" runat="server" Display="Dynamic" Text="*" ControlToValidate="rbl_esNacional"></asp:RequiredFieldValidator></td></tr>

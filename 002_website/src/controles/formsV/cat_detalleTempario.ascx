@@ -30,15 +30,15 @@
   <tr><td><asp:TextBox ID="txt_cantidadEstandar_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidadEstandar" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadEstandar"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadEstandar" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_cantidadEstandar" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadEstandar_bus" runat="server" TargetControlID="txt_cantidadEstandar_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadEstandar_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_cantidadEstandar_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_orden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_orden" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_orden_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_orden" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_orden"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" FilterType="Numbers" TargetControlID="txt_orden" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" FilterType="Numbers" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadTropicalizada" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadTropicalizada_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadTropicalizada_busA" runat="server"></asp:Label></td></tr>
@@ -46,7 +46,7 @@
   <tr><td><asp:TextBox ID="txt_cantidadTropicalizada_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidadTropicalizada" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadTropicalizada"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadTropicalizada" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_cantidadTropicalizada" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadTropicalizada_bus" runat="server" TargetControlID="txt_cantidadTropicalizada_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadTropicalizada_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_cantidadTropicalizada_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -21,21 +21,21 @@
   <tr><td><asp:TextBox ID="txt_rangoInicio" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_rangoInicio_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rangoInicio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rangoInicio" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rangoInicio_bus" runat="server" TargetControlID="txt_rangoInicio_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rangoInicio_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rangoInicio_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_rangoFin" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_rangoFin_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_rangoFin_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_rangoFin" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_rangoFin_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rangoFin" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rangoFin" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rangoFin_bus" runat="server" TargetControlID="txt_rangoFin_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_rangoFin_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rangoFin_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_precio" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precio_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_precio_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_precio" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_precio_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_precio" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio_bus" runat="server" TargetControlID="txt_precio_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_precio_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_precio_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -21,7 +21,7 @@
   <tr><td><asp:TextBox ID="txt_horometro_bus" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_mensajeHorometro" runat="server"></asp:Label></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_horometro" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro_bus" runat="server" TargetControlID="txt_horometro_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_horometro_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_horometro_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_fechaHoraInicio_ff" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaHoraInicio_ff_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_fechaHoraInicio_ff_busA" runat="server"></asp:Label></td></tr>

@@ -29,7 +29,7 @@
       <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_validez_bus"></asp:RequiredFieldValidator>
       <asp:RequiredFieldValidator ID="rfv_validez" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_validez"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez" runat="server" FilterType="Numbers" TargetControlID="txt_validez" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" TargetControlID="txt_validez_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_validez_bus" runat="server" FilterType="Numbers" TargetControlID="txt_validez_bus" />
       <asp:Label ID="lbl_usuarioAsignado" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_usuarioAsignado" a_str_tabla="seg_usuario" runat="server" />
       <asp:Label ID="lbl_encabezado" runat="server"></asp:Label>
@@ -59,8 +59,8 @@
       <asp:Label ID="lbl_procentajeA_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_procentajeA" runat="server" />
       <asp:TextBox ID="txt_procentajeA_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA" runat="server" TargetControlID="txt_procentajeA" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA_bus" runat="server" TargetControlID="txt_procentajeA_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_procentajeA" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeA_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeA_bus" />
     </td>
   </tr>
   <tr id="tr_porcentajeI" runat="server">
@@ -70,8 +70,8 @@
       <asp:Label ID="lbl_procentajeI_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_procentajeI" runat="server" />
       <asp:TextBox ID="txt_procentajeI_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI" runat="server" TargetControlID="txt_procentajeI" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI_bus" runat="server" TargetControlID="txt_procentajeI_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_procentajeI" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeI_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeI_bus" />
     </td>
   </tr>
   <tr id="tr_porcentajeU" runat="server">
@@ -81,8 +81,8 @@
       <asp:Label ID="lbl_procentajeU_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_procentajeU" runat="server" />
       <asp:TextBox ID="txt_procentajeU_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU" runat="server" TargetControlID="txt_procentajeU" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU_bus" runat="server" TargetControlID="txt_procentajeU_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_procentajeU" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_procentajeU_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_procentajeU_bus" />
     </td>
   </tr>
   <tr id="tr_valorA" runat="server">
@@ -92,8 +92,8 @@
       <asp:Label ID="lbl_valorA_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_valorA" runat="server" />
       <asp:TextBox ID="txt_valorA_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA" runat="server" TargetControlID="txt_valorA" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA_bus" runat="server" TargetControlID="txt_valorA_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorA" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorA_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorA_bus" />
     </td>
   </tr>
   <tr id="tr_valorI" runat="server">
@@ -103,8 +103,8 @@
       <asp:Label ID="lbl_valorI_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_valorI" runat="server" />
       <asp:TextBox ID="txt_valorI_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI" runat="server" TargetControlID="txt_valorI" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI_bus" runat="server" TargetControlID="txt_valorI_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorI" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorI_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorI_bus" />
     </td>
   </tr>
   <tr id="tr_valorU" runat="server">
@@ -114,8 +114,8 @@
       <asp:Label ID="lbl_valorU_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_valorU" runat="server" />
       <asp:TextBox ID="txt_valorU_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU" runat="server" TargetControlID="txt_valorU" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU_bus" runat="server" TargetControlID="txt_valorU_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorU" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorU_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorU_bus" />
     </td>
   </tr>
   <tr>
@@ -126,48 +126,48 @@
       <asp:TextBox ID="txt_subtotal" runat="server" />
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" TargetControlID="txt_subtotal" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_subtotal" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_subtotal_bus" />
       <asp:Label ID="lbl_descuento" runat="server"></asp:Label>
       <asp:Label ID="lbl_descuento_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_descuento_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_descuento" runat="server" />
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" TargetControlID="txt_descuento" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuento" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuento_bus" />
       <asp:Label ID="lbl_iva" runat="server"></asp:Label>
       <asp:Label ID="lbl_iva_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_iva_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_iva" runat="server" />
       <asp:TextBox ID="txt_iva_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" TargetControlID="txt_iva" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_iva" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_iva_bus" />
       <asp:Label ID="lbl_total" runat="server"></asp:Label>
       <asp:Label ID="lbl_total_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_total_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_total" runat="server" />
       <asp:TextBox ID="txt_total_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_total" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" TargetControlID="txt_total" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_total" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_total_bus" />
       <asp:Label ID="lbl_costo" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_costo" runat="server" />
       <asp:TextBox ID="txt_costo_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" TargetControlID="txt_costo" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costo_bus" />
       <asp:Label ID="lbl_rentabilidad" runat="server"></asp:Label>
       <asp:Label ID="lbl_rentabilidad_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_rentabilidad_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_rentabilidad" runat="server" />
       <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" TargetControlID="txt_rentabilidad" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rentabilidad" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rentabilidad_bus" />
       <asp:Label ID="lbl_trm" runat="server"></asp:Label>
       <asp:Label ID="lbl_trm_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_trm_busA" runat="server"></asp:Label>
@@ -183,9 +183,9 @@
       <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_numero" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
       <asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" />
     </td>
@@ -198,8 +198,8 @@
       <asp:TextBox ID="txt_version" runat="server" />
       <asp:TextBox ID="txt_version_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_version" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_version"></asp:RequiredFieldValidator>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version" runat="server" TargetControlID="txt_version" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version_bus" runat="server" TargetControlID="txt_version_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version" runat="server" FilterType="Numbers" TargetControlID="txt_version" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_version_bus" runat="server" FilterType="Numbers" TargetControlID="txt_version_bus" />
       <asp:Label ID="lbl_fecha_fh" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_fecha_fh_busA" runat="server"></asp:Label>
@@ -241,8 +241,8 @@
       <asp:TextBox ID="txt_documento_cotizacion" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_documento_cotizacion" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_documento_cotizacion"></asp:RequiredFieldValidator>
       <asp:Label ID="lbl_contacto" runat="server"></asp:Label>
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" TargetControlID="txt_trm" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_trm_bus" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
       <asp:Button ID="bus_moneda_valor" runat="server" />
     </td>

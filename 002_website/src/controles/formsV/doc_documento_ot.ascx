@@ -41,22 +41,22 @@
   <tr><td><asp:Label ID="lbl_porcentajeCliente_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeCliente" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeCliente_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente" runat="server" TargetControlID="txt_porcentajeCliente" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente_bus" runat="server" TargetControlID="txt_porcentajeCliente_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porcentajeCliente" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeCliente_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeCliente_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeDistribuidor" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeDistribuidor_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeDistribuidor_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeDistribuidor" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeDistribuidor_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor" runat="server" TargetControlID="txt_porcentajeDistribuidor" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor_bus" runat="server" TargetControlID="txt_porcentajeDistribuidor_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porcentajeDistribuidor" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeDistribuidor_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeDistribuidor_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeFabricante" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeFabricante_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_porcentajeFabricante_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeFabricante" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_porcentajeFabricante_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante" runat="server" TargetControlID="txt_porcentajeFabricante" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante_bus" runat="server" TargetControlID="txt_porcentajeFabricante_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_porcentajeFabricante" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_porcentajeFabricante_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_porcentajeFabricante_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_segunTempario" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rbl_segunTempario" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:Label ID="lbl_distribuyeCentros" runat="server"></asp:Label></td></tr>
@@ -83,9 +83,9 @@
   <tr><td><asp:Label ID="lbl_separador" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" /></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
   <tr id="Tr1" runat="server">
     <td>

@@ -101,9 +101,9 @@
       <asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label>
       <asp:TextBox ID="txt_documento_numero" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" />
       <asp:TextBox ID="txt_documento_numero_bus" runat="server" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" />
       <asp:TextBox ID="txt_documento_codigo" runat="server" />
       <asp:Label ID="lbl_solucionTelefonica" runat="server"></asp:Label>
       <asp:Label ID="lbl_estados" runat="server"></asp:Label>

@@ -15,9 +15,9 @@
   <tr><td><asp:Label ID="lbl_documento_numero_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_documento_numero_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" TargetControlID="txt_documento_numero" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero" /></td></tr>
   <tr><td><asp:TextBox ID="txt_documento_numero_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" TargetControlID="txt_documento_numero_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documento_numero_bus" runat="server" FilterType="Numbers" TargetControlID="txt_documento_numero_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_documento_traslado" runat="server"></asp:Label></td></tr>
@@ -72,7 +72,7 @@
       <asp:TextBox ID="txt_subtotal_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_subtotal" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_subtotal"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_subtotal" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" TargetControlID="txt_subtotal_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_subtotal_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_subtotal_bus" />
     </td>
   </tr>
   <tr id="Tr2" runat="server">
@@ -84,7 +84,7 @@
       <asp:TextBox ID="txt_descuento_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_descuento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_descuento"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_descuento" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" TargetControlID="txt_descuento_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_descuento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_descuento_bus" />
     </td>
   </tr>
   <tr id="Tr3" runat="server">
@@ -96,7 +96,7 @@
       <asp:TextBox ID="txt_iva_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_iva" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_iva"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_iva" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" TargetControlID="txt_iva_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_iva_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_iva_bus" />
     </td>
   </tr>
   <tr id="Tr4" runat="server">
@@ -108,7 +108,7 @@
       <asp:TextBox ID="txt_total_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_total" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_total"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_total" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" TargetControlID="txt_total_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_total_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_total_bus" />
       <asp:Label ID="lbl_costo" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busDesde" runat="server"></asp:Label>
       <asp:Label ID="lbl_costo_busA" runat="server"></asp:Label>
@@ -116,7 +116,7 @@
       <asp:TextBox ID="txt_costo_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_costo" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_costo"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_costo" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" TargetControlID="txt_costo_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_costo_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_costo_bus" />
     </td>
   </tr>
   <tr id="Tr6" runat="server">
@@ -128,7 +128,7 @@
       <asp:TextBox ID="txt_rentabilidad_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_rentabilidad" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_rentabilidad"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_rentabilidad" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" TargetControlID="txt_rentabilidad_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_rentabilidad_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_rentabilidad_bus" />
     </td>
   </tr>
   <tr id="Tr7" runat="server">
@@ -140,7 +140,7 @@
       <asp:TextBox ID="txt_trm_bus" runat="server" />
       <asp:RequiredFieldValidator ID="rfv_trm" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_trm"></asp:RequiredFieldValidator>
       <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_trm" />
-      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" TargetControlID="txt_trm_bus" />
+      <ajaxToolkit:FilteredTextBoxExtender ID="ftb_trm_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_trm_bus" />
       <asp:Label ID="lbl_id_tercero_proveedor" runat="server"></asp:Label>
       <uc:controles_busquedaAvanzada ID="bus_tercero_proveedor" a_str_tabla="ter_tercero" runat="server" />
       <asp:Label ID="lbl_id_moneda" runat="server"></asp:Label>

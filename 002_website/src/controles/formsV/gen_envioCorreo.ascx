@@ -26,32 +26,32 @@
   <tr><td><asp:TextBox ID="txt_cantidadCorreos" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadCorreos_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidadCorreos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadCorreos"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadCorreos" runat="server" TargetControlID="txt_cantidadCorreos" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadCorreos_bus" runat="server" TargetControlID="txt_cantidadCorreos_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadCorreos" runat="server" FilterType="Numbers" TargetControlID="txt_cantidadCorreos" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadCorreos_bus" runat="server" FilterType="Numbers" TargetControlID="txt_cantidadCorreos_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoXcorreos" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoXcorreos_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tiempoXcorreos_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoXcorreos" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoXcorreos_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_tiempoXcorreos" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_tiempoXcorreos"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoXcorreos" runat="server" TargetControlID="txt_tiempoXcorreos" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoXcorreos_bus" runat="server" TargetControlID="txt_tiempoXcorreos_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoXcorreos" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoXcorreos" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoXcorreos_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tiempoXcorreos_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadReintento" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadReintento_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_cantidadReintento_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadReintento" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_cantidadReintento_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cantidadReintento" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cantidadReintento"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadReintento" runat="server" TargetControlID="txt_cantidadReintento" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadReintento_bus" runat="server" TargetControlID="txt_cantidadReintento_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadReintento" runat="server" FilterType="Numbers" TargetControlID="txt_cantidadReintento" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cantidadReintento_bus" runat="server" FilterType="Numbers" TargetControlID="txt_cantidadReintento_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_estrategia" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_estrategia_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_estrategia_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_estrategia" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_estrategia_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_estrategia" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_estrategia"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategia" runat="server" TargetControlID="txt_estrategia" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategia_bus" runat="server" TargetControlID="txt_estrategia_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategia" runat="server" FilterType="Numbers" TargetControlID="txt_estrategia" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategia_bus" runat="server" FilterType="Numbers" TargetControlID="txt_estrategia_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_subtipoDocumento" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_subtipoDocumento" a_str_tabla="doc_subtipoDocumento" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_estadoTipoDocumento" runat="server"></asp:Label></td></tr>

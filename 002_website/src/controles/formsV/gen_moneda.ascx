@@ -22,7 +22,7 @@
   <tr><td><asp:TextBox ID="txt_cambio_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_cambio" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_cambio"></asp:RequiredFieldValidator></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cambio" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_cambio" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cambio_bus" runat="server" TargetControlID="txt_cambio_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_cambio_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_cambio_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

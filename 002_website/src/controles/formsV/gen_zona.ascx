@@ -23,15 +23,15 @@
   <tr><td><asp:TextBox ID="txt_tiempoDesplazamiento" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tiempoDesplazamiento_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoDesplazamiento" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_tiempoDesplazamiento" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoDesplazamiento_bus" runat="server" TargetControlID="txt_tiempoDesplazamiento_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tiempoDesplazamiento_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_tiempoDesplazamiento_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_nivel" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_nivel_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_nivel_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_nivel" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_nivel_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_nivel" runat="server" Enabled="false" Display="Dynamic" Text="*" ControlToValidate="txt_nivel"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel" runat="server" TargetControlID="txt_nivel" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel_bus" runat="server" TargetControlID="txt_nivel_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel" runat="server" FilterType="Numbers" TargetControlID="txt_nivel" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_nivel_bus" runat="server" FilterType="Numbers" TargetControlID="txt_nivel_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_zona" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_zona" a_str_tabla="gen_zona" runat="server" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -20,43 +20,43 @@
   <tr><td><asp:Label ID="lbl_tipoCampo_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tipoCampo" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tipoCampo_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoCampo" runat="server" TargetControlID="txt_tipoCampo" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoCampo_bus" runat="server" TargetControlID="txt_tipoCampo_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoCampo" runat="server" FilterType="Numbers" TargetControlID="txt_tipoCampo" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoCampo_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tipoCampo_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_orden" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_orden_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_orden" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_orden_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" FilterType="Numbers" TargetControlID="txt_orden" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" FilterType="Numbers" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_tipoBloqueHome" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tipoBloqueHome_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_tipoBloqueHome_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_tipoBloqueHome" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_tipoBloqueHome_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoBloqueHome" runat="server" TargetControlID="txt_tipoBloqueHome" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoBloqueHome_bus" runat="server" TargetControlID="txt_tipoBloqueHome_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoBloqueHome" runat="server" FilterType="Numbers" TargetControlID="txt_tipoBloqueHome" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_tipoBloqueHome_bus" runat="server" FilterType="Numbers" TargetControlID="txt_tipoBloqueHome_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_estrategiaFecha" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_estrategiaFecha_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_estrategiaFecha_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_estrategiaFecha" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_estrategiaFecha_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategiaFecha" runat="server" TargetControlID="txt_estrategiaFecha" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategiaFecha_bus" runat="server" TargetControlID="txt_estrategiaFecha_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategiaFecha" runat="server" FilterType="Numbers" TargetControlID="txt_estrategiaFecha" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_estrategiaFecha_bus" runat="server" FilterType="Numbers" TargetControlID="txt_estrategiaFecha_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_itemsTab" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_itemsTab_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_itemsTab_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_itemsTab" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_itemsTab_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_itemsTab" runat="server" TargetControlID="txt_itemsTab" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_itemsTab_bus" runat="server" TargetControlID="txt_itemsTab_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_itemsTab" runat="server" FilterType="Numbers" TargetControlID="txt_itemsTab" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_itemsTab_bus" runat="server" FilterType="Numbers" TargetControlID="txt_itemsTab_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_posicionTab" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_posicionTab_busDesde" runat="server"></asp:Label></td></tr>
   <tr><td><asp:Label ID="lbl_posicionTab_busA" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_posicionTab" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_posicionTab_bus" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_posicionTab" runat="server" TargetControlID="txt_posicionTab" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_posicionTab_bus" runat="server" TargetControlID="txt_posicionTab_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_posicionTab" runat="server" FilterType="Numbers" TargetControlID="txt_posicionTab" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_posicionTab_bus" runat="server" FilterType="Numbers" TargetControlID="txt_posicionTab_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_ordenResultados" runat="server"></asp:Label></td></tr>
   <tr><td><asp:DropDownList ID="drp_resultados" runat="server"></asp:DropDownList></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>

@@ -41,8 +41,8 @@
   <tr><td><asp:TextBox ID="txt_orden" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_orden_bus" runat="server" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_orden" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_orden"></asp:RequiredFieldValidator></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" TargetControlID="txt_orden" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" TargetControlID="txt_orden_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden" runat="server" FilterType="Numbers" TargetControlID="txt_orden" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_orden_bus" runat="server" FilterType="Numbers" TargetControlID="txt_orden_bus" /></td></tr>
   <tr><td><asp:Label ID="lbl_esMVC" runat="server"></asp:Label></td></tr>
   <tr><td><asp:RadioButtonList ID="rdl_esmvc" runat="server"><asp:ListItem Value="1" Text="<%$ Resources:res_etiquetas, si %>" /><asp:ListItem Value="0" Text="<%$ Resources:res_etiquetas, no %>" /></asp:RadioButtonList></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_esmevc" runat="server" Display="Dynamic" Text="*" ControlToValidate="rdl_esmvc"></asp:RequiredFieldValidator></td></tr>

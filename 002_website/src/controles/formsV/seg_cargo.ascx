@@ -26,7 +26,7 @@
   <tr><td><asp:TextBox ID="txt_valorHora" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_valorHora_bus" runat="server" /></td></tr>
   <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorHora" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_valorHora" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorHora_bus" runat="server" TargetControlID="txt_valorHora_bus" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_valorHora_bus" runat="server" FilterType="Numbers, Custom" ValidChars="," TargetControlID="txt_valorHora_bus" /></td></tr>
   <tr><td><asp:ValidationSummary ID="vlsFormulario" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="imbGuardar" runat="server" SkinID="Guardar" /></td></tr>
   <tr><td><asp:HiddenField ID="hddEstadoFormulario" runat="server" /></td></tr>

@@ -9,7 +9,7 @@
   <tr><td><asp:Label ID="lbl_documentoOT" runat="server"></asp:Label></td></tr>
   <tr><td><asp:TextBox ID="txt_prefijoOT" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_documentoOT" runat="server" /></td></tr>
-  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documentoOT" runat="server" TargetControlID="txt_documentoOT" /></td></tr>
+  <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_documentoOT" runat="server" FilterType="Numbers" TargetControlID="txt_documentoOT" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_tercero_cliente" runat="server"></asp:Label></td></tr>
   <tr><td><uc:controles_busquedaAvanzada ID="bus_tercero_cliente" a_str_tabla="ter_tercero" runat="server" /></td></tr>
   <tr><td><asp:Label ID="lbl_id_sucursal" runat="server"></asp:Label></td></tr>

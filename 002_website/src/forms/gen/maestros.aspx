@@ -135,7 +135,7 @@
         <tr><td><uc:controles_general_fechaAvanzada ID="fec_horaEvento" runat="server" /></td></tr>
         <tr><td><asp:Label ID="lbl_duracionProgramacion" runat="server"></asp:Label></td></tr>
         <tr><td><asp:TextBox ID="txt_duracionProgramacion" runat="server" /></td></tr>
-        <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionProgramacion" runat="server" TargetControlID="txt_duracionProgramacion" /></td></tr>
+        <tr><td><ajaxToolkit:FilteredTextBoxExtender ID="ftb_duracionProgramacion" runat="server" FilterType="Numbers, Custom" TargetControlID="txt_duracionProgramacion" /></td></tr>
         <tr><td><asp:Label ID="lbl_cerrarOT" runat="server"></asp:Label></td></tr>
         <tr><td><asp:CheckBoxList ID="cbl_cerrarOT" runat="server"></asp:CheckBoxList></td></tr>
         <tr><td><asp:Label ID="lbl_taxonomia" runat="server"></asp:Label></td></tr>
@@ -261,7 +261,7 @@
         <tr><td><asp:Label ID="lbl_sucursales" runat="server"></asp:Label></td></tr>
         <tr><td><uc:controles_busquedaAvanzada ID="bus_terceros" a_str_tabla="ter_tercero" runat="server" /></td></tr>
         <tr><td><samm:BotonImagen ID="bti_agregar" runat="server" SkinID="Agregar" /></td></tr>
-        <tr><td><asp:GridView ID="grd_sucursales" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_sucursal" runat="server"></asp:Label></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
+        <tr><td><asp:GridView ID="grd_sucursales" runat="server" AutoGenerateColumns="False"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_sucursal" runat="server" Text='<%# Eval("sucursal") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="<%$ Resources:res_campoGrilla, ter_sucursal_paraalquiler %>"><ItemTemplate> <asp:CheckBox ID="chk_paraAlquiler" runat="server" Checked='<%# Eval("paraAlquiler").Equals(True) %>' /></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="<%$ Resources:res_campoGrilla, ter_sucursal_paraventa %>"><ItemTemplate> <asp:CheckBox ID="chk_paraVenta" runat="server" Checked='<%# Eval("paraVenta").Equals(True) %>' /></ItemTemplate></asp:TemplateField><asp:TemplateField HeaderText="<%$ Resources:res_campoGrilla, ter_sucursal_parasoporte %>"><ItemTemplate> <asp:CheckBox ID="chk_paraSoporte" runat="server" Checked='<%# Eval("paraSoporte").Equals(True) %>' /></ItemTemplate></asp:TemplateField></Columns></asp:GridView></td></tr>
         <tr><td><samm:BotonImagen ID="btn_guardarSucursal" runat="server" SkinID="Guardar" /></td></tr>
       </table>
     </asp:View>
