@@ -303,7 +303,9 @@ Namespace sitio_pruebas.seguimiento
                 l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
                     {ESTRATEGIA & "chlT", "on"}, {ESTRATEGIA & "chlA", "on"}, {ESTRATEGIA & "bti_aceptar.x", "1"}, {ESTRATEGIA & "bti_aceptar.y", "1"}})
                 Assert.True(CBool(f_obj_sql("select porTrabajo from cnt_contratoDetalleVisita where id_contrato = @c", "@c", l_int_contrato)))
-                ' paso 2: la búsqueda de equipos lista el equipo; al agregarlo queda en la afiliación
+                ' paso 2: la búsqueda de equipos (por su serial: la grilla pagina de a 10) lista el equipo; al agregarlo queda en la afiliación
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {BUSCAR & "txt_serial", "SER-" & l_str_sufijo}, {BUSCAR & "bti_buscar.x", "1"}, {BUSCAR & "bti_buscar.y", "1"}})
                 Dim l_obj_m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_html, "grd_equipo_(ctl\d+)_lbl_id"">" & l_int_equipo & "<")
                 Assert.True(l_obj_m.Success, "la búsqueda no lista el equipo")
                 l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
