@@ -653,6 +653,30 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(24, CInt(f_obj_escalar("SELECT tiempoLimite FROM cnt_tiempoRespuesta WHERE id_contrato = @p0", l_int_contrato)))
         End Sub
 
+        ''' <summary>
+        ''' H7 (issue 45): el contrato se crea en su página, como lo hace el usuario: Nuevo, nombre, código, el cliente elegido en
+        ''' su búsqueda y las fechas; Guardar deja el contrato con esos datos.
+        ''' </summary>
+        <Fact>
+        Public Sub Contrato_NuevoYGuardar_CreaElContrato()
+            Dim l_str_cliente As String = f_str_unico("ClienteNC")
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_zona", 0)
+            Dim l_str_codigo As String = f_str_unico("CT")
+            Const RUTA As String = "/forms/cnt/cnt_contrato.aspx", FORM As String = "ctl00$cph_general$cnt_contrato$"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_barraHerramientas$imbNuevo.x", "2"}, {"ctl00$cph_barraHerramientas$imbNuevo.y", "2"}}))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_tercero", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {FORM & "txt_contrato", "Contrato " & l_str_codigo}, {FORM & "txt_contrato_codigo", l_str_codigo},
+                    {FORM & "fec_fechaInicio_ff$txt_fecha", Format(Today, "dd/MM/yyyy")}, {FORM & "fec_fechaFin_ff$txt_fecha", Format(Today.AddDays(365), "dd/MM/yyyy")},
+                    {FORM & "imbGuardar.x", "2"}, {FORM & "imbGuardar.y", "2"}}))
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+            End Using
+            Assert.Equal(l_int_cliente, CInt(f_obj_escalar("SELECT id_tercero FROM cnt_contrato WHERE active = 1 AND contrato_codigo = @p0", l_str_codigo)))
+            Assert.Equal(Today.AddDays(365), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE contrato_codigo = @p0", l_str_codigo)).Date)
+        End Sub
+
         ''' <summary>Contrato de prueba iniciado hace 30 días que termina en 10.</summary>
         Private Shared Function f_int_crearContrato() As Integer
             Return f_int_insertar("cnt_contrato", "contrato", f_str_unico("Contrato"), "contrato_codigo", f_str_unico("CT"), "id_tercero", 0,

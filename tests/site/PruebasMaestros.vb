@@ -644,7 +644,7 @@ Namespace sitio_pruebas.maestros
 
         ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
         ' Fuera: equ_campana, equ_falla, gas_gasto, gen_bodega y ter_sucursal abren en una base nueva pero no con las filas incompletas que
-        ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); cnt_contrato, dis_evento, dis_obra,
+        ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); dis_evento, dis_obra,
         ' equ_alquiler, equ_equipo y gen_diaFestivo (no hay controles/formsV/gen_diaFestivo.ascx) no abren.
         Public Shared ReadOnly Property PaginasTabla As IEnumerable(Of Object())
             Get
@@ -665,6 +665,7 @@ Namespace sitio_pruebas.maestros
                     New Object() {"/forms/cat/cat_subtipoCatalogo.aspx"},
                     New Object() {"/forms/cat/cat_tarifa.aspx"},
                     New Object() {"/forms/cat/cat_tipoCatalogo.aspx"},
+                    New Object() {"/forms/cnt/cnt_contrato.aspx"},
                     New Object() {"/forms/cnt/cnt_periodoContrato.aspx"},
                     New Object() {"/forms/cnt/cnt_tipoContrato.aspx"},
                     New Object() {"/forms/com/com_comision.aspx"},

@@ -11,8 +11,6 @@ Namespace sitio_pruebas.pantallas
     ''' (/servicios/img/rdrmnu.aspx?rdr=&lt;url&gt;&amp;func=&amp;col=), y muestra su propio formulario, sin acabar en la página de
     ''' error (actualizacion.htm) ni en el ingreso.
     ''' Fuera de la lista, porque no pueden abrir aquí:
-    ''' - /forms/cnt/cnt_contrato.aspx: la página carga el formulario de su tabla (~/controles/formsV/&lt;tabla&gt;.ascx) y su
-    '''   clase no está en el código.
     ''' El menú no ofrece /forms/equ/equ_alquiler.aspx ni /forms/gen/gen_diaFestivo.aspx: su formulario no está en el código (los
     ''' días festivos se llevan en /forms/gen/diaFestivo.aspx, que sí está en la lista).
     ''' - /forms/gen/empresa.aspx: el tope de empresas sale de la licencia (num_empresas), que el servicio de licencias
@@ -128,6 +126,7 @@ Namespace sitio_pruebas.pantallas
         <InlineData("/forms/cat/cat_subtipoCatalogo.aspx", "")>
         <InlineData("/forms/cat/cat_tarifa.aspx", "")>
         <InlineData("/forms/cat/cat_tipoCatalogo.aspx", "")>
+        <InlineData("/forms/cnt/cnt_contrato.aspx", "")>
         <InlineData("/forms/cnt/cnt_contratoDetalleVisita.aspx", "")>
         <InlineData("/forms/cnt/cnt_periodoContrato.aspx", "")>
         <InlineData("/forms/cnt/cnt_tipoContrato.aspx", "")>

@@ -42,6 +42,13 @@ Namespace samm_datos
         Public Property a_int_id_usuario_coordinador As Integer
         Public Property a_str_numero As String
         Public Property a_int_id_tipoContrato As Integer
+        Public Property a_str_condiciones As String
+        Public Property a_str_diahabil As String
+        Public Property a_str_diascumplimiento As String
+        Public Property a_int_id_periodoContrato As Integer
+        Public Property a_int_id_tercero_servicio As Integer
+        Public Property a_str_presupuesto As String
+        Public Property a_str_totalcontrato As String
         <Auxiliar("ort_departamentoSolicitud_departamentoSolicitud")> Public Property a_str_departamentoSolicitud_aux As String
         <Auxiliar("doc_estadoTipoDocumento_inicial_estadoTipoDocumento")> Public Property a_str_estadoTipoDocumento_inicial_aux As String
         <Auxiliar("doc_subtipoDocumento_subtipoDocumento")> Public Property a_str_subtipoDocumento_aux As String
