@@ -57,8 +57,11 @@ Namespace sitio_pruebas.documentos
             f_obj_consultar("insert into doc_subtipoDocumento (eid, active, id_tipoDocumento, subtipoDocumento, subtipoDocumento_codigo, prefijo, consecutivo) values ('01', 1, @t, @c, @c, @c, @n)",
                             "@t", p_int_tipo, "@c", l_str_codigo, "@n", p_int_consecutivo)
             Dim l_int_subtipo As Integer = f_int_consultar("select id from doc_subtipoDocumento where subtipoDocumento_codigo = @c", "@c", l_str_codigo)
+            ' como la ventana de estados del subtipo: una transición de cada estado a cada otro (uno solo, sin destino)
             For Each l_int_estado As Integer In p_intV_estados
-                f_obj_consultar("insert into doc_estadoTipoDocumento_subtipoDocumento (eid, active, id_estadoTipoDocumento, id_subtipoDocumento) values ('01', 1, @e, @s)", "@e", l_int_estado, "@s", l_int_subtipo)
+                For Each l_int_destino As Integer In If(p_intV_estados.Length = 1, {0}, p_intV_estados.Where(Function(x) x <> l_int_estado).ToArray())
+                    f_obj_consultar("insert into doc_estadoTipoDocumento_subtipoDocumento (eid, active, id_estadoTipoDocumento, id_estadotipodocumento_destino, id_subtipoDocumento) values ('01', 1, @e, @d, @s)", "@e", l_int_estado, "@d", l_int_destino, "@s", l_int_subtipo)
+                Next
             Next
             a_lst_subtipos.Add(l_int_subtipo)
             Return l_int_subtipo
