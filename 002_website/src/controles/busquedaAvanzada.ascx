@@ -20,7 +20,7 @@
               <tr>
                 <td>
                   <asp:Panel ID="pan_busqueda" runat="server"></asp:Panel>
-                  <asp:GridView ID="grd_buscar" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" /> <asp:DropDownList ID="drp_buscar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+                  <asp:GridView ID="grd_buscar" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_buscar" runat="server" Text='<%# Eval("label") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" Text='<%# Eval("buscar") %>' Visible='<%# Not CBool(Eval("id")) %>' /> <asp:DropDownList ID="drp_buscar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
                   <samm:BotonImagen ID="imb_buscar" runat="server" CausesValidation="false" SkinID="Buscar" />
                   <samm:BotonImagen ID="imb_nuevo" runat="server" SkinID="Nuevo" />
                   <samm:BotonImagen ID="imb_deseleccionar" runat="server" CausesValidation="false" SkinID="Limpiar" />

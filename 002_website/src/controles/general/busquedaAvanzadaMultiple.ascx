@@ -20,7 +20,7 @@
             <asp:Panel ID="pnl_control" runat="server"></asp:Panel>
             <asp:UpdatePanel ID="UpdatePanel" runat="server" UpdateMode="Conditional"><ContentTemplate></ContentTemplate></asp:UpdatePanel>
             <asp:Panel ID="pnl_buscar" runat="server"></asp:Panel>
-            <asp:GridView ID="grd_buscar" runat="server"><Columns><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" /> <asp:DropDownList ID="drp_buscar" runat="server" /> <asp:CheckBox ID="chb_seleccionar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
+            <asp:GridView ID="grd_buscar" runat="server" AutoGenerateColumns="false"><Columns><asp:TemplateField><ItemTemplate><asp:Label ID="lbl_buscar" runat="server" Text='<%# Eval("label") %>'></asp:Label></ItemTemplate></asp:TemplateField><asp:TemplateField><ItemTemplate><asp:TextBox ID="txt_buscar" runat="server" Text='<%# Eval("buscar") %>' Visible='<%# Not CBool(Eval("id")) %>' /> <asp:DropDownList ID="drp_buscar" runat="server" /></ItemTemplate></asp:TemplateField></Columns></asp:GridView>
             <samm:BotonImagen ID="imb_buscar" runat="server" SkinID="Buscar" />
             <samm:BotonImagen ID="imb_nuevo" runat="server" SkinID="Nuevo" />
             <asp:Label ID="lbl_cantidad" runat="server"></asp:Label>

@@ -12,8 +12,8 @@
 <%@ Register Src="~/controles/doc/precioVentaItemDocumento.ascx" TagPrefix="uc" TagName="precioVentaItemDocumento" %>
 <asp:Content ID="cnt_general" ContentPlaceHolderID="cph_general" runat="server">
   <table border="0" cellpadding="2" cellspacing="0">
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" a_str_tabla="cat_catalogo.producto" runat="server" /></td></tr>
-    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_producto" a_str_tabla="cat_catalogo.producto" runat="server" Onseleccionar="bus_catalogo_seleccionar" /></td></tr>
+    <tr><td><uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_repuesto" a_str_tabla="cat_catalogo.repuesto" runat="server" Onseleccionar="bus_catalogo_seleccionar" /></td></tr>
     <tr><td><asp:Label ID="lbl_agregaCatalogo" runat="server"></asp:Label></td></tr>
     <tr id="tr_modeloRecu" runat="server">
       <td>
@@ -119,9 +119,9 @@
     </tr>
     <tr id="tr_catalogo" runat="server">
       <td>
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" a_str_tabla="cat_catalogo.actividad" runat="server" />
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" />
-        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" a_str_tabla="cat_catalogo.otro" runat="server" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_actividad" a_str_tabla="cat_catalogo.actividad" runat="server" Onseleccionar="bus_catalogo_seleccionar" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_equipo" a_str_tabla="cat_catalogo.equipo" runat="server" Onseleccionar="bus_catalogo_seleccionar" />
+        <uc:controles_general_busquedaAvanzadaMultiple ID="bus_catalogo_otro" a_str_tabla="cat_catalogo.otro" runat="server" Onseleccionar="bus_catalogo_seleccionar" />
       </td>
     </tr>
     <tr>
