@@ -252,6 +252,32 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 47: con más terceros que los que caben en la lista, el texto digitado en la búsqueda del tercero abre la ventana
+        ' con ese texto en su primer filtro y solo los terceros que lo contienen.
+        <Fact>
+        Public Sub TipoServicio_Actividades_BuscarTerceroConTextoFiltraLaVentana()
+            Dim l_str As String = FormularioSitio.f_str_unico("B")
+            Dim l_int_tipo As Integer = f_int_crearFila("gen_tipoServicio", "tipoServicio", l_str)
+            For Each l_str_t As String In {l_str & "Uno", l_str & "Dos", "Otro" & l_str.Substring(1)}
+                f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0)", "@n", l_str_t)
+            Next
+            Dim l_obj_maximo As Object = f_obj_sql("SELECT valor FROM gen_config WHERE config = 'cfg_maxRegistrosAutocomplete'")
+            f_obj_sql("UPDATE gen_config SET valor = '1' WHERE config = 'cfg_maxRegistrosAutocomplete'")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/gen/gen_tipoServicio.aspx?id=" & l_int_tipo
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_actividades")
+                f_obj_sql("UPDATE gen_config SET valor = @v WHERE config = 'cfg_maxRegistrosAutocomplete'", "@v", l_obj_maximo) ' la sesión ya lo leyó
+                Dim l_str_boton As String = alquiler.f_str_nombreControl(l_str_html, "bus_tercero$imb_busqueda")
+                l_str_html = alquiler.f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {alquiler.f_str_nombreControl(l_str_html, "bus_tercero$txt_busqueda"), l_str}, {l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}})
+                Assert.Matches("value=""" & l_str & """ name=""[^""]*bus_tercero\$grd_buscar\$ctl02\$txt_buscar""", l_str_html)
+                Assert.Contains(">" & l_str & "Uno<", l_str_html)
+                Assert.Contains(">" & l_str & "Dos<", l_str_html)
+                Assert.DoesNotContain(">Otro" & l_str.Substring(1) & "<", l_str_html)
+            End Using
+        End Sub
+
         ' Issue 38: en el árbol de familias, elegida una familia, la pestaña Fallas lista sus dos fallas y la pestaña Resumen
         ' cuenta sus dos actividades.
         <Fact>
