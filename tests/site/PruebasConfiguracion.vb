@@ -130,7 +130,13 @@ Namespace sitio_pruebas.maestros
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), "",
                     New Dictionary(Of String, String) From {{"__EVENTTARGET", GENERAL & "Tabs$lnk_suc"}, {"__EVENTARGUMENT", ""}})
-                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, GENERAL & "bti_agregar", New Dictionary(Of String, String) From {{GENERAL & "bus_terceros$drpListado", l_str_idTercero}})
+                ' el tercero en su lista o, con muchos terceros, en la ventana de búsqueda por su nombre (un resultado queda elegido)
+                Dim l_dic_tercero As New Dictionary(Of String, String) From {{GENERAL & "bus_terceros$drpListado", l_str_idTercero}}
+                If Not l_str_html.Contains(GENERAL & "bus_terceros$drpListado") Then
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, GENERAL & "bus_terceros$imb_buscar", New Dictionary(Of String, String) From {{GENERAL & "bus_terceros$grd_buscar$ctl02$txt_buscar", l_str_tercero}})
+                    l_dic_tercero.Clear()
+                End If
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, GENERAL & "bti_agregar", l_dic_tercero)
                 Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
                 ' A: alquiler y soporte; B: venta
                 Dim l_dic As New Dictionary(Of String, String)

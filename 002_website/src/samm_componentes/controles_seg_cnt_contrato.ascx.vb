@@ -104,6 +104,10 @@ Public Class controles_seg_cnt_contrato
         lbl_id_departamentoSolicitud.Text = Resources.res_metadata.cnt_contrato_id_departamentosolicitud
         lbl_id_usuario_coordinador.Text = Resources.res_metadata.cnt_contrato_id_usuario_coordinador
         vlsFormulario.HeaderText = Resources.res_mensajes.camposObligatorios
+    End Sub
+
+    ' En Init: la página llena el formulario (y enlaza sus búsquedas) en su Load, antes del Load de este control.
+    Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
         ' Las mismas búsquedas que la pestaña Configuración del contrato (cnt_inc_configuracion); el cliente y el tercero de
         ' servicio como los ofrecen los documentos y el equipo.
         bus_tercero.a_str_filtros = "esCliente=1"
