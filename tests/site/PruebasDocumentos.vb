@@ -669,6 +669,27 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ' Ítems de un documento por tipo de catálogo: elegido Actividad, su búsqueda múltiple agrega una línea por actividad marcada.
+        <Fact>
+        Public Sub Items_TipoActividad_AgregaLasActividadesMarcadas()
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, f_int_estado(REQUISICION, 1, True))
+            Dim l_str_actividad As String = "Actividad" & f_str_unico()
+            Dim l_lst_catalogos As List(Of Integer) = f_lst_articulos(l_str_actividad, CInt(samm_logica.enu_tipoCatalogo.actividad), 1, 2)
+            f_obj_consultar("insert into `cat_catalogo.actividad` (id, eid, uid, active, `catalogo.actividad`) select id, '01', '', 1, catalogo from cat_catalogo where catalogo like concat(@n, '%')", "@n", l_str_actividad)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                f_obj_consultar("update doc_documento set id_moneda = 1, trm = 1 where id = @d", "@d", l_int_doc)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$drp_tipoCatalogo"}, {"__EVENTARGUMENT", ""}, {"ctl00$cph_general$drp_tipoCatalogo", "3"}})
+                f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$bus_catalogo_actividad$", l_str_actividad, l_lst_catalogos)
+            End Using
+            Assert.Equal(2, f_int_consultar("select count(distinct id_catalogo) from doc_itemDocumento where active = 1 and id_documento = @d and id_catalogo in (@a, @b)",
+                                            "@d", f_int_documento(l_int_subtipo), "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1)))
+        End Sub
+
         ' Entrada por ajuste: "Calcular" de sus ítems abre el conteo de cada línea junto a la existencia de su bodega; el conteo
         ' digitado queda en el detalle de la línea y la diferencia con la existencia en su cantidad; la línea sin contar no cambia.
         <Fact>
