@@ -1061,8 +1061,8 @@ Public Class LiquidacionAlquiler
     End Function
 
     ''' <summary>
-    ''' Liquida los alquileres elegidos (columna id) hasta el corte: todas sus líneas de equipos (tarifa que no es
-    ''' por eventos) y repuestos, sus adicionales pendientes y sus eventos. p_str_generacion (enu_tipoAgrupacionPRE):
+    ''' Liquida los alquileres elegidos (columna id) hasta el corte: todas sus líneas de equipos (con tarifa que no
+    ''' es por eventos) y repuestos, sus adicionales pendientes y sus eventos. p_str_generacion (enu_tipoAgrupacionPRE):
     ''' 0 = un documento por alquiler, 1 = uno por cliente, 2 = uno por sucursal. Devuelve el texto con los documentos
     ''' creados y, por alquiler, lo que no se pudo liquidar.
     ''' </summary>
@@ -1115,8 +1115,8 @@ Public Class LiquidacionAlquiler
     End Function
 
     ''' <summary>
-    ''' Lo que se liquida de un alquiler hasta el corte, en las tablas que recibe el registro: equipos con tarifa que no
-    ''' es por eventos y repuestos con total mayor que cero, adicionales pendientes y eventos del periodo.
+    ''' Lo que se liquida de un alquiler hasta el corte, en las tablas que recibe el registro: equipos con una tarifa que
+    ''' no es por eventos y repuestos con total mayor que cero, adicionales pendientes y eventos del periodo.
     ''' </summary>
     Private Function f_dts_liquidacionAlCorte(ByVal p_int_idAlquiler As Integer, ByVal p_dat_corte As Date) As DataSet
         Dim l_dts_datos As DataSet = f_ds_obtenerdatosAlquiler(p_int_idAlquiler)
@@ -1129,7 +1129,7 @@ Public Class LiquidacionAlquiler
                 l_dtt_registro.Columns.Add(l_str)
             Next
             For Each l_drw As DataRow In l_dtt_lineas.Rows
-                If l_str_tabla = "equipo" AndAlso f_int_valor(l_drw("tipotarifa")) = enu_tipoTarifa.eventos Then Continue For
+                If l_str_tabla = "equipo" AndAlso (f_int_valor(l_drw("tipotarifa")) = 0 OrElse f_int_valor(l_drw("tipotarifa")) = enu_tipoTarifa.eventos) Then Continue For
                 l_drw("fechaAFacturar") = p_dat_corte
                 Dim l_dtt_linea As DataTable = l_dtt_lineas.Clone()
                 l_dtt_linea.ImportRow(l_drw)
