@@ -5,6 +5,28 @@ Namespace samm_datos
 
     Partial Public Class cat_catalogo
 
+        ' Un subtipo comparte la fila del padre: el padre lleva el nombre del subtipo y su tipo de catálogo (cat_tipoCatalogo).
+        Protected Overrides Sub s_antesDeInsertar(p_trx As DbTransaction)
+            s_nombreYTipoDelSubtipo()
+        End Sub
+
+        Protected Overrides Sub s_antesDeActualizar()
+            s_nombreYTipoDelSubtipo()
+        End Sub
+
+        Private Sub s_nombreYTipoDelSubtipo()
+            Dim l_str_nombre As String = Nothing, l_int_tipo As Integer = 0
+            If TypeOf Me Is cat_catalogo_equipo Then l_str_nombre = CType(Me, cat_catalogo_equipo).a_str_catalogo_equipo : l_int_tipo = 1
+            If TypeOf Me Is cat_catalogo_repuesto Then l_str_nombre = CType(Me, cat_catalogo_repuesto).a_str_catalogo_repuesto : l_int_tipo = 2
+            If TypeOf Me Is cat_catalogo_actividad Then l_str_nombre = CType(Me, cat_catalogo_actividad).a_str_catalogo_actividad : l_int_tipo = 3
+            If TypeOf Me Is cat_catalogo_tempario Then l_str_nombre = CType(Me, cat_catalogo_tempario).a_str_catalogo_tempario : l_int_tipo = 4
+            If TypeOf Me Is cat_catalogo_producto Then l_str_nombre = CType(Me, cat_catalogo_producto).a_str_catalogo_producto : l_int_tipo = 5
+            If TypeOf Me Is cat_catalogo_otro Then l_str_nombre = CType(Me, cat_catalogo_otro).a_str_catalogo_otro : l_int_tipo = 6
+            If l_int_tipo = 0 Then Exit Sub
+            If a_int_id_tipoCatalogo = 0 Then a_int_id_tipoCatalogo = l_int_tipo
+            If Not String.IsNullOrEmpty(l_str_nombre) Then a_str_catalogo = l_str_nombre
+        End Sub
+
         ''' <summary>Movimientos de inventario del elemento: ítems que afectan inventario, con su documento y bodega.</summary>
         Public Shared Function f_dtt_movimientosElemento(p_int_idCatalogo As Integer) As DataTable
             Return f_dtt_consultaParametros("SELECT i.id, d.fecha_fh AS fecha, CONCAT(COALESCE(d.prefijo,''), '-', COALESCE(d.documento_numero,0)) AS documento, t.tipoDocumento, b.bodega, " &

@@ -371,9 +371,14 @@ Namespace samm_datos
         Protected Overridable Sub s_antesDeInsertar(p_trx As DbTransaction)
         End Sub
 
+        ''' <summary>Lo que la clase completa en el registro antes de actualizarlo.</summary>
+        Protected Overridable Sub s_antesDeActualizar()
+        End Sub
+
         ''' <summary>Guarda los valores del objeto en su fila (todos los niveles). Devuelve "" o el error.</summary>
         Public Function f_strActualizar(Optional p_trx As DbTransaction = Nothing) As String
             If a_int_id = 0 Then Return "No existe el registro que se quiere actualizar"
+            s_antesDeActualizar()
             ' Un objeto que se guarda y luego se reutiliza para otra fila (otro id) no compara con los valores de la anterior:
             ' escribe, como un registro en blanco, lo que no está en su valor inicial.
             If m_int_idEscrito <> 0 AndAlso m_int_idEscrito <> a_int_id Then m_dic_originales.Clear()
