@@ -690,6 +690,34 @@ Namespace sitio_pruebas.documentos
                                             "@d", f_int_documento(l_int_subtipo), "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1)))
         End Sub
 
+        ' Issue 50: la actividad creada y renombrada en su página lleva su nombre y su tipo a cat_catalogo, que leen los ítems:
+        ' la línea que agrega la búsqueda de actividades tiene el nombre nuevo y, de cantidad, la duración estimada.
+        <Fact>
+        Public Sub Items_ActividadCreadaEnSuPagina_LaLineaLlevaSuNombreYSuDuracion()
+            Dim l_int_subtipo As Integer = f_int_subtipo(REQUISICION, 0, f_int_estado(REQUISICION, 1, True))
+            Dim l_str_actividad As String = "Actividad" & f_str_unico()
+            Const RUTA As String = "/forms/cat/cat_catalogo_actividad.aspx", FORM As String = "ctl00$cph_general$cat_catalogo_actividad$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = maestros.FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                l_str_html = maestros.FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_catalogo_actividad", "Antes" & l_str_actividad}, {FORM & "txt_codigoInventario", l_str_actividad}, {FORM & "txt_catalogo_codigo", l_str_actividad}, {FORM & "txt_duracionEstimada", "3"}})
+                maestros.FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {{FORM & "txt_catalogo_actividad", l_str_actividad}})
+                Dim l_int_actividad As Integer = f_int_consultar("select id from cat_catalogo where codigoInventario = @c", "@c", l_str_actividad)
+
+                f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$drp_tipoCatalogo"}, {"__EVENTARGUMENT", ""}, {"ctl00$cph_general$drp_tipoCatalogo", "3"}})
+                f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$bus_catalogo_actividad$", l_str_actividad, New List(Of Integer) From {l_int_actividad})
+
+                Const LINEA As String = "select {0} from doc_itemDocumento where active = 1 and id_documento = @d and id_catalogo = @c"
+                Assert.Equal(l_str_actividad, CStr(f_obj_consultar(String.Format(LINEA, "itemDocumento"), "@d", l_int_doc, "@c", l_int_actividad)))
+                Assert.Equal(3.0, CDbl(f_obj_consultar(String.Format(LINEA, "cantidadPlaneado"), "@d", l_int_doc, "@c", l_int_actividad)))
+            End Using
+        End Sub
+
         ' Entrada por ajuste: "Calcular" de sus ítems abre el conteo de cada línea junto a la existencia de su bodega; el conteo
         ' digitado queda en el detalle de la línea y la diferencia con la existencia en su cantidad; la línea sin contar no cambia.
         <Fact>
