@@ -449,7 +449,7 @@ Partial Class controles_busquedaAvanzada
 
             ' Only the new-record form maximises its window for the popup.
             If Request.Url.PathAndQuery.Contains("/formNuevo.aspx") Then
-                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "maximiza", "s_maximizar()", True)
+                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "maximiza", "s_maximizar();", True)
             End If
             s_enlazarDropBuscar(grilla.f_dtt_tabla(), grd_buscar)
         End If
