@@ -160,7 +160,7 @@ INSERT INTO `gen_config` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_c
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'correoCredenciales', 'otros', '0', 'correoCredenciales', 'El SMTP pide credenciales (1: sí)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'correoClave', 'otros', '', 'correoClave', 'Clave del remitente en el SMTP'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'tiempoejecucion', 'otros', '', 'tiempoejecucion', 'Tiempo de ejecución de las consultas'),
-  ('01', '', 1, '2026-01-01 00:00:00', 1, 'caracterBusquedaMultiple', 'otros', '', 'caracterBusquedaMultiple', 'Carácter de las búsquedas múltiples'),
+  ('01', '', 1, '2026-01-01 00:00:00', 1, 'caracterBusquedaMultiple', 'otros', ';', 'caracterBusquedaMultiple', 'Carácter de las búsquedas múltiples'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'proxy', 'otros', '', 'proxy', 'Proxy del servidor (vacío: sin proxy)'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'efectuarAlquiler', 'alq', '0', 'efectuarAlquiler', 'Efectuar el alquiler'),
   ('01', '', 1, '2026-01-01 00:00:00', 1, 'detallealquilerliquidar', 'alq', '0', 'detallealquilerliquidar', 'Detalle del alquiler a liquidar'),

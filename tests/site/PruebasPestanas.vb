@@ -696,6 +696,31 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 50: en Elementos del catálogo, un texto escrito y el botón buscar abren la ventana con el texto en su filtro y solo
+        ' lo que coincide; un texto con el carácter de búsquedas múltiples (';' de la semilla, el que guarda la pantalla de
+        ' parámetros) elige sus dos valores.
+        <Fact>
+        Public Sub ParametroLicencia_BusquedaMultiple_FiltraPorElTextoYEligeLosSeparados()
+            Dim l_str As String = FormularioSitio.f_str_unico("")
+            Dim l_int_parametro As Integer = f_int_crearFila("lic_parametro", "parametro", "Parámetro " & l_str)
+            For Each l_str_n As String In {"a1", "a2", "b"}
+                f_int_crearFila("cat_catalogo_otro", "catalogo", l_str & l_str_n)
+            Next
+            Const BUS As String = "ctl00$cph_general$inc_asignarElemCatalogo$bus_bumElmCata$"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/lic/lic_parametro.aspx?id=" & l_int_parametro
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_asignarElemCatalogo")
+                Dim f_str_buscar = Function(p_str_texto As String) FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, BUS & "bti_busqueda",
+                                       New Dictionary(Of String, String) From {{BUS & "txt_busqueda", p_str_texto}})
+                l_str_html = f_str_buscar(l_str & "a")
+                Assert.Equal(l_str & "a", FormularioSitio.f_str_valorCampo(l_str_html, "bus_bumElmCata$grd_buscar$ctl02$txt_buscar"))
+                Assert.True(l_str_html.Contains(l_str & "a1<") AndAlso l_str_html.Contains(l_str & "a2<") AndAlso Not l_str_html.Contains(l_str & "b<"), "la ventana no lista solo las coincidencias")
+                l_str_html = f_str_buscar(l_str & "a1;" & l_str & "b")
+                Assert.Equal({l_str & "a1", l_str & "b"}, FormularioSitio.f_str_valorCampo(l_str_html, BUS & "txt_busqueda").Split({" - "}, StringSplitOptions.None).OrderBy(Function(t) t))
+            End Using
+        End Sub
+
         ' Issue 32: en los contactos de una sucursal, Editar de una fila deja el botón editar abriendo ese contacto, y la
         ' actualización masiva lleva a los contactos marcados (no a sus vínculos) el teléfono de la sucursal.
         <Fact>

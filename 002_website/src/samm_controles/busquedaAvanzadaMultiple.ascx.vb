@@ -806,7 +806,7 @@ Partial Class controles_general_busquedaAvanzadaMultiple
 
     Private Function f_str_obtenerCaracteBusqueda() As String
         Dim caracterBusqueda_ As String = String.Empty
-        caracterBusqueda_ = Aplicacion.f_str_parametroGeneral(enu_config.caracterBusquedaAyuda.ToString, "otros", f_str_empresaActual)
+        caracterBusqueda_ = Aplicacion.f_str_parametroGeneral(enu_config.caracterBusquedaMultiple.ToString, "otros", f_str_empresaActual)
         Return caracterBusqueda_
     End Function
 

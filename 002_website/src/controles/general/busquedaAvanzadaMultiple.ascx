@@ -2,7 +2,7 @@
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <table border="0" cellpadding="2" cellspacing="0">
   <tr><td><asp:HiddenField ID="hdd_estadoPop" runat="server" Value="0" /></td></tr>
-  <tr><td><asp:TextBox ID="txt_busqueda" runat="server" AutoPostBack="true" /></td></tr>
+  <tr><td><asp:TextBox ID="txt_busqueda" runat="server" /></td></tr>
   <tr><td><asp:TextBox ID="txt_buscado" runat="server" /></td></tr>
   <tr><td><samm:BotonImagen ID="bti_busqueda" runat="server" SkinID="Buscar" /></td></tr>
   <tr><td><asp:RequiredFieldValidator ID="rfv_buscado" runat="server" Display="Dynamic" Text="*" ControlToValidate="txt_busqueda"></asp:RequiredFieldValidator></td></tr>
