@@ -161,8 +161,9 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' Issue 50: en la ventana del equipo nuevo, con más terceros que el tope de la lista (20), el tercero se elige en la ventana
-        ' de búsqueda y el equipo se guarda con él. Mono junta los scripts de inicio en un bloque: s_maximizar() va con su punto y
-        ' coma, o el script que le sigue lo llama como función y nada después corre (ValidatorOnSubmit: el clic en la fila no envía).
+        ' de búsqueda, que se oculta y deja su nombre en el cuadro, y el equipo se guarda con él. Mono junta los scripts de inicio en
+        ' un bloque: s_maximizar() va con su punto y coma, o el script que le sigue lo llama como función y nada después corre
+        ' (ValidatorOnSubmit: el clic en la fila no envía).
         <Fact>
         Public Sub VentanaEquipo_TerceroElegidoEnLaVentanaDeBusqueda_SeGuarda()
             Const RUTA As String = "/forms/general/formNuevo.aspx?nc=equ_equipo", FORM As String = "ctl00$cph_general$equ_equipo$"
@@ -177,13 +178,14 @@ Namespace sitio_pruebas.maestros
                 Assert.Contains("s_maximizar();", l_str_html)
                 Dim l_obj_fila As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$grilla\$)grvLista&#39;,&#39;(Select\$\d+)&#39;\)"">" & l_str_costa & " 22<")
                 Assert.True(l_obj_fila.Success, "sin la fila del tercero en la ventana de búsqueda")
-                ' el clic en la fila es un envío parcial de la grilla; el navegador toma el estado de vista de la respuesta
-                Dim l_dic As Dictionary(Of String, String) = FormularioSitio.f_dic_campos(l_str_html)
-                l_dic("ctl00$scm_general") = l_obj_fila.Groups(1).Value & "upp_grilla|" & l_obj_fila.Groups(1).Value & "grvLista"
-                l_dic("__EVENTTARGET") = l_obj_fila.Groups(1).Value & "grvLista" : l_dic("__EVENTARGUMENT") = l_obj_fila.Groups(2).Value : l_dic("__ASYNCPOST") = "true"
-                Dim l_str_estado As String = Regex.Match(l_obj.f_str_post(RUTA, l_str_html, l_dic, True), "\|hiddenField\|__VIEWSTATE\|([^|]*)\|").Groups(1).Value
+                ' la ventana no tiene UpdatePanel: el navegador envía entero el clic en la fila (el panel de la grilla está en la tercera
+                ' lista de _updateControls, la de envío completo), y la respuesta oculta la ventana y muestra el tercero en el cuadro
+                Assert.Matches("_updateControls\(\[[^\]]*\], \[[^\]]*\], \[[^\]]*'" & Regex.Escape(l_obj_fila.Groups(1).Value) & "upp_grilla'", l_str_html)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, "", New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_fila.Groups(1).Value & "grvLista"}, {"__EVENTARGUMENT", l_obj_fila.Groups(2).Value}})
+                Assert.False(ClienteSitio.f_bol_visible(l_str_html, "ctl00_cph_general_equ_equipo_bus_tercero_tbl_popup"))
+                Assert.Equal(l_str_costa & " 22", FormularioSitio.f_str_valorCampo(l_str_html, "bus_tercero$txt_buscado"))
                 FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
-                    {"__VIEWSTATE", l_str_estado}, {FORM & "txt_equipo_serial", l_str_serial}, {FORM & "txt_equipo_codigo", l_str_serial}})
+                    {FORM & "txt_equipo_serial", l_str_serial}, {FORM & "txt_equipo_codigo", l_str_serial}})
             End Using
             Assert.Equal(l_str_costa & " 22", CStr(ClienteSitio.f_obj_escalar("select t.tercero from equ_equipo e inner join ter_tercero t on t.id = e.id_tercero where e.equipo_serial = @s", "@s", l_str_serial)))
         End Sub
