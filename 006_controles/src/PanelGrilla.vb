@@ -16,7 +16,7 @@ Public Class PanelGrilla
         While l_ctl IsNot Nothing AndAlso Not TypeOf l_ctl Is System.Web.UI.UpdatePanel
             l_ctl = l_ctl.Parent
         End While
-        If l_ctl Is Nothing AndAlso Page.Master.FindControl("upp_detalle") Is Nothing Then System.Web.UI.ScriptManager.GetCurrent(Page).RegisterPostBackControl(Me)
+        If l_ctl Is Nothing AndAlso (Page.Master Is Nothing OrElse Page.Master.FindControl("upp_detalle") Is Nothing) Then System.Web.UI.ScriptManager.GetCurrent(Page).RegisterPostBackControl(Me)
     End Sub
 
     Protected Overrides ReadOnly Property RequiresUpdate As Boolean
