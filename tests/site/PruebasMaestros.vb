@@ -169,7 +169,7 @@ Namespace sitio_pruebas.maestros
             Const RUTA As String = "/forms/general/formNuevo.aspx?nc=equ_equipo", FORM As String = "ctl00$cph_general$equ_equipo$"
             Dim l_str_costa As String = FormularioSitio.f_str_unico("Costa ")
             For l_int_i As Integer = 1 To 22
-                ClienteSitio.f_obj_escalar("insert into ter_tercero (eid, uid, active, tercero, id_zona) values ('01', '', 1, @t, 0)", "@t", If(l_int_i > 20, l_str_costa & " " & l_int_i, FormularioSitio.f_str_unico("Llanos ")))
+                ClienteSitio.f_obj_escalar("insert into ter_tercero (eid, uid, active, tercero, id_zona, esCliente, esProveedor) values ('01', '', 1, @t, 0, 0, 0)", "@t", If(l_int_i > 20, l_str_costa & " " & l_int_i, FormularioSitio.f_str_unico("Llanos ")))
             Next
             Dim l_str_serial As String = FormularioSitio.f_str_unico("Serie ")
             Using l_obj As New ClienteSitio()
