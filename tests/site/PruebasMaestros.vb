@@ -645,6 +645,29 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from ter_tercero where esEmpresaPropia = 1 and tercero = @t", "@t", l_str_nombre)))
         End Sub
 
+        ' Issue 53: el "+" de la ventana de búsqueda del cliente de la OT abre el tercero nuevo con nx; al guardarlo la ventana da el
+        ' id a capturarNuevoID de la OT (la define un script que la OT carga) y cierra; la llamada que nombra envía lnk_nuevoDrp
+        ' con el id en hdd_id y la búsqueda lo elige. Mono junta los bloques de script: cada uno termina en ';'.
+        <Fact>
+        Public Sub BusquedaOT_ClienteNuevoDelMas_QuedaElegido()
+            Const OT As String = "/forms/doc/doc_documento_ot.aspx", BUS As String = "ctl00$cph_general$doc_documento_ot$bus_tercero_cliente$"
+            Dim l_str_nombre As String = FormularioSitio.f_str_unico("Cliente ")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ot As String = l_obj.f_str_get(OT)
+                Assert.Contains("function capturarNuevoID(", l_obj.f_str_scriptsPagina(l_str_ot))
+                l_str_ot = FormularioSitio.f_str_enviar(l_obj, OT, l_str_ot, BARRA & "imbNuevo")
+                Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=ter_tercero" & Regex.Match(WebUtility.HtmlDecode(l_str_ot), "bus_tercero_cliente_imb_nuevo""[^>]*popup_ventanaNuevo\('ter_tercero','','','','([^']*)'\)").Groups(1).Value
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), FORM_TERCERO & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM_TERCERO & "txt_tercero", l_str_nombre}, {FORM_TERCERO & "txt_tercero_nit", l_str_nombre.Substring(8)}, {FORM_TERCERO & "rbl_esProspecto", "0"}})
+                Dim l_str_id As String = CStr(ClienteSitio.f_obj_escalar("select id from ter_tercero where tercero = @t", "@t", l_str_nombre))
+                Assert.Contains("window.opener.capturarNuevoID('" & l_str_id & "','s_busquedaAvanzada_" & BUS.Replace("$", "_").TrimEnd("_"c) & "()');window.close();", l_str_html)
+                l_str_ot = FormularioSitio.f_str_enviar(l_obj, OT, l_str_ot, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", BUS & "lnk_nuevoDrp"}, {"__EVENTARGUMENT", ""}, {BUS & "hdd_id", l_str_id}})
+                Assert.Matches("<option selected=""selected"" value=""" & l_str_id & """>[^<]*" & l_str_nombre & "<", l_str_ot)
+            End Using
+        End Sub
+
         ' Terceros: en la pestaña Contactos, los contactos marcados toman la dirección del tercero (pop_actualizarContactos
         ' lee el tercero porque la página es ter_tercero.aspx).
         <Fact>

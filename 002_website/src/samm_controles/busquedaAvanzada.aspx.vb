@@ -493,7 +493,7 @@ Partial Class controles_busquedaAvanzada
             imb_nuevo.OnClientClick = "establecerHdd('" & hdd_id.ClientID & "');popup_ventanaNuevo('" & a_str_tabla.Replace(".", "_") & "','','','','&" & a_str_parametros & "&nx=" & Me.ClientID & "');return false;"
             imb_nuevoDRP.OnClientClick = "establecerHdd('" & hdd_id.ClientID & "');popup_ventanaNuevo('" & a_str_tabla.Replace(".", "_") & "','','','','&" & a_str_parametros & "&nx=" & Me.ClientID & "');return false;"
         Else
-            imb_nuevo.OnClientClick = "establecerHdd('" & hdd_id.ClientID & "');popup_ventanaNuevo('" & a_str_tabla.Replace(".", "_") & "','','','','&nx = " & Me.ClientID & " ');return false;"
+            imb_nuevo.OnClientClick = "establecerHdd('" & hdd_id.ClientID & "');popup_ventanaNuevo('" & a_str_tabla.Replace(".", "_") & "','','','','&nx=" & Me.ClientID & "');return false;"
             imb_nuevoDRP.OnClientClick = "establecerHdd('" & hdd_id.ClientID & "');popup_ventanaNuevo('" & a_str_tabla.Replace(".", "_") & "','','','','&nx=" & Me.ClientID & "');return false;"
         End If
 

@@ -143,9 +143,9 @@ Public Class MasterPage
         If Not p_bln_alFinal Then
             ' The key is the first five characters of the trimmed script. Scripts shorter than
             ' that throw, and a later script with the same start and type is ignored.
-            ScriptManager.RegisterClientScriptBlock(sender, sender.GetType, p_str_script.Trim.Substring(0, 5), p_str_script, True)
+            ScriptManager.RegisterClientScriptBlock(sender, sender.GetType, p_str_script.Trim.Substring(0, 5), p_str_script & ";", True)
         Else
-            ScriptManager.RegisterStartupScript(sender, sender.GetType, p_str_script.Trim.Substring(0, 5), p_str_script, True)
+            ScriptManager.RegisterStartupScript(sender, sender.GetType, p_str_script.Trim.Substring(0, 5), p_str_script & ";", True)
         End If
     End Sub
 

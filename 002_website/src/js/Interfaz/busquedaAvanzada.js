@@ -26,8 +26,12 @@ function establecerSeleccionEnHdd(idOculto, idListado, idEditar, idEditarLista) 
     [idEditar, idEditarLista].forEach(function (id) { var b = document.getElementById(id); if (b) { b.style.display = parseInt(l.value, 10) > 0 ? '' : 'none'; } });
 }
 
-// Nuevo registro desde la búsqueda: el id que haya quedado elegido se borra (la ventana nueva devuelve el del creado).
-function establecerHdd(idOculto) { var h = document.getElementById(idOculto); if (h) { h.value = ''; } }
+// Nuevo registro desde la búsqueda: el id que haya quedado elegido se borra y el oculto queda esperando el del creado,
+// que la ventana nueva entrega con capturarNuevoID(id, 's_busquedaAvanzada_<control>()'): la llamada envía la página y la
+// búsqueda elige el id (lnk_nuevoDrp).
+var hddNuevoID = '';
+function establecerHdd(idOculto) { hddNuevoID = idOculto; var h = document.getElementById(idOculto); if (h) { h.value = ''; } }
+function capturarNuevoID(id, llamada) { var h = document.getElementById(hddNuevoID); if (h) { h.value = id; } setTimeout(llamada, 0); }
 
 // Editar el registro elegido en la ventana del formulario nuevo de su tabla.
 function ejecutarEdicion(idOculto, tabla, nx) {
