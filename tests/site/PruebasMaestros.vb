@@ -228,6 +228,24 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 53: un tempario con Proyectar No se guarda sin periodos y sin "Campos obligatorios.": rfv_periodoDias y
+        ' rfv_periodoHoras piden solo con Sí, también cuando se cambia en el navegador.
+        <Fact>
+        Public Sub Tempario_ProyectarNo_SeGuardaSinPeriodos()
+            Const RUTA As String = "/forms/cat/cat_catalogo_tempario.aspx"
+            Const FORM As String = "ctl00$cph_general$cat_catalogo_tempario$"
+            Dim l_str_tempario As String = FormularioSitio.f_str_unico("Tempario ")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_catalogo_tempario", l_str_tempario}, {FORM & "txt_codigoInventario", l_str_tempario}, {FORM & "txt_catalogo_codigo", l_str_tempario},
+                    {FORM & "rbl_enTaller", "1"}, {FORM & "rbl_detieneEquipos", "0"}, {FORM & "rbl_esNacional", "1"}, {FORM & "rbl_facturaTodo", "1"}, {FORM & "rbl_proyectar", "0"}})
+                Assert.Matches("<div id=""[^""]*_vlsFormulario""[^>]*display:none", l_str_html)
+            End Using
+            Assert.Equal("0|0|0", CStr(ClienteSitio.f_obj_escalar("select concat(proyectar, '|', periodoDias, '|', periodoHoras) from `cat_catalogo.tempario` where `catalogo.tempario` = @t", "@t", l_str_tempario)))
+        End Sub
+
         ' Pestaña Generar clave de un usuario (perfil que no es el de superadministrador, que solo cambia su propia clave): Guardar
         ' con las dos claves iguales guarda el hash con que compara el login; distintas, marca cmv_contraseña y no guarda; la clave
         ' aleatoria la cambia y avisa lo que dijo el correo.

@@ -65,6 +65,11 @@ Partial Class controles_seg_cat_catalogo_tempario
       End If
    End Sub
 
+  ' Proyectar switched in the browser: the period checks follow it before Guardar is validated.
+  Protected Sub rbl_proyectar_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbl_proyectar.SelectedIndexChanged
+      s_esconderSegunEnlaceAProyectar()
+  End Sub
+
   ''' <summary>
   ''' This runs only on the first load. Label texts and attributes set here are carried by view
   ''' state on postbacks.
@@ -332,6 +337,9 @@ Partial Class controles_seg_cat_catalogo_tempario
            lbl_esCiclico.Attributes.Item("style") = "display:"
            rbl_esCiclico.Attributes.Item("style") = "display:"
       End If
+      ' The period boxes are required only while they show (Proyectar not "0").
+      rfv_periodoDias.Enabled = rbl_proyectar.SelectedValue <> "0"
+      rfv_periodoHoras.Enabled = rfv_periodoDias.Enabled
 
    End Sub
    ''' <summary>
@@ -351,6 +359,8 @@ Partial Class controles_seg_cat_catalogo_tempario
       rbl_proyectar.Attributes.Item("onclick") += ";validar_proyeccion(document.getElementById('" & rbl_proyectar.ClientID & "_0').checked,document.getElementById('" & txt_periodoHoras.ClientID & "'));"
       rbl_proyectar.Attributes.Item("onclick") += ";validar_proyeccion(document.getElementById('" & rbl_proyectar.ClientID & "_0').checked,document.getElementById('" & lbl_esCiclico.ClientID & "'));"
       rbl_proyectar.Attributes.Item("onclick") += ";validar_proyeccion(document.getElementById('" & rbl_proyectar.ClientID & "_0').checked,document.getElementById('" & rbl_esCiclico.ClientID & "'));"
+      rbl_proyectar.Attributes.Item("onclick") += ";ValidatorEnable(document.getElementById('" & rfv_periodoDias.ClientID & "'),document.getElementById('" & rbl_proyectar.ClientID & "_0').checked);"
+      rbl_proyectar.Attributes.Item("onclick") += ";ValidatorEnable(document.getElementById('" & rfv_periodoHoras.ClientID & "'),document.getElementById('" & rbl_proyectar.ClientID & "_0').checked);"
      
       ' The range labels and upper-bound boxes are rendered only in search mode, because they are
       ' not Visible elsewhere. That is why their handlers are added only in that state.

@@ -57,6 +57,11 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
             quitarToolTipAyuda()
         End If
     End Sub
+
+    ' Proyectar switched in the browser: the period checks follow it before Guardar is validated.
+    Protected Sub rbl_proyectar_SelectedIndexChanged(sender As Object, e As EventArgs) Handles rbl_proyectar.SelectedIndexChanged
+        s_esconderSegunEnlaceAProyectar()
+    End Sub
 #End Region
 
 #Region "Métodos de ayuda al control"
@@ -270,6 +275,9 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
             lbl_esCiclico.Attributes("style") = "display:"
             rbl_esCiclico.Attributes("style") = "display:"
         End If
+        ' The period boxes are required only while they show (Proyectar not "0").
+        rfv_periodoDias.Enabled = rbl_proyectar.SelectedValue <> "0"
+        rfv_periodoHoras.Enabled = rfv_periodoDias.Enabled
     End Sub
 
     ''' <summary>
@@ -290,6 +298,8 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
         rbl_proyectar.Attributes("onclick") &= ";validar_proyeccion(document.getElementById('" & rbl_proyectar.ClientID & "_0').checked,document.getElementById('" & txt_periodoHoras.ClientID & "'));"
         rbl_proyectar.Attributes("onclick") &= ";validar_proyeccion(document.getElementById('" & rbl_proyectar.ClientID & "_0').checked,document.getElementById('" & lbl_esCiclico.ClientID & "'));"
         rbl_proyectar.Attributes("onclick") &= ";validar_proyeccion(document.getElementById('" & rbl_proyectar.ClientID & "_0').checked,document.getElementById('" & rbl_esCiclico.ClientID & "'));"
+        rbl_proyectar.Attributes("onclick") &= ";ValidatorEnable(document.getElementById('" & rfv_periodoDias.ClientID & "'),document.getElementById('" & rbl_proyectar.ClientID & "_0').checked);"
+        rbl_proyectar.Attributes("onclick") &= ";ValidatorEnable(document.getElementById('" & rfv_periodoHoras.ClientID & "'),document.getElementById('" & rbl_proyectar.ClientID & "_0').checked);"
         ' The search range labels and boxes are added only in Busqueda. In the other states
         ' s_ocultarControlesBusqueda sets them Visible = False, so they are not rendered and
         ' getElementById would find nothing for them.
