@@ -1078,6 +1078,49 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G2: en el despacho ágil el adicional (registro del catálogo Otro) elegido en Adicional se rechaza en cantidad 0 con el
+        ''' aviso de los repuestos; en 2, el alquiler nuevo lleva su línea (2 al precio de venta) y la remisión de salida lo lista.
+        ''' </summary>
+        <Fact>
+        Public Sub DespachoAgil_Adicional_EnCeroSeRechazaYConCantidadEsLineaDelAlquiler()
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            Dim l_str_subtipo As String = f_str_unico("AlqAgil")
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "AAG", "consecutivo", 1)
+            Dim l_int_salida As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", f_str_unico("SalAgil"), "prefijo", "SAG", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_salida)
+            Dim l_str_cliente As String = f_str_unico("ClienteAgil")
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
+            Dim l_str_obra As String = f_str_unico("ObraAgil")
+            Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_adicional As String = f_str_unico("Montaje")
+            Dim l_int_adicional As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_adicional, "precioVenta", 30000, "id_tipoCatalogo", CInt(samm_logica.enu_tipoCatalogo.Otro), "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.otro", l_int_adicional, "periodoAlquiler", 0, "catalogo.otro", l_str_adicional)
+            Const RUTA As String = "/forms/alq/despachoagil.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_cliente", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "bus_adicional$imb_buscar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "bus_adicional$txt_busqueda"), l_str_adicional}, {l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "elementosrepadicero")), "el adicional en 0 no se rechaza")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grd_detalle$ctl02$txt_cantidad"), "2"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Assert.Equal("2|30000", CStr(f_obj_escalar("SELECT CONCAT(i.cantidadPlaneado, '|', i.valorUnitarioPlaneado) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_subtipo, l_int_adicional)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_salida, l_int_adicional)))
+        End Sub
+
+        ''' <summary>
         ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
         ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas (la línea sigue alquilada).

@@ -264,6 +264,7 @@ Partial Class forms_alq_despachoagil
             Else
                 a_dtt_detalle.Rows(a_dtt_detalle.Rows.Count - 1).Item("existencia") = ""
                 a_dtt_detalle.Rows(a_dtt_detalle.Rows.Count - 1).Item("tipoalq") = enu_tipoagil.adicional
+                a_dtt_detalle.Rows(a_dtt_detalle.Rows.Count - 1).Item("id_tipocatalogo") = CInt(enu_tipocatalogo.adicional)
             End If
             a_dtt_detalle.Rows(a_dtt_detalle.Rows.Count - 1).Item("detalle") = ""
         End If
