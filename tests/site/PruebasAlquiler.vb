@@ -956,6 +956,60 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' Despacho ágil: un repuesto cuyo id de catálogo es el de un equipo ya en la grilla entra con su fila (las filas de
+        ''' equipo llevan en id_catalogo el id del equipo) y se guarda como línea del alquiler.
+        ''' </summary>
+        <Fact>
+        Public Sub DespachoAgil_RepuestoConElIdDeUnEquipo_EntraYSeGuarda()
+            AlquilerPrueba.s_retirarSobrantes()
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
+            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            Dim l_str_subtipo As String = f_str_unico("AlqAgil")
+            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "AAG", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino",
+                           f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", f_str_unico("SalAgil"), "prefijo", "SAG", "consecutivo", 1))
+            Dim l_str_cliente As String = f_str_unico("ClienteAgil")
+            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
+            Dim l_str_obra As String = f_str_unico("ObraAgil")
+            Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
+            Dim l_int_patio As Integer = f_int_insertar("ter_sucursal", "id_tercero", 0, "sucursal", f_str_unico("Patio"), "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloAgil"), "id_tipoCatalogo", CInt(samm_logica.enu_tipoCatalogo.EQUIPO), "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo agil", "manejaHorometro", 0)
+            ' el equipo y el repuesto con el mismo id, libre en las dos tablas
+            Dim l_int_id As Integer = CInt(f_obj_escalar("SELECT GREATEST((SELECT COALESCE(MAX(id), 0) FROM equ_equipo), (SELECT COALESCE(MAX(id), 0) FROM cat_catalogo)) + 1"))
+            Dim l_str_equipo As String = f_str_unico("EquipoAgil")
+            s_insertarConId("equ_equipo", l_int_id, "id_catalogo.equipo", l_int_modelo, "equipo", l_str_equipo, "equipo_serial", f_str_unico("SAG"), "id_sucursal", l_int_patio,
+                            "id_tercero", 0, "id_estadoEquipo", 1, "id_equipo", 0, "id_zona", 0, "horometroActual", 0)
+            Dim l_str_repuesto As String = f_str_unico("RepuestoAgil")
+            s_insertarConId("cat_catalogo", l_int_id, "catalogo", l_str_repuesto, "id_tipoCatalogo", 2, "id_familia", 0,
+                            "id_subTipoCatalogo", f_int_insertar("cat_subTipoCatalogo", "id_tipoCatalogo", 2, "subTipoCatalogo", f_str_unico("Repuestos")))
+            Const RUTA As String = "/forms/alq/despachoagil.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_cliente", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                For Each l_strV As String() In {New String() {"bus_equipo", l_str_equipo}, New String() {"bus_catalogo", l_str_repuesto}}
+                    ' se escribe el nombre en la búsqueda múltiple y se pulsa buscar: con un solo resultado lo elige
+                    Dim l_str_buscar As String = f_str_nombreControl(l_str_html, l_strV(0) & "$bti_busqueda")
+                    l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {f_str_nombreControl(l_str_html, l_strV(0) & "$txt_busqueda"), l_strV(1)}, {l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
+                Next
+                Assert.Matches("(?s)_grd_detalle""((?!</table>).)*<td>" & l_str_repuesto & "</td>", l_str_html)
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$txt_cantidad"), "2"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+
+            Assert.Equal(2, CInt(f_obj_escalar("SELECT cantidadSolicitada FROM equ_detalleAlquiler WHERE active = 1 AND id_catalogo = @p0 AND `id_documento.alquiler` = " &
+                                               "(SELECT MAX(id) FROM doc_documento WHERE id_subtipoDocumento = @p1)", l_int_id, l_int_subtipo)))
+        End Sub
+
+        ''' <summary>
         ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
         ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
         ''' remisión de salida del alquiler, la línea despachada con la fecha de hoy y, del repuesto reservado, las unidades escritas.

@@ -238,11 +238,11 @@ Partial Class forms_alq_despachoagil
 
     ''' <summary>
     ''' Adds one spare part or extra item, with quantity 0, for the user to fill in. Duplicates are
-    ''' checked on id_catalogo alone, whatever the row type.
+    ''' checked on id_catalogo among catalog rows only: equipment rows hold equipment ids there.
     ''' </summary>
     Private Sub s_agegarCatalogo(p_int_catalogo As Integer)
         s_creartablas()
-        If a_dtt_detalle.Select("id_catalogo ='" & p_int_catalogo & "'").Length = 0 Then
+        If a_dtt_detalle.Select("id_catalogo ='" & p_int_catalogo & "' and tipoalq<>'" & enu_tipoagil.equipo.ToString & "'").Length = 0 Then
             Dim cat_catalogo As New cat_catalogo(p_int_catalogo, -1)
             a_dtt_detalle.Rows.Add(a_dtt_detalle.NewRow)
             a_dtt_detalle.Rows(a_dtt_detalle.Rows.Count - 1).Item("id_catalogo") = p_int_catalogo
@@ -708,7 +708,7 @@ Partial Class forms_alq_despachoagil
     ''' </summary>
     Private Sub s_agegarEquipo(p_int_equipo As Integer)
         s_creartablas()
-        If a_dtt_detalle.Select("id_catalogo='" & p_int_equipo & "'").Length = 0 Then
+        If a_dtt_detalle.Select("id_catalogo='" & p_int_equipo & "' and tipoalq='" & enu_tipoagil.equipo.ToString & "'").Length = 0 Then
             Dim equ_equipo As New equ_equipo(p_int_equipo, -1)
             Dim cate_cat As New cat_catalogo_equipo(equ_equipo.a_int_id_catalogo_equipo, -1)
             Dim dbl_horoemtro As Double = 0
