@@ -957,10 +957,11 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>
         ''' Despacho ágil: un repuesto cuyo id de catálogo es el de un equipo ya en la grilla entra con su fila (las filas de
-        ''' equipo llevan en id_catalogo el id del equipo) y se guarda como línea del alquiler.
+        ''' equipo llevan en id_catalogo el id del equipo); el adicional (registro del catálogo Otro) elegido en Adicional se
+        ''' rechaza en cantidad 0 con el aviso de los repuestos, y en 2 es línea del alquiler al precio de venta y de la salida.
         ''' </summary>
         <Fact>
-        Public Sub DespachoAgil_RepuestoConElIdDeUnEquipo_EntraYSeGuarda()
+        Public Sub DespachoAgil_RepuestoConElIdDeUnEquipoYAdicional_SonLineasDelAlquiler()
             AlquilerPrueba.s_retirarSobrantes()
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
             AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
@@ -968,8 +969,8 @@ Namespace sitio_pruebas.alquiler
             f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
             Dim l_str_subtipo As String = f_str_unico("AlqAgil")
             Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "AAG", "consecutivo", 1)
-            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino",
-                           f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", f_str_unico("SalAgil"), "prefijo", "SAG", "consecutivo", 1))
+            Dim l_int_salida As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", f_str_unico("SalAgil"), "prefijo", "SAG", "consecutivo", 1)
+            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_salida)
             Dim l_str_cliente As String = f_str_unico("ClienteAgil")
             Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
             Dim l_str_obra As String = f_str_unico("ObraAgil")
@@ -985,6 +986,9 @@ Namespace sitio_pruebas.alquiler
             Dim l_str_repuesto As String = f_str_unico("RepuestoAgil")
             s_insertarConId("cat_catalogo", l_int_id, "catalogo", l_str_repuesto, "id_tipoCatalogo", 2, "id_familia", 0,
                             "id_subTipoCatalogo", f_int_insertar("cat_subTipoCatalogo", "id_tipoCatalogo", 2, "subTipoCatalogo", f_str_unico("Repuestos")))
+            Dim l_str_adicional As String = f_str_unico("Montaje")
+            Dim l_int_adicional As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_adicional, "precioVenta", 30000, "id_tipoCatalogo", CInt(samm_logica.enu_tipoCatalogo.Otro), "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.otro", l_int_adicional, "periodoAlquiler", 0, "catalogo.otro", l_str_adicional)
             Const RUTA As String = "/forms/alq/despachoagil.aspx"
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -992,7 +996,7 @@ Namespace sitio_pruebas.alquiler
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_cliente", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
-                For Each l_strV As String() In {New String() {"bus_equipo", l_str_equipo}, New String() {"bus_catalogo", l_str_repuesto}}
+                For Each l_strV As String() In {New String() {"bus_equipo", l_str_equipo}, New String() {"bus_catalogo", l_str_repuesto}, New String() {"bus_adicional", l_str_adicional}}
                     ' se escribe el nombre en la búsqueda múltiple y se pulsa buscar: con un solo resultado lo elige
                     Dim l_str_buscar As String = f_str_nombreControl(l_str_html, l_strV(0) & "$bti_busqueda")
                     l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
@@ -1001,13 +1005,23 @@ Namespace sitio_pruebas.alquiler
                 Assert.Matches("(?s)_grd_detalle""((?!</table>).)*<td>" & l_str_repuesto & "</td>", l_str_html)
                 Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardar")
                 l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
-                    {f_str_nombreControl(l_str_html, "$txt_cantidad"), "2"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                    {f_str_cantidadFila(l_str_html, l_str_repuesto), "2"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "elementosrepadicero")), "el adicional en 0 no se rechaza")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_cantidadFila(l_str_html, l_str_adicional), "2"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
             End Using
 
             Assert.Equal(2, CInt(f_obj_escalar("SELECT cantidadSolicitada FROM equ_detalleAlquiler WHERE active = 1 AND id_catalogo = @p0 AND `id_documento.alquiler` = " &
                                                "(SELECT MAX(id) FROM doc_documento WHERE id_subtipoDocumento = @p1)", l_int_id, l_int_subtipo)))
+            Assert.Equal("2|30000", CStr(f_obj_escalar("SELECT CONCAT(i.cantidadPlaneado, '|', i.valorUnitarioPlaneado) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_subtipo, l_int_adicional)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_salida, l_int_adicional)))
         End Sub
+
+        ' El cuadro de cantidad de la fila de la grilla del despacho que muestra el nombre.
+        Private Function f_str_cantidadFila(ByVal p_str_html As String, ByVal p_str_nombre As String) As String
+            Return Regex.Match(p_str_html, "(?s)<td>" & p_str_nombre & "</td>((?!</tr>).)*name=""([^""]*txt_cantidad)""").Groups(2).Value
+        End Function
 
         ''' <summary>
         ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
@@ -1129,49 +1143,6 @@ Namespace sitio_pruebas.alquiler
                                 f_str_ventana(l_obj, l_str_config, l_obj.f_str_get(l_str_config), "ctl00$cph_general$grv_resumenAlquiler$ctl02$imb_movimientos"))
                 Assert.Matches("grd_repuesto_ctl02_lbl_diascalculo"">1<", l_obj.f_str_get("/forms/alq/liquidacionAlquiler.aspx?id=" & l_obj_alq.a_int_alquiler))
             End Using
-        End Sub
-
-        ''' <summary>
-        ''' G2: en el despacho ágil el adicional (registro del catálogo Otro) elegido en Adicional se rechaza en cantidad 0 con el
-        ''' aviso de los repuestos; en 2, el alquiler nuevo lleva su línea (2 al precio de venta) y la remisión de salida lo lista.
-        ''' </summary>
-        <Fact>
-        Public Sub DespachoAgil_Adicional_EnCeroSeRechazaYConCantidadEsLineaDelAlquiler()
-            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 9, "tipoDocumento", "Alquiler", "tipoDocumento_codigo", "ALQ")
-            AlquilerPrueba.s_asegurar("doc_tipoDocumento", 6, "tipoDocumento", "Remisión de salida", "tipoDocumento_codigo", "SAL")
-            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 9, "estadoTipoDocumento", f_str_unico("Abierto"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
-            f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 6, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
-            Dim l_str_subtipo As String = f_str_unico("AlqAgil")
-            Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 9, "subtipoDocumento", l_str_subtipo, "subtipoDocumento_codigo", l_str_subtipo, "prefijo", "AAG", "consecutivo", 1)
-            Dim l_int_salida As Integer = f_int_insertar("doc_subtipoDocumento", "id_tipoDocumento", 6, "subtipoDocumento", f_str_unico("SalAgil"), "prefijo", "SAG", "consecutivo", 1)
-            f_int_insertar("doc_flujoDocumento", "flujoDocumento", "Alquiler a salida", "id_subtipoDocumento_origen", l_int_subtipo, "id_subtipoDocumento_destino", l_int_salida)
-            Dim l_str_cliente As String = f_str_unico("ClienteAgil")
-            Dim l_int_cliente As Integer = f_int_insertar("ter_tercero", "tercero", l_str_cliente, "esCliente", 1, "id_estadoTercero", CInt(samm_logica.enu_estadoTercero.activo), "id_zona", 0)
-            Dim l_str_obra As String = f_str_unico("ObraAgil")
-            Dim l_int_obra As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_int_cliente, "sucursal", l_str_obra, "sucursal_codigo", l_str_obra, "paraAlquiler", 0, "id_sucursal", 0, "id_zona", 0)
-            Dim l_str_adicional As String = f_str_unico("Montaje")
-            Dim l_int_adicional As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_adicional, "precioVenta", 30000, "id_tipoCatalogo", CInt(samm_logica.enu_tipoCatalogo.Otro), "id_familia", 0, "id_subTipoCatalogo", 0)
-            s_insertarConId("cat_catalogo.otro", l_int_adicional, "periodoAlquiler", 0, "catalogo.otro", l_str_adicional)
-            Const RUTA As String = "/forms/alq/despachoagil.aspx"
-
-            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Dim l_str_html As String = l_obj.f_str_get(RUTA)
-                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_cliente", CStr(l_int_cliente), l_str_cliente, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
-                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_sucursal", CStr(l_int_obra), l_str_obra, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
-                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_subtipo", CStr(l_int_subtipo), l_str_subtipo, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
-                Dim l_str_buscar As String = f_str_nombreControl(l_str_html, "bus_adicional$imb_buscar")
-                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
-                    {f_str_nombreControl(l_str_html, "bus_adicional$txt_busqueda"), l_str_adicional}, {l_str_buscar & ".x", "2"}, {l_str_buscar & ".y", "2"}}))
-                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$btn_guardar")
-                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
-                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "elementosrepadicero")), "el adicional en 0 no se rechaza")
-                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
-                    {f_str_nombreControl(l_str_html, "grd_detalle$ctl02$txt_cantidad"), "2"}, {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
-                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
-            End Using
-
-            Assert.Equal("2|30000", CStr(f_obj_escalar("SELECT CONCAT(i.cantidadPlaneado, '|', i.valorUnitarioPlaneado) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_subtipo, l_int_adicional)))
-            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM doc_itemDocumento i INNER JOIN doc_documento d ON d.id = i.id_documento WHERE d.id_subtipoDocumento = @p0 AND i.id_catalogo = @p1", l_int_salida, l_int_adicional)))
         End Sub
 
         ''' <summary>
