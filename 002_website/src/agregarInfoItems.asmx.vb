@@ -96,7 +96,7 @@ Public Class agregarInfoItems
                 If Not t_dtr.Table.Columns.Contains("id_sucursal") Then
                     t_dtr.Table.Columns.Add("id_sucursal")
                 End If
-                If t_dtr("id_sucursal") Is Nothing Or f_bol_esDBNULL(t_dtr("id_sucursal").GetType) Or t_dtr("id_sucursal") = "" Then
+                If t_dtr("id_sucursal") Is Nothing OrElse f_bol_esDBNULL(t_dtr("id_sucursal").GetType) OrElse t_dtr("id_sucursal") = "" Then
                     Dim t_dtt_sucursal As DataTable = ter_sucursal.f_dttter_sucursales("id_tercero = " & t_dtt_tercero.Rows(0)("id"), "", "id, sucursal_codigo, gen_zona_zona_codigo", m_str_eid)
                     If t_dtt_sucursal.Rows.Count = 1 Then
                         t_dtr("id_sucursal") = t_dtt_sucursal.Rows(0)("sucursal_codigo")
@@ -109,7 +109,7 @@ Public Class agregarInfoItems
                 If Not t_dtr.Table.Columns.Contains("id_zona") Then
                     t_dtr.Table.Columns.Add("id_zona")
                 End If
-                If t_dtr("id_zona") Is Nothing Or f_bol_esDBNULL(t_dtr("id_zona").GetType) Or t_dtr("id_zona") = "" Then
+                If t_dtr("id_zona") Is Nothing OrElse f_bol_esDBNULL(t_dtr("id_zona").GetType) OrElse t_dtr("id_zona") = "" Then
                     If t_dtr("id_sucursal") <> "" And t_str_gen_zona_zona_codigo <> "" Then
                         t_dtr("id_zona") = t_str_gen_zona_zona_codigo
                     ElseIf t_dtr("id_sucursal") <> "" And t_str_gen_zona_zona_codigo = "" Then
@@ -129,7 +129,7 @@ Public Class agregarInfoItems
                     Dim t_equ_equipoCreado As equ_equipo = New equ_equipo(CInt(t_str_res1), m_int_idUsuario)
                     Dim t_equ_trazabilidad As equ_trazabilidad = New equ_trazabilidad(m_int_idUsuario)
                     With t_equ_trazabilidad
-                        If t_equ_equipoCreado.a_dat_ultimaLectura_fh <= #01/01/1900# Then
+                        If t_equ_equipoCreado.a_dat_ultimaLectura_fh > #01/01/1900# Then
                             .a_dat_fecha_ff = t_equ_equipoCreado.a_dat_ultimaLectura_fh
                         Else
                             .a_dat_fecha_ff = Now
@@ -157,14 +157,24 @@ Public Class agregarInfoItems
                     Dim t_cat_catalogo_equipo As New cat_catalogo_equipo(t_equ.a_int_id_catalogo_equipo, m_int_idUsuario)
                     Dim t_ter_tercero As DataTable = ter_tercero.f_dttter_terceros("tercero_codigo='" & f_str_textoSql(t_dtr("id_tercero")) & "'", "", "id", m_str_eid)
                     Dim t_ter_sucursal As DataTable = ter_sucursal.f_dttter_sucursales("sucursal_codigo='" & f_str_textoSql(t_dtr("id_sucursal")) & "'", "", "id", m_str_eid)
+                    If t_ter_tercero.Rows.Count = 0 Then
+                        Return "No existe el id_tercero = " & t_dtr("id_tercero")
+                    End If
+                    If t_ter_sucursal.Rows.Count = 0 Then
+                        Return "Fallo no existe la id_sucursal = " & t_dtr("id_sucursal")
+                    End If
+                    Dim t_str_resMov As String = ""
                     If t_cat_catalogo_equipo.a_bol_manejaHorometro Then
                         If t_dtr.Table.Columns.Contains("horometroActual") And t_dtr.Table.Columns.Contains("ultimaLectura_fh") Then
-                            f_str_registrarMovimientoHaciaSucursal(t_equ, CInt(t_ter_tercero.Rows(0)("id")), CInt(t_ter_sucursal.Rows(0)("id")), 0, CDate(t_dtr("ultimaLectura_fh")), "", m_int_idUsuario, CDbl(t_dtr("horometroActual")), 0, 0)
+                            t_str_resMov = f_str_registrarMovimientoHaciaSucursal(t_equ, CInt(t_ter_tercero.Rows(0)("id")), CInt(t_ter_sucursal.Rows(0)("id")), 0, CDate(t_dtr("ultimaLectura_fh")), "", m_int_idUsuario, CDbl(t_dtr("horometroActual")), 0, 0)
                         Else
                             Return "datosIncompletos"
                         End If
                     Else
-                        f_str_registrarMovimientoHaciaSucursal(t_equ, CInt(t_ter_tercero.Rows(0)("id")), CInt(t_ter_sucursal.Rows(0)("id")), 0, Now, "", m_int_idUsuario, 0, 0, 0)
+                        t_str_resMov = f_str_registrarMovimientoHaciaSucursal(t_equ, CInt(t_ter_tercero.Rows(0)("id")), CInt(t_ter_sucursal.Rows(0)("id")), 0, Now, "", m_int_idUsuario, 0, 0, 0)
+                    End If
+                    If t_str_resMov <> "" Then
+                        Return t_str_resMov
                     End If
                 Else
                     Return "datosIncompletos"
