@@ -235,12 +235,12 @@ Partial Class controles_general_calendario
         If a_bol_mostrarFestivos Then
             ' This runs after postback events, so the range follows the months finally shown. It
             ' also runs before Render, where DayRender reads the table. For January to April 2024
-            ' it asks for fecha_ff from 1 January 2024 up to, but not including, 28 April 2024.
+            ' it asks for fecha_ff from 1 January 2024 up to, but not including, 1 May 2024.
             ' The table is not kept in view state, so it is reloaded on each request.
             m_dtt_festivos = gen_diaFestivo.f_dttgen_diaFestivos("fecha_ff>=" & _
                                                                      Quavavan.f_str_fechaBD(New DateTime(cld_1.VisibleDate.Year, cld_1.VisibleDate.Month, 1)) & _
                                                                      " and fecha_ff<" & _
-                                                                     Quavavan.f_str_fechaBD(New DateTime(cld_4.VisibleDate.Year, cld_4.VisibleDate.Month, 28)), _
+                                                                     Quavavan.f_str_fechaBD(New DateTime(cld_4.VisibleDate.Year, cld_4.VisibleDate.Month, 1).AddMonths(1)), _
                                                                  "fecha_ff", "fecha_ff,diaFestivo", web.f_str_empresaActual("gen_diafestivo"))
         End If
     End Sub
@@ -258,8 +258,8 @@ Partial Class controles_general_calendario
         seleccion.Clear()
         ' Weeks run Monday to Sunday. For a Wednesday (DayOfWeek 3) the offsets run from -2 to 4,
         ' which covers Monday through Sunday of the same week.
-        Dim int_primerDia As Integer = (0 - p_dat_fecha.DayOfWeek) + 1
-        Dim int_ultimoDia As Integer = (7 - p_dat_fecha.DayOfWeek)
+        Dim int_primerDia As Integer = 0 - ((p_dat_fecha.DayOfWeek + 6) Mod 7)
+        Dim int_ultimoDia As Integer = int_primerDia + 6
         For int_indice = int_primerDia To int_ultimoDia
             seleccion.Add(p_dat_fecha.AddDays(int_indice))
         Next

@@ -56,7 +56,7 @@ Namespace sitio_pruebas.seguimiento
             Dim l_int_tecnico As Integer = f_int_tecnico()
             f_obj_sql("update seg_usuario set id_cargo = @c where id = @id", "@id", l_int_tecnico,
                       "@c", f_int_insertar("insert into seg_cargo(eid, uid, active, cargo, esTecnico) values ('01', '', 1, 'técnico', 1)"))
-            Dim l_int_prog As Integer = f_int_programacion(l_int_tecnico, Today.AddDays(1 - Today.DayOfWeek).AddHours(9), 2, 2)
+            Dim l_int_prog As Integer = f_int_programacion(l_int_tecnico, Today.AddDays(-((Today.DayOfWeek + 6) Mod 7)).AddHours(9), 2, 2)
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
                 Dim l_str_html As String = l_obj.f_str_get("/forms/seg/asignarTurnos.aspx")
                 Assert.Matches("<td id=""[^""]*td_" & l_int_prog & """[^>]*rowspan=""2""", l_str_html)

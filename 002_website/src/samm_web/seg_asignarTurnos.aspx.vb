@@ -1867,8 +1867,8 @@ Partial Class forms_seg_asignarTurnos
 
         If Session("samm_fechaProgramacion") Is Nothing Then
             If p_bol_iniciarControles Then
-                t_dat_fecha = Now.Date.AddDays(-Now.DayOfWeek + 1)
-                Session("samm_fechaProgramacion") = Now.Date.AddDays(-Now.DayOfWeek + 1)
+                t_dat_fecha = Now.Date.AddDays(-((Now.DayOfWeek + 6) Mod 7))
+                Session("samm_fechaProgramacion") = Now.Date.AddDays(-((Now.DayOfWeek + 6) Mod 7))
             Else
                 t_dat_fecha = Calendario4meses1.a_dat_fechaSeleccionada
             End If
