@@ -59,6 +59,8 @@ Partial Class controles_cnt_pop_cargarVisitas
         ' rebuilt from a different sheet.
         If txtLog.Text = "" Then
             txt_hoja.ReadOnly = True
+        Else
+            Exit Sub
         End If
 
         ' s_marcarDrops lists the columns of m_dtt_archivo, so the sheet has to be loaded before

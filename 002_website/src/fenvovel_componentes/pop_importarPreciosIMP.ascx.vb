@@ -32,7 +32,7 @@ Partial Class controles_cat_pop_importarPreciosIMP
     End Sub
     Protected Sub imbAceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbAceptar.Click
         txtLog.Text = samm_web.web.f_str_subirArchivo(m_str_nombreArchivo, ful_archivo.PostedFile, "*")
-        cargarDrops()
+        If txtLog.Text = "" Then cargarDrops()
         ' The sheet name is locked only when both the upload and the sheet load reported nothing.
         If txtLog.Text = "" Then
             txt_hoja.ReadOnly = True

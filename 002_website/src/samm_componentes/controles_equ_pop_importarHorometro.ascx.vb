@@ -97,7 +97,7 @@ Partial Public Class controles_equ_pop_importarHorometro
 
         txtLog.Text = web.f_str_subirArchivo(m_str_nombreArchivo, ful_archivo.PostedFile, "*")
 
-        cargarDrops()
+        If txtLog.Text = "" Then cargarDrops()
 
         ' The sheet name is locked after a successful upload because the column lists were read
         ' from that sheet.
