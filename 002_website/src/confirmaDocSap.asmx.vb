@@ -165,6 +165,7 @@ Public Class confirmaDocSap
             If p_dts_datos.Tables(2).Columns.Contains("fechaGarantia") And p_dts_datos.Tables(0).Columns.Contains("cardCode") And p_dts_datos.Tables(0).Columns.Contains("subTipoDocumento") And p_dts_datos.Tables(2).Columns.Contains("itemCode") And p_dts_datos.Tables(2).Columns.Contains("docEntry") And p_dts_datos.Tables(2).Columns.Contains("serial") Then
                 For Each fila As DataRow In p_dts_datos.Tables(2).Rows
                     'datos generales
+                    p_str_equipoNombre = ""
                     p_str_equipoSerial = fila.Item("serial")
                     p_str_equipoCodigo = fila.Item("itemCode")
                     p_str_tercero = p_dts_datos.Tables(0).Rows(0).Item("cardCode")
@@ -291,7 +292,9 @@ Public Class confirmaDocSap
                 p_int_idRQ = Documento.f_int_idDocXnumero(p_dts_datos.Tables(0).Rows(0).Item("docSAMM"), m_str_eid)
                 If p_int_idRQ > 0 Then
                     objDocumento = New doc_documento(p_int_idRQ, m_int_idUsuario)
-                    If objDocumento.a_int_id_tipodocumento = enu_tipoDocumento.requisicion Then
+                    If objDocumento.a_int_id_tipodocumento = enu_tipoDocumento.requisicion And Not p_dts_datos.Tables(1).Columns.Contains("costo") Then
+                        p_str_resultado = "CamposIncorrectos"
+                    ElseIf objDocumento.a_int_id_tipodocumento = enu_tipoDocumento.requisicion Then
                         Dim dtt_datosTabla As DataTable = f_dtt_datosTabla(p_dts_datos.Tables(1), p_int_idRQ, p_int_idBodega)
                         p_str_resultado = Documento.f_str_entregarRQ(p_int_idRQ, 7, dtt_datosTabla, p_int_idBodega, m_int_idUsuario, m_str_eid, m_str_uid)
                         If p_str_resultado = "" Then p_str_resultado &= f_str_calculaCostoPorLinea(p_int_idRQ, p_dts_datos.Tables(1))
@@ -316,7 +319,7 @@ Public Class confirmaDocSap
         Dim objItemRQ As doc_itemDocumento
         Dim result As String = ""
         For Each fila As DataRow In p_dtt_lineasSAP.Rows
-            dtv_itemsRQ.RowFilter = "cat_catalogo_codigoInventario='" & fila.Item("itemCode") & "'"
+            dtv_itemsRQ.RowFilter = "cat_catalogo_codigoInventario='" & Replace(fila.Item("itemCode").ToString, "'", "''") & "'"
             If dtv_itemsRQ.Count > 0 Then
                 objItemRQ = New doc_itemDocumento(dtv_itemsRQ(0).Item("id"), 0)
                 objItemRQ.a_dbl_costoEjecutado += objItemRQ.a_dbl_cantidadEjecutado * fila.Item("costo")
@@ -453,6 +456,7 @@ Public Class confirmaDocSap
 
                     tablaGenerica = p_dts_datos.Tables(1)
                     p_str_resultado &= cotizacion.f_strInsertar(m_str_uid, m_str_eid, Nothing)
+                    If p_str_resultado = "" Then
                     For Each fila In tablaGenerica.Rows
                         Dim obj_itemCotizacion As New doc_itemDocumento(m_int_idUsuario)
                         obj_itemCotizacion.a_int_id_documento = cotizacion.a_int_id
@@ -483,6 +487,7 @@ Public Class confirmaDocSap
 
                         p_str_resultado &= obj_itemCotizacion.f_strInsertar(m_str_uid, m_str_eid, Nothing)
                     Next fila
+                    End If
                 Else
                     p_str_resultado = "No existen solicitudes de alquiler SAA configurados"
                 End If
@@ -520,7 +525,8 @@ Public Class confirmaDocSap
                                 dtt_estadoDestinoOT = doc_estadoTipoDocumento.f_dttdoc_estadoTipoDocumentos("estadoTipoDocumento_codigo='CHA' and id_tipodocumento=" & enu_tipoDocumento.orden_de_trabajo, "", "id", m_str_eid)
                                 If dtt_estadoDestinoOT.Rows.Count > 0 Then
                                     Dim eqOT As New equ_equipo(dtt_equipo.Rows(0).Item("id"), m_int_idUsuario)
-                                    Equipo.f_str_registrarInstalacionOTraslado(eqOT, dtt_sucursalCHATARRA.Rows(0).Item("id_tercero"), dtt_sucursalCHATARRA.Rows(0).Item("id"), dtt_documentoOT.Rows(0).Item("id"), p_dts_equipo.Tables(0).Rows(0).Item("DocDate"), p_dts_equipo.Tables(0).Rows(0).Item("docEntry"), m_int_idUsuario, eqOT.a_dbl_horometroActual, m_str_uid, m_str_eid, False, False)
+                                    Dim p_str_resTraslado As String = Equipo.f_str_registrarInstalacionOTraslado(eqOT, dtt_sucursalCHATARRA.Rows(0).Item("id_tercero"), dtt_sucursalCHATARRA.Rows(0).Item("id"), dtt_documentoOT.Rows(0).Item("id"), p_dts_equipo.Tables(0).Rows(0).Item("DocDate"), p_dts_equipo.Tables(0).Rows(0).Item("docEntry"), m_int_idUsuario, eqOT.a_dbl_horometroActual, m_str_uid, m_str_eid, False, False)
+                                    If p_str_resTraslado <> "" Then Return p_str_resTraslado
                                     Dim objDoc As New doc_documento(dtt_documentoOT.Rows(0).Item("id"), m_int_idUsuario)
                                     Dim p_int_idEstado As Integer = dtt_estadoDestinoOT.Rows(0).Item("id")
                                 Else
