@@ -17,7 +17,9 @@ Public Class consultarInfo
         If Not p_str_filtro.Equals("") Then
             v_str_columnas = samm_logica.Aplicacion.f_str_todasColumnas(p_str_tabla, False, True)
             Dim v_dtt_dato As DataTable = f_dtt_consultar(p_str_tabla, p_str_filtro, v_str_columnas)
-            v_str_rsp = v_dtt_dato.DataSet.GetXml()
+            If v_dtt_dato IsNot Nothing AndAlso v_dtt_dato.DataSet IsNot Nothing Then
+                v_str_rsp = v_dtt_dato.DataSet.GetXml()
+            End If
         Else
             v_str_rsp = samm_logica.Aplicacion.f_str_textoRecurso("res_mensaje", "nitVacio")
         End If
@@ -289,7 +291,7 @@ Public Class consultarInfo
             Case "gas_gasto"
                 v_objt_rsp = New capadatos.samm_datos.gas_gasto(p_int_id, p_int_idUsuario)
             Case "gas_tipoGasto"
-                v_objt_rsp = New capadatos.samm_datos.gas_gasto(p_int_id, p_int_idUsuario)
+                v_objt_rsp = New capadatos.samm_datos.gas_tipoGasto(p_int_id, p_int_idUsuario)
             Case "gen_accesosSamm"
                 v_objt_rsp = New capadatos.samm_datos.gen_accesosSamm(p_int_id, p_int_idUsuario)
             Case "gen_archivo"
@@ -471,6 +473,10 @@ Public Class consultarInfo
 
         Dim v_int_rsp As Integer = -1
         Dim v_dtt_dato As DataTable = Nothing
+        If p_str_campoBusqueda Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(p_str_campoBusqueda, "^[A-Za-z0-9_.\[\]]+$") Then
+            Return v_int_rsp
+        End If
+
         Dim v_type_table As Type = Reflection.Assembly.GetAssembly(GetType(capadatos.samm_datos.cat_atributo)).GetType("capadatos.samm_datos." & p_str_tabla.Replace(".", "_"))
 
         If v_type_table IsNot Nothing Then
