@@ -23,9 +23,8 @@ Partial Public Class docsFenvovel
         t_obj_documento.a_bol_active = True
         Dim t_str_verificar As String = ""
 
-        ' This line and every lookup up to the Try run outside the handler. An empty header table,
-        ' or a priority code with no match (Rows(0) below), throws to the caller instead of
-        ' returning a message.
+        ' This line and every lookup up to the Try run outside the handler. An empty header table
+        ' throws to the caller instead of returning a message.
         Dim t_row As DataRow = p_dts.Tables(0).Rows(0)
 
         ' IIf evaluates both branches, so f_int_buscarValor is called even when prefijo is empty.
@@ -41,8 +40,12 @@ Partial Public Class docsFenvovel
         t_obj_documento.a_str_prefijo = New doc_subtipoDocumento(t_obj_documento.a_int_id_subtipoDocumento, 1).a_str_prefijo
 
         ' Only active priorities of document type 3 are searched. An empty code gives priority 0.
-        t_obj_documento.a_int_id_prioridadDocumento = If(t_row("prioridadDocumento").ToString() <> "",
-                                                        f_dtt_consultar("doc_prioridadDocumento", "id_tipoDocumento=" & 3 & " and active=1 and prioridadDocumento_codigo='" & t_row("prioridadDocumento").ToString().Replace("'", "''") & "'", "id").Rows(0)("id"), 0)
+        Try
+            t_obj_documento.a_int_id_prioridadDocumento = If(t_row("prioridadDocumento").ToString() <> "",
+                                                            f_dtt_consultar("doc_prioridadDocumento", "id_tipoDocumento=" & 3 & " and active=1 and prioridadDocumento_codigo='" & t_row("prioridadDocumento").ToString().Replace("'", "''") & "'", "id").Rows(0)("id"), 0)
+        Catch ex As Exception
+            Return "No se inserto documento y detalle: " & ex.Message
+        End Try
 
         t_obj_documento.a_int_id_tercero_cliente = If(t_row("tercero_cliente").ToString() <> "",
                                                  Me.f_int_buscarValor("tercero_codigo", t_row("tercero_cliente"), "ter_tercero"), 0)
@@ -246,17 +249,16 @@ Partial Public Class docsFenvovel
 
 
                 'ITEMDOCUMENTO
-                If t_row.Table.Columns.Contains("itemDocumento") Then
-                    t_obj_item.a_str_itemDocumento = IIf(t_row("itemDocumento").ToString() <> "",
-                                                        t_row("itemDocumento"), 0)
+                If t_row.Table.Columns.Contains("itemDocumento") AndAlso t_row("itemDocumento").ToString() <> "" Then
+                    t_obj_item.a_str_itemDocumento = t_row("itemDocumento")
                 Else
-                    t_obj_item.a_str_itemDocumento = ""
+                    t_obj_item.a_str_itemDocumento = If(t_obj_item.a_str_itemDocumento, "")
                 End If
 
                 'ITEMDOCUMENTO_CODIGO
                 If t_row.Table.Columns.Contains("itemDocumento_codigo") Then
                     t_obj_item.a_str_itemDocumento_codigo = IIf(t_row("itemDocumento_codigo").ToString() <> "",
-                                                        t_row("itemDocumento_codigo"), 0)
+                                                        t_row("itemDocumento_codigo"), "")
                 Else
                     t_obj_item.a_str_itemDocumento_codigo = ""
                 End If
@@ -345,7 +347,7 @@ Partial Public Class docsFenvovel
 
                 If t_row.Table.Columns.Contains("detalle") Then
                     t_obj_item.a_str_detalle = If(t_row("detalle").ToString() <> "",
-                                                  t_row("detalle"), 0)
+                                                  t_row("detalle"), "")
                 End If
 
                 t_str_result &= t_obj_item.f_strInsertar(m_str_uid, m_str_eid, Nothing)
@@ -356,7 +358,7 @@ Partial Public Class docsFenvovel
                     Dim t_conf As samcore.IConfiguracion = samcore.FabricaConfiguracion.f_obj_obtenerconfiguracion()
                     Dim t_int_idEquipo As Integer = 0
                     If t_row.Table.Columns.Contains("id_equipo") Then
-                        Dim t_dtt_equipo As DataTable = equ_equipo.f_dttequ_equipos(" active = 1 and equipo_serial = '" & t_row("id_equipo").ToString().Replace("'", "''") & "'", "", "", "01")
+                        Dim t_dtt_equipo As DataTable = equ_equipo.f_dttequ_equipos(" active = 1 and equipo_serial = '" & t_row("id_equipo").ToString().Replace("'", "''") & "'", "", "", m_str_eid)
                         ' Equipment is taken only when exactly one active serial matches. No match
                         ' or several matches leave 0.
                         If t_dtt_equipo.Rows.Count = 1 Then
