@@ -17,8 +17,8 @@ Partial Public Class docsSamm
 
     'metodo para crear alquiler
     Private Function crearAlquiler(ByVal t_dts_origen As DataSet) As String
-        ' Creates a rental for each row of the first table. An empty result means no check has
-        ' failed yet, so each step runs only while the result is still empty.
+        ' Checks each row of the first table, then creates the rental once. An empty result means
+        ' no check has failed yet, so each step runs only while the result is still empty.
         Dim r_str_resultado As String = ""
         For Each t_drw_row As DataRow In t_dts_origen.Tables(0).Rows
             ' When a second table is present, it holds the document detail and is checked before
@@ -53,17 +53,16 @@ Partial Public Class docsSamm
             If r_str_resultado = "" Then
                 r_str_resultado = f_Str_validarCamposVaciosAlquiler(t_drw_row)
             End If
-            If r_str_resultado = "" Then
-                ' This receives the whole data set, not just the current row.
-                r_str_resultado = f_str_crearAlquiler(t_dts_origen)
-            End If
 
-            ' A result containing "|" lets the next row run. Anything else, such as a faltaDatos
-            ' message, ends the loop and is returned.
-            If Not r_str_resultado.Contains("|") Then
+            ' Any message, such as faltaDatos, ends the loop and is returned.
+            If r_str_resultado <> "" Then
                 Exit For
             End If
         Next
+        If r_str_resultado = "" AndAlso t_dts_origen.Tables(0).Rows.Count > 0 Then
+            ' This receives the whole data set and creates one rental from its first row.
+            r_str_resultado = f_str_crearAlquiler(t_dts_origen)
+        End If
         Return r_str_resultado
     End Function
 
@@ -79,7 +78,6 @@ Partial Public Class docsSamm
         If Me.m_int_idUsuario > 0 Then
             t_int_idUsuario = m_int_idUsuario
         End If
-        Dim t_seg_usuario As New seg_usuario(1, 0)
         'llenar datos del detalle
         Dim t_drw_rowAtributo As DataRow
         For Each t_drw_rowAtributo In p_dtt_tablaAtributos.Rows
@@ -109,7 +107,7 @@ Partial Public Class docsSamm
             If p_dtt_tablaAtributos.Columns.Contains("documentoAtributo_codigo") Then
                 t_docDocumentoAtributo.a_str_documentoAtributo = t_drw_rowAtributo("documentoAtributo_codigo")
             End If
-            r_str_resultado = r_str_resultado & t_docDocumentoAtributo.f_strInsertar(t_seg_usuario.f_str_getUid, t_seg_usuario.f_str_getEid, Nothing)
+            r_str_resultado = r_str_resultado & t_docDocumentoAtributo.f_strInsertar(m_str_uid, m_str_eid, Nothing)
         Next
         Return r_str_resultado
     End Function
@@ -150,9 +148,13 @@ Partial Public Class docsSamm
         ' The prefix comes from the chosen subtype record, so this line must follow both subtype
         ' steps.
         t_docDocumentoSolicitud.a_str_prefijo = New doc_subtipoDocumento(t_docDocumentoSolicitud.a_int_id_subtipoDocumento, 1).a_str_prefijo
-        ' If is used rather than IIf, so the query runs only for a non-empty code. A code with no
-        ' active solicitud priority returns no rows, and Rows(0) then throws outside the Try.
-        t_docDocumentoSolicitud.a_int_id_prioridadDocumento = If(t_drw_rowRegistro("prioridadDocumento").ToString <> "", f_dtt_consultar("doc_prioridadDocumento", "id_tipoDocumento=" & enu_tipoDocumento.solicitud & " and active=1 and prioridadDocumento_codigo='" & t_drw_rowRegistro("prioridadDocumento").ToString.Replace("'", "''") & "'", "id").Rows(0)("id"), 0)
+        ' The query runs only for a non-empty code. A code with no active solicitud priority
+        ' leaves priority 0.
+        t_docDocumentoSolicitud.a_int_id_prioridadDocumento = 0
+        If t_drw_rowRegistro("prioridadDocumento").ToString <> "" Then
+            Dim dtt_prioridad As DataTable = f_dtt_consultar("doc_prioridadDocumento", "id_tipoDocumento=" & enu_tipoDocumento.solicitud & " and active=1 and prioridadDocumento_codigo='" & t_drw_rowRegistro("prioridadDocumento").ToString.Replace("'", "''") & "'", "id")
+            If dtt_prioridad.Rows.Count > 0 Then t_docDocumentoSolicitud.a_int_id_prioridadDocumento = dtt_prioridad.Rows(0)("id")
+        End If
         ' These columns, through medioSolicitud, are read without a column check and must be
         ' present in every request.
         t_docDocumentoSolicitud.a_str_motivoServicio = t_drw_rowRegistro("motivoServicio")
@@ -246,14 +248,18 @@ Partial Public Class docsSamm
                 t_docDocumento = New doc_documento(t_docDocumentoSolicitud.a_int_id, t_int_idUsuario)
                 ' Success returns the prefix, number and id. For prefix ABC, number 15 and id 842
                 ' the result is "OK|ABC-15|842".
-                r_str_resultado = "OK|" & t_docDocumento.a_str_prefijo & "-" & t_docDocumento.a_int_documento_numero & "|" & t_docDocumento.a_int_id
+                If r_str_resultado = "" Then
+                    r_str_resultado = "OK|" & t_docDocumento.a_str_prefijo & "-" & t_docDocumento.a_int_documento_numero & "|" & t_docDocumento.a_int_id
+                Else
+                    r_str_resultado = "No se inserto detalle: " & r_str_resultado
+                End If
             Else
                 r_str_resultado = "No se inserto detalle: " & r_str_resultado
             End If
         Catch ex As Exception
             ' This also covers the history and detail steps. An exception after a successful
             ' insert returns this error text even though the document already exists.
-            r_str_resultado = "No se inserto detalle: " & r_str_resultado
+            r_str_resultado = "No se inserto detalle: " & r_str_resultado & ex.Message
         End Try
         Return r_str_resultado
     End Function
