@@ -40,7 +40,11 @@ Partial Public Class docsSamm
         ' The prefix depends on the subtype resolved above, so this must stay after both subtype
         ' checks.
         o_doc.a_str_prefijo = CType(New doc_subtipoDocumento(o_doc.a_int_id_subtipoDocumento, 1), doc_subtipoDocumento).a_str_prefijo
-        o_doc.a_int_id_prioridadDocumento = IIf(row_cabecera("prioridadDocumento").ToString <> "", f_dtt_consultar("doc_prioridadDocumento", "id_tipoDocumento=" & enu_subtipoDocumento.Cotizacion & " and active=1 and prioridadDocumento_codigo='" & row_cabecera("prioridadDocumento").ToString.Replace("'", "''") & "'", "id").Rows(0)("id"), 0)
+        o_doc.a_int_id_prioridadDocumento = 0
+        If row_cabecera("prioridadDocumento").ToString <> "" Then
+            Dim dtt_prioridad As DataTable = f_dtt_consultar("doc_prioridadDocumento", "id_tipoDocumento=" & enu_subtipoDocumento.Cotizacion & " and active=1 and prioridadDocumento_codigo='" & row_cabecera("prioridadDocumento").ToString.Replace("'", "''") & "'", "id")
+            If dtt_prioridad.Rows.Count > 0 Then o_doc.a_int_id_prioridadDocumento = dtt_prioridad.Rows(0)("id")
+        End If
         o_doc.a_int_id_tercero_cliente = IIf(row_cabecera("tercero_cliente").ToString <> "", f_int_buscarValor("tercero_codigo", row_cabecera("tercero_cliente"), "ter_tercero"), 0)
         If row_cabecera.Table.Columns.Contains("sucursal") Then
             o_doc.a_int_id_sucursal = IIf(row_cabecera("sucursal").ToString <> "", f_int_buscarValor("sucursal_codigo", row_cabecera("sucursal"), "ter_sucursal"), 0)
@@ -194,8 +198,8 @@ Partial Public Class docsSamm
                 End If
             End If
         Catch ex As Exception
-            ' The exception text is dropped; only text collected before the failure is returned.
-            str_resultado = "No se inserto detalle: " & str_resultado
+            ' The exception text follows any text collected before the failure.
+            str_resultado = "No se inserto detalle: " & str_resultado & ex.Message
         End Try
 
         Return str_resultado
@@ -380,7 +384,7 @@ Partial Public Class docsSamm
                 End If
             End If
         Catch ex As Exception
-            str_resultado = "No se inserto detalle: " & str_resultado
+            str_resultado = "No se inserto detalle: " & str_resultado & ex.Message
         End Try
         Return str_resultado
     End Function
