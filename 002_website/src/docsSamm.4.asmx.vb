@@ -53,14 +53,14 @@ Partial Public Class docsSamm
 
             If l_obj_itemDocumento.a_int_id_catalogo <> 0 Then
 
-                If l_dtr_data.Table.Columns.Contains("itemDocumento") Then
-                    l_obj_itemDocumento.a_str_itemDocumento = IIf(l_dtr_data("itemDocumento").ToString <> "", l_dtr_data("itemDocumento"), 0)
+                If l_dtr_data.Table.Columns.Contains("itemDocumento") AndAlso l_dtr_data("itemDocumento").ToString <> "" Then
+                    l_obj_itemDocumento.a_str_itemDocumento = l_dtr_data("itemDocumento")
                 Else
-                    l_obj_itemDocumento.a_str_itemDocumento = ""
+                    l_obj_itemDocumento.a_str_itemDocumento = If(l_obj_itemDocumento.a_str_itemDocumento, "")
                 End If
 
                 If l_dtr_data.Table.Columns.Contains("itemDocumento_codigo") Then
-                    l_obj_itemDocumento.a_str_itemDocumento_codigo = IIf(l_dtr_data("itemDocumento_codigo").ToString <> "", l_dtr_data("itemDocumento_codigo"), 0)
+                    l_obj_itemDocumento.a_str_itemDocumento_codigo = IIf(l_dtr_data("itemDocumento_codigo").ToString <> "", l_dtr_data("itemDocumento_codigo"), "")
                 Else
                     l_obj_itemDocumento.a_str_itemDocumento_codigo = ""
                 End If
@@ -84,7 +84,7 @@ Partial Public Class docsSamm
                 End If
 
                 If l_dtr_data.Table.Columns.Contains("cantidad") Then
-                    l_obj_itemDocumento.a_dbl_cantidadPlaneado = IIf(l_dtr_data("cantidad").ToString <> "", CDbl(l_dtr_data("cantidad")), 0)
+                    l_obj_itemDocumento.a_dbl_cantidadPlaneado = If(l_dtr_data("cantidad").ToString <> "", CDbl(l_dtr_data("cantidad")), 0)
                 Else
                     l_obj_itemDocumento.a_dbl_cantidadPlaneado = 0
                 End If
@@ -93,7 +93,7 @@ Partial Public Class docsSamm
                 ' rate below.
                 Dim l_obj_catalogo As New samm_datos.cat_catalogo(l_obj_itemDocumento.a_int_id_catalogo)
                 If l_dtr_data.Table.Columns.Contains("valorUnitario") Then
-                    l_obj_itemDocumento.a_dbl_valorUnitarioPlaneado = IIf(l_dtr_data("valorUnitario").ToString <> "", CDbl(l_dtr_data("valorUnitario")), 0)
+                    l_obj_itemDocumento.a_dbl_valorUnitarioPlaneado = If(l_dtr_data("valorUnitario").ToString <> "", CDbl(l_dtr_data("valorUnitario")), 0)
                 Else
                     ' Without a valorUnitario column, a price is computed only for output-type
                     ' documents. For other types, the unit price is not set here.
@@ -211,20 +211,20 @@ Partial Public Class docsSamm
 
             If l_dtr_data("prioridadDocumento").ToString <> "" Then
                 Dim l_dtt_prioridadDocumento As DataTable = f_dtt_consultar(GetType(doc_prioridadDocumento).Name, "id_tipoDocumento=" & enu_tipoDocumento.ordenServicio & " and active=1 and prioridadDocumento_codigo='" & l_dtr_data("prioridadDocumento").ToString.Replace("'", "''") & "'", "id")
-                l_obj_documento_alquiler.a_int_id_prioridadDocumento = l_dtt_prioridadDocumento.Rows(0).Item("id")
+                l_obj_documento_alquiler.a_int_id_prioridadDocumento = If(l_dtt_prioridadDocumento.Rows.Count > 0, l_dtt_prioridadDocumento.Rows(0).Item("id"), 0)
             Else
                 l_obj_documento_alquiler.a_int_id_prioridadDocumento = 0
             End If
         End If
 
         ' This overrides prioridadDocumento when both columns are sent. The lookup only matches
-        ' active priorities of the service order type. An unknown code leaves no rows, and Rows(0)
-        ' throws.
+        ' active priorities of the service order type. An unknown code leaves no rows and
+        ' priority 0.
         If l_dtr_data.Table.Columns.Contains("prioridad") Then
 
             If l_dtr_data("prioridad").ToString <> "" Then
                 Dim l_dtt_prioridadDocumento As DataTable = f_dtt_consultar(GetType(doc_prioridadDocumento).Name, "id_tipoDocumento=" & enu_tipoDocumento.ordenServicio & " and active=1 and prioridadDocumento_codigo='" & l_dtr_data("prioridad").ToString.Replace("'", "''") & "'", "id")
-                l_obj_documento_alquiler.a_int_id_prioridadDocumento = l_dtt_prioridadDocumento.Rows(0).Item("id")
+                l_obj_documento_alquiler.a_int_id_prioridadDocumento = If(l_dtt_prioridadDocumento.Rows.Count > 0, l_dtt_prioridadDocumento.Rows(0).Item("id"), 0)
             Else
                 l_obj_documento_alquiler.a_int_id_prioridadDocumento = 0
             End If
@@ -267,7 +267,7 @@ Partial Public Class docsSamm
 
         If (l_dtt_Detalle.Columns.Contains("fecha_fh")) Then
             l_obj_documento_alquiler.a_dat_fecha_fh = l_dtr_data("fecha_fh")
-        Else
+        ElseIf Not l_dtt_Detalle.Columns.Contains("fecha") Then
             l_obj_documento_alquiler.a_dat_fecha_fh = Now()
         End If
 
