@@ -419,7 +419,7 @@ Partial Public Class docsSamm
                 End If
             End If
 
-            If r_str_mensaje = "" Then
+            If r_str_mensaje = "" AndAlso _dr_solicitud Is p_dts.Tables(0).Rows(p_dts.Tables(0).Rows.Count - 1) Then
                 r_str_mensaje = f_str_crearSolicitud(p_dts)
             End If
         Next

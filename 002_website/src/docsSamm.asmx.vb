@@ -48,6 +48,12 @@ Partial Public Class docsSamm
                 Me.m_int_idUsuario = obj_dtt.Rows(0).Item("id")
             End If
 
+            If Not obj_ds.Tables(m_enu_tabla.doc_documentoAtributo.ToString) Is Nothing Then
+                Dim str_msjAtributo As String = Me.f_Str_validarcamposAtributo(obj_ds.Tables(m_enu_tabla.doc_documentoAtributo.ToString).Columns)
+                If str_msjAtributo = "" Then str_msjAtributo = Me.f_Str_validarCamposVaciosAtributo(obj_ds.Tables(m_enu_tabla.doc_documentoAtributo.ToString))
+                If str_msjAtributo <> "" Then Return str_msjAtributo
+            End If
+
             Select Case True
 
                 Case obj_ds.Tables.Count = 1 Or (Not obj_ds.Tables(m_enu_tabla.usuario.ToString) Is Nothing And obj_ds.Tables.Count = 2)
@@ -72,7 +78,7 @@ Partial Public Class docsSamm
                                 str_resp = Me.f_Str_validarCamposVaciosSolicitud(r)
                             End If
 
-                            If str_resp = "" Then
+                            If str_resp = "" AndAlso r Is obj_ds.Tables(0).Rows(obj_ds.Tables(0).Rows.Count - 1) Then
                                 str_resp = Me.f_str_crearSolicitud(obj_ds)
                             End If
                         End If
@@ -98,7 +104,7 @@ Partial Public Class docsSamm
                         If obj_ds.Tables(0).TableName = m_enu_tabla.doc_documento_cotizacion.ToString Then
                             str_resp = Me.crearCotizacion(obj_ds)
                         End If
-                        If Not str_resp.Contains("|") Then Exit For
+                        If str_resp <> "" OrElse obj_ds.Tables(0).TableName <> m_enu_tabla.doc_documento_solicitud.ToString Then Exit For
                     Next
 
                 Case obj_ds.Tables.Count = 2 Or (Not obj_ds.Tables(m_enu_tabla.usuario.ToString) Is Nothing And obj_ds.Tables.Count = 3)
@@ -273,7 +279,8 @@ Partial Public Class docsSamm
         Try
             str_msjError = Me.p_str_comentarioDocumento(p_xml_dsDocSam.OuterXml)
         Catch ex As Exception
-            str_msjError = "ERROR|Convertir XML"
+            Log.s_escribirLog("ERROR|" & If(ex.InnerException IsNot Nothing, ex.InnerException.ToString, ex.ToString), "", HttpContext.Current.Server.MapPath("../../plantillas/logs/" & Now.Year & Format(Now.Month, "00") & Format(Now.Day, "00") & ".txt"), HttpContext.Current.Request.RawUrl, 0)
+            str_msjError = "ERROR|" & ex.Message
         End Try
 
         Return str_msjError
@@ -428,12 +435,13 @@ Partial Public Class docsSamm
 
             End If
 
-            If str_response = "" Then
-                str_response = Me.f_str_crearCotizacion(t_dts_origen)
-            End If
-            If Not str_response.Contains("|") Then Exit For
+            If str_response <> "" Then Exit For
 
         Next
+
+        If str_response = "" AndAlso t_dts_origen.Tables(0).Rows.Count > 0 Then
+            str_response = Me.f_str_crearCotizacion(t_dts_origen)
+        End If
 
         Return str_response
 
@@ -474,12 +482,13 @@ Partial Public Class docsSamm
                 str_response = Me.f_Str_validarCamposVaciosOT(r)
             End If
 
-            If str_response = "" Then
-                str_response = Me.f_str_crearOt(t_dts_origen)
-            End If
-            If Not str_response.Contains("|") Then Exit For
+            If str_response <> "" Then Exit For
 
         Next
+
+        If str_response = "" AndAlso t_dts_origen.Tables(0).Rows.Count > 0 Then
+            str_response = Me.f_str_crearOt(t_dts_origen)
+        End If
 
         Return str_response
 
@@ -523,11 +532,12 @@ Partial Public Class docsSamm
                 str_response = Me.f_Str_validarCamposVaciosEntrada(r)
             End If
 
-            If str_response = "" Then
-                str_response = Me.f_str_crearEntrada(t_dts_origen)
-            End If
-            If Not str_response.Contains("|") Then Exit For
+            If str_response <> "" Then Exit For
         Next
+
+        If str_response = "" AndAlso t_dts_origen.Tables(0).Rows.Count > 0 Then
+            str_response = Me.f_str_crearEntrada(t_dts_origen)
+        End If
 
         Return str_response
 
@@ -556,11 +566,12 @@ Partial Public Class docsSamm
             If str_response = "" Then
                 str_response = Me.f_Str_validarCamposVaciosSalida(r)
             End If
-            If str_response = "" Then
-                str_response = Me.f_str_crearSalida(t_dts_origen)
-            End If
-            If Not str_response.Contains("|") Then Exit For
+            If str_response <> "" Then Exit For
         Next
+
+        If str_response = "" AndAlso t_dts_origen.Tables(0).Rows.Count > 0 Then
+            str_response = Me.f_str_crearSalida(t_dts_origen)
+        End If
 
         Return str_response
 
@@ -575,11 +586,12 @@ Partial Public Class docsSamm
 
             str_response = Me.f_Str_validarCamposRequisicion(t_dts_origen.Tables(0).Columns)
 
-            If str_response = "" Then
-                str_response = Me.f_str_crearRequisicion(t_dts_origen)
-            End If
-            If Not str_response.Contains("|") Then Exit For
+            If str_response <> "" Then Exit For
         Next
+
+        If str_response = "" AndAlso t_dts_origen.Tables(0).Rows.Count > 0 Then
+            str_response = Me.f_str_crearRequisicion(t_dts_origen)
+        End If
 
         Return str_response
 
