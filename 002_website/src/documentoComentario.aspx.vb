@@ -122,7 +122,7 @@ Partial Public Class forms_doc_documentoComentario
             Str_filtro = "1=1 and active = 1 and id in (" & Str_Datos & ")"
             s_enlazarSeguimientosUrl(Str_filtro)
         ElseIf p_str_usuarioOriginal <> "" And CDbl(p_str_cerrada) = False And p_str_fecha = "" Then
-            rbl_cerradas.SelectedValue = 1
+            rbl_cerradas.SelectedValue = 0
             rbl_conrespuesta.SelectedValue = 0
             BusquedaAvanzada1.ValorSeleccionado = p_str_usuarioOriginal
             Str_filtro = "active = 1 and id_usuarioOriginal = " & CInt(p_str_usuarioOriginal) & " and cerrada = 0 and id_usuario <> " & CInt(p_str_usuarioOriginal) & " and id_usuario > 0"
@@ -192,7 +192,7 @@ Partial Public Class forms_doc_documentoComentario
             Next
             dtt_datosMiniatura.DefaultView.Sort = "id_documentoOrden desc, id_documentoComentario asc"
         End If
-        lbl_CantidadTotalC2.Text = ": " & Int_cantidadComenta & " -"
+        lbl_CantidadTotalC2.Text = ": " & dtt_datosMiniatura.Rows.Count & " -"
         lbl_CantidadTotalC4.Text = ": " & Int_mayorComentario
         Return (dtt_datosMiniatura)
 
@@ -254,7 +254,7 @@ Partial Public Class forms_doc_documentoComentario
         If str_id_tercero = Nothing Then
             If fec_fechaInicial.FechaSeleccionada = Nothing And fec_creacionIni.FechaSeleccionada = Nothing Then 'Si la fecha es nada asume que viene el menú
                 str_filtro = str_filtro & " and fechaRecordar_fh>= " & "'" & Format(Now, "yyyy/MM") & "/01 00:00:00'" 'filtra mes
-                Dim Fecha As String = "#1" & Format(Now, "/MM/yyyy") & " 00:00:00 AM#"
+                Dim Fecha As Date = New Date(Now.Year, Now.Month, 1)
                 fec_fechaInicial.FechaSeleccionada = Fecha
             End If
         Else
@@ -353,6 +353,9 @@ Partial Public Class forms_doc_documentoComentario
         End If
         If e.CommandName = "eliminarComentario" Then
             Dim resultado As String = f_str_eliminar(e.CommandArgument)
+            If resultado <> "" Then
+                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "eliminarComentario", "alert('" & System.Web.HttpUtility.JavaScriptStringEncode(resultado) & "');", True)
+            End If
             If str_filtros <> "" Then
                 Dim Str_Datos As String = ""
                 Str_Datos = f_str_datos(str_filtros)
@@ -453,21 +456,21 @@ Partial Public Class forms_doc_documentoComentario
                     Dim obj_contacto As ter_contacto
                     If (docC.a_int_id_contacto > 0) Then
                         obj_contacto = New ter_contacto(docC.a_int_id_contacto, -1)
-                        descripcion = "<br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_contacto_documento_contacto") + ": </b>" + obj_contacto.a_str_contacto
+                        descripcion = "<br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_contacto_documento_contacto") + ": </b>" + System.Web.HttpUtility.HtmlEncode(obj_contacto.a_str_contacto)
                         If (obj_contacto.a_str_telefono <> "") Then
-                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_telefono") + ": </b>" + obj_contacto.a_str_telefono
+                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_telefono") + ": </b>" + System.Web.HttpUtility.HtmlEncode(obj_contacto.a_str_telefono)
                         End If
                         If (obj_contacto.a_str_Email <> "") Then
-                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_email") + ": </b>" + obj_contacto.a_str_Email
+                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_email") + ": </b>" + System.Web.HttpUtility.HtmlEncode(obj_contacto.a_str_Email)
                         End If
                         If (obj_contacto.a_str_Direccion <> "") Then
-                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_direccion") + ": </b>" + obj_contacto.a_str_Direccion
+                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_direccion") + ": </b>" + System.Web.HttpUtility.HtmlEncode(obj_contacto.a_str_Direccion)
                         End If
                         If (obj_contacto.a_str_cargo <> "") Then
-                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_cargo") + ": </b>" + obj_contacto.a_str_cargo
+                            descripcion += "   </br><br><b>" + samm_web.web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_contacto_cargo") + ": </b>" + System.Web.HttpUtility.HtmlEncode(obj_contacto.a_str_cargo)
                         End If
                         Dim imb_contacto As ImageButton = CType(linea.FindControl("imb_detalleContacto"), ImageButton)
-                        imb_contacto.Attributes.Item("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){document.getElementById('tbl_bocadillo').style.margin='25px 0';s_mostrarBocadilloRecordatorio(event,'" + descripcion + "',10)}else {ocultar_bocadillo();}; return false;"
+                        imb_contacto.Attributes.Item("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){document.getElementById('tbl_bocadillo').style.margin='25px 0';s_mostrarBocadilloRecordatorio(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(descripcion) + "',10)}else {ocultar_bocadillo();}; return false;"
                         imb_contacto.Attributes.Item("onmouseout") = "javascript:ocultar_bocadillo(); return false;"
                         imb_contacto.Visible = True
                     Else
@@ -708,7 +711,7 @@ Partial Public Class forms_doc_documentoComentario
         Dim maximo As Integer
         Dim minimo As Integer
         Dim usuario = samm_web.web.f_int_usuarioActual()
-        Dim dttdoc_documentocomentarios As DataTable = samm_datos.doc_documentoComentario.f_dttdoc_documentoComentarios("active = 1 and id = " & p_int_idcomentario & " or id_documentoComentario = " & p_int_idcomentario & "  ", "", "id,id_documentoComentario,documentoComentario,comentario,id_documento,cerrada,fecharecordar_fh,id_usuario,id_usuarioOriginal,conRespuesta,relevante", samm_web.web.f_str_empresaActual)
+        Dim dttdoc_documentocomentarios As DataTable = samm_datos.doc_documentoComentario.f_dttdoc_documentoComentarios("active = 1 and (id = " & p_int_idcomentario & " or id_documentoComentario = " & p_int_idcomentario & ")  ", "", "id,id_documentoComentario,documentoComentario,comentario,id_documento,cerrada,fecharecordar_fh,id_usuario,id_usuarioOriginal,conRespuesta,relevante", samm_web.web.f_str_empresaActual)
         If dttdoc_documentocomentarios.Rows.Count > 0 Then
             For Each wrow As DataRow In dttdoc_documentocomentarios.Rows
                 maximo += 1
@@ -770,9 +773,10 @@ Partial Public Class forms_doc_documentoComentario
                 texto = CType(linea.FindControl("txt_rapido"), TextBox).Text
                 id = CType(linea.FindControl("lbl_id"), Label).Text
                 Finalizado = CType(linea.FindControl("chb_finalizar"), CheckBox).Checked
-                If texto <> "" And id = p_int_id Then
+                If id = p_int_id Then
                     Exit For
                 End If
+                texto = ""
             Next
             If texto <> "" Then
                 If Comentario.a_int_id_documentoComentario <> 0 Then
@@ -825,9 +829,10 @@ Partial Public Class forms_doc_documentoComentario
                 texto = CType(linea.FindControl("txt_rapido"), TextBox).Text
                 id = CType(linea.FindControl("lbl_id"), Label).Text
                 Finalizado = CType(linea.FindControl("chb_finalizar"), CheckBox).Checked
-                If texto <> "" And id = p_int_id Then
+                If id = p_int_id Then
                     Exit For
                 End If
+                texto = ""
             Next
             If texto <> "" Then
                 If Comentario.a_int_id_documentocomentario <> 0 Then
