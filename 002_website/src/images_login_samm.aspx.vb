@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Drawing.Imaging
 Imports System.IO
 
 Public Class images_login_samm
@@ -25,14 +26,23 @@ Public Class images_login_samm
         End Select
 
         Dim byteArray() As Byte
+        Dim contentType As String = "image/jpeg"
 
-        Using stream As MemoryStream = New MemoryStream()
-            bmp.Save(stream, bmp.RawFormat)
-            byteArray = stream.ToArray
-        End Using
+        Try
+            For Each codec As ImageCodecInfo In ImageCodecInfo.GetImageDecoders()
+                If codec.FormatID = bmp.RawFormat.Guid Then contentType = codec.MimeType
+            Next
+
+            Using stream As MemoryStream = New MemoryStream()
+                bmp.Save(stream, bmp.RawFormat)
+                byteArray = stream.ToArray
+            End Using
+        Finally
+            bmp.Dispose()
+        End Try
 
         Response.Buffer = True
-        Response.ContentType = "Image/JPG"
+        Response.ContentType = contentType
         Response.BinaryWrite(byteArray)
 
 
