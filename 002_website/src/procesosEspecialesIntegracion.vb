@@ -180,7 +180,7 @@ Public Class procesosEspecialesIntegracion
 
                     'Encontramos el estado para el que funciona la entrega
                     Dim _str_observaciones As String = ""
-                    _str_observaciones = p_dtr_filaReplica("observaciones")
+                    _str_observaciones = p_dtr_filaReplica("observaciones").ToString
                     Dim _dtt_estado As DataTable = capadatos.samm_datos.doc_estadoTipoDocumento.f_dttdoc_estadoTipoDocumentos("estadoTipoDocumento_codigo='CER' AND id_tipodocumento=" & enu_tipoDocumento.solicitudDeRepuesto, "", "id", _doc_rq.f_str_getEid)
                     Dim _dtt_flujoDoc As DataTable = capadatos.samm_datos.doc_flujoDocumento.f_dttdoc_flujoDocumentos("id_subtipoDocumento_origen=" & _doc_rq.a_int_id_subtipoDocumento & " AND id_estadoTipoDocumento_origen=" & _doc_rq.a_int_id_estadoTipoDocumento & " AND id_estadoTipoDocumento_resultado=" & _dtt_estado.Rows(0)("id") & " AND doc_subtipoDocumento_destino_id_tipoDocumento=" & enu_tipoDocumento.entregaRepuesto, "", "id,id_subtipoDocumento_destino", _doc_rq.f_str_getEid)
 
@@ -231,7 +231,7 @@ Public Class procesosEspecialesIntegracion
                 Else
                     _dtr_1("entregar") = 0
                 End If
-                _dtv_itemsRQOriginal.RowFilter = "cat_catalogo_codigoInventario='" & _dtr_item("codigoInventario") & "'"
+                _dtv_itemsRQOriginal.RowFilter = "cat_catalogo_codigoInventario='" & Replace(_dtr_item("codigoInventario").ToString, "'", "''") & "'"
                 If _dtv_itemsRQOriginal.Count > 0 Then
                     _dtr_1("id") = _dtv_itemsRQOriginal(0)("id")
                 Else
@@ -253,7 +253,7 @@ Public Class procesosEspecialesIntegracion
 
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return _dtt_entradaDoc
     End Function
