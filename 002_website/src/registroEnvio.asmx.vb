@@ -50,7 +50,7 @@ Imports samcore.Serializar
         Dim _str_1 As String
 
         If p_int_pagina = -1 Then
-            _dtt_1 = tablas.f_dtt_ejecutarcomando(p_str_tablaCompleja & "select count(*) as cantidad from " & _str_consulta_1 & " " & p_str_orden)
+            _dtt_1 = tablas.f_dtt_ejecutarcomando(p_str_tablaCompleja & "select count(*) as cantidad from " & _str_consulta_1)
             _str_1 = (_dtt_1.Rows(0)("cantidad") & "-" & _int_regPagina)
         Else
             Dim _int_inf As Integer = (p_int_pagina * _int_regPagina)
