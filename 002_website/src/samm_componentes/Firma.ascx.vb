@@ -46,7 +46,7 @@ Partial Class controles_general_Firma
                 Response.Redirect(Request.RawUrl)
             End If
         End If
-        lbl_errorCodigo.Text = resultado.Split("|")(1)
+        lbl_errorCodigo.Text = If(resultado.Contains("|"), resultado.Split("|")(1), resultado)
         lbl_errorCodigo.Visible = lbl_errorCodigo.Text <> ""
     End Sub
 
@@ -81,7 +81,7 @@ Partial Class controles_general_Firma
             Dim id As Integer = Request.QueryString("id")
             Dim obj_doc_doc As capadatos.samm_datos.doc_documento = New capadatos.samm_datos.doc_documento(id, f_int_usuarioActual)
             Dim rn_str_respuesta As String = (New samm_logica.Documento).f_str_cambiarEstadoDocumento(obj_doc_doc, a_int_idEstadoACambiar, f_str_empresaActual("doc_documento"), f_str_licencia, f_int_usuarioActual, f_str_empresaActual("gen_config"), f_str_empresaActual("doc_estadoTipoDocumento"))
-        ElseIf Request.QueryString("t") = "doc_documento_requisicion" Then
+        ElseIf Request.QueryString("t") = "doc_documento_requisicion" Or Request.QueryString("t") = "doc_documento_ordenCompra" Then
             Dim id As Integer = Request.QueryString("id")
             Dim obj_doc_doc As capadatos.samm_datos.doc_documento = New capadatos.samm_datos.doc_documento(id, f_int_usuarioActual)
             Dim rn_str_respuesta As String = (New samm_logica.Documento).f_str_cambiarEstadoDocumento(obj_doc_doc, a_int_idEstadoACambiar, f_str_empresaActual("doc_documento"), f_str_licencia, f_int_usuarioActual, f_str_empresaActual("gen_config"), f_str_empresaActual("doc_estadoTipoDocumento"))
@@ -111,7 +111,7 @@ Partial Class controles_general_Firma
 
                 End If
             End If
-            lbl_errorCodigo.Text = resultado.Split("|")(1)
+            lbl_errorCodigo.Text = If(resultado.Contains("|"), resultado.Split("|")(1), resultado)
             lbl_errorCodigo.Visible = lbl_errorCodigo.Text <> ""
 
         End If
@@ -237,7 +237,7 @@ Partial Class controles_general_Firma
             If t_dtt_envioCorreo.Rows.Count > 0 Then
                 a_int_idEstadoACambiar = t_dtt_envioCorreo.Rows(0).Item("id_estadoTipoDocumento")
             End If
-            bti_guardar.Enabled = f_bol_validaReglaDeEstados(doc, a_int_idEstadoACambiar)
+            bti_guardar.Enabled = a_int_idEstadoACambiar = 0 OrElse f_bol_validaReglaDeEstados(doc, a_int_idEstadoACambiar)
 
             lbl_mensajeConfiguracion.Visible = Not bti_guardar.Enabled
         Else
