@@ -95,13 +95,16 @@ Partial Class controles_dis_pop_historicoEstatus
                 la_eva.a_bol_active = False
                 ' Logical delete: the row stays but becomes inactive, and the active=1 filter
                 ' hides it from the list.
-                la_eva.f_strActivar(Nothing)
+                Dim l_str As String = la_eva.f_strActivar(Nothing)
+                lbl_mensaje.Visible = (l_str <> "")
+                lbl_mensaje.Text = l_str
         End Select
 
         ' Any named command rebinds, so the grid shows the current rows.
         If Not e.CommandName = "" Then
             grd_historico.DataSource = f_dtt_tablaBusqueda()
             grd_historico.DataBind()
+            s_validarcamposfecha()
         End If
     End Sub
 
