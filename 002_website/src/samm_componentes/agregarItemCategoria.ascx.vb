@@ -37,8 +37,8 @@ Partial Public Class controles_doc_pop_agregarItemCategoria
 
         vlsFormulario.HeaderText = Resources.res_mensajes.camposObligatorios
 
-        ' The filter limits parents to items of this document and excludes the item's own id.
-        bus_itemDocumento_superior.a_str_filtros = "id_catalogo=0 and id_documento=" & CStr(a_int_idRegistro) & " and id<>" & CStr(a_int_idItem)
+        ' The filter limits parents to items of this document.
+        bus_itemDocumento_superior.a_str_filtros = "id_catalogo=0 and id_documento=" & CStr(a_int_idRegistro)
         bus_itemDocumento_superior.s_enlazar()
 
         If a_int_idItem > 0 Then
