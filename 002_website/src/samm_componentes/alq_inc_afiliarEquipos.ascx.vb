@@ -141,7 +141,7 @@ Partial Public Class controles_alq_inc_afiliarEquipos
                 ' already in this rental's detail.
                 l_bus_sucursal.a_str_filtros = " id not in(" & CType(e.Row.FindControl("lbl_idequipo"), Label).Text & ") and " & " (id in (select id_equipo from equ_detallealquiler where [id_documento.alquiler]=" & l_DctDocumentoalquiler.a_int_id & ") )"
                 l_bus_sucursal.a_bln_obligatorio = True
-                l_bus_sucursal.ValorSeleccionado = l_dttSucursal.Rows(0).Item("id")
+                l_bus_sucursal.ValorSeleccionado = l_dctEquipo.a_int_id_equipo
                 l_bus_sucursal.Visible = True
             Else
                 CType(e.Row.FindControl("lbl_idpadre"), Label).Visible = False
@@ -598,7 +598,6 @@ Partial Public Class controles_alq_inc_afiliarEquipos
                 a_dtt_EquiposPreseleccionados.Rows.Add(l_dtr_new)
             End If
         Next
-        a_dtt_EquiposPreseleccionados = l_dtt
         For Each columns As DataControlField In grv_equiposSinAlquiler.Columns
             If columns.HeaderText.Contains(",") Then
                 columns.HeaderText = web.f_str_textoDesdeArchivoRecurso(columns.HeaderText.Split(",")(0), columns.HeaderText.Split(",")(1))
