@@ -7,6 +7,7 @@ Partial Public Class controles_alq_inc_cargueElementos
 
     Private Const t_str_serializado As String = "detallealquiler,id_subtipoDocumento,documento_numero,id_equipo,id_sucursal,id_catalogo_tarifa,valor,fechadespacho_ff"
     Private Const t_str_NOserializado As String = "detallealquiler,id_subtipoDocumento,documento_numero,id_catalogo,id_bodega,id_sucursal,fechadespacho_ff,cantidadalquilada,id_catalogo_tarifa,valor"
+    Private m_int_idterceroFila As Integer
 
     '---------------------------------------------------------------------------
     ' EVENTOS DE LA PÁGINA
@@ -84,8 +85,8 @@ Partial Public Class controles_alq_inc_cargueElementos
 
     Public Sub s_inicializarVariables()
         'Obtiene el nombre del archivo. Crea nombre del archivo concatenando 
-        Me.m_str_nombreArchivo = Server.MapPath("../../plantillas/temp/") & Request.QueryString("nc") & "_" & f_int_usuarioActual() & ".xls"
-        Me.m_str_tabla = Request.QueryString("nc")
+        Me.m_str_nombreArchivo = Server.MapPath("../../plantillas/temp/") & System.IO.Path.GetFileName(Request.QueryString("nc")) & "_" & f_int_usuarioActual() & ".xls"
+        Me.m_str_tabla = System.IO.Path.GetFileName(Request.QueryString("nc"))
         'Crea el nombre de la tablaCONPUNTO para el formato en las columnas que van a la BD (tal como quedaron en f_dtt_columnasEXCEL)
         'Esto ocurre porque llamaron a los archivos excel cat_catalogo_materiales y deberian cat_catalogo.materiales
         If m_str_tabla.StartsWith("cat_catalogo_") Then
@@ -282,7 +283,7 @@ Partial Public Class controles_alq_inc_cargueElementos
                 End If
 
                 For Each t_dtr_filaArchivo As DataRow In Me.m_dtt_archivo.Rows
-                    t_str_pasoLog = "" : t_int_respuesta = -1
+                    t_str_pasoLog = "" : t_int_respuesta = -1 : t_int_cantidadAlquiler = 0
                     If Me.m_dtt_archivo.Columns.Contains("id") Then
                         If t_dtr_filaArchivo("id").GetType().ToString() <> "System.DBNull" AndAlso IsNumeric(t_dtr_filaArchivo("id")) Then
                             If IsNumeric(t_dtr_filaArchivo("id")) Then
@@ -308,6 +309,7 @@ Partial Public Class controles_alq_inc_cargueElementos
                                                                                      t_int_cantidadAlquiler)
 
                         End If
+                        t_int_idtercero = m_int_idterceroFila
 
 
                         If t_str_campoBusquedaTabla <> "" AndAlso t_dtr_filaArchivo(t_str_campoBusquedaTabla).GetType().ToString() <> "System.DBNull" Then
@@ -353,10 +355,11 @@ Partial Public Class controles_alq_inc_cargueElementos
                             'Genera el detallealquiler
                             t_str_pasoLog = f_str_insertarRegistro(t_dtr_filaArchivo, t_dtt_corerspondencia, p_str_eid)
                             If t_str_pasoLog = "" Or IsNumeric(t_str_pasoLog) Then
+                                Dim t_str_errorFila As String = ""
                                 If t_bol_serializado Then
-                                    f_str_actualizaInfobasica(t_int_id_equipo, t_int_idtercero, t_int_idsucursal, p_str_eid)
-                                    f_str_actualizarReservasperdidas(t_dtr_filaArchivo, t_dtt_correspondencia, t_bol_serializado, t_int_idAlquiler, p_str_eid)
-                                    f_str_despachar_elemento(t_dtr_filaArchivo,
+                                    t_str_errorFila = t_str_errorFila & f_str_actualizaInfobasica(t_int_id_equipo, t_int_idtercero, t_int_idsucursal, p_str_eid)
+                                    t_str_errorFila = t_str_errorFila & f_str_actualizarReservasperdidas(t_dtr_filaArchivo, t_dtt_correspondencia, t_bol_serializado, t_int_idAlquiler, p_str_eid)
+                                    t_str_errorFila = t_str_errorFila & f_str_despachar_elemento(t_dtr_filaArchivo,
                                                              t_dtt_correspondencia,
                                                              t_str_pasoLog,
                                                              t_int_idAlquiler,
@@ -365,10 +368,10 @@ Partial Public Class controles_alq_inc_cargueElementos
                                                              t_int_IdBodega,
                                                              t_int_idsucursal,
                                                              p_str_eid)
-                                    f_str_afiliarTarifa(t_dtr_filaArchivo, t_dtt_correspondencia, t_int_idAlquiler, t_str_pasoLog, p_str_eid)
-                                    t_int_totalRegistros = t_int_totalRegistros + 1
+                                    t_str_errorFila = t_str_errorFila & f_str_afiliarTarifa(t_dtr_filaArchivo, t_dtt_correspondencia, t_int_idAlquiler, t_str_pasoLog, p_str_eid)
+                                    If t_str_errorFila = "" Then t_int_totalRegistros = t_int_totalRegistros + 1 Else t_str_pasoLog = t_str_errorFila
                                 Else
-                                    f_str_despachar_elemento(t_dtr_filaArchivo,
+                                    t_str_errorFila = t_str_errorFila & f_str_despachar_elemento(t_dtr_filaArchivo,
                                                             t_dtt_correspondencia,
                                                             t_str_pasoLog,
                                                             t_int_idAlquiler,
@@ -377,8 +380,8 @@ Partial Public Class controles_alq_inc_cargueElementos
                                                             t_int_IdBodega,
                                                             t_int_idsucursal,
                                                             p_str_eid)
-                                    f_str_afiliarTarifa(t_dtr_filaArchivo, t_dtt_correspondencia, t_int_idAlquiler, t_str_pasoLog, p_str_eid)
-                                    t_int_totalRegistros = t_int_totalRegistros + 1
+                                    t_str_errorFila = t_str_errorFila & f_str_afiliarTarifa(t_dtr_filaArchivo, t_dtt_correspondencia, t_int_idAlquiler, t_str_pasoLog, p_str_eid)
+                                    If t_str_errorFila = "" Then t_int_totalRegistros = t_int_totalRegistros + 1 Else t_str_pasoLog = t_str_errorFila
                                 End If
                             End If
                         End If
@@ -423,7 +426,7 @@ Partial Public Class controles_alq_inc_cargueElementos
 
     Private Function f_str_validaSerializado(ByVal t_dtt_correspondencia As DataTable, filaArchivo As DataRow, _
                                          ByRef p_int_idAlquiler As Integer, ByRef p_int_idSucursal As Integer, _
-                                         ByVal p_int_idEquipo As Integer) As String
+                                         ByRef p_int_idEquipo As Integer) As String
         f_str_validaSerializado = ""
         Dim t_str_empresa As String = f_str_empresaActual()
         Dim p_int_idtercero As Integer
@@ -455,11 +458,12 @@ Partial Public Class controles_alq_inc_cargueElementos
         If filaArchivo.Item(t_str_campoArchivo).ToString() <> "" And p_str_idSubTipoDocumento <> "" Then
             p_int_documentoNumero = CType(filaArchivo.Item(t_str_campoArchivo).ToString(), Integer)
 
-            t_dtt_documentoAlquiler = capadatos.samm_datos.doc_documento_alquiler.f_dttdoc_documento_alquileres("[doc_documento_alquiler_doc_subtipoDocumento_" & t_str_campoForaneaSubtipo.Replace("]", "]]") & "] = '" & f_str_literal(p_str_idSubTipoDocumento) & "' and doc_documento_alquiler_documento_numero ='" & p_int_documentoNumero & "' and doc_documento_alquiler_id_estadoTipoDocumento in(select id from doc_estadotipoDocumento where id_tipodocumento in (select id from doc_tipodocumento where tipoDocumento ='Alquiler') and estadoTipoDocumento_codigo <> 'CAN' or estadoTipoDocumento_codigo <> 'CER' and active = 1)  ", "", "", t_str_empresaActual)
+            t_dtt_documentoAlquiler = capadatos.samm_datos.doc_documento_alquiler.f_dttdoc_documento_alquileres("[doc_documento_alquiler_doc_subtipoDocumento_" & t_str_campoForaneaSubtipo.Replace("]", "]]") & "] = '" & f_str_literal(p_str_idSubTipoDocumento) & "' and doc_documento_alquiler_documento_numero ='" & p_int_documentoNumero & "' and doc_documento_alquiler_id_estadoTipoDocumento in(select id from doc_estadotipoDocumento where id_tipodocumento in (select id from doc_tipodocumento where tipoDocumento ='Alquiler') and estadoTipoDocumento_codigo <> 'CAN' and estadoTipoDocumento_codigo <> 'CER' and active = 1)  ", "", "", t_str_empresaActual)
 
             If t_dtt_documentoAlquiler.Rows.Count > 0 Then
                 p_int_idAlquiler = t_dtt_documentoAlquiler.Rows(0)("id").ToString()
                 p_int_idtercero = t_dtt_documentoAlquiler.Rows(0)("doc_documento_alquiler_id_tercero_cliente").ToString()
+                m_int_idterceroFila = p_int_idtercero
             Else
                 f_str_validaSerializado = f_str_textoDesdeArchivoRecurso("res_mensajes", "documentocerrado") & " " & t_str_campo & " " & pint_idEquipo
             End If
@@ -542,11 +546,12 @@ Partial Public Class controles_alq_inc_cargueElementos
             p_int_documentoNumero = CType(filaArchivo.Item(t_str_campoArchivo).ToString(), Integer)
 
 
-            t_dtt_documentoAlquiler = capadatos.samm_datos.doc_documento_alquiler.f_dttdoc_documento_alquileres("[doc_documento_alquiler_doc_subtipoDocumento_" & t_str_campoForaneaSubtipo.Replace("]", "]]") & "] = '" & f_str_literal(p_str_idSubTipoDocumento) & "' and doc_documento_alquiler_documento_numero ='" & p_int_documentoNumero & "' and doc_documento_alquiler_id_estadoTipoDocumento in(select id from doc_estadotipoDocumento where id_tipodocumento in (select id from doc_tipodocumento where tipoDocumento ='Alquiler') and estadoTipoDocumento_codigo <> 'CAN' or estadoTipoDocumento_codigo <> 'CER' and active = 1)  ", "", "", t_str_empresa)
+            t_dtt_documentoAlquiler = capadatos.samm_datos.doc_documento_alquiler.f_dttdoc_documento_alquileres("[doc_documento_alquiler_doc_subtipoDocumento_" & t_str_campoForaneaSubtipo.Replace("]", "]]") & "] = '" & f_str_literal(p_str_idSubTipoDocumento) & "' and doc_documento_alquiler_documento_numero ='" & p_int_documentoNumero & "' and doc_documento_alquiler_id_estadoTipoDocumento in(select id from doc_estadotipoDocumento where id_tipodocumento in (select id from doc_tipodocumento where tipoDocumento ='Alquiler') and estadoTipoDocumento_codigo <> 'CAN' and estadoTipoDocumento_codigo <> 'CER' and active = 1)  ", "", "", t_str_empresa)
 
             If t_dtt_documentoAlquiler.Rows.Count > 0 Then
                 p_int_idAlquiler = t_dtt_documentoAlquiler.Rows(0)("id").ToString()
                 t_int_idtercero = CInt(t_dtt_documentoAlquiler.Rows(0)("doc_documento_alquiler_id_tercero_cliente").ToString())
+                m_int_idterceroFila = t_int_idtercero
             Else
                 f_str_validaNoSerializado = f_str_textoDesdeArchivoRecurso("res_mensajes", "documentocerrado") & "  " & t_str_repuesto & " " & filaArchivo.Item(t_str_repuesto)
             End If
@@ -562,7 +567,7 @@ Partial Public Class controles_alq_inc_cargueElementos
                 t_int_idSucursal = t_dtt_Bodegas.Rows(0)("id_sucursal").ToString()
                 p_int_idBodega = t_dtt_Bodegas.Rows(0)("id").ToString()
             End If
-            If capadatos.samm_datos.ter_sucursal.f_dttter_sucursales("id = '" & t_int_idSucursal & "'  and paraAlquiler = 1", "", "", t_str_empresa).Rows.Count < 0 Then
+            If capadatos.samm_datos.ter_sucursal.f_dttter_sucursales("id = '" & t_int_idSucursal & "'  and paraAlquiler = 1", "", "", t_str_empresa).Rows.Count = 0 Then
                 f_str_validaNoSerializado = f_str_validaNoSerializado + "|" & f_str_textoDesdeArchivoRecurso("res_mensajes", "documentocerrado")
             End If
         Else
@@ -594,7 +599,7 @@ Partial Public Class controles_alq_inc_cargueElementos
         If capadatos.samm_datos.ter_sucursal.f_dttter_sucursales(" " & f_str_columna(t_str_campoForanea) & " = '" & f_str_literal(filaArchivo.Item(t_str_campoArchivo).ToString) & "' and active  = 1", "", "", t_str_empresa).Rows.Count > 0 Then
             p_int_idSucursal = capadatos.samm_datos.ter_sucursal.f_dttter_sucursales(" " & f_str_columna(t_str_campoForanea) & " = '" & f_str_literal(filaArchivo.Item(t_str_campoArchivo).ToString) & "' and active  = 1", "", "", t_str_empresa).Rows(0)("id").ToString
         Else
-            f_str_validaNoSerializado = "| No se encontro la sucursal del elemento   " & t_str_repuesto & " " & filaArchivo.Item(t_str_repuesto)
+            f_str_validaNoSerializado = f_str_validaNoSerializado & "| No se encontro la sucursal del elemento   " & t_str_repuesto & " " & filaArchivo.Item(t_str_repuesto)
         End If
 
     End Function
@@ -874,6 +879,7 @@ Partial Public Class controles_alq_inc_cargueElementos
 
             t_str_campo = t_dtt_correspondencia.Select("columna = 'valor'")(0)("campoForanea").ToString
             t_str_dato = t_dtt_correspondencia.Select("columna = 'valor'")(0)("campoArchivo").ToString
+            t_str_valorarfila = p_dr_fila.Item(t_str_dato).ToString
             If Not IsNumeric(p_dr_fila.Item(t_str_dato).ToString) Then
                 t_str_valorarfila = 0
             End If
@@ -897,7 +903,7 @@ Partial Public Class controles_alq_inc_cargueElementos
             t_dtr_tarifa("id_detalle") = p_int_idDetalle
             t_dtr_tarifa("id_catalogo") = t_int_idtarifa
             t_dtr_tarifa("id_tipotarifa") = 1  'arriendo
-            t_dtr_tarifa("valor") = p_dr_fila.Item(t_str_dato).ToString
+            t_dtr_tarifa("valor") = t_str_valorarfila
             t_dtr_tarifa("descuento") = 0
             t_dtr_tarifa("iva") = 0
             t_dtr_tarifa("cincluida") = 0
@@ -906,7 +912,8 @@ Partial Public Class controles_alq_inc_cargueElementos
 
             t_dtt_tarifa2.Rows.Add(t_dtr_tarifa)
 
-            t_sid_tarifa.f_str_crearTarifas(t_dtt_tarifa2, p_int_idAlquiler, f_int_usuarioActual(), p_str_eid)
+            t_str_log = t_sid_tarifa.f_str_crearTarifas(t_dtt_tarifa2, p_int_idAlquiler, f_int_usuarioActual(), p_str_eid)
+            If t_str_log.Contains(samcore.respuesta._exitoso.ToString()) Then t_str_log = ""
 
             Return t_str_log
 
