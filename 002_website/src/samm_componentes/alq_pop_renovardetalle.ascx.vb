@@ -42,7 +42,7 @@ Namespace samm_componentes
                 ' without "-" throws at Split("-")(1).
                 seriesQuip = (dspo.f_str_equipoAlquiladoOtroAlquiler(det.a_int_id_equipo, det.a_int_id_documento_alquiler, det.a_dat_fechaDespacho_ff))
                 If seriesQuip <> "" And Not p_alq_parRestricEstadoEquipoAlq Then
-                    For Each seriealq As String In seriesQuip.Split(",")
+                    For Each seriealq As String In seriesQuip.Replace(" ", "").Split(",")
                         ' Finds this unit's line in state Alquilado on that other rental, to link
                         ' to it and show its return date.
                         Dim devol As DataTable = capadatos.samm_datos.equ_detalleAlquiler.f_dttequ_detalleAlquileres("estadoalquiler in(" &
@@ -50,7 +50,7 @@ Namespace samm_componentes
                   & " and " _
                   & " doc_documento_alquiler_prefijo='" & seriealq.Split("-")(0) & "' and doc_documento_alquiler_documento_numero='" & seriealq.Split("-")(1) & "'", "", " [id_documento.alquiler] as 'id',fechadevolucion_ff as 'devolucion'", "")
                         If devol.Rows.Count > 0 Then
-                            lbl_mensaje.Text += " <a href='" & web.f_str_sitioWeb() & "/forms/doc/doc_documento_alquiler.aspx?id=" & devol.Rows(0).Item("id") & "'>" & seriesQuip & " " & enu_estadosAlquiler.Alquilado.ToString & "(" & devol.Rows(0).Item("devolucion") & ") </a></br>"
+                            lbl_mensaje.Text += " <a href='" & web.f_str_sitioWeb() & "/forms/doc/doc_documento_alquiler.aspx?id=" & devol.Rows(0).Item("id") & "'>" & seriealq & " " & enu_estadosAlquiler.Alquilado.ToString & "(" & devol.Rows(0).Item("devolucion") & ") </a></br>"
                         End If
                     Next
                     ' The heading is added only when at least one link was written.
