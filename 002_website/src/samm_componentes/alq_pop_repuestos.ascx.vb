@@ -36,9 +36,9 @@ Namespace samm_componentes
         End Sub
         Private Sub CrearConfiguracionRepuesto()
 
-            ' One rental line is inserted per selected part, all with the same dates. An empty
-            ' selection yields one empty element that cannot convert to Integer.
-            For Each intrepuesto As String In bus_repuesto.ValorSeleccionado.Split(",")
+            ' One rental line is inserted per selected part, all with the same dates. Empty
+            ' elements are skipped, so an empty selection inserts nothing.
+            For Each intrepuesto As String In bus_repuesto.ValorSeleccionado.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                 Dim detcot As New equ_detalleAlquiler(web.f_int_usuarioActual)
                 detcot.a_int_id_catalogo = intrepuesto
                 detcot.a_dat_fechaDespacho_ff = fechadespacho.FechaSeleccionada
