@@ -221,7 +221,7 @@ Partial Class controles_general_atributos
                     lbl_mensaje.Text &= a_obj_miDocumentoAtributo.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual("[doc_documento.cotizacion]"), Nothing)
                 Else 'existe
                     'actualiza
-                    Dim dt_false As DataTable = doc_documentoAtributo.f_dttdoc_documentoAtributos("id_documento= " & Me.a_int_idRegistro & " AND active = 1 and id_atributo=" & p_int_idAtributo & "", "id_opcionAtributo", "id, documentoAtributo", web.f_str_empresaActual("equ_equipo"))
+                    Dim dt_false As DataTable = doc_documentoAtributo.f_dttdoc_documentoAtributos("id_documento= " & Me.a_int_idRegistro & " AND active = 1 and id_atributo=" & p_int_idAtributo & " and id_opcionAtributo=" & CInt(item.Value) & "", "id_opcionAtributo", "id, documentoAtributo", web.f_str_empresaActual("equ_equipo"))
                     a_obj_miDocumentoAtributo = New doc_documentoAtributo(dt_false.Rows(0)("id"), web.f_int_usuarioActual)
                     a_obj_miDocumentoAtributo.a_str_documentoAtributo = p_txt_observaciones.Text
                     lbl_mensaje.Text &= a_obj_miDocumentoAtributo.f_strActualizar(Nothing)
@@ -583,7 +583,7 @@ Partial Class controles_general_atributos
                     txtValorNumerico.Visible = False
                     fecValor.Visible = False
                     s_bindControl(.DataItem("id_atributo"), drpValor, .DataItem("obligatorio"))
-                    drpValor.SelectedValue = i_id
+                    drpValor.SelectedValue = IIf(i_id = 0, drpValor.Items(0).Value, i_id)
                     txtDescList.Visible = True
                     txtDescList.Attributes.Add("placeholder", web.f_str_textoDesdeArchivoRecurso("res_etiquetas_doc", "ph_detalle"))
                 Case enu_tipoAtributo.ListaMultiple
@@ -713,7 +713,7 @@ Partial Class controles_general_atributos
             Case enu_tipoAtributo.Hora
                 Dim horaValor As controles_general_fechaAvanzada = CType((p_fila.FindControl("fecValor")), controles_general_fechaAvanzada)
                 a_obj_miequipoAtributo.a_str_equipoAtributo = horaValor.Horavalor
-            Case enu_tipoAtributo.Lista, enu_tipoAtributo.ListaDesignada
+            Case enu_tipoAtributo.Lista, enu_tipoAtributo.ListaArchivo, enu_tipoAtributo.ListaDesignada
                 Dim drpValor As DropDownList = CType(p_fila.FindControl("drpValor"), DropDownList)
                 a_obj_miequipoAtributo.a_int_id_opcionAtributo = IIf(IsNumeric(drpValor.SelectedValue), drpValor.SelectedValue, 0)
                 'esta condicion valida si es el tipo descripcionlista para que actualize el querterributo con la descripcion
@@ -728,7 +728,7 @@ Partial Class controles_general_atributos
                 Dim chbValores As CheckBoxList = CType(p_fila.FindControl("chbValores"), CheckBoxList)
                 Dim txtDescList As TextBox = CType(p_fila.FindControl("txtDescList"), TextBox)
                 If m_dtt_atributosEquipo Is Nothing Then
-                    m_dtt_atributosEquipo = equ_equipoAtributo.f_dttequ_equipoAtributos("id_equipo=" & Me.a_int_idRegistro, "", "id,id_opcionatributo", web.f_str_empresaActual("equ_equipo"))
+                    m_dtt_atributosEquipo = equ_equipoAtributo.f_dttequ_equipoAtributos("id_equipo=" & Me.a_int_idRegistro & " AND active = 1", "", "id,id_opcionatributo", web.f_str_empresaActual("equ_equipo"))
                 End If
                 s_guardarMultipleSeleccionConID(chbValores, CInt(lblIdAtributo.Text), txtDescList)
             Case enu_tipoAtributo.Monetario
@@ -813,7 +813,7 @@ Partial Class controles_general_atributos
             End If
             If chbValores.Visible Then
                 If m_dtt_atributosEquipo Is Nothing Then
-                    m_dtt_atributosEquipo = doc_documentoAtributo.f_dttdoc_documentoAtributos("id_documento=" & Me.a_int_idRegistro, "", "id,id_opcionatributo", web.f_str_empresaActual("doc_documento"))
+                    m_dtt_atributosEquipo = doc_documentoAtributo.f_dttdoc_documentoAtributos("id_documento=" & Me.a_int_idRegistro & " AND active = 1", "", "id,id_opcionatributo", web.f_str_empresaActual("doc_documento"))
                 End If
                 s_guardarMultipleSeleccionDoc(chbValores, CInt(lblIdAtributo.Text), txtDescList)
             Else
