@@ -439,7 +439,7 @@ Partial Class controles_doc_buscarDocumentos
     Private Sub s_siguienteTab()
         'recalcular los elementos seleccionados
         'obtener los liquidados que se describen en el filtro
-        m_str_idDocumentos = ""
+        If m_str_idDocumentos Is Nothing Then m_str_idDocumentos = ""
         s_actualizarDocumentosSeleccionados()
         ' The outgoing value is the id list, a pipe, then the target state, e.g. ids 12 and 15
         ' with state 7 give "12,15|7". With nothing ticked it is "|7".
