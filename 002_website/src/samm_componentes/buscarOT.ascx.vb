@@ -107,6 +107,7 @@ Partial Class controles_doc_buscarOT
     End Sub
 
     Protected Sub bti_aceptar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles bti_aceptar.Click
+        s_actualizarOtsSeleccionadas()
         s_efectuarFiltroenTabla()
     End Sub
 
@@ -256,7 +257,12 @@ Partial Class controles_doc_buscarOT
         Dim str_filtro As String = "1=1"
 
         'estados
-        str_filtro = str_filtro & " and [doc_documento_ot_id_estadoTipoDocumento] in " & f_str_filtroEstados().Substring(6)
+        Dim str_estados As String = f_str_filtroEstados()
+        If str_estados <> "" Then
+            str_filtro = str_filtro & " and [doc_documento_ot_id_estadoTipoDocumento] in " & str_estados.Substring(6)
+        Else
+            str_filtro = str_filtro & " and 1=0"
+        End If
 
         'tipoServicio()
         If Me.bus_tipoServicio.ValorSeleccionado > 0 Then
@@ -292,9 +298,9 @@ Partial Class controles_doc_buscarOT
 
         '' FECHA HASTA()
         If fec_fecha_fh_bus.Texto <> "" Then
-            ' The time of day is dropped, so this upper bound is midnight at the start of the
-            ' chosen day.
-            str_filtro = str_filtro & " and [doc_documento_ot_fecha_fh] <= convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            ' The time of day is dropped, so this bound is midnight at the start of the day after
+            ' the chosen day, which keeps every order of the chosen day.
+            str_filtro = str_filtro & " and [doc_documento_ot_fecha_fh] < dateadd(day, 1, convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103))"
         End If
 
         'TERCERO CLIENTE()
@@ -498,6 +504,7 @@ Partial Class controles_doc_buscarOT
 
     Protected Sub drpNumeroRegistros_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpNumeroRegistros.SelectedIndexChanged
         ' The new page size takes effect only on the rebind that follows.
+        s_actualizarOtsSeleccionadas()
         grd_ot.PageSize = drpNumeroRegistros.SelectedValue
         s_efectuarFiltroenTabla()
     End Sub
