@@ -176,12 +176,12 @@ Public Class controles_equ_pop_buscarXatributos
                     Dim fec_desde As website.samm_controles.controles_general_fechaAvanzada = CType(row.FindControl("fec_desde"), website.samm_controles.controles_general_fechaAvanzada)
                     Dim fec_hasta As website.samm_controles.controles_general_fechaAvanzada = CType(row.FindControl("fec_hasta"), website.samm_controles.controles_general_fechaAvanzada)
                     If fec_desde.Texto <> "" Then
-                        str_atributos = str_atributos & " or (id_atributo= " & lbl.Text & " and equipoAtributo>='" & fec_desde.FechaSeleccionada & "')"
+                        str_atributos = str_atributos & " or (id_atributo= " & lbl.Text & " and equipoAtributo>='" & fec_desde.FechaSeleccionada & "'" & If(fec_hasta.Texto <> "", " and equipoAtributo<='" & fec_hasta.FechaSeleccionada & "'", "") & ")"
                         Dim attr As New capadatos.samm_datos.cat_atributo(CInt(lbl.Text), web.f_int_usuarioActual)
                         str_filtroSinFormato = str_filtroSinFormato & "," & attr.a_str_atributo & " > " & fec_desde.FechaSeleccionada
                     End If
                     If fec_hasta.Texto <> "" Then
-                        str_atributos = str_atributos & " or (id_atributo= " & lbl.Text & " and equipoAtributo<='" & fec_hasta.FechaSeleccionada & "')"
+                        If fec_desde.Texto = "" Then str_atributos = str_atributos & " or (id_atributo= " & lbl.Text & " and equipoAtributo<='" & fec_hasta.FechaSeleccionada & "')"
                         Dim attr As New capadatos.samm_datos.cat_atributo(CInt(lbl.Text), web.f_int_usuarioActual)
                         str_filtroSinFormato = str_filtroSinFormato & "," & attr.a_str_atributo & " < " & fec_hasta.FechaSeleccionada
                     End If
@@ -199,12 +199,12 @@ Public Class controles_equ_pop_buscarXatributos
                     Dim txt_desde As TextBox = CType(row.FindControl("txt_valor_desde"), TextBox)
                     Dim txt_hasta As TextBox = CType(row.FindControl("txt_valor_hasta"), TextBox)
                     If txt_desde.Text <> "" AndAlso IsNumeric(txt_desde.Text) Then
-                        str_atributos = str_atributos & " or (id_atributo= " & lbl.Text & " and cast(equipoAtributo as int)>=" & txt_desde.Text & ")"
+                        str_atributos = str_atributos & " or (id_atributo= " & lbl.Text & " and cast(equipoAtributo as int)>=" & txt_desde.Text & If(txt_hasta.Text <> "" AndAlso IsNumeric(txt_hasta.Text), " and cast(equipoAtributo as int)<=" & txt_hasta.Text, "") & ")"
                         Dim attr As New capadatos.samm_datos.cat_atributo(CInt(lbl.Text), web.f_int_usuarioActual)
                         str_filtroSinFormato = str_filtroSinFormato & "," & attr.a_str_atributo & " > " & txt_desde.Text
                     End If
                     If txt_hasta.Text <> "" AndAlso IsNumeric(txt_hasta.Text) Then
-                        str_atributos = str_atributos & " or ( id_atributo= " & lbl.Text & " and cast(equipoAtributo as int)<=" & txt_hasta.Text & ")"
+                        If Not (txt_desde.Text <> "" AndAlso IsNumeric(txt_desde.Text)) Then str_atributos = str_atributos & " or ( id_atributo= " & lbl.Text & " and cast(equipoAtributo as int)<=" & txt_hasta.Text & ")"
                         Dim attr As New capadatos.samm_datos.cat_atributo(CInt(lbl.Text), web.f_int_usuarioActual)
                         str_filtroSinFormato = str_filtroSinFormato & "," & attr.a_str_atributo & " < " & txt_hasta.Text
                     End If
@@ -232,6 +232,9 @@ Public Class controles_equ_pop_buscarXatributos
         Next
         If str_lista_equipos <> "" Then
             str_filtro = str_filtro & "and id in (" & str_lista_equipos.Substring(1) & ")"
+        ElseIf str_atributos <> "" Then
+            lbl_mensaje.Text = "No se encontro resultados del filtro"
+            Return
         End If
 
         If str_filtro <> "" Then
