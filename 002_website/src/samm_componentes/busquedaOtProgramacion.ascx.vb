@@ -104,7 +104,7 @@ Partial Class controles_ort_inc_busquedaOtProgramacion
             ls_filtro &= " and [doc_documento_ot_fecha_fh] >= convert(smalldatetime, '" & Format(fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If fec_fecha_fh_bus.Texto <> "" Then
-            ls_filtro &= " and [doc_documento_ot_fecha_fh] <= convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            ls_filtro &= " and [doc_documento_ot_fecha_fh] < dateadd(day, 1, convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103))"
         End If
         If bus_zona.ValorSeleccionado > 0 Then
             ls_filtro &= " and [id_zona] =" & bus_zona.ValorSeleccionado

@@ -134,9 +134,9 @@ Public Class controles_ort_pop_busquedaOT
             l_str_filtro = (l_str_filtro & (" and [doc_documento_ot_fecha_fh] >= convert(smalldatetime, '" & Format(fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy") & "',103)"))
         End If
         If fec_fecha_fh_bus.Texto <> "" Then
-            ' The date string has no time, so this bound is midnight at the start of the chosen
-            ' day.
-            l_str_filtro = (l_str_filtro & (" and [doc_documento_ot_fecha_fh] <= convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"))
+            ' The date string has no time, so this bound is midnight at the start of the day after
+            ' the chosen day, which keeps every order of the chosen day.
+            l_str_filtro = (l_str_filtro & (" and [doc_documento_ot_fecha_fh] < dateadd(day, 1, convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103))"))
         End If
 
         ' These are the same excluded status codes as in s_filtroEquipos. Keep the two lists in

@@ -365,7 +365,7 @@ Namespace samm_componentes
             ' that same day.
             If fec_fecha_fh.Texto <> "" Then strfiltro = strfiltro & " and [doc_documento_ot_fecha_fh] >= convert(smalldatetime, '" & Format(fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
 
-            If fec_fecha_fh_bus.Texto <> "" Then strfiltro = strfiltro & " and [doc_documento_ot_fecha_fh] <= convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            If fec_fecha_fh_bus.Texto <> "" Then strfiltro = strfiltro & " and [doc_documento_ot_fecha_fh] < dateadd(day, 1, convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103))"
 
             If fec_fechaSugerida_fh.Texto <> "" Then strfiltro = strfiltro & " and [doc_documento_ot_fechaSugerida_fh] >= convert(smalldatetime, '" & Format(fec_fechaSugerida_fh.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
 
