@@ -238,10 +238,18 @@ Partial Class controles_doc_cambiarEstadoDocumentos
             End While
         End If
         ' The chosen state is stored in ViewState, so bti_actualizar reloads the view with it.
+        If drp_estados.SelectedValue = "" Then
+            lbl_mensaje.Visible = True
+            lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "errorProceso")
+            Return
+        End If
         a_int_idEstado = CInt(drp_estados.SelectedValue)
         If l_dttDocumentos.Rows.Count > 0 Then
             For Each l_doc As DataRow In l_dttDocumentos.Rows
-                l_str_text = f_str_cambiarDeEstado(CInt(l_doc("id")))
+                Dim l_str_resultado As String = f_str_cambiarDeEstado(CInt(l_doc("id")))
+                If l_str_resultado <> "" Then
+                    l_str_text &= If(l_str_text = "", "", vbNewLine) & l_str_resultado
+                End If
             Next
         End If
         lbl_mensaje.Visible = True
