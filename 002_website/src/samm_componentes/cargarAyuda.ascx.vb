@@ -45,7 +45,9 @@ Public Class controles_gui_pop_cargarAyuda
 
         l_ayuda.a_str_ayuda_codigo = codigoAyuda
 
-        l_ayuda.f_strActualizar(Nothing)
+        If str_archivoSubido = "" Then
+            l_ayuda.f_strActualizar(Nothing)
+        End If
 
         If str_archivoSubido = "" Then 'Carga correcta
             Me.lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_gui", "carga_correcta")
