@@ -111,7 +111,7 @@ Public Class controles_seg_ter_cargoContacto
                 If Me.a_int_idRegistroSeleccionado = 0 AndAlso Me.a_bln_puedeCrear Then
                     Me.a_enu_estadoFormulario = enu_estadoFormulario.Nuevo
                 ElseIf Me.a_int_idRegistroSeleccionado > 0 AndAlso Me.a_bln_puedeEditar Then
-                    Me.a_enu_estadoFormulario = enu_estadoFormulario.Nuevo
+                    Me.a_enu_estadoFormulario = enu_estadoFormulario.Edicion
                 Else
                     Me.a_enu_estadoFormulario = enu_estadoFormulario.Vista
                 End If
