@@ -118,9 +118,13 @@ Partial Class controles_cat_inc_checkList
   Private Sub s_enlazarListas()
     Dim dtt As DataTable
     dtt = samm_datos.cat_catalogo_equipo_pruebaCheckList.f_dttcat_catalogo_equipo_pruebaCheckListes("active=1 and [id_catalogo.equipo]=" & [a_int_idRegistro],, "[id_pruebaCheckList]", IIf(Aplicacion.f_bol_tablaMultiempresa("cat_catalogo.equipo"), web.f_str_empresaActual(), ""))
-    ' Only tests already loaded under the root get marked; children added later by
-    ' TreeNodePopulate start unchecked.
-    s_actualizarListas(trv_listas.Nodes.Item(0).ChildNodes, dtt)
+    ' The root is filled here if it has not been populated yet, so every test can be marked.
+    Dim raiz As TreeNode = trv_listas.Nodes.Item(0)
+    If raiz.PopulateOnDemand Then
+      raiz.PopulateOnDemand = False
+      s_crearNodosListas(raiz.ChildNodes, CInt(raiz.Value))
+    End If
+    s_actualizarListas(raiz.ChildNodes, dtt)
   End Sub
 
   Public Sub s_actualizarListas(p_tnc_nodos As TreeNodeCollection, p_dtt As DataTable)
