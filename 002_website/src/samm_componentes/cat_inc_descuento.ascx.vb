@@ -80,9 +80,9 @@ Partial Class controles_cat_inc_descuento
                 l_dato.a_int_id_tipoCatalogo = CInt(CType(l_gvr.FindControl("lbl_id"), Label).Text)
                 l_dato.f_strInsertar(samm_web.web.f_str_licencia(True), web.f_str_empresaActual("cat_tipocatalogo"))
             Next
-            ' Cleared so the next save updates the rows just inserted instead of inserting them
-            ' again.
-            m_bol_primeraVez = False
+            ' Rebound so lbl_id holds the new row ids and the next save updates the rows just
+            ' inserted instead of inserting them again.
+            s_enlazarGrilla()
         Else
             For Each l_gvr As GridViewRow In grd_tipocatalogo.Rows
                 Dim l_str_porcentaje As String = CType(l_gvr.FindControl("txt_porcentaje"), TextBox).Text
