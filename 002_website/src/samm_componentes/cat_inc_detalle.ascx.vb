@@ -98,7 +98,7 @@ Partial Class controles_cat_inc_detalle
         ' Removal marks the link inactive rather than deleting the row.
         Dim l_dato As New capadatos.samm_datos.cat_detalleRepuesto(CInt(CType(gri_repuestos.SelectedRow.FindControl("lbl_id"), Label).Text), f_int_usuarioActual()) With {.a_bol_active = False}
         l_dato.f_strActivar()
-        s_enlazarGrilla()
+        s_enlazar(a_int_idRegistro)
     End Sub
 End Class
 End Namespace
