@@ -73,9 +73,9 @@ Partial Class controles_cat_inc_excepciones
     End Sub
 
     Private Function f_str_AgregarformatoMoneda(ByRef a_str_valor As String, ByVal p_int_numero_digitos As Integer) As String
-        ' Substring(1) drops the first character of the formatted text. For example, 1234.5 with 2
-        ' digits formats as "$1,234.50" and is returned as "1,234.50".
-        Dim a_str_valor_formateado = FormatCurrency(a_str_valor, p_int_numero_digitos, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault).Substring(1)
+        ' The value is formatted as a number, without any currency symbol. For example, 1234.5 with 2
+        ' digits is returned as "1,234.50".
+        Dim a_str_valor_formateado = FormatNumber(a_str_valor, p_int_numero_digitos, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
         Return a_str_valor_formateado
     End Function
 
