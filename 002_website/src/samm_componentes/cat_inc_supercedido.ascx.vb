@@ -46,8 +46,8 @@ Public Class controles_cat_inc_supercedido
         gri_supercedidos.Visible = False
         bti_editar_supercede.visible = False
         bti_nuevo_supercede.Visible = False
-        bti_editar_supercedido.Visible = True
-        bti_nuevo_supercedido.Visible = True
+        bti_editar_supercedido.Visible = False
+        bti_nuevo_supercedido.Visible = False
     End Sub
     Private Sub s_enlazarGrilla()
         ' Rows where this part is in [id_catalogo.repuesto], newest change first. The second query
