@@ -140,11 +140,13 @@ Partial Class controles_cat_pop_importarSaldosIni
                     If f_bol_validarFila(t_dtr) Then
 
                         'obtener el id de la bodega, que se encuentra en el archivo
+                        intIDBodega = 0
+                        t_obj_bodega = New gen_bodega(f_int_usuarioActual)
                         For Each t_dtrBodega As DataRow In dttBodegas.Rows
                             ' Warehouse names are compared case-insensitively, and the last match
-                            ' wins. If no name matches, intIDBodega and t_obj_bodega keep the
-                            ' previous row's values, or 0 and a new object on the first row.
-                            If String.Compare(CStr(t_dtrBodega("bodega")), CStr(t_dtr(f_int_valorSeleccionadoDRP(drp_bodega))), True) = 0 Then
+                            ' wins. If no name matches, or the column is not mapped, intIDBodega
+                            ' is 0 and t_obj_bodega is a new object.
+                            If f_int_valorSeleccionadoDRP(drp_bodega) > -1 AndAlso String.Compare(CStr(t_dtrBodega("bodega")), CStr(t_dtr(f_int_valorSeleccionadoDRP(drp_bodega))), True) = 0 Then
                                 intIDBodega = CInt(t_dtrBodega("id"))
                                 t_obj_bodega = New gen_bodega(intIDBodega, f_int_usuarioActual)
                             End If
@@ -156,7 +158,7 @@ Partial Class controles_cat_pop_importarSaldosIni
                         ' A stock record for this code in this warehouse is updated. Otherwise one
                         ' is inserted if the code exists in the catalog, and otherwise the code is
                         ' reported as not found.
-                        dtvBodega.RowFilter = "codigoInventario='" & t_dtr(f_int_valorSeleccionadoDRP(drp_catalogo_codigo)) & "' and  id_bodega=" & intIDBodega
+                        dtvBodega.RowFilter = "codigoInventario='" & CStr(t_dtr(f_int_valorSeleccionadoDRP(drp_catalogo_codigo))).Replace("'", "''") & "' and  id_bodega=" & intIDBodega
                         'si la fila tiene id de catalogo
                         If dtvBodega.ToTable.Rows.Count > 0 Then
                             Dim obj_tmp As New cat_catalogo_bodega(CInt(dtvBodega.ToTable.Rows(0).Item("id")), f_int_usuarioActual)
@@ -164,7 +166,7 @@ Partial Class controles_cat_pop_importarSaldosIni
 
                             'validar si la bodega maneja localizacion
                             If t_obj_bodega.a_bol_usaLocalizacion Then
-                                t_dtv.RowFilter = "localizacion='" & t_dtr(f_int_valorSeleccionadoDRP(drp_localizacion)) & "' and id_catalogo_bodega=" & obj_tmp.a_int_id
+                                t_dtv.RowFilter = "localizacion='" & CStr(t_dtr(f_int_valorSeleccionadoDRP(drp_localizacion))).Replace("'", "''") & "' and id_catalogo_bodega=" & obj_tmp.a_int_id
                                 'si la localizacion existe la actualiza
                                 If t_dtv.ToTable.Rows.Count > 0 Then
                                     obj_LOC = New gen_localizacion(CInt(t_dtv.ToTable.Rows(0).Item("id")), f_int_usuarioActual)
@@ -180,7 +182,7 @@ Partial Class controles_cat_pop_importarSaldosIni
                             intActualizado += 1
                         Else
                             'filtar tabla 
-                            dtvCatalogo.RowFilter = "codigoInventario='" & t_dtr(f_int_valorSeleccionadoDRP(drp_catalogo_codigo)) & "'"
+                            dtvCatalogo.RowFilter = "codigoInventario='" & CStr(t_dtr(f_int_valorSeleccionadoDRP(drp_catalogo_codigo))).Replace("'", "''") & "'"
                             Dim obj_bodega As New cat_catalogo_bodega(f_int_usuarioActual)
                             s_modificarDatos(obj_bodega, t_dtr, intIDBodega)
                             If dtvCatalogo.ToTable.Rows.Count > 0 Then
@@ -188,7 +190,7 @@ Partial Class controles_cat_pop_importarSaldosIni
                                 txtLog.Text &= obj_bodega.f_strInsertar(f_str_licencia(True), f_str_empresaActual("cat_catalogo_listaPrecio"), Nothing)
 
                                 If t_obj_bodega.a_bol_usaLocalizacion Then
-                                    t_dtv.RowFilter = "localizacion='" & t_dtr(f_int_valorSeleccionadoDRP(drp_localizacion)) & "' and id_catalogo_bodega=" & obj_bodega.a_int_id
+                                    t_dtv.RowFilter = "localizacion='" & CStr(t_dtr(f_int_valorSeleccionadoDRP(drp_localizacion))).Replace("'", "''") & "' and id_catalogo_bodega=" & obj_bodega.a_int_id
                                     'si la localizacion existe la actualiza
                                     If t_dtv.ToTable.Rows.Count > 0 Then
                                         obj_LOC = New gen_localizacion(CInt(t_dtv.ToTable.Rows(0).Item("id")), f_int_usuarioActual)
