@@ -247,7 +247,7 @@ Partial Class controles_seg_cat_detalleTempario
             l_str_error = l_obj_detalleTempario.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
             ' Duplication copies the related rows from a_int_idRegistroDuplicar to the id the
             ' insert just set, so it must run after f_strInsertar.
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+            If l_str_error = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_detalleTempario", Me.a_int_idRegistroDuplicar, l_obj_detalleTempario.a_int_id, f_int_usuarioActual(), f_str_empresaActual("cat_detalleTempario"), f_str_licencia(True))
             End If
         Else

@@ -103,6 +103,7 @@ Partial Class controles_seg_cat_seccionAtributo
         bus_idUsoSeccionAtributo.s_limpiar()
         txt_seccionAtributo_codigo.Text = ""
         txt_orden.Text = ""
+        txt_orden_bus.Text = ""
     End Sub
 
     Public Overrides Sub Focus()
@@ -171,7 +172,7 @@ Partial Class controles_seg_cat_seccionAtributo
         ' intermediate rows need the id the insert gives back.
         If a_int_idRegistroSeleccionado = 0 Then
             str_resultado = cat_seccionAtributo1.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.InsercionXDuplicacion Then
+            If str_resultado = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.InsercionXDuplicacion Then
                 f_str_duplicarRegistroEnIntermedias("cat_seccionAtributo", a_int_idRegistroDuplicar, cat_seccionAtributo1.a_int_id, f_int_usuarioActual(), f_str_empresaActual("cat_seccionAtributo"), f_str_licencia(True))
             End If
         Else
@@ -229,7 +230,7 @@ Partial Class controles_seg_cat_seccionAtributo
         txt_seccionAtributo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_seccionatributo_seccionatributo & "')"
         txt_seccionAtributo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_seccionAtributo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        bus_idUsoSeccionAtributo.textoBocadillo = f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_seccionatributo_seccionatributo")
+        bus_idUsoSeccionAtributo.textoBocadillo = f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_seccionatributo_id_usoseccionatributo")
         txt_seccionAtributo_codigo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_seccionatributo_seccionatributo_codigo & "')"
         txt_seccionAtributo_codigo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_seccionatributo_seccionatributo_codigo & "')"
         txt_seccionAtributo_codigo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
