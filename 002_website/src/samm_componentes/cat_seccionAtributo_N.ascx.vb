@@ -93,6 +93,7 @@ Partial Class controles_seg_cat_seccionAtributo_N
         txt_seccionAtributo.Text = ""
         txt_seccionAtributo_codigo.Text = ""
         txt_orden.Text = ""
+        bus_idUsoSeccionAtributo.ValorSeleccionado = -1
 
     End Sub
     Public Overrides Sub Focus()
@@ -230,7 +231,7 @@ Partial Class controles_seg_cat_seccionAtributo_N
         txt_orden.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_orden.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
 
-        bus_idUsoSeccionAtributo.textoBocadillo = f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_seccionatributo_seccionatributo")
+        bus_idUsoSeccionAtributo.textoBocadillo = f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_seccionatributo_id_usoseccionatributo")
     End Sub
 
     ''' <summary>
