@@ -93,7 +93,7 @@ Partial Class controles_seg_cat_versionEquipo_N
             txt_versionEquipo.Text = obj.a_str_versionEquipo
             txt_versionEquipo_codigo.Text = obj.a_str_versionEquipo_codigo
             If m_bol_registroEditable Then
-                bus_catalogo_equipo.a_str_filtros = "id=" & Request.QueryString("ce")
+                If Request.QueryString("ce") <> "" Then bus_catalogo_equipo.a_str_filtros = "id=" & Request.QueryString("ce")
                 bus_catalogo_equipo.ValorSeleccionado = obj.a_int_id_catalogo_equipo
                 bus_catalogo_equipo.a_str_texto = ""
             Else
