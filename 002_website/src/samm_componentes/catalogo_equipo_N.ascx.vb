@@ -161,7 +161,7 @@ Partial Class controles_seg_cat_catalogo_equipo_N
         End If
 
         If ftb_precioVenta.ValidChars = "," Then
-            txt_precioVenta.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+            txt_precioVenta.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
         End If
 
     End Sub
