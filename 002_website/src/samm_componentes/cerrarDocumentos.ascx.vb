@@ -200,7 +200,9 @@ Namespace samm_componentes
             Dim l_dtt_documentos As DataTable = Nothing
             Dim i As Integer = 0
             Dim l_str_muestra As String = ""
-            If m_str_idDocumentos.Split(",").Length < 50 Then
+            If m_str_idDocumentos = "" Then
+                l_dtt_documentos = New DataTable
+            ElseIf m_str_idDocumentos.Split(",").Length < 50 Then
                 l_dtt_documentos = doc_documento.f_dttdoc_documentos(f_str_filtro, "", "id,prefijo,documento_numero,fecha_fh", f_str_empresaActual("doc_documento"))
             Else
                 While i < m_str_idDocumentos.Split(",").Length
@@ -218,7 +220,7 @@ Namespace samm_componentes
                 ' evaluated again here.
                 For Each registro As DataRow In l_dtt_documentos.Rows
                     Dim l_preliquidacion As New doc_documento(registro("id"), f_int_usuarioActual())
-                    Dim l_dtt_doc_documentos As DataTable = doc_documento.f_dttdoc_documentos("id_documento=" & l_preliquidacion.a_int_id, "", "id,doc_subtipoDocumento_id_tipoDocumento as id_tipoDocumento,doc_estadotipodocumento_estadotipoDocumento_codigo as estado_codigo", f_str_empresaActual())
+                    Dim l_dtt_doc_documentos As DataTable = doc_documento.f_dttdoc_documentos("id_documento=" & l_preliquidacion.a_int_id, "", "id,doc_subtipoDocumento_id_tipoDocumento as id_tipoDocumento,isnull(doc_estadotipodocumento_estadotipoDocumento_codigo,'') as estado_codigo", f_str_empresaActual())
                     If l_dtt_doc_documentos.Rows.Count > 0 Then
                         Dim l_int_good2 As Integer = 0
                         Dim l_int_good3 As Integer = 0
@@ -239,10 +241,10 @@ Namespace samm_componentes
                         ' Same rule as in s_propiedadesDocumentos. A document that fails it is
                         ' skipped without a message.
                         If l_int_good3 = l_dtt_doc_documentos.Rows.Count And l_int_good2 > 0 Then
-                            l_str_muestra = f_str_cambiarDeEstado(registro("id"))
+                            l_str_muestra = l_str_muestra & f_str_cambiarDeEstado(registro("id"))
                         End If
                     Else
-                        l_str_muestra = f_str_cambiarDeEstado(registro("id"))
+                        l_str_muestra = l_str_muestra & f_str_cambiarDeEstado(registro("id"))
                     End If
                 Next
             End If
