@@ -77,6 +77,7 @@ Partial Class controles_ort_inc_checkListOT
         For Each fil_filaGrilla As GridViewRow In dtlDatos.Rows
             lstr_valorCampo &= f_str_guardarDato(fil_filaGrilla, int_idCheck)
         Next
+        lbl_mensaje.Text &= lstr_valorCampo
         ' Rebinding reloads the stored rows with their new ids, so a second save updates instead
         ' of inserting again.
         Me.s_enlazarAtributos()
@@ -362,12 +363,12 @@ Partial Class controles_ort_inc_checkListOT
                         txt_valor.Visible = False
                         Me.s_bindControl(e.Row.DataItem("id_atributo"), drp_valor)
                         drp_valor.SelectedValue = e.Row.DataItem("id_opcionatributo")
-                        txt_valorDetalle.Text = e.Row.DataItem("valor")
+                        txt_valorDetalle.Text = lstr_valorDato
                     Case enu_tipoAtributo.listaCheck
                         txt_valorDetalle.Visible = True
                         txt_valorDetalle.Attributes.Add("placeholder", samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_doc", "ph_detalle"))
                         txt_valor.Visible = False
-                        Dim str_detalleValor As String = e.Row.DataItem("valor")
+                        Dim str_detalleValor As String = lstr_valorDato
                         If str_detalleValor <> "" Then
                             If str_detalleValor.Contains("&") Then
                                 ' The stored multi-select value holds the selected option ids
