@@ -65,7 +65,7 @@ Partial Class controles_cnt_inc_buscarEquipos
         bus_comprador.a_str_filtros = "id in (select id_tercero_comprador from equ_equipo where id_tercero_comprador>0 and active=1)"
         bus_comprador.s_enlazar()
         bus_centroCosto.s_enlazar()
-        Dim l_obj_contrato As New cnt_contrato(Me.a_int_idRegistro, -1)
+        Dim l_obj_contrato As New cnt_contrato(Me.m_obj_detalle.a_int_id_contrato, -1)
         bus_contrato.a_str_filtroTemporal = "fechaFin_ff< " + samm_datos.Quavavan.f_str_fechaBD_hora(l_obj_contrato.a_dat_fechaInicio_ff) + " or fechaInicio_ff > " + samm_datos.Quavavan.f_str_fechaBD_hora(l_obj_contrato.a_dat_fechaFin_ff)
         l_obj_contrato = Nothing
         bus_contrato.s_enlazar()
