@@ -22,12 +22,12 @@ Partial Class controles_cnt_inc_configuracion
 
     ''' <summary>
     ''' The id is always stored, but labels, filters and values are bound only when the id is
-    ''' greater than 0.
+    ''' 0 (new record) or greater.
     ''' </summary>
     Public Overrides Sub s_enlazar(ByVal p_int_idContrato As Integer)
         a_int_idRegistroSeleccionado = p_int_idContrato
 
-        If p_int_idContrato > 0 Then
+        If p_int_idContrato >= 0 Then
 
             Dim t_drw_contrato As New samm_datos.cnt_contrato(p_int_idContrato, web.f_int_usuarioActual)
 
