@@ -45,8 +45,8 @@ Partial Class controles_cnt_inc_generarEstrtegia
             Me.a_int_idContrato = m_obj_detalle.a_int_id_contrato
         End If
         ' Order matters: the contract dates overwrite the Today default set during initialisation,
-        ' and s_cargarDetalle below then overwrites fec_inicioVisitas with the stored date for an
-        ' existing record.
+        ' and s_cargarDetalle below then overwrites fec_inicioVisitas and fec_inicioVisitasInicial
+        ' with the stored date for an existing record.
         s_cargarFecha(New cnt_contrato(Me.a_int_idContrato, f_int_usuarioActual))
         s_cargarFechaInicial(New cnt_contrato(Me.a_int_idContrato, f_int_usuarioActual))
         If p_id > 0 Then
@@ -132,6 +132,7 @@ Partial Class controles_cnt_inc_generarEstrtegia
 
     Private Sub s_cargarDetalle(ByVal p_obj_detalle As cnt_contratoDetalleVisita)
         Me.fec_inicioVisitas.FechaSeleccionada = p_obj_detalle.a_dat_fecha_ff
+        Me.fec_inicioVisitasInicial.FechaSeleccionada = p_obj_detalle.a_dat_fecha_ff
         Me.chlT.Checked = p_obj_detalle.a_bol_porTrabajo
         ' "By period" is inferred from a frequency above 0, because s_guardar stores frequency 0
         ' when the period option is off.
@@ -209,9 +210,9 @@ Partial Class controles_cnt_inc_generarEstrtegia
                 iObjDetalle.a_int_frecuencia = CType(drp_frecuencia.SelectedValue, enu_frecuencia)
                 If drp_estrategia.SelectedValue <> "" Then iObjDetalle.a_int_estrategia = CType(drp_estrategia.SelectedValue, enu_estrategia)
                 If drp_dias_1.SelectedValue <> "" Then iObjDetalle.a_int_dia = CType(drp_dias_1.SelectedValue, enu_dia)
-                ' If both day lists hold a value, the weekday list wins because it is assigned
-                ' last.
-                If drp_dias_2.SelectedValue <> "" Then iObjDetalle.a_int_dia = drp_dias_2.SelectedValue
+                ' If both day lists hold a value and the strategy is not a calendar day, the
+                ' weekday list wins because it is assigned last.
+                If drp_estrategia.SelectedValue <> "0" AndAlso drp_dias_2.SelectedValue <> "" Then iObjDetalle.a_int_dia = drp_dias_2.SelectedValue
                 iObjDetalle.a_int_diaHabil = drp_diaHabil.SelectedValue
             Else
                 If fec_inicioVisitasInicial.FechaSeleccionada = Nothing Then
@@ -257,7 +258,7 @@ Partial Class controles_cnt_inc_generarEstrtegia
                 iObjDetalle.a_int_frecuencia = CType(drp_frecuencia.SelectedValue, enu_frecuencia)
                 If drp_estrategia.SelectedValue <> "" Then iObjDetalle.a_int_estrategia = CType(drp_estrategia.SelectedValue, enu_estrategia)
                 If drp_dias_1.SelectedValue <> "" Then iObjDetalle.a_int_dia = CType(drp_dias_1.SelectedValue, enu_dia)
-                If drp_dias_2.SelectedValue <> "" Then iObjDetalle.a_int_dia = drp_dias_2.SelectedValue
+                If drp_estrategia.SelectedValue <> "0" AndAlso drp_dias_2.SelectedValue <> "" Then iObjDetalle.a_int_dia = drp_dias_2.SelectedValue
                 iObjDetalle.a_int_diaHabil = drp_diaHabil.SelectedValue
             Else
                 If fec_inicioVisitasInicial.FechaSeleccionada = Nothing Then
