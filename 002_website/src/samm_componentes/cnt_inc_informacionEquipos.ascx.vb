@@ -105,7 +105,7 @@ Partial Class controles_cnt_inc_informacionEquipos
             End If
             'Configuramos lo de los temparios
             Dim l_afiliacion2 As New afiliacion(Me.a_int_idRegistro)
-            If l_afiliacion2.a_int_idTempario > 0 Then
+            If l_afiliacion2.a_int_idTempario > 0 AndAlso (m_str_equiposYTemparos Is Nothing OrElse Not ("-" & m_str_equiposYTemparos).Contains("-" & l_fila2.Item("id_equipo") & "|")) Then
                 s_editarEquiposYTemparios(l_fila2.Item("id_equipo") & "|" & l_afiliacion2.a_int_idTempario.ToString)
             End If
             If Not m_str_equiposYTemparos Is Nothing AndAlso m_str_equiposYTemparos <> "" Then
@@ -150,7 +150,7 @@ Partial Class controles_cnt_inc_informacionEquipos
             ' the way the server will parse them.
             fte_promedio.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
             If fte_promedio.ValidChars = "," Then
-                CType(fila.FindControl("txt_promedio"), TextBox).Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+                CType(fila.FindControl("txt_promedio"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
             End If
             ' A visit with a fixed frequency does not need a usage average, so its validators are
             ' switched off.
@@ -161,19 +161,19 @@ Partial Class controles_cnt_inc_informacionEquipos
             Dim l_etiqueta As Label = CType(fila.FindControl("lbl_vida"), Label)
             ' Clicking the label passes its text and the average box's client id to
             ' establecerPromedio.
-            l_etiqueta.Attributes("onclick") = "javascript:establecerPromedio('" + txtPromedio.ClientID + "','" & l_etiqueta.Text & "')"
+            l_etiqueta.Attributes("onclick") = "javascript:establecerPromedio('" + txtPromedio.ClientID + "','" & System.Web.HttpUtility.JavaScriptStringEncode(l_etiqueta.Text) & "')"
             l_etiqueta = CType(fila.FindControl("lbl_ultima"), Label)
-            l_etiqueta.Attributes("onclick") = "javascript:establecerPromedio('" + txtPromedio.ClientID + "','" & l_etiqueta.Text & "')"
+            l_etiqueta.Attributes("onclick") = "javascript:establecerPromedio('" + txtPromedio.ClientID + "','" & System.Web.HttpUtility.JavaScriptStringEncode(l_etiqueta.Text) & "')"
             l_etiqueta = CType(fila.FindControl("lbl_equipo"), Label)
-            l_etiqueta.Attributes("onclick") = "javascript:establecerPromedio('" + txtPromedio.ClientID + "','" & l_etiqueta.Text & "')"
+            l_etiqueta.Attributes("onclick") = "javascript:establecerPromedio('" + txtPromedio.ClientID + "','" & System.Web.HttpUtility.JavaScriptStringEncode(l_etiqueta.Text) & "')"
             Dim fte_horometro As FilteredTextBoxExtender = CType(fila.FindControl("ftb_horometro"), FilteredTextBoxExtender)
             fte_horometro.ValidChars = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
             If fte_horometro.ValidChars = "," Then
-                CType(fila.FindControl("txt_horometro"), TextBox).Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+                CType(fila.FindControl("txt_horometro"), TextBox).Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
             End If
         Next
         ' Any equipment left without templates blocks visit generation until templates are chosen.
-        l_dtt_equiposContrato.DefaultView.RowFilter = "temparios=0 and id_temparios=''"
+        l_dtt_equiposContrato.DefaultView.RowFilter = "temparios=0"
         If l_dtt_equiposContrato.DefaultView.ToTable.Rows.Count > 0 Then
             Me.lbl_mensaje.Text = WWW.f_str_textoDesdeArchivoRecurso("res_mensajes", "equiposContratoSinTempario")
             Me.bti_generar.Enabled = False
@@ -209,7 +209,9 @@ Partial Class controles_cnt_inc_informacionEquipos
                     If l_fec_fecha.Visible Then
                         l_equipo.a_dat_ultimaLectura_fh = l_fec_fecha.FechaSeleccionada
                     End If
-                    l_equipo.a_dbl_promedioHoras = IIf(CType(fila.FindControl("txt_promedio"), TextBox).Visible, CType(fila.FindControl("txt_promedio"), TextBox).Text, 0)
+                    If Not (CType(fila.FindControl("txt_promedio"), TextBox).Visible AndAlso CType(fila.FindControl("txt_promedio"), TextBox).Text = "") Then
+                        l_equipo.a_dbl_promedioHoras = IIf(CType(fila.FindControl("txt_promedio"), TextBox).Visible, CType(fila.FindControl("txt_promedio"), TextBox).Text, 0)
+                    End If
                     ' Built after updating the equipment, so the trace carries the new reading and
                     ' date. The returned text is shown as is, not looked up as a key.
                     l_str_restricciones = Equipo.f_str_regMovimiento(New equ_trazabilidad(WWW.f_int_usuarioActual) With {.a_bol_esSoporte = False, .a_dbl_horometro = l_equipo.a_dbl_horometroActual, .a_int_id_equipo = l_equipo.a_int_id, .a_int_id_sucursal = l_equipo.a_int_id_sucursal, .a_int_id_tercero = l_equipo.a_int_id_tercero, .a_dat_fecha_ff = l_equipo.a_dat_ultimaLectura_fh}, l_equipo, WWW.f_str_licencia(True), WWW.f_str_empresaActual("equ_equipo"))
@@ -281,7 +283,7 @@ Partial Class controles_cnt_inc_informacionEquipos
         l_dtt_promedios.Columns.Add("id_equipo", GetType(Integer))
         For Each fila As GridViewRow In grd_equipos.Rows
             Dim nuevaFila As DataRow = l_dtt_promedios.NewRow
-            nuevaFila.Item("promedio") = IIf(CType(fila.FindControl("txt_promedio"), TextBox).Visible, CType(fila.FindControl("txt_promedio"), TextBox).Text, 0)
+            nuevaFila.Item("promedio") = IIf(CType(fila.FindControl("txt_promedio"), TextBox).Visible AndAlso CType(fila.FindControl("txt_promedio"), TextBox).Text <> "", CType(fila.FindControl("txt_promedio"), TextBox).Text, 0)
             nuevaFila.Item("id_equipo") = CType(fila.FindControl("lbl_id_equipo"), Label).Text
             l_dtt_promedios.Rows.Add(nuevaFila)
         Next
@@ -411,7 +413,7 @@ Partial Class controles_cnt_inc_informacionEquipos
                             'si no hay OTCerradas, usamos la fecha de puesta en marcha
                             If l_fecha = #1/1/1900# Then
 
-                                Dim l_dtt_ot As DataTable = doc_documento_ot.f_dttdoc_documento_otes("active = 1 and id_equipo = " & l_idContrato & " and id in( select id_documento from [view_doc_documento_catalogo_tempario] )", "doc_Documento_ot_fechaCierre_ff desc", "Top 1 doc_Documento_ot_fechaCierre_ff ", WWW.f_str_empresaActual())
+                                Dim l_dtt_ot As DataTable = doc_documento_ot.f_dttdoc_documento_otes("active = 1 and id_equipo = " & CInt(l_orden.Item("id_equipo")) & " and id in( select id_documento from [view_doc_documento_catalogo_tempario] )", "doc_Documento_ot_fechaCierre_ff desc", "Top 1 doc_Documento_ot_fechaCierre_ff ", WWW.f_str_empresaActual())
                                 Dim l_dtt_equipos As DataTable = equ_equipo.f_dttequ_equipos("active = 1 and id = " & CInt(l_orden.Item("id_equipo")) & " and fechaPuestaMarcha_fh is not null ", "", "id,fechaPuestaMarcha_fh", WWW.f_str_empresaActual())
                                 Dim l_fechaPuestaMarcha As Date
                                 Dim l_fechaUltimoTempario As Date
