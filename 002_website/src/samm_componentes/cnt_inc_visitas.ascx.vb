@@ -271,12 +271,12 @@ Partial Class controles_cnt_inc_visitas
                 link.NavigateUrl = "../../forms/doc/doc_documento_ot.aspx?id=" & CType(e.Row.DataItem, DataRowView)("id_ot")
             End If
             ' Runs during DataBind, after s_actualizar has disabled the buttons. It re-enables
-            ' delete when the visit still held in a_int_idVisita is manual. The visit is loaded
-            ' again for each row.
-            If a_int_idVisita > 0 Then
+            ' delete only while a row is still selected, under the same rules as selecting it.
+            ' The visit is loaded again for each row.
+            If a_int_idVisita > 0 AndAlso grd_visitas.SelectedIndex >= 0 Then
                 Dim lcnt_visita As New cnt_visitaFija(a_int_idVisita, web.f_int_usuarioActual)
-                If lcnt_visita.a_int_id_contratoDetalleVisita = 0 Then
-                    bti_eliminar.Enabled = True
+                If (lcnt_visita.a_int_id_contratoDetalleVisita = 0) And (lcnt_visita.a_int_id_documento_ot = 0) Then
+                    bti_eliminar.Enabled = Contrato.f_bol_permisoCronograma(web.f_str_rolActual(), "cnt_visitafija", "eliminar")
                 Else
                     bti_eliminar.Enabled = False
                 End If
