@@ -181,8 +181,8 @@ Public Class controles_seg_cnt_periodoContrato
             l_str_resultado = l_obj.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
             ' The new record's id is passed as the copy target and a_int_idRegistroDuplicar as the
             ' source.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar Then
-                samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias(
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar Then
+                l_str_resultado = samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias(
                     "cnt_periodoContrato",
                     Me.a_int_idRegistroDuplicar,
                     l_obj.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("cnt_periodoContrato"),
