@@ -37,6 +37,7 @@ Partial Public Class controles_cnt_pop_contratoRepuesto
             s_enlazarRepuesto()
         Else
             a_int_idRegistro = CInt(p_str)
+            a_int_idContrato_Repuesto = 0
         End If
     End Sub
 
