@@ -41,6 +41,9 @@ Partial Class controles_cnt_pop_contratoPagos
             s_enlazarPago(a_int_idPagoContrato)
         Else
             a_int_idRegistro = CInt(p_str)
+            a_int_idPagoContrato = 0
+            txt_pagosContrato.Text = ""
+            txt_valor.Text = ""
         End If
     End Sub
 
@@ -53,7 +56,7 @@ Partial Class controles_cnt_pop_contratoPagos
         ftb_valor.ValidChars = samm_logica.Aplicacion.f_str_validarCaracteres()
 
         If ftb_valor.ValidChars = "," Then
-            txt_valor.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+            txt_valor.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
         End If
 
         'Textos de los validadores
@@ -67,9 +70,9 @@ Partial Class controles_cnt_pop_contratoPagos
 
             txt_pagosContrato.Text = l_pagosContrato.a_str_pagosContrato
             fec_fecha_ff.FechaSeleccionada = l_pagosContrato.a_dat_fecha_ff
-            ' The amount is shown in the current culture's currency format, for example 1500 as
-            ' "$1,500.00" under en-US.
-            txt_valor.Text = String.Format("{0:C}", l_pagosContrato.a_dbl_valor)
+            ' The amount is shown as a plain number in the current culture with full precision, for
+            ' example 1500.125 as "1500.125" under en-US.
+            txt_valor.Text = l_pagosContrato.a_dbl_valor.ToString("R")
 
 
         End If
