@@ -105,6 +105,10 @@ Partial Class controles_cnt_pop_crearVisita
                 ' The hour-meter path needs both a catalog that handles the hour meter and option
                 ' "0". Any other case uses the picked date, including when no option is selected.
                 If l_cat_catalogo_equipo.a_bol_manejaHorometro = True And rbl_ajustarManuales.SelectedValue = "0" Then
+                    If String.IsNullOrWhiteSpace(txt_horometro.Text) Then
+                        Me.lbl_mensaje.Text = Resources.res_mensajes.camposObligatorios
+                        Return
+                    End If
                     l_cnt_visitaFija.a_dbl_horometro = CDbl(txt_horometro.Text)
                     If l_cnt_contratoEquipo.a_dbl_promedio > 0 Then
                         ' Projects the date from the reading: days = (target hours - current
