@@ -85,8 +85,8 @@ Partial Class controles_cnt_pop_temparios
                         l_dtr_tempario("ultimo") = "false"
                         l_dtr_tempario("esHora") = "true"
                     ElseIf l_str_tipoPeriodo = "periodoDias" Then
-                        l_dtr_tempario("ultimo") = "false"
-                        l_dtr_tempario("esHora") = "true"
+                        l_dtr_tempario("ultimo") = "true"
+                        l_dtr_tempario("esHora") = "false"
                     End If
                 End If
                 l_bol_esta = False
@@ -134,7 +134,7 @@ Partial Class controles_cnt_pop_temparios
                                         End If
                                     End If
                                 Else
-                                    Dim l_dtt_ultimaOT As DataTable = doc_documento_ot.f_dttdoc_documento_otes("id_equipo = " & Me.a_int_idEquipo & " and id in( select id_documento from [view_doc_documento_catalogo_tempario] )", "doc_Documento_ot_fechaCierre_ff desc", "Top 1 doc_Documento_ot_fechaCierre_ff ", web.f_str_empresaActual())
+                                    Dim l_dtt_ultimaOT As DataTable = doc_documento_ot.f_dttdoc_documento_otes("active = 1 and id_equipo = " & Me.a_int_idEquipo & " and id in( select id_documento from [view_doc_documento_catalogo_tempario] )", "doc_Documento_ot_fechaCierre_ff desc", "Top 1 doc_Documento_ot_fechaCierre_ff ", web.f_str_empresaActual())
                                     If l_dtt_ultimaOT.Rows.Count > 0 Then
                                         Dim fechaUltimaOt As Date = l_dtt_ultimaOT.Rows(0)("doc_Documento_ot_fechaCierre_ff")
                                         ' Example with a 30-day period and a visit on day 100. A
