@@ -41,7 +41,7 @@ Partial Public Class controles_doc_pop_cerrarot
             ' The detail button appears only when the information text contains the
             ' "itemsNoValidos" message.
             If lbl_mensajeInformacion.Text.IndexOf(f_str_textoDesdeArchivoRecurso("res_mensajes", "itemsNoValidos")) <> -1 Then
-                btn_mostrardetalle.Attributes("onclick") = "javascript:s_mostrarBocadilloElemento(event,'" & f_str_pasarItemsATexto(OT.f_dtt_itemsOTValidos(m_obj_OT)) & "');return false;"
+                btn_mostrardetalle.Attributes("onclick") = "javascript:s_mostrarBocadilloElemento(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(f_str_pasarItemsATexto(OT.f_dtt_itemsOTValidos(m_obj_OT))) & "');return false;"
                 btn_mostrardetalle.ToolTip = f_str_textoDesdeArchivoRecurso("res_mensajes", "detalleselementos")
                 btn_mostrardetalle.Visible = True
             Else
@@ -198,7 +198,7 @@ Partial Public Class controles_doc_pop_cerrarot
         Dim p_str As String = ""
         For Each ldr As DataRow In p_dtt.Rows
             ' A row with 2 executed of 5 planned gives "(2/5) name<br/> ".
-            p_str &= "(" & ldr!cantidadEjecutado & "/" & ldr!cantidadPlaneado & ") " & ldr!itemdocumento & "<br/> "
+            p_str &= "(" & ldr!cantidadEjecutado & "/" & ldr!cantidadPlaneado & ") " & System.Web.HttpUtility.HtmlEncode(Convert.ToString(ldr!itemdocumento)) & "<br/> "
         Next
         Return p_str
     End Function
@@ -475,9 +475,9 @@ Partial Public Class controles_doc_pop_cerrarot
                             Else
                                 lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "otCerrada")
                             End If
+                            s_desasignar()
                         End If
                     End If
-                    s_desasignar()
                     Exit Sub
                 End If
             End If
@@ -491,9 +491,9 @@ Partial Public Class controles_doc_pop_cerrarot
                 Else
                     lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "otCerrada")
                 End If
+                s_desasignar()
             End If
         End If
-        s_desasignar()
     End Sub
 
     ''' <summary>
