@@ -90,7 +90,7 @@ Public Class controles_cat_inc_modelosEquipoLista
 		Next
 	End Sub
 	Private Sub s_crearNodosEquipo(ByVal p_tnc_nodos As TreeNodeCollection, ByVal p_int_value As Integer)
-		Dim l_dtt_nodos As DataTable = samm_datos.cat_catalogo_equipo.f_dttcat_catalogo_equipos("cat_catalogo_equipo_id_familia=" & p_int_value, "", "id,[catalogo.equipo]", IIf(samm_logica.Aplicacion.f_bol_tablaMultiempresa("gen_familia"), web.f_str_empresaActual(), ""))
+		Dim l_dtt_nodos As DataTable = samm_datos.cat_catalogo_equipo.f_dttcat_catalogo_equipos("cat_catalogo_equipo_id_familia=" & p_int_value, "", "id,[catalogo.equipo]", IIf(samm_logica.Aplicacion.f_bol_tablaMultiempresa("cat_catalogo.equipo"), web.f_str_empresaActual(), ""))
 		For Each l_dtr_registro As DataRow In l_dtt_nodos.Rows
 			Dim l_tnd_nodo As New TreeNode(l_dtr_registro("catalogo.equipo"), l_dtr_registro("id"))
 			' Leaves only toggle their checkbox. Their values are model ids, which
