@@ -38,6 +38,10 @@ Public Class controles_cat_inc_modelosReemplazo
     End Sub
     Protected Sub trv_equipos_TreeNodePopulate(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.TreeNodeEventArgs) Handles trv_equipos.TreeNodePopulate
         s_crearHojas(e.Node.ChildNodes, e.Node.Value)
+        If m_dtt_equipos Is Nothing Then
+            m_dtt_equipos = samm_datos.cat_reemplazo_catalogo_equipo.f_dttcat_reemplazo_catalogo_equipos("active=1 and id_reemplazo=" & a_int_idRegistro, "[id_equipo]", "id_versionequipo,cat_versionequipo_versionequipo,[id_catalogo.equipo] as id_equipo,[cat_catalogo.equipo_catalogo.equipo] as equipo", web.f_str_empresaActual("cat_reemplazo"))
+        End If
+        s_enlazarVersiones(e.Node.Value.Split("_")(0), e.Node.ChildNodes)
     End Sub
     Protected Sub bti_aceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles bti_aceptar.Click
         s_guardar()
