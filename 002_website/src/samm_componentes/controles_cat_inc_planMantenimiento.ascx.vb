@@ -85,8 +85,9 @@ Namespace samm_componentes
             ' The picker hides tasks already linked. With no links the filter is skipped, since an
             ' empty list would produce "id not in ()".
             If dttTab.Rows.Count > 0 Then
-                bumTemparios.a_str_filtros = " id not in (" & samcore.Miscelanea.f_str_campoToComas(dttTab, "id") & ")"
-                bumTemparios.a_str_filtroTemporal = " id not in (" & samcore.Miscelanea.f_str_campoToComas(dttTab, "id") & ")"
+                Dim dttTareas As DataTable = capadatos.samm_datos.cat_catalogo_equipo_catalogo_tempario.f_dttcat_catalogo_equipo_catalogo_temparios("active=1 and [id_catalogo.equipo]=" & a_int_idRegistro, "", "[id_catalogo.tempario]", website.samm_web.web.f_str_empresaActual("cat_catalogo.tempario"))
+                bumTemparios.a_str_filtros = " id not in (" & samcore.Miscelanea.f_str_campoToComas(dttTareas, "id_catalogo.tempario") & ")"
+                bumTemparios.a_str_filtroTemporal = " id not in (" & samcore.Miscelanea.f_str_campoToComas(dttTareas, "id_catalogo.tempario") & ")"
             End If
             bumTemparios.s_enlazar()
         End Sub
