@@ -106,6 +106,9 @@ Public Class controles_cat_inc_tarifasRango
                                                                                     web.f_str_empresaActual("cat_tarifa"))
         grd_tarifas.DataSource = dttrangos
         grd_tarifas.DataBind()
+
+        ' Validar caracteres
+        s_validarCaracteres()
     End Sub
 
     Private Sub s_propiedadesPopup()
@@ -169,6 +172,10 @@ Public Class controles_cat_inc_tarifasRango
         For Each filapadre As GridViewRow In grd_tarifas.Rows
             valor1 = CType(DirectCast(filapadre.FindControl("txt_rangoInicio"), TextBox).Text, Double)
             valor2 = CType(DirectCast(filapadre.FindControl("txt_rangoFin"), TextBox).Text, Double)
+            Dim valorp As Double = CType(DirectCast(filapadre.FindControl("txt_precio"), TextBox).Text, Double)
+            If valor1 > valor2 Then
+                Return False
+            End If
             For Each filahijo As GridViewRow In grd_tarifas.Rows
                 valorc1 = CType(DirectCast(filahijo.FindControl("txt_rangoInicio"), TextBox).Text, Double)
                 valorc2 = CType(DirectCast(filahijo.FindControl("txt_rangoFin"), TextBox).Text, Double)
