@@ -111,6 +111,8 @@ Partial Class controles_cat_inc_versiones
         grd_version.a_int_indiceSeleccionado = -1
         grd_version.a_int_valorSeleccionado = -1
         btn_equipos.Enabled = False
+        btn_editar.Enabled = False
+        btnEliminar.Enabled = False
 
         If p_bln_establecerPermisos = True Then
             btnNuevo.Enabled = a_obj_seg.f_bln_tienePermiso("cat_versionEquipo", "crear")
