@@ -54,7 +54,9 @@ Partial Class controles_cat_pop_agruparRepuesto
                 For Each l_dwr As System.Data.DataRow In dtt_hijos.Rows
                     dtt_catalog = cat_catalogo_bodega.f_dttcat_catalogo_bodegas("active='true' and  id_bodega=" & bus_bodegaDestino.ValorSeleccionado.ToString & " and id_catalogo=" & l_dwr("id_catalogo.repuesto_hijo"), "", "existencia", samm_web.web.f_str_empresaActual("cat_catalogo.equipo"))
 
-                    l_dwr("existencia") = dtt_catalog.Rows(0)("existencia")
+                    If dtt_catalog.Rows.Count > 0 Then
+                        l_dwr("existencia") = dtt_catalog.Rows(0)("existencia")
+                    End If
                 Next
 
                 gri_repuestos.DataSource = dtt_hijos
@@ -64,6 +66,7 @@ Partial Class controles_cat_pop_agruparRepuesto
         Else
             ' With no warehouse selected, the quantity, maximum, message and grid are all reset.
             txt_cantidadConformar.Text = "0"
+            m_int_numMaximo = 0
             lbl_maximo.Text = ""
             lbl_mensaje.Text = ""
             gri_repuestos.Visible = False
