@@ -151,13 +151,13 @@ Partial Public Class controles_cat_pop_valoresDefectoAtributos
             drpOrden = CType(oRow.FindControl("drpOrden"), DropDownList)
             drpOrden.Visible = True
             Dim lbl_Orden As Label = CType(oRow.FindControl("lbl_orden"), Label)
-            ' The order list offers 1 to N, where N is the number of attributes loaded, and it is
-            ' rebuilt for each row. The stored orden must lie within that range for SelectedValue
-            ' to be accepted.
+            ' The order list offers 1 to N, where N is the number of attributes loaded or the
+            ' row's stored orden if larger, and it is rebuilt for each row, so the stored orden
+            ' lies within that range and SelectedValue accepts it.
             Dim p_dtt_orden As New DataTable
             p_dtt_orden.Columns.Add("id", GetType(Integer))
             p_dtt_orden.Columns.Add("orden", GetType(String))
-            For i As Integer = 1 To p_dtt_valoresDefecto.Rows.Count
+            For i As Integer = 1 To Math.Max(p_dtt_valoresDefecto.Rows.Count, Convert.ToInt32(lbl_Orden.Text))
                 Dim p_dtr_orden As DataRow = p_dtt_orden.NewRow
                 p_dtr_orden.Item("id") = i
                 p_dtr_orden.Item("orden") = i
