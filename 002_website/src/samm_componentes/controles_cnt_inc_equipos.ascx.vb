@@ -24,9 +24,9 @@ Partial Class controles_cnt_inc_equipos
         bus_equipo.a_str_filtros = "id in (select id_equipo from cnt_contratoEquipo where id_contrato=" & a_int_idRegistro & " and active=1 group by id_equipo) **/**contrato**/**"
 
         Dim dt As DataTable = samm_datos.cnt_contrato.f_dttcnt_contratos("id=" & a_int_idRegistro & "", "id", "id_tercero", web.f_str_empresaActual)
-        ' Uses the last row returned. If the contract is not found, Rows.Count - 1 is -1 and the
-        ' indexer throws.
-        Dim id_tercero As Integer = CInt(dt.Rows(dt.Rows.Count - 1)("id_tercero"))
+        ' Uses the last row returned. If the contract is not found, the customer id is left at
+        ' 0.
+        Dim id_tercero As Integer = If(dt.Rows.Count > 0, CInt(dt.Rows(dt.Rows.Count - 1)("id_tercero")), 0)
 
         bus_sucursal.a_str_filtros = "id in (select id from ter_sucursal where id_tercero=" & id_tercero & " and active=1)"
         bus_sucursal.s_enlazar()
@@ -71,10 +71,10 @@ Partial Class controles_cnt_inc_equipos
             sucursal = New samm_datos.ter_sucursal(CInt(row("equ_equipo_id_sucursal")), usuarioActual)
             row("sucursal") = sucursal.a_str_sucursal
 
-            If row("servicio") = Nothing Then
+            If IsDBNull(row("servicio")) Then
                 row("servicio") = 0
             End If
-            If row("visita") = Nothing Then
+            If IsDBNull(row("visita")) Then
                 row("visita") = 0
             End If
 
@@ -111,7 +111,8 @@ Partial Class controles_cnt_inc_equipos
     ''' <remarks></remarks>
     Public Sub s_asignarEstrategias(p_dtt_equipos As DataTable, p_int_idUsuario As Integer)
         ' VB sizes this array by upper bound, so it has Rows.Count + 1 slots. It is filled in
-        ' DataTable order starting at 0 and read back in grid-row order starting at 0.
+        ' DataTable order starting at 0 and read back in grid-row order starting at the first
+        ' row of the current page.
         Dim estrategias(p_dtt_equipos.Rows.Count) As String
         Dim contador As Integer = 0
         For Each equipo As DataRow In p_dtt_equipos.Rows
@@ -119,7 +120,7 @@ Partial Class controles_cnt_inc_equipos
             estrategias(contador) = f_str_estrategia(detallevis)
             contador += 1
         Next
-        contador = 0
+        contador = grd_equipo.PageIndex * grd_equipo.PageSize
         For Each fila As GridViewRow In grd_equipo.Rows
             ' The strategy text goes inside single quotes in a script call and carries <BR> tags,
             ' so the popup shows it as HTML.
