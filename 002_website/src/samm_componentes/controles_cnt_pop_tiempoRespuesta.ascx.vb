@@ -38,6 +38,7 @@ Namespace samm_componentes
                 s_enlazarRespuesta()
             Else
                 a_int_idRegistro = CType(p_str, Integer)
+                a_int_idTiempoRespuesta = 0
             End If
         End Sub
 
