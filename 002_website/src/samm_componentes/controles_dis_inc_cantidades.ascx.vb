@@ -13,8 +13,11 @@ Namespace samm_componentes
 
         Public Property a_int_indiceSeleccionado As Integer
             Get
-                ' A missing ViewState entry reads as 0, not -1. s_eleminar sets -1 after each
-                ' removal.
+                ' A missing ViewState entry reads as -1, so no row counts as selected. s_eleminar
+                ' sets -1 after each removal.
+                If ViewState("a_int_indiceSeleccionado") Is Nothing Then
+                    Return -1
+                End If
                 Return CType(ViewState("a_int_indiceSeleccionado"), Integer)
             End Get
             Set(value As Integer)
@@ -155,12 +158,19 @@ Namespace samm_componentes
                 ' Each row is reloaded by id and overwritten from its text boxes. CDbl parses with
                 ' the current culture, matching the separator passed to pulsaNumero.
                 Dim l_dis_obra_catalogo As New dis_obra_catalogo(CInt(l_lbl_id.Text), web.f_int_usuarioActual)
+                ' An empty quantity, unit price or daily average keeps the stored value.
                 l_txt_valor = CType(l_row_catalogo.FindControl("txt_cantidad"), TextBox)
-                l_dis_obra_catalogo.a_dbl_cantidad = CDbl(l_txt_valor.Text)
+                If l_txt_valor.Text <> String.Empty Then
+                    l_dis_obra_catalogo.a_dbl_cantidad = CDbl(l_txt_valor.Text)
+                End If
                 l_txt_valor = CType(l_row_catalogo.FindControl("txt_valorUnitario"), TextBox)
-                l_dis_obra_catalogo.a_dbl_valorUnitario = CDbl(l_txt_valor.Text)
+                If l_txt_valor.Text <> String.Empty Then
+                    l_dis_obra_catalogo.a_dbl_valorUnitario = CDbl(l_txt_valor.Text)
+                End If
                 l_txt_valor = CType(l_row_catalogo.FindControl("txt_promediodia"), TextBox)
-                l_dis_obra_catalogo.a_dbl_promedioDia = CDbl(l_txt_valor.Text)
+                If l_txt_valor.Text <> String.Empty Then
+                    l_dis_obra_catalogo.a_dbl_promedioDia = CDbl(l_txt_valor.Text)
+                End If
 
                 l_txt_valor = CType(l_row_catalogo.FindControl("txt_valorMaximo"), TextBox)
                 ' An empty min or max keeps the value loaded from the stored row.
