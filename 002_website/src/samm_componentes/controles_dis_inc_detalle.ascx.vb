@@ -221,8 +221,8 @@ Partial Class controles_dis_inc_detalle
 
             a_dtt_concepto = capadatos.samm_datos.Dis_obra_catalogo.f_dttdis_obra_catalogos("active=1 and id_obra in (select id_obra from dis_obra_equipo where active=1 and id_equipo=" & a_obj_evento.a_int_id_equipo & ")", "cat_catalogo_id_subtipoCatalogo", "0 as id,id as idObra,'' as cantidad,valorUnitario,'' as total,0 as equipoauxiliar,cat_catalogo_catalogo as catalogo,cat_catalogo_id_subtipoCatalogo as subtipo,id_catalogo,'' as observaciones", web.f_str_empresaActual("dis_obra"))
             ' Works items already recorded on the event are skipped by id_catalogo, so each
-            ' catalogue item appears once. Items that are kept are appended after the event rows
-            ' with id 0 and quantity 0.
+            ' catalogue item appears once. Items that are kept are added with id 0 and quantity 0,
+            ' and the rows are then sorted by subtype.
             For Each a_row As DataRow In a_dtt_concepto.Rows
                 ' Si esta el catalogo no lo agrega
                 a_int_id_catalogo = CType(a_row.Item("id_catalogo"), Integer)
@@ -242,10 +242,12 @@ Partial Class controles_dis_inc_detalle
                     a_row_repetir.Item("subtipo") = a_row.Item("subtipo")
                     a_row_repetir.Item("equipoauxiliar") = a_row.Item("equipoauxiliar")
                     a_row_repetir.Item("id_catalogo") = a_int_id_catalogo
-                    a_row_repetir.Item("valorunitario") = 0
+                    a_row_repetir.Item("valorunitario") = a_row.Item("valorUnitario")
                     a_dtt_catalogoEvento.Rows.Add(a_row_repetir)
                 End If
             Next
+            a_dtt_catalogoEvento.DefaultView.Sort = "subtipo"
+            a_dtt_catalogoEvento = a_dtt_catalogoEvento.DefaultView.ToTable()
             f_dtt_agruparXsubtipoCatalogo(a_dtt_catalogoEvento)
             grd_catalogo.DataSource = a_dtt_catalogoEvento
             grd_catalogo.DataBind()
@@ -384,10 +386,10 @@ Partial Class controles_dis_inc_detalle
 
         For Each a_row In grd_catalogo.Rows
             a_int_id = CType(CType(a_row.FindControl("lbl_id"), Label).Text, Integer)
-            If Miscelanea.EsNumero(CType(a_row.FindControl("txt_cantidad"), TextBox).Text) Then
+            If Miscelanea.EsNumero(CType(a_row.FindControl("txt_cantidad"), TextBox).Text) AndAlso Miscelanea.EsNumero(CType(a_row.FindControl("txt_valorUnitario"), TextBox).Text) Then
                 Double.TryParse(CType(a_row.FindControl("txt_cantidad"), TextBox).Text, a_dbl_cantidad)
-                ' The unit value is converted without a numeric check. A non-numeric entry in a
-                ' row with a valid quantity throws here, and the rows after it are not saved.
+                ' The unit value is converted only when it is numeric. A row with a non-numeric
+                ' unit value is skipped, and the rows after it are still saved.
                 a_dbl_valorUnitario = CType(CType(a_row.FindControl("txt_valorUnitario"), TextBox).Text, Double)
 
                 'se agregan las observaciones
