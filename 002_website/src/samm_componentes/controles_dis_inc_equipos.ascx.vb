@@ -90,6 +90,7 @@ Partial Public Class controles_dis_inc_equipos
         bti_aceptar.Visible = False
         bti_eliminar.Visible = False
         grd_equipos.Visible = False
+        chb_noObra.Visible = False
     End Sub
 
     Private Sub s_cargarGrilla()
@@ -106,10 +107,12 @@ Partial Public Class controles_dis_inc_equipos
         For Each ldgv_row As GridViewRow In grd_equipos.Rows
             llb_id = DirectCast(ldgv_row.FindControl("lbl_id"), Label)
             ltb_horas = DirectCast(ldgv_row.FindControl("txt_horas"), TextBox)
+            Dim ldbl_horas As Double
+            If Not Double.TryParse(ltb_horas.Text, ldbl_horas) Then Continue For
             Dim ldis_obra_equipo As New dis_obra_equipo(llb_id.Text, f_int_usuarioActual)
-            ' The implicit conversion uses the current culture. Text that does not parse throws,
-            ' so one bad row stops the rows after it from being saved.
-            ldis_obra_equipo.a_dbl_promedioEsperado = ltb_horas.Text
+            ' The conversion uses the current culture. A row whose text does not parse is skipped,
+            ' so the rows after it are still saved.
+            ldis_obra_equipo.a_dbl_promedioEsperado = ldbl_horas
             ldis_obra_equipo.f_strActualizar(Nothing)
         Next
     End Sub
@@ -146,6 +149,7 @@ Partial Public Class controles_dis_inc_equipos
             ' Removal only clears the active flag and keeps the row, which is what allows the
             ' reactivation in s_agregarEquipo.
             ldis_obra_equipo.f_strActivar(Nothing)
+            a_int_indiceSeleccionado = -1
         End If
     End Sub
 
