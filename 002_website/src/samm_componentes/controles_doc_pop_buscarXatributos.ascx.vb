@@ -208,6 +208,8 @@ Partial Class controles_doc_pop_buscarXatributos
             Dim dtt_ot As DataTable = ort_programacion.f_dttort_programaciones("id_tipoprogramacion in (" & 6 & "," & 3 & ") and id_usuario in (" & f_str_listaEnteros(Me.bus_usuario.ValorSeleccionado) & ")) group by ([id_documento.ot]", "1", "[id_documento.ot] as id_ot", f_str_empresaActual("doc_documento.ot"))
             If dtt_ot.Rows.Count > 0 Then
                 str_condicion &= "and id in (" & samm_logica.Miscelanea.f_str_campoToComas(dtt_ot, "id_ot", ",") & ")"
+            Else
+                str_condicion &= " and 1=0"
             End If
             str_texto &= "," & Resources.res_metadata.ort_programacion_id_usuario & " = " & Me.bus_usuario.TextoSeleccionado
         End If
@@ -227,7 +229,7 @@ Partial Class controles_doc_pop_buscarXatributos
             str_texto &= "," & f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_fecha_fh") & " > " & fec_fecha.FechaSeleccionada
         End If
         If Me.fec_fecha_fin.Texto <> "" Then
-            str_condicion &= " and  doc_documento_ot_fecha_fh <= " & capadatos.samm_datos.Idae.f_str_fechaBD(fec_fecha_fin.FechaSeleccionada.Date)
+            str_condicion &= " and  doc_documento_ot_fecha_fh < " & capadatos.samm_datos.Idae.f_str_fechaBD(fec_fecha_fin.FechaSeleccionada.Date.AddDays(1))
             str_texto &= "," & f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_fecha_fh") & " < " & fec_fecha_fin.FechaSeleccionada
         End If
 
@@ -237,7 +239,7 @@ Partial Class controles_doc_pop_buscarXatributos
         End If
 
         If Me.fec_fechaCierre_fin.Texto <> "" Then
-            str_condicion &= " and  doc_documento_ot_fechaCierre_ff <= " & capadatos.samm_datos.Idae.f_str_fechaBD(fec_fechaCierre_fin.FechaSeleccionada.Date)
+            str_condicion &= " and  doc_documento_ot_fechaCierre_ff < " & capadatos.samm_datos.Idae.f_str_fechaBD(fec_fechaCierre_fin.FechaSeleccionada.Date.AddDays(1))
             str_texto &= "," & f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_fechacierre_ff") & " < " & fec_fechaCierre_fin.FechaSeleccionada
         End If
 
@@ -299,6 +301,8 @@ Partial Class controles_doc_pop_buscarXatributos
             Dim dtt_otTempario As DataTable = capadatos.samm_datos.doc_documento_catalogo_tempario.f_dttdoc_documento_catalogo_temparios("[id_catalogo.tempario] in (" & f_str_listaEnteros(Me.bus_tempario.ValorSeleccionado) & ")) group by ([id_documento]", "1", "[id_documento] as id_ot", f_str_empresaActual("doc_documento"))
             If dtt_otTempario.Rows.Count > 0 Then
                 str_condicion &= "and id in (" & samm_logica.Miscelanea.f_str_campoToComas(dtt_otTempario, "id_ot", ",") & ")"
+            Else
+                str_condicion &= " and 1=0"
             End If
             str_texto &= "," & Resources.res_metadata.cat_catalogo_tempario_catalogo_tempario & " = " & Me.bus_tempario.TextoSeleccionado
         End If
@@ -357,6 +361,8 @@ Partial Class controles_doc_pop_buscarXatributos
                 ' doc_documento_ot_id_documento pointing to one of the found documents.
                 str_condicion &= " and (id in(" & samm_logica.Miscelanea.f_str_campoToComas(dtt_ot, "id", ",") & ")"
                 str_condicion &= " or doc_documento_ot_id_documento in(" & samm_logica.Miscelanea.f_str_campoToComas(dtt_ot, "id", ",") & "))"
+            Else
+                str_condicion &= " and 1=0"
             End If
             str_texto &= "," & f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_prefijo") & " = " & txt_prefijo.Text
         End If
@@ -368,6 +374,8 @@ Partial Class controles_doc_pop_buscarXatributos
             If dtt_ot.Rows.Count > 0 Then
                 str_condicion &= " and (id in(" & samm_logica.Miscelanea.f_str_campoToComas(dtt_ot, "id", ",") & ")"
                 str_condicion &= " or doc_documento_ot_id_documento in(" & samm_logica.Miscelanea.f_str_campoToComas(dtt_ot, "id", ",") & "))"
+            Else
+                str_condicion &= " and 1=0"
             End If
             str_texto &= "," & Resources.res_metadata.doc_documento_documento_numero & " = " & txt_documento_numero_bus.Text
         End If
