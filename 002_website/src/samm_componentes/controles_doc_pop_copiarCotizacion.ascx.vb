@@ -119,6 +119,7 @@ Partial Class controles_doc_pop_copiarCotizacion
 
     Sub s_ocultarControles()
         tbl_controles.Visible = False
+        tbl_controlesDerecha.Visible = False
         tbl_grilla.Visible = False
         div_trvDocumentos.Visible = False
         lbl_mensaje.Text = Resources.res_mensajes.noHaySeleccion
