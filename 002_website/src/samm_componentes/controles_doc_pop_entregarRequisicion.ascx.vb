@@ -162,7 +162,7 @@ Partial Public Class controles_doc_pop_entregarRequisicion
                         ' 1234.57.
                         dr_item("existencia") = CDbl(FormatNumber(dtt_existencia.Rows(0)("existencia"), 2))
                         dr_item("localizacion") = dtt_existencia.Rows(0)("localizacion")
-                        If dr_item("localizacion") <> "" And bol_localizacionVacio = True Then
+                        If dr_item("localizacion").ToString() <> "" And bol_localizacionVacio = True Then
                             bol_localizacionVacio = False
                         End If
                     End If
@@ -235,10 +235,12 @@ Partial Public Class controles_doc_pop_entregarRequisicion
 
     Protected Sub bti_aceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles bti_aceptar.Click
         lbl_mensaje.Text = ""
+        Dim bol_enUsoOtro As Boolean = False
         ' Any nonzero id counts as set here, negative values included, because the Integer
         ' converts implicitly to Boolean.
         If a_int_idRegistro Then
             lbl_mensaje.Text = f_str_verficarUsuario()
+            bol_enUsoOtro = (lbl_mensaje.Text <> "")
             If lbl_mensaje.Text = "" Then
                 Dim rq As New doc_documento_requisicion(a_int_idRegistro, web.f_int_usuarioActual)
                 ' A requisition whose state equals the one returned for "CER" gets the rqCerrada
@@ -256,9 +258,11 @@ Partial Public Class controles_doc_pop_entregarRequisicion
             End If
         End If
 
-        ' This runs on every click, whatever the outcome, so the in-use mark on the document is
-        ' reset to 0 after each attempt.
-        s_desasignar()
+        ' This runs on every click unless another user holds the document, so the in-use mark on
+        ' the document is reset to 0 after each attempt.
+        If Not bol_enUsoOtro Then
+            s_desasignar()
+        End If
     End Sub
 
     ''' <summary>

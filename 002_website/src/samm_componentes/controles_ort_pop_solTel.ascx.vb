@@ -38,12 +38,12 @@ Partial Class controles_ort_pop_solTel
                 Else
                     lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "solCerrada")
                 End If
+                s_desasignar()
             End If
 
         End If
 
 
-        s_desasignar()
     End Sub
 
     Private Function f_str_verficarUsuario() As String

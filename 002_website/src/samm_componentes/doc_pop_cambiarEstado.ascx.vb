@@ -71,7 +71,7 @@ Partial Class controles_doc_pop_cambiarEstado
 
     ''' <summary>
     ''' Order: lock check, then same-state check, then the change. s_desasignar runs last on every
-    ''' path, so the document's in-use user is reset to 0.
+    ''' path that holds the lock, so the document's in-use user is reset to 0.
     ''' </summary>
     Protected Sub bti_aceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles bti_aceptar.Click
         lbl_mensaje.Text = ""
@@ -90,9 +90,9 @@ Partial Class controles_doc_pop_cambiarEstado
                 Else
                     lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "cambioEstado")
                 End If
+                s_desasignar(p_int_usuarioact)
             End If
         End If
-        s_desasignar(p_int_usuarioact)
     End Sub
     ''' <summary>
     ''' Returns "" when the current user may proceed. A free document (in-use id 0) is claimed for

@@ -258,11 +258,11 @@ Partial Public Class controles_doc_pop_recibirOC
                 Else
                     lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "ocCerrada")
                 End If
+                ' Runs on every path that holds the document, success or not, and sets the in-use
+                ' holder back to 0; another user's hold is left alone.
+                s_desasignar()
             End If
         End If
-        ' Runs on every path, success or not, and sets the in-use holder back to 0 for this
-        ' document.
-        s_desasignar()
         ' Items are reloaded only when no message is set, so an error stays visible next to the
         ' grid as entered.
         If String.IsNullOrEmpty(lbl_mensaje.Text) Then
