@@ -129,8 +129,7 @@ Partial Public Class controles_doc_pop_facturarPreliquidacion
             str_mensaje += obj_prq.f_strActualizar()
 
             If (str_mensaje <> "") Then
-                lbl_mensaje.Text = res_mensajes.errorGuardar
-                Throw New Exception(res_mensajes.errorGuardar + str_mensaje)
+                lbl_mensaje.Text = res_mensajes.errorGuardar + str_mensaje
             Else
                 ' Accept is raised only when every step returned an empty message.
                 Me.OnAceptar(New System.Web.UI.WebControls.CommandEventArgs("facturar", True))
