@@ -24,9 +24,9 @@ Partial Public Class controles_doc_pop_fechaGarantia
 
     Private Sub s_asignarFechas()
 
-        ' Every item whose catalog subtype is an active subtype of catalog type 2 gets the chosen
-        ' date. No other condition limits the rows. No match means no update and an empty message.
-        Dim subTiposItem As DataTable = doc_itemDocumento.f_dttdoc_itemDocumentos("cat_catalogo_id_subtipoCatalogo in(select id from cat_subtipocatalogo where id_tipoCatalogo=" + CStr(2) + " and active=1)", "", "id", web.f_str_empresaActual("doc_itemDocumento"))
+        ' Every item of the current record whose catalog subtype is an active subtype of catalog type 2
+        ' gets the chosen date. No match means no update and an empty message.
+        Dim subTiposItem As DataTable = doc_itemDocumento.f_dttdoc_itemDocumentos("id_documento=" + CStr(a_int_idRegistro) + " and cat_catalogo_id_subtipoCatalogo in(select id from cat_subtipocatalogo where id_tipoCatalogo=" + CStr(2) + " and active=1)", "", "id", web.f_str_empresaActual("doc_itemDocumento"))
         Dim objItemDocumento As doc_itemDocumento
         Dim str_mensaje As String = ""
 

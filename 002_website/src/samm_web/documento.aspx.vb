@@ -396,10 +396,10 @@ Partial Public Class forms_doc_itemDocumento
     End Sub
     Protected Sub bti_fechasGarantia_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles bti_fechasGarantia.Click
 
-        ' A fixed "0" is passed as the popup argument rather than a document id.
+        ' The popup receives the document id, so only this document's items get the date.
         s_propiedadesPopup("doc/pop_fechaGarantia.ascx", _
                                      Resources.res_etiquetas_doc.pop_fechaGarantia, _
-                                    "0")
+                                    a_int_idDocumento)
 
 
     End Sub
