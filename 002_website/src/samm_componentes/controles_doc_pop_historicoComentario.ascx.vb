@@ -75,9 +75,9 @@ Partial Public Class controles_doc_pop_historicoComentario
         Dim dtt_nombreUsuarios As New DataTable
 
         If p_dtt IsNot Nothing AndAlso p_dtt.Rows.Count > 0 Then
-            ' Names are read for authors of children of a_int_idRegistro, the part after the bar,
-            ' not for the id the history was read with.
-            dtt_nombreUsuarios = seg_usuario.f_dttseg_usuarios(" id in( select id_usuario from doc_documentoComentario where id_documentoComentario=" + CStr(a_int_idRegistro) + ") ", "id asc ", "id ,nombre", web.f_str_empresaActual())
+            ' Names are read for authors of children of the id the history was read with,
+            ' the part before the bar.
+            dtt_nombreUsuarios = seg_usuario.f_dttseg_usuarios(" id in( select id_usuario from doc_documentoComentario where id_documentoComentario=" + CStr(CInt(a_obj_pop.a_str_parametro.Split("|")(0))) + ") ", "id asc ", "id ,nombre", web.f_str_empresaActual())
 
             If p_dtt IsNot Nothing AndAlso p_dtt.Rows.Count > 0 AndAlso p_dtt.Columns("doc_documentocomentario_id_usuario") Is Nothing Then
                 p_dtt.Columns.Add("doc_documentocomentario_id_usuario")
