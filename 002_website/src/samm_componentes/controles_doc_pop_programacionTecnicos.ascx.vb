@@ -87,7 +87,11 @@ Partial Class controles_doc_pop_programacionTecnicos
         ' On a postback with no record id yet, rebind from the parameter kept in a_obj_pop so
         ' paging and filter events have a document to query.
         If Me.Page.IsPostBack AndAlso (a_int_idRegistro = 0) Then
-            s_enlazarAgenda(a_obj_pop.a_str_parametro)
+            Dim v_tipo = bus_tipoProgramacion.ValorSeleccionado
+            s_inicializarControles()
+            bus_tipoProgramacion.ValorSeleccionado = v_tipo
+            a_int_idRegistro = CInt(a_obj_pop.a_str_parametro)
+            s_ActualizarGrilla()
         End If
     End Sub
 
