@@ -21,7 +21,7 @@ Partial Class controles_doc_pop_reportarSol
     Public Overrides Sub s_establecerParametro(p_str As String)
         MyBase.s_establecerParametro(p_str)
         a_int_idRegistro = CType(p_str, Integer)
-        If (m_obj_SOL Is Nothing) Then
+        If (m_obj_SOL Is Nothing OrElse CType(m_obj_SOL, doc_documento).a_int_id <> a_int_idRegistro) Then
             m_obj_SOL = New doc_documento_solicitud(a_int_idRegistro, web.f_int_usuarioActual)
         End If
         s_cargarPagina()
@@ -162,7 +162,7 @@ Partial Class controles_doc_pop_reportarSol
             End If
             ' Work-order states offered are limited to those assigned to the current user's
             ' profile.
-            bus_estadosOT.a_str_filtros = "id  in (" + samcore.Miscelanea.f_str_campoToComas(doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento=" & 2 & " and id_perfil=" & obj_usuarioActual.a_int_id_perfil, "", "id,id_estadoTipoDocumento as id_estado", web.f_str_empresaActual("doc_estadoTipoDocumento_perfil")), "id") + ") And id_tipodocumento = " & 2
+            bus_estadosOT.a_str_filtros = "id  in (" + samcore.Miscelanea.f_str_campoToComas(doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento=" & 2 & " and id_perfil=" & obj_usuarioActual.a_int_id_perfil, "", "id,id_estadoTipoDocumento as id_estado", web.f_str_empresaActual("doc_estadoTipoDocumento_perfil")), "id_estado") + ") And id_tipodocumento = " & 2
             bus_estadosOT.s_enlazar()
             bus_actividad.a_bol_ocultarBtn = True
             bus_actividad.s_enlazar()
@@ -833,7 +833,7 @@ Partial Class controles_doc_pop_reportarSol
                 Dim obj_usuarioActual As New seg_usuario(web.f_int_usuarioActual, web.f_int_usuarioActual)
                 Dim dt_estadosTipoPerfilOt As DataTable = doc_estadoTipoDocumento_perfil.f_dttdoc_estadoTipoDocumento_perfiles("active=1 and doc_estadoTipoDocumento_id_tipoDocumento=" & 2 & " and id_perfil=" & obj_usuarioActual.a_int_id_perfil, "", "id,id_estadoTipoDocumento as id_estado", web.f_str_empresaActual("doc_estadoTipoDocumento_perfil"))
                 If dt_estadosTipoPerfilOt.Rows.Count > 0 Then
-                    bus_estadosOT.a_str_filtros = "id in (" & samcore.Miscelanea.f_str_campoToComas(dt_estadosTipoPerfilOt, "id") & ")" & " and id_tipodocumento=" & 2
+                    bus_estadosOT.a_str_filtros = "id in (" & samcore.Miscelanea.f_str_campoToComas(dt_estadosTipoPerfilOt, "id_estado") & ")" & " and id_tipodocumento=" & 2
                     bus_estadosOT.s_enlazar()
                 Else
                     ' With no states for the profile, "id in (0)" leaves the state list empty.
