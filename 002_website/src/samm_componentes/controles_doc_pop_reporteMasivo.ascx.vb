@@ -64,7 +64,7 @@ Partial Class controles_doc_pop_reporteMasivo
         End If
 
         hyp_descargaZip.Text = f_str_textoDesdeArchivoRecurso("res_controles", "descargar")
-        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "lbliniciarReporte", "urlAPI='" & System.Configuration.ConfigurationManager.AppSettings("urlAPI") & "';lblAvance='" & lbl_avance.ClientID & "';lnkDescarga='" & hyp_descargaZip.ClientID & "';", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "lbliniciarReporte", "urlAPI='" & HttpUtility.JavaScriptStringEncode(System.Configuration.ConfigurationManager.AppSettings("urlAPI")) & "';lblAvance='" & lbl_avance.ClientID & "';lnkDescarga='" & hyp_descargaZip.ClientID & "';", True)
 
         If HttpContext.Current.Session("linkReporteZIP") IsNot Nothing Then
             hyp_descargaZip.NavigateUrl = HttpContext.Current.Session("linkReporteZIP").ToString
@@ -97,8 +97,8 @@ Partial Class controles_doc_pop_reporteMasivo
         hyp_descargaZip.NavigateUrl = String.Empty
         bti_ejecutarReporte.Enabled = False
         btn_cancelar.Enabled = True
-        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "iniciarReporte", "urlToken='" & l_str_token & "';lblAvance='" & lbl_avance.ClientID &
-                                            "';urlAPI='" & l_str_UrlApi & "';urlTabla='" & l_str_urlTabla & "';urlFiltro=""" & f_str_codificarHTML(m_str_filtro) & """;urlReporte='" & l_str_urlReporte & "';urlUsuario='" & lbl_usuario.Text & "';lnkDescarga='" & hyp_descargaZip.ClientID & "';lblResultado='" & lbl_resultado.ClientID & "';btnGrillaErrores='" & btn_cargarGrilla.ClientID & "';s_iniciarReporteMasivo();", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "iniciarReporte", "urlToken='" & HttpUtility.JavaScriptStringEncode(l_str_token) & "';lblAvance='" & lbl_avance.ClientID &
+                                            "';urlAPI='" & HttpUtility.JavaScriptStringEncode(l_str_UrlApi) & "';urlTabla='" & HttpUtility.JavaScriptStringEncode(l_str_urlTabla) & "';urlFiltro=""" & f_str_codificarHTML(m_str_filtro) & """;urlReporte='" & HttpUtility.JavaScriptStringEncode(l_str_urlReporte) & "';urlUsuario='" & HttpUtility.JavaScriptStringEncode(lbl_usuario.Text) & "';lnkDescarga='" & hyp_descargaZip.ClientID & "';lblResultado='" & lbl_resultado.ClientID & "';btnGrillaErrores='" & btn_cargarGrilla.ClientID & "';s_iniciarReporteMasivo();", True)
 
     End Sub
 
@@ -112,7 +112,7 @@ Partial Class controles_doc_pop_reporteMasivo
         s_cargarGrilla()
         bti_ejecutarReporte.Enabled = True
         btn_cancelar.Enabled = True
-        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "cancelarReporte", "urlToken='" & l_str_token & "';lblAvance='" & lbl_avance.ClientID & "';urlAPI='" & l_str_UrlApi & "';s_cancelarReporteMasivo();", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "cancelarReporte", "urlToken='" & HttpUtility.JavaScriptStringEncode(l_str_token) & "';lblAvance='" & lbl_avance.ClientID & "';urlAPI='" & HttpUtility.JavaScriptStringEncode(l_str_UrlApi) & "';s_cancelarReporteMasivo();", True)
 
 
 

@@ -50,7 +50,7 @@ Public Class frm_doc_documento_ot
         s_inicializarControles()
 
         FormularioASPX.s_obtenerConfiguracionReporteMasivo(m_str_tabla, str_urlToken, str_urlAPI, str_urlUsuario, str_urlReporte)
-        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "continuarReporte", "urlToken='" & str_urlToken & "';urlAPI='" & str_urlAPI & "';urlTabla='" & m_str_tabla & "';urlFiltro='" & griPrincipal.a_str_filtro & "';urlReporte='" & str_urlReporte & "';urlUsuario='" & str_urlUsuario & "';", True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "continuarReporte", "urlToken='" & HttpUtility.JavaScriptStringEncode(str_urlToken) & "';urlAPI='" & HttpUtility.JavaScriptStringEncode(str_urlAPI) & "';urlTabla='" & HttpUtility.JavaScriptStringEncode(m_str_tabla) & "';urlFiltro='" & griPrincipal.a_str_filtro & "';urlReporte='" & HttpUtility.JavaScriptStringEncode(str_urlReporte) & "';urlUsuario='" & HttpUtility.JavaScriptStringEncode(str_urlUsuario) & "';", True)
 
         'Asignacion popup
         MyBase.popup = popupInterno
