@@ -26,6 +26,7 @@ Partial Public Class controles_doc_pop_soporte
         ' A zero or negative id loads no data and disables the accept button, so no exit can be
         ' generated.
         If a_int_idRegistro > 0 Then
+            bti_aceptar.Enabled = True
             s_mostrarControles()
             s_enlazarGrilla()
         Else
