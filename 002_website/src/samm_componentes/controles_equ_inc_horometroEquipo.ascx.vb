@@ -157,7 +157,7 @@ Public Class controles_equ_inc_horometroEquipo
                     p_hyp_link.NavigateUrl = "../../forms/dis/evento.aspx?e=" & p_evt_evento.a_int_id_equipo & "&fec=" & Format(p_evt_evento.a_dat_fechaHoraInicio_ff, "dd/MM/yyyy")
                 End If
 
-                p_str_mostrar = res_metadata.dis_evento_evento & " " & p_evt_evento.a_str_evento & "<br/>"
+                p_str_mostrar = res_metadata.dis_evento_evento & " " & System.Web.HttpUtility.HtmlEncode(p_evt_evento.a_str_evento) & "<br/>"
                 p_bol_sinAsociaciones = False
             End If
 
@@ -168,7 +168,7 @@ Public Class controles_equ_inc_horometroEquipo
                 p_hyp_link.ToolTip = IIf(p_rte_reporte.a_str_numero <> "", p_rte_reporte.a_str_numero, p_rte_reporte.a_str_trabajos)
                 p_hyp_link.Text = "REP"
                 p_hyp_link.NavigateUrl = "../../forms/ort/ort_reporteTecnico.aspx?rt=" & p_rte_reporte.a_int_id & "&n=4"
-                p_str_mostrar &= res_metadata.ort_reportetecnico_reportetecnico & " " & p_rte_reporte.a_str_trabajos & "<br/>"
+                p_str_mostrar &= res_metadata.ort_reportetecnico_reportetecnico & " " & System.Web.HttpUtility.HtmlEncode(p_rte_reporte.a_str_trabajos) & "<br/>"
                 p_bol_sinAsociaciones = False
             End If
 
@@ -177,8 +177,8 @@ Public Class controles_equ_inc_horometroEquipo
                 Dim p_doc_documento As New doc_documento(CInt(p_hyp_link.Text), f_int_usuarioActual())
                 p_hyp_link.Text = p_doc_documento.a_str_prefijo & "-" & p_doc_documento.a_int_documento_numero
                 p_hyp_link.NavigateUrl = "../../forms/doc/doc_documento_" & CType(p_doc_documento.a_int_id_tipodocumento, enu_tipoDocumento).ToString & ".aspx?id=" & p_doc_documento.a_int_id
-                p_str_mostrar &= res_metadata.doc_documento_documento & " " & p_doc_documento.a_str_prefijo & "-" & p_doc_documento.a_int_documento_numero & "<br/>"
-
+                p_str_mostrar &= res_metadata.doc_documento_documento & " " & System.Web.HttpUtility.HtmlEncode(p_doc_documento.a_str_prefijo & "-" & p_doc_documento.a_int_documento_numero) & "<br/>"
+                p_bol_sinAsociaciones = False
             End If
 
             p_lbl_estado = CType(e.Row.FindControl("lbl_estadoEquipo"), Label)
@@ -193,7 +193,7 @@ Public Class controles_equ_inc_horometroEquipo
                 Dim p_doc_documento_alquiler As New doc_documento_alquiler(CInt(p_hyp_link.Text), f_int_usuarioActual())
                 p_hyp_link.Text = p_doc_documento_alquiler.a_str_prefijo & "-" & p_doc_documento_alquiler.a_int_documento_numero
                 p_hyp_link.NavigateUrl = "../../forms/doc/doc_documento_alquiler.aspx" & "?id=" & p_doc_documento_alquiler.a_int_id
-                p_str_mostrar &= res_metadata.equ_alquiler_alquiler & " " & p_doc_documento_alquiler.a_str_documento_alquiler & p_doc_documento_alquiler.a_str_prefijo & "-" & p_doc_documento_alquiler.a_int_documento_numero & "<br/>"
+                p_str_mostrar &= res_metadata.equ_alquiler_alquiler & " " & System.Web.HttpUtility.HtmlEncode(p_doc_documento_alquiler.a_str_documento_alquiler & p_doc_documento_alquiler.a_str_prefijo & "-" & p_doc_documento_alquiler.a_int_documento_numero) & "<br/>"
                 p_bol_sinAsociaciones = False
             End If
 
@@ -223,7 +223,7 @@ Public Class controles_equ_inc_horometroEquipo
         s_establecerTrazaSeleccionada(CInt(CType(sender.Rows(e.NewSelectedIndex).FindControl("lbl_id"), Label).Text))
 
         If grd_horometro.Rows.Count > 1 Then
-            btnEliminar.Enabled = Not CType(sender.Rows(e.NewSelectedIndex).FindControl("imbEliminar"), Image).Visible
+            btnEliminar.Enabled = btnEliminar.Enabled AndAlso Not CType(sender.Rows(e.NewSelectedIndex).FindControl("imbEliminar"), Image).Visible
         Else
             btnEliminar.Enabled = False
         End If
@@ -295,7 +295,7 @@ Public Class controles_equ_inc_horometroEquipo
     Sub s_crearEliminable(ByVal p_img_imagen As Image, ByVal p_str_mostrar As String)
 
         p_str_mostrar = "<a class=""lnk"" onclick=""javascript:ocultar_bocadillo();"">[X]</a><br/>" & p_str_mostrar
-        p_img_imagen.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_mostrar.Replace(Chr(13) & Chr(10), "<br/>") & "')"
+        p_img_imagen.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_mostrar.Replace(Chr(13) & Chr(10), "<br/>").Replace("\", "\\").Replace("'", "\'") & "')"
         p_img_imagen.CssClass = "lnk"
     End Sub
 
