@@ -115,7 +115,7 @@ Namespace samm_componentes
                 v_dtr_fila("id") = va_pnt_etiqueta.Text
                 v_dtr_fila("valor") = CType(r.FindControl("txt_valor"), TextBox).Text
                 ' Saving requires at least one row with an amount above zero.
-                If v_dtr_fila("valor") > 0 Then v_bol_hayValor = True
+                If CStr(v_dtr_fila("valor")) <> "" AndAlso v_dtr_fila("valor") > 0 Then v_bol_hayValor = True
                 v_dtr_fila("horometro") = CType(r.FindControl("txt_horometro"), TextBox).Text
                 v_dtt_detallesPago.Rows.Add(v_dtr_fila)
             Next
@@ -123,6 +123,7 @@ Namespace samm_componentes
                 v_str_retorno = samm_logica.doc_Alquiler.f_str_actualizarDetallePagoAlquiler(v_dtt_detallesPago, f_str_empresaActual("equ_alquiler"), f_str_licencia(True), f_int_usuarioActual())
             Else
                 lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "mayorqueCero")
+                Exit Sub
             End If
             ' A non-empty return is a key into the res_mensajes resources.
             If v_str_retorno <> "" Then
