@@ -149,6 +149,7 @@ Partial Class controles_equ_pop_editaTrazaMvto
     End Sub
 
     Protected Sub btiAceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btiAceptar.Click
+        lbl_mensaje.Text = ""
         If m_str_usoPop = "pop_crearMvto" Then
             s_crearMovimiento()
         ElseIf m_str_usoPop = "pop_editaTrazaMvto" Then
@@ -194,7 +195,7 @@ Partial Class controles_equ_pop_editaTrazaMvto
                 l_equ_equipo.a_str_nombreContacto = txt_contacto.Text
                 l_equ_equipo.a_str_telefonoContacto = txt_telefono.Text
                 l_equ_equipo.a_int_id_zona = bus_zona.ValorSeleccionado
-                l_equ_equipo.f_strActualizar(Nothing)
+                lbl_mensaje.Text = l_equ_equipo.f_strActualizar(Nothing)
                 s_EquipoComponentes()
             End If
             If lbl_mensaje.Text = "" Then OnAceptar(New System.Web.UI.WebControls.CommandEventArgs("editarTraza", True))
@@ -217,7 +218,7 @@ Partial Class controles_equ_pop_editaTrazaMvto
                 l_equipo.a_int_id_zona = bus_zona.ValorSeleccionado
                 l_equipo.f_strActualizar(Nothing)
 
-                lbl_mensaje.Text = samm_logica.Equipo.f_str_registrarMovimientoHaciaSucursalComponente(l_equipo, busCliente.ValorSeleccionado, busSucursal.ValorSeleccionado, 0, fec_fechaTraza.FechaSeleccionada, "", web.f_int_usuarioActual, 0, 0)
+                lbl_mensaje.Text &= samm_logica.Equipo.f_str_registrarMovimientoHaciaSucursalComponente(l_equipo, busCliente.ValorSeleccionado, busSucursal.ValorSeleccionado, 0, fec_fechaTraza.FechaSeleccionada, "", web.f_int_usuarioActual, 0, 0)
 
             Next
         End If
@@ -255,7 +256,7 @@ Partial Class controles_equ_pop_editaTrazaMvto
             l_equ_equipo.a_str_nombreContacto = txt_contacto.Text
             l_equ_equipo.a_str_telefonoContacto = txt_telefono.Text
             l_equ_equipo.a_int_id_zona = bus_zona.ValorSeleccionado
-            l_equ_equipo.f_strActualizar(Nothing)
+            lbl_mensaje.Text = l_equ_equipo.f_strActualizar(Nothing)
 
             l_equ_trazabilidad.a_int_id_sucursal = busSucursal.ValorSeleccionado
             l_equ_trazabilidad.a_int_id_equipo_padre = busEquipoPadre.ValorSeleccionado
@@ -264,7 +265,7 @@ Partial Class controles_equ_pop_editaTrazaMvto
 
         l_equ_trazabilidad.a_dat_fecha_ff = fec_fechaTraza.FechaSeleccionada
 
-        lbl_mensaje.Text = l_equ_trazabilidad.f_strActualizar(Nothing)
+        lbl_mensaje.Text &= l_equ_trazabilidad.f_strActualizar(Nothing)
         If lbl_mensaje.Text = "" Then OnAceptar(New System.Web.UI.WebControls.CommandEventArgs("editarTraza", True))
     End Sub
 
