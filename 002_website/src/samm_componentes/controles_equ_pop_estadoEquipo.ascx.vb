@@ -104,6 +104,7 @@ Partial Class controles_equ_pop_estadoEquipo
                     ' the error to show.
                     If dtt.Rows.Count > 0 AndAlso Not dtt.Rows(0)(0).ToString.ToLower.StartsWith("ok") Then
                         Me.lbl_mensaje.Text = dtt.Rows(0)(0).ToString
+                        Exit Sub
                     End If
                 End If
                 Me.lbl_mensaje.Text = Resources.res_mensajes.actualizacionSatisfactoria
