@@ -56,7 +56,7 @@ Public Class controles_equ_pop_generarOts
     Sub s_bindTerceros()
         bumTercero.a_str_tabla = "ter_tercero"
         ' No zone selected means no filter, so all third parties are listed.
-        bumTercero.a_str_filtros = IIf(bumZona.ValorSeleccionado <> "", "id_zona in(" & f_str_listaEnteros(bumZona.ValorSeleccionado) & ")", "")
+        bumTercero.a_str_filtros = If(bumZona.ValorSeleccionado <> "", "id_zona in(" & f_str_listaEnteros(bumZona.ValorSeleccionado) & ")", "")
         bumTercero.s_enlazar()
     End Sub
 
