@@ -37,8 +37,8 @@ Partial Public Class controles_equ_pop_generarPagos
         End Set
     End Property
     ''' <summary>
-    ''' This value is not kept in ViewState. It starts at 0 on every request and only
-    ''' s_establecerPOP sets it, so any rounding done before that call uses 0 decimals.
+    ''' This value is not kept in ViewState. It starts at 0 on every request and is set by
+    ''' Page_Load on postback and by s_establecerPOP.
     ''' </summary>
     Private m_int_decimales As Integer = 0
     Protected Sub bti_aceptar_Click(sender As Object, e As ImageClickEventArgs) Handles bti_aceptar.Click
@@ -382,7 +382,11 @@ Partial Public Class controles_equ_pop_generarPagos
         l_doc.a_int_id_moneda = 1
         l_doc.a_int_id_estadoTipoDocumento = Documento.f_int_estadoInicial(enu_subTipoDocumento.CXC, p_str_eid)
         l_doc.a_dat_fecha_fh = Now
-        l_doc.a_dat_fechaLimite_fh = Now
+        If l_dtt_doc.Rows.Count > 0 Then
+            l_doc.a_dat_fechaLimite_fh = Documento.f_dat_fechaLimite(l_doc.a_int_id_prioridadDocumento, l_doc.a_dat_fecha_fh, New equ_equipo(-1))
+        Else
+            l_doc.a_dat_fechaLimite_fh = Now
+        End If
         l_doc.a_dat_fechaSugerida_fh = Now
         l_doc.a_str_documento = l_equ_Alquiler.a_str_alquiler
         Dim l_pagAlq As New equ_pagoAlquiler(p_int_idUsuario)
@@ -493,16 +497,16 @@ Partial Public Class controles_equ_pop_generarPagos
             End If
 
         Else
-            ' By customer: every grid row, ticked or not, sets the payment's rental to that row's
-            ' rental and runs an insert.
+            ' By customer: every grid row sets the payment's rental to that row's rental, and each
+            ' ticked row runs an insert.
             For Each l_fila As GridViewRow In p_grid.Rows
                 Dim l_lbl_idAlq As Label = l_fila.FindControl("lbl_idAlquiler")
                 l_pagAlq.a_int_id_documento_alquiler = CType(l_lbl_idAlq.Text, Integer)
                 l_pagAlq.a_str_numeroFactura = txt_numFactura.Text
                 l_pagAlq.a_str_pagoAlquiler = txt_numFactura.Text
-                l_str_mensaje &= l_pagAlq.f_strInsertar(p_str_uid, p_str_eid)
                 Dim l_dtt_equXfactura As New DataView(f_dtt_equiposXfacturar(CType(l_lbl_idAlq.Text, Integer), p_str_eid))
                 If CType(l_fila.FindControl("chb_seleccionar"), CheckBox).Checked Then
+                    l_str_mensaje &= l_pagAlq.f_strInsertar(p_str_uid, p_str_eid)
                     l_br_cantidadEquipos = l_br_cantidadEquipos + 1
                     'crear el documento 
                     If l_br_cantidadEquipos = 1 Then
@@ -567,14 +571,14 @@ Partial Public Class controles_equ_pop_generarPagos
                         l_aleDet.a_dbl_horometro = 0
                     End If
 
+                    ' The totals are cumulative across rows, so each update writes the running sum so
+                    ' far.
+                    l_pagAlq.a_dbl_valorFacturado = l_dbl_valorFacturado + l_dbl_valorPorCobrar
+                    If l_pagAlq.a_dbl_valorPorCobrar > 0 Then
+                        l_pagAlq.a_dbl_valorPorCobrar -= l_dbl_valorPorCobrar
+                    End If
+                    l_str_mensaje &= l_pagAlq.f_strActualizar()
                 End If
-                ' The totals are cumulative across rows, so each update writes the running sum so
-                ' far.
-                l_pagAlq.a_dbl_valorFacturado = l_dbl_valorFacturado + l_dbl_valorPorCobrar
-                If l_pagAlq.a_dbl_valorPorCobrar > 0 Then
-                    l_pagAlq.a_dbl_valorPorCobrar -= l_dbl_valorPorCobrar
-                End If
-                l_str_mensaje &= l_pagAlq.f_strActualizar()
             Next
             If l_int_idDocumento > 0 Then
                 l_str_mensaje &= Documento.f_str_totalizarDocumento(l_int_idDocumento, True, p_str_eid, p_int_idUsuario)
@@ -663,7 +667,11 @@ Partial Public Class controles_equ_pop_generarPagos
         l_doc.a_int_id_moneda = 1
         l_doc.a_int_id_estadoTipoDocumento = Documento.f_int_estadoInicial(enu_subTipoDocumento.CXC, p_str_eid)
         l_doc.a_dat_fecha_fh = Now
-        l_doc.a_dat_fechaLimite_fh = Now
+        If l_dtt_doc.Rows.Count > 0 Then
+            l_doc.a_dat_fechaLimite_fh = Documento.f_dat_fechaLimite(l_doc.a_int_id_prioridadDocumento, l_doc.a_dat_fecha_fh, New equ_equipo(-1))
+        Else
+            l_doc.a_dat_fechaLimite_fh = Now
+        End If
         l_doc.a_dat_fechaSugerida_fh = Now
         l_doc.a_str_documento = l_equ_Alquiler.a_str_alquiler
         Dim l_pagAlq As New equ_pagoAlquiler(p_int_idPago, p_int_idUsuario)
@@ -730,9 +738,9 @@ Partial Public Class controles_equ_pop_generarPagos
 
                         l_equ.a_dat_ultimaLectura_fh = l_fec_fechaFin.FechaSeleccionada
                     End If
-                    ' The result of this call is not added to the message, so it never affects
-                    ' whether the popup closes.
-                    Equipo.f_str_actualizarHorometro(l_equ.a_int_id, 0, l_equ.a_dbl_horometroActual, l_equ.a_dat_ultimaLectura_fh, p_int_idUsuario, enu_tipoTraza.Facturacion, , l_int_idDocumento, a_int_idRegistro)
+                    ' The result of this call is added to the message, so a failure keeps the
+                    ' popup open.
+                    l_str_mensaje &= Equipo.f_str_actualizarHorometro(l_equ.a_int_id, 0, l_equ.a_dbl_horometroActual, l_equ.a_dat_ultimaLectura_fh, p_int_idUsuario, enu_tipoTraza.Facturacion, , l_int_idDocumento, a_int_idRegistro)
                     l_aleDet.a_int_id_pagoAlquiler = l_pagAlq.a_int_id
                     l_aleDet.a_str_detallePagoAlquiler = ""
                     l_str_mensaje &= l_aleDet.f_strActualizar()
@@ -767,6 +775,7 @@ Partial Public Class controles_equ_pop_generarPagos
             l_str_mensaje &= l_pagAlq.f_strActualizar()
 
         Else
+            Dim l_dbl_valorPorCobrarDescontado = 0.0
             For Each l_fila As GridViewRow In p_grid.Rows
                 Dim l_lbl_idAlq As Label = l_fila.FindControl("lbl_idAlquiler")
                 l_pagAlq.a_int_id_documento_alquiler = CType(l_lbl_idAlq.Text, Integer)
@@ -827,7 +836,7 @@ Partial Public Class controles_equ_pop_generarPagos
 
                         l_equ.a_dat_ultimaLectura_fh = l_fec_fechaFin.FechaSeleccionada
                     End If
-                    Equipo.f_str_actualizarHorometro(l_equ.a_int_id, 0, l_equ.a_dbl_horometroActual, l_equ.a_dat_ultimaLectura_fh, p_int_idUsuario, enu_tipoTraza.Facturacion, , l_int_idDocumento, a_int_idRegistro)
+                    l_str_mensaje &= Equipo.f_str_actualizarHorometro(l_equ.a_int_id, 0, l_equ.a_dbl_horometroActual, l_equ.a_dat_ultimaLectura_fh, p_int_idUsuario, enu_tipoTraza.Facturacion, , l_int_idDocumento, a_int_idRegistro)
                     l_aleDet.a_int_id_pagoAlquiler = l_pagAlq.a_int_id
                     l_aleDet.a_str_detallePagoAlquiler = ""
                     l_str_mensaje &= l_aleDet.f_strActualizar()
@@ -848,11 +857,12 @@ Partial Public Class controles_equ_pop_generarPagos
                 End If
                 l_pagAlq.a_dbl_valorFacturado = l_dbl_valorFacturado + l_dbl_valorPorCobrar
                 If l_pagAlq.a_dbl_valorPorCobrar > 0 Then
-                    l_pagAlq.a_dbl_valorPorCobrar -= l_dbl_valorPorCobrar
+                    l_pagAlq.a_dbl_valorPorCobrar -= l_dbl_valorPorCobrar - l_dbl_valorPorCobrarDescontado
                     If l_pagAlq.a_dbl_valorPorCobrar < 0 Then
                         l_pagAlq.a_dbl_valorPorCobrar = 0
                     End If
                 End If
+                l_dbl_valorPorCobrarDescontado = l_dbl_valorPorCobrar
                 l_str_mensaje &= l_pagAlq.f_strActualizar()
             Next
             l_str_mensaje &= Documento.f_str_totalizarDocumento(l_int_idDocumento, True, p_str_eid, p_int_idUsuario)
@@ -964,6 +974,7 @@ Partial Public Class controles_equ_pop_generarPagos
     ''' </summary>
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         If Page.IsPostBack Then
+            m_int_decimales = Aplicacion.f_str_parametroGeneral(enu_config.decimales.ToString, "general", f_str_empresaActual("gen_config"))
             If Me.a_int_idRegistro = Nothing Then
                 s_establecerPOP(Me.a_obj_pop.a_str_parametro)
             End If
