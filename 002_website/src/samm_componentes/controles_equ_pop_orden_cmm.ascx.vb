@@ -84,11 +84,15 @@ Public Class controles_equ_pop_orden_cmm
         s_aplicarAtributos()
         lblMensaje.Text = ""
         Dim l_str_error As String = ""
+        Dim l_str_campos_asignados As String = f_str_camposSeleccionados()
+        If l_str_campos_asignados = "" Then
+            lblMensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "seleccionarItem")
+            Exit Sub
+        End If
         ' sel_equ_CMM_Actualizar is altered before any item is renamed. If the ALTER returns error
         ' text, no item is updated and the error is logged.
         Dim l_str_created_procedure As String = f_str_crear_procedimientoActualizar()
         l_str_error &= samm_datos.Idae.f_str_ejecutarComandoSQL(l_str_created_procedure)
-        Dim l_str_campos_asignados As String = f_str_camposSeleccionados()
         If l_str_error = "" Then
             Select Case rdb_aplicar.SelectedIndex
                 Case 0
@@ -205,8 +209,10 @@ Public Class controles_equ_pop_orden_cmm
         Dim j As Integer = 0
         For Each l_orden In l_cantidades_seleccionando
             l_dtt.Rows.Add()
-            ' CInt throws if an order box holds non-numeric text.
-            l_dtt.Rows(j)("orden") = CInt(l_orden)
+            ' CInt throws if an order box holds non-numeric text. An empty box leaves the order null.
+            If l_orden <> "" Then
+                l_dtt.Rows(j)("orden") = CInt(l_orden)
+            End If
             l_dtt.Rows(j)("campo") = l_campos_seleccionando(j)
             j += 1
         Next
