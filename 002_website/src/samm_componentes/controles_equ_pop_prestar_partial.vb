@@ -84,7 +84,6 @@ Namespace samm_componentes
                         ' State 2 is written only after f_str_prestar returns no error.
                         l_prestamo.a_int_id_estadoPrestamo = 2
                         l_str_err = l_prestamo.f_strActualizar(Nothing)
-                        MyBase.OnAceptar(New CommandEventArgs("prestar", True))
                     End If
 
                 End If
