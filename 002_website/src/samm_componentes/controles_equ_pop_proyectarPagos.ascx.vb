@@ -209,7 +209,7 @@ Partial Class controles_equ_pop_proyectarPagos
         Next
         ' The end date is inclusive, and the loop only advances when p_int_periodo is at least 1.
         ' Example: first match on the 3rd with period 2 gives the 3rd, 17th, 31st, and so on.
-        While dat_fechaTemp <= p_dat_fechaFin
+        While dat_fechaTemp <= p_dat_fechaFin AndAlso p_int_periodo > 0
             datV_fechas.Add(dat_fechaTemp)
             'se pasa a la siguiente semana en la cual se hara el pago
             dat_fechaTemp = dat_fechaTemp.AddDays(7 * p_int_periodo)
@@ -230,20 +230,21 @@ Partial Class controles_equ_pop_proyectarPagos
         dat_fechaTemp = p_dat_fechaInicio
         'se verifica si es por dia calendario
         If p_int_estrategia = 0 Then
-            ' Clamps to the length of the first month. The clamped value is reused for every later
-            ' month, so day 31 starting in a 30-day month produces dates on the 30th.
-            If p_int_dia > Date.DaysInMonth(dat_fechaTemp.Year, dat_fechaTemp.Month) Then
-                p_int_dia = Date.DaysInMonth(dat_fechaTemp.Year, dat_fechaTemp.Month)
+            ' Clamps to the length of the first month. The clamped value is only used for the first
+            ' month; later months use the requested day, limited to each month's length.
+            Dim int_diaMes As Integer = p_int_dia
+            If int_diaMes > Date.DaysInMonth(dat_fechaTemp.Year, dat_fechaTemp.Month) Then
+                int_diaMes = Date.DaysInMonth(dat_fechaTemp.Year, dat_fechaTemp.Month)
             End If
 
             'caso donde el dia del primer mes ya se dio hay que esperar al mes siguiente
-            If p_int_dia < dat_fechaTemp.Day Then
+            If int_diaMes < dat_fechaTemp.Day Then
                 dat_fechaTemp = dat_fechaTemp.AddMonths(1)
             End If
 
             'se itera hasta encontrar el primer dia igual al que se seleccionó, lo que esto significa que ese dia es el que hay que facturar
             dat_fechaTemp = New Date(dat_fechaTemp.Year, dat_fechaTemp.Month, Math.Min(p_int_dia, Date.DaysInMonth(dat_fechaTemp.Year, dat_fechaTemp.Month)))
-            While dat_fechaTemp <= p_dat_fechaFin
+            While dat_fechaTemp <= p_dat_fechaFin AndAlso p_int_periodo > 0
                 datV_fechas.Add(dat_fechaTemp)
                 'se pasa a la siguiente periodo en la cual se hara el pago hay que regular en dado caso que el día no exita en algún mes
                 dat_fechaTemp = dat_fechaTemp.AddMonths(p_int_periodo)
@@ -263,7 +264,7 @@ Partial Class controles_equ_pop_proyectarPagos
             If p_int_estrategia = 5 Then
                 'ultimo
                 dat_fechaOriginal = dat_fechaTemp
-                While dat_fechaOriginal <= p_dat_fechaFin
+                While dat_fechaOriginal <= p_dat_fechaFin AndAlso p_int_periodo > 0
                     'se va hasta el ultimo día del mes
                     dat_fechaOriginal = New Date(dat_fechaOriginal.Year, dat_fechaOriginal.Month, Date.DaysInMonth(dat_fechaOriginal.Year, dat_fechaOriginal.Month))
                     ' int_diff ranges from -6 to 6. Example: the month ends on a Wednesday (3) and
@@ -295,7 +296,7 @@ Partial Class controles_equ_pop_proyectarPagos
             Else
                 'del 1 al 4
                 dat_fechaOriginal = dat_fechaTemp
-                While dat_fechaOriginal <= p_dat_fechaFin
+                While dat_fechaOriginal <= p_dat_fechaFin AndAlso p_int_periodo > 0
                     'se pasa al primer día del mes
                     dat_fechaOriginal = New Date(dat_fechaOriginal.Year, dat_fechaOriginal.Month, 1)
                     ' The result is 7 * (n - 1) days after the first matching weekday, so days 1
@@ -388,8 +389,11 @@ Partial Class controles_equ_pop_proyectarPagos
             .a_str_numeroFactura = ""
             ' Inserted before the details because each detail stores pago.a_int_id. The amount due
             ' is filled in afterwards.
-            .f_strInsertar(p_alquiler.f_str_getUid, p_alquiler.f_str_getEid, Nothing)
+            str_mensaje = .f_strInsertar(p_alquiler.f_str_getUid, p_alquiler.f_str_getEid, Nothing)
         End With
+        If str_mensaje <> "" Then
+            Return str_mensaje
+        End If
 
         'ahora los detalles
         For Each drw_temp As DataRow In p_dtt_detalle.Rows
