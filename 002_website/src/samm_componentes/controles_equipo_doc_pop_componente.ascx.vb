@@ -82,11 +82,15 @@ Public Class controles_doc_pop_componente
         ' se cargan elementos de equipo 
         Dim l_equ_equipo As New capadatos.samm_datos.equ_equipo(a_int_idEquipo, web.f_int_usuarioActual)
 
-        ' The reading must be strictly greater than the stored one; an equal or lower value saves
-        ' nothing.
-        If txt_horometro.Text > l_equ_equipo.a_dbl_horometroActual Then
+        Dim l_cat_equipo As New capadatos.samm_datos.cat_catalogo_equipo(l_equ_equipo.a_int_id_catalogo_equipo, web.f_int_usuarioActual)
+
+        ' When the catalog has an hour meter, the reading must be strictly greater than the stored
+        ' one; an equal or lower value saves nothing.
+        If l_cat_equipo.a_bol_manejaHorometro = False OrElse txt_horometro.Text > l_equ_equipo.a_dbl_horometroActual Then
             l_equ_equipo.a_int_id_equipo = p_int_idEquipo
-            l_equ_equipo.a_dbl_horometroActual = txt_horometro.Text
+            If l_cat_equipo.a_bol_manejaHorometro = True Then
+                l_equ_equipo.a_dbl_horometroActual = txt_horometro.Text
+            End If
             l_equ_equipo.a_dat_ultimaLectura_fh = fec_fecha.FechaSeleccionada
 
             ' An empty result string means success; both results are appended so one empty string
