@@ -267,7 +267,7 @@ Public Class controles_gen_inc_empresa
     ''' </summary>
     Sub s_codigoEmpresa()
 
-        Dim dtt_empresa As DataTable = gen_empresa.f_dttgen_empresas("empresa = '" & Replace(Me.trv.SelectedNode.Text, "'", "''") & "'", "", "codigo", "")
+        Dim dtt_empresa As DataTable = gen_empresa.f_dttgen_empresas("id=" & CInt(Me.trv.SelectedNode.Value), "", "codigo", "")
         If dtt_empresa.Rows.Count > 0 Then
             Me.txt_empresa_codigo.Text = dtt_empresa.Rows(0).Item("codigo").ToString
         End If
@@ -349,8 +349,12 @@ Public Class controles_gen_inc_empresa
 
         gen_empresa.a_str_empresa = Me.txt_empresa.Text
         gen_empresa.a_str_codigo = txt_empresa_codigo.Text
-        gen_empresa.f_strActualizar(Nothing)
-        s_actualizarArbol()
+        Dim errores As String = gen_empresa.f_strActualizar(Nothing)
+        If errores = "" Then
+            s_actualizarArbol()
+        Else
+            Me.lbl_mensaje.Text = errores
+        End If
 
     End Sub
 
@@ -461,7 +465,7 @@ Public Class controles_gen_inc_empresa
     ''' </summary>
     Sub s_seleccionarHermano()
         Dim gen_empresa As New gen_empresa(Me.bus_hermano.ValorSeleccionado, web.f_int_usuarioActual)
-        Me.s_eliminarNodo(CType(gen_empresa.a_str_codigo, Int32))
+        Me.s_eliminarNodo(gen_empresa.a_int_id)
     End Sub
 
 
