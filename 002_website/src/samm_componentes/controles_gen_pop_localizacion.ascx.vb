@@ -111,7 +111,7 @@ Partial Public Class controles_gen_pop_localizacion
         Dim l_cat_catalogo_bodega As cat_catalogo_bodega = Nothing
 
         ' Single quotes in the typed name are doubled so it stays inside the SQL string literal.
-        Dim l_dtt_localizacion As DataTable = gen_localizacion.f_dttgen_localizaciones("active=1 and id_catalogo_bodega in (select id from cat_catalogo_bodega where id_catalogo=" & CInt(bus_catalgo.ValorSeleccionado) & " and id_bodega=" & CInt(a_obj_pop.a_str_parametro.Split("|")(1)) & ")" & " and localizacion='" & txt_localizacion.Text.Replace("'", "''") & "'", "", "", f_str_empresaActual)
+        Dim l_dtt_localizacion As DataTable = gen_localizacion.f_dttgen_localizaciones("active=1 and id_catalogo_bodega in (select id from cat_catalogo_bodega where id_catalogo=" & CInt(bus_catalgo.ValorSeleccionado) & " and id_bodega=" & CInt(a_obj_pop.a_str_parametro.Split("|")(0)) & ")" & " and localizacion='" & txt_localizacion.Text.Replace("'", "''") & "'", "", "", f_str_empresaActual)
         Dim l_dtt_catalogoBodega As DataTable = Nothing
         If a_int_idRegistro = 0 And l_dtt_localizacion.Rows.Count = 0 Then
             l_dtt_catalogoBodega = cat_catalogo_bodega.f_dttcat_catalogo_bodegas("id_bodega= " & CInt(a_obj_pop.a_str_parametro.Split("|")(0)) & "and id_catalogo=" & CInt(bus_catalgo.ValorSeleccionado), "", "", f_str_empresaActual)
