@@ -1,10 +1,14 @@
     Public Class MiscelaneaImagen
-        ''' <summary>Deja la foto derecha según su orientación EXIF (etiqueta 0x0112) y la guarda sin esa etiqueta.</summary>
+        ''' <summary>Deja la foto derecha según su orientación EXIF (etiqueta 0x0112) y la guarda sin esa etiqueta; un archivo que no es una imagen queda como llegó.</summary>
         Public Sub s_covertirImagen(ByVal p_str_archivo As String)
             If Not IO.File.Exists(p_str_archivo) Then Exit Sub
             Dim l_img As System.Drawing.Image
             Using l_obj_flujo As New IO.MemoryStream(IO.File.ReadAllBytes(p_str_archivo))
-                l_img = System.Drawing.Image.FromStream(l_obj_flujo)
+                Try
+                    l_img = System.Drawing.Image.FromStream(l_obj_flujo)
+                Catch ex As ArgumentException
+                    Exit Sub
+                End Try
             End Using
             Using l_img
                 If Array.IndexOf(l_img.PropertyIdList, &H112) < 0 Then Exit Sub

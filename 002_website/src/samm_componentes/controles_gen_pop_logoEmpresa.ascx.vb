@@ -27,9 +27,18 @@ Partial Public Class controles_gen_pop_logoEmpresa
             Dim l_str_rutaArchivo As String = Server.MapPath("../../images/interfaz/logoEmpresa.png")
             Dim l_str_rutaArchivoTmp As String = Server.MapPath("../../images/interfaz/logoEmpresa_tmp.png")
             lbl_mensaje.Text = f_str_subirArchivo(l_str_rutaArchivoTmp, flu_logo.PostedFile, "png")
-            Dim l_imagen As Drawing.Image = Drawing.Image.FromFile(l_str_rutaArchivoTmp)
+            If lbl_mensaje.Text <> "" Then Return
+            Dim l_imagen As Drawing.Image = Nothing
+            Try
+                l_imagen = Drawing.Image.FromFile(l_str_rutaArchivoTmp)
+            Catch ex As OutOfMemoryException
+                lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_mensajes", "verificarInformacion")
+                Return
+            End Try
+            Dim l_tamano As Drawing.Size = l_imagen.Size
+            l_imagen.Dispose()
             ' Both limits must hold: 160x40 is accepted, 161x40 is not.
-            If l_imagen.Size.Width <= 160 And l_imagen.Size.Height <= 40 Then
+            If l_tamano.Width <= 160 And l_tamano.Height <= 40 Then
                 Dim l_fnf As New System.IO.FileInfo(l_str_rutaArchivo)
                 ' The live file is read-only between uploads, so the flag is cleared before
                 ' writing and restored only after a successful upload.
@@ -56,9 +65,18 @@ Partial Public Class controles_gen_pop_logoEmpresa
             Dim l_str_rutaArchivo As String = Server.MapPath("../../images/reportes/cabecera.jpg")
             Dim l_str_rutaArchivoTmp As String = Server.MapPath("../../images/reportes/cabecera_tmp.jpg")
             lbl_mensaje.Text = f_str_subirArchivo(l_str_rutaArchivoTmp, flu_logoReporte.PostedFile, "jpg")
-            Dim l_imagen As Drawing.Image = Drawing.Image.FromFile(l_str_rutaArchivoTmp)
+            If lbl_mensaje.Text <> "" Then Return
+            Dim l_imagen As Drawing.Image = Nothing
+            Try
+                l_imagen = Drawing.Image.FromFile(l_str_rutaArchivoTmp)
+            Catch ex As OutOfMemoryException
+                lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_mensajes", "verificarInformacion")
+                Return
+            End Try
+            Dim l_tamano As Drawing.Size = l_imagen.Size
+            l_imagen.Dispose()
             ' Report header limits: 400x200 is accepted, 401x200 is not.
-            If l_imagen.Size.Width <= 400 And l_imagen.Size.Height <= 200 Then
+            If l_tamano.Width <= 400 And l_tamano.Height <= 200 Then
                 Dim l_fnf As New System.IO.FileInfo(l_str_rutaArchivo)
                 l_fnf.Attributes = FileAttributes.Normal
                 lbl_mensaje.Text = f_str_subirArchivo(l_str_rutaArchivo, flu_logoReporte.PostedFile, "jpg")
