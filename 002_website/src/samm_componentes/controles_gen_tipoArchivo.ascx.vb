@@ -198,7 +198,7 @@ Public Class controles_seg_gen_tipoArchivo
 
             ' The intermediate tables are copied from a_int_idRegistroDuplicar to the id read from
             ' tip after the insert, so this call must stay after f_strInsertar.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.nuevoPorDuplicar Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.nuevoPorDuplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_tipoArchivo", Me.a_int_idRegistroDuplicar, tip.a_int_id, _
                             f_int_usuarioActual, f_str_empresaActual("gen_tipoArchivo"), f_str_licencia(True))
             End If
