@@ -248,7 +248,7 @@ Public Class controles_jalvirio_cat_catalogo_repuesto_N
         ' AttributeCollection.Add replaces an existing key, so this overwrites the onkeypress
         ' handler set in s_inicializarControles.
         If ftb_precioVenta.ValidChars = "," Then
-            txt_precioVenta.Attributes.Add("onkeypress", "javascript:pulsaNumero(event,this.id);")
+            txt_precioVenta.Attributes.Add("onkeypress", "javascript:return pulsaNumero(event,this.id);")
         End If
 
     End Sub
