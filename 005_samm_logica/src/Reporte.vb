@@ -353,7 +353,7 @@
         ''' <summary>
         ''' Guarda las fallas marcadas del reporte de la programación: cada falla nueva queda como evento del equipo con su traza
         ''' de la OT en el reporte (s_registrarFallaEquipo) y en ort_reporteTecnico_falla; las trazas de la tabla dada (id,
-        ''' id_evento) cuya falla ya no está marcada se inactivan con su evento. Como espera la pantalla, devuelve "ok" si guardó y "" si no.
+        ''' id_evento) cuya falla ya no está marcada se inactivan con su evento. Devuelve "" o el error.
 
         ''' </summary>
         Public Shared Function f_str_guardarFallas(ByVal p_intV_fallas As Integer(), ByVal p_obj_programacion As capadatos.samm_datos.ort_programacion, ByVal p_dtt_existentes As DataTable) As String
@@ -386,9 +386,9 @@
                     f_int_ejecutar("insert into ort_reporteTecnico_falla (eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico, id_falla, id_reportetecnico) values (@eid, '', 1, @ahora, @ahora, @u, @u, @f, @r)",
                                    "@eid", l_str_eid, "@ahora", Now, "@u", l_int_usuario, "@f", l_int_falla, "@r", l_int_r)
                 Next
-                Return "ok"
-            Catch ex As Exception
                 Return ""
+            Catch ex As Exception
+                Return ex.Message
             End Try
         End Function
         ''' <summary>

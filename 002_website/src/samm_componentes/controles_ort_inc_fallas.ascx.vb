@@ -150,7 +150,7 @@ Partial Class controles_ort_inc_fallas
     Private Sub s_guardar()
         Me.lbl_mensaje.Text = Reporte.f_str_guardarFallas(f_intV_listaFallas(), New ort_programacion(m_int_programacion, web.f_int_usuarioActual), m_dtt_eventos)
 
-        If Me.lbl_mensaje.Text <> "" Then
+        If Me.lbl_mensaje.Text = "" Then
             Me.lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "actualizacionSatisfactoria")
         Else
             Me.lbl_mensaje.Visible = True
