@@ -68,6 +68,7 @@ Partial Class controles_ort_int_seguimiento
 
             'Esta porcion es para traer los documentos de tercer nivel 3000-1-1-1
             m_nivel_2 = capadatos.samm_datos.doc_documento.f_dttdoc_documentos("  id_documento = " & CStr(id_sup) & " and id <> " & CStr(id_sup), "id_subtipoDocumento", f_str_columnasTotal() & ", '*' as poritems", web.f_str_empresaActual("doc_documento"))
+            m_nivel_2.Columns.Remove("poritems")
 
             ' Children exclude the parent itself (id <> id_sup), so a document pointing to itself
             ' is not listed as its own child. Nesting stops at the third level.
@@ -79,6 +80,7 @@ Partial Class controles_ort_int_seguimiento
                 'Para el nivel 3
 
                 m_nivel_3 = capadatos.samm_datos.doc_documento.f_dttdoc_documentos("  id_documento = " & registro2("id") & " and id <>" & registro2("id"), "id_subtipoDocumento", f_str_columnasTotal() & ", '*' as poritems", web.f_str_empresaActual("doc_documento"))
+                m_nivel_3.Columns.Remove("poritems")
                 For Each registro3 As Data.DataRow In m_nivel_3.Rows
                     'Esto es para pasarle de una vez la info del nivel3
                     registro3("prefijo") = ">>" & registro3("prefijo")
@@ -152,7 +154,7 @@ Partial Class controles_ort_int_seguimiento
 
         If m_dtt_documentos.Rows.Count = 0 Then
 
-            Dim doc_bandera = New capadatos.samm_datos.doc_documento(a_int_idRegistro, CInt(web.f_str_empresaActual()))
+            Dim doc_bandera = New capadatos.samm_datos.doc_documento(a_int_idRegistro, web.f_int_usuarioActual())
             lbl_descripcion.Visible = True
             lbl_descripcion.Text = "Aún no se han generado documentos a partir del documento " & doc_bandera.a_str_prefijo & "-" & doc_bandera.a_int_documento_numero
 
@@ -226,7 +228,7 @@ Partial Class controles_ort_int_seguimiento
                     End If
                 End If
 
-            ElseIf registro.Item("id_subtipodocumento") = samm_logica.enu_tipoDocumento.doc_modulo_financiero Then
+            ElseIf registro.Item("id_subtipodocumento") = samm_logica.enu_tipoDocumento.doc_modulo_financiero AndAlso Not IsDBNull(registro.Item("id_tercero_proveedor")) Then
 
                 Dim dtt_proveedor = capadatos.samm_datos.ter_tercero.f_dttter_terceros("id =" & registro.Item("id_tercero_proveedor"), "", "tercero", web.f_str_empresaActual())
                 If dtt_proveedor.Rows.Count > 0 Then
