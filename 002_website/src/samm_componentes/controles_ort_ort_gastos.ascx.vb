@@ -41,8 +41,10 @@ Partial Class controles_ort_ort_gastos
             dt_otSeleccionada = ort_programacion.f_dttort_programaciones("id_reporteTecnico=" & m_obj_reporte.a_int_id, "", "", web.f_str_empresaActual)
             ' Only the first programming row's order is used; an empty result throws here.
             a_int_idOT = dt_otSeleccionada.Rows(0).Item("id_documento.ot")
+            rblFiltroGastos.Visible = True
             s_validarEntrada()
         Else
+            rblFiltroGastos.ClearSelection()
             s_validarEntrada()
             ' Without a report there is no order to filter by, so the filter is hidden.
             rblFiltroGastos.Visible = False
