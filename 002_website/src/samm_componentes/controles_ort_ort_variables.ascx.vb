@@ -162,7 +162,7 @@ Public Class controles_ort_ort_variables
         If reporteTecnico.a_int_id > 0 Then
             ' The reading date comes from the first programming in desde_fh order. Without one, it
             ' falls back to the work order document date.
-            Dim dtt_programaciones As DataTable = capadatos.samm_datos.ort_programacion.f_dttort_programaciones("id_reporteTecnico=" & m_obj_programacion.a_int_id & " and id_tipoProgramacion = " & 6, "desde_fh", "", web.f_str_empresaActual())
+            Dim dtt_programaciones As DataTable = capadatos.samm_datos.ort_programacion.f_dttort_programaciones("id_reporteTecnico=" & m_obj_programacion.a_int_id_reporteTecnico & " and id_tipoProgramacion = " & 6, "desde_fh", "", web.f_str_empresaActual())
             If dtt_programaciones.Rows.Count > 0 Then
                 fec_fecha.FechaSeleccionada = CType(dtt_programaciones.Rows(0)("desde_fh"), DateTime)
             Else
@@ -284,7 +284,7 @@ Public Class controles_ort_ort_variables
                             ' dd/MM/yyyy. For example, an event starting on day 5 links to day 4.
                             hyp_evento.NavigateUrl = "../../forms/dis/evento.aspx?e=" & evento.a_int_id_equipo & "&fec=" & Format(evento.a_dat_fechaHoraInicio_ff.AddDays(-1), "dd/MM/yyyy")
                         Else
-                            hyp_evento.NavigateUrl = "../../forms/dis/evento.aspx?e=" & evento.a_int_id_equipo & "&fec=" & Format(evento.a_dat_fechaHoraInicio_ff.AddDays(-1), "dd/MM/yyyy")
+                            hyp_evento.NavigateUrl = "../../forms/dis/evento.aspx?e=" & evento.a_int_id_equipo & "&fec=" & Format(evento.a_dat_fechaHoraInicio_ff, "dd/MM/yyyy")
                         End If
 
                         hyp_reporte.Text = ""
@@ -545,7 +545,7 @@ Public Class controles_ort_ort_variables
                     ' equipment's current hour meter.
                     lbl_mensaje.Text &= f_str_registraHorometro(m_obj_programacion, m_documento_ot.a_int_id_equipo, f_dbl_stringADouble(txt_horometro.Text), fec_fecha.FechaSeleccionada, web.f_int_usuarioActual, web.f_str_empresaActual("ort_programacion"), web.f_str_licencia(True), esta)
                     'actualiza el horometro del equipo
-                    lbl_mensaje.Text = f_str_actualizarHorometro(a_int_idEquipo, 0, txt_horometro.Text, a_dta_fecha, web.f_int_usuarioActual, enu_tipoTraza.ReporteTecnico, "", a_int_idOT,0,esta)
+                    If lbl_mensaje.Text = "" Then lbl_mensaje.Text = f_str_actualizarHorometro(a_int_idEquipo, 0, txt_horometro.Text, a_dta_fecha, web.f_int_usuarioActual, enu_tipoTraza.ReporteTecnico, "", a_int_idOT,0,esta)
                 End If
             Else
                 lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "verificarInformacion")
