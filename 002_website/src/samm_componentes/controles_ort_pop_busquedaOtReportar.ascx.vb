@@ -84,9 +84,9 @@ Partial Public Class controles_ort_pop_busquedaOtReportar
             l_str_filtro &= " and [doc_documento_ot_fecha_fh] >= convert(smalldatetime, '" & Format(fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If fec_fecha_fh_bus.Texto <> "" Then
-            ' The time of day is dropped, so this bound is midnight at the start of the chosen
-            ' day.
-            l_str_filtro &= " and [doc_documento_ot_fecha_fh] <= convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            ' The time of day is dropped, so this bound is midnight at the start of the day after
+            ' the chosen day, which keeps every order of the chosen day.
+            l_str_filtro &= " and [doc_documento_ot_fecha_fh] < dateadd(day, 1, convert(smalldatetime, '" & Format(fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103))"
         End If
         ' Always appended, even with no other selection, so cancelled, closed and new orders are
         ' left out.
