@@ -162,7 +162,7 @@ Partial Public Class controles_paginaInicio_apariencia
             ' after the writes above. Changing the order would reload before the entry is dropped.
             Page.Session("preferencias") = Nothing
             s_cargarDatos()
-        ElseIf CDbl(txt_horizontal.Text) <= Me.t_int_limite AndAlso CDbl(txt_vertical.Text) <= Me.t_int_limite AndAlso CDbl(txt_vertical.Text) > 0 AndAlso CDbl(txt_horizontal.Text) > 0 Then
+        ElseIf IsNumeric(txt_horizontal.Text) AndAlso IsNumeric(txt_vertical.Text) AndAlso CDbl(txt_horizontal.Text) <= Me.t_int_limite AndAlso CDbl(txt_vertical.Text) <= Me.t_int_limite AndAlso CDbl(txt_vertical.Text) > 0 AndAlso CDbl(txt_horizontal.Text) > 0 Then
             If txt_horizontal.Text = "0" Then
                 txt_horizontal.Text = "1"
             End If
@@ -182,9 +182,9 @@ Partial Public Class controles_paginaInicio_apariencia
                     l_str_valor &= l_lst_listItem.Value & "|"
                 End If
             Next
-            ' This branch writes only list, width and ordering. The hours-summary flag is left
-            ' out, unlike the blank-size branch.
-            l_str_valor = l_str_valor & "_" & txt_ancho.Text & "_" & drp_calendOrg.Text
+            ' This branch writes list, width, ordering and the hours-summary flag, like the
+            ' blank-size branch.
+            l_str_valor = l_str_valor & "_" & txt_ancho.Text & "_" & drp_calendOrg.Text & "_" & IIf(chb_mostrarResumenHoras.Checked, "1", "0")
 
             web.s_guardarPreferencia(enu_preferencias.ordenamientoCalendario.ToString, l_str_valor)
             l_str_valor = ""
@@ -640,11 +640,11 @@ Partial Public Class controles_paginaInicio_apariencia
                         Me.drp_calendOrg.SelectedValue = l_str_valor.Split("_")(2)
                     End If
                 Catch ex As Exception
-                    Me.drp_calendOrg.SelectedValue = 0
+                    Me.drp_calendOrg.ClearSelection()
                 End Try
 
-                ' Strings written by the range-checked save branch have three fields only. In that
-                ' case chb_mostrarResumenHoras keeps whatever state it already had.
+                ' Strings stored with three fields only leave chb_mostrarResumenHoras in whatever
+                ' state it already had.
                 If l_str_valor.Split("_").Length > 3 Then
                     Me.chb_mostrarResumenHoras.Checked = l_str_valor.Split("_")(3)
                 End If
