@@ -159,11 +159,13 @@ Namespace samm_componentes
             Dim l_arc_archivos() As String
             Dim l_str_nombres As String = ""
             For i As Integer = 0 To l_str_carpetas.Length - 1
+                If Not System.IO.Directory.Exists(HttpContext.Current.Server.MapPath("~/plantillas/reportes/" & l_str_carpetas(i) & "/")) Then Continue For
                 l_arc_archivos = System.IO.Directory.GetFiles(HttpContext.Current.Server.MapPath("~/plantillas/reportes/" & l_str_carpetas(i) & "/"))
                 For a As Integer = 0 To l_arc_archivos.Length - 1
                     l_str_nombres &= l_arc_archivos(a) & ","
                 Next
             Next
+            If l_str_nombres = "" Then Exit Sub
             ' Drops the trailing comma; for example, "a,b," becomes "a,b".
             Dim l_str_archivos() = Split(l_str_nombres.Remove(l_str_nombres.Length - (l_str_nombres.Length - l_str_nombres.LastIndexOf(","))), ",")
             l_zip.Comprimir(l_str_archivos,
