@@ -33,6 +33,8 @@ Namespace samm_componentes
                 If (dt.Rows.Count = 1) Then
                     lbl_mensaje.text = f_str_textoDesdeArchivoRecurso("res_mensajes", "SPCorrecto")
                     cuerpoSP = dt.Rows(0).Item(0)
+                ElseIf (dt.Rows.Count = 0) Then
+                    lbl_mensaje.text = f_str_textoDesdeArchivoRecurso("res_mensajes", "noSP")
                 Else
                     lbl_mensaje.text = f_str_textoDesdeArchivoRecurso("res_mensajes", "variosSP")
                 End If
@@ -71,7 +73,16 @@ Namespace samm_componentes
                     Return True
                 End If
             Else
-                If p_str_procedimiento.Contains("ALTER PROCEDURE [dbo].[" + nombreOrigen + "]") Then
+                If p_str_procedimiento.Contains("ALTER PROCEDURE [dbo].[" + nombreOrigen + "]") _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo.[" + nombreOrigen + "]") _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE [dbo]." + nombreOrigen + " ") _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo." + nombreOrigen + " ") _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo." + nombreOrigen + vbCrLf) _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo." + nombreOrigen + vbLf) _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE [" + nombreOrigen + "]") _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE " + nombreOrigen + " ") _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE " + nombreOrigen + vbCrLf) _
+                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE " + nombreOrigen + vbLf) Then
                     Return True
                 End If
             End If
