@@ -51,9 +51,9 @@ Public Class controles_rep_pop_rdlReporte
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
             Me.a_int_idRegistro = CInt(Me.Request.QueryString("id"))
-            Call Me.s_inicializarControles()
             m_str_reporte = New System.Configuration.AppSettingsReader().GetValue("sitioSammReportes", GetType(System.String)).ToString
             m_str_sitioSamm = New System.Configuration.AppSettingsReader().GetValue("urlSAMMReportes", GetType(String)).ToString
+            Call Me.s_inicializarControles()
 
 
         End If
@@ -79,7 +79,7 @@ Public Class controles_rep_pop_rdlReporte
 
         End If
         If s_verificarReporte(t_obj_reporte) Then
-            Me.hyp_rdl.NavigateUrl = m_str_reporte + "/reportes/" + t_obj_reporte.a_str_reporte_codigo + ".rdlc"
+            Me.hyp_rdl.NavigateUrl = m_str_sitioSamm + "/reportes/" + t_obj_reporte.a_str_reporte_codigo + ".rdlc"
             Me.hyp_rdl.Text = t_obj_reporte.a_str_reporte_codigo.Replace("\", "/")
             s_cargarSubReporteAlterno(t_obj_reporte.a_str_reporte_codigo.Replace("\", "/"))
         End If
@@ -205,8 +205,8 @@ Public Class controles_rep_pop_rdlReporte
         Dim p_str_pathAlterno As String
 
         If flu_nuevoRdl.HasFile Then
-            t_str_tempSubPath = IIf(t_obj_reporte.a_str_reporte_codigo.Contains("/"), t_obj_reporte.a_str_reporte_codigo.Substring(0, t_obj_reporte.a_str_reporte_codigo.IndexOf("/") + 1), "")
-            t_obj_reporte.a_str_reporte_codigo = flu_nuevoRdl.FileName.Substring(0, flu_nuevoRdl.FileName.Length - 5).Replace("\", "/")
+            t_str_tempSubPath = IIf(t_obj_reporte.a_str_reporte_codigo.Contains("/"), t_obj_reporte.a_str_reporte_codigo.Substring(0, t_obj_reporte.a_str_reporte_codigo.LastIndexOf("/") + 1), "")
+            t_obj_reporte.a_str_reporte_codigo = System.IO.Path.GetFileNameWithoutExtension(flu_nuevoRdl.FileName).Replace("\", "/")
             p_str_pathAlterno = m_str_reporte + "\reportes\" + t_str_tempSubPath + t_obj_reporte.a_str_reporte_codigo + ".rdlc"
 
 
@@ -219,8 +219,9 @@ Public Class controles_rep_pop_rdlReporte
 
 
             Me.lbl_mensaje.Text = web.f_str_subirArchivo(p_str_pathAlterno, flu_nuevoRdl.PostedFile, "rdlc")
+            If Me.lbl_mensaje.Text <> "" Then Return
             Me.lbl_rdl.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_rep", "actualRdl")
-            Me.hyp_rdl.NavigateUrl = m_str_reporte + "/reportes/" + t_str_tempSubPath + t_obj_reporte.a_str_reporte_codigo + ".rdlc"
+            Me.hyp_rdl.NavigateUrl = m_str_sitioSamm + "/reportes/" + t_str_tempSubPath + t_obj_reporte.a_str_reporte_codigo + ".rdlc"
             Me.hyp_rdl.Text = t_obj_reporte.a_str_reporte_codigo
             s_cargarSubReporteAlterno(t_obj_reporte.a_str_reporte_codigo)
 
@@ -267,6 +268,7 @@ Public Class controles_rep_pop_rdlReporte
                     If p_flu_subReporte.HasFile Then
                         p_hdd_subReporte = CType(p_row_subRows.FindControl("hdd_txt"), HiddenField)
                         p_str_pathSubReporte = m_str_reporte + "/reportes/" + t_str_tempSubPath + p_hdd_subReporte.Value
+                        If Not System.IO.Path.GetFullPath(p_str_pathSubReporte).StartsWith(System.IO.Path.GetFullPath(m_str_reporte + "/reportes/"), StringComparison.OrdinalIgnoreCase) Then Continue For
 
                         If Not FileIO.FileSystem.FileExists(p_str_pathSubReporte) Then
                             p_str_lblEscritura += web.f_str_subirArchivo(p_str_pathSubReporte, p_flu_subReporte.PostedFile, "rdlc")
@@ -294,7 +296,6 @@ Public Class controles_rep_pop_rdlReporte
                 End If
 
             Next
-            Me.lbl_mensaje.Text += p_str_lblEscritura
         End If
 
         t_obj_reporte.a_str_reporte_codigo = IIf(Not t_str_tempSubPath Is Nothing AndAlso t_obj_reporte.a_str_reporte_codigo.Contains(t_str_tempSubPath), t_obj_reporte.a_str_reporte_codigo, t_str_tempSubPath + t_obj_reporte.a_str_reporte_codigo)
@@ -312,7 +313,7 @@ Public Class controles_rep_pop_rdlReporte
             Dim p_str_claveMinInicio As String = "<ReportName>"
             Dim p_str_claveMinFin As String = "</ReportName>"
             If t_str_tempSubPath Is Nothing Then
-                t_str_tempSubPath = IIf(p_str_reporte_codigo.Contains("/"), p_str_reporte_codigo.Substring(0, p_str_reporte_codigo.LastIndexOf("/") + 1), p_str_reporte_codigo)
+                t_str_tempSubPath = IIf(p_str_reporte_codigo.Contains("/"), p_str_reporte_codigo.Substring(0, p_str_reporte_codigo.LastIndexOf("/") + 1), "")
 
             End If
             Dim p_path_reportePadre As String = m_str_reporte + "\reportes\" + t_str_tempSubPath & IIf(p_str_reporte_codigo.Contains("/"), p_str_reporte_codigo.Substring(p_str_reporte_codigo.LastIndexOf("/") + 1, (p_str_reporte_codigo.Length) - p_str_reporte_codigo.LastIndexOf("/") - 1), p_str_reporte_codigo) & ".rdlc"
