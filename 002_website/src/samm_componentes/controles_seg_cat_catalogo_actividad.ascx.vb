@@ -420,7 +420,7 @@ Partial Public Class controles_seg_cat_catalogo_actividad
         ' record and for editing an existing one.
         If a_int_idRegistroSeleccionado = 0 Then
             ostr_resultado = odat_catalogo_actividad.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR Then
+            If a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR AndAlso ostr_resultado = "" Then
                 ' Must follow the insert, because odat_Catalogo.a_int_id is the id of the record
                 ' just created. Related intermediate rows are copied from a_int_idRegistroDuplicar
                 ' to it.
@@ -557,7 +557,7 @@ Partial Public Class controles_seg_cat_catalogo_actividad
         txt_duracionEstimada.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_actividad_duracionestimada & "')")
         txt_duracionEstimada.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_actividad_duracionestimada & "')")
         txt_duracionEstimada.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
-        txt_duracionEstimada.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
+        txt_duracionEstimada.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');" & If(ftb_duracionEstimada.ValidChars = ",", " return pulsaNumero(event,this.id);", ""))
 
         txt_procedimiento.TextoBocadillo = Resources.res_campoAyuda.cat_catalogo_actividad_procedimiento
 
@@ -579,7 +579,7 @@ Partial Public Class controles_seg_cat_catalogo_actividad
         txt_precioVenta.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')")
         txt_precioVenta.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')")
         txt_precioVenta.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
-        txt_precioVenta.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
+        txt_precioVenta.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", ""))
         bus_impuesto.textoBocadillo = Resources.res_campoAyuda.cat_catalogo_id_impuesto
 
         txt_descripcion.TextoBocadillo = samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_descripcion")
@@ -600,7 +600,7 @@ Partial Public Class controles_seg_cat_catalogo_actividad
     Private Sub quitarToolTipAyuda()
 
         ' Attributes.Add replaces the existing value, so the tooltip no longer opens. The onblur
-        ' and onkeypress handlers stay in place, and they only hide it.
+        ' and onkeypress handlers stay in place; they hide it and keep any decimal-comma handling.
         txt_catalogo_actividad.Attributes.Add("onclick", "")
         txt_catalogo_actividad.Attributes.Add("onfocus", "")
 
