@@ -137,7 +137,7 @@ Namespace samm_componentes
                 ftb_precioVenta.ValidChars = samm_logica.Aplicacion.f_str_validarCaracteres()
             End If
             If ftb_precioVenta.ValidChars = "," Then
-                txt_precioVenta.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+                txt_precioVenta.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
 
             End If
         End Sub
@@ -269,7 +269,7 @@ Namespace samm_componentes
                 Throw New Exception(Resources.res_mensajes.errorGuardar & lstr_resultado)
             Else
                 Me.a_int_idRegistroSeleccionado = lCls_catalogo.a_int_id
-                If Request.QueryString("nx") <> "" Then
+                If Request.QueryString("nx") <> "" AndAlso System.Text.RegularExpressions.Regex.IsMatch(Request.QueryString("nx"), "^\w+$") Then
                     CType(Page.Master, samm_web.MasterPage).s_aplicarScript(Me, "window.opener.capturarNuevoID('" & Me.a_int_idRegistroSeleccionado & "','s_busquedaAvanzada_" & Request.QueryString("nx") & "()');window.close()", False)
                 Else
                     CType(Page.Master, samm_web.MasterPage).s_aplicarScript(Me, "window.close();", False)
@@ -342,7 +342,7 @@ Namespace samm_componentes
             txt_duracionEstimada.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_actividad_duracionestimada & "')"
             txt_duracionEstimada.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_actividad_duracionestimada & "')"
             txt_duracionEstimada.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-            txt_duracionEstimada.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+            txt_duracionEstimada.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_duracionEstimada.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
             txt_procedimiento.TextoBocadillo = Resources.res_campoAyuda.cat_catalogo_actividad_procedimiento
 
@@ -364,7 +364,7 @@ Namespace samm_componentes
             txt_precioVenta.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
             txt_precioVenta.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
             txt_precioVenta.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-            txt_precioVenta.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+            txt_precioVenta.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
             txt_tiempoConsecucion.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
             txt_tiempoConsecucion.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
