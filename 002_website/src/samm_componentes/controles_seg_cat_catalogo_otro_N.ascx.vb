@@ -35,10 +35,13 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
     ''' </summary>
     Protected Sub imbGuardar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbGuardar.Click
         If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Guardar Then
-            ' An invalid inventory code makes this return without throwing, so the grid event
-            ' below is still raised. A failed insert or update throws, which skips the event.
+            ' An invalid inventory code makes this return without throwing and leaves its message
+            ' in lbl_mensaje, which skips the grid event. A failed insert or update throws, which
+            ' also skips the event.
             Call s_guardarFormulario()
-            Call OnActualizaGrilla(New CommandEventArgs("guardarRegistro", ""))
+            If lbl_mensaje.Text = "" Then
+                Call OnActualizaGrilla(New CommandEventArgs("guardarRegistro", ""))
+            End If
         ElseIf a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscar Then
             Call OnActualizaGrilla(New CommandEventArgs("ActualizaGrilla", f_str_obtenerFiltro()))
         End If
@@ -131,6 +134,9 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
             ' Fields are cleared before showing the range controls, so a search starts with an
             ' empty filter.
             s_limpiarControles()
+            txt_costo_bus.Text = ""
+            txt_precioVenta_bus.Text = ""
+            txt_tiempoConsecucion_bus.Text = ""
             s_mostrarControlesBusqueda()
 
             txt_catalogo_otro.CssClass = "txt_formulario_bus"
@@ -146,7 +152,7 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
             drp_periodoAlquiler.CssClass = "drp_bus"
 
             ftb_precioVenta.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
-            ftb_costo_bus.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+            ftb_costo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         End If
 
         If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Guardar Then
@@ -171,11 +177,11 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
         End If
 
         If ftb_precioVenta.ValidChars = "," Then
-            txt_precioVenta.Attributes.Add("onkeypress", "javascript:pulsaNumero(event,this.id);")
+            txt_precioVenta.Attributes.Add("onkeypress", "javascript:return pulsaNumero(event,this.id);")
         End If
 
         If ftb_costo.ValidChars = "," Then
-            txt_costo.Attributes.Add("onkeypress", "javascript:pulsaNumero(event,this.id);")
+            txt_costo.Attributes.Add("onkeypress", "javascript:return pulsaNumero(event,this.id);")
         End If
 
     End Sub
@@ -501,8 +507,8 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
 
         bus_subTipoCatalogo.textoBocadillo = Resources.res_campoAyuda.cat_catalogo_id_subtipocatalogo
 
-        drp_periodoAlquiler.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_costo") & "')"
-        drp_periodoAlquiler.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_costo") & "')"
+        drp_periodoAlquiler.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_periodoAlquiler") & "')"
+        drp_periodoAlquiler.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_otro_periodoAlquiler") & "')"
         drp_periodoAlquiler.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         drp_periodoAlquiler.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
     End Sub
