@@ -329,7 +329,7 @@ Public Class controles_seg_cat_catalogo_repuesto
             txt_descripcion.Texto = cat_catalogo.a_str_descripcion
             txt_codigoInventario.Text = cat_catalogo.a_str_codigoInventario
             'Sólo muestra 2 decimales pero no elimina decimales ya ingresados
-            txt_precioVenta.Text = String.Format("{0:F}", cat_catalogo.a_dbl_precioVenta)
+            txt_precioVenta.Text = String.Format("{0:0.00###############}", cat_catalogo.a_dbl_precioVenta)
             txt_tiempoConsecucion.Text = cat_catalogo.a_int_tiempoConsecucion
             If cat_catalogo.a_bol_bloquearCostear Then
                 rbl_bloquearCostear.SelectedValue = "1"
@@ -533,10 +533,10 @@ Public Class controles_seg_cat_catalogo_repuesto
             str_filtro = str_filtro & " and [cat_catalogo_repuesto_codigoInventario] like '%" & txt_codigoInventario.Text.Replace("'", "''") & "%'"
         End If
         If txt_precioVenta.Text <> "" AndAlso IsNumeric(txt_precioVenta.Text) Then 'Rango precio
-            str_filtro = str_filtro & " and [cat_catalogo_repuesto_precioVenta] >= " & txt_precioVenta.Text
+            str_filtro = str_filtro & " and [cat_catalogo_repuesto_precioVenta] >= " & CDbl(txt_precioVenta.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         End If
         If txt_precioVenta_bus.Text <> "" AndAlso IsNumeric(txt_precioVenta_bus.Text) Then 'Rango precio
-            str_filtro = str_filtro & " and [cat_catalogo_repuesto_precioVenta] <= " & txt_precioVenta_bus.Text
+            str_filtro = str_filtro & " and [cat_catalogo_repuesto_precioVenta] <= " & CDbl(txt_precioVenta_bus.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         End If
         If txt_tiempoConsecucion.Text <> "" AndAlso IsNumeric(txt_tiempoConsecucion.Text) Then
             str_filtro = str_filtro & " and [cat_catalogo_repuesto_tiempoConsecucion] >= " & txt_tiempoConsecucion.Text
