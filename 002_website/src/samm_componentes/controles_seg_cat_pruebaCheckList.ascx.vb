@@ -258,8 +258,8 @@ Partial Public Class controles_seg_cat_pruebaCheckList
         txt_pruebaCheckList_codigo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
 
         'activo
-        rbl_activo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_repuesto_activo") & "')"
-        rbl_activo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_catalogo_repuesto_activo") & "')"
+        rbl_activo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_pruebaCheckList_activo") & "')"
+        rbl_activo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "cat_pruebaCheckList_activo") & "')"
         ' While the pointer is over the list, the document mousedown that hides the bubble is
         ' switched off, so clicking an option does not close it. Mouseout turns it back on.
         rbl_activo.Attributes("onmouseover") = "document.onmousedown = null;"
