@@ -128,6 +128,7 @@ Namespace samm_componentes
 
                 a_int_idRegistroSeleccionado = p_int_idRegistro
                 a_str_uid = l_rli_registro.f_str_getUid()
+                m_bol_puedeSuperceder = False
 
                 m_bol_registroEditable = Aplicacion.f_bol_registroEditable(a_str_uid, "cat_reemplazo")
 
