@@ -237,7 +237,7 @@ Partial Class controles_seg_cat_reemplazo_N
         End If
 
         ' cierra el formulario, solo cuando se guarda correctamente el registro.
-        If p_str_resultadoGuardar = "" Then
+        If p_str_resultadoGuardar = "" AndAlso lbl_mensaje.Text = "" Then
             CType(Page.Master, samm_web.MasterPage).s_aplicarScript(Me, "window.close();", False)
         End If
 
