@@ -137,14 +137,15 @@ Namespace Aplicacion
 
         ''' <summary>
         ''' Copia al registro nuevo las filas de las tablas intermedias del registro original
-        ''' (tablas con la columna id_&lt;nombre sin prefijo&gt;). Devuelve "" o el error.
+        ''' (tablas que llevan el nombre sin prefijo y la columna id_&lt;nombre sin prefijo&gt;). Devuelve "" o el error.
         ''' </summary>
         Public Function f_str_duplicarRegistroEnIntermedias(ByVal p_str_tabla As String, ByVal p_int_idOrigen As Integer, ByVal p_int_idNuevo As Object,
                                                             ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
             Try
                 Dim l_str_columna As String = "id_" & p_str_tabla.Substring(p_str_tabla.IndexOf("_"c) + 1)
-                Dim l_dtt_tablas As DataTable = f_dtt_consultar("select table_name from information_schema.columns where table_schema = database() and column_name = @columna and table_name <> @tabla",
-                                                                "@columna", l_str_columna, "@tabla", p_str_tabla)
+                Dim l_dtt_tablas As DataTable = f_dtt_consultar("select c.table_name from information_schema.columns c join information_schema.tables t on t.table_schema = c.table_schema and t.table_name = c.table_name" &
+                                                                " where c.table_schema = database() and c.column_name = @columna and c.table_name <> @tabla and t.table_type = 'BASE TABLE' and c.table_name like @intermedia",
+                                                                "@columna", l_str_columna, "@tabla", p_str_tabla, "@intermedia", "%" & l_str_columna.Substring(3) & "%")
                 For Each l_drw_tabla As DataRow In l_dtt_tablas.Rows
                     Dim l_str_intermedia As String = CStr(l_drw_tabla(0))
                     Dim l_dtt_columnas As DataTable = f_dtt_consultar("select column_name from information_schema.columns where table_schema = database() and table_name = @tabla order by ordinal_position",

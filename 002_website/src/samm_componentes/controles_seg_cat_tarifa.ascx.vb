@@ -79,8 +79,8 @@ Partial Class controles_seg_cat_tarifa
         '-- filtro de entrada númerica para el campo txt_precio --
         ftb_precio.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         ' With a comma separator the box also gets the pulsaNumero key handler.
-        ' establecerToolTipAyuda later writes onkeypress on the same box, and the last assignment
-        ' is the one rendered.
+        ' establecerToolTipAyuda later writes onkeypress on the same box and keeps this handler
+        ' in it.
         If ftb_precio.ValidChars = "," Then
             txt_precio.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
         End If
@@ -417,9 +417,9 @@ Partial Class controles_seg_cat_tarifa
 
             ' Copies the intermediate-table rows of the record being duplicated
             ' (a_int_idRegistroDuplicar) onto the new id read from ldtb_tarifa.a_int_id. It runs
-            ' before lstr_excepcion is checked, and its return value is not examined.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.DUPLICAR Then
-                samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_tarifa",
+            ' only after a successful insert, and its returned text is handled like an insert error.
+            If lstr_excepcion = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.DUPLICAR Then
+                lstr_excepcion = samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_tarifa",
                                                                            Me.a_int_idRegistroDuplicar,
                                                                            ldtb_tarifa.a_int_id,
                                                                            samm_web.web.f_int_usuarioActual,
@@ -497,19 +497,19 @@ Partial Class controles_seg_cat_tarifa
         ' The main box is the inclusive lower bound and the _bus box the inclusive upper one, e.g.
         ' 10 and 50 give [precio] >= 10 and [precio] <= 50. Either bound may be left empty.
         If txt_precio.Text <> "" AndAlso IsNumeric(txt_precio.Text) Then
-            lstr_filtro &= " and [precio] >= " & txt_precio.Text
+            lstr_filtro &= " and [precio] >= " & CDbl(txt_precio.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         End If
         If txt_precio_bus.Text <> "" AndAlso IsNumeric(txt_precio_bus.Text) Then
-            lstr_filtro &= " and [precio] <= " & txt_precio_bus.Text
+            lstr_filtro &= " and [precio] <= " & CDbl(txt_precio_bus.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         End If
         If rbl_valorPorUnidad.SelectedValue <> "" Then
             lstr_filtro &= " and [valorPorUnidad] = " & rbl_valorPorUnidad.SelectedValue
         End If
         If txt_minimo.Text <> "" AndAlso IsNumeric(txt_minimo.Text) Then
-            lstr_filtro &= " and [minimo] >= " & txt_minimo.Text
+            lstr_filtro &= " and [minimo] >= " & CDbl(txt_minimo.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         End If
         If txt_minimo_bus.Text <> "" AndAlso IsNumeric(txt_minimo_bus.Text) Then
-            lstr_filtro &= " and [minimo] <= " & txt_minimo_bus.Text
+            lstr_filtro &= " and [minimo] <= " & CDbl(txt_minimo_bus.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         End If
         ' "0" means any strategy. Other values go through CDbl before being appended, e.g. "2"
         ' appends 2.
@@ -570,7 +570,7 @@ Partial Class controles_seg_cat_tarifa
         txt_precio.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_precio & "')"
         txt_precio.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_precio & "')"
         txt_precio.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_precio.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_precio.Attributes("onkeypress") = If(ftb_precio.ValidChars = ",", "javascript: ocultar('tbl_bocadillo'); pulsaNumero(event,this.id);", "javascript: ocultar('tbl_bocadillo');")
         rbl_valorPorUnidad.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_valorporunidad & "')"
         rbl_valorPorUnidad.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_valorporunidad & "')"
         rbl_valorPorUnidad.Attributes("onmouseover") = "document.onmousedown = null;"
@@ -578,7 +578,7 @@ Partial Class controles_seg_cat_tarifa
         txt_minimo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_minimo & "')"
         txt_minimo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_minimo & "')"
         txt_minimo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_minimo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_minimo.Attributes("onkeypress") = If(ftb_minimo.ValidChars = ",", "javascript: ocultar('tbl_bocadillo'); pulsaNumero(event,this.id);", "javascript: ocultar('tbl_bocadillo');")
         drp_estrategia.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_estrategia & "')"
         drp_estrategia.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_tarifa_estrategia & "')"
         drp_estrategia.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
