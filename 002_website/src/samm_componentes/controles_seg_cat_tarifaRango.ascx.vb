@@ -227,7 +227,7 @@ Partial Class controles_seg_cat_tarifaRango
         ' An id of 0 means the record is new and is inserted; any other id updates it.
         If a_int_idRegistroSeleccionado = 0 Then
             str_error = tarifaRango.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
+            If str_error = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
                 ' Has to follow f_strInsertar, because it is given tarifaRango.a_int_id as the
                 ' target record.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_tarifaRango", Me.a_int_idRegistroDuplicar, tarifaRango.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("cat_tarifaRango"), samm_web.web.f_str_licencia(True))
@@ -359,12 +359,21 @@ Partial Class controles_seg_cat_tarifaRango
 
         txt_rangoInicio.Attributes("onclick") = ""
         txt_rangoInicio.Attributes("onfocus") = ""
+        If CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = "," Then
+            txt_rangoInicio.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+        End If
 
         txt_rangoFin.Attributes("onclick") = ""
         txt_rangoFin.Attributes("onfocus") = ""
+        If CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = "," Then
+            txt_rangoFin.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+        End If
 
         txt_precio.Attributes("onclick") = ""
         txt_precio.Attributes("onfocus") = ""
+        If CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = "," Then
+            txt_precio.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+        End If
 
     End Sub
 
