@@ -125,7 +125,7 @@ Public Class controles_seg_cnt_tipoContrato
             str_resultado = objDatos.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
 
             'si estamos duplicando registro en valores intermedios
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar AndAlso str_resultado = "" Then
                 ' This must run after the insert so that objDatos.a_int_id holds the new record's
                 ' id. Values are copied there from a_int_idRegistroDuplicar.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cnt_tipoContrato", a_int_idRegistroDuplicar, objDatos.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("cnt_tipoContrato"), web.f_str_licencia(True))
