@@ -342,16 +342,16 @@ Partial Class controles_seg_com_comision
             ' upper bound. Either bound may be given alone, and text that fails IsNumeric is
             ' dropped from the filter.
             If (txt_descuentoMaximo.Text <> "" AndAlso IsNumeric(txt_descuentoMaximo.Text)) Then
-                str_return += " and [descuentoMaximo] >= " & txt_descuentoMaximo.Text
+                str_return += " and [descuentoMaximo] >= " & CDbl(txt_descuentoMaximo.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
             End If
             If (txt_descuentoMaximo_bus.Text <> "" AndAlso IsNumeric(txt_descuentoMaximo_bus.Text)) Then
-                str_return += " and [descuentoMaximo] <= " & txt_descuentoMaximo_bus.Text
+                str_return += " and [descuentoMaximo] <= " & CDbl(txt_descuentoMaximo_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
             End If
             If (txt_descuentoMinimo.Text <> "" AndAlso IsNumeric(txt_descuentoMinimo.Text)) Then
-                str_return += " and [descuentoMinimo] >= " & txt_descuentoMinimo.Text
+                str_return += " and [descuentoMinimo] >= " & CDbl(txt_descuentoMinimo.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
             End If
             If (txt_descuentoMinimo_bus.Text <> "" AndAlso IsNumeric(txt_descuentoMinimo_bus.Text)) Then
-                str_return += " and [descuentoMinimo] <= " & txt_descuentoMinimo_bus.Text
+                str_return += " and [descuentoMinimo] <= " & CDbl(txt_descuentoMinimo_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
             End If
             ' -1 is the "nothing selected" value of the lookup controls, and only then is the
             ' column left unfiltered.
@@ -373,10 +373,10 @@ Partial Class controles_seg_com_comision
                 str_return += " and [nivelNegocio] <= " & txt_nivelNegocio_bus.Text
             End If
             If (txt_porc_comision.Text <> "" AndAlso IsNumeric(txt_porc_comision.Text)) Then
-                str_return += " and [porc_comision] >= " & txt_porc_comision.Text
+                str_return += " and [porc_comision] >= " & CDbl(txt_porc_comision.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
             End If
             If (txt_porc_comision_bus.Text <> "" AndAlso IsNumeric(txt_porc_comision_bus.Text)) Then
-                str_return += " and [porc_comision] <= " & txt_porc_comision_bus.Text
+                str_return += " and [porc_comision] <= " & CDbl(txt_porc_comision_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
             End If
             If (Not bus_condicion.ValorSeleccionado = -1) Then
                 str_return += " and [id_condicion] =" & bus_condicion.ValorSeleccionado
@@ -406,13 +406,13 @@ Partial Class controles_seg_com_comision
             txt_descuentoMaximo.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentomaximo + "')")
             txt_descuentoMaximo.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentomaximo + "')")
             txt_descuentoMaximo.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
-            ' Attributes.Add replaces the onkeypress value, so once help is on, the pulsaNumero
-            ' handler set in s_inicializarControles is no longer on these fields.
-            txt_descuentoMaximo.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
+            ' Attributes.Add replaces the onkeypress value, so the pulsaNumero handler set in
+            ' s_inicializarControles is written again after ocultar on these fields.
+            txt_descuentoMaximo.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');" + If(ftb_descuentoMaximo.ValidChars = ",", "pulsaNumero(event,this.id);", ""))
             txt_descuentoMinimo.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentominimo + "')")
             txt_descuentoMinimo.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentominimo + "')")
             txt_descuentoMinimo.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
-            txt_descuentoMinimo.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
+            txt_descuentoMinimo.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');" + If(ftb_descuentoMinimo.ValidChars = ",", "pulsaNumero(event,this.id);", ""))
             bus_cargo.textoBocadillo = Resources.res_campoAyuda.com_comision_id_cargo
             bus_subTipoCatalogo.textoBocadillo = Resources.res_campoAyuda.com_comision_id_subtipocatalogo
             rbl_costear.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_costear + "')")
@@ -428,7 +428,7 @@ Partial Class controles_seg_com_comision
             txt_porc_comision.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_porc_comision + "')")
             txt_porc_comision.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_porc_comision + "')")
             txt_porc_comision.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
-            txt_porc_comision.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
+            txt_porc_comision.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');" + If(ftb_porc_comision.ValidChars = ",", "pulsaNumero(event,this.id);", ""))
             bus_condicion.textoBocadillo = Resources.res_campoAyuda.com_comision_id_condicion
             bus_opcionCondicion.textoBocadillo = Resources.res_campoAyuda.com_comision_id_opcioncondicion
             bus_zona.textoBocadillo = Resources.res_campoAyuda.com_comision_id_zona
