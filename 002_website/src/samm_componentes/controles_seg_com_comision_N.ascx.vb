@@ -414,16 +414,16 @@ Public Class controles_seg_com_comision_N
     ' [descuentoMaximo] >= 5 and [descuentoMaximo] <= 10". Text that IsNumeric rejects is dropped
     ' from the filter without any message.
     If txt_descuentoMaximo.Text <> "" AndAlso IsNumeric(txt_descuentoMaximo.Text) Then
-      str_filtro = str_filtro + " and [descuentoMaximo] >= " + txt_descuentoMaximo.Text
+      str_filtro = str_filtro + " and [descuentoMaximo] >= " + CDbl(txt_descuentoMaximo.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
     If txt_descuentoMaximo_bus.Text <> "" AndAlso IsNumeric(txt_descuentoMaximo_bus.Text) Then
-      str_filtro = str_filtro + " and [descuentoMaximo] <= " + txt_descuentoMaximo_bus.Text
+      str_filtro = str_filtro + " and [descuentoMaximo] <= " + CDbl(txt_descuentoMaximo_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
     If txt_descuentoMinimo.Text <> "" AndAlso IsNumeric(txt_descuentoMinimo.Text) Then
-      str_filtro = str_filtro + " and [descuentoMinimo] >= " + txt_descuentoMinimo.Text
+      str_filtro = str_filtro + " and [descuentoMinimo] >= " + CDbl(txt_descuentoMinimo.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
     If txt_descuentoMinimo_bus.Text <> "" AndAlso IsNumeric(txt_descuentoMinimo_bus.Text) Then
-      str_filtro = str_filtro + " and [descuentoMinimo] <= " + txt_descuentoMinimo_bus.Text
+      str_filtro = str_filtro + " and [descuentoMinimo] <= " + CDbl(txt_descuentoMinimo_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
     ' A lookup value of -1 is treated as "nothing chosen", so that field adds no condition. The
     ' save code uses the same rule.
@@ -445,10 +445,10 @@ Public Class controles_seg_com_comision_N
       str_filtro = str_filtro + " and [nivelNegocio] <= " + txt_nivelNegocio_bus.Text
     End If
     If txt_porc_comision.Text <> "" AndAlso IsNumeric(txt_porc_comision.Text) Then
-      str_filtro = str_filtro + " and [porc_comision] >= " + txt_porc_comision.Text
+      str_filtro = str_filtro + " and [porc_comision] >= " + CDbl(txt_porc_comision.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
     If txt_porc_comision_bus.Text <> "" AndAlso IsNumeric(txt_porc_comision_bus.Text) Then
-      str_filtro = str_filtro + " and [porc_comision] <= " + txt_porc_comision_bus.Text
+      str_filtro = str_filtro + " and [porc_comision] <= " + CDbl(txt_porc_comision_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End If
     If bus_condicion.ValorSeleccionado <> -1 Then
       str_filtro = str_filtro + " and [id_condicion] =" + CStr(bus_condicion.ValorSeleccionado)
@@ -478,11 +478,11 @@ Public Class controles_seg_com_comision_N
     txt_descuentoMaximo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentomaximo + "')"
     txt_descuentoMaximo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentomaximo + "')"
     txt_descuentoMaximo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-    txt_descuentoMaximo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+    txt_descuentoMaximo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" + If(ftb_descuentoMaximo.ValidChars = ",", "pulsaNumero(event,this.id);", "")
     txt_descuentoMinimo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentominimo + "')"
     txt_descuentoMinimo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_descuentominimo + "')"
     txt_descuentoMinimo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-    txt_descuentoMinimo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+    txt_descuentoMinimo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" + If(ftb_descuentoMinimo.ValidChars = ",", "pulsaNumero(event,this.id);", "")
     bus_cargo.textoBocadillo = Resources.res_campoAyuda.com_comision_id_cargo
     bus_subTipoCatalogo.textoBocadillo = Resources.res_campoAyuda.com_comision_id_subtipocatalogo
     rbl_costear.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_costear + "')"
@@ -498,7 +498,7 @@ Public Class controles_seg_com_comision_N
     txt_porc_comision.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_porc_comision + "')"
     txt_porc_comision.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.com_comision_porc_comision + "')"
     txt_porc_comision.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-    txt_porc_comision.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+    txt_porc_comision.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" + If(ftb_porc_comision.ValidChars = ",", "pulsaNumero(event,this.id);", "")
     bus_condicion.textoBocadillo = Resources.res_campoAyuda.com_comision_id_condicion
     bus_opcionCondicion.textoBocadillo = Resources.res_campoAyuda.com_comision_id_opcioncondicion
     bus_zona.textoBocadillo = Resources.res_campoAyuda.com_comision_id_zona
