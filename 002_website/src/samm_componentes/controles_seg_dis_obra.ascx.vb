@@ -209,7 +209,7 @@ Public Class controles_seg_dis_obra
 
             ' When duplicating, the linked rows of the source record a_int_idRegistroDuplicar are
             ' copied to the newly inserted id.
-            If (a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando) Then
+            If (a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando) AndAlso str_error = "" Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("dis_obra", Me.a_int_idRegistroDuplicar, obj_registro.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("dis_obra"), samm_web.web.f_str_licencia(True))
             End If
         Else
