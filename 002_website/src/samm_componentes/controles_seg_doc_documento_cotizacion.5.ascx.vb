@@ -150,13 +150,13 @@ Partial Public Class controles_seg_doc_documento_cotizacion
         End If
 
         ' validar si cambio el equipo que actualice la trazabilidad
-        If l_int_equipoViejo <> l_bus_documento_cotizacion.a_int_id_equipo And l_str_error = "" Then
+        If l_int_equipoViejo <> l_bus_documento_cotizacion.a_int_id_equipo And l_str_error = "" And l_bus_documento_cotizacion.a_int_id <> 0 Then
             l_str_error = samm_logica.Equipo.f_str_actualizarTrazabilidadDocumento(l_bus_documento_cotizacion.a_int_id, l_bus_documento_cotizacion.a_int_id_equipo, l_bus_documento_cotizacion.a_int_id_sucursal, web.f_str_empresaActual("equ_trazabilidad"), web.f_str_licencia(True), web.f_int_usuarioActual)
         End If
 
         ' An empty contact selection leaves the document's contacts as they are, because the
         ' update is skipped.
-        If l_str_error = "" And busContactos.ValorSeleccionado <> "" Then
+        If l_str_error = "" And busContactos.ValorSeleccionado <> "" And l_bus_documento_cotizacion.a_int_id <> 0 Then
             l_str_error = New capadatos.samm_datos.doc_documento_contacto(web.f_int_usuarioActual).f_str_actualizarXdocumento(samm_logica.Miscelanea.f_intV_crearLista(busContactos.ValorSeleccionado), l_bus_documento_cotizacion.a_int_id, web.f_str_empresaActual("doc_documento"), web.f_str_licencia(True))
         End If
 
@@ -185,6 +185,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion
                         ' source quotation.
                         l_bus_documento_cotizacion.a_int_id_documento = l_bus_documentoPadre.a_int_id_documento
                         l_str_error = l_bus_documento_cotizacion.f_strActualizar(Nothing)
+                        If l_str_error <> "" Then lbl_mensaje.Text = Resources.res_mensajes.errorGuardar & ": " & l_str_error
                     End If
                 End If
             End If
