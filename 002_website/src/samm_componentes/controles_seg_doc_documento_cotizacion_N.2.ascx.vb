@@ -244,12 +244,15 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
                 ' Only for a source of tipodocumento 4 is the quote saved a second time. That save
                 ' carries the assigned number and links the quote to the source's own
                 ' a_int_id_documento.
-                If doc_documento_origen.a_int_id_tipodocumento = 4 Then
+                If doc_documento_origen.a_int_id_tipodocumento = 4 And jsonResultado = "" Then
                     doc_documento_cotizacion.a_int_documento_numero = txt_documento_numero.Text
                     doc_documento_cotizacion.a_int_id_documento = doc_documento_origen.a_int_id_documento
                     jsonResultado = doc_documento_cotizacion.f_strActualizar(Nothing)
                 End If
                 doc_documento_origen = Nothing
+            End If
+            If jsonResultado <> "" Then
+                lbl_mensaje.Text = Resources.res_mensajes.errorGuardar & ": " & jsonResultado
             End If
         End If
         ' On success the links are shown, the save button is disabled and the prefix field shows
