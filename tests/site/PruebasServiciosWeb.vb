@@ -172,6 +172,23 @@ Namespace sitio_pruebas.servicios
         End Sub
 
         <Fact>
+        Public Sub AgregarInfoItems_CreaElEquipoDeUnClienteSinSucursal()
+            Dim l_str_u As String = f_str_unico()
+            Dim l_int_zona As Integer = f_int_insertar("gen_zona", "zona_codigo", "insert into gen_zona (zona_codigo, zona, eid, active) values (@c, 'Zona item', '01', 1)", "@c", "Z-" & l_str_u)
+            Dim l_int_tercero As Integer = f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, id_zona, eid, active) values (@c, 'Cliente item', @z, '01', 1)",
+                                                          "@c", "T-" & l_str_u, "@z", l_int_zona)
+            ' sin id_sucursal ni id_zona: el servicio toma la zona del cliente
+            Dim l_str_xml As String = "<NewDataSet><item><codigo>E-" & l_str_u & "</codigo><descripcion>Equipo item</descripcion><esActivoFijo>true</esActivoFijo>" &
+                                      "<id_tercero>T-" & l_str_u & "</id_tercero></item></NewDataSet>"
+
+            Dim l_str_respuesta As String = f_str_soap("/servicios/agregarInfoItems/agregarInfoItems.asmx", "http://integracion.example/intgr", "agregarInformacionItems", "xml", l_str_xml)
+
+            Assert.Equal("OK", l_str_respuesta.Trim())
+            Assert.Equal(1, f_int_contar("select count(*) from equ_equipo where equipo_serial = @s and equipo = 'Equipo item' and id_tercero = @t and id_zona = @z and active = 1",
+                                         "@s", "E-" & l_str_u, "@t", l_int_tercero, "@z", l_int_zona))
+        End Sub
+
+        <Fact>
         Public Sub AgregarInfoItems_SinDescripcion_NoCreaNada()
             Dim l_str_codigo As String = "R-" & f_str_unico()
             Dim l_str_xml As String = "<NewDataSet><item><codigo>" & l_str_codigo & "</codigo><esActivoFijo>false</esActivoFijo></item></NewDataSet>"
@@ -236,6 +253,13 @@ Namespace sitio_pruebas.servicios
                                          "@id", l_int_id, "@p", l_str_prefijo, "@t", l_int_tercero, "@s", l_int_subtipo, "@e", l_int_estadoNuevo))
             Assert.Equal(1, f_int_contar("select count(*) from `doc_documento.solicitud` where id = @id and motivoServicio = 'Falla del motor' and solicitante = 'Ana' and id_sucursal = @s",
                                          "@id", l_int_id, "@s", l_int_sucursal))
+
+            ' dos filas de solicitud crean un solo documento (el servicio lo arma con la primera)
+            Dim l_str_fila As String = l_str_xml.Replace("<NewDataSet>", "").Replace("</NewDataSet>", "")
+            l_strV_respuesta = f_str_soap("/servicios/docsSamm/docsSamm.asmx", "http://integracion.example/intgr", "f_str_documentos", "p_str_dsDocSam", "<NewDataSet>" & l_str_fila & l_str_fila & "</NewDataSet>").Split("|"c)
+
+            Assert.Equal({"OK", l_str_prefijo & "-2"}, l_strV_respuesta.Take(2).ToArray())
+            Assert.Equal(2, f_int_contar("select count(*) from doc_documento where prefijo = @p and active = 1", "@p", l_str_prefijo))
         End Sub
 
         <Fact>
