@@ -333,6 +333,9 @@ Namespace sitio_pruebas.maestros
         Public Sub ListaPrecio_Descuentos_GuardaElPorcentajeDelTipoDeCatalogo()
             Dim l_int_lista As Integer = f_int_crearFila("cat_listaPrecio", "listaPrecio", FormularioSitio.f_str_unico("Lista "))
             Dim l_int_tipo As Integer = f_int_crearFila("cat_tipoCatalogo", "tipoCatalogo", FormularioSitio.f_str_unico("Tipo "))
+            ' Otra lista ya tiene un descuento guardado, así los ids de las filas de esta lista no son los de sus tipos de catálogo.
+            f_obj_sql("update cat_tipoCatalogo_listaPrecio set id_listaPrecio = @l, id_tipoCatalogo = @t, porcentaje = 5 where id = @id", "@l", CStr(f_int_crearFila("cat_listaPrecio", "listaPrecio", FormularioSitio.f_str_unico("Lista "))),
+                      "@t", CStr(l_int_tipo), "@id", CStr(f_int_crearFila("cat_tipoCatalogo_listaPrecio", "tipocatalogo_listaprecio", FormularioSitio.f_str_unico("Descuento "))))
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
                 Dim l_str_ruta As String = "/forms/cat/cat_listaPrecio.aspx?id=" & l_int_lista
@@ -340,10 +343,20 @@ Namespace sitio_pruebas.maestros
                 Dim l_obj_m As Match = Regex.Match(l_str_html, "name=""([^""]*\$txt_porcentaje)""[^>]*>\s*<span id=""[^""]*_lbl_id""[^>]*>" & l_int_tipo & "<")
                 Assert.True(l_obj_m.Success, "sin la fila del tipo de catálogo")
 
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_descuento\$bti_aceptar)""").Groups(1).Value,
+                                                          New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value, "15"}})
+                Assert.Equal(15, CInt(f_obj_sql("select porcentaje from cat_tipoCatalogo_listaPrecio where active = 1 and id_listaPrecio = @l and id_tipoCatalogo = @t",
+                                                "@l", CStr(l_int_lista), "@t", CStr(l_int_tipo))))
+
+                ' Guardar otra vez sin reabrir la pestaña actualiza la fila recién creada (la grilla ya lista las filas guardadas).
+                Dim l_int_fila As Integer = CInt(f_obj_sql("select id from cat_tipoCatalogo_listaPrecio where id_listaPrecio = @l and id_tipoCatalogo = @t",
+                                                           "@l", CStr(l_int_lista), "@t", CStr(l_int_tipo)))
+                l_obj_m = Regex.Match(l_str_html, "name=""([^""]*\$txt_porcentaje)""[^>]*>\s*<span id=""[^""]*_lbl_id""[^>]*>" & l_int_fila & "<")
+                Assert.True(l_obj_m.Success, "tras guardar, sin la fila guardada del tipo de catálogo")
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_descuento\$bti_aceptar)""").Groups(1).Value,
-                                             New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value, "15"}})
+                                             New Dictionary(Of String, String) From {{l_obj_m.Groups(1).Value, "20"}})
             End Using
-            Assert.Equal(15, CInt(f_obj_sql("select porcentaje from cat_tipoCatalogo_listaPrecio where active = 1 and id_listaPrecio = @l and id_tipoCatalogo = @t",
+            Assert.Equal(20, CInt(f_obj_sql("select porcentaje from cat_tipoCatalogo_listaPrecio where active = 1 and id_listaPrecio = @l and id_tipoCatalogo = @t",
                                             "@l", CStr(l_int_lista), "@t", CStr(l_int_tipo))))
         End Sub
 
