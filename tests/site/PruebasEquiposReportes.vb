@@ -1180,9 +1180,17 @@ Namespace sitio_pruebas.alquiler
                         {f_str_nombreControl(l_str_html, "grd_catalogo$ctl02$txt_cantidad"), "7"}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
                     Assert.Equal(l_strV(0).Split("?"c)(0), l_obj.f_str_rutaFinal())
                 Next
+                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_obra_catalogo WHERE id = @p0", l_intV_conceptos(0))))
+                Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0", l_int_evento)))
+
+                ' el evento ya tiene un concepto: el otro concepto de la obra se lista con su valor unitario y así se guarda
+                Dim l_str_evento As String = "/forms/dis/dis_evento.aspx?id=" & l_int_evento
+                l_str_html = f_str_pestana(l_obj, l_str_evento, "inc_detalle")
+                Dim l_str_aceptarDetalle As String = f_str_nombreControl(l_str_html, "inc_detalle$bti_aceptar")
+                f_str_enviar(l_obj, l_str_evento, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "grd_catalogo$ctl03$txt_cantidad"), "3"}, {l_str_aceptarDetalle & ".x", "2"}, {l_str_aceptarDetalle & ".y", "2"}}))
             End Using
-            Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_obra_catalogo WHERE id = @p0", l_intV_conceptos(0))))
-            Assert.Equal(7.0, CDbl(f_obj_escalar("SELECT cantidad FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0", l_int_evento)))
+            Assert.Equal(12.0, CDbl(f_obj_escalar("SELECT valorUnitario FROM dis_evento_catalogo WHERE active = 1 AND id_evento = @p0 AND cantidad = 3", l_int_evento)))
         End Sub
 
         ''' <summary>Llama f_str_pathReporteGeneral del servicio por SOAP y devuelve su resultado.</summary>

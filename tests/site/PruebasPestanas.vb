@@ -435,10 +435,17 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_ruta As String = "/forms/cat/cat_tarifa.aspx?id=" & l_int_tarifa
                 Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_tarifasRango")
 
-                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_tarifasRango\$bti_aceptar)""").Groups(1).Value,
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_tarifasRango\$bti_aceptar)""").Groups(1).Value,
                                              New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txt_precio)""").Groups(1).Value, "35"}})
+                Assert.Equal(35, CInt(f_obj_sql("select precio from cat_tarifaRango where id_tarifa = @t", "@t", CStr(l_int_tarifa))))
+
+                ' el único rango, con su inicio por encima de su fin, no se guarda
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*inc_tarifasRango\$bti_aceptar)""").Groups(1).Value,
+                                             New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txt_rangoInicio)""").Groups(1).Value, "20"},
+                                                                                     {Regex.Match(l_str_html, "name=""([^""]*\$txt_precio)""").Groups(1).Value, "40"}})
             End Using
             Assert.Equal(35, CInt(f_obj_sql("select precio from cat_tarifaRango where id_tarifa = @t", "@t", CStr(l_int_tarifa))))
+            Assert.Equal(0, CInt(f_obj_sql("select rangoInicio from cat_tarifaRango where id_tarifa = @t", "@t", CStr(l_int_tarifa))))
         End Sub
 
         ' C5: la pestaña Detalle de un repuesto (kit) lista sus repuestos hijos y guarda la cantidad escrita.
