@@ -537,7 +537,13 @@ Namespace sitio_pruebas.alquiler
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_planMantenimiento)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}}))
                 Dim l_str_buscador As String = f_str_nombreControl(l_str_html, "bumTemparios$bti_busqueda").Replace("bti_busqueda", "")
-                documentos.ModDocumentos.f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, l_str_buscador, l_str_tarea, l_lst_tareas)
+                l_str_html = documentos.ModDocumentos.f_str_buscarYMarcar(l_obj, l_str_ruta, l_str_html, l_str_buscador, l_str_tarea, l_lst_tareas)
+                ' el buscador ya no ofrece las tareas que quedaron en el plan
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, documentos.ModDocumentos.f_dic_boton(l_str_buscador & "bti_busqueda"))
+                Dim l_dic_buscar As Dictionary(Of String, String) = documentos.ModDocumentos.f_dic_boton(l_str_buscador & "imb_buscar")
+                l_dic_buscar(l_str_buscador & "grd_buscar$ctl02$txt_buscar") = l_str_tarea
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic_buscar)
+                Assert.All(l_lst_tareas, Sub(p_int) Assert.DoesNotMatch("grd_busquedaMultiple_ctl\d+_lbl_id"">" & p_int & "<", l_str_html))
             End Using
             Assert.Equal(2L, CLng(f_obj_escalar("SELECT COUNT(*) FROM `cat_catalogo.equipo_catalogo.tempario` WHERE active = 1 AND `id_catalogo.equipo` = @p0 AND `id_catalogo.tempario` IN (@p1, @p2)",
                                                 l_int_modelo, l_lst_tareas(0), l_lst_tareas(1))))

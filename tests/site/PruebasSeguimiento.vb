@@ -932,6 +932,13 @@ Namespace sitio_pruebas.seguimiento
             End Using
             Assert.Equal(l_int_cerrada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_doc)))
             Assert.Equal(l_int_aprobada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_conHijo)))
+            ' siguiente sin marcar ningún documento: aceptar no cierra ninguno
+            Dim l_int_otro As Integer = f_int_documento(1, l_int_subtipo, l_int_aprobada)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                f_str_cerrarMasivo(l_obj, l_int_subtipo)
+                Assert.Equal("/forms/doc/cierreMasivoDocumentos.aspx", l_obj.f_str_rutaFinal())
+            End Using
+            Assert.Equal(l_int_aprobada, CInt(f_obj_sql("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_otro)))
         End Sub
 
         ''' <summary>Enlace público de la encuesta como lo arma la aplicación (inc_evaluaciones): d y e cifrados con su criptografía.</summary>
