@@ -130,6 +130,22 @@ Namespace sitio_pruebas.acceso
                 Assert.Contains(":preferencia:airef=valor=-1", l_str_preferencias)
                 Assert.Contains(":preferencia:modoEdicion=valor=0", l_str_preferencias)
                 Assert.Contains(":preferencia:ordenamientoCalendario=valor=_150_", l_str_preferencias)
+
+                ' Un tamaño sin el otro no se guarda y la pantalla sigue; con los dos, el resumen de horas se guarda también.
+                l_str_html = l_obj.f_str_post("/forms/general/cambiarclave.aspx", l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$apariencia1$txt_horizontal", "100"}, {"ctl00$cph_general$apariencia1$txt_vertical", ""},
+                    {"ctl00$cph_general$apariencia1$imbAceptarIniciar.x", "3"}, {"ctl00$cph_general$apariencia1$imbAceptarIniciar.y", "3"}})
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.DoesNotContain(":preferencia:aiancho=valor=100", f_str_preferencias(l_int_id))
+
+                l_str_html = l_obj.f_str_post("/forms/general/cambiarclave.aspx", l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$apariencia1$txt_horizontal", "100"}, {"ctl00$cph_general$apariencia1$txt_vertical", "50"},
+                    {"ctl00$cph_general$apariencia1$txt_ancho", "150"}, {"ctl00$cph_general$apariencia1$drp_calendOrg", "ordenamientoVisita"},
+                    {"ctl00$cph_general$apariencia1$chb_mostrarResumenHoras", "on"},
+                    {"ctl00$cph_general$apariencia1$imbAceptarIniciar.x", "3"}, {"ctl00$cph_general$apariencia1$imbAceptarIniciar.y", "3"}})
+                l_str_preferencias = f_str_preferencias(l_int_id)
+                Assert.Contains(":preferencia:aiancho=valor=100", l_str_preferencias)
+                Assert.Contains(":preferencia:ordenamientoCalendario=valor=_150_ordenamientoVisita_1", l_str_preferencias)
             End Using
         End Sub
 
