@@ -829,6 +829,9 @@ Namespace sitio_pruebas.alquiler
             Next
             ' una lectura eliminada (inactiva) no se lista
             s_ejecutar("UPDATE equ_trazabilidad SET active = 0 WHERE id = @p0", f_int_insertar("equ_trazabilidad", "id_equipo", l_int_equipo, "id_tipoTrazabilidad", 5, "horometro", 3009, "fecha_ff", Today, "id_equipo_padre", 0))
+            ' la segunda lectura es de un documento: su fila lleva el bocadillo del documento (y por eso no se elimina)
+            Dim l_int_documento As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 4, "prefijo", "TR" & l_str, "documento_numero", 7, "fecha_fh", Now)
+            s_ejecutar("UPDATE equ_trazabilidad SET id_documento = @p0 WHERE id_equipo = @p1 AND horometro = 3002", l_int_documento, l_int_equipo)
             Dim l_dic As New Dictionary(Of String, String()) From {{"inc_horometroEquipo", {">3001<", ">3002<"}}, {"inc_overhallsEquipo", {">4001<", ">4002<"}},
                                                                     {"inc_resumenEquipo", {">trazabilidad</td><td>2<"}}}
             For Each l_str_par As String In {"inc_datosEquipo|Dato", "inc_variablesEquipo|Variable", "inc_subequipos|Componente", "contactoEquipo|Contacto", "inc_movimientos|Sucursal"}
@@ -848,7 +851,10 @@ Namespace sitio_pruebas.alquiler
                     For Each l_str_fila As String In l_par.Value
                         Assert.True(l_str_html.Contains(l_str_fila), l_par.Key & " sin " & l_str_fila)
                     Next
-                    If l_par.Key = "inc_horometroEquipo" Then Assert.DoesNotContain(">3009<", l_str_html)
+                    If l_par.Key = "inc_horometroEquipo" Then
+                        Assert.DoesNotContain(">3009<", l_str_html)
+                        Assert.Matches("s_mostrarBocadillo\(event,[^""]*TR" & l_str & "-7", l_str_html)
+                    End If
                 Next
             End Using
         End Sub
