@@ -311,6 +311,19 @@ Namespace sitio_pruebas.seguimiento
                 l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "5"}, {l_str_eliminar & ".y", "5"}})
                 Assert.Equal(0L, CLng(f_obj_sql("select active from doc_documentoComentario where id = @c", "@c", l_int_comentario)))
             End Using
+
+            ' un usuario cuyo nombre lleva apóstrofo abre la OT: el script de inicio (reporte masivo) lleva su nombre escapado
+            Dim l_str_usuario As String = "usr" & Guid.NewGuid().ToString("N").Substring(0, 8)
+            f_obj_sql("create temporary table t_usr select * from seg_usuario where usuario = 'admin'; update t_usr set id = @id, usuario = @u, usuario_codigo = @u, nombre = @n, email = concat(@u, '@prueba.local');" &
+                      " insert into seg_usuario select * from t_usr; drop temporary table t_usr", "@id", CInt(f_obj_sql("select max(id) from seg_usuario")) + 1, "@u", l_str_usuario, "@n", "D'Angelo " & l_str_usuario)
+            Try
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_get("/forms/publica/ticket.aspx?u=" & l_str_usuario & "&p=admin"))
+                    Assert.Contains("urlUsuario='D\u0027Angelo " & l_str_usuario & "';", l_obj.f_str_get("/forms/doc/doc_documento_ot.aspx?id=" & l_int_doc))
+                End Using
+            Finally
+                f_obj_sql("delete from seg_usuario where usuario = @u", "@u", l_str_usuario)
+            End Try
         End Sub
 
         ''' <summary>Issue 38: cada página de documentos muestra sus pestañas con las dos filas del documento: dos comentarios, dos documentos
