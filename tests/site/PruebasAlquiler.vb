@@ -292,6 +292,12 @@ Namespace sitio_pruebas.alquiler
         <Fact>
         Public Sub Afiliar_EquipoDeLaSucursal_CreaLaLineaDelAlquiler()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(1, False, True)
+            ' otra sucursal de alquiler del cliente, con otro equipo
+            Dim l_str_otraSucursal As String = f_str_unico("SucursalAlq")
+            Dim l_int_otraSucursal As Integer = f_int_insertar("ter_sucursal", "id_tercero", l_obj_alq.a_int_cliente, "sucursal", l_str_otraSucursal, "sucursal_codigo", l_str_otraSucursal, "paraAlquiler", 1, "id_sucursal", 0, "id_zona", 0)
+            Dim l_str_otroEquipo As String = f_str_unico("EquipoAlq")
+            f_int_insertar("equ_equipo", "id_catalogo.equipo", 0, "equipo", l_str_otroEquipo, "equipo_serial", f_str_unico("SER"), "id_tercero", l_obj_alq.a_int_cliente,
+                           "id_sucursal", l_int_otraSucursal, "horometroActual", 0, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
             Dim l_str_ruta As String = "/forms/alq/afiliar.aspx?alq=" & l_obj_alq.a_int_alquiler
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -301,6 +307,10 @@ Namespace sitio_pruebas.alquiler
                 Dim l_str_opcion As String = f_str_nombreControl(l_str_html, "$drp_opcionafiliacion")
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "inc_equipos$bus_sucursal", CStr(l_obj_alq.a_int_sucursal), l_obj_alq.a_str_sucursal,
                                           f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_opcion, CStr(CInt(samm_logica.enu_opcionafiliacionALQ.COT))}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo), l_obj.a_str_urlFinal)
+                ' una segunda búsqueda (la otra sucursal) suma su equipo a los ya listados
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "inc_equipos$bus_sucursal", CStr(l_int_otraSucursal), l_str_otraSucursal, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_otroEquipo), l_obj.a_str_urlFinal)
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo), l_obj.a_str_urlFinal)
 
                 Dim l_str_marca As String = f_str_nombreControl(l_str_html, "$ctl02$chb_seleccionar")

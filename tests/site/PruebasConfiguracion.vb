@@ -496,6 +496,28 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
+        ' K1: una cotización cuyo subtipo no tiene regla de correo (ningún estado al que pasar) se firma: guardar queda
+        ' habilitado, sin el aviso de estado no permitido, y la firma dibujada se guarda.
+        <Fact>
+        Public Sub Firma_CotizacionSinReglaDeCorreo_SeFirma()
+            Dim l_str_subtipo As String = CStr(f_obj_sql("insert into doc_subtipoDocumento (eid, uid, active, id_tipoDocumento, subtipoDocumento, prefijo) values ('01', '', 1, 4, @s, 'COT'); select last_insert_id()",
+                                                         "@s", FormularioSitio.f_str_unico("Cotizacion ")))
+            Dim l_str_id As String = CStr(f_obj_sql("insert into doc_documento (eid, uid, active, id_tipoDocumento, id_subtipoDocumento, id_estadoTipoDocumento, documento_numero, fecha_fh) values ('01', '', 1, 4, @s, 0, 1, now()); select last_insert_id()",
+                                                    "@s", l_str_subtipo))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/general/firma.aspx?id=" & l_str_id & "&t=doc_documento_cotizacion"
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Matches("<input [^>]*name=""ctl00\$cph_general\$Firma1\$bti_guardar""", l_str_html)
+                Assert.DoesNotMatch("<input [^>]*name=""ctl00\$cph_general\$Firma1\$bti_guardar""[^>]*disabled", l_str_html)
+                Assert.DoesNotContain(ClienteSitio.f_str_textoRecurso("res_mensajes", "estadoNoPermitidoGuardar"), l_str_html)
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {GENERAL & "Firma1$hdd_image", "data:image/png;base64,iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg=="},
+                    {GENERAL & "Firma1$bti_guardar", "Guardar"}})
+            End Using
+            Assert.Equal(1, CInt(f_obj_sql("select count(*) from gen_firma where tabla = 'doc_documento_cotizacion' and idobjeto = @id", "@id", l_str_id)))
+        End Sub
+
         ' B6: el cargue de una página de ayuda (formNuevo t=ayu, desde la pantalla de ayudas) abre con la carpeta ayuda/es-CO.
         <Fact>
         Public Sub CargarAyuda_AbreElCargueDeLaPagina()
