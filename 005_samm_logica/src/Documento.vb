@@ -509,10 +509,12 @@
             Dim l_obj_coincidencia As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(l_str_numero, "^(.*?)[- ]?(\d+)$")
             If Not l_obj_coincidencia.Success Then Return 0
             Dim l_str_prefijo As String = l_obj_coincidencia.Groups(1).Value.Trim()
+            Dim l_int_numero As Integer
+            If Not Integer.TryParse(l_obj_coincidencia.Groups(2).Value, l_int_numero) Then Return 0
             Dim l_str_sql As String = "select id from doc_documento where active = 1 and documento_numero = @numero"
             If l_str_prefijo <> "" Then l_str_sql &= " and prefijo = @prefijo"
             If Not String.IsNullOrEmpty(p_str_eid) Then l_str_sql &= " and eid = @eid"
-            Return f_int_valor(f_obj_escalar(l_str_sql & " order by id desc", "@numero", CInt(l_obj_coincidencia.Groups(2).Value), "@prefijo", l_str_prefijo, "@eid", p_str_eid))
+            Return f_int_valor(f_obj_escalar(l_str_sql & " order by id desc", "@numero", l_int_numero, "@prefijo", l_str_prefijo, "@eid", p_str_eid))
         End Function
         ''' <summary>Versión de una cotización hecha desde otra: una más que la mayor versión de las cotizaciones hechas desde la misma.</summary>
         Public Shared Function f_int_versionCotizacion(ByVal p_obj_origen As capadatos.samm_datos.doc_documento, ByVal p_str_eid As String) As String
