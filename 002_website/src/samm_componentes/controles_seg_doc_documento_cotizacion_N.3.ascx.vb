@@ -534,11 +534,12 @@ Namespace samm_componentes
             CType(Page, FormularioDocumento).s_setPrefijo(bus_subtipoDocumento, txt_prefijo, False, False)
             If bus_subtipoDocumento.ValorSeleccionado > 0 Then
                 Dim dttPrioridades As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", f_str_empresaActual)
-                ' When the subtype has no priorities linked, the previous temporary filter is kept
-                ' rather than cleared. The linked ids are joined with commas, so ids 3 and 5 give
-                ' " id in (3,5 )".
+                ' When the subtype has no priorities linked, the temporary filter is cleared. The
+                ' linked ids are joined with commas, so ids 3 and 5 give " id in (3,5 )".
                 If dttPrioridades.Rows.Count > 0 Then
                     bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & samm_logica.Miscelanea.f_str_campoToComas(dttPrioridades, "id_prioridadDocumento", ",") & " )"
+                Else
+                    bus_prioridadDocumento.a_str_filtroTemporal = ""
                 End If
                 bus_prioridadDocumento.s_enlazar()
             End If
@@ -583,8 +584,8 @@ Namespace samm_componentes
                 ' user.
                 Dim dttSucursalV As DataTable = ter_sucursal.f_dttter_sucursales("id_tercero=" & bus_tercero_cliente.ValorSeleccionado & Sucursal.f_str_filtroXSucursalesAsociadas(f_int_usuarioActual, f_str_empresaActual("ter_sucursal")), "", "id", f_str_empresaActual("ter_tercero"))
                 ' With no associated branch, all of the client's branches are offered. A single
-                ' branch is picked automatically, but here its state is not checked and the
-                ' contacts are not narrowed.
+                ' branch is picked automatically, its state is checked and the contacts are
+                ' narrowed to it.
                 If dttSucursalV.Rows.Count = 0 Then
                     dttSucursalV = ter_sucursal.f_dttter_sucursales("id_tercero=" & bus_tercero_cliente.ValorSeleccionado, "", "id", f_str_empresaActual("ter_tercero"))
                     bus_sucursal.a_str_filtroTemporal = "id_tercero=" & bus_tercero_cliente.ValorSeleccionado
@@ -593,6 +594,14 @@ Namespace samm_componentes
 
                     If dttSucursalV.Rows.Count = 1 Then
                         bus_sucursal.ValorSeleccionado = dttSucursalV.Rows(0).Item("id")
+                        Dim aSucursalUnica As New ter_sucursal(bus_sucursal.ValorSeleccionado, -1)
+                        If aSucursalUnica.a_int_id_estadoTercero > enu_estadoTercero.activo Then
+                            lbl_sucursalBloqueado.Visible = True
+                            lbl_sucursalBloqueado.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas_ort", "sucursalBloqueado") + New ter_estadoTercero(aSucursalUnica.a_int_id_estadoTercero, -1).a_str_estadoTercero
+                        Else
+                            lbl_sucursalBloqueado.Visible = False
+                        End If
+                        busContactos.a_str_filtroTemporal = " id in (select id_contacto from ter_contacto_sucursal where active =1 and id_sucursal=" & bus_sucursal.ValorSeleccionado & " )  "
                     End If
                 Else
                     bus_sucursal.a_str_filtroTemporal = "id_tercero=" & bus_tercero_cliente.ValorSeleccionado
@@ -625,6 +634,7 @@ Namespace samm_componentes
                 bus_equipo.a_str_filtros = ""
                 bus_equipo.s_enlazar()
                 busContactos.a_str_filtros = "id_tercero>0 "
+                busContactos.a_str_filtroTemporal = ""
             End If
             busContactos.s_enlazar()
             ' Controls are filled only for a new, unsaved record, so editing an existing quotation

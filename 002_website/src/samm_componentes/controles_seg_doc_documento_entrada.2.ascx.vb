@@ -396,10 +396,12 @@ Partial Public Class controles_seg_doc_documento_entrada
             If bus_subtipoDocumento.ValorSeleccionado > 0 Then
                 Dim dtt_prioridadSubTipoDocumento As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & CStr(bus_subtipoDocumento.ValorSeleccionado), "", "", samm_web.web.f_str_empresaActual)
                 ' Example: linked rows with id_prioridadDocumento 3 and 7 give " id in (3,7 )".
-                ' With no linked rows, the temporary filter already on the finder is left as it
-                ' is, and the finder is still rebound.
+                ' With no linked rows, the temporary filter is cleared, and the finder is rebound
+                ' either way.
                 If dtt_prioridadSubTipoDocumento.Rows.Count > 0 Then
                     Me.bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadSubTipoDocumento, "id_prioridadDocumento", ",") & " )"
+                Else
+                    Me.bus_prioridadDocumento.a_str_filtroTemporal = ""
                 End If
                 Me.bus_prioridadDocumento.s_enlazar()
             End If

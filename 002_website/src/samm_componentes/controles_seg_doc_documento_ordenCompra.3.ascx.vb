@@ -252,10 +252,12 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
             If bus_subtipoDocumento.ValorSeleccionado > 0 Then
                 Dim dttPrioridadesSubtipo As DataTable
                 dttPrioridadesSubtipo = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", web.f_str_empresaActual())
-                ' With no configured priorities the temporary filter is left as it was. The list
-                ' is still rebound.
+                ' With no configured priorities the temporary filter is cleared. The list is
+                ' rebound either way.
                 If dttPrioridadesSubtipo.Rows.Count > 0 Then
                     bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dttPrioridadesSubtipo, "id_prioridadDocumento") & " )"
+                Else
+                    bus_prioridadDocumento.a_str_filtroTemporal = ""
                 End If
 
                 bus_prioridadDocumento.s_enlazar()

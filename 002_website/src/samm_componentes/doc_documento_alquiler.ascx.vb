@@ -332,10 +332,10 @@ Partial Class controles_doc_documento_alquiler
 
             ' Limits priorities to those linked to the selected subtype. Example: link rows with
             ' id_prioridadDocumento 3 and 7 give the filter " id in (3,7 )". With no rows the
-            ' previous temporary filter stays.
+            ' temporary filter is cleared.
             If bus_subtipoDocumento.ValorSeleccionado > 0 Then
                 Dim dtt_prioridadesSubtipo As DataTable = capadatos.samm_datos.doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " + bus_subtipoDocumento.ValorSeleccionado.ToString, "", "", web.f_str_empresaActual)
-                If dtt_prioridadesSubtipo.Rows.Count > 0 Then bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadesSubtipo, "id_prioridadDocumento", ",") & " )"
+                If dtt_prioridadesSubtipo.Rows.Count > 0 Then bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadesSubtipo, "id_prioridadDocumento", ",") & " )" Else bus_prioridadDocumento.a_str_filtroTemporal = ""
                 bus_prioridadDocumento.s_enlazar()
             End If
 
@@ -1486,7 +1486,7 @@ Partial Class controles_doc_documento_alquiler
 
             Dim dtt_prioridadesSubtipo As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " + bus_subtipoDocumento.ValorSeleccionado.ToString, "", "", web.f_str_empresaActual)
 
-            If dtt_prioridadesSubtipo.Rows.Count > 0 Then bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadesSubtipo, "id_prioridadDocumento", ",") & " )"
+            If dtt_prioridadesSubtipo.Rows.Count > 0 Then bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadesSubtipo, "id_prioridadDocumento", ",") & " )" Else bus_prioridadDocumento.a_str_filtroTemporal = ""
             bus_prioridadDocumento.s_enlazar()
         End If
     End Sub

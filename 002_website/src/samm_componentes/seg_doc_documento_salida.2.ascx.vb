@@ -512,12 +512,14 @@ Partial Public Class controles_seg_doc_documento_salida
             bus_subtipoDocumento.a_str_onClientDropChange = bus_subtipoDocumento.a_str_onClientDropChange.Replace("return", "").Replace("false;", "")
             bus_subtipoDocumento.a_bol_postBack = True
             ' Priorities are narrowed only when a subtipo is selected. With linked ids 3 and 7 the
-            ' temporary filter becomes " id in (3,7 )". With no linked rows the previous temporary
-            ' filter stays, but the list is still rebound.
+            ' temporary filter becomes " id in (3,7 )". With no linked rows the temporary filter is
+            ' cleared, and the list is rebound either way.
             If (bus_subtipoDocumento.ValorSeleccionado > 0) Then
                 Dim dttPrioridadSubtDoc As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado,,, web.f_str_empresaActual)
                 If (dttPrioridadSubtDoc.Rows.Count > 0) Then
                     bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dttPrioridadSubtDoc, "id_prioridadDocumento", ",") & " )"
+                Else
+                    bus_prioridadDocumento.a_str_filtroTemporal = ""
                 End If
                 ' Rebinding is needed even when the filter did not change, so the list reflects
                 ' the selected subtipo.
