@@ -344,7 +344,8 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
         ' Empty text becomes "0" so the conversion below has a number to work with.
         If str = "" Then str = "0"
 
-        If str = "" OrElse str = "null" OrElse obj_moneda.a_dbl_cambio <> Convert.ToDouble(str) Then
+        Dim dbl_trm As Double
+        If str = "" OrElse str = "null" OrElse Not Double.TryParse(str, dbl_trm) OrElse obj_moneda.a_dbl_cambio <> dbl_trm Then
             txt_cot_trm.Text = Convert.ToDouble(obj_moneda.a_dbl_cambio).ToString
         End If
 

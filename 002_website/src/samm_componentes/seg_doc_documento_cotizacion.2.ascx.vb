@@ -458,7 +458,8 @@ Partial Public Class controles_seg_doc_documento_cotizacion
         If dbl_cot_trm = "" Then
             dbl_cot_trm = "0"
         End If
-        If dbl_cot_trm = "" OrElse dbl_cot_trm = "null" OrElse Not (l_obj_monedaActualizar.a_dbl_cambio = Convert.ToDouble(dbl_cot_trm)) Then
+        Dim l_dbl_trm As Double
+        If dbl_cot_trm = "" OrElse dbl_cot_trm = "null" OrElse Not Double.TryParse(dbl_cot_trm, l_dbl_trm) OrElse Not (l_obj_monedaActualizar.a_dbl_cambio = l_dbl_trm) Then
             ' Example: typed 3900 with a stored rate of 4000.5 shows 4000.5. A blank box counts as
             ' 0, so it is overwritten unless the stored rate is also 0.
             txt_cot_trm.Text = Convert.ToDouble(l_obj_monedaActualizar.a_dbl_cambio).ToString()
