@@ -88,19 +88,13 @@ Partial Class controles_seg_doc_documento_entrada
                 strfiltro &= " and [doc_documento_entrada_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             Else
                 strfiltro &= " and [doc_documento_entrada_fecha_fh] >= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
-                ' With no hour chosen, the selected value is taken to sit at midnight. The trims
-                ' strip leading and trailing '0' and ':' characters from its text, and " 23:59" is
-                ' appended, so the upper bound becomes 23:59 of the same day. For example, a day
+                ' With no hour chosen, the selected value is taken to sit at midnight, and the upper
+                ' bound is set to 23:59 of the same day's date. For example, a day
                 ' picked with no hour gives a range from 00:00 to 23:59 of that day.
-                Dim fecha_s As String = fec_fecha_fh.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
                 ' This writes back into the control, so after the call the control holds 23:59
                 ' instead of the picked time. The lower bound must be added before this line,
                 ' because it reads the same property.
-                fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
 
             End If
@@ -114,12 +108,7 @@ Partial Class controles_seg_doc_documento_entrada
                 strfiltro &= " and [doc_documento_entrada_fecha_fh] >= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
                 ' Same end-of-day step as for the first date. The control fec_fecha_fh_bus is
                 ' overwritten with the 23:59 value.
-                Dim fecha_s As String = fec_fecha_fh_bus.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -142,12 +131,7 @@ Partial Class controles_seg_doc_documento_entrada
                 strfiltro &= " and [doc_documento_entrada_fechaSugerida_fh] >= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
                 ' End-of-day step: the upper bound becomes 23:59 of the selected day, and the
                 ' control keeps that value after the call.
-                Dim fecha_s As String = fec_fechaSugerida_fh.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             End If
         ElseIf fec_fechaSugerida_fh_bus.Texto <> "" Then
@@ -156,12 +140,7 @@ Partial Class controles_seg_doc_documento_entrada
                 strfiltro &= " and [doc_documento_entrada_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             Else
                 strfiltro &= " and [doc_documento_entrada_fechaSugerida_fh] >= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
-                Dim fecha_s As String = fec_fechaSugerida_fh_bus.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -180,12 +159,7 @@ Partial Class controles_seg_doc_documento_entrada
             Else
                 strfiltro &= " and [doc_documento_entrada_fechaCierre_ff] >= " & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
                 ' Same end-of-day step as for the other dates, applied to the closing date.
-                Dim fecha_s As String = fec_fechaCierre_ff.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fechaCierre_ff] <=" & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             End If
         ElseIf fec_fechaCierre_ff_bus.Texto <> "" Then
@@ -194,12 +168,7 @@ Partial Class controles_seg_doc_documento_entrada
                 strfiltro &= " and [doc_documento_entrada_fechaCierre_ff] <=" & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             Else
                 strfiltro &= " and [doc_documento_entrada_fechaCierre_ff] >= " & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
-                Dim fecha_s As String = fec_fechaCierre_ff_bus.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fechaCierre_ff] <=" & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             End If
         End If
@@ -218,12 +187,7 @@ Partial Class controles_seg_doc_documento_entrada
             Else
                 strfiltro &= " and [doc_documento_entrada_fechaLimite_fh] >= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 ' Same end-of-day step, applied to the limit date.
-                Dim fecha_s As String = fec_fechaLimite_fh.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             End If
         ElseIf fec_fechaLimite_fh_bus.Texto <> "" Then
@@ -232,12 +196,7 @@ Partial Class controles_seg_doc_documento_entrada
                 strfiltro &= " and [doc_documento_entrada_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             Else
                 strfiltro &= " and [doc_documento_entrada_fechaLimite_fh] >= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
-                Dim fecha_s As String = fec_fechaLimite_fh_bus.FechaSeleccionada.ToString
-                fecha_s = fecha_s.Trim("0")
-                fecha_s = fecha_s.Trim(":")
-                fecha_s = fecha_s.Trim("0")
-                fecha_s &= " 23:59"
-                fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(fecha_s)
+                fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 strfiltro &= " and [doc_documento_entrada_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             End If
         End If
