@@ -859,6 +859,7 @@ Partial Class controles_seg_dis_evento
         fec_fechaHoraEsperada_fh.TextoBocadillo = ""
         fec_estatusEvento_fh.TextoBocadillo = ""
         txt_observacionesEstadoEvento.Attributes("onclick") = ""
+        txt_observacionesEstadoEvento.Attributes("onfocus") = ""
         bus_estatusEvento.textoBocadillo = ""
 
         rbl_afectaCliente.Attributes("onclick") = ""

@@ -194,6 +194,7 @@ Partial Public Class controles_seg_doc_documento_entrada
         bus_motivoestado.textoBocadillo = ""
         ' Blanking onclick on this list also removes the cambiarperfil call.
         rbl_esPorAjuste.Attributes("onclick") = ""
+        rbl_esPorAjuste.Attributes("onfocus") = ""
 
     End Sub
 
@@ -564,6 +565,8 @@ Partial Public Class controles_seg_doc_documento_entrada
             If refe.Rows.Count > 0 Then
                 ' If the helper returns ids 3 and 7 as "3,7", the filter is " id in (3,7 )".
                 bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(refe, "id_prioridadDocumento", ",") & " )"
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
 

@@ -914,6 +914,8 @@ Partial Class controles_seg_doc_documento_gasto
         txt_dias.Attributes("onfocus") = ""
         txt_dias.Attributes("onblur") = ""
         txt_dias.Attributes("onkeypress") = ""
+        rbl_consignado.Attributes("onclick") = ""
+        rbl_consignado.Attributes("onfocus") = ""
 
     End Sub
 
