@@ -244,7 +244,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
             bus_subtipoDocumento.a_str_onClientDropChange = bus_subtipoDocumento.a_str_onClientDropChange.Replace("return", "").Replace("false;", "") + ";"
             bus_subtipoDocumento.a_bol_postBack = True
 
-            bus_subtipoDocumento.a_str_onClientDropChange &= "s_actualizarDocumentoOC('" & drplistado.ClientID & "','" & Miscelanea.f_str_campoToComas(dttSubtipos, "id") & "','" & txt_solicitante.ClientID & "','" & str_nombreUsuario & "');"
+            bus_subtipoDocumento.a_str_onClientDropChange &= "s_actualizarDocumentoOC('" & drplistado.ClientID & "','" & Miscelanea.f_str_campoToComas(dttSubtipos, "id") & "','" & txt_solicitante.ClientID & "','" & System.Web.HttpUtility.JavaScriptStringEncode(str_nombreUsuario) & "');"
 
 
             ' Only when a subtype is selected. Priorities are then narrowed to those configured
