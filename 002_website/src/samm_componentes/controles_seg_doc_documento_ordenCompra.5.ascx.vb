@@ -44,11 +44,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fecha_fh] >= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fecha_fh.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             End If
         ElseIf Not fec_fecha_fh_bus.Texto = "" Then
@@ -57,11 +53,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fecha_fh] >= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fecha_fh_bus.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -74,11 +66,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaSugerida_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fechaSugerida_fh.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             End If
         ElseIf Not fec_fechaSugerida_fh_bus.Texto = "" Then
@@ -87,11 +75,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaSugerida_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fechaSugerida_fh_bus.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -104,11 +88,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaCierre_ff] >= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fechaCierre_ff.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             End If
         ElseIf Not fec_fechaCierre_ff_bus.Texto = "" Then
@@ -117,11 +97,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaCierre_ff] >= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fechaCierre_ff_bus.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             End If
         End If
@@ -134,11 +110,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaLimite_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fechaLimite_fh.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             End If
         ElseIf Not fec_fechaLimite_fh_bus.Texto = "" Then
@@ -147,29 +119,25 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             Else
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaLimite_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
-                Dim v_str_fechaMayor As String = fec_fechaLimite_fh_bus.FechaSeleccionada.ToString().Trim("0"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim(":"c)
-                v_str_fechaMayor = v_str_fechaMayor.Trim("0"c)
-                v_str_fechaMayor &= " 23:59"
-                fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(v_str_fechaMayor)
+                fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 v_str_filtro += " and [doc_documento_ordenCompra_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             End If
         End If
         If Not txt_prefijo.Text = "" Then v_str_filtro += " and [doc_documento_ordenCompra_prefijo] like '%" & txt_prefijo.Text.Replace("'", "''") & "%'"
-        If IsNumeric(txt_subtotal.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_subtotal] >= " & txt_subtotal.Text
-        If IsNumeric(txt_subtotal_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_subtotal] <= " & txt_subtotal_bus.Text
-        If IsNumeric(txt_descuento.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_descuento] >= " & txt_descuento.Text
-        If IsNumeric(txt_descuento_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_descuento] <= " & txt_descuento_bus.Text
-        If IsNumeric(txt_iva.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_iva] >= " & txt_iva.Text
-        If IsNumeric(txt_iva_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_iva] <= " & txt_iva_bus.Text
-        If IsNumeric(txt_total.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_total] >= " & txt_total.Text
-        If IsNumeric(txt_total_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_total] <= " & txt_total_bus.Text
-        If IsNumeric(txt_costo.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_costo] >= " & txt_costo.Text
-        If IsNumeric(txt_costo_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_costo] <= " & txt_costo_bus.Text
-        If IsNumeric(txt_rentabilidad.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_rentabilidad] >= " & txt_rentabilidad.Text
-        If IsNumeric(txt_rentabilidad_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_rentabilidad] <= " & txt_rentabilidad_bus.Text
-        If IsNumeric(txt_trm.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_trm] >= " & txt_trm.Text
-        If IsNumeric(txt_trm_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_trm] <= " & txt_trm_bus.Text
+        If IsNumeric(txt_subtotal.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_subtotal] >= " & f_str_numeroBD(txt_subtotal.Text)
+        If IsNumeric(txt_subtotal_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_subtotal] <= " & f_str_numeroBD(txt_subtotal_bus.Text)
+        If IsNumeric(txt_descuento.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_descuento] >= " & f_str_numeroBD(txt_descuento.Text)
+        If IsNumeric(txt_descuento_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_descuento] <= " & f_str_numeroBD(txt_descuento_bus.Text)
+        If IsNumeric(txt_iva.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_iva] >= " & f_str_numeroBD(txt_iva.Text)
+        If IsNumeric(txt_iva_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_iva] <= " & f_str_numeroBD(txt_iva_bus.Text)
+        If IsNumeric(txt_total.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_total] >= " & f_str_numeroBD(txt_total.Text)
+        If IsNumeric(txt_total_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_total] <= " & f_str_numeroBD(txt_total_bus.Text)
+        If IsNumeric(txt_costo.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_costo] >= " & f_str_numeroBD(txt_costo.Text)
+        If IsNumeric(txt_costo_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_costo] <= " & f_str_numeroBD(txt_costo_bus.Text)
+        If IsNumeric(txt_rentabilidad.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_rentabilidad] >= " & f_str_numeroBD(txt_rentabilidad.Text)
+        If IsNumeric(txt_rentabilidad_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_rentabilidad] <= " & f_str_numeroBD(txt_rentabilidad_bus.Text)
+        If IsNumeric(txt_trm.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_trm] >= " & f_str_numeroBD(txt_trm.Text)
+        If IsNumeric(txt_trm_bus.Text) Then v_str_filtro += " and [doc_documento_ordenCompra_trm] <= " & f_str_numeroBD(txt_trm_bus.Text)
         If Not bus_subtipoDocumento.ValorSeleccionado = -1 Then v_str_filtro += " and [doc_documento_ordenCompra_id_subtipoDocumento] =" & bus_subtipoDocumento.ValorSeleccionado
         If Not bus_tercero_cliente.ValorSeleccionado = -1 Then v_str_filtro += " and [doc_documento_ordenCompra_id_tercero_cliente] =" & bus_tercero_cliente.ValorSeleccionado
         If Not bus_documento.ValorSeleccionado = -1 Then v_str_filtro += " and [doc_documento_ordenCompra_id_documento] =" & bus_documento.ValorSeleccionado
@@ -196,6 +164,10 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
             End If
         Next
         Return String.Join(",", v_lst_ids)
+    End Function
+
+    Private Shared Function f_str_numeroBD(ByVal p_str_valor As String) As String
+        Return CDbl(p_str_valor).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 End Class
 End Namespace
