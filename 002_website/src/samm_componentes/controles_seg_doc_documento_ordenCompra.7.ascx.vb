@@ -196,7 +196,8 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
         ' An empty box counts as a rate of 0. Any nonzero rate for the chosen currency then
         ' replaces it.
         If cambio = "" Then cambio = "0"
-        If cambio = "" Or cambio = "null" Or Not o_gen_moneda.a_dbl_cambio = Convert.ToDouble(cambio) Then
+        Dim l_dbl_cambio As Double
+        If cambio = "" OrElse cambio = "null" OrElse Not Double.TryParse(cambio, l_dbl_cambio) OrElse Not o_gen_moneda.a_dbl_cambio = l_dbl_cambio Then
             txt_cot_trm.Text = Convert.ToDouble(o_gen_moneda.a_dbl_cambio).ToString()
         End If
     End Sub
