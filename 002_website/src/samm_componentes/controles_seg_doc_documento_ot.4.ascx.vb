@@ -176,7 +176,7 @@ Partial Public Class controles_seg_doc_documento_ot
                         texto = "/" & dt.Rows(0)("sucursal") & texto
                     End If
 
-                    lbl_patch.Text = "/" & texto
+                    lbl_patch.Text = texto
                     l_int_value = dt.Rows(0)("id_sucursal")
 
                 End If
@@ -304,10 +304,12 @@ Partial Public Class controles_seg_doc_documento_ot
             CType(Page, FormularioDocumento).s_setPrefijo(bus_subtipoDocumento, txt_prefijo, False, False)
             If bus_subtipoDocumento.ValorSeleccionado > 0 Then
                 Dim l_dtt_prioridadesSubtipoDocumento As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", web.f_str_empresaActual())
-                ' With no priorities configured for the subtype, the previous priority filter is
-                ' kept and still rebound.
+                ' With no priorities configured for the subtype, the priority filter is
+                ' cleared and still rebound.
                 If l_dtt_prioridadesSubtipoDocumento.Rows.Count > 0 Then
                     bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(l_dtt_prioridadesSubtipoDocumento, "id_prioridadDocumento", ",") & " )"
+                Else
+                    bus_prioridadDocumento.a_str_filtroTemporal = ""
                 End If
                 bus_prioridadDocumento.s_enlazar()
             End If

@@ -329,8 +329,10 @@ Partial Public Class controles_seg_doc_documento_ot
                 Dim dttPriori As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & IntIDSubtipoDcto, "", "", web.f_str_empresaActual())
                 If dttPriori.Rows.Count > 0 Then
                     ' Priorities are limited to those linked to the chosen subtype. If the subtype
-                    ' has no linked priorities, the temporary filter is not touched here.
+                    ' has no linked priorities, the temporary filter is cleared.
                     bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dttPriori, "id_prioridadDocumento", ",") & " )"
+                Else
+                    bus_prioridadDocumento.a_str_filtroTemporal = ""
                 End If
                 bus_prioridadDocumento.s_enlazar()
 

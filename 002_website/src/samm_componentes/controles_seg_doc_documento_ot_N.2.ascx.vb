@@ -239,14 +239,14 @@ Partial Public Class controles_seg_doc_documento_ot_N
             dtt_padre = capadatos.samm_datos.tablas.f_dtt_ejecutarcomando("select * from ter_sucursal where id=" & int_sucursal & "")
             ' A root row closes the path. A branch selected at the top level leaves Ruta empty and
             ' shows no path. Example: C under B under A (root) builds Ruta "/C", then "/B/C", then
-            ' "/A/B/C", and the label gets "/" & Ruta.
+            ' "/A/B/C", and the label gets Ruta.
             If dtt_padre.Rows(0).Item("id_sucursal") = 0 Then
                 If Ruta = "" Then
                     int_sucursal = 0
                     lbl_patch.Text = ""
                 Else
                     Ruta = "/" & dtt_padre.Rows(0).Item("sucursal") & Ruta
-                    lbl_patch.Text = "/" & Ruta
+                    lbl_patch.Text = Ruta
                     int_sucursal = dtt_padre.Rows(0).Item("id_sucursal")
                 End If
             End If
