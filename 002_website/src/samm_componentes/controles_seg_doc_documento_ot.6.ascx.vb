@@ -313,7 +313,7 @@ Partial Public Class controles_seg_doc_documento_ot
 
         ' Traceability is written with the final equipment and branch, and only after the earlier
         ' steps succeeded.
-        If equipoInicial <> objRegistro.a_int_id_equipo And str_error = "" Then
+        If equipoInicial <> objRegistro.a_int_id_equipo And str_error = "" And objRegistro.a_int_id <> 0 Then
             str_error = samm_logica.Equipo.f_str_actualizarTrazabilidadDocumento(objRegistro.a_int_id, objRegistro.a_int_id_equipo, objRegistro.a_int_id_sucursal, samm_web.web.f_str_empresaActual("equ_trazabilidad"), samm_web.web.f_str_licencia(True), samm_web.web.f_int_usuarioActual())
         End If
 
@@ -322,7 +322,7 @@ Partial Public Class controles_seg_doc_documento_ot
             str_error = New doc_documento_contacto(samm_web.web.f_int_usuarioActual()).f_str_actualizarXdocumento(Miscelanea.f_intV_crearLista(busContactos.ValorSeleccionado), objRegistro.a_int_id, samm_web.web.f_str_empresaActual("doc_documento"), samm_web.web.f_str_licencia(True))
         End If
 
-        If busContactos.ValorSeleccionado = "" Then
+        If str_error = "" And busContactos.ValorSeleccionado = "" Then
             str_error = New Documento().f_str_InhabilitarContacto(objRegistro.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual(), samm_web.web.f_str_licencia(True))
         End If
 
