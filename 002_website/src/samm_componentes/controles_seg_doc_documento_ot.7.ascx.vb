@@ -105,8 +105,8 @@ Partial Public Class controles_seg_doc_documento_ot
         If fec_fechaGarantia_ff.Texto <> "" And fec_fechaGarantia_ff_bus.Texto <> "" Then
             ' Style 103 tells SQL Server to read the text as dd/mm/yyyy, which matches the
             ' dd/MM/yyyy format used to write it.
-            If fec_fechaGarantia_ff.Texto <> "" Then filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-            If fec_fechaGarantia_ff_bus.Texto <> "" Then filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+            If fec_fechaGarantia_ff.Texto <> "" Then filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+            If fec_fechaGarantia_ff_bus.Texto <> "" Then filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
         Else
             ' Only one box is filled, so its value is taken as a single point rather than an
             ' open-ended range.
@@ -114,15 +114,15 @@ Partial Public Class controles_seg_doc_documento_ot
                 ' A time was entered, so both bounds are that same minute and only orders at that
                 ' exact minute match.
                 If fec_fechaGarantia_ff.Horavalor <> "" Then
-                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 Else
                     ' No time was entered, so the range runs from the chosen date at midnight to
                     ' 23:59 of the same day. Picking 15/03 keeps orders from 15/03 00:00 through
                     ' 15/03 23:59.
-                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-                    ' ToString and Convert.ToDateTime both use the current culture, so the text
-                    ' written here is read back in that same format.
+                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                    ' The 23:59 value is built from the date part of the selection, so no text is
+                    ' read back in any culture format.
                     Dim cadena As String = fec_fechaGarantia_ff.FechaSeleccionada.ToString
                     cadena = cadena.Trim("0")
                     cadena = cadena.Trim(":")
@@ -131,22 +131,22 @@ Partial Public Class controles_seg_doc_documento_ot
                     ' This writes the 23:59 value back into the date control, so after this call
                     ' the control holds 23:59 instead of midnight. The same write-back happens in
                     ' every date block below.
-                    fec_fechaGarantia_ff.FechaSeleccionada = Convert.ToDateTime(cadena)
-                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    fec_fechaGarantia_ff.FechaSeleccionada = fec_fechaGarantia_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
+                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 End If
             ElseIf fec_fechaGarantia_ff_bus.Texto <> "" Then
                 If fec_fechaGarantia_ff_bus.Horavalor <> "" Then
-                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 Else
-                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaGarantia_ff] >= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                     Dim cadena As String = fec_fechaGarantia_ff_bus.FechaSeleccionada.ToString
                     cadena = cadena.Trim("0")
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaGarantia_ff_bus.FechaSeleccionada = Convert.ToDateTime(cadena)
-                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    fec_fechaGarantia_ff_bus.FechaSeleccionada = fec_fechaGarantia_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
+                    filtro = filtro & " and [fechaGarantia_ff] <= convert(smalldatetime, '" & Format(fec_fechaGarantia_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 End If
             End If
         End If
@@ -154,36 +154,36 @@ Partial Public Class controles_seg_doc_documento_ot
         ' These are the same rules as the warranty date above. Two boxes give a range; one box
         ' alone gives that minute or that whole day.
         If fec_fechaCompromiso_fh.Texto <> "" And fec_fechaCompromiso_fh_bus.Texto <> "" Then
-            If fec_fechaCompromiso_fh.Texto <> "" Then filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-            If fec_fechaCompromiso_fh_bus.Texto <> "" Then filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+            If fec_fechaCompromiso_fh.Texto <> "" Then filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+            If fec_fechaCompromiso_fh_bus.Texto <> "" Then filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
         Else
             If fec_fechaCompromiso_fh.Texto <> "" Then
                 If fec_fechaCompromiso_fh.Horavalor <> "" Then
-                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 Else
-                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                     Dim cadena As String = fec_fechaCompromiso_fh.FechaSeleccionada.ToString
                     cadena = cadena.Trim("0")
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaCompromiso_fh.FechaSeleccionada = Convert.ToDateTime(cadena)
-                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    fec_fechaCompromiso_fh.FechaSeleccionada = fec_fechaCompromiso_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
+                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 End If
             ElseIf fec_fechaCompromiso_fh_bus.Texto <> "" Then
                 If fec_fechaCompromiso_fh_bus.Horavalor <> "" Then
-                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
-                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 Else
-                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    filtro = filtro & " and [fechaCompromiso_fh] >= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                     Dim cadena As String = fec_fechaCompromiso_fh_bus.FechaSeleccionada.ToString
                     cadena = cadena.Trim("0")
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaCompromiso_fh_bus.FechaSeleccionada = Convert.ToDateTime(cadena)
-                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy hh:mm") & "',103)"
+                    fec_fechaCompromiso_fh_bus.FechaSeleccionada = fec_fechaCompromiso_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
+                    filtro = filtro & " and [fechaCompromiso_fh] <= convert(smalldatetime, '" & Format(fec_fechaCompromiso_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
                 End If
             End If
         End If
@@ -205,7 +205,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
                 End If
             ElseIf fec_fecha_fh_bus.Texto <> "" Then
@@ -219,7 +219,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
                 End If
             End If
@@ -240,7 +240,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
                 End If
             ElseIf fec_fechaSugerida_fh_bus.Texto <> "" Then
@@ -254,7 +254,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
                 End If
             End If
@@ -275,7 +275,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
                 End If
             ElseIf fec_fechaCierre_ff_bus.Texto <> "" Then
@@ -289,7 +289,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
                 End If
             End If
@@ -310,7 +310,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 End If
             ElseIf fec_fechaLimite_fh_bus.Texto <> "" Then
@@ -324,7 +324,7 @@ Partial Public Class controles_seg_doc_documento_ot
                     cadena = cadena.Trim(":")
                     cadena = cadena.Trim("0")
                     cadena = cadena & " 23:59"
-                    fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(cadena)
+                    fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     filtro = filtro & " and [doc_documento_ot_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
                 End If
             End If
@@ -355,7 +355,7 @@ Partial Public Class controles_seg_doc_documento_ot
     Private Shared Function f_str_numeroSQL(ByVal valor As String) As String
         ' Anything IsNumeric rejects becomes NULL, so the comparison it ends up in matches no row.
         ' Callers only pass text that is not empty.
-        If IsNumeric(valor) Then Return valor
+        If IsNumeric(valor) Then Return CDbl(valor).ToString(System.Globalization.CultureInfo.InvariantCulture)
         Return "NULL"
     End Function
 
