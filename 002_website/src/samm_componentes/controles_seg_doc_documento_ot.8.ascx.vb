@@ -403,12 +403,12 @@ Partial Public Class controles_seg_doc_documento_ot
             ' and it replaces address, phone, fax, email and cargo as well as the contact name.
             Dim _dtt_resultados As DataTable = ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & bus_tercero_cliente.ValorSeleccionado, "", "", web.f_str_empresaActual("ter_contacto"))
             If _dtt_resultados.Rows.Count > 0 Then
-                txt_contacto.Text = _dtt_resultados.Rows(0).Item("contacto")
-                txt_direccionUbicacion.Texto = _dtt_resultados.Rows(0).Item("direccion")
-                txt_telefono.Text = _dtt_resultados.Rows(0).Item("telefono")
-                txt_fax.Text = _dtt_resultados.Rows(0).Item("fax")
-                txt_email.Text = _dtt_resultados.Rows(0).Item("email")
-                txt_cargo.Text = _dtt_resultados.Rows(0).Item("cargo")
+                txt_contacto.Text = Convert.ToString(_dtt_resultados.Rows(0).Item("contacto"))
+                txt_direccionUbicacion.Texto = Convert.ToString(_dtt_resultados.Rows(0).Item("direccion"))
+                txt_telefono.Text = Convert.ToString(_dtt_resultados.Rows(0).Item("telefono"))
+                txt_fax.Text = Convert.ToString(_dtt_resultados.Rows(0).Item("fax"))
+                txt_email.Text = Convert.ToString(_dtt_resultados.Rows(0).Item("email"))
+                txt_cargo.Text = Convert.ToString(_dtt_resultados.Rows(0).Item("cargo"))
             End If
         End If
     End Sub
@@ -500,15 +500,14 @@ Partial Public Class controles_seg_doc_documento_ot
         ' placed inside the "id in (...)" filter.
         Dim _dtt_Contacto As DataTable = ter_contacto.f_dttter_contactos(" id in (" & f_str_listaIdsEnteros(busContactos.ValorSeleccionado) & ")", "", "", web.f_str_empresaActual())
         ' With more than one contact, each column goes through Miscelanea.f_str_campoToComas and
-        ' is appended to whatever the field already holds. No separator is added between the
-        ' existing text and the appended values.
+        ' replaces whatever the field already holds.
         If _dtt_Contacto.Rows.Count > 1 Then
-            txt_telefono.Text += Miscelanea.f_str_campoToComas(_dtt_Contacto, "telefono", ",")
-            txt_contacto.Text += Miscelanea.f_str_campoToComas(_dtt_Contacto, "contacto", ",")
-            txt_fax.Text += Miscelanea.f_str_campoToComas(_dtt_Contacto, "Fax", ",")
-            txt_email.Text += Miscelanea.f_str_campoToComas(_dtt_Contacto, "email", ",")
-            txt_direccionUbicacion.Texto += Miscelanea.f_str_campoToComas(_dtt_Contacto, "direccion", ",")
-            txt_cargo.Text += Miscelanea.f_str_campoToComas(_dtt_Contacto, "cargo", ",")
+            txt_telefono.Text = Miscelanea.f_str_campoToComas(_dtt_Contacto, "telefono", ",")
+            txt_contacto.Text = Miscelanea.f_str_campoToComas(_dtt_Contacto, "contacto", ",")
+            txt_fax.Text = Miscelanea.f_str_campoToComas(_dtt_Contacto, "Fax", ",")
+            txt_email.Text = Miscelanea.f_str_campoToComas(_dtt_Contacto, "email", ",")
+            txt_direccionUbicacion.Texto = Miscelanea.f_str_campoToComas(_dtt_Contacto, "direccion", ",")
+            txt_cargo.Text = Miscelanea.f_str_campoToComas(_dtt_Contacto, "cargo", ",")
         Else
             With New ter_contacto(CInt(busContactos.ValorSeleccionado), CInt(web.f_str_empresaActual()))
                 txt_telefono.Text = .a_str_telefono

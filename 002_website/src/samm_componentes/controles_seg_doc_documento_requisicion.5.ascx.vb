@@ -487,9 +487,9 @@ Partial Public Class controles_seg_doc_documento_requisicion
             Dim dtt As DataTable = capadatos.samm_datos.ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & bus_tercero_cliente.ValorSeleccionado, "", "", web.f_str_empresaActual("ter_contacto"))
             If dtt.Rows.Count > 0 Then
 
-                txt_solicitante.Text = dtt.Rows(0)("contacto")
-                txt_direccionEntrega.Texto = dtt.Rows(0)("direccion")
-                txt_telefonoEntrega.Text = dtt.Rows(0)("telefono")
+                txt_solicitante.Text = Convert.ToString(dtt.Rows(0)("contacto"))
+                txt_direccionEntrega.Texto = Convert.ToString(dtt.Rows(0)("direccion"))
+                txt_telefonoEntrega.Text = Convert.ToString(dtt.Rows(0)("telefono"))
 
             End If
         End If

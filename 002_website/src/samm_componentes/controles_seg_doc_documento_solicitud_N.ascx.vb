@@ -1252,12 +1252,12 @@ Partial Class controles_seg_doc_documento_solicitud_N
         If txt_solicitante.Text = "" Then
             Dim dtt As DataTable = samm_datos.ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & bus_tercero_cliente.ValorSeleccionado, , , web.f_str_empresaActual("ter_contacto"))
             If dtt.Rows.Count > 0 Then
-                txt_solicitante.Text = dtt.Rows(0).Item("contacto")
-                txt_direccion.Texto = dtt.Rows(0).Item("direccion")
-                txt_telefono.Text = dtt.Rows(0).Item("telefono")
-                txt_fax.Text = dtt.Rows(0).Item("fax")
-                txt_email.Text = dtt.Rows(0).Item("email")
-                txt_cargo.Text = dtt.Rows(0).Item("cargo")
+                txt_solicitante.Text = Convert.ToString(dtt.Rows(0).Item("contacto"))
+                txt_direccion.Texto = Convert.ToString(dtt.Rows(0).Item("direccion"))
+                txt_telefono.Text = Convert.ToString(dtt.Rows(0).Item("telefono"))
+                txt_fax.Text = Convert.ToString(dtt.Rows(0).Item("fax"))
+                txt_email.Text = Convert.ToString(dtt.Rows(0).Item("email"))
+                txt_cargo.Text = Convert.ToString(dtt.Rows(0).Item("cargo"))
             End If
         End If
     End Sub

@@ -238,9 +238,9 @@ Partial Public Class controles_seg_doc_documento_entrada
         If txt_solicitante.Text = "" Then 'Intentaré consultar información del contacto
             Dim dtt_contacto As DataTable = ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & Me.bus_tercero_cliente.ValorSeleccionado,,, web.f_str_empresaActual("ter_contacto"))
             If dtt_contacto.Rows.Count > 0 Then
-                txt_solicitante.Text = dtt_contacto.Rows(0)("contacto")
-                txt_direccionEntrega.Texto = dtt_contacto.Rows(0)("direccion")
-                txt_telefonoEntrega.Text = dtt_contacto.Rows(0)("telefono")
+                txt_solicitante.Text = Convert.ToString(dtt_contacto.Rows(0)("contacto"))
+                txt_direccionEntrega.Texto = Convert.ToString(dtt_contacto.Rows(0)("direccion"))
+                txt_telefonoEntrega.Text = Convert.ToString(dtt_contacto.Rows(0)("telefono"))
             End If
         End If
     End Sub

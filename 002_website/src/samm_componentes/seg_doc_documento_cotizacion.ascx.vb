@@ -325,8 +325,8 @@ Partial Public Class controles_seg_doc_documento_cotizacion
         If txt_contacto.Text = "" Then
             Dim v_dtt_contactos As DataTable = ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & bus_tercero_cliente.ValorSeleccionado, "", "", web.f_str_empresaActual("ter_contacto"))
             If v_dtt_contactos.Rows.Count > 0 Then
-                txt_contacto.Text = v_dtt_contactos.Rows(0)("contacto")
-                txt_cargo.Text = v_dtt_contactos.Rows(0)("cargo")
+                txt_contacto.Text = Convert.ToString(v_dtt_contactos.Rows(0)("contacto"))
+                txt_cargo.Text = Convert.ToString(v_dtt_contactos.Rows(0)("cargo"))
             End If
         End If
     End Sub

@@ -395,14 +395,14 @@ Partial Public Class controles_seg_doc_documento_ot_N
             Dim oDT As DataTable = samm_datos.ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & Me.bus_tercero_cliente.ValorSeleccionado, "", "", web.f_str_empresaActual("ter_contacto"))
 
             If oDT.Rows.Count > 0 Then
-                txt_contacto.Text = oDT.Rows(0)("contacto")
-                txt_direccionUbicacion.Texto = oDT.Rows(0)("direccion")
-                txt_telefono.Text = oDT.Rows(0)("telefono")
-                txt_fax.Text = oDT.Rows(0)("fax")
-                txt_email.Text = oDT.Rows(0)("email")
+                txt_contacto.Text = Convert.ToString(oDT.Rows(0)("contacto"))
+                txt_direccionUbicacion.Texto = Convert.ToString(oDT.Rows(0)("direccion"))
+                txt_telefono.Text = Convert.ToString(oDT.Rows(0)("telefono"))
+                txt_fax.Text = Convert.ToString(oDT.Rows(0)("fax"))
+                txt_email.Text = Convert.ToString(oDT.Rows(0)("email"))
                 ' Only this fallback fills the position field; the customer record does not set
                 ' it.
-                txt_cargo.Text = oDT.Rows(0)("cargo")
+                txt_cargo.Text = Convert.ToString(oDT.Rows(0)("cargo"))
             End If
         End If
     End Sub

@@ -270,9 +270,9 @@ Partial Class controles_seg_doc_documento_salida
             Dim l_dtt_contacto As DataTable = capadatos.samm_datos.ter_contacto.f_dttter_contactos("(seg_usuario_id_perfil=3 or id_usuario=0) and id_tercero=" & CInt(bus_tercero_cliente.ValorSeleccionado), , , samm_web.web.f_str_empresaActual("ter_contacto"))
             If l_dtt_contacto.Rows.Count > 0 Then
 
-                txt_solicitante.Text = l_dtt_contacto.Rows(0).Item("contacto")
-                txt_direccionEntrega.Texto = l_dtt_contacto.Rows(0).Item("direccion")
-                txt_telefonoEntrega.Text = l_dtt_contacto.Rows(0).Item("telefono")
+                txt_solicitante.Text = Convert.ToString(l_dtt_contacto.Rows(0).Item("contacto"))
+                txt_direccionEntrega.Texto = Convert.ToString(l_dtt_contacto.Rows(0).Item("direccion"))
+                txt_telefonoEntrega.Text = Convert.ToString(l_dtt_contacto.Rows(0).Item("telefono"))
             End If
         End If
     End Sub
