@@ -279,7 +279,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
             If f_bln_ocultarCampo(_dt.Rows(0)("valor"), web.enu_campos_oculto.reclamacion_fabrica) Then
                 lbl_reclamacionFabrica.Visible = False
                 txt_reclamacionFabrica.Visible = False
-                If txt_reclamacionFabrica.Text = "" And txt_reclamacionFabrica.CssClass = "lblobligatorio" Then
+                If txt_reclamacionFabrica.Text = "" And lbl_reclamacionFabrica.CssClass = "lblobligatorio" Then
                     txt_reclamacionFabrica.Text = " "
                 End If
             Else
@@ -408,7 +408,7 @@ Partial Public Class controles_seg_doc_documento_ot_N
 
             ' Each row adds ,'id|strategy'. Rows 5/"A" and 7/"B" give ",'5|A','7|B'", and dropping
             ' the leading comma below yields ['5|A','7|B'].
-            _vectorEstrategia &= ",'" & _drwEstrategiaPrioridad("id") & "|" & _drwEstrategiaPrioridad("estrategiaPrioridad") & "'"
+            _vectorEstrategia &= ",'" & System.Web.HttpUtility.JavaScriptStringEncode(CStr(_drwEstrategiaPrioridad("id") & "|" & _drwEstrategiaPrioridad("estrategiaPrioridad"))) & "'"
 
         Next
 

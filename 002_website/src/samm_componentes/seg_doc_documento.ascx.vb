@@ -257,7 +257,7 @@ Partial Public Class controles_seg_doc_documento_ot
             If f_bln_ocultarCampo(dttParam.Rows(0)("valor"), 12) Then
                 lbl_reclamacionFabrica.Visible = False
                 txt_reclamacionFabrica.Visible = False
-                If txt_reclamacionFabrica.Text = "" And txt_reclamacionFabrica.CssClass = "lblobligatorio" Then
+                If txt_reclamacionFabrica.Text = "" And lbl_reclamacionFabrica.CssClass = "lblobligatorio" Then
                     txt_reclamacionFabrica.Text = " "
                 End If
             Else
