@@ -113,7 +113,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                 l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fecha_fh] >= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             End If
             If fec_fecha_fh_bus.Texto <> "" Then
-                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
+                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fecha_fh] <= " & Idae.f_str_fechaBD_hora(If(fec_fecha_fh_bus.Horavalor <> "", fec_fecha_fh_bus.FechaSeleccionada, fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fecha_fh.Texto <> "" Then
@@ -126,9 +126,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fecha_fh] >= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
 
                     ' With no time entered, the lower bound is the selected value as is. The upper
-                    ' bound is rebuilt as text: zeros and colons are trimmed from both ends of the
-                    ' value's ToString, " 23:59" is appended, and Convert.ToDateTime parses it
-                    ' back. Both ToString and Convert.ToDateTime use the server's current culture.
+                    ' bound is the selected day at 23:59, taken from the value's Date part.
                     Dim newDate = fec_fecha_fh.FechaSeleccionada.ToString().Trim("0"c)
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
@@ -136,7 +134,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     ' This writes the new value back into the date control, so after this call the
                     ' control holds the rebuilt value, not what the user picked. A second call
                     ' reads that stored value. The same holds for the other three date fields.
-                    fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
                 End If
@@ -151,7 +149,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
                 End If
             End If
@@ -163,7 +161,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                 l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaSugerida_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             End If
             If fec_fechaSugerida_fh_bus.Texto <> "" Then
-                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
+                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(If(fec_fechaSugerida_fh_bus.Horavalor <> "", fec_fechaSugerida_fh_bus.FechaSeleccionada, fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fechaSugerida_fh.Texto <> "" Then
@@ -177,7 +175,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
                 End If
             ElseIf fec_fechaSugerida_fh_bus.Texto <> "" Then
@@ -191,7 +189,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
                 End If
             End If
@@ -203,7 +201,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                 l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaCierre_ff] >= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             End If
             If fec_fechaCierre_ff_bus.Texto <> "" Then
-                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
+                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(If(fec_fechaCierre_ff_bus.Horavalor <> "", fec_fechaCierre_ff_bus.FechaSeleccionada, fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fechaCierre_ff.Texto <> "" Then
@@ -217,7 +215,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
                 End If
             ElseIf fec_fechaCierre_ff_bus.Texto <> "" Then
@@ -231,7 +229,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaCierre_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
                 End If
             End If
@@ -243,7 +241,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                 l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaLimite_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             End If
             If fec_fechaLimite_fh_bus.Texto <> "" Then
-                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
+                l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(If(fec_fechaLimite_fh_bus.Horavalor <> "", fec_fechaLimite_fh_bus.FechaSeleccionada, fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fechaLimite_fh.Texto <> "" Then
@@ -257,7 +255,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 End If
             ElseIf fec_fechaLimite_fh_bus.Texto <> "" Then
@@ -271,7 +269,7 @@ Partial Public Class controles_seg_doc_documento_requisicion
                     newDate = newDate.Trim(":"c)
                     newDate = newDate.Trim("0"c)
                     newDate = newDate & " 23:59"
-                    fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(newDate)
+                    fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     l_str_filtro = l_str_filtro & " and [doc_documento_requisicion_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
                 End If
             End If

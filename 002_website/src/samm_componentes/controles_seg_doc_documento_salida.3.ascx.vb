@@ -79,14 +79,14 @@ Partial Class controles_seg_doc_documento_salida
             str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + Me.txt_documento_numero_bus.Text
             str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + Me.txt_documento_numero_bus.Text
         End If
-        ' When both date fields are filled, they are used as given, including any time of day. The
-        ' whole-day widening applies only when a single field is filled.
+        ' When both date fields are filled, they form a range; a second field without a time runs
+        ' to 23:59 of its day.
         If (fec_fecha_fh.Texto <> "" And fec_fecha_fh_bus.Texto <> "") Then
             If (fec_fecha_fh.Texto <> "") Then
                 str_filtro = str_filtro + " and [doc_documento_salida_fecha_fh] >= " + Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             End If
             If (fec_fecha_fh_bus.Texto <> "") Then
-                str_filtro = str_filtro + " and [doc_documento_salida_fecha_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
+                str_filtro = str_filtro + " and [doc_documento_salida_fecha_fh] <= " + Quavavan.f_str_fechaBD_hora(If(fec_fecha_fh_bus.Horavalor <> "", fec_fecha_fh_bus.FechaSeleccionada, fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         ElseIf (fec_fecha_fh.Texto <> "") Then
             If (fec_fecha_fh.Horavalor <> "") Then
@@ -95,16 +95,14 @@ Partial Class controles_seg_doc_documento_salida
             Else
                 str_filtro = str_filtro + " and [doc_documento_salida_fecha_fh] >= " + Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
                 Dim str_fecha As String
-                ' The end of the day is built by formatting the date with the current culture and
-                ' parsing it back with Convert.ToDateTime, which also uses the current culture.
-                ' Both steps must keep the same culture.
+                ' The end of the day is the selected day at 23:59, taken from the value's Date part.
                 str_fecha = fec_fecha_fh.FechaSeleccionada.ToString().Trim("0")
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
                 ' This writes the adjusted value back into the control. After the search, the
                 ' "from" date control keeps the 23:59 time instead of the date the user picked.
-                fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fecha_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             End If
         ElseIf (fec_fecha_fh_bus.Texto <> "") Then
@@ -120,7 +118,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha + " " + "23:59"
                 ' This writes the adjusted value back into the control, so the "to" date control
                 ' keeps the 23:59 time after the search.
-                fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fecha_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -131,7 +129,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaSugerida_fh] >= " + Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             End If
             If (fec_fechaSugerida_fh_bus.Texto <> "") Then
-                str_filtro = str_filtro + " and [doc_documento_salida_fechaSugerida_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
+                str_filtro = str_filtro + " and [doc_documento_salida_fechaSugerida_fh] <= " + Quavavan.f_str_fechaBD_hora(If(fec_fechaSugerida_fh_bus.Horavalor <> "", fec_fechaSugerida_fh_bus.FechaSeleccionada, fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         ElseIf (fec_fechaSugerida_fh.Texto <> "") Then
             If (fec_fechaSugerida_fh.Horavalor <> "") Then
@@ -144,7 +142,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
-                fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaSugerida_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             End If
         ElseIf (fec_fechaSugerida_fh_bus.Texto <> "") Then
@@ -158,7 +156,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
-                fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaSugerida_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -168,7 +166,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaCierre_ff] >= " + Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             End If
             If (fec_fechaCierre_ff_bus.Texto <> "") Then
-                str_filtro = str_filtro + " and [doc_documento_salida_fechaCierre_ff] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
+                str_filtro = str_filtro + " and [doc_documento_salida_fechaCierre_ff] <= " + Quavavan.f_str_fechaBD_hora(If(fec_fechaCierre_ff_bus.Horavalor <> "", fec_fechaCierre_ff_bus.FechaSeleccionada, fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         ElseIf (fec_fechaCierre_ff.Texto <> "") Then
             If (fec_fechaCierre_ff.Horavalor <> "") Then
@@ -181,7 +179,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
-                fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaCierre_ff] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             End If
         ElseIf (fec_fechaCierre_ff_bus.Texto <> "") Then
@@ -195,7 +193,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
-                fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaCierre_ff] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             End If
         End If
@@ -205,7 +203,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaLimite_fh] >= " + Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             End If
             If (fec_fechaLimite_fh_bus.Texto <> "") Then
-                str_filtro = str_filtro + " and [doc_documento_salida_fechaLimite_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
+                str_filtro = str_filtro + " and [doc_documento_salida_fechaLimite_fh] <= " + Quavavan.f_str_fechaBD_hora(If(fec_fechaLimite_fh_bus.Horavalor <> "", fec_fechaLimite_fh_bus.FechaSeleccionada, fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         ElseIf (fec_fechaLimite_fh.Texto <> "") Then
             If (fec_fechaLimite_fh.Horavalor <> "") Then
@@ -218,7 +216,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
-                fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaLimite_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             End If
         ElseIf (fec_fechaLimite_fh_bus.Texto <> "") Then
@@ -232,7 +230,7 @@ Partial Class controles_seg_doc_documento_salida
                 str_fecha = str_fecha.Trim(":")
                 str_fecha = str_fecha.Trim("0")
                 str_fecha = str_fecha + " " + "23:59"
-                fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(str_fecha)
+                fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 str_filtro = str_filtro + " and [doc_documento_salida_fechaLimite_fh] <= " + Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             End If
         End If

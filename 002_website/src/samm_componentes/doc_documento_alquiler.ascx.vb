@@ -626,7 +626,7 @@ Partial Class controles_doc_documento_alquiler
         'por fecha_fh
         If fec_fecha_fh.Texto <> "" And fec_fecha_fh_bus.Texto <> "" Then
             If fec_fecha_fh.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] >= " & Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
-            If fec_fecha_fh_bus.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= " & Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
+            If fec_fecha_fh_bus.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= " & Idae.f_str_fechaBD_hora(If(fec_fecha_fh_bus.Horavalor <> "", fec_fecha_fh_bus.FechaSeleccionada, fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
         Else
             If fec_fecha_fh.Texto <> "" Then
                 If fec_fecha_fh.Horavalor <> "" Then
@@ -636,15 +636,14 @@ Partial Class controles_doc_documento_alquiler
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
                 Else
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] >= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
-                    ' The upper bound text comes from DateTime.ToString in the current culture and
-                    ' is parsed back by Convert.ToDateTime, so both steps depend on the same
-                    ' culture. The result is written back into the control, so later reads of
+                    ' The upper bound is the selected day at 23:59, taken from the value's Date part.
+                    ' The result is written back into the control, so later reads of
                     ' FechaSeleccionada see the 23:59 value.
                     Dim diaSeleccionado As String = fec_fecha_fh.FechaSeleccionada.ToString.Trim("0")
                     diaSeleccionado = diaSeleccionado.Trim(":")
                     diaSeleccionado = diaSeleccionado.Trim("0")
                     diaSeleccionado = diaSeleccionado & " " & "23:59"
-                    fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                    fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
                 End If
             Else
@@ -659,7 +658,7 @@ Partial Class controles_doc_documento_alquiler
                         diaSeleccionado = diaSeleccionado.Trim(":")
                         diaSeleccionado = diaSeleccionado.Trim("0")
                         diaSeleccionado = diaSeleccionado & " " & "23:59"
-                        fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                        fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CStr(fec_fecha_fh_bus.FechaSeleccionada & " 23:59"), "dd/MM/yyyy HH:mm") & "',103)"
                     End If
                 End If
@@ -668,7 +667,7 @@ Partial Class controles_doc_documento_alquiler
         'por fechaLimite
         If fec_fechaLimite_fh.Texto <> "" And fec_fechaLimite_fh_bus.Texto <> "" Then
             If fec_fechaLimite_fh.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
-            If fec_fechaLimite_fh_bus.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
+            If fec_fechaLimite_fh_bus.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(If(fec_fechaLimite_fh_bus.Horavalor <> "", fec_fechaLimite_fh_bus.FechaSeleccionada, fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
         Else
             If fec_fechaLimite_fh.Texto <> "" Then
                 If fec_fechaLimite_fh.Horavalor <> "" Then
@@ -680,7 +679,7 @@ Partial Class controles_doc_documento_alquiler
                     diaSeleccionado = diaSeleccionado.Trim(":")
                     diaSeleccionado = diaSeleccionado.Trim("0")
                     diaSeleccionado = diaSeleccionado & " " & "23:59"
-                    fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                    fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 End If
             Else
@@ -695,7 +694,7 @@ Partial Class controles_doc_documento_alquiler
                         diaSeleccionado = diaSeleccionado.Trim(":")
                         diaSeleccionado = diaSeleccionado.Trim("0")
                         diaSeleccionado = diaSeleccionado & " " & "23:59"
-                        fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                        fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
                     End If
                 End If
@@ -704,7 +703,7 @@ Partial Class controles_doc_documento_alquiler
         'por fechaCompromiso
         If fec_fechaCompromiso_ff.Texto <> "" And fec_fechaCompromiso_ff_bus.Texto <> "" Then
             If fec_fechaCompromiso_ff.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] >=  " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff.FechaSeleccionada)
-            If fec_fechaCompromiso_ff_bus.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff_bus.FechaSeleccionada)
+            If fec_fechaCompromiso_ff_bus.Texto <> "" Then str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(If(fec_fechaCompromiso_ff_bus.Horavalor <> "", fec_fechaCompromiso_ff_bus.FechaSeleccionada, fec_fechaCompromiso_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
         Else
             If fec_fechaCompromiso_ff.Texto <> "" Then
                 If fec_fechaCompromiso_ff.Horavalor <> "" Then
@@ -716,7 +715,7 @@ Partial Class controles_doc_documento_alquiler
                     diaSeleccionado = diaSeleccionado.Trim(":")
                     diaSeleccionado = diaSeleccionado.Trim("0")
                     diaSeleccionado = diaSeleccionado & " " & "23:59"
-                    fec_fechaCompromiso_ff.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                    fec_fechaCompromiso_ff.FechaSeleccionada = fec_fechaCompromiso_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff.FechaSeleccionada)
                 End If
             Else
@@ -731,7 +730,7 @@ Partial Class controles_doc_documento_alquiler
                         diaSeleccionado = diaSeleccionado.Trim(":")
                         diaSeleccionado = diaSeleccionado.Trim("0")
                         diaSeleccionado = diaSeleccionado & " " & "23:59"
-                        fec_fechaCompromiso_ff_bus.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                        fec_fechaCompromiso_ff_bus.FechaSeleccionada = fec_fechaCompromiso_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff_bus.FechaSeleccionada)
                     End If
                 End If
@@ -740,7 +739,7 @@ Partial Class controles_doc_documento_alquiler
         'por fechaFin
         If fec_fechaFin_ff.Texto <> "" And fec_fechaFin_ff_bus.Texto <> "" Then
             If fec_fechaFin_ff.Texto <> "" Then str_filtros = str_filtros & " and [fechaFin_ff] >=  " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff.FechaSeleccionada)
-            If fec_fechaFin_ff_bus.Texto <> "" Then str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff_bus.FechaSeleccionada)
+            If fec_fechaFin_ff_bus.Texto <> "" Then str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(If(fec_fechaFin_ff_bus.Horavalor <> "", fec_fechaFin_ff_bus.FechaSeleccionada, fec_fechaFin_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
         Else
             If fec_fechaFin_ff.Texto <> "" Then
                 If fec_fechaFin_ff.Horavalor <> "" Then
@@ -752,7 +751,7 @@ Partial Class controles_doc_documento_alquiler
                     diaSeleccionado = diaSeleccionado.Trim(":")
                     diaSeleccionado = diaSeleccionado.Trim("0")
                     diaSeleccionado = diaSeleccionado & " " & "23:59"
-                    fec_fechaFin_ff.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                    fec_fechaFin_ff.FechaSeleccionada = fec_fechaFin_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff.FechaSeleccionada)
                 End If
             Else
@@ -767,7 +766,7 @@ Partial Class controles_doc_documento_alquiler
                         diaSeleccionado = diaSeleccionado.Trim(":")
                         diaSeleccionado = diaSeleccionado.Trim("0")
                         diaSeleccionado = diaSeleccionado & " " & "23:59"
-                        fec_fechaFin_ff_bus.FechaSeleccionada = Convert.ToDateTime(diaSeleccionado)
+                        fec_fechaFin_ff_bus.FechaSeleccionada = fec_fechaFin_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff_bus.FechaSeleccionada)
                     End If
                 End If

@@ -812,7 +812,7 @@ Partial Class controles_seg_doc_documento_traslado
             End If
 
             If fec_fecha_fh_bus.Texto <> "" Then
-                str_Filtro = str_Filtro & " and [doc_documento_traslado_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
+                str_Filtro = str_Filtro & " and [doc_documento_traslado_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(If(fec_fecha_fh_bus.Horavalor <> "", fec_fecha_fh_bus.FechaSeleccionada, fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fecha_fh.Texto <> "" Then
@@ -855,7 +855,7 @@ Partial Class controles_seg_doc_documento_traslado
             End If
 
             If fec_fechaSugerida_fh_bus.Texto <> "" Then
-                str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
+                str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(If(fec_fechaSugerida_fh_bus.Horavalor <> "", fec_fechaSugerida_fh_bus.FechaSeleccionada, fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fechaSugerida_fh.Texto <> "" Then
@@ -897,7 +897,7 @@ Partial Class controles_seg_doc_documento_traslado
             End If
 
             If fec_fechaCierre_ff_bus.Texto <> "" Then
-                str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaCierre_ff] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
+                str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaCierre_ff] <= " & Quavavan.f_str_fechaBD_hora(If(fec_fechaCierre_ff_bus.Horavalor <> "", fec_fechaCierre_ff_bus.FechaSeleccionada, fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fechaCierre_ff.Texto <> "" Then
@@ -939,7 +939,7 @@ Partial Class controles_seg_doc_documento_traslado
             End If
 
             If fec_fechaLimite_fh_bus.Texto <> "" Then
-                str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
+                str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(If(fec_fechaLimite_fh_bus.Horavalor <> "", fec_fechaLimite_fh_bus.FechaSeleccionada, fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)))
             End If
         Else
             If fec_fechaLimite_fh.Texto <> "" Then

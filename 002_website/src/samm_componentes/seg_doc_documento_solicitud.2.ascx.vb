@@ -124,8 +124,9 @@ Partial Public Class controles_seg_doc_documento_solicitud
         End If
 
         ' Date ranges follow this pattern. With both bounds, the range is inclusive and uses date
-        ' and minute. With one bound and a time (Horavalor), it matches that exact minute. With
-        ' one bound and no time, it runs from that value to 23:59 of the same day.
+        ' and minute; a second bound without a time runs to 23:59 of its day. With one bound and
+        ' a time (Horavalor), it matches that exact minute. With one bound and no time, it runs
+        ' from that value to 23:59 of the same day.
         If Me.fec_fecha_fh.Texto <> "" And Me.fec_fecha_fh_bus.Texto <> "" Then
 
             If Me.fec_fecha_fh.Texto <> "" Then
@@ -136,7 +137,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
             End If
 
             If Me.fec_fecha_fh_bus.Texto <> "" Then
-                a_str_filtro += " and [doc_documento_solicitud_fecha_fh] <= convert(smalldatetime, '" & Format(Me.fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                a_str_filtro += " and [doc_documento_solicitud_fecha_fh] <= convert(smalldatetime, '" & Format(If(Me.fec_fecha_fh_bus.Horavalor <> "", Me.fec_fecha_fh_bus.FechaSeleccionada, Me.fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)), "dd/MM/yyyy HH:mm") & "',103)"
             End If
 
         ElseIf Me.fec_fecha_fh.Texto <> "" Then
@@ -147,15 +148,14 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] >= convert(smalldatetime, '" & Format(Me.fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                ' Builds the day's end from the culture-formatted text. Zeros and colons are
-                ' trimmed from both ends, " 23:59" is appended, and the result is parsed back with
-                ' the current culture. The result is written into the control, so after this call
+                ' The day's end is the selected day at 23:59, taken from the value's Date part.
+                ' The result is written into the control, so after this call
                 ' the control holds the new value, not what the user chose.
                 Dim lBus_FechaFin_end As String = Me.fec_fecha_fh.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fecha_fh.FechaSeleccionada = Me.fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] <= convert(smalldatetime, '" & Format(Me.fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
             End If
@@ -172,7 +172,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fecha_fh_bus.FechaSeleccionada = Me.fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] <= convert(smalldatetime, '" & Format(Me.fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
             End If
@@ -186,7 +186,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
             End If
 
             If Me.fec_fechasugerida_ff_bus.Texto <> "" Then
-                a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] <= convert(smalldatetime, '" & Format(If(Me.fec_fechasugerida_ff_bus.Horavalor <> "", Me.fec_fechasugerida_ff_bus.FechaSeleccionada, Me.fec_fechasugerida_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)), "dd/MM/yyyy HH:mm") & "',103)"
             End If
 
         ElseIf Me.fec_fechasugerida_ff.Texto <> "" Then
@@ -201,7 +201,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fechasugerida_ff.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fechasugerida_ff.FechaSeleccionada = Me.fec_fechasugerida_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
             End If
@@ -218,7 +218,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fechasugerida_ff_bus.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fechasugerida_ff_bus.FechaSeleccionada = Me.fec_fechasugerida_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
             End If
@@ -233,7 +233,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
             End If
 
             If Me.fec_fechaLimite_fh_bus.Texto <> "" Then
-                a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
+                a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] <= convert(smalldatetime, '" & Format(If(Me.fec_fechaLimite_fh_bus.Horavalor <> "", Me.fec_fechaLimite_fh_bus.FechaSeleccionada, Me.fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)), "dd/MM/yyyy HH:mm") & "',103)"
             End If
 
         ElseIf Me.fec_fechaLimite_fh.Texto <> "" Then
@@ -248,7 +248,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fechaLimite_fh.FechaSeleccionada = Me.fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
             End If
@@ -265,7 +265,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fechaLimite_fh_bus.FechaSeleccionada = Me.fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
             End If
@@ -296,7 +296,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fechaCierre_ff.FechaSeleccionada = Me.fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaCierre_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaCierre_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
             End If
@@ -313,7 +313,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
                 lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
                 lBus_FechaFin_end &= " 23:59"
-                Me.fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(lBus_FechaFin_end)
+                Me.fec_fechaCierre_ff_bus.FechaSeleccionada = Me.fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaCierre_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaCierre_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
             End If
