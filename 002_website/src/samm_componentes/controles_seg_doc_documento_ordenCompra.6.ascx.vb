@@ -508,8 +508,10 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
             If dtt.Rows.Count > 0 Then
                 ' Limits priorities to those linked to the subtype. For example, rows with
                 ' id_prioridadDocumento 2 and 5 give " id in (2,5 )". With no linked rows the
-                ' existing temporary filter is left as it is.
+                ' temporary filter is cleared.
                 bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt, "id_prioridadDocumento", ",") & " )"
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
         End If

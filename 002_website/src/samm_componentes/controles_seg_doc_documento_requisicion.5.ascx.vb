@@ -399,11 +399,12 @@ Partial Public Class controles_seg_doc_documento_requisicion
         ' With no subtype selected (0 or less), priorities are not rebound.
         If bus_subtipoDocumento.ValorSeleccionado > 0 Then
             Dim dtt_prioridadDocumento As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", web.f_str_empresaActual())
-            ' If the subtype has no linked priorities, the previous temporary filter stays in
-            ' place.
+            ' If the subtype has no linked priorities, the temporary filter is cleared.
             If dtt_prioridadDocumento.Rows.Count > 0 Then
                 Dim str_filtro As String = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadDocumento, "id_prioridadDocumento", ",") & " )"
                 bus_prioridadDocumento.a_str_filtroTemporal = str_filtro
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
         End If

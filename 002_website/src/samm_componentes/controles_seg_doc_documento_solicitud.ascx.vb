@@ -220,10 +220,12 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 DirectCast(Page, website.samm_web.FormularioDocumento).s_setPrefijo(bus_subtipoDocumento, txt_prefijo, False, False)
                 If bus_subtipoDocumento.ValorSeleccionado > 0 Then
                     Dim l_dtt_doc_prioridadSubtipoDocumento As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", f_str_empresaActual)
-                    ' With no priorities configured for the subtype, the temporary filter is left
-                    ' as it was, but the list is still rebound.
+                    ' With no priorities configured for the subtype, the temporary filter is
+                    ' cleared, and the list is still rebound.
                     If l_dtt_doc_prioridadSubtipoDocumento.Rows.Count > 0 Then
                         bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(l_dtt_doc_prioridadSubtipoDocumento, "id_prioridadDocumento", ",") & " )"
+                    Else
+                        bus_prioridadDocumento.a_str_filtroTemporal = ""
                     End If
                     bus_prioridadDocumento.s_enlazar()
                 End If

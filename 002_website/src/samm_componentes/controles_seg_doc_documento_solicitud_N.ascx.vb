@@ -114,6 +114,8 @@ Partial Class controles_seg_doc_documento_solicitud_N
             Dim prioridadSubtipo As DataTable = samm_datos.doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, , , website.samm_web.web.f_str_empresaActual)
             If prioridadSubtipo.Rows.Count > 0 Then
                 bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(prioridadSubtipo, "id_prioridadDocumento") & " )"
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
         End If

@@ -1485,7 +1485,7 @@ Partial Class controles_doc_documento_alquiler
 
             Dim dtt_prioridadesSubtipo As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " + bus_subtipoDocumento.ValorSeleccionado.ToString, "", "", web.f_str_empresaActual)
 
-            If dtt_prioridadesSubtipo.Rows.Count > 0 Then bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadesSubtipo, "id_prioridadDocumento", ",") & " )" Else bus_prioridadDocumento.a_str_filtroTemporal = ""
+            bus_prioridadDocumento.a_str_filtroTemporal = If(dtt_prioridadesSubtipo.Rows.Count > 0, " id in (" & Miscelanea.f_str_campoToComas(dtt_prioridadesSubtipo, "id_prioridadDocumento", ",") & " )", "")
             bus_prioridadDocumento.s_enlazar()
         End If
     End Sub

@@ -1429,6 +1429,8 @@ Partial Class controles_seg_doc_documento_traslado
             Dim dttPriodidades As DataTable = capadatos.samm_datos.doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", web.f_str_empresaActual)
             If dttPriodidades.Rows.Count > 0 Then
                 bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(dttPriodidades, "id_prioridadDocumento", ",") & " )"
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
         End If

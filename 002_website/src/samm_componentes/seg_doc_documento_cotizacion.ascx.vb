@@ -160,8 +160,10 @@ Partial Public Class controles_seg_doc_documento_cotizacion
             Dim v_dtt_prioridadDoc As DataTable = doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", web.f_str_empresaActual)
             If v_dtt_prioridadDoc.Rows.Count > 0 Then
                 ' Priorities are narrowed to those linked to the chosen subtype. If none are
-                ' linked, no temporary filter is set here and any earlier one stays.
+                ' linked, the temporary filter is cleared.
                 bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & Miscelanea.f_str_campoToComas(v_dtt_prioridadDoc, "id_prioridadDocumento", ",") & " )"
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
         End If

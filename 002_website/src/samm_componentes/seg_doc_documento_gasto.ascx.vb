@@ -1020,6 +1020,8 @@ Partial Class controles_seg_doc_documento_gasto
                                                                                                                   "", "", samm_web.web.f_str_empresaActual)
             If t_obj_dataTable.Rows.Count > 0 Then
                 bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & samm_logica.Miscelanea.f_str_campoToComas(t_obj_dataTable, "id_prioridadDocumento", ",") & " )"
+            Else
+                bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             bus_prioridadDocumento.s_enlazar()
         End If
