@@ -67,17 +67,17 @@ Partial Class controles_seg_doc_documento_salida
         ' not become an exact match.
         If (txt_documento_numero.Text <> "" And txt_documento_numero_bus.Text <> "") Then
             If (txt_documento_numero.Text <> "" And IsNumeric(txt_documento_numero.Text)) Then
-                str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + Me.txt_documento_numero.Text
+                str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + f_str_numeroBD(Me.txt_documento_numero.Text)
             End If
             If (txt_documento_numero_bus.Text <> "" And IsNumeric(txt_documento_numero_bus.Text)) Then
-                str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + Me.txt_documento_numero_bus.Text
+                str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + f_str_numeroBD(Me.txt_documento_numero_bus.Text)
             End If
         ElseIf (txt_documento_numero.Text <> "" And IsNumeric(txt_documento_numero.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + Me.txt_documento_numero.Text
-            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + Me.txt_documento_numero.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + f_str_numeroBD(Me.txt_documento_numero.Text)
+            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + f_str_numeroBD(Me.txt_documento_numero.Text)
         ElseIf (txt_documento_numero_bus.Text <> "" And IsNumeric(txt_documento_numero_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + Me.txt_documento_numero_bus.Text
-            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + Me.txt_documento_numero_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] >= " + f_str_numeroBD(Me.txt_documento_numero_bus.Text)
+            str_filtro = str_filtro + " and [doc_documento_salida_documento_numero] <= " + f_str_numeroBD(Me.txt_documento_numero_bus.Text)
         End If
         ' When both date fields are filled, they form a range; a second field without a time runs
         ' to 23:59 of its day.
@@ -243,46 +243,46 @@ Partial Class controles_seg_doc_documento_salida
         ' upper limit, and filling only the maximum gives "<=". A value that IsNumeric rejects is
         ' ignored, with no message to the user.
         If (txt_subtotal.Text <> "" And IsNumeric(txt_subtotal.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_subtotal] >= " + Me.txt_subtotal.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_subtotal] >= " + f_str_numeroBD(Me.txt_subtotal.Text)
         End If
         If (txt_subtotal_bus.Text <> "" And IsNumeric(txt_subtotal_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_subtotal] <= " + Me.txt_subtotal_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_subtotal] <= " + f_str_numeroBD(Me.txt_subtotal_bus.Text)
         End If
         If (txt_descuento.Text <> "" And IsNumeric(txt_descuento.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_descuento] >= " + Me.txt_descuento.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_descuento] >= " + f_str_numeroBD(Me.txt_descuento.Text)
         End If
         If (txt_descuento_bus.Text <> "" And IsNumeric(txt_descuento_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_descuento] <= " + Me.txt_descuento_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_descuento] <= " + f_str_numeroBD(Me.txt_descuento_bus.Text)
         End If
         If (txt_iva.Text <> "" And IsNumeric(txt_iva.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_iva] >= " + Me.txt_iva.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_iva] >= " + f_str_numeroBD(Me.txt_iva.Text)
         End If
         If (txt_iva_bus.Text <> "" And IsNumeric(txt_iva_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_iva] <= " + Me.txt_iva_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_iva] <= " + f_str_numeroBD(Me.txt_iva_bus.Text)
         End If
         If (txt_total.Text <> "" And IsNumeric(txt_total.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_total] >= " + Me.txt_total.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_total] >= " + f_str_numeroBD(Me.txt_total.Text)
         End If
         If (txt_total_bus.Text <> "" And IsNumeric(txt_total_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_total] <= " + Me.txt_total_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_total] <= " + f_str_numeroBD(Me.txt_total_bus.Text)
         End If
         If (txt_costo.Text <> "" And IsNumeric(txt_costo.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_costo] >= " + Me.txt_costo.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_costo] >= " + f_str_numeroBD(Me.txt_costo.Text)
         End If
         If (txt_costo_bus.Text <> "" And IsNumeric(txt_costo_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_costo] <= " + Me.txt_costo_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_costo] <= " + f_str_numeroBD(Me.txt_costo_bus.Text)
         End If
         If (txt_rentabilidad.Text <> "" And IsNumeric(txt_rentabilidad.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_rentabilidad] >= " + Me.txt_rentabilidad.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_rentabilidad] >= " + f_str_numeroBD(Me.txt_rentabilidad.Text)
         End If
         If (txt_rentabilidad_bus.Text <> "" And IsNumeric(txt_rentabilidad_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_rentabilidad] <= " + Me.txt_rentabilidad_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_rentabilidad] <= " + f_str_numeroBD(Me.txt_rentabilidad_bus.Text)
         End If
         If (txt_trm.Text <> "" And IsNumeric(txt_trm.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_trm] >= " + Me.txt_trm.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_trm] >= " + f_str_numeroBD(Me.txt_trm.Text)
         End If
         If (txt_trm_bus.Text <> "" And IsNumeric(txt_trm_bus.Text)) Then
-            str_filtro = str_filtro + " and [doc_documento_salida_trm] <= " + Me.txt_trm_bus.Text
+            str_filtro = str_filtro + " and [doc_documento_salida_trm] <= " + f_str_numeroBD(Me.txt_trm_bus.Text)
         End If
         ' Lookup criteria are combined with "and". Every selected lookup must match, so the result
         ' narrows with each selection.
@@ -344,6 +344,14 @@ Partial Class controles_seg_doc_documento_salida
             End If
         Next
         Return String.Join(",", lst_ids)
+    End Function
+
+    ''' <summary>
+    ''' Reads a number typed in the current culture and writes it with the invariant culture,
+    ''' so it can go into the filter as a numeric literal.
+    ''' </summary>
+    Private Shared Function f_str_numeroBD(ByVal str_valor As String) As String
+        Return CDbl(str_valor).ToString("R", CultureInfo.InvariantCulture)
     End Function
 
 End Class
