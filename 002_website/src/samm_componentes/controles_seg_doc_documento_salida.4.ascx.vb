@@ -438,7 +438,7 @@ Partial Class controles_seg_doc_documento_salida
         f.s_setPrefijo(bus_subtipoDocumento, txt_prefijo, False, False)
 
         ' Only a real subtype narrows the priorities. If the subtype has no priority rows, the
-        ' temporary filter is not touched and keeps whatever it held. For example, rows with
+        ' temporary filter is cleared. For example, rows with
         ' id_prioridadDocumento 2 and 5 give the filter " id in (2,5 )".
         If bus_subtipoDocumento.ValorSeleccionado > 0 Then
             Dim dtt As DataTable = capadatos.samm_datos.doc_prioridadSubtipoDocumento.f_dttdoc_prioridadSubtipoDocumentos("id_subtipoDocumento = " & bus_subtipoDocumento.ValorSeleccionado, "", "", samm_web.web.f_str_empresaActual)
@@ -446,6 +446,8 @@ Partial Class controles_seg_doc_documento_salida
 
             If dtt.Rows.Count > 0 Then
                 Me.bus_prioridadDocumento.a_str_filtroTemporal = " id in (" & samm_logica.Miscelanea.f_str_campoToComas(dtt, "id_prioridadDocumento", ",") & " )"
+            Else
+                Me.bus_prioridadDocumento.a_str_filtroTemporal = ""
             End If
             Me.bus_prioridadDocumento.s_enlazar()
         End If
