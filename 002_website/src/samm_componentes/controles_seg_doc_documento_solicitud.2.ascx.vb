@@ -160,7 +160,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 fec_fechaLimite_fh.FechaSeleccionada = Documento.f_dat_fechaLimite(bus_prioridadDocumento.ValorSeleccionado, IIf(fec_fecha_fh.FechaSeleccionada <> #1/1/1900# And fec_fecha_fh.FechaSeleccionada <> Nothing, fec_fecha_fh.FechaSeleccionada, web.f_dta_fechaConfigurada), New equ_equipo(-1))
                 ' The copy keeps the date the deadline was computed from, and its textbox ID is
                 ' passed to recalcularFechaLimite with the start and deadline boxes.
-                fec_fecha_fhCopia.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada
+                fec_fecha_fhCopia.FechaSeleccionada = IIf(fec_fecha_fh.FechaSeleccionada <> #1/1/1900# And fec_fecha_fh.FechaSeleccionada <> Nothing, fec_fecha_fh.FechaSeleccionada, web.f_dta_fechaConfigurada)
                 ' Each date control must contain a TextBox named "txt_fecha"; otherwise
                 ' FindControl returns Nothing and setting the attribute throws.
                 CType(fec_fecha_fh.FindControl("txt_fecha"), TextBox).Attributes("onchange") = "javascript:recalcularFechaLimite('" & CType(fec_fecha_fh.FindControl("txt_fecha"), TextBox).ClientID & "','" & CType(fec_fechaLimite_fh.FindControl("txt_fecha"), TextBox).ClientID & "','" & CType(fec_fecha_fhCopia.FindControl("txt_fecha"), TextBox).ClientID & "')"
@@ -237,7 +237,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
                 ' removes every occurrence, not only the last one.
                 bus_subtipoDocumento.a_str_onClientDropChange = bus_subtipoDocumento.a_str_onClientDropChange.Replace("return", "").Replace("false;", "") + ";"
             End If
-            bus_subtipoDocumento.a_str_onClientDropChange += "s_actualizarDocumento('" & drp_subtipo.ClientID & "','" & Miscelanea.f_str_campoToComas(dtt_subtipoDocumento, "id", ",") & "','" & Me.txt_solicitante.ClientID & "','" & Me.txt_cargo.ClientID & "','" & Me.txt_email.ClientID & "','" & str_nombre & "','" & str_cargo & "','" & str_email & "');"
+            bus_subtipoDocumento.a_str_onClientDropChange += "s_actualizarDocumento('" & drp_subtipo.ClientID & "','" & Miscelanea.f_str_campoToComas(dtt_subtipoDocumento, "id", ",") & "','" & Me.txt_solicitante.ClientID & "','" & Me.txt_cargo.ClientID & "','" & Me.txt_email.ClientID & "','" & HttpUtility.JavaScriptStringEncode(str_nombre) & "','" & HttpUtility.JavaScriptStringEncode(str_cargo) & "','" & HttpUtility.JavaScriptStringEncode(str_email) & "');"
             If Me.a_int_idRegistroSeleccionado = 0 Then
                 bus_subtipoDocumento.a_bol_postBack = True
             Else
