@@ -395,6 +395,7 @@ Inherits formularioASCX
                     ' s_enlazar reads. Otherwise the draft cannot be found when the form opens
                     ' again.
                     str_mensaje = New Serializador().f_str_serializar(Current.Server.MapPath("../../archivos/temp/"), Request.RawUrl.Substring(Request.RawUrl.IndexOf("doc_"), Request.RawUrl.IndexOf(".aspx") - Request.RawUrl.IndexOf("doc_")) & "_" & web.f_int_usuarioActual(), doc_documento_solicitud)
+                    If str_mensaje = "" Then Return
                 Else
                     a_str_argumento = ""
                     ' The provider is assigned before the insert so that it is stored with the new
@@ -403,6 +404,7 @@ Inherits formularioASCX
                     str_mensaje = doc_documento_solicitud.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
                 End If
                 If str_mensaje = "" Then
+                    intDocNumero_funcionesVB = doc_documento_solicitud.a_int_documento_numero
                     txt_documento_numero.Text = intDocNumero_funcionesVB
                     doc_documento_solicitud.a_int_id_equipo = bus_equipo.ValorSeleccionado
                     For Each dr_config As DataRow In dtt_config.Rows
