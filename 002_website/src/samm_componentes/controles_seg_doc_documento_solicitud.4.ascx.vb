@@ -317,7 +317,7 @@ Namespace samm_componentes
                         End If
                         ' The label is written only at this point, when the walk reaches the
                         ' top-level branch. Levels collected before that exist only in ss.
-                        lbl_patch.Text = "/" & ss
+                        lbl_patch.Text = ss
                         intpadre = dt.Rows(0).Item("id_sucursal")
                     End If
                 End If
