@@ -295,10 +295,10 @@ Partial Public Class controles_seg_doc_documento_solicitud
             If f_bln_ocultarCampo(dtt_camposSolicitud.Rows(0)("valor"), enu_campos.codigo) = True Then
                 lbl_documento_codigo.Visible = False
                 txt_documento_codigo.Visible = False
+                If lbl_documento_codigo.CssClass = "lblobligatorio" Then txt_documento_codigo.Text = ""
             Else
                 lbl_documento_codigo.Visible = True
                 txt_documento_codigo.Visible = True
-                If lbl_documento_codigo.CssClass = "lblobligatorio" Then txt_documento_codigo.Text = ""
             End If
 
             If f_bln_ocultarCampo(dtt_camposSolicitud.Rows(0)("valor"), enu_campos.contacto) = True Then
