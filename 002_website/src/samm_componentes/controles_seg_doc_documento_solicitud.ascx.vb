@@ -111,9 +111,9 @@ Partial Public Class controles_seg_doc_documento_solicitud
             If l_dtt_sucursales.Rows.Count <= 0 Then
                 l_dtt_sucursales = f_dttter_contacto_sucursales(" ter_contacto_id_tercero in (select id_tercero from ter_contacto where id_usuario =  " & f_int_usuarioActual() & " ) and active = 1  ", "id_sucursal", "distinct id_sucursal", IIf(f_bol_tablaMultiempresa("ter_sucursal"), f_str_empresaActual(), ""))
             End If
-            ' Two or more branches become the filter, e.g. rows 4 and 7 give "<column> in (4,7)".
-            ' With zero or one, the list is rebuilt from all contacts of the authenticated client.
-            If l_dtt_sucursales.Rows.Count > 1 Then
+            ' One or more branches become the filter, e.g. rows 4 and 7 give "<column> in (4,7)".
+            ' With zero, the list is rebuilt from all contacts of the authenticated client.
+            If l_dtt_sucursales.Rows.Count > 0 Then
                 l_str_filtro = p_str_columna & " in (" + Miscelanea.f_str_campoToComas(l_dtt_sucursales, "id_sucursal", ",") & ")"
             Else
                 Dim l_tercero As Integer = f_int_clienteAutenticado()
