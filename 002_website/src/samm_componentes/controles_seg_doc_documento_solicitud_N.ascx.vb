@@ -76,7 +76,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
                             Dim equ_equipo As New samm_datos.equ_equipo(bus_equipo.ValorSeleccionado, web.f_int_usuarioActual)
                             lbl_horometro.Visible = Equipo.f_bol_manejaHorometro(equ_equipo.a_int_id_catalogo_equipo)
                             txt_horometro.Visible = lbl_horometro.Visible
-                            Dim dbl_horometroanterior As Integer = equ_equipo.a_dbl_horometroActual.ToString
+                            Dim dbl_horometroanterior As Double = equ_equipo.a_dbl_horometroActual
                             Dim dat_fecha As String = equ_equipo.a_dat_ultimaLectura_fh.ToString
                             Dim str_textohorometromodal As String = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "ultimoHorometro").ToString
                             Dim str_siglasfechahorometromodal As String = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "fechaHorometro").ToString
@@ -218,7 +218,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
         End If
         '*************************************************************************************************
 
-        bus_equipo.a_str_filtros = "equ_estadoEquipo_activo=1"
+        bus_equipo.a_str_filtros = If(bus_equipo.a_str_filtros <> "", bus_equipo.a_str_filtros & " and ", "") & "equ_estadoEquipo_activo=1"
         bus_sucursal.a_bol_recursivoTodoelArbol = False
 
         ' Elementos que se ocultan en la solicitud, parametrizables
@@ -685,6 +685,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
     End Sub
     Public Sub s_guardarFormulario()
         Dim str_resultado As String = ""
+        Dim bol_actualizarHorometro As Boolean = False
 
         lbl_mensaje.Text = ""
 
@@ -756,6 +757,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
                                 trazabilidad.a_int_id_sucursal = equ_equipo.a_int_id_sucursal
                                 trazabilidad.a_dat_fecha_ff = fec_fecha_fh.FechaSeleccionada
                                 a_str_uid = objRegistro.f_str_getUid
+                                bol_actualizarHorometro = True
                             Else
                                 lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "horometroInvalido")
                                 Exit Sub
@@ -887,6 +889,9 @@ Partial Class controles_seg_doc_documento_solicitud_N
         Else
             'actualizar
             str_resultado = objRegistro.f_strActualizar()
+            If str_resultado = "" AndAlso bol_actualizarHorometro Then
+                lbl_mensaje.Text = Equipo.f_str_actualizarHorometro(objRegistro.a_int_id_equipo, 0, Double.Parse(txt_horometro.Text), objRegistro.a_dat_fecha_fh, web.f_int_usuarioActual, objRegistro.a_int_id)
+            End If
 
         End If
 
@@ -1208,6 +1213,8 @@ Partial Class controles_seg_doc_documento_solicitud_N
 
         'para visualizacion en pestaña de busqueda buscador
         fec_fechaLimite_fh.a_bol_deshabilitar = False
+        lbl_fechaLimite_fh_busA.Visible = True
+        fec_fechaLimite_fh_bus.Visible = True
 
         txt_prefijo.ReadOnly = False
         rbl_solucionTelefonica.Enabled = True
@@ -1379,7 +1386,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
                         str_patch = "/" & dtt_lbs.Rows(0).Item("sucursal") & str_patch
                     End If
 
-                    lbl_patch.Text = "/" & str_patch
+                    lbl_patch.Text = str_patch
                     int_idSucursal = dtt_lbs.Rows(0).Item("id_sucursal")
                 End If
             End If
