@@ -320,9 +320,9 @@ Partial Public Class controles_seg_doc_estadoTipoDocumento_N
                 m_int_tiempoEjecucion = CInt(txt_tiempoEjecucion.Text)
             End If
             If txt_sp.Text <> "" Then
-                f_str_ajustarSpsIntermedia(a_int_idRegistroSeleccionado, txt_sp.Text, txt_sp_ejecucionfinal.Text, m_int_tiempoEjecucion)
+                m_str_guardar += f_str_ajustarSpsIntermedia(a_int_idRegistroSeleccionado, txt_sp.Text, txt_sp_ejecucionfinal.Text, m_int_tiempoEjecucion)
             Else
-                f_str_ajustarSpsIntermedia(a_int_idRegistroSeleccionado, txt_sp.Text, txt_sp_ejecucionfinal.Text, m_int_tiempoEjecucion)
+                m_str_guardar += f_str_ajustarSpsIntermedia(a_int_idRegistroSeleccionado, txt_sp.Text, txt_sp_ejecucionfinal.Text, m_int_tiempoEjecucion)
             End If
         End If
         ' On success the popup closes itself. With "nx" present, the opener first receives the new
