@@ -264,7 +264,7 @@ Partial Class controles_seg_equ_falla
             End If
         ElseIf (Request.QueryString("f") = "c") Then
             l_str_mensaje = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "causaPadreNoValido")
-        ElseIf (Request.QueryString("f") = "f") Then
+        Else
             l_str_mensaje = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "fallaPadreNoValido")
         End If
         lblMensaje.Text = l_str_mensaje
