@@ -278,7 +278,7 @@ Public Class controles_seg_equ_falla_N
         Else
             If Request.QueryString("f") = "c" Then
                 l_str_mensaje = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "causaPadreNoValido")
-            ElseIf Request.QueryString("f") = "f" Then
+            Else
                 l_str_mensaje = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "fallaPadreNoValido")
             End If
 
