@@ -65,9 +65,9 @@ Partial Class controles_seg_equ_pagoAlquiler_N
 
         s_parametrosURL()
 
-        ' The rental search control is always disabled after initialisation, whether or not a
-        ' record or a preselected rental came in the URL.
-        bus_alquiler.a_bol_deshabilitar = True
+        ' The rental search control is disabled after initialisation only when a record or a
+        ' preselected rental came in the URL.
+        bus_alquiler.a_bol_deshabilitar = (Request.QueryString("id") <> "" OrElse Request.QueryString("alq") <> "")
 
     End Sub
 
@@ -170,13 +170,13 @@ Partial Class controles_seg_equ_pagoAlquiler_N
         If (p_int_idRegistro > 0) Then
             Dim l_equ_pagoAlquiler As New equ_pagoAlquiler(p_int_idRegistro, web.f_int_usuarioActual())
 
-            ' 1900-01-01 stands for "no invoice date". With that value, the amount to collect, the
-            ' invoiced amount, the invoice number and the invoice date are locked. With a real
-            ' date, the amount to collect stays editable.
+            ' 1900-01-01 stands for "no invoice date". With a real date, the amount to collect, the
+            ' invoiced amount, the invoice number and the invoice date are locked. With that
+            ' value, the amount to collect stays editable.
             If l_equ_pagoAlquiler.a_dat_fecha_factura_ff = New Date(1900, 1, 1) Then
-                s_controlesDespuesDeFacturar()
-            Else
                 s_controlesAntesDeFacturar()
+            Else
+                s_controlesDespuesDeFacturar()
             End If
 
             Me.a_int_idRegistroSeleccionado = p_int_idRegistro
@@ -344,13 +344,13 @@ Partial Class controles_seg_equ_pagoAlquiler_N
 
         If fec_fechaEsperadaPago_ff.Texto <> "" Then
             ' Style 103 reads dd/mm/yyyy, matching the format string, so the day/month order does
-            ' not depend on the server language. The time of day is dropped, so each bound is
+            ' not depend on the server language. The time of day is dropped, so the lower bound is
             ' midnight of the chosen day.
             l_str_filtro = l_str_filtro & " and [fechaEsperadaPago_ff] >= convert(smalldatetime, '" & Format(fec_fechaEsperadaPago_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
 
         If fec_fechaEsperadaPago_ff_bus.Texto <> "" Then
-            l_str_filtro = l_str_filtro & " and [fechaEsperadaPago_ff] <= convert(smalldatetime, '" & Format(fec_fechaEsperadaPago_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            l_str_filtro = l_str_filtro & " and [fechaEsperadaPago_ff] < convert(smalldatetime, '" & Format(DateAdd(DateInterval.Day, 1, fec_fechaEsperadaPago_ff_bus.FechaSeleccionada), "dd/MM/yyyy") & "',103)"
         End If
 
         If fec_fecha_factura_ff.Texto <> "" Then
@@ -358,7 +358,7 @@ Partial Class controles_seg_equ_pagoAlquiler_N
         End If
 
         If fec_fecha_factura_ff_bus.Texto <> "" Then
-            l_str_filtro = l_str_filtro & " and [fecha_factura_ff] <= convert(smalldatetime, '" & Format(fec_fecha_factura_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            l_str_filtro = l_str_filtro & " and [fecha_factura_ff] < convert(smalldatetime, '" & Format(DateAdd(DateInterval.Day, 1, fec_fecha_factura_ff_bus.FechaSeleccionada), "dd/MM/yyyy") & "',103)"
         End If
 
         Return l_str_filtro
