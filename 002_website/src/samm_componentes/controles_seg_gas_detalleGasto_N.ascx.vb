@@ -445,9 +445,9 @@ Public Class controles_seg_gas_detalleGasto_N
     ' Devuelve el numero escrito listo para el filtro, o NULL si no es un numero
     Private Function f_str_numeroFiltro(ByVal p_str_valor As String) As String
         Dim dbl_valor As Double
-        ' Parsed with invariant culture and no thousands grouping. For example "12.5" gives 12.5,
-        ' while "12,5" gives "NULL".
-        If Double.TryParse(p_str_valor, NumberStyles.Float, CultureInfo.InvariantCulture, dbl_valor) Then
+        ' Parsed with the current culture and its thousands grouping, as the input filter allows.
+        ' The number is then written with invariant culture for the SQL text.
+        If Double.TryParse(p_str_valor, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.CurrentCulture, dbl_valor) Then
             Return dbl_valor.ToString(CultureInfo.InvariantCulture)
         End If
         Return "NULL"
