@@ -149,11 +149,11 @@ Partial Class controles_seg_gen_impuesto_N
         End If
 
         If txt_valor.Text <> "" And IsNumeric(txt_valor.Text) Then
-            l_str_filtro = l_str_filtro + " and [valor] >= " & txt_valor.Text
+            l_str_filtro = l_str_filtro + " and [valor] >= " & CDbl(txt_valor.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         If txt_valor_bus.Text <> "" And IsNumeric(txt_valor_bus.Text) Then
-            l_str_filtro = l_str_filtro + " and [valor] <= " & txt_valor_bus.Text
+            l_str_filtro = l_str_filtro + " and [valor] <= " & CDbl(txt_valor_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
 
@@ -185,6 +185,9 @@ Partial Class controles_seg_gen_impuesto_N
         txt_impuesto_codigo.Attributes("onfocus") = ""
         txt_valor.Attributes("onclick") = ""
         txt_valor.Attributes("onfocus") = ""
+        If ftb_valor.ValidChars = "," Then
+            txt_valor.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+        End If
     End Sub
 
 

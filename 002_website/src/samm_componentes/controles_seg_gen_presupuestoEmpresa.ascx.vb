@@ -229,9 +229,9 @@ Partial Class controles_seg_gen_presupuestoEmpresa
         txt_Valor.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.gen_presupuestoempresa_valor & "')"
         txt_Valor.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.gen_presupuestoempresa_valor & "')"
         txt_Valor.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        ' For cultures that use a comma, this replaces the onkeypress handler set in
-        ' s_inicializarControles.
-        txt_Valor.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        ' For cultures that use a comma, the onkeypress handler set in s_inicializarControles is
+        ' kept alongside.
+        txt_Valor.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_Valor.ValidChars = ",", " pulsaNumero(event,this.id);", "")
     End Sub
 
     ''' <summary>

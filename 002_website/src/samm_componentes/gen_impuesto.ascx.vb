@@ -244,8 +244,8 @@ Partial Class controles_seg_gen_impuesto
         txt_valor.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.gen_impuesto_valor & "')"
         txt_valor.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.gen_impuesto_valor & "')"
         txt_valor.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        ' This replaces any onkeypress handler set on txt_valor in s_inicializarControles.
-        txt_valor.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        ' The onkeypress handler set on txt_valor in s_inicializarControles is kept alongside.
+        txt_valor.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_valor.ValidChars = ",", " pulsaNumero(event,this.id);", "")
 
     End Sub
 
