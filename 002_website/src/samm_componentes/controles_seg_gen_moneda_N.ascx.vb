@@ -146,9 +146,9 @@ Public Class controles_seg_gen_moneda_N
             txt_moneda.Text = lgc_usuario.a_str_moneda
             txt_moneda_codigo.Text = lgc_usuario.a_str_moneda_codigo
             txt_abreviatura.Text = lgc_usuario.a_str_abreviatura
-            ' "{0:F}" uses the current culture and two decimals, so 1.23456 shows as "1.23", or
-            ' "1,23" under a comma culture.
-            txt_cambio.Text = String.Format("{0:F}", lgc_usuario.a_dbl_cambio)
+            ' ToString() uses the current culture and keeps every decimal, so 1.23456 shows as
+            ' "1.23456", or "1,23456" under a comma culture.
+            txt_cambio.Text = lgc_usuario.a_dbl_cambio.ToString()
 
             'establesco los permisos de escritura o solo lectura para que si pueda guardar o no
             If m_bol_registroEditable Then 'tiene permisos de editar el registro
@@ -240,7 +240,7 @@ Public Class controles_seg_gen_moneda_N
 
         txt_moneda.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.gen_moneda_moneda + "')"
         txt_moneda.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.gen_moneda_moneda + "')"
-        ' For txt_cambio this replaces the onkeypress handler set in s_inicializarControles.
+        ' For txt_cambio the onkeypress handler set in s_inicializarControles is kept alongside.
         txt_moneda.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_moneda.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
 
@@ -257,7 +257,7 @@ Public Class controles_seg_gen_moneda_N
         txt_cambio.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.gen_moneda_cambio + "')"
         txt_cambio.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" + Resources.res_campoAyuda.gen_moneda_cambio + "')"
         txt_cambio.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_cambio.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_cambio.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" + If(CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = ",", "pulsaNumero(event,this.id);", "")
 
     End Sub
 

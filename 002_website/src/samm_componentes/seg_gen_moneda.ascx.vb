@@ -159,9 +159,9 @@ Partial Class controles_seg_gen_moneda
             Me.txt_moneda.Text = l_gen_moneda.a_str_moneda
             Me.txt_moneda_codigo.Text = l_gen_moneda.a_str_moneda_codigo
             Me.txt_abreviatura.Text = l_gen_moneda.a_str_abreviatura
-            ' "{0:F}" shows two decimals in the current culture, e.g. a stored 0.123456 shows as
-            ' "0.12".
-            Me.txt_cambio.Text = String.Format("{0:F}", l_gen_moneda.a_dbl_cambio)
+            ' ToString() uses the current culture and keeps every decimal, e.g. a stored 0.123456
+            ' shows as "0,123456" under a comma culture.
+            Me.txt_cambio.Text = l_gen_moneda.a_dbl_cambio.ToString()
 
             ' A non-editable record, or one without edit permission, is shown in consulta state.
             If m_bol_registroEditable Then
@@ -269,8 +269,8 @@ Partial Class controles_seg_gen_moneda
         txt_cambio.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.gen_moneda_cambio & "')"
         txt_cambio.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.gen_moneda_cambio & "')"
         txt_cambio.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        ' This replaces the pulsaNumero keypress handler set in s_inicializarControles.
-        txt_cambio.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        ' The pulsaNumero keypress handler set in s_inicializarControles is kept alongside.
+        txt_cambio.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_cambio.ValidChars = ",", " pulsaNumero(event,this.id);", "")
     End Sub
 
     ''' <summary>
