@@ -477,7 +477,7 @@ Partial Class controles_seg_gen_presupuestoEmpresa
             ' 20/03/2024–15/04/2024 (second) or 05/03/2024–20/03/2024 (third).
             Dim v_dta_datos As DataTable = capadatos.samm_datos.gen_presupuestoEmpresa.f_dttgen_presupuestoEmpresas("id<>" & a_int_idRegistroSeleccionado & " and id_empresa=" & a_int_idEmpresaSeleccionada & " and ((fechaFin_ff>" & v_str_fechaFin_ff & " and fechaInicio_ff<" & v_str_fechaFin_ff & ")" &
                             " or(fechaFin_ff>" & v_str_fechaInicio_ff & " and fechaInicio_ff<" & v_str_fechaInicio_ff & ")" &
-                            " or (fechaInicio_ff>" & v_str_fechaFin_ff & " and fechaFin_ff<" & v_str_fechaInicio_ff & "))", "", "id", v_gen_empresa.a_str_codigo)
+                            " or (fechaInicio_ff>=" & v_str_fechaFin_ff & " and fechaFin_ff<=" & v_str_fechaInicio_ff & "))", "", "id", v_gen_empresa.a_str_codigo)
             If v_dta_datos.Rows.Count > 0 Then
                 lbl_mensaje.Text = Resources.res_mensajes.rangosCruzados
                 Return False
