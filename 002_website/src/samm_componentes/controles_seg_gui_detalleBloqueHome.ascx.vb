@@ -267,7 +267,9 @@ Partial Public Class controles_seg_gui_detalleBloqueHome
         ' estrategiaFecha is copied to the object only when tipoCampo is 5. For that type, only 4,
         ' 3 and 0 are accepted. Any other value sets the error text that blocks the save.
         If txt_tipoCampo.Text <> "" AndAlso txt_tipoCampo.Text = 5 Then ' Campo Fecha
-            If txt_estrategiaFecha.Text = 4 Then ' Opcion rango de fechas
+            If txt_estrategiaFecha.Text = "" Then
+                lbl_mensaje_estrategia.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "estrategiaError")
+            ElseIf txt_estrategiaFecha.Text = 4 Then ' Opcion rango de fechas
                 If txt_estrategiaFecha.Text <> "" Then obj_detalleBloqueHome.a_int_estrategiaFecha = CInt(txt_estrategiaFecha.Text)
             ElseIf txt_estrategiaFecha.Text = 3 Then 'Opcion Intervalo de Fechas
                 If txt_estrategiaFecha.Text <> "" Then obj_detalleBloqueHome.a_int_estrategiaFecha = CInt(txt_estrategiaFecha.Text)
@@ -438,16 +440,16 @@ Partial Public Class controles_seg_gui_detalleBloqueHome
         txt_orden.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
 
         txt_tipoBloqueHome.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_tipobloquehome") & "')")
-        txt_tipoBloqueHome.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_tipobloquehome ") & "')")
+        txt_tipoBloqueHome.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_tipobloquehome") & "')")
         txt_tipoBloqueHome.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
         txt_tipoBloqueHome.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
 
         txt_estrategiaFecha.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_estrategiafecha") & "')")
-        txt_estrategiaFecha.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_estrategiafecha ") & "')")
+        txt_estrategiaFecha.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_estrategiafecha") & "')")
         txt_estrategiaFecha.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
         txt_estrategiaFecha.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
 
-        txt_itemsTab.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_itemstab ") & "')")
+        txt_itemsTab.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_itemstab") & "')")
         txt_itemsTab.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gui_detallebloquehome_itemstab") & "')")
         txt_itemsTab.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
         txt_itemsTab.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
