@@ -175,6 +175,7 @@ Partial Class controles_seg_gui_funcionalidad
         txt_toolTip.Texto = ""
         ' Nothing clears the radio selection.
         rbl_esMenu.SelectedValue = Nothing
+        rdl_esmvc.SelectedValue = Nothing
         txt_nombreControl.Text = ""
         txt_nombreComando.Text = ""
         txt_orden.Text = ""
