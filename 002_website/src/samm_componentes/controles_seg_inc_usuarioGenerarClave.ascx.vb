@@ -9,9 +9,11 @@ Partial Public Class controles_seg_inc_usuarioGenerarClave
     Inherits Componente
 
     Protected Sub btn_guardar_Click(sender As Object, e As ImageClickEventArgs) Handles btn_guardar.Click
-        If txt_contraseña.Text = txt_confirmarContraseña.Text Then
+        If Not (rfvContrasena.IsValid And rfvConfirmar.IsValid) Then
+            lblMensaje.Text = Resources.res_mensajes.contraseñaVacia
+        ElseIf txt_contraseña.Text = txt_confirmarContraseña.Text Then
             s_guardar(txt_contraseña.Text)
-            If lblMensaje.Text = "" Then
+            If lblMensaje.Text = "" And revContrasenaSegura.IsValid Then
                 lblMensaje.Text = Resources.res_mensajes.actualizacionSatisfactoria
             End If
         Else
@@ -23,7 +25,9 @@ Partial Public Class controles_seg_inc_usuarioGenerarClave
 
         Dim l_str_claveCreada As String = Seguridad.f_str_GenerarClave(7)
         s_guardar(l_str_claveCreada, l_bus_usuario)
-        s_crearMensage(l_bus_usuario, l_str_claveCreada)
+        If l_bus_usuario IsNot Nothing Then
+            s_crearMensage(l_bus_usuario, l_str_claveCreada)
+        End If
 
         If lblMensaje.Text = "" And revContrasenaSegura.IsValid Then
             lblMensaje.Text = Resources.res_metadata.seg_usuario_clave & ": " & l_str_claveCreada
@@ -31,7 +35,8 @@ Partial Public Class controles_seg_inc_usuarioGenerarClave
     End Sub
 
     Private Sub s_inicializarControles()
-        If seg_usuario.f_dttseg_usuarios("id=" & a_int_idRegistro, , , web.f_str_empresaActual).Rows(0).Item("id_perfil") = 1 And web.f_int_usuarioActual <> a_int_idRegistro Then
+        Dim l_dtt_usuario As DataTable = seg_usuario.f_dttseg_usuarios("id=" & a_int_idRegistro, , , web.f_str_empresaActual)
+        If l_dtt_usuario.Rows.Count > 0 AndAlso l_dtt_usuario.Rows(0).Item("id_perfil") = 1 And web.f_int_usuarioActual <> a_int_idRegistro Then
 
             txt_contraseña.Enabled = False
             txt_confirmarContraseña.Enabled = False
