@@ -289,13 +289,13 @@ Public Class controles_seg_lic_licencia_N
             str_filtro = str_filtro & " and [fechaInicio_ff] >= convert(smalldatetime, '" & Format(Me.fec_fechaInicio_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If Me.fec_fechaInicio_ff_bus.Texto <> "" Then
-            str_filtro = str_filtro & " and [fechaInicio_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaInicio_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            str_filtro = str_filtro & " and [fechaInicio_ff] < convert(smalldatetime, '" & Format(Me.fec_fechaInicio_ff_bus.FechaSeleccionada.AddDays(1), "dd/MM/yyyy") & "',103)"
         End If
         If Me.fec_fechaFin_ff.Texto <> "" Then
             str_filtro = str_filtro & " and [fechaFin_ff] >= convert(smalldatetime, '" & Format(Me.fec_fechaFin_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If Me.fec_fechaFin_ff_bus.Texto <> "" Then
-            str_filtro = str_filtro & " and [fechaFin_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaFin_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            str_filtro = str_filtro & " and [fechaFin_ff] < convert(smalldatetime, '" & Format(Me.fec_fechaFin_ff_bus.FechaSeleccionada.AddDays(1), "dd/MM/yyyy") & "',103)"
         End If
         ' Only a picked third party filters the list; -1 means no selection.
         If Me.bus_tercero.ValorSeleccionado <> -1 Then

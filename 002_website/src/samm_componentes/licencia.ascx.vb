@@ -245,11 +245,11 @@ Partial Public Class controles_seg_lic_licencia
         If Me.txt_clave.Text <> "" Then lstr_retorno += " and [clave] like '%" & Replace(Me.txt_clave.Text, "'", "''") & "%'"
         ' The main date control is the inclusive lower bound and its _bus twin is the inclusive
         ' upper bound. Dates are written as dd/MM/yyyy and converted with style 103, which reads
-        ' them day first. The time part is dropped, so each bound is midnight of its day.
+        ' them day first. The upper bound is midnight of the next day, so its whole day is in.
         If (Me.fec_fechaInicio_ff.Texto <> "") Then lstr_retorno += " and [fechaInicio_ff] >= convert(smalldatetime, '" & Format(Me.fec_fechaInicio_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
-        If (Me.fec_fechaInicio_ff_bus.Texto <> "") Then lstr_retorno += " and [fechaInicio_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaInicio_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+        If (Me.fec_fechaInicio_ff_bus.Texto <> "") Then lstr_retorno += " and [fechaInicio_ff] < convert(smalldatetime, '" & Format(Me.fec_fechaInicio_ff_bus.FechaSeleccionada.AddDays(1), "dd/MM/yyyy") & "',103)"
         If (Me.fec_fechaFin_ff.Texto <> "") Then lstr_retorno += " and [fechaFin_ff] >= convert(smalldatetime, '" & Format(Me.fec_fechaFin_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
-        If (Me.fec_fechaFin_ff_bus.Texto <> "") Then lstr_retorno += " and [fechaFin_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaFin_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+        If (Me.fec_fechaFin_ff_bus.Texto <> "") Then lstr_retorno += " and [fechaFin_ff] < convert(smalldatetime, '" & Format(Me.fec_fechaFin_ff_bus.FechaSeleccionada.AddDays(1), "dd/MM/yyyy") & "',103)"
         ' -1 means nothing is selected in the lookup, so that column is not filtered.
         If Me.bus_tercero.ValorSeleccionado <> -1 Then lstr_retorno += " and [id_tercero] =" & Me.bus_tercero.ValorSeleccionado
         If Me.bus_catalogo.ValorSeleccionado <> -1 Then lstr_retorno += " and [id_catalogo] =" & Me.bus_catalogo.ValorSeleccionado
