@@ -287,6 +287,8 @@ Partial Class controles_seg_ort_motivoCancelacion
             If (p_dtt_Motivos.Rows.Count > 0) Then
                 ' For example, linked reasons 7 and 12 add " and id in (7,12)".
                 p_str_filtro += " and id in (" + Miscelanea.f_str_campoToComas(p_dtt_Motivos, "id_motivoCancelacion", ",") + ")"
+            Else
+                p_str_filtro += " and 1=0"
             End If
         End If
 
