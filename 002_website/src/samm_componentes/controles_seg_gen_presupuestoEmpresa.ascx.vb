@@ -149,9 +149,9 @@ Partial Class controles_seg_gen_presupuestoEmpresa
 
             ' Runs after f_strInsertar, which sets a_int_id, so the intermediate-table rows of the
             ' source record get linked to the new id.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplica Then
+            If v_str_error = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplica Then
                 'Si hay tablas intermedias se vinculan al nuevo registro
-                samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_presupuestoEmpresa", a_int_idRegistroDuplicar, p_gen_presupuestoEmpresa.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_presupuestoEmpresa"), web.f_str_licencia(True))
+                v_str_error = samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_presupuestoEmpresa", a_int_idRegistroDuplicar, p_gen_presupuestoEmpresa.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_presupuestoEmpresa"), web.f_str_licencia(True))
             End If
         Else 'Estamos actualizando un registro existente
             If Not f_bol_verificarCrucePeriodos(p_gen_presupuestoEmpresa) Then

@@ -232,8 +232,8 @@ Partial Class controles_seg_rep_indicador
             str_mensaje = registro.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
             ' The copy needs registro.a_int_id, which exists only after the insert above. It
             ' copies the related rows from a_int_idRegistroDuplicar to the new record.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar_Registro Then
-                samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("rep_indicador",
+            If str_mensaje = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar_Registro Then
+                str_mensaje = samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("rep_indicador",
                                                                            a_int_idRegistroDuplicar,
                                                                            registro.a_int_id,
                                                                            samm_web.web.f_int_usuarioActual,

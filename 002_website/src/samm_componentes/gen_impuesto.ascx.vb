@@ -181,8 +181,8 @@ Partial Class controles_seg_gen_impuesto
 
             ' Runs after the insert because it needs the new a_int_id to copy the intermediate
             ' rows from a_int_idRegistroDuplicar.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicarRegistro Then
-              samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_impuesto", a_int_idRegistroDuplicar, ent_gen_impuesto.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("gen_impuesto"), samm_web.web.f_str_licencia(True))
+            If str_resultadoOperacion = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicarRegistro Then
+              str_resultadoOperacion = samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_impuesto", a_int_idRegistroDuplicar, ent_gen_impuesto.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("gen_impuesto"), samm_web.web.f_str_licencia(True))
             End If
 
         Else

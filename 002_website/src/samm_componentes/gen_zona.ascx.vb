@@ -189,7 +189,7 @@ Namespace samm_componentes
                 l_str_mensaje = obj_zona.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
 
                 'Si es duplicar, duplicar intermedias
-                If Me.a_enu_estadoFormulario = 3 Then Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_zona", Me.a_int_idRegistroDuplicar, obj_zona.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_zona"), web.f_str_licencia(True))
+                If l_str_mensaje = "" AndAlso Me.a_enu_estadoFormulario = 3 Then l_str_mensaje = Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_zona", Me.a_int_idRegistroDuplicar, obj_zona.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_zona"), web.f_str_licencia(True))
             Else
                 'Actualizar
                 l_str_mensaje = obj_zona.f_strActualizar(Nothing)
