@@ -163,7 +163,7 @@ Partial Class controles_seg_ter_contacto
     End Sub
 
     ''' <summary>
-    ''' rbl_accesoActivo is not reset here and keeps its current selection.
+    ''' rbl_accesoActivo is reset here and keeps no selection.
     ''' </summary>
     Public Overrides Sub s_limpiarControles()
 
@@ -178,6 +178,7 @@ Partial Class controles_seg_ter_contacto
         txt_Direccion.Text = ""
         txt_telefonoMovil.Text = ""
         txt_contacto_cargo.Text = ""
+        rbl_accesoActivo.ClearSelection()
     End Sub
 
 

@@ -255,8 +255,8 @@ Public Class controles_seg_ter_contacto_N
         End If
         If Me.a_enu_estadoFormulario = enu_estadoFormulario.buscando Then
 
-            ' Entering search clears every field, including those prefilled from the query string.
-            ' The access radio list is not cleared.
+            ' Entering search clears every field, including those prefilled from the query string
+            ' and the access radio list.
             s_limpiarControles()
 
             Me.s_mostrarControlesBusqueda()
@@ -306,7 +306,7 @@ Public Class controles_seg_ter_contacto_N
     ''' </summary>
     ''' <remarks></remarks>
     Public Overrides Sub s_limpiarControles()
-        ' rbl_accesoActivo is not reset here, so its selection survives a clear.
+        ' rbl_accesoActivo is reset here too.
         txt_contacto.Text = ""
         txt_contacto_codigo.Text = ""
         bus_tercero.s_limpiar()
@@ -318,6 +318,7 @@ Public Class controles_seg_ter_contacto_N
         txt_Direccion.Text = ""
         txt_telefonoMovil.Text = ""
         txt_contacto_cargo.Text = ""
+        rbl_accesoActivo.ClearSelection()
     End Sub
 
     ''' <summary>
