@@ -232,13 +232,12 @@ Partial Class controles_ter_inc_contactosSucursal
         ' can be used at once.
         If l_dtt_contacto.Rows.Count = 1 Then
             grv_contacto.SelectedIndex = 0
-            s_eleccionarcaontacto()
             a_int_idContacto = CInt(l_dtt_contacto.Rows(0)("id_contacto"))
+            s_eleccionarcaontacto()
         End If
     End Sub
 
     Private Sub s_enlazarBusContactos(ByVal p_int_idTercero As Integer)
-        CType(btn_nuevoUsuario, WebControls.ImageButton).Enabled = False
         ' The search offers contacts of the same third party that have no user or a user with
         ' seg_usuario_id_perfil=3, and that are not already actively linked to this branch. This
         ' keeps a contact from being linked twice.
