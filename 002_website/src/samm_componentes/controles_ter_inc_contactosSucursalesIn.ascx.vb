@@ -33,6 +33,9 @@ Partial Class controles_ter_inc_contactosSucursalesIn
             ' id is used to leave the search empty.
             Me.bus_contactos.a_str_filtros = "id_usuario= -1"
         End If
+        Me.bus_contactos.a_str_filtros &= " and id not in (select id_contacto from ter_contacto_sucursal where active=1 and id_sucursal=" & Me.a_int_idRegistro & ")"
+        Me.bus_contactos.ValorSeleccionado = -1
+        Me.bus_contactos.s_enlazar()
     End Sub
 
     Public Overrides Sub s_enlazar(ByVal p_int_idSucursal As Integer)
