@@ -165,6 +165,9 @@ Public Class controles_ter_inc_resumenTercero
         rst.Columns.Add("separador")
         rst.Columns.Add("dato1")
 
+        For Each l_dtr As DataRow In rst.Rows
+            l_dtr("dato1") = l_dtr("dato")
+        Next
 
         Dim grd As WebControls.GridView = dtl.Items(2).FindControl("grd")
         grd.DataSource = rst
