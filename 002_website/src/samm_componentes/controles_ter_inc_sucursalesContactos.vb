@@ -20,6 +20,7 @@ Public Class controles_ter_inc_sucursalesContactos
 #Region "EVENTOS DE RBA"
     Protected Sub s_enlazarNodo(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.TreeNodeEventArgs) Handles trv_sucursales.TreeNodePopulate
         s_crearMasSucursales(e.Node.ChildNodes, e.Node.Value, e.Node)
+        s_enlazarSucursales(a_int_idRegistro)
     End Sub
 
 #End Region
