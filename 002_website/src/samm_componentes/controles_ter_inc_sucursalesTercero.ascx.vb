@@ -204,7 +204,7 @@ Partial Class controles_ter_inc_sucursalesTercero
 
         Dim ldtt_tablaNueva As DataTable = ldttSucursales.Clone
         ' Rows are copied depth-first from the roots, each followed by its children in id order. A
-        ' row whose parent is not in the table is never reached and is left out.
+        ' row whose parent is not in the table is copied as a root.
         Me.s_buscarHijos(ldtt_tablaNueva, ldttSucursales, 0)
 
         ldttSucursales = ldtt_tablaNueva
@@ -250,7 +250,7 @@ Partial Class controles_ter_inc_sucursalesTercero
     Private Sub s_buscarHijos(ByRef p_dtt_tablaNueva As DataTable, ByVal p_dtt_tablaOriginal As DataTable, ByVal p_int_padre As Integer)
         ' se creo un metodo recursivo para escalar cada uno de los hijos del registro
         For Each ldtr_filaViejo As DataRow In p_dtt_tablaOriginal.Rows
-            If ldtr_filaViejo.Item("id_sucursal") = p_int_padre Then
+            If ldtr_filaViejo.Item("id_sucursal") = p_int_padre OrElse (p_int_padre = 0 AndAlso p_dtt_tablaOriginal.Select("id = " & ldtr_filaViejo.Item("id_sucursal")).Length = 0) Then
                 p_dtt_tablaNueva.ImportRow(ldtr_filaViejo)
                 Me.s_buscarHijos(p_dtt_tablaNueva, p_dtt_tablaOriginal, CInt(ldtr_filaViejo.Item("id")))
             End If
