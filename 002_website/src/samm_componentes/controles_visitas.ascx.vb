@@ -15,8 +15,8 @@ Partial Class controles_visitas
             s_inicializarcontroles()
         End If
         ' Dynamic tabs are rebuilt on every request, postbacks included, so their Tab events can
-        ' fire. This also binds the overdue tab each time; a tab or filter click rebinds
-        ' afterwards.
+        ' fire. This also rebinds the last selected tab, overdue at first; a tab or filter click
+        ' rebinds afterwards.
         s_enlazarTabs()
     End Sub
 
@@ -74,7 +74,7 @@ Partial Class controles_visitas
         ' Dropping the "lnk_" prefix turns "lnk_vencida|1" into "vencida|1", the same text as its
         ' CommandArgument.
         tbp.a_str_tabActivo = CStr(lko_vencida.ID).Substring(4, CStr(lko_vencida.ID).Length - 4)
-        s_seleccionTab(lko_vencida.CommandArgument)
+        s_seleccionTab(If(CStr(ViewState("tabActivo")), lko_vencida.CommandArgument))
 
     End Sub
 
@@ -85,6 +85,7 @@ Partial Class controles_visitas
 
     Sub s_seleccionTab(ByVal p_str As String)
         tbp.a_str_tabActivo = p_str
+        ViewState("tabActivo") = p_str
         Dim str_filtro = ""
         ' Only "prox|2" selects upcoming visits. Any other value, "vencida|1" included, shows
         ' overdue ones.
@@ -119,16 +120,16 @@ Partial Class controles_visitas
 
 
         ' Window i runs from the Monday 7*(i+1) days back at 00:00 to the Monday 7*i days back at
-        ' 23:59. The inclusive bound yields p_int_items + 1 windows, newest first.
+        ' 00:00, exclusive. The inclusive bound yields p_int_items + 1 windows, newest first.
         For i As Integer = 0 To p_int_items
             dtr_asdf = dtt_quincenas2.NewRow
             ' Moves to the Monday after p_dat_principal, 2 to 8 days ahead. A Wednesday gets +5, a
             ' Saturday +2 and a Sunday +8.
             dat_fecha2 = p_dat_principal.AddDays(7 - p_dat_principal.DayOfWeek + 1)
             If i = 0 Then
-                str_final = f_dat_fecha(dat_fecha2, 0 - i, 1).ToString & " 23:59"
+                str_final = f_dat_fecha(dat_fecha2, 0 - i, 1).ToString & " 00:00"
             Else
-                str_final = f_dat_fecha(dat_fecha2, 0 - i).ToString & " 23:59"
+                str_final = f_dat_fecha(dat_fecha2, 0 - i).ToString & " 00:00"
             End If
             str_inicio = f_dat_fecha(dat_fecha2, 0 - i - 1) & " 00:00"
             dtr_asdf(p_str_columna) = str_final & " - " & str_inicio
@@ -136,7 +137,7 @@ Partial Class controles_visitas
             Dim str_filtro As String = p_str_columna & ">='" & str_inicio & "' and " & p_str_columna & "<'" & str_final & "'"
 
             dtr_asdf("cantidad") = p_dtv.ToTable.Select(str_filtro).Length
-            ' Reads the start date back out of the label "MM/dd/yyyy 23:59 - MM/dd/yyyy 00:00".
+            ' Reads the start date back out of the label "MM/dd/yyyy 00:00 - MM/dd/yyyy 00:00".
             ' Positions 25, 19 and 22 hold year, month and day of the second date, giving
             ' "yyyyMMdd 00:00:00". Any change to the label layout breaks this.
             dtr_asdf("filtro") = dtr_asdf(p_str_columna).ToString.Substring(25, 4) & dtr_asdf(p_str_columna).ToString.Substring(19, 2) & dtr_asdf(p_str_columna).ToString.Substring(22, 2) & " 00:00:00"
