@@ -57,7 +57,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
         End If
 
         If CType(txt_telefono.Text, String) <> "" Then
-            str_filtro = str_filtro & "and [telefono] like '%" & CType(txt_telefono.Text, String).Replace("'", "''") & "%'"
+            str_filtro = str_filtro & " and [telefono] like '%" & CType(txt_telefono.Text, String).Replace("'", "''") & "%'"
         End If
 
         ' These three inputs expose their value through Texto, not Text, and are checked and read
@@ -310,7 +310,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
         ' also leaves this condition out.
         If bus_usuarioAsignado.ValorSeleccionado > 0 Then
 
-            str_filtro = str_filtro & " and [doc_documento_alquiler_id_usuario_asignado] =" & bus_usuarioAsignado.ValorSeleccionado
+            str_filtro = str_filtro & " and [doc_documento_cotizacion_id_usuario_asignado] =" & bus_usuarioAsignado.ValorSeleccionado
 
         End If
 
