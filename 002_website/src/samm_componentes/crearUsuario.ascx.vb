@@ -123,6 +123,13 @@ Public Class controles_ter_pop_crearUsuario
         drp_perfil.DataTextField = "perfil"
         drp_perfil.DataValueField = "id"
         drp_perfil.DataBind()
+        Dim _obj_contactoPerfil As New ter_contacto(a_int_idRegistro, f_int_usuarioActual())
+        If _obj_contactoPerfil.a_int_id_usuario > 0 Then
+            Dim _str_idPerfil As String = CStr(New seg_usuario(_obj_contactoPerfil.a_int_id_usuario, f_int_usuarioActual()).a_int_id_perfil)
+            If drp_perfil.Items.FindByValue(_str_idPerfil) IsNot Nothing Then
+                drp_perfil.SelectedValue = _str_idPerfil
+            End If
+        End If
     End Sub
     ''' <summary>
     ''' carga los datos existentes del usuario, en poup
@@ -199,6 +206,7 @@ Public Class controles_ter_pop_crearUsuario
             Exit Sub
         ElseIf txt_login.Text.Trim(ChrW(0)) = "" Then
             lblMensaje.Text = Resources.res_mensajes.usuarioVacio
+            Exit Sub
         End If
         If txt_contraseña.Text = txt_confirmarContraseña.Text Then
             '2. Validar si la contraseña y la confirmacion son reuales
@@ -293,10 +301,13 @@ Public Class controles_ter_pop_crearUsuario
                             l_obj_contacto.a_int_id_usuario = l_obj_usuario.a_int_id
                             l_obj_contacto.f_strActualizar(Nothing)
 
-                            If chb_enviarCorreo.Checked Then
+                            If chb_enviarCorreo.Checked AndAlso txt_contraseña.Text.Trim(ChrW(0)) <> "" Then
                                 ' ------------------- ENVIO DE CORREO de creacion, actualizacion o ---------------------------------------
 
+                                lblMensaje.Text = ""
                                 s_crearMensage(l_obj_usuario, txt_contraseña.Text)
+                                lblMensajeAct.Text += lblMensaje.Text
+                                lblMensaje.Text = ""
 
                             End If
 
@@ -310,6 +321,8 @@ Public Class controles_ter_pop_crearUsuario
                 Else
                     lblMensajeAct.Text = Resources.res_mensajes.usuarioNOactivoCorto
                 End If
+            Else
+                lblMensajeAct.Text = Resources.res_mensajes.usuarioNOactivoCorto
             End If
         Else
             'no coinciden las contraseñas
