@@ -70,11 +70,17 @@ Partial Class controles_cat_pop_desagruparRepuesto
                         "existencia",
                         samm_web.web.f_str_empresaActual("cat_catalogo.equipo"))
 
-                    ' Each component must have an active record in the chosen warehouse; if one
-                    ' has none, Rows(0) throws.
-                    row("existencia") = dtt_existencia.Rows(0)("existencia")
+                    ' A component with no active record in the chosen warehouse shows zero stock.
+                    If dtt_existencia.Rows.Count > 0 Then
+                        row("existencia") = dtt_existencia.Rows(0)("existencia")
+                    Else
+                        row("existencia") = 0
+                    End If
                 Next
                 gri_repuestos.DataSource = dtt_datos
+                gri_repuestos.DataBind()
+            Else
+                gri_repuestos.DataSource = Nothing
                 gri_repuestos.DataBind()
             End If
 
