@@ -178,9 +178,10 @@ Namespace samm_componentes
                     Dim l_lbl_documentoSugerido As Label
                     Dim l_str_padres As String = ""
                     Dim l_str_sugerido As String = ""
+                    Dim l_dtr_itemFila As DataRow = t_dtt_items.Select("id=" & m_dtt_tableFinal.Rows(l_int_contador_i)("id").ToString)(0)
 
-                    If t_dtt_items.Rows(l_int_contador_i)("doc_itemDocumento_padre_id_documento") > 0 Then
-                        Dim t_obj_padre As New capadatos.samm_datos.doc_documento(t_dtt_items.Rows(l_int_contador_i)("doc_itemDocumento_padre_id_documento"), web.f_int_usuarioActual)
+                    If l_dtr_itemFila("doc_itemDocumento_padre_id_documento") > 0 Then
+                        Dim t_obj_padre As New capadatos.samm_datos.doc_documento(l_dtr_itemFila("doc_itemDocumento_padre_id_documento"), web.f_int_usuarioActual)
 
                         If t_obj_padre.a_int_id_tipodocumento > 0 Then
                             Dim t_obj_tipoDocumento As New capadatos.samm_datos.doc_tipoDocumento(t_obj_padre.a_int_id_tipodocumento, -1)
@@ -192,11 +193,11 @@ Namespace samm_componentes
                         End If
                     End If
 
-                    If t_dtt_items.Rows(l_int_contador_i)("id_documento") > 0 Then
+                    If l_dtr_itemFila("id_documento") > 0 Then
                         Dim t_dt_documentosugerido As DataTable
                         ' Only the first active pending-document row of the item is used as
                         ' "suggested from".
-                        t_dt_documentosugerido = capadatos.samm_datos.doc_pendienteDocumento_doc_itemDocumento.f_dttdoc_pendienteDocumento_doc_itemDocumentos("active = 1 and id_itemDocumento = " & t_dtt_items.Rows(l_int_contador_i)("id"), "", "", web.f_str_empresaActual)
+                        t_dt_documentosugerido = capadatos.samm_datos.doc_pendienteDocumento_doc_itemDocumento.f_dttdoc_pendienteDocumento_doc_itemDocumentos("active = 1 and id_itemDocumento = " & l_dtr_itemFila("id"), "", "", web.f_str_empresaActual)
 
                         If t_dt_documentosugerido.Rows.Count > 0 Then
                             Dim t_obj_sugeridoDesde As capadatos.samm_datos.doc_documento
@@ -305,21 +306,21 @@ Namespace samm_componentes
                 chbValores.Items.Add(l_item)
             End If
 
-            ' Items(n) addresses positions in the list built above, not item values.
+            ' Items are found by value, matching grid columns value + 1 as hidden in s_permisoVerCostosYValores.
             If l_obj_seguridad.f_bol_tienePermisoItemDocumento(CType(m_obj_documento.a_int_id_tipodocumento, samm_logica.enu_tipoDocumento), "verValores") Then
-                chbValores.Items(2).Attributes.Add("style", "display:block")
-                chbValores.Items(3).Attributes.Add("style", "display:block")
+                chbValores.Items.FindByValue("4").Attributes.Add("style", "display:block")
+                chbValores.Items.FindByValue("5").Attributes.Add("style", "display:block")
             Else
-                chbValores.Items(2).Attributes.Add("style", "display:none")
-                chbValores.Items(3).Attributes.Add("style", "display:none")
+                chbValores.Items.FindByValue("4").Attributes.Add("style", "display:none")
+                chbValores.Items.FindByValue("5").Attributes.Add("style", "display:none")
             End If
 
             If l_obj_seguridad.f_bol_tienePermisoItemDocumento(CType(m_obj_documento.a_int_id_tipodocumento, samm_logica.enu_tipoDocumento), "verCosto") Then
-                chbValores.Items(6).Attributes.Add("style", "display:block")
-                chbValores.Items(7).Attributes.Add("style", "display:block")
+                chbValores.Items.FindByValue("6").Attributes.Add("style", "display:block")
+                chbValores.Items.FindByValue("7").Attributes.Add("style", "display:block")
             Else
-                chbValores.Items(6).Attributes.Add("style", "display:none")
-                chbValores.Items(7).Attributes.Add("style", "display:none")
+                chbValores.Items.FindByValue("6").Attributes.Add("style", "display:none")
+                chbValores.Items.FindByValue("7").Attributes.Add("style", "display:none")
             End If
 
             Dim l_str_url_a_dividir() As String
