@@ -78,12 +78,14 @@ Partial Class controles_doc_pop_busquedaOt
                     Case "3"
                         fechaAva_desde = filaAtributo.FindControl("fec_desde")
                         fechaAva_hasta = filaAtributo.FindControl("fec_hasta")
+                        If fechaAva_desde.Texto <> "" Or fechaAva_hasta.Texto <> "" Then strfiltro &= "or (id_atributo= " & lblid_atributo.Text
                         If fechaAva_desde.Texto <> "" Then
-                            strfiltro &= "or (id_atributo= " & lblid_atributo.Text & " and equipoAtributo>'" & CStr(fechaAva_desde.FechaSeleccionada).Replace("'", "''") & "')"
+                            strfiltro &= " and equipoAtributo>'" & CStr(fechaAva_desde.FechaSeleccionada).Replace("'", "''") & "'"
                         End If
                         If fechaAva_hasta.Texto <> "" Then
-                            strfiltro &= "or (id_atributo= " & lblid_atributo.Text & "and equipoAtributo<'" & CStr(fechaAva_hasta.FechaSeleccionada).Replace("'", "''") & "')"
+                            strfiltro &= " and equipoAtributo<'" & CStr(fechaAva_hasta.FechaSeleccionada).Replace("'", "''") & "'"
                         End If
+                        If fechaAva_desde.Texto <> "" Or fechaAva_hasta.Texto <> "" Then strfiltro &= ")"
                         ' buscar por opciones
                     Case "4", "10", "9"
                         drp = filaAtributo.FindControl("drp")
@@ -93,8 +95,10 @@ Partial Class controles_doc_pop_busquedaOt
                         txtValorDesde = filaAtributo.FindControl("txt_valor_desde")
                         txtValorHasta = filaAtributo.FindControl("txt_valor_hasta")
 
-                        If txtValorDesde.Text <> "" Then strfiltro &= "or (id_atributo= " & lblid_atributo.Text & "and equipoAtributo>'" & txtValorDesde.Text.Replace("'", "''") & "')"
-                        If txtValorHasta.Text <> "" Then strfiltro &= "or (id_atributo= " & lblid_atributo.Text & "and equipoAtributo<'" & txtValorHasta.Text.Replace("'", "''") & "')"
+                        If txtValorDesde.Text <> "" Or txtValorHasta.Text <> "" Then strfiltro &= "or (id_atributo= " & lblid_atributo.Text
+                        If txtValorDesde.Text <> "" Then strfiltro &= " and equipoAtributo>'" & txtValorDesde.Text.Replace("'", "''") & "'"
+                        If txtValorHasta.Text <> "" Then strfiltro &= " and equipoAtributo<'" & txtValorHasta.Text.Replace("'", "''") & "'"
+                        If txtValorDesde.Text <> "" Or txtValorHasta.Text <> "" Then strfiltro &= ")"
                         ' buscar textos
                     Case "1"
                         txt_texto = filaAtributo.FindControl("txt_texto")
@@ -129,12 +133,18 @@ Partial Class controles_doc_pop_busquedaOt
             Dim dttProgramacion_tecnico As DataTable = samm_datos.ort_programacion.f_dttort_programaciones("id_usuario=" & Me.bus_tecnico.ValorSeleccionado & ") group by ([id_documento.ot]", "1", "[id_documento.ot] as id_ot", website.samm_web.web.f_str_empresaActual("doc_documento.ot"))
             If dttProgramacion_tecnico.Rows.Count > 0 Then
                 strfiltroEq &= "and id in (" & Miscelanea.f_str_campoToComas(dttProgramacion_tecnico, "id_ot", ",") & ")"
+            Else
+                strfiltroEq &= "and id=0"
             End If
         End If
 
-        If strEquipos <> "" Then strfiltroEq &= "and id_equipo in (" & strEquipos.Substring(1) & ")"
+        If strEquipos <> "" Then
+            strfiltroEq &= "and id_equipo in (" & strEquipos.Substring(1) & ")"
+        ElseIf strfiltro <> "" Then
+            strfiltroEq &= "and id=0"
+        End If
 
-        MyBase.OnAceptar(New CommandEventArgs("filtroAvanzado", strfiltroEq.Substring(4)))
+        MyBase.OnAceptar(New CommandEventArgs("filtroAvanzado", strfiltroEq.Substring(Math.Min(4, strfiltroEq.Length))))
     End Sub
 
 End Class
