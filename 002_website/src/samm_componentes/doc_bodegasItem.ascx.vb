@@ -75,7 +75,9 @@ Partial Class controles_doc_doc_bodegasItem
             Dim drp_bodega As DropDownList = DirectCast(dtr_dato.FindControl("drp_bodega"), DropDownList)
 
             Dim doc_itemDocumento As New doc_itemDocumento(lbl_id.Text, int_usuario)
-            doc_itemDocumento.a_int_id_bodega = drp_bodega.SelectedValue
+            If drp_bodega.SelectedValue <> "" Then
+                doc_itemDocumento.a_int_id_bodega = drp_bodega.SelectedValue
+            End If
             str_error &= Documento.f_str_guardarItemDocumento(doc_itemDocumento, True, f_str_licencia(True),
                                                         f_str_empresaActual("doc_itemDocumento"), int_usuario, True, 0, "")
         Next
