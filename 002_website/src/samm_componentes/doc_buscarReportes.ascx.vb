@@ -184,8 +184,12 @@ Partial Class controles_doc_buscarReportes
                 str_ = str_ & " and [id] in (" & f_str_campoToComas(dtt_programaciones, "id_reporteTecnico", ",") & ") "
 
 
+            Else
+                str_ = str_ & " and 1=0"
             End If
 
+        ElseIf str_filtro <> "active=1" Then
+            str_ = str_ & " and 1=0"
         End If
 
         ' An empty Texto means no lower bound. The date applies to the report's fechaCreacion.
@@ -207,6 +211,8 @@ Partial Class controles_doc_buscarReportes
             If dtt_programaciones2.Rows.Count > 0 Then
                 'si encuentra elementos en el filtro
                 str_ = str_ & " and [id] in (" & f_str_campoToComas(dtt_programaciones2, "id_reporteTecnico", ",") & ")"
+            Else
+                str_ = str_ & " and 1=0"
             End If
 
         End If
@@ -405,7 +411,8 @@ Partial Class controles_doc_buscarReportes
                 ' "112".
                 If m_str_idDocumentos.StartsWith(str_idNuevo & ",") OrElse
                     m_str_idDocumentos.EndsWith("," & str_idNuevo) OrElse
-                    m_str_idDocumentos.Contains("," & str_idNuevo & ",") Then
+                    m_str_idDocumentos.Contains("," & str_idNuevo & ",") OrElse
+                    m_str_idDocumentos = str_idNuevo Then
                     bln_contenido = True
 
                 End If
