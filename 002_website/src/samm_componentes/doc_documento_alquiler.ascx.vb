@@ -636,13 +636,8 @@ Partial Class controles_doc_documento_alquiler
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
                 Else
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] >= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
-                    ' The upper bound is the selected day at 23:59, taken from the value's Date part.
-                    ' The result is written back into the control, so later reads of
-                    ' FechaSeleccionada see the 23:59 value.
-                    Dim diaSeleccionado As String = fec_fecha_fh.FechaSeleccionada.ToString.Trim("0")
-                    diaSeleccionado = diaSeleccionado.Trim(":")
-                    diaSeleccionado = diaSeleccionado.Trim("0")
-                    diaSeleccionado = diaSeleccionado & " " & "23:59"
+                    ' The upper bound is 23:59 of the selected day's date. The result is written
+                    ' back into the control, so later reads of FechaSeleccionada see the 23:59 value.
                     fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
                 End If
@@ -653,13 +648,9 @@ Partial Class controles_doc_documento_alquiler
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh_bus.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
 
                     Else
-                        str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] >= convert(smalldatetime, '" & Format(CStr(fec_fecha_fh_bus.FechaSeleccionada & " 00:00"), "dd/MM/yyyy HH:mm") & "',103)"
-                        Dim diaSeleccionado As String = fec_fecha_fh_bus.FechaSeleccionada.ToString.Trim("0")
-                        diaSeleccionado = diaSeleccionado.Trim(":")
-                        diaSeleccionado = diaSeleccionado.Trim("0")
-                        diaSeleccionado = diaSeleccionado & " " & "23:59"
+                        str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] >= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh_bus.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
                         fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
-                        str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CStr(fec_fecha_fh_bus.FechaSeleccionada & " 23:59"), "dd/MM/yyyy HH:mm") & "',103)"
+                        str_filtros = str_filtros & " and [doc_documento_alquiler_fecha_fh] <= convert(smalldatetime, '" & Format(CDate(fec_fecha_fh_bus.FechaSeleccionada), "dd/MM/yyyy HH:mm") & "',103)"
                     End If
                 End If
             End If
@@ -675,10 +666,6 @@ Partial Class controles_doc_documento_alquiler
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 Else
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
-                    Dim diaSeleccionado As String = fec_fechaLimite_fh.FechaSeleccionada.ToString.Trim("0")
-                    diaSeleccionado = diaSeleccionado.Trim(":")
-                    diaSeleccionado = diaSeleccionado.Trim("0")
-                    diaSeleccionado = diaSeleccionado & " " & "23:59"
                     fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 End If
@@ -690,10 +677,6 @@ Partial Class controles_doc_documento_alquiler
 
                     Else
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] >= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
-                        Dim diaSeleccionado As String = fec_fechaLimite_fh_bus.FechaSeleccionada.ToString.Trim("0")
-                        diaSeleccionado = diaSeleccionado.Trim(":")
-                        diaSeleccionado = diaSeleccionado.Trim("0")
-                        diaSeleccionado = diaSeleccionado & " " & "23:59"
                         fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fechaLimite_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
                     End If
@@ -711,10 +694,6 @@ Partial Class controles_doc_documento_alquiler
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff.FechaSeleccionada)
                 Else
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] >=  " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff.FechaSeleccionada)
-                    Dim diaSeleccionado As String = fec_fechaCompromiso_ff.FechaSeleccionada.ToString.Trim("0")
-                    diaSeleccionado = diaSeleccionado.Trim(":")
-                    diaSeleccionado = diaSeleccionado.Trim("0")
-                    diaSeleccionado = diaSeleccionado & " " & "23:59"
                     fec_fechaCompromiso_ff.FechaSeleccionada = fec_fechaCompromiso_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff.FechaSeleccionada)
                 End If
@@ -726,10 +705,6 @@ Partial Class controles_doc_documento_alquiler
 
                     Else
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] >=  " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff_bus.FechaSeleccionada)
-                        Dim diaSeleccionado As String = fec_fechaCompromiso_ff_bus.FechaSeleccionada.ToString.Trim("0")
-                        diaSeleccionado = diaSeleccionado.Trim(":")
-                        diaSeleccionado = diaSeleccionado.Trim("0")
-                        diaSeleccionado = diaSeleccionado & " " & "23:59"
                         fec_fechaCompromiso_ff_bus.FechaSeleccionada = fec_fechaCompromiso_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [doc_documento_alquiler_fechaSugerida_fh] <= " & Idae.f_str_fechaBD_hora(fec_fechaCompromiso_ff_bus.FechaSeleccionada)
                     End If
@@ -747,10 +722,6 @@ Partial Class controles_doc_documento_alquiler
                     str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff.FechaSeleccionada)
                 Else
                     str_filtros = str_filtros & " and [fechaFin_ff] >=  " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff.FechaSeleccionada)
-                    Dim diaSeleccionado As String = fec_fechaFin_ff.FechaSeleccionada.ToString.Trim("0")
-                    diaSeleccionado = diaSeleccionado.Trim(":")
-                    diaSeleccionado = diaSeleccionado.Trim("0")
-                    diaSeleccionado = diaSeleccionado & " " & "23:59"
                     fec_fechaFin_ff.FechaSeleccionada = fec_fechaFin_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff.FechaSeleccionada)
                 End If
@@ -762,10 +733,6 @@ Partial Class controles_doc_documento_alquiler
 
                     Else
                         str_filtros = str_filtros & " and [fechaFin_ff] >=  " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff_bus.FechaSeleccionada)
-                        Dim diaSeleccionado As String = fec_fechaFin_ff_bus.FechaSeleccionada.ToString.Trim("0")
-                        diaSeleccionado = diaSeleccionado.Trim(":")
-                        diaSeleccionado = diaSeleccionado.Trim("0")
-                        diaSeleccionado = diaSeleccionado & " " & "23:59"
                         fec_fechaFin_ff_bus.FechaSeleccionada = fec_fechaFin_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_filtros = str_filtros & " and [fechaFin_ff] <= " & Idae.f_str_fechaBD_hora(fec_fechaFin_ff_bus.FechaSeleccionada)
                     End If

@@ -243,18 +243,12 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fecha_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             Else
                 ' A date with no time is widened to cover from the selected value up to 23:59 of
-                ' that day. The date is turned into text with the current culture, '0' and ':'
-                ' characters are trimmed from both ends, " 23:59" is appended, and the text is
-                ' parsed back with the current culture.
+                ' that day. The end-of-day value is taken from the selected day's date with 23
+                ' hours and 59 minutes added.
                 filtro &= " and [doc_documento_cotizacion_fecha_fh] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
-                Dim fechatexto As String = fec_fecha_fh.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
                 ' The end-of-day value is written back into the control's FechaSeleccionada before
                 ' it is formatted, so the upper bound is read from the control.
-                fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fecha_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
             End If
         ElseIf Not fec_fecha_fh_bus.Texto = "" Then
@@ -265,12 +259,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fecha_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fecha_fh] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
-                Dim fechatexto As String = fec_fecha_fh_bus.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fecha_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -291,12 +280,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fechaSugerida_fh] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fechaSugerida_fh] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
-                Dim fechatexto As String = fec_fechaSugerida_fh.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fechaSugerida_fh] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
             End If
         ElseIf Not fec_fechaSugerida_fh_bus.Texto = "" Then
@@ -305,12 +289,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fechaSugerida_fh] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fechaSugerida_fh] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
-                Dim fechatexto As String = fec_fechaSugerida_fh_bus.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fechaSugerida_fh] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
             End If
         End If
@@ -331,12 +310,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fechaCierre_ff] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fechaCierre_ff] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
-                Dim fechatexto As String = fec_fechaCierre_ff.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fechaCierre_ff] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
             End If
         ElseIf Not fec_fechaCierre_ff_bus.Texto = "" Then
@@ -345,12 +319,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fechaCierre_ff] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fechaCierre_ff] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
-                Dim fechatexto As String = fec_fechaCierre_ff_bus.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fechaCierre_ff] <=" & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
             End If
         End If
@@ -371,12 +340,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fechaLimite_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fechaLimite_fh] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
-                Dim fechatexto As String = fec_fechaLimite_fh.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fechaLimite_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
             End If
         ElseIf Not fec_fechaLimite_fh_bus.Texto = "" Then
@@ -385,12 +349,7 @@ Partial Class controles_seg_doc_documento_cotizacion
                 filtro &= " and [doc_documento_cotizacion_fechaLimite_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             Else
                 filtro &= " and [doc_documento_cotizacion_fechaLimite_fh] >= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
-                Dim fechatexto As String = fec_fechaLimite_fh_bus.FechaSeleccionada.ToString
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto.Trim(":")
-                fechatexto = fechatexto.Trim("0")
-                fechatexto = fechatexto & " 23:59"
-                fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(fechatexto)
+                fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                 filtro &= " and [doc_documento_cotizacion_fechaLimite_fh] <= " & samm_datos.Idae.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
             End If
         End If

@@ -148,13 +148,9 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] >= convert(smalldatetime, '" & Format(Me.fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                ' The day's end is the selected day at 23:59, taken from the value's Date part.
-                ' The result is written into the control, so after this call
-                ' the control holds the new value, not what the user chose.
-                Dim lBus_FechaFin_end As String = Me.fec_fecha_fh.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
+                ' The day's end is 23:59 of the selected day's date. The result is written into
+                ' the control, so after this call the control holds the new value, not what the
+                ' user chose.
                 Me.fec_fecha_fh.FechaSeleccionada = Me.fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] <= convert(smalldatetime, '" & Format(Me.fec_fecha_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
@@ -168,10 +164,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] >= convert(smalldatetime, '" & Format(Me.fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fecha_fh_bus.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fecha_fh_bus.FechaSeleccionada = Me.fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fecha_fh] <= convert(smalldatetime, '" & Format(Me.fec_fecha_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
@@ -197,10 +189,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] >= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fechasugerida_ff.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fechasugerida_ff.FechaSeleccionada = Me.fec_fechasugerida_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
@@ -214,10 +202,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] >= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fechasugerida_ff_bus.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fechasugerida_ff_bus.FechaSeleccionada = Me.fec_fechasugerida_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechasugerida_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechasugerida_ff_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
@@ -244,10 +228,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] >= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fechaLimite_fh.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fechaLimite_fh.FechaSeleccionada = Me.fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
@@ -261,10 +241,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] >= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fechaLimite_fh_bus.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fechaLimite_fh_bus.FechaSeleccionada = Me.fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaLimite_fh] <= convert(smalldatetime, '" & Format(Me.fec_fechaLimite_fh_bus.FechaSeleccionada, "dd/MM/yyyy HH:mm") & "',103)"
@@ -292,10 +268,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fechaCierre_ff] >= convert(smalldatetime, '" & Format(Me.fec_fechaCierre_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fechaCierre_ff.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fechaCierre_ff.FechaSeleccionada = Me.fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaCierre_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaCierre_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
@@ -309,10 +281,6 @@ Partial Public Class controles_seg_doc_documento_solicitud
             Else
                 a_str_filtro += " and [doc_documento_solicitud_fechaCierre_ff] >= convert(smalldatetime, '" & Format(Me.fec_fechaCierre_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
 
-                Dim lBus_FechaFin_end As String = Me.fec_fechaCierre_ff_bus.FechaSeleccionada.ToString.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {":"c, Chr(0)})
-                lBus_FechaFin_end = lBus_FechaFin_end.Trim(New Char() {"0"c, Chr(0)})
-                lBus_FechaFin_end &= " 23:59"
                 Me.fec_fechaCierre_ff_bus.FechaSeleccionada = Me.fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
 
                 a_str_filtro += " and [doc_documento_solicitud_fechaCierre_ff] <= convert(smalldatetime, '" & Format(Me.fec_fechaCierre_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
