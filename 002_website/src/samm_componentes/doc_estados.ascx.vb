@@ -33,6 +33,7 @@ Public Class controles_doc_doc_estados
             Me.Visible = False
             Exit Sub
         End If
+        Me.Visible = True
         s_permisoHistorial()
     End Sub
 
