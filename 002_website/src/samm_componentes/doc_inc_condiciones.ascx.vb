@@ -101,9 +101,9 @@ Namespace samm_componentes
                         End If
                     Next
 
-                    ' A count mismatch means some conditions may have no saved term yet. Those
-                    ' rows still need their empty editor shown.
-                    If dtt_condicion.Rows.Count <> a_dtt_cotizacion.Rows.Count Then
+                    ' A count mismatch, or no saved row for this condition, means it may have no
+                    ' saved term yet. Those rows still need their empty editor shown.
+                    If dtt_condicion.Rows.Count <> a_dtt_cotizacion.Rows.Count OrElse a_dtt_cotizacion.Select("id_condicion=" & lbl_id.Text).Length = 0 Then
 
                         contador = 1
                         For Each fila As DataRow In dtt_condicion.Rows
