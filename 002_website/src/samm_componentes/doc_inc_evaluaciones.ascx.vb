@@ -242,10 +242,12 @@ Partial Class controles_doc_inc_evaluaciones
 
     Protected Sub btiAceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btiAceptar.Click
         Dim a_dtt_datos As System.Data.DataTable
+        Dim a_str_mensaje As String
 
         If Page.IsValid Then
             ' Se deben guardar los datos
             s_guardarDatos()
+            a_str_mensaje = lbl_mensaje.Text
 
             a_dtt_datos = doc_documento_evaluacion.f_dttdoc_documento_evaluaciones("id_documento=" & a_int_idRegistro & " and id_evaluacion=" & bus_evaluacion.ValorSeleccionado, "", "", web.f_str_empresaActual("doc_documento"))
 
@@ -262,7 +264,11 @@ Partial Class controles_doc_inc_evaluaciones
             End If
 
             s_marcarGrilla()
-            lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "actualizacionSatisfactoria")
+            If a_str_mensaje = Resources.res_mensajes.actualizacionSatisfactoria Then
+                lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "actualizacionSatisfactoria")
+            Else
+                lbl_mensaje.Text = a_str_mensaje
+            End If
         End If
     End Sub
 
