@@ -219,7 +219,7 @@ Partial Class controles_seg_doc_evaluacion
         '   Guardamos y actualizamos el ID
         If a_int_idRegistroSeleccionado = 0 Then
             str_error = doc_evaluacion.f_strInsertar(fenvovel_web.web.f_str_licencia(True), fenvovel_web.web.f_str_empresaActual())
-            If a_enu_estadoFormulario = 3 Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = 3 Then
                 ' The source evaluation's id is kept here because the questions and their answer
                 ' options are read from the record being duplicated, not from the new one.
                 Dim int_id_evaluacion As Integer = a_int_idRegistroDuplicar

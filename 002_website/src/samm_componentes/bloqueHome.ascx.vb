@@ -255,7 +255,7 @@ Partial Class controles_seg_gui_bloqueHome
             v_str_resultado = Objgui_bloqueHome.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
             ' The intermediate-table rows of a_int_idRegistroDuplicar are copied to the new
             ' record. This must follow the insert because it needs the new a_int_id.
-            If a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+            If v_str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gui_bloqueHome", a_int_idRegistroDuplicar, Objgui_bloqueHome.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gui_bloqueHome"), web.f_str_licencia(True))
             End If
         Else

@@ -232,7 +232,7 @@ Partial Class controles_seg_rep_campoReporte
             str_error = bdt_campoReporte.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
             ' Only in dp state is the source id a_int_idRegistroDuplicar passed with the newly
             ' inserted a_int_id.
-            If a_enu_estadoFormulario = enu_estadoFormulario.dp Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.dp Then
                 f_str_duplicarRegistroEnIntermedias("rep_campoReporte", a_int_idRegistroDuplicar, bdt_campoReporte.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("rep_campoReporte"), web.f_str_licencia(True))
             End If
         Else

@@ -286,7 +286,7 @@ Partial Class controles_seg_cat_tipoCatalogo
             l_str_resultadoMetodo = oRegistro.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
 
             'Duplicar registro en tablas intermedias
-            If (a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar) Then
+            If l_str_resultadoMetodo = "" AndAlso (a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar) Then
                 ' Rows in the intermediate tables are copied from the record being duplicated
                 ' (a_int_idRegistroDuplicar) to the newly inserted id.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_tipoCatalogo", a_int_idRegistroDuplicar, oRegistro.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("cat_tipoCatalogo"), samm_web.web.f_str_licencia(True))

@@ -402,7 +402,7 @@ Partial Class controles_seg_cat_catalogo_equipo
             ' Runs after the insert because it needs the new record's id from
             ' obj_subCatalogo.a_int_id. It copies the intermediate-table rows of
             ' a_int_idRegistroDuplicar to that id.
-            If a_enu_estadoFormulario = enu_estadoFormulario.FORMULARIODUPLICAR Then Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_catalogo.equipo", a_int_idRegistroDuplicar, obj_subCatalogo.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("cat_catalogo.equipo"), samm_web.web.f_str_licencia(True))
+            If str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.FORMULARIODUPLICAR Then Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_catalogo.equipo", a_int_idRegistroDuplicar, obj_subCatalogo.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("cat_catalogo.equipo"), samm_web.web.f_str_licencia(True))
         Else
             str_resultado = obj_catalogo.f_strActualizar(Nothing)
         End If

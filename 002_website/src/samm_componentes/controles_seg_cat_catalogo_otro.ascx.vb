@@ -388,7 +388,7 @@ Partial Class controles_seg_cat_catalogo_otro
             ' On a deferred duplicate, intermediate rows are copied from a_int_idRegistroDuplicar
             ' to the new id. This must run after the insert, because it reads
             ' cat_catalogo.a_int_id.
-            If a_enu_estadoFormulario = enu_estadoFormulario.diferido Then
+            If resultadoAccion = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.diferido Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_catalogo.otro", a_int_idRegistroDuplicar, cat_catalogo.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("cat_catalogo.otro"), samm_web.web.f_str_licencia(True))
             End If
         Else

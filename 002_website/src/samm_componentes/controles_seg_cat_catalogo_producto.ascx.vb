@@ -328,7 +328,7 @@ Public Class controles_seg_cat_catalogo_producto
         If a_int_idRegistroSeleccionado = 0 Then
             str_mensajeError = obj_catalogoProducto.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
 
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
+            If str_mensajeError = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
                 ' Must run after f_strInsertar, because it copies intermediate-table rows from
                 ' a_int_idRegistroDuplicar onto the id that insert leaves in
                 ' obj_catalogo.a_int_id.

@@ -456,7 +456,7 @@ Public Class controles_seg_cat_catalogo_repuesto
         ' Id 0 means a new record, whether created or duplicated.
         If Me.a_int_idRegistroSeleccionado = 0 Then
             str_resultado = cat_catalogo_repuesto.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
+            If str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
                 ' Runs after the insert, because the copy of intermediate rows needs the new id in
                 ' cat_catalogo.a_int_id.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_catalogo.repuesto", Me.a_int_idRegistroDuplicar,

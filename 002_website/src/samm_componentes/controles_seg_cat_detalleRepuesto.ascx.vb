@@ -207,7 +207,7 @@ Partial Public Class controles_seg_cat_detalleRepuesto
         'Insercion / actualizacion
         If a_int_idRegistroSeleccionado = 0 Then
             ls_resultado = ln_lugarTrabajo.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.nueva Then
+            If ls_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.nueva Then
                 ' For a nueva record, the intermediate-table rows of a_int_idRegistroDuplicar are
                 ' copied to the id just inserted.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_detalleRepuesto", a_int_idRegistroDuplicar, ln_lugarTrabajo.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("cat_detalleRepuesto"), web.f_str_licencia(True))

@@ -234,7 +234,7 @@ Partial Public Class controles_seg_cat_marca
             'Creando un nuevo registro
             strMensaje = objCapaDatos.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
 
-            If (Me.a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR) Then
+            If strMensaje = "" AndAlso (Me.a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR) Then
                 ' This must run after f_strInsertar, because it copies the intermediate-table rows
                 ' of a_int_idRegistroDuplicar onto the new id in objCapaDatos.a_int_id.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_marca", a_int_idRegistroDuplicar, objCapaDatos.a_int_id, _

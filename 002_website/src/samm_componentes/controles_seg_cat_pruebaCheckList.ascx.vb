@@ -198,7 +198,7 @@ Partial Public Class controles_seg_cat_pruebaCheckList
         ' record.
         If a_int_idRegistroSeleccionado = 0 Then
             str_error = objeto.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.copiar Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.copiar Then
                 ' This must run after f_strInsertar, because the copy needs the new record's id in
                 ' objeto.a_int_id.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_pruebaCheckList", a_int_idRegistroDuplicar, objeto.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("cat_pruebaCheckList"), web.f_str_licencia(True))

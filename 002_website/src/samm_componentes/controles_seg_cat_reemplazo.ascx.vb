@@ -220,7 +220,7 @@ Namespace samm_componentes
                 If Me.a_int_idRegistroSeleccionado = 0 Then
                     If m_bol_reemplazo Then
                         l_str_mensaje = l_rli_registro.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-                        If Me.a_enu_estadoFormulario = enu_estadoFormulario.eDuplica Then
+                        If l_str_mensaje = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.eDuplica Then
                             Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_reemplazo", a_int_idRegistroDuplicar, l_rli_registro.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("cat_reemplazo"), web.f_str_licencia(True))
                         End If
 

@@ -238,7 +238,7 @@ Public Class controles_seg_cnt_contrato
 
         If a_int_idRegistroSeleccionado = 0 Then
             str_error = obj_registro.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cnt_contrato", a_int_idRegistroDuplicar, obj_registro.a_int_id, f_int_usuarioActual, f_str_empresaActual("cnt_contrato"), f_str_licencia(True))
             End If
         Else

@@ -302,7 +302,7 @@ Partial Class controles_seg_com_comision
         ' only run after f_strInsertar.
         If (a_int_idRegistroSeleccionado = 0) Then
             str_codigoValidacion = objcom_comision.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If (Me.a_enu_estadoFormulario = enu_estadoFormulario.Dúplica) Then
+            If str_codigoValidacion = "" AndAlso (Me.a_enu_estadoFormulario = enu_estadoFormulario.Dúplica) Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("com_comision", Me.a_int_idRegistroDuplicar, objcom_comision.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("com_comision"), web.f_str_licencia(True))
             End If
         Else

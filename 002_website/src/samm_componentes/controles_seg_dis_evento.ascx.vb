@@ -617,7 +617,7 @@ Partial Class controles_seg_dis_evento
                     ' A duplicate also copies the intermediate-table rows of the source record
                     ' onto the new id.
                     str_return = dtt_evento.f_strInsertar(web.f_str_licencia(True), samm_web.web.f_str_empresaActual)
-                    If a_enu_estadoFormulario = enu_estadoFormulario.duplicado Then
+                    If str_return = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.duplicado Then
                         samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias(capadatos.samm_datos.dis_evento.str_tabla, a_int_idRegistroDuplicar, dtt_evento.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual(capadatos.samm_datos.dis_evento.str_tabla), samm_web.web.f_str_licencia(True))
 
                     End If

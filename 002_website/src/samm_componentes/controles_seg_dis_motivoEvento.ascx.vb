@@ -337,7 +337,7 @@ Partial Class controles_seg_dis_motivoEvento
                                                                     Nothing)
             ' This must run after f_strInsertar, because duplication needs the ID the insert has
             ' just assigned to a_int_id.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.NuevoMasivo Then
+            If _str_resInsercion = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.NuevoMasivo Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("dis_motivoEvento", _
                                                                            Me.a_int_idRegistroDuplicar, _
                                                                            _obj_dis_motivoEvento.a_int_id, _

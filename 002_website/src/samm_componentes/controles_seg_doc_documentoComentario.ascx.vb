@@ -171,7 +171,7 @@ Partial Class controles_seg_doc_documentoComentario
         ' doccom.a_int_id.
         If a_int_idRegistroSeleccionado = 0 Then
             str_resultado = doccom.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_documentoComentario", a_int_idRegistroDuplicar, doccom.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("doc_documentoComentario"), samm_web.web.f_str_licencia(True))
 
             End If

@@ -242,7 +242,7 @@ Public Class controles_seg_doc_tarea_N
             l_str_error = l_doc_tarea.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
             ' This runs after the insert because it needs the new id in l_doc_tarea.a_int_id to
             ' copy the intermediate-table rows from a_int_idRegistroDuplicar.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar Then
+            If l_str_error = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_tarea", Me.a_int_idRegistroDuplicar, l_doc_tarea.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("doc_tarea"), web.f_str_licencia(True))
             End If
         Else

@@ -143,7 +143,7 @@ Partial Class controles_seg_doc_tipoPendiente
             l_str_resultado = l_doc_tipoPendiente.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
             ' The duplicate copies intermediate-table rows from a_int_idRegistroDuplicar to the
             ' new record's a_int_id, so it must follow the insert.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.EdicionDuplicado Then
+            If l_str_resultado = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.EdicionDuplicado Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_tipoPendiente", a_int_idRegistroDuplicar, l_doc_tipoPendiente.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("doc_tipoPendiente"), samm_web.web.f_str_licencia(True))
             End If
         Else

@@ -197,7 +197,7 @@ Public Class controles_seg_equ_opcionAtributo
         ' exists before the intermediate-table rows of the source record are copied to it.
         If Me.a_int_idRegistroSeleccionado = 0 Then
             l_str_accionRegistro = l_equ_opcionAtributo.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicandoRegistro Then
+            If l_str_accionRegistro = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicandoRegistro Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("equ_opcionAtributo", Me.a_int_idRegistroDuplicar, l_equ_opcionAtributo.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("equ_opcionAtributo"), web.f_str_licencia(True))
             End If
         Else

@@ -268,7 +268,7 @@ Partial Class controles_seg_equ_prestamo
         If (Me.a_int_idRegistroSeleccionado = 0) Then
             str_error = obj_prestamo.f_strInsertar(website.samm_web.web.f_str_licencia(True), website.samm_web.web.f_str_empresaActual(), Nothing)
 
-            If (Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar) Then
+            If str_error = "" AndAlso (Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar) Then
                 f_str_duplicarRegistroEnIntermedias("equ_prestamo", a_int_idRegistroDuplicar, obj_prestamo.a_int_id, website.samm_web.web.f_int_usuarioActual(), website.samm_web.web.f_str_empresaActual("equ_prestamo"), website.samm_web.web.f_str_licencia(True))
             End If
         Else

@@ -427,7 +427,7 @@ Namespace samm_componentes
                 'El identificador de registro es 0, entonces se debe guardar un nuevo registro
                 _str_resultado = _gas_gasto.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
                 'En este punto se pregunta si el usuario esta en modo de duplicación para duplicar los registros en las tablas intermedias.
-                If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+                If _str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                     ' Intermediate tables are duplicated only after the insert, because the copy
                     ' needs the new record's id as its target.
                     samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gas_gasto", Me.a_int_idRegistroDuplicar, _gas_gasto.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gas_gasto"), web.f_str_licencia(True))

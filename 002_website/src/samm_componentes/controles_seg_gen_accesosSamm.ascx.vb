@@ -180,7 +180,7 @@ Public Class controles_seg_gen_accesosSamm
         If a_int_idRegistroSeleccionado = 0 Then  'si es un insert
             l_str_error = l_obj_accesosSamm.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
 
-            If a_enu_estadoFormulario = enu_estadoFormulario._duplicar Then 'si es una duplicacion
+            If l_str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario._duplicar Then 'si es una duplicacion
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_accesosSamm", a_int_idRegistroDuplicar, l_obj_accesosSamm.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("gen_accesosSamm"), samm_web.web.f_str_licencia(True))
             End If
         Else  'si es un update

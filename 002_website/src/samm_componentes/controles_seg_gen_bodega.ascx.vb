@@ -202,7 +202,7 @@ Public Class controles_seg_gen_bodega
             ' Duplication copies the source record's rows in related tables to the new id. It must
             ' run after the insert, because it needs the id the insert assigned.
             l_str_estado = l_obj_gen_bodega.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.modoInsercionDuplicar Then
+            If l_str_estado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.modoInsercionDuplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_bodega", a_int_idRegistroDuplicar, l_obj_gen_bodega.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("gen_bodega"), samm_web.web.f_str_licencia(True))
             End If
         Else

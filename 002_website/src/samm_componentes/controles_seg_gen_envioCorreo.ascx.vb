@@ -410,7 +410,7 @@ Partial Class controles_seg_gen_envioCorreo
         '...se invoca el método respectivo
         If a_int_idRegistroSeleccionado = 0 Then
             str_resultado = objEnvioCorreo.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar_Registro Then
+            If str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar_Registro Then
                 ' Linked intermediate rows are copied from the source record to the new id. This
                 ' must follow the insert, because the new id only exists afterwards.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_envioCorreo", a_int_idRegistroDuplicar, objEnvioCorreo.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_envioCorreo"), web.f_str_licencia(True))

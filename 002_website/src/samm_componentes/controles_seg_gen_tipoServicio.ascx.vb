@@ -156,7 +156,7 @@ Namespace samm_componentes
             If a_int_idRegistroSeleccionado = 0 Then
                 str_resultado = objFormulario.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
                 '20170208: duplicar en tablas intermedias: tablas con padre
-                If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicarRegistro Then
+                If str_resultado = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicarRegistro Then
                     samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_tipoServicio",
                                                                                a_int_idRegistroDuplicar,
                                                                                objFormulario.a_int_id,

@@ -164,7 +164,7 @@ Partial Public Class controles_seg_gui_ayuda
         ' the insert gives oGui_ayuda.a_int_id its new value.
         If a_int_idRegistroSeleccionado = 0 Then
             str_resultado = oGui_ayuda.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gui_ayuda", a_int_idRegistroDuplicar, oGui_ayuda.a_int_id, f_int_usuarioActual, f_str_empresaActual("gui_ayuda"), f_str_licencia(True))
             End If
         Else

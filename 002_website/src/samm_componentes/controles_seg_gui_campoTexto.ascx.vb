@@ -209,7 +209,7 @@ Partial Class controles_seg_gui_campoTexto
             l_str_resultado = l_obj_datos.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
 
             'duplicar sus datos intermedios si viene de ahi
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
                 ' Must run after the insert, because it needs the new id in a_int_id to copy the
                 ' related rows of the record being duplicated.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gui_campoTexto", Me.a_int_idRegistroDuplicar, l_obj_datos.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("gui_campoTexto"), samm_web.web.f_str_licencia(True))

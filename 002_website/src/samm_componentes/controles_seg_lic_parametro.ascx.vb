@@ -223,7 +223,7 @@ Partial Class controles_seg_lic_parametro
             l_str_resultado = l_adm_rol_usuario.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
             ' The insert has to come first, so that the new a_int_id exists before the
             ' intermediate rows are copied from a_int_idRegistroDuplicar.
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Clonando Then
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Clonando Then
                 'Se replica el registro en los modulos intermedios
                 f_str_duplicarRegistroEnIntermedias("lic_parametro", Me.a_int_idRegistroDuplicar, l_adm_rol_usuario.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("lic_parametro"), samm_web.web.f_str_licencia(True))
             End If

@@ -138,7 +138,7 @@ Partial Class controles_seg_rep_categoria
 			str_error = oDatos.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
 			' Runs after the insert so that oDatos.a_int_id holds the new id that the
 			' intermediate-table rows of the source record are copied to.
-			If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicarRegistro Then
+			If str_error = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicarRegistro Then
 				Aplicacion.f_str_duplicarRegistroEnIntermedias("rep_categoria", Me.a_int_idRegistroDuplicar, oDatos.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("rep_categoria"), web.f_str_licencia(True))
 			End If
 		Else

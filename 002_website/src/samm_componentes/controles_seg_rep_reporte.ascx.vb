@@ -242,7 +242,7 @@ Public Class controles_seg_rep_reporte
             ' Duplication first inserts the new row and then copies the related rows of
             ' a_int_idRegistroDuplicar to it; this must come after the insert because it needs the
             ' new o_rep_reporte.a_int_id.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicacion Then
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicacion Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("rep_reporte", a_int_idRegistroDuplicar, o_rep_reporte.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("rep_reporte"), web.f_str_licencia(True))
             End If
         Else

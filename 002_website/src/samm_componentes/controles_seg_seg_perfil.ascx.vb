@@ -253,7 +253,7 @@ Partial Class controles_seg_seg_perfil
             strError = p.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
             ' This runs only after the insert because it needs the new p.a_int_id as the target.
             ' The linked rows are copied from a_int_idRegistroDuplicar.
-            If a_enu_estadoFormulario = DUPLICADO Then
+            If strError = "" AndAlso a_enu_estadoFormulario = DUPLICADO Then
                 f_str_duplicarRegistroEnIntermedias("seg_perfil", a_int_idRegistroDuplicar, p.a_int_id, f_int_usuarioActual(), f_str_empresaActual("seg_perfil"), f_str_licencia(True))
             End If
         Else

@@ -711,7 +711,7 @@ Public Class controles_seg_seg_usuario
                     str_error = obj_usuario.f_strInsertar(f_str_licencia(True), f_str_empresaActual, Nothing)
                     ' When duplicating, the source record's rows in intermediate tables are copied
                     ' to the newly inserted id.
-                    If a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR Then
+                    If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR Then
                         f_str_duplicarRegistroEnIntermedias("seg_usuario", a_int_idRegistroDuplicar, obj_usuario.a_int_id, f_int_usuarioActual, f_str_empresaActual("seg_usuario"), f_str_licencia(True))
                     End If
                 Else

@@ -165,7 +165,7 @@ Partial Class controles_seg_ter_estadoTercero
                 l_str_Error = .f_strInsertar(f_str_licencia(True), f_str_empresaActual)
                 ' Copying the intermediate-table rows from a_int_idRegistroDuplicar has to follow
                 ' the insert, because it needs the id that f_strInsertar assigned.
-                If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+                If l_str_Error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                     Aplicacion.f_str_duplicarRegistroEnIntermedias("ter_estadoTercero", a_int_idRegistroDuplicar, l_estadoTercero.a_int_id, f_int_usuarioActual, f_str_empresaActual("ter_estadoTercero"), f_str_licencia(True))
                 End If
             Else

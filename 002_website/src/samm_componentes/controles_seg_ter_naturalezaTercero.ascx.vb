@@ -117,7 +117,7 @@ Partial Public Class controles_seg_ter_naturalezaTercero
 
             ' The linked tables are copied from a_int_idRegistroDuplicar only after the insert,
             ' because the copy needs the id the insert assigns.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.DUPLICAR Then
+            If l_str_resultado = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.DUPLICAR Then
                 'Duplicamos las tablas intermedias
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("ter_naturalezaTercero", a_int_idRegistroDuplicar, l_obj_datos.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("ter_naturalezaTercero"), samm_web.web.f_str_licencia(True))
             End If

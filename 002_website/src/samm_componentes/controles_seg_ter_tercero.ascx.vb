@@ -605,7 +605,7 @@ Namespace samm_componentes
                 ' record.
                 lm_sic_nitexistente = lm_obj_ter_tercero.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
 
-                If a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+                If lm_sic_nitexistente = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
                     ' When duplicating, the intermediate-table rows of a_int_idRegistroDuplicar
                     ' are copied to the new id. The return value of this call is not kept.
                     Aplicacion.f_str_duplicarRegistroEnIntermedias("ter_tercero", a_int_idRegistroDuplicar, lm_obj_ter_tercero.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("ter_tercero"), web.f_str_licencia(True))

@@ -179,7 +179,7 @@ Public Class controles_seg_dis_estadoEvento
             resultado = mi_dis_estadoEvento.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
 
             'Guarda registros en las tablas intermedias si la intención del usuario es crear un duplicación
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 ' This runs after the insert because it needs the id the insert gave the new
                 ' record. Related rows are copied from a_int_idRegistroDuplicar to that id.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("dis_estadoEvento", a_int_idRegistroDuplicar, mi_dis_estadoEvento.a_int_id, f_int_usuarioActual(), f_str_empresaActual("dis_estadoEvento"), f_str_licencia(True))

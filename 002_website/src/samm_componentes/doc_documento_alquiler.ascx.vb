@@ -549,7 +549,7 @@ Partial Class controles_doc_documento_alquiler
             ' New records start in the initial state of their subtype.
             doc_documento_alquiler.a_int_id_estadoTipoDocumento = Documento.f_int_estadoInicial(doc_documento_alquiler.a_int_id_subtipoDocumento, web.f_str_empresaActual("doc_estadotipodocumento"))
             str_error = doc_documento_alquiler.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.Copia Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Copia Then
                 ' A copy also duplicates the source record's intermediate-table rows onto the new
                 ' id.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("equ_alquiler", a_int_idRegistroDuplicar, doc_documento_alquiler.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("equ_alquiler"), web.f_str_licencia(True))

@@ -346,7 +346,7 @@ Partial Class controles_seg_doc_flujoDocumento
 
             ' This runs after the insert because it copies related rows from
             ' a_int_idRegistroDuplicar to the new id.
-            If a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_flujoDocumento", a_int_idRegistroDuplicar, doc_flujoDeDocumento.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("doc_flujoDocumento"), web.f_str_licencia(True))
             End If
 

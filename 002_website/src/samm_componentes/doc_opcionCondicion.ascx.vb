@@ -156,7 +156,7 @@ Partial Class controles_seg_doc_opcionCondicion
             ' An id of zero means a new record; any other id updates it.
             l_str_resultado = l_doc_opcionCondicion.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
             '---en la duplicación, si el registro original tiene datos en tablas intermedias, debe duplicarlos
-            If a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
+            If l_str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
                 ' This must follow the insert, because the intermediate rows are copied to the new
                 ' record's id.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_opcionCondicion", a_int_idRegistroDuplicar, l_doc_opcionCondicion.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("doc_opcionCondicion"), web.f_str_licencia(True))

@@ -208,7 +208,7 @@ Partial Public Class controles_seg_lic_licencia
             ' mode the insert must run first, because copying the intermediate table rows needs
             ' the new record's id as the target.
             lstr_error = ldtb_registro.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar Then
+            If lstr_error = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("lic_licencia", Me.a_int_idRegistroDuplicar, ldtb_registro.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("lic_licencia"), web.f_str_licencia(True))
             End If
         Else

@@ -192,7 +192,7 @@ Partial Class controles_seg_rep_opcionReporte
 
             'Duplicar registros de la tabla actual que hay en las tablas 
             'intermedias que la referencian
-            If (Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar) Then
+            If l_str_resultado = "" AndAlso (Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar) Then
                 ' This runs only after the insert, so the new id exists to copy the intermediate
                 ' rows onto. The source rows come from a_int_idRegistroDuplicar.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("rep_opcionReporte", _

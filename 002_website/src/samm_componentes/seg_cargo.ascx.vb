@@ -268,7 +268,7 @@ Partial Class controles_seg_seg_cargo
             lo_str_error = lo_seg_cargo.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
             ' Intermediate tables are copied only after the insert, because the copy needs the new
             ' id in lo_seg_cargo.a_int_id.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicar Then
+            If lo_str_error = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("seg_cargo", a_int_idRegistroDuplicar, lo_seg_cargo.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("seg_cargo"), samm_web.web.f_str_licencia(True))
             End If
         Else

@@ -373,7 +373,7 @@ Partial Class controles_seg_cat_atributo
             ' dat_metadata.a_int_id.
             str_error = dat_metadata.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
 
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If str_error = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 ' Options are copied from the source record only for attribute type ids 4, 9 and
                 ' 10. Intermediate-table rows are copied for every type.
                 If dat_metadata.a_int_id_tipoAtributo = 4 Or dat_metadata.a_int_id_tipoAtributo = 9 Or dat_metadata.a_int_id_tipoAtributo = 10 Then

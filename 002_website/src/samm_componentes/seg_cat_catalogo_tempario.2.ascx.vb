@@ -690,7 +690,7 @@ Partial Class controles_seg_cat_catalogo_tempario
       ' cat_catalogo_tempario.a_int_id as the id of the new record.
       str_resultadoTransaccion = cat_catalogo_tempario.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
          'FA1: se verifica que el estado del formulario actual sea duplicar
-         If (a_enu_estadoFormulario = enu_estadoFormulario.duplicar) Then
+         If str_resultadoTransaccion = "" AndAlso (a_enu_estadoFormulario = enu_estadoFormulario.duplicar) Then
             ' Duplication runs only after the insert, because the copied rows must point at the
             ' new id. a_int_idRegistroDuplicar is the source entry.
             int_catalogoDuplicar = a_int_idRegistroDuplicar

@@ -189,7 +189,7 @@ Partial Public Class controles_seg_cat_dimension_N
         ' insert.
         If a_int_idRegistroSeleccionado = 0 Then
             l_str_resultado = l_obj_seg_cat_dimension.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_dimension",
                                                                a_int_idRegistroDuplicar,
                                                                l_obj_seg_cat_dimension.a_int_id,

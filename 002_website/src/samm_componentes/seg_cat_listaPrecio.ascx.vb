@@ -254,7 +254,7 @@ Public Class controles_seg_cat_listaPrecio
 
             ' The intermediate tables are copied with a_int_idRegistroDuplicar as source and the
             ' id read after the insert as target, so this must stay after f_strInsertar.
-            If (a_enu_estadoFormulario = enu_estadoFormulario.duplicado) Then
+            If m_str_resultado = "" AndAlso (a_enu_estadoFormulario = enu_estadoFormulario.duplicado) Then
                 'Duplicación automática de tablas Intersect
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_listaPrecio", _
                                                                a_int_idRegistroDuplicar, _

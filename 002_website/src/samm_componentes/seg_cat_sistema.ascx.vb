@@ -168,7 +168,7 @@ Partial Public Class controles_seg_cat_sistema
         ' copied only after the insert, because they need the new id in objCat_sistema.a_int_id.
         If a_int_idRegistroSeleccionado = 0 Then
             strResultado = objCat_sistema.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR Then
+            If strResultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.DUPLICAR Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_sistema", a_int_idRegistroDuplicar, objCat_sistema.a_int_id, f_int_usuarioActual, f_str_empresaActual("cat_sistema"), f_str_licencia(True))
             End If
         Else

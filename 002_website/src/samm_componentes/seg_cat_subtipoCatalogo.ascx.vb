@@ -171,7 +171,7 @@ Public Class controles_seg_cat_subtipoCatalogo
         If a_int_idRegistroSeleccionado = 0 Then
             t_str_resultado = t_obj_subTipo.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
             '---Insertar nuevas versiones de registro en tablas intermedias si se esta duplicando un registro existente
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
+            If t_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
                 ' This runs after the insert because the copied rows need the new id from
                 ' t_obj_subTipo.a_int_id.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_subtipoCatalogo", a_int_idRegistroDuplicar, t_obj_subTipo.a_int_id, f_int_usuarioActual, f_str_empresaActual("cat_subtipoCatalogo"), f_str_licencia(True))

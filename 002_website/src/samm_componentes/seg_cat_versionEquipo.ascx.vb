@@ -195,7 +195,7 @@ Partial Class controles_seg_cat_versionEquipo
             ls_error = lo_versionEquipo.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
 
             ' verificar si toca duplicar las relaciones entre tablas no jerarquicas.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando Then
+            If ls_error = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando Then
                 ' This must follow the insert, because it needs the new key in
                 ' lo_versionEquipo.a_int_id.
                 f_str_duplicarRegistroEnIntermedias("cat_versionEquipo", Me.a_int_idRegistroDuplicar, lo_versionEquipo.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("cat_versionEquipo"), samm_web.web.f_str_licencia(True))

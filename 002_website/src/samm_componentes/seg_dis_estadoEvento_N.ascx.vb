@@ -145,7 +145,7 @@ Partial Class controles_seg_dis_estadoEvento_N
 
             ' Intermediate rows are copied from the source record to the new one. This must come
             ' after the insert, which supplies a_int_id.
-            If Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando Then
+            If str_resultadoOperacion = "" AndAlso Me.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("dis_estadoEvento", Me.a_int_idRegistroDuplicar, ins_dis_estadoEvento.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("dis_estadoEvento"), samm_web.web.f_str_licencia(True))
             End If
         Else

@@ -114,7 +114,7 @@ Partial Public Class controles_seg_doc_centroCosto
 			l_str_error = l_doc_centroCosto.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual(), Nothing)
 			' Must follow the insert, because the new id used as the copy target only exists after
 			' it.
-			If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicando Then samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_centroCosto", a_int_idRegistroDuplicar, l_doc_centroCosto.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("doc_centroCosto"), samm_web.web.f_str_licencia(True))
+			If l_str_error = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicando Then samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_centroCosto", a_int_idRegistroDuplicar, l_doc_centroCosto.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("doc_centroCosto"), samm_web.web.f_str_licencia(True))
 		Else : l_str_error = l_doc_centroCosto.f_strActualizar(Nothing)
 		End If
 		' A non-empty error string aborts the save with an exception and leaves the selected id

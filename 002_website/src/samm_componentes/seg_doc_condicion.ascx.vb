@@ -199,7 +199,7 @@ Public Class controles_seg_doc_condicion
 
             ' This runs after the insert because it needs the new record's id. Related rows are
             ' copied from a_int_idRegistroDuplicar to that id.
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then f_str_duplicarRegistroEnIntermedias("doc_condicion", Me.a_int_idRegistroDuplicar, l_doc_condicion.a_int_id, f_int_usuarioActual(), f_str_empresaActual("doc_condicion"), f_str_licencia(True))
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then f_str_duplicarRegistroEnIntermedias("doc_condicion", Me.a_int_idRegistroDuplicar, l_doc_condicion.a_int_id, f_int_usuarioActual(), f_str_empresaActual("doc_condicion"), f_str_licencia(True))
 
         Else
             'Actualizamos registro

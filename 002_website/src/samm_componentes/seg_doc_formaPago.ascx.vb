@@ -188,15 +188,15 @@ Partial Public Class controles_seg_doc_formaPago
         ' a_int_idRegistroDuplicar.
         If Me.a_int_idRegistroSeleccionado = 0 Then
             l_str_resultado = l_doc_formaPago.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
+            If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_formaPago", Me.a_int_idRegistroDuplicar, l_doc_formaPago.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("doc_formaPago"), web.f_str_licencia(True))
             End If
         Else
             l_str_resultado = l_doc_formaPago.f_strActualizar(Nothing)
         End If
 
-        ' A non-empty result is the error text from the data layer. It is raised only after the
-        ' insert, and any duplication, have already run.
+        ' A non-empty result is the error text from the data layer. A failed insert copies no
+        ' intermediate rows.
         If l_str_resultado <> "" Then
             Throw New Exception(Resources.res_mensajes.errorGuardar & l_str_resultado)
         End If

@@ -154,7 +154,7 @@ Partial Class controles_seg_doc_incoterm
         If a_int_idRegistroSeleccionado = 0 Then
             strSalida = lo_seg_doc_incoterm.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
 
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If strSalida = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_incoterm", a_int_idRegistroDuplicar, lo_seg_doc_incoterm.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("doc_incoterm"), web.f_str_licencia(True))
 
             End If

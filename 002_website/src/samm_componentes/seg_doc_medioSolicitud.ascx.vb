@@ -190,7 +190,7 @@ Public Class controles_seg_doc_medioSolicitud : Inherits samm_web.formularioASCX
             _str_resultadoGuardar = _doc_medioSolicitud.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
             ' Intermediate rows are copied only after the insert, because the new record's id is
             ' needed as the copy target.
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
+            If _str_resultadoGuardar = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
                 ' Duplico las intermedias.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_medioSolicitud", a_int_idRegistroDuplicar, _doc_medioSolicitud.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("doc_medioSolicitud"), samm_web.web.f_str_licencia(True))
             End If

@@ -150,7 +150,7 @@ Public Class controles_seg_doc_opcion
 
         If a_int_idRegistroSeleccionado = 0 Then
             m_strSQL = m_doc_opcion.f_strInsertar(website.samm_web.web.f_str_licencia(True), website.samm_web.web.f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
+            If m_strSQL = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.duplicando Then
                 ' This runs after the insert, so the new record's id is the target when the source
                 ' record's intermediate-table rows are copied.
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("doc_opcion", a_int_idRegistroDuplicar, m_doc_opcion.a_int_id, website.samm_web.web.f_int_usuarioActual, website.samm_web.web.f_str_empresaActual("doc_opcion"), website.samm_web.web.f_str_licencia(True))

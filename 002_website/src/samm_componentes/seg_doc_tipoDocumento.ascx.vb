@@ -293,7 +293,7 @@ Public Class controles_seg_doc_tipoDocumento
 
             ' The insert must come first, because the copy of linked rows needs the new
             ' obj_tabla.a_int_id as its target.
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If str_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias(NameOf(doc_tipoDocumento), a_int_idRegistroDuplicar, obj_tabla.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual(NameOf(doc_tipoDocumento)), samm_web.web.f_str_licencia(True))
 
             End If

@@ -356,7 +356,7 @@ Namespace samm_componentes
                 If l_str_resultadoGuardar = "" Then
                     l_str_resultadoGuardar = l_equ_campana.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
 
-                    If Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
+                    If l_str_resultadoGuardar = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
 
                         ' This must run after the insert, because it needs the new a_int_id as the
                         ' target for the rows copied from a_int_idRegistroDuplicar.

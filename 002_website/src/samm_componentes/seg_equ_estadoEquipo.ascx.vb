@@ -165,7 +165,7 @@ Partial Public Class controles_seg_equ_estadoEquipo
 
         If Me.a_int_idRegistroSeleccionado = 0 Then
             str_resultado = odat_estadoEquipo.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.Copiando Then
+            If str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Copiando Then
                 ' This runs after the insert because it needs the new record's id from a_int_id.
                 ' It copies intermediate rows from a_int_idRegistroDuplicar to that id.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("equ_estadoEquipo", Me.a_int_idRegistroDuplicar, odat_estadoEquipo.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("equ_estadoEquipo"), web.f_str_licencia(True))

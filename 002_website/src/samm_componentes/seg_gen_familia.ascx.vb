@@ -242,7 +242,7 @@ Partial Class controles_seg_gen_familia
         ' registro.a_int_id exists.
         If a_int_idRegistroSeleccionado = 0 Then
             a_str_msjError = registro.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando Then
+            If a_str_msjError = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_familia", a_int_idRegistroDuplicar, registro.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_familia"), web.f_str_licencia(True))
             End If
         Else

@@ -198,7 +198,7 @@ Partial Class controles_seg_gen_moneda
             l_str_mensaje = l_gen_moneda.f_strInsertar(samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, Nothing)
             ' Runs after the insert because the new record's id is needed to copy
             ' intermediate-table rows from a_int_idRegistroDuplicar.
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+            If l_str_mensaje = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_moneda", a_int_idRegistroDuplicar, l_gen_moneda.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("gen_moneda"), samm_web.web.f_str_licencia(True))
             End If
         Else

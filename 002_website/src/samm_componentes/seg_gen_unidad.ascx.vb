@@ -177,7 +177,7 @@ Partial Class controles_seg_gen_unidad
 
             ' This runs only after the insert, because it needs the new id. It copies the linked
             ' rows of the record being duplicated onto the new record.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicar Then
+            If l_str_error = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_unidad", Me.a_int_idRegistroDuplicar, obj_unidad.a_int_id, samm_web.web.f_int_usuarioActual(), samm_web.web.f_str_empresaActual("gen_unidad"), samm_web.web.f_str_licencia(True))
             End If
 

@@ -200,7 +200,7 @@ Partial Class controles_seg_gen_zona_N
 
         If Me.a_int_idRegistroSeleccionado = 0 Then
             lstr_resultado = lgen_zona.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.EditarDuplicar Then
+            If lstr_resultado = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.EditarDuplicar Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("gen_zona", Me.a_int_idRegistroDuplicar, lgen_zona.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("gen_zona"), web.f_str_licencia(True))
             End If
         Else

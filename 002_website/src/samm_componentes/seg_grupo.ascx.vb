@@ -170,7 +170,7 @@ Public Class controles_seg_seg_grupo
         ' from a_int_idRegistroDuplicar only after the insert, because it needs the new id.
         If Me.a_int_idRegistroSeleccionado = 0 Then
             str_resultado = dat_seg_grupo.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicado Then
+            If str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicado Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("seg_grupo", Me.a_int_idRegistroDuplicar, dat_seg_grupo.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("seg_grupo"), web.f_str_licencia(True))
             End If
         Else

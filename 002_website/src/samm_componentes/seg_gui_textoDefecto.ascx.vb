@@ -173,14 +173,14 @@ Partial Class controles_seg_gui_textoDefecto
         ' the intermediate records from a_int_idRegistroDuplicar to the new id.
         If a_int_idRegistroSeleccionado = 0 Then
             lstr_resultado = lit_textoDefecto.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
-            If a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
+            If lstr_resultado = "" AndAlso a_enu_estadoFormulario = enu_estadoFormulario.Duplicar Then
                 Aplicacion.f_str_duplicarRegistroEnIntermedias("gui_textoDefecto", a_int_idRegistroDuplicar, lit_textoDefecto.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("gui_textoDefecto"), web.f_str_licencia(True))
             End If
         Else
             lstr_resultado = lit_textoDefecto.f_strActualizar(Nothing)
         End If
-        ' Any non-empty result string counts as failure. It is thrown after the insert and after
-        ' any duplication of intermediate records, so those steps have already run.
+        ' Any non-empty result string counts as failure. A failed insert copies no intermediate
+        ' records.
         If lstr_resultado <> "" Then Throw New Exception(Resources.res_mensajes.errorGuardar & lstr_resultado)
 
         ' A first insert changes the id from 0 to the new key, so control styles are reapplied for

@@ -242,7 +242,7 @@ Partial Class controles_seg_ort_departamentoSolicitud
                                                                   samm_web.web.f_str_empresaActual, Nothing)
             ' This must run after the insert because it needs the new a_int_id. It copies
             ' intermediate-table rows from a_int_idRegistroDuplicar to that id.
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicandoRegistro Then
+            If l_errores = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicandoRegistro Then
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("ort_departamentoSolicitud", a_int_idRegistroDuplicar, l_ort_departamentoSolicitud.a_int_id, samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual("ort_departamentoSolicitud"), samm_web.web.f_str_licencia(True))
             End If
         Else

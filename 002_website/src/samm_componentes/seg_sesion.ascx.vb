@@ -132,7 +132,7 @@ Partial Class controles_seg_seg_sesion
             strError = objSeg_sesion.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
 
             'si el estado es duplicar entonces copia todas las tablas intermedias por completo de un registro asociado a otro
-            If a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicar Then
+            If strError = "" AndAlso a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicar Then
                 ' This runs after the insert because it needs the new record's id as the target of
                 ' the copy.
                 samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("seg_sesion", a_int_idRegistroDuplicar, objSeg_sesion.a_int_id, web.f_int_usuarioActual(), web.f_str_empresaActual("seg_sesion"), web.f_str_licencia(True))

@@ -209,7 +209,7 @@ Partial Class controles_seg_tax_nivelTax_N
         If (Me.a_int_idRegistroSeleccionado = 0) Then
             lgc_cadena = mel_tax_nivelTax.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual, Nothing)
 
-            If (Me.a_enu_estadoFormulario = enu_estadoFormulario.duplica) Then
+            If lgc_cadena = "" AndAlso (Me.a_enu_estadoFormulario = enu_estadoFormulario.duplica) Then
                 ' Copies the intermediate rows of the record being duplicated onto the new
                 ' record's a_int_id.
                 f_str_duplicarRegistroEnIntermedias("tax_nivelTax", Me.a_int_idRegistroDuplicar, mel_tax_nivelTax.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("tax_nivelTax"), web.f_str_licencia(True))
