@@ -51,6 +51,7 @@ Partial Class controles_doc_pop_agregarItemDocumento
                 s_enlazarItem(a_int_idRegistro, oDocTipoDocumento)
             End If
         End If
+        txt_detalle.a_int_idDocumento = a_int_idDocumento
         ' The document's current state decides whether saving and deleting are possible at all.
         ' This applies to new and existing lines alike.
         Dim Edo As New samm_datos.doc_estadoTipoDocumento(m_documento.a_int_id_estadoTipoDocumento)
@@ -325,7 +326,7 @@ Partial Class controles_doc_pop_agregarItemDocumento
             If rbl_costear.SelectedValue <> Nothing And rbl_costear.Visible Then
                 oItem.a_bol_costear = CBool(rbl_costear.SelectedValue)
             End If
-            If rbl_esUrgente.SelectedValue <> Nothing And rbl_costear.Visible Then
+            If rbl_esUrgente.SelectedValue <> Nothing And rbl_esUrgente.Visible Then
                 oItem.a_bol_esUrgente = CBool(rbl_esUrgente.SelectedValue)
             End If
             If bus_centroCosto.ValorSeleccionado <> -1 And bus_centroCosto.Visible Then
@@ -472,7 +473,11 @@ Partial Class controles_doc_pop_agregarItemDocumento
     End Sub
 
     Protected Sub bti_eliminar_Click(sender As Object, e As ImageClickEventArgs) Handles bti_eliminar.Click
-        Documento.f_str_eliminarItemDocumento(New doc_itemDocumento(a_int_idRegistro, web.f_int_usuarioActual), web.f_int_usuarioActual)
+        Dim str_error As String = Documento.f_str_eliminarItemDocumento(New doc_itemDocumento(a_int_idRegistro, web.f_int_usuarioActual), web.f_int_usuarioActual)
+        If str_error <> "" Then
+            Throw New System.Exception(str_error)
+        End If
+        a_int_idRegistro = 0
         MyBase.OnAceptar(New CommandEventArgs("aceptarConfirmar", "eliminaItem"))
     End Sub
 
@@ -563,11 +568,11 @@ Partial Class controles_doc_pop_agregarItemDocumento
                     Else
                         ' The suggestion fills locations in row order, each up to its cap, until
                         ' the planned quantity is used up. The cap is existencia when bol_esSalida
-                        ' is False, and existenciamaxima when it is True. For example, planned 10
+                        ' is True, and existenciamaxima when it is False. For example, planned 10
                         ' with caps 4, 3, 8 gives 4, 3, 3.
                         If Me.chk_sugerirLoc.Checked Then
                             For Each oFila As DataRow In dtt_consulta.Rows
-                                If bol_esSalida = False Then
+                                If bol_esSalida Then
                                     If i_cantidadPlaneada > 0 And oFila("existencia") > 0 Then
                                         If i_cantidadPlaneada > oFila("existencia") Then
                                             oFila("cantidadI") = oFila("existencia")
@@ -665,6 +670,8 @@ Partial Class controles_doc_pop_agregarItemDocumento
         For Each oFila As GridViewRow In Me.grd_localizaciones.Rows
             '--------------editando los que han cambiado
             txt_cantidadI = oFila.FindControl("txt_cantidad")
+            ' An empty box counts as 0 for the total and for the stored quantity.
+            If txt_cantidadI.Text = "" Then txt_cantidadI.Text = "0"
             i_cantidadTotal = i_cantidadTotal + CInt(txt_cantidadI.Text)
             lbl_idLoc = oFila.FindControl("lbl_idLoc")
             oFilasLoc = dtt_itemsLoc.Select("id_itemDocumento=" & Me.a_int_idRegistro & " and id_localizacion=" & lbl_idLoc.Text)
