@@ -86,7 +86,7 @@ Partial Class controles_doc_pop_agregarItemsdeDocumento
         For Each ldr_documento As DataRow In ldt_documentos.Rows
             ' Document nodes end their value with "|". Item nodes hold only the bare item id. Both
             ' tree building and saving test for "|" to tell the two apart.
-            Dim ltn_node As New TreeNode("(" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_doc_documento_padre") & ") " & ldr_documento("prefijo") & "-" & ldr_documento("documento_numero") & ldr_documento("documento"), ldr_documento("id") & "|")
+            Dim ltn_node As New TreeNode("(" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_doc_documento_padre") & ") " & System.Web.HttpUtility.HtmlEncode(ldr_documento("prefijo") & "-" & ldr_documento("documento_numero") & ldr_documento("documento")), ldr_documento("id") & "|")
             ltn_node.SelectAction = TreeNodeSelectAction.None
             ltn_node.PopulateOnDemand = True
             ltn_node.Expand()
@@ -228,14 +228,14 @@ Partial Class controles_doc_pop_agregarItemsdeDocumento
 
             ' Only catalogue items show the hint and their inventory code.
             If l_bdr_item("id_catalogo") > 0 Then
-                l_trn_item = New TreeNode(l_str_cantidadDisponible & l_bdr_item("codigo") & " - " & l_bdr_item("itemDocumento"), CStr(l_bdr_item("id")))
+                l_trn_item = New TreeNode(l_str_cantidadDisponible & System.Web.HttpUtility.HtmlEncode(Convert.ToString(l_bdr_item("codigo"))) & " - " & System.Web.HttpUtility.HtmlEncode(Convert.ToString(l_bdr_item("itemDocumento"))), CStr(l_bdr_item("id")))
             Else
-                l_trn_item = New TreeNode(CStr(l_bdr_item("itemDocumento")), CStr(l_bdr_item("id")))
+                l_trn_item = New TreeNode(System.Web.HttpUtility.HtmlEncode(CStr(l_bdr_item("itemDocumento"))), CStr(l_bdr_item("id")))
             End If
 
             ' The full text, without the bold tags, is kept in the tooltip.
             If l_trn_item.Text.Length > 90 Then
-                l_trn_item.ToolTip = Replace(Replace(l_trn_item.Text, "<b>", ""), "</b>", "")
+                l_trn_item.ToolTip = System.Web.HttpUtility.HtmlDecode(Replace(Replace(l_trn_item.Text, "<b>", ""), "</b>", ""))
                 l_trn_item.Text = Left(l_trn_item.Text, 90)
             End If
 
