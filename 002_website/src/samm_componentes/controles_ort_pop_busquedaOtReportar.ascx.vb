@@ -61,21 +61,21 @@ Partial Public Class controles_ort_pop_busquedaOtReportar
         Dim l_str_filtro As String = ""
 
         If bus_subtipoDocumento.ValorSeleccionado > 0 Then
-            l_str_filtro &= "and [doc_documento_ot_id_subtipoDocumento]=" & bus_subtipoDocumento.ValorSeleccionado
+            l_str_filtro &= " and [doc_documento_ot_id_subtipoDocumento]=" & bus_subtipoDocumento.ValorSeleccionado
         End If
         If bus_sucursal.ValorSeleccionado > 0 Then
-            l_str_filtro &= "and [id_sucursal]=" & bus_sucursal.ValorSeleccionado
+            l_str_filtro &= " and [id_sucursal]=" & bus_sucursal.ValorSeleccionado
         End If
 
 
         If bus_zona.ValorSeleccionado > 0 Then
-            l_str_filtro &= "and [id_zona]=" & bus_zona.ValorSeleccionado
+            l_str_filtro &= " and [id_zona]=" & bus_zona.ValorSeleccionado
         End If
         If bus_tercero_cliente.ValorSeleccionado > 0 Then
-            l_str_filtro &= "and [doc_documento_ot_id_tercero_cliente]=" & bus_tercero_cliente.ValorSeleccionado
+            l_str_filtro &= " and [doc_documento_ot_id_tercero_cliente]=" & bus_tercero_cliente.ValorSeleccionado
         End If
         If bus_tipoServicio.ValorSeleccionado > 0 Then
-            l_str_filtro &= "and [id_tipoServicio]=" & bus_tipoServicio.ValorSeleccionado
+            l_str_filtro &= " and [id_tipoServicio]=" & bus_tipoServicio.ValorSeleccionado
         End If
         ' An empty date box adds no lower bound.
         If fec_fecha_fh.Texto <> "" Then

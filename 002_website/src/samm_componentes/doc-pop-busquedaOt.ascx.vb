@@ -52,10 +52,10 @@ Partial Class controles_doc_pop_busquedaOt
     Public Sub s_capturaFiltro()
         Dim strfiltroEq As String = ""
         If busMarca.ValorSeleccionado > 0 Then
-            strfiltroEq &= "and [id_marca]=" & busMarca.ValorSeleccionado
+            strfiltroEq &= " and [id_marca]=" & busMarca.ValorSeleccionado
         End If
         If busFamilia.ValorSeleccionado > 0 Then
-            strfiltroEq &= "and [cat_catalogo_equipo_id_familia]=" & busFamilia.ValorSeleccionado
+            strfiltroEq &= " and [cat_catalogo_equipo_id_familia]=" & busFamilia.ValorSeleccionado
         End If
 
         Dim strfiltro As String = ""
@@ -132,16 +132,16 @@ Partial Class controles_doc_pop_busquedaOt
         If bus_tecnico.ValorSeleccionado > 0 Then
             Dim dttProgramacion_tecnico As DataTable = samm_datos.ort_programacion.f_dttort_programaciones("id_usuario=" & Me.bus_tecnico.ValorSeleccionado & ") group by ([id_documento.ot]", "1", "[id_documento.ot] as id_ot", website.samm_web.web.f_str_empresaActual("doc_documento.ot"))
             If dttProgramacion_tecnico.Rows.Count > 0 Then
-                strfiltroEq &= "and id in (" & Miscelanea.f_str_campoToComas(dttProgramacion_tecnico, "id_ot", ",") & ")"
+                strfiltroEq &= " and id in (" & Miscelanea.f_str_campoToComas(dttProgramacion_tecnico, "id_ot", ",") & ")"
             Else
-                strfiltroEq &= "and id=0"
+                strfiltroEq &= " and id=0"
             End If
         End If
 
         If strEquipos <> "" Then
-            strfiltroEq &= "and id_equipo in (" & strEquipos.Substring(1) & ")"
+            strfiltroEq &= " and id_equipo in (" & strEquipos.Substring(1) & ")"
         ElseIf strfiltro <> "" Then
-            strfiltroEq &= "and id=0"
+            strfiltroEq &= " and id=0"
         End If
 
         MyBase.OnAceptar(New CommandEventArgs("filtroAvanzado", strfiltroEq.Substring(Math.Min(4, strfiltroEq.Length))))

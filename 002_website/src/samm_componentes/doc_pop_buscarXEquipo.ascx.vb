@@ -48,7 +48,7 @@ Public Class controles_doc_pop_buscarXEquipo
             If v_str_filtro = "" Then
                 v_str_filtro &= "[id]=" & bus_equipo.ValorSeleccionado
             Else
-                v_str_filtro &= "and [id]=" & bus_equipo.ValorSeleccionado
+                v_str_filtro &= " and [id]=" & bus_equipo.ValorSeleccionado
             End If
             v_str_llaveMetadatos &= web.f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipoatributo_id_equipo") & "=" & bus_equipo.ValorSeleccionado & ","
         End If
@@ -56,7 +56,7 @@ Public Class controles_doc_pop_buscarXEquipo
             If v_str_filtro = "" Then
                 v_str_filtro &= "[id_tercero]=" & bus_tercero.ValorSeleccionado
             Else
-                v_str_filtro &= "and [id_tercero]=" & bus_tercero.ValorSeleccionado
+                v_str_filtro &= " and [id_tercero]=" & bus_tercero.ValorSeleccionado
             End If
             v_str_llaveMetadatos &= web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_tercero_tercero") & "=" & bus_tercero.ValorSeleccionado & ","
         End If
