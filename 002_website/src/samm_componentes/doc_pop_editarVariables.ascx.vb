@@ -196,15 +196,17 @@ Partial Class controles_doc_pop_editarVariables
 
         Dim dtt_equipoAtributo = equ_equipoAtributo.f_dttequ_equipoAtributos("active = 1 and id = " & p_int_idVariable & " ", "", "id", web.f_str_empresaActual)
 
+        Dim value As String = ""
         For Each row As DataRow In dtt_equipoAtributo.Rows
             Dim equ_equipoAtributos As New equ_equipoAtributo(CInt(row("id")), web.f_int_usuarioActual) With {.a_bol_active = False}
-            Dim value As String = equ_equipoAtributos.f_strActivar(Nothing)
+            value = equ_equipoAtributos.f_strActivar(Nothing)
             If value <> "" Then
                 Exit For
             End If
         Next
 
         s_enlazarGrilla(m_int_idEquipo, m_int_idVariable)
+        lbl_mensaje.Text = value
 
     End Function
 
@@ -221,7 +223,7 @@ Partial Class controles_doc_pop_editarVariables
             Dim lbl_idVariable As Label = DirectCast(r.FindControl("id_variable"), Label)
             Dim txt_valor As TextBox = DirectCast(r.FindControl("txt_valor"), TextBox)
             Dim txt_fecha_ff As samm_controles.fechaAvanzada = DirectCast(r.FindControl("txt_fecha_ff"), samm_controles.fechaAvanzada)
-            If txt_valor.Text <> "" And txt_fecha_ff.ToString() <> "" Then
+            If txt_valor.Text <> "" And txt_fecha_ff.FechaSeleccionada <> Nothing Then
 
                 Dim obj_VariableEquipo As New equ_equipoAtributo(lbl_idVariable.Text, web.f_int_usuarioActual)
 
