@@ -56,8 +56,10 @@ Partial Public Class controles_doc_pop_reorden
             l_obj_item.a_int_id_bodega = bus_bodega.ValorSeleccionado
             l_obj_item.a_int_id_catalogo = CType(gr.FindControl("hdd_idCatalogo"), HiddenField).Value
             l_obj_item.a_int_id_documento = a_int_idRegistro
-            ' The typed quantity is converted to a number, so txt_sugerido must hold numeric text.
-            l_obj_item.a_dbl_cantidadPlaneado = CType(gr.FindControl("txt_sugerido"), TextBox).Text
+            ' The typed quantity is converted to a number. Empty or non-numeric text counts as zero.
+            Dim l_dbl_cantidad As Double = 0
+            Double.TryParse(CType(gr.FindControl("txt_sugerido"), TextBox).Text, l_dbl_cantidad)
+            l_obj_item.a_dbl_cantidadPlaneado = l_dbl_cantidad
             l_obj_item.a_int_id_itemDocumento_superior = l_int_iditemreorden
             l_obj_item.a_str_itemDocumento = CType(gr.FindControl("lbl_catalogo"), Label).Text
             ' Rows edited to zero or less are skipped.
