@@ -80,7 +80,7 @@ Public Class controles_doc_precioVentaItemDocumento
                 link = "javascript:asignarPrecio('" & a_str_clientIDTXT & "','" & lbl_precio.Text & "','" & hdd_id_listaprecio.ClientID & "','" & DirectCast(e.Row.DataItem, DataRowView).Row("id_listaprecio") & "','" & a_str_clientIDTXTvlrBase & "','" & hdd_vlrBase.Value & "','" & a_str_clientIDTXTdescuento & "','" & hdd_porcenLista.Value & "','" & a_str_clientIDHDDvalor_listaprecio & "');"
                 ' A row with an item also fills the description field.
                 If hdd_item.Value <> "" Then
-                    link += "asignarPrecio('" & a_str_clientIDDescripcion & "','" & hdd_item.Value & "','" & a_str_clientIDTXTvlrBase & "','" & hdd_vlrBase.Value & "','" & a_str_clientIDTXTdescuento & "','" & hdd_porcenLista.Value & "');"
+                    link += "asignarPrecio('" & a_str_clientIDDescripcion & "','" & System.Web.HttpUtility.JavaScriptStringEncode(hdd_item.Value) & "','" & a_str_clientIDTXTvlrBase & "','" & hdd_vlrBase.Value & "','" & a_str_clientIDTXTdescuento & "','" & hdd_porcenLista.Value & "');"
                 End If
                 link += "var x=document.getElementById('" & divPrecioVentaItemDocumento.ClientID & "');x.style.display='none';"
 
