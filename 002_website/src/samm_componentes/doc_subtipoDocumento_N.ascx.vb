@@ -471,10 +471,10 @@ Partial Public Class controles_seg_doc_subtipoDocumento_N
         'Cambiar estado de cerrarSol
         v_doc_subtipoDocumento.a_bol_cerrarSol = rbl_cerrarSol.SelectedValue
         v_doc_subtipoDocumento.a_int_tipoCobro = CInt(drp_tipocobro.SelectedValue)
-        v_doc_subtipoDocumento.a_int_archivosAdjuntosApp = IIf(v_doc_subtipoDocumento.a_int_id_tipoDocumento = 2, CInt(drp_archivosAdjuntosApp.SelectedValue), enu_archivosAdjuntosAPP.Ninguno)
         v_doc_subtipoDocumento.a_int_mostrarPendienteDocumento = rbl_mostrarpendien.SelectedValue
         ' -1 means no selection in the lookup, and the stored type is then kept.
         If bus_tipoDocumento.ValorSeleccionado <> -1 Then v_doc_subtipoDocumento.a_int_id_tipoDocumento = bus_tipoDocumento.ValorSeleccionado
+        v_doc_subtipoDocumento.a_int_archivosAdjuntosApp = IIf(v_doc_subtipoDocumento.a_int_id_tipoDocumento = 2, CInt(drp_archivosAdjuntosApp.SelectedValue), enu_archivosAdjuntosAPP.Ninguno)
         v_doc_subtipoDocumento.a_str_prefijo = txt_prefijo.Text
         If txt_consecutivo.Text <> "" Then v_doc_subtipoDocumento.a_int_consecutivo = CInt(txt_consecutivo.Text)
         v_doc_subtipoDocumento.a_bol_programarPlaneadas = IIf(rbl_programar.SelectedValue = 1, True, False)
@@ -543,7 +543,7 @@ Partial Public Class controles_seg_doc_subtipoDocumento_N
         ' the upper.
         If Not txt_consecutivo.Text = "" Then v_str_filtro &= " and [consecutivo] >= " & Val(txt_consecutivo.Text)
         If Not txt_consecutivo_bus.Text = "" Then v_str_filtro &= " and [consecutivo] <= " & Val(txt_consecutivo_bus.Text)
-        If Not rbl_programar.SelectedValue Is Nothing Then v_str_filtro &= " and [programarPlaneadas] = " & rbl_programar.SelectedValue.Replace("'", "''")
+        If Not String.IsNullOrEmpty(rbl_programar.SelectedValue) Then v_str_filtro &= " and [programarPlaneadas] = " & rbl_programar.SelectedValue.Replace("'", "''")
         Return v_str_filtro
     End Function
 #End Region
@@ -632,6 +632,16 @@ Partial Public Class controles_seg_doc_subtipoDocumento_N
 
         rbl_programar.Attributes.Item("onclick") = ""
         rbl_programar.Attributes.Item("onfocus") = ""
+        rbl_cerrarSol.Attributes.Item("onclick") = ""
+        rbl_cerrarSol.Attributes.Item("onfocus") = ""
+        rbl_carg_urgente.Attributes.Item("onclick") = ""
+        rbl_carg_urgente.Attributes.Item("onfocus") = ""
+        rbl_carg_solicitante.Attributes.Item("onclick") = ""
+        rbl_carg_solicitante.Attributes.Item("onfocus") = ""
+        rbl_centroCosto.Attributes.Item("onclick") = ""
+        rbl_centroCosto.Attributes.Item("onfocus") = ""
+        rbl_incoterm.Attributes.Item("onclick") = ""
+        rbl_incoterm.Attributes.Item("onfocus") = ""
 
     End Sub
 
