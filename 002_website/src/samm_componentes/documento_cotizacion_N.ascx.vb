@@ -54,9 +54,9 @@ Namespace samm_componentes
             'Detectar Edicion o Nuevo Registro
             If p_int_idRegistro > 0 Then
                 'EDICIÓN ****
-                Dim l_ter_cliente As New capadatos.samm_datos.ter_tercero(bus_tercero_cliente.ValorSeleccionado)
                 ' The quote is loaded in the context of the current user.
                 Dim l_dat_Cotizacion As New capadatos.samm_datos.doc_documento_cotizacion(p_int_idRegistro, f_int_usuarioActual())
+                Dim l_ter_cliente As New capadatos.samm_datos.ter_tercero(l_dat_Cotizacion.a_int_id_tercero_cliente)
 
                 ' An estadoTercero above 1 shows the label as the resource text followed by the
                 ' state's name. A value of 1 or below hides it.
@@ -337,6 +337,7 @@ Namespace samm_componentes
                     txt_contacto.Text = l_dat_Cotizacion.a_str_contacto
                     txt_cargo.Text = l_dat_Cotizacion.a_str_cargo
                     txt_email.Text = l_dat_Cotizacion.a_str_email
+                    txt_telefono.Text = l_dat_Cotizacion.a_str_telefono
                     txt_encabezado.Texto = l_dat_Cotizacion.a_str_encabezado
                     txt_condiciones.Texto = l_dat_Cotizacion.a_str_condiciones
                     txt_notas.Texto = l_dat_Cotizacion.a_str_notas
@@ -360,6 +361,10 @@ Namespace samm_componentes
                     ' Draft restore binds each combo through its own s_enlazar after setting the
                     ' id, so the id must be assigned first.
                     bus_tercero_cliente.s_enlazar()
+
+                    'heredado ComboPadre
+                    bus_usuarioAsignado.ValorSeleccionado = l_dat_Cotizacion.a_int_id_usuario_asignado
+                    bus_usuarioAsignado.s_enlazar()
 
                     bus_sucursal.ValorSeleccionado = l_dat_Cotizacion.a_int_id_sucursal
                     bus_sucursal.s_enlazar()
