@@ -827,7 +827,7 @@ Partial Class controles_seg_doc_documento_traslado
                     fecha = fecha + " " + "23:59"
                     ' Writing the upper bound back into FechaSeleccionada means the search control
                     ' keeps the 23:59 value after the filter is built.
-                    fec_fecha_fh.FechaSeleccionada = Convert.ToDateTime(fecha)
+                    fec_fecha_fh.FechaSeleccionada = fec_fecha_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_Filtro = str_Filtro & " and [doc_documento_traslado_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh.FechaSeleccionada)
                 End If
             Else
@@ -841,7 +841,7 @@ Partial Class controles_seg_doc_documento_traslado
                         fecha = fecha.Trim(":")
                         fecha = fecha.Trim("0")
                         fecha = fecha + " " + "23:59"
-                        fec_fecha_fh_bus.FechaSeleccionada = Convert.ToDateTime(fecha)
+                        fec_fecha_fh_bus.FechaSeleccionada = fec_fecha_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_Filtro = str_Filtro & " and [doc_documento_traslado_fecha_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fecha_fh_bus.FechaSeleccionada)
                     End If
                 End If
@@ -868,7 +868,7 @@ Partial Class controles_seg_doc_documento_traslado
                     fecha = fecha.Trim(":")
                     fecha = fecha.Trim("0")
                     fecha = fecha + " " + "23:59"
-                    fec_fechaSugerida_fh.FechaSeleccionada = Convert.ToDateTime(fecha)
+                    fec_fechaSugerida_fh.FechaSeleccionada = fec_fechaSugerida_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh.FechaSeleccionada)
                 End If
 
@@ -883,7 +883,7 @@ Partial Class controles_seg_doc_documento_traslado
                         fecha = fecha.Trim(":")
                         fecha = fecha.Trim("0")
                         fecha = fecha + " " + "23:59"
-                        fec_fechaSugerida_fh_bus.FechaSeleccionada = Convert.ToDateTime(fecha)
+                        fec_fechaSugerida_fh_bus.FechaSeleccionada = fec_fechaSugerida_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaSugerida_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaSugerida_fh_bus.FechaSeleccionada)
                     End If
                 End If
@@ -910,7 +910,7 @@ Partial Class controles_seg_doc_documento_traslado
                     fecha = fecha.Trim(":")
                     fecha = fecha.Trim("0")
                     fecha = fecha + " " + "23:59"
-                    fec_fechaCierre_ff.FechaSeleccionada = Convert.ToDateTime(fecha)
+                    fec_fechaCierre_ff.FechaSeleccionada = fec_fechaCierre_ff.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaCierre_ff] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff.FechaSeleccionada)
                 End If
 
@@ -925,7 +925,7 @@ Partial Class controles_seg_doc_documento_traslado
                         fecha = fecha.Trim(":")
                         fecha = fecha.Trim("0")
                         fecha = fecha + " " + "23:59"
-                        fec_fechaCierre_ff_bus.FechaSeleccionada = Convert.ToDateTime(fecha)
+                        fec_fechaCierre_ff_bus.FechaSeleccionada = fec_fechaCierre_ff_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaCierre_ff] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaCierre_ff_bus.FechaSeleccionada)
                     End If
                 End If
@@ -952,7 +952,7 @@ Partial Class controles_seg_doc_documento_traslado
                     fecha = fecha.Trim(":")
                     fecha = fecha.Trim("0")
                     fecha = fecha + " " + "23:59"
-                    fec_fechaLimite_fh.FechaSeleccionada = Convert.ToDateTime(fecha)
+                    fec_fechaLimite_fh.FechaSeleccionada = fec_fechaLimite_fh.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                     str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh.FechaSeleccionada)
                 End If
             Else
@@ -966,7 +966,7 @@ Partial Class controles_seg_doc_documento_traslado
                         fecha = fecha.Trim(":")
                         fecha = fecha.Trim("0")
                         fecha = fecha + " " + "23:59"
-                        fec_fechaLimite_fh_bus.FechaSeleccionada = Convert.ToDateTime(fecha)
+                        fec_fechaLimite_fh_bus.FechaSeleccionada = fec_fechaLimite_fh_bus.FechaSeleccionada.Date.AddHours(23).AddMinutes(59)
                         str_Filtro = str_Filtro & " and [doc_documento_traslado_fechaLimite_fh] <= " & Quavavan.f_str_fechaBD_hora(fec_fechaLimite_fh_bus.FechaSeleccionada)
                     End If
                 End If
@@ -978,52 +978,52 @@ Partial Class controles_seg_doc_documento_traslado
         End If
 
         If txt_subtotal.Text <> "" AndAlso IsNumeric(txt_subtotal.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_subtotal] >= " & txt_subtotal.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_subtotal] >= " & CDbl(txt_subtotal.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_subtotal_bus.Text <> "" AndAlso IsNumeric(txt_subtotal_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_subtotal] <= " & txt_subtotal_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_subtotal] <= " & CDbl(txt_subtotal_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If txt_descuento.Text <> "" AndAlso IsNumeric(txt_descuento.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_descuento] >= " & txt_descuento.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_descuento] >= " & CDbl(txt_descuento.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_descuento_bus.Text <> "" AndAlso IsNumeric(txt_descuento_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_descuento] <= " & txt_descuento_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_descuento] <= " & CDbl(txt_descuento_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If txt_iva.Text <> "" AndAlso IsNumeric(txt_iva.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_iva] >= " & txt_iva.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_iva] >= " & CDbl(txt_iva.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_iva_bus.Text <> "" AndAlso IsNumeric(txt_iva_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_iva] <= " & txt_iva_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_iva] <= " & CDbl(txt_iva_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If txt_total.Text <> "" AndAlso IsNumeric(txt_total.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_total] >= " & txt_total.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_total] >= " & CDbl(txt_total.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_total_bus.Text <> "" AndAlso IsNumeric(txt_total_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_total] <= " & txt_total_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_total] <= " & CDbl(txt_total_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If txt_costo.Text <> "" AndAlso IsNumeric(txt_costo.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_costo] >= " & txt_costo.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_costo] >= " & CDbl(txt_costo.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_costo_bus.Text <> "" AndAlso IsNumeric(txt_costo_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_costo] <= " & txt_costo_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_costo] <= " & CDbl(txt_costo_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If txt_rentabilidad.Text <> "" AndAlso IsNumeric(txt_rentabilidad.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_rentabilidad] >= " & txt_rentabilidad.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_rentabilidad] >= " & CDbl(txt_rentabilidad.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_rentabilidad_bus.Text <> "" AndAlso IsNumeric(txt_rentabilidad_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_rentabilidad] <= " & txt_rentabilidad_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_rentabilidad] <= " & CDbl(txt_rentabilidad_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If txt_trm.Text <> "" AndAlso IsNumeric(txt_trm.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_trm] >= " & txt_trm.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_trm] >= " & CDbl(txt_trm.Text).ToString(CultureInfo.InvariantCulture)
         End If
         If txt_trm_bus.Text <> "" AndAlso IsNumeric(txt_trm_bus.Text) Then
-            str_Filtro = str_Filtro & " and [doc_documento_traslado_trm] <= " & txt_trm_bus.Text
+            str_Filtro = str_Filtro & " and [doc_documento_traslado_trm] <= " & CDbl(txt_trm_bus.Text).ToString(CultureInfo.InvariantCulture)
         End If
 
         If bus_subtipoDocumento.ValorSeleccionado <> -1 Then
@@ -1732,7 +1732,7 @@ Partial Class controles_seg_doc_documento_traslado
             bus_bodega_origen.a_bln_obligatorio = True
         Else
             lbl_id_bodega_origen.CssClass = "lbl"
-            bus_bodega_origen.a_bln_obligatorio = True
+            bus_bodega_origen.a_bln_obligatorio = False
         End If
         'obligatorio id_bodega_destino
         If New DataView(dttRequerimientos, "columna = 'id_bodega_destino'", "", DataViewRowState.CurrentRows).ToTable().Rows(0).Item("requerido") = True Then
@@ -1740,7 +1740,7 @@ Partial Class controles_seg_doc_documento_traslado
             bus_bodega_destino.a_bln_obligatorio = True
         Else
             lbl_id_bodega_destino.CssClass = "lbl"
-            bus_bodega_destino.a_bln_obligatorio = True
+            bus_bodega_destino.a_bln_obligatorio = False
         End If
 
     End Sub
