@@ -493,7 +493,7 @@ Partial Class controles_seg_doc_documento_requisicion
             ' The appended call receives the subtype drop-down, the list of subtype ids that load
             ' the requester, the requester text box and the current user's name. The client side
             ' decides when to fill the requester.
-            bus_subtipoDocumento.a_str_onClientDropChange += "s_actualizarDocumentoOC('" & drplistadoSubtipoDocumento.ClientID & "','" & Miscelanea.f_str_campoToComas(dttSubtipoDocumento, "id", ",") & "','" & txt_solicitante.ClientID & "','" & nombre_solicitante & "');"
+            bus_subtipoDocumento.a_str_onClientDropChange += "s_actualizarDocumentoOC('" & drplistadoSubtipoDocumento.ClientID & "','" & Miscelanea.f_str_campoToComas(dttSubtipoDocumento, "id", ",") & "','" & txt_solicitante.ClientID & "','" & System.Web.HttpUtility.JavaScriptStringEncode(nombre_solicitante) & "');"
             ' The subtype posts back only in insert and edit; read-only and search set this False.
             bus_subtipoDocumento.a_bol_postBack = True
 
