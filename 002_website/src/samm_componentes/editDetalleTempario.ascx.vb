@@ -271,8 +271,8 @@ Public Class controles_cat_pop_editDetalleTempario
             ' Set before running the type handler so its filter keeps this entry listed.
             busCatalogo.ValorSeleccionado = t_det_tempario.a_int_id_catalogo
 
-            busTipoCatalogo_seleccionar(Nothing, Nothing)
             busSistema.ValorSeleccionado = t_det_tempario.a_int_id_Sistema
+            busTipoCatalogo_seleccionar(Nothing, Nothing)
             busPrueba.ValorSeleccionado = t_det_tempario.a_int_id_pruebaCheckList
             lblRepuestoActividad.Visible = True
             lblTipoDetalleActividad.Visible = True
@@ -348,18 +348,19 @@ Public Class controles_cat_pop_editDetalleTempario
     End Sub
     ''' <summary>
     ''' Takes comma-separated item ids. Only the system is changed on each item. With no system
-    ''' chosen nothing is updated, and lbl_mensaje is not set here.
+    ''' chosen nothing is updated. Messages returned by the updates are collected in lbl_mensaje.
     ''' </summary>
     Public Sub s_guardarDetalleVariosItems(ByVal t_str_id_items As String)
         If busSistema.ValorSeleccionado > 0 Then
 
             Dim t_array_items As Array = t_str_id_items.Split(","c)
+            lbl_mensaje.Text = ""
             For t_cont As Integer = 0 To t_array_items.Length - 1
                 Dim t_det_tempario As cat_detalleTempario = New cat_detalleTempario(
                 t_array_items(t_cont), web.f_str_empresaActual("cat_catalogo.tempario")) With {
                 .a_int_id_Sistema = busSistema.ValorSeleccionado
             }
-                t_det_tempario.f_strActualizar(Nothing)
+                lbl_mensaje.Text &= t_det_tempario.f_strActualizar(Nothing)
 
             Next
         End If
@@ -432,10 +433,12 @@ Public Class controles_cat_pop_editDetalleTempario
     End Sub
 
     Protected Sub btiAceptar_Click(sender As Object, e As ImageClickEventArgs) Handles btiAceptar.Click
-        ' The support save only runs when the role picker is shown. Every other case goes to the
-        ' bulk system update using the stored ids.
+        ' The support save only runs when the role picker is shown. With stored ids the bulk
+        ' system update runs, otherwise the single item is saved.
         If rblTipoDetalle.Visible = True AndAlso busCargo.Visible Then
             s_guardarSoporte()
+        ElseIf String.IsNullOrEmpty(m_str_idsDetalleTempario) Then
+            s_guardarDetalleTempario()
         Else
             s_guardarDetalleVariosItems(m_str_idsDetalleTempario)
         End If
