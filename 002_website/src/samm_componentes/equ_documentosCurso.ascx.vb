@@ -279,7 +279,15 @@ Partial Class controles_equ_equ_documentosCurso
             'ubicacionEquipo
             If l_str_estadoPrestamo <> "" And l_str_estadoPrestamo <> enu_estadoEquipo.Disponible.ToString Then
                 img_prestamo.ImageUrl = "~/images/iconos/prestamo.gif"
-                l_str_mensaje = web.f_str_controlToHtmlPlano(f_tbl_ubicacion(enu_estadoEquipo.Alquilado.ToString, p_obj.a_int_id, l_str_detalleAlquiler, l_str_link), True)
+                Dim l_str_ubicacion As String = enu_estadoEquipo.Alquilado.ToString
+                If l_str_estadoPrestamo = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoEnSoporte") Then
+                    l_str_ubicacion = enu_estadoEquipo.EnSoporte.ToString
+                ElseIf l_str_estadoPrestamo = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoEnPrestamo") Then
+                    l_str_ubicacion = enu_estadoEquipo.Prestado.ToString
+                ElseIf l_str_estadoPrestamo = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoEnMontaje") Then
+                    l_str_ubicacion = enu_estadoEquipo.EnMontaje.ToString
+                End If
+                l_str_mensaje = web.f_str_controlToHtmlPlano(f_tbl_ubicacion(l_str_ubicacion, p_obj.a_int_id, l_str_detalleAlquiler, l_str_link), True)
                 img_prestamo.Attributes("onclick") = "javascript:var a=document.getElementById('tbl_bocadillo');if (a.style.display=='none'){s_mostrarBocadillo(event,'" & HttpUtility.JavaScriptStringEncode(l_str_mensaje) & "');}else{ocultar_bocadillo('tbl_bocadillo');}return false;"
             Else
                 img_prestamo.Attributes("onclick") = "return false;"
@@ -313,6 +321,8 @@ Partial Class controles_equ_equ_documentosCurso
         Dim l_str_idAlquiler As String = ""
         If p_str_ubicacion = (enu_estadoEquipo.EnSoporte).ToString Then
             l_lbl_etiqueta.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoEnSoporte")
+            l_lnk_link.Text = p_str_mensaje
+            l_lnk_link.NavigateUrl = p_str_link
 
         ElseIf p_str_ubicacion = enu_estadoEquipo.Prestado.ToString Then
             l_lbl_etiqueta.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoEnPrestamo")
@@ -637,6 +647,7 @@ Partial Class controles_equ_equ_documentosCurso
                             ' the strategy and the time limit, followed by " horas".
                             l_dtt_Tiempo = cnt_tiempoRespuesta.f_dttcnt_tiempoRespuestas("active=1 and id_contrato=" & l_dtr_contrato("id_contrato"), "", "[doc_prioridadDocumento_prioridadDocumento] +' '+[doc_estrategiaPrioridad_estrategiaPrioridad]+' '+ cast([tiempolimite] as varchar) +' horas' as 'tiempoRespuesta'", web.f_str_empresaActual)
                             If l_dtt_Tiempo.Rows.Count > 0 Then
+                                l_str_tpresp = ""
                                 For Each l_dtr_tpresp As DataRow In l_dtt_Tiempo.Rows
                                     l_str_tpresp &= HttpUtility.HtmlEncode(l_dtr_tpresp("tiempoRespuesta").ToString) & " <br/>"
                                 Next
