@@ -30,6 +30,8 @@ Partial Class controles_equ_inc_elementos
         ' Clears the selection before rebinding, so the edit, work-order and unlink actions no
         ' longer point at a row that may have changed.
         m_int_seleccionado = 0
+        bti_editar.OnClientClick = "return false;"
+        bti_crearOT.OnClientClick = "return false;"
         s_enlazar(a_int_idRegistro)
 
     End Sub
@@ -70,6 +72,7 @@ Partial Class controles_equ_inc_elementos
         gri_detalle.Visible = True
         bti_editar.Visible = True
         bti_imprimir.Visible = True
+        bti_desafiliar.Visible = True
         rbl_filtro.Visible = True
         ' Items are added only once and survive postbacks. s_enlazarGrilla relabels them by
         ' position (0 rented, 1 reserved, 2 returned, 3 lost, 4 all), so this order must match
