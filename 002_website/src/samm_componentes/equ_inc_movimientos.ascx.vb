@@ -82,6 +82,7 @@ Partial Class controles_equ_inc_movimientos
             Dim _id As Integer
             If Integer.TryParse(_str.Trim, _id) Then _ids.Add(_id.ToString)
         Next
+        If _ids.Count = 0 Then Return String.Empty
         Dim _dtt As DataTable = equ_trazabilidad.f_dttequ_trazabilidades("id in (" & String.Join(",", _ids) & ")", "fecha_ff", "equ_tipotrazabilidad_tipotrazabilidad as Tipo,fecha_ff as Fecha,ter_tercero_tercero as Tercero,ter_sucursal_sucursal as Sucursal,equ_equipo_padre_equipo as Padre,doc_documento_prefijo+'-'+convert(varchar,doc_documento_documento_numero) as Documento", web.f_str_empresaActual("equ_trazabilidad"))
         Dim _grd As New GridView
         _grd.HeaderStyle.CssClass = "gri_titulo"
@@ -120,7 +121,7 @@ Partial Class controles_equ_inc_movimientos
             Dim _ctl_trazas As Control = e.Row.FindControl("lnk_numTrazas")
             ' DataItem is a DataRowView only while binding. Encoding lets the HTML sit inside the
             ' single-quoted script argument.
-            CType(_ctl_trazas, HyperLink).Attributes("onmouseover") = "s_mostrarBocadillo(event,'" & HttpUtility.JavaScriptStringEncode(f_str_detalleTraza(CStr(CType(e.Row.DataItem, DataRowView)("trazas")))) & "')"
+            CType(_ctl_trazas, HyperLink).Attributes("onmouseover") = "s_mostrarBocadillo(event,'" & HttpUtility.JavaScriptStringEncode(f_str_detalleTraza(CType(e.Row.DataItem, DataRowView)("trazas").ToString)) & "')"
             CType(_ctl_trazas, HyperLink).Attributes("onmouseout") = "document.onmousedown=ocultar_bocadillo;"
         End If
 
