@@ -44,7 +44,7 @@ Partial Class controles_equ_pop_afiliarEquipos
         ' Keeps only equipment whose tempario holds a rental-period catalogue item already active
         ' on this document.
         If chk_tarifastempario.Checked Then
-            str_where = " and id in (select id_equipo from [cat_catalogo.equipo_catalogo.tempario] equtem inner join " &
+            str_where &= " and id in (select id_equipo from [cat_catalogo.equipo_catalogo.tempario] equtem inner join " &
                 "cat_detalletempario detalle on detalle.[id_catalogo.tempario]= equtem.[id_catalogo.tempario] inner join " &
                 "[cat_catalogo.otro] otro on otro.id=detalle.id_catalogo and otro.periodoalquiler>0 inner join " &
                 "doc_itemdocumento item on item.id_catalogo =otro.id and otro.active=1 and item.active=1 and equtem.active=1 and detalle.active=1 and " &
@@ -73,11 +73,9 @@ Partial Class controles_equ_pop_afiliarEquipos
                                                                    " doc_documento.id_subtipodocumento>0 and doc_subtipodocumento.id_tipodocumento=2 where [doc_documento.ot].id_equipo=view_equ_equipo.id " &
                                                                    "order by [doc_documento.ot].id desc)as 'tipodocumento'", web.f_str_empresaActual)
 
-        ' With no rows the grid is not rebound and keeps whatever it last showed.
-        If dtt_equipos.Rows.Count > 0 Then
-            grv_equipos.DataSource = dtt_equipos
-            grv_equipos.DataBind()
-        End If
+        ' With no rows the grid is bound to the empty result so no earlier equipment remains.
+        grv_equipos.DataSource = dtt_equipos
+        grv_equipos.DataBind()
     End Sub
 
     Protected Sub grv_equipos_RowCommand(sender As Object, e As GridViewCommandEventArgs) Handles grv_equipos.RowCommand
