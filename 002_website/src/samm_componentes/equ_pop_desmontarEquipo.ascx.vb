@@ -34,6 +34,7 @@ Partial Class controles_equ_pop_desmontarEquipo
             Me.m_int_idOT = CInt(p_str.Split("|"c)(1))
         Else
             a_int_idRegistro = CInt(p_str)
+            Me.m_int_idOT = 0
         End If
 
         If (a_int_idRegistro > 0) Then
@@ -188,7 +189,7 @@ Partial Class controles_equ_pop_desmontarEquipo
                     lbl_mensaje.Text = Resources.res_mensajes.horometroInvalido
                 End If
             Else
-                lbl_mensaje.Text += Equipo.f_str_registrarMovimientoHaciaSucursal(dbproceso, bus_tercero.ValorSeleccionado, bus_sucursal.ValorSeleccionado, m_int_idOT, fec_ultimaLectura_fh.FechaSeleccionada, txt_notas.Text, web.f_int_usuarioActual, 0.0, 0, 0)
+                lbl_mensaje.Text = Equipo.f_str_registrarMovimientoHaciaSucursal(dbproceso, bus_tercero.ValorSeleccionado, bus_sucursal.ValorSeleccionado, m_int_idOT, fec_ultimaLectura_fh.FechaSeleccionada, txt_notas.Text, web.f_int_usuarioActual, 0.0, 0, 0)
                 If lbl_mensaje.Text = "" Then
                     lbl_mensaje.Text = Resources.res_mensajes.actualizacionSatisfactoria
                     bti_aceptar.Enabled = False
@@ -212,7 +213,8 @@ Partial Class controles_equ_pop_desmontarEquipo
     End Sub
 
     Protected Sub bus_ot_seleccionar(sender As Object, e As System.EventArgs) Handles bus_ot.seleccionar
-        Me.s_seleccionarOT(bus_ot.ValorSeleccionado, Me.f_int_idPadreAnterior(m_int_idOT, a_int_idRegistro))
+        Me.m_int_idOT = bus_ot.ValorSeleccionado
+        Me.s_seleccionarOT(Me.m_int_idOT, Me.f_int_idPadreAnterior(Me.m_int_idOT, a_int_idRegistro))
     End Sub
 
     Private Sub s_seleccionarOT(ByVal p_int_idOt As Integer, ByVal p_int_idEquipoPadre As Integer)
