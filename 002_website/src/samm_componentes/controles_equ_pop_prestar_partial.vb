@@ -78,8 +78,13 @@ Namespace samm_componentes
             End If
 
             If l_str_err = "" Then
-                If l_str_err = "" Then
-                    l_str_err = prestamo.f_str_prestar(l_prestamo, p_int_idTercero, p_int_idSucursal, f_dtt_horometro(l_prestamo.a_dat_fechaPrestamo_ff), l_str_empresa, f_str_licencia(True), f_int_usuarioActual())
+                ' A reading that fails its check gives no table. Its message, also shown in lbl, keeps
+                ' the window open and the loan is left as it is.
+                Dim l_dtt_horometro As DataTable = f_dtt_horometro(l_prestamo.a_dat_fechaPrestamo_ff)
+                If l_dtt_horometro Is Nothing Then
+                    l_str_err = lbl.Text
+                Else
+                    l_str_err = prestamo.f_str_prestar(l_prestamo, p_int_idTercero, p_int_idSucursal, l_dtt_horometro, l_str_empresa, f_str_licencia(True), f_int_usuarioActual())
                     If l_str_err = "" Then
                         ' State 2 is written only after f_str_prestar returns no error.
                         l_prestamo.a_int_id_estadoPrestamo = 2
@@ -141,11 +146,12 @@ Namespace samm_componentes
                 l_dtr = l_dtt.NewRow()
                 l_dtr.Item("id") = CInt(CType(l_grd_row.FindControl("lbl_id"), Label).Text)
                 ' The text is converted to Double under the current culture. A reading of "1,5"
-                ' means 1.5 only where the comma is the decimal separator.
-                Dim l_dbl_horometro As Double = CType(l_grd_row.FindControl("txt_horometro"), TextBox).Text
-                l_str_err = Equipo.f_str_horometroValido(l_dbl_horometro, l_dtr.Item("id"), p_dat_fecha_prestamo)
+                ' means 1.5 only where the comma is the decimal separator. An empty reading fails
+                ' the hour-meter check.
+                Dim l_str_horometro As String = CType(l_grd_row.FindControl("txt_horometro"), TextBox).Text
+                l_str_err = Equipo.f_str_horometroValido(l_str_horometro, l_dtr.Item("id"), p_dat_fecha_prestamo)
                 If l_str_err = "" Then
-                    l_dtr.Item("horometro") = l_dbl_horometro
+                    l_dtr.Item("horometro") = CDbl(l_str_horometro)
                 Else
                     lbl.Text = l_str_err
                     Exit For

@@ -180,6 +180,11 @@ Partial Class controles_equ_pop_devolver
                 Return t_error
             End If
 
+            If IsDBNull(drw_horometro("horometro")) Then
+                t_error += f_str_textoDesdeArchivoRecurso("res_mensajes", "horometroInvalido")
+                Return t_error
+            End If
+
             ' A non-empty result from the hour-meter check marks the reading as invalid for that
             ' equipment and date.
             t_error = f_str_horometroValido(drw_horometro("horometro"), drw_horometro("id"), drw_horometro("fecha"))
@@ -192,8 +197,8 @@ Partial Class controles_equ_pop_devolver
         Return t_error
     End Function
     ''' <summary>
-    ''' Only checked rows are copied, and all of them take the single date from fec_fecha. CDbl
-    ''' throws on an empty or non-numeric reading.
+    ''' Only checked rows are copied, and all of them take the single date from fec_fecha. An empty
+    ''' or non-numeric reading is stored as DBNull.
     ''' </summary>
     Private Function f_dtt_grillaATabla() As DataTable
 
@@ -208,7 +213,12 @@ Partial Class controles_equ_pop_devolver
                 Dim drw_newRow As DataRow = L_dtt_horometro.NewRow
                 drw_newRow("id") = CInt(CType(gvr_fila.FindControl("lbl_id"), Label).Text)
                 drw_newRow("fecha") = fec_fecha.FechaSeleccionada
-                drw_newRow("horometro") = CDbl(CType(gvr_fila.FindControl("txt_horometro"), TextBox).Text)
+                Dim str_horometro As String = CType(gvr_fila.FindControl("txt_horometro"), TextBox).Text
+                If IsNumeric(str_horometro) Then
+                    drw_newRow("horometro") = CDbl(str_horometro)
+                Else
+                    drw_newRow("horometro") = DBNull.Value
+                End If
                 L_dtt_horometro.Rows.Add(drw_newRow)
             End If
         Next
