@@ -344,7 +344,7 @@ Partial Public Class controles_equ_pop_produccionListaChequeo
                                 _strValor = _strValor.Split("&")(2)
 
                             ElseIf _strValor.Contains("|") Then
-                                _strValor = _strValor.Split("|")(2)
+                                _strValor = ""
                             End If
                         End If
 
@@ -415,13 +415,15 @@ Partial Public Class controles_equ_pop_produccionListaChequeo
 
                         Dim _dtt_equatributo As DataTable
 
-                        _dtt_equatributo = equ_equipoAtributo.f_dttequ_equipoAtributos(" [id_documento.ot] = " & _objDocOt.a_int_id & " and id_atributo = " & 7 & " ", "", "", "01")
+                        _dtt_equatributo = equ_equipoAtributo.f_dttequ_equipoAtributos(" [id_documento.ot] = " & _objDocOt.a_int_id & " and id_atributo = " & e.Row.DataItem("id_atributo") & " ", "", "", web.f_str_empresaActual("equ_equipoAtributo"))
                         If _dtt_equatributo.Rows.Count > 0 AndAlso _dtt_equatributo.Rows(0)("id_reporteTecnico") > 0 Then
                             Dim _dtt_lista_archivos = web.f_dtt_archivosXcarpeta("../../archivos/ort_reporteTecnico/" & _dtt_equatributo.Rows(0)("id_reporteTecnico"), Nothing)
-                            _archivoLink.Visible = True
-                            ' Only the first file listed in the folder is linked.
-                            _archivoLink.Text = _dtt_lista_archivos.Rows(0)("archivo")
-                            _archivoLink.NavigateUrl = _dtt_lista_archivos.Rows(0)("link")
+                            If _dtt_lista_archivos.Rows.Count > 0 Then
+                                _archivoLink.Visible = True
+                                ' Only the first file listed in the folder is linked.
+                                _archivoLink.Text = _dtt_lista_archivos.Rows(0)("archivo")
+                                _archivoLink.NavigateUrl = _dtt_lista_archivos.Rows(0)("link")
+                            End If
                         End If
 
                         _txt.Visible = False
@@ -490,6 +492,7 @@ Partial Public Class controles_equ_pop_produccionListaChequeo
         For Each _filaGrilla As GridViewRow In dtlDatos.Rows
             _str_estado &= f_str_guardarDato(_filaGrilla, Me.m_int_idChecList)
         Next
+        lbl_mensaje.Text &= _str_estado
 
 
         ' Rebinding reloads the stored ids, so a second save updates the records just inserted.
@@ -612,6 +615,8 @@ Partial Public Class controles_equ_pop_produccionListaChequeo
                     _objequ_equipoAtributo.a_dat_fecha_ff = p_dat_fechaTomaDato
                     _objequ_equipoAtributo.a_str_equipoAtributo = p_str_text 'inserto los valores que cambiaron
                     lbl_mensaje.Text &= _objequ_equipoAtributo.f_strActualizar(Nothing)
+                    _objequ_equipoAtributo.a_bol_active = True
+                    lbl_mensaje.Text &= _objequ_equipoAtributo.f_strActivar(Nothing)
                 End If
             Else
                 If _dtv_equipoAtributo.Count > 0 Then
