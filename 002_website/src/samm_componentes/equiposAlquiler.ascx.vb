@@ -82,6 +82,7 @@ Partial Class controles_equ_inc_equiposAlquiler
         gri_detalle.Visible = True
         bti_editar.Visible = True
         bti_imprimir.Visible = True
+        bti_desafiliar.Visible = True
         rbl_filtro.Visible = True
 
         ' The filter items are added only on the first show, so later binds keep the user's
