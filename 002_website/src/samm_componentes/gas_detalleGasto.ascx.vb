@@ -40,7 +40,7 @@ Public Partial Class controles_doc_inc_detalleGasto
     End Sub
 
     Protected Sub bti_eliminar_Click(sender As Object, e As ImageClickEventArgs) Handles bti_eliminar.Click
-        If (a_int_idDetalle > 0) Then
+        If (a_int_idDetalle > 0) AndAlso f_bln_validarPermiso("gas_detalleGasto", "eliminar", False) Then
             Dim l_gas_detalleGasto As New gas_detalleGasto(a_int_idDetalle, samm_web.web.f_int_usuarioActual)
             Dim l_dtt_Detalle = gas_documento_ot_detalleGasto.f_dttgas_documento_ot_detalleGastos("id_detalleGasto=" & a_int_idDetalle, "", "id", "")
 
@@ -107,6 +107,7 @@ Public Partial Class controles_doc_inc_detalleGasto
                 s_mostrarControles()
                 CType(bti_editar, ImageButton).Enabled = a_obj_seg.f_bln_tienePermiso("gas_detalleGasto", "editar")
                 CType(bti_agregar, ImageButton).Enabled = a_obj_seg.f_bln_tienePermiso("gas_detalleGasto", "crear")
+                CType(bti_eliminar, ImageButton).Enabled = a_obj_seg.f_bln_tienePermiso("gas_detalleGasto", "eliminar")
 
                 CType(bti_agregar, ImageButton).OnClientClick = "popup_ventanaNuevo('gas_detalleGasto','' ,'' ,'' ,'&gas=" & a_int_idRegistro & "');return false;"
                 CType(bti_editar, ImageButton).OnClientClick = "return false;"

@@ -40,7 +40,7 @@ Partial Public Class controles_gas_inc_detalleGasto
     ''' </summary>
     Protected Sub bti_eliminar_Click(sender As Object, e As ImageClickEventArgs) Handles bti_eliminar.Click
 
-        If a_int_idDetalle > 0 Then
+        If a_int_idDetalle > 0 AndAlso f_bln_validarPermiso("gas_detalleGasto", "eliminar", False) Then
             Dim ld_gas As New gas_detalleGasto(a_int_idDetalle, web.f_int_usuarioActual)
             Dim ldtt_detallesEnOt As DataTable
 
@@ -78,10 +78,10 @@ Partial Public Class controles_gas_inc_detalleGasto
                 s_ocultarControles()
             Else
                 s_mostrarControles()
-                ' Everything is enabled first, then edit and add are narrowed by permission.
-                ' Delete stays enabled.
+                ' Everything is enabled first, then edit, add and delete are narrowed by permission.
                 CType(bti_editar, ImageButton).Enabled = a_obj_seg.f_bln_tienePermiso("gas_detalleGasto", "editar")
                 CType(bti_agregar, ImageButton).Enabled = a_obj_seg.f_bln_tienePermiso("gas_detalleGasto", "crear")
+                CType(bti_eliminar, ImageButton).Enabled = a_obj_seg.f_bln_tienePermiso("gas_detalleGasto", "eliminar")
 
                 ' New line items are created under this expense, passed as the gas parameter.
                 CType(bti_agregar, ImageButton).OnClientClick = "popup_ventanaNuevo('gas_detalleGasto','' ,'' ,'' ,'&gas=" & a_int_idRegistro & "');return false;"
