@@ -114,7 +114,7 @@ Partial Public Class controles_gas_pop_deslegalizar
             Exit Sub
         End If
 
-        lblMensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "errorFuncion")
+        lblMensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "errorFuncion") & " " & lbol_valid
 
     End Sub
 
