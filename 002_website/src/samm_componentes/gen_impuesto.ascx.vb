@@ -216,8 +216,8 @@ Partial Class controles_seg_gen_impuesto
         ' txt_valor is the lower bound and txt_valor_bus the upper one, each optional. For
         ' example, 10 and 20 give " and [valor] >= 10 and [valor] <= 20". Non-numeric bounds are
         ' skipped.
-        If txt_valor.Text <> "" AndAlso IsNumeric(txt_valor.Text) Then str_filtro &= " and [valor] >= " & txt_valor.Text
-        If txt_valor_bus.Text <> "" AndAlso IsNumeric(txt_valor_bus.Text) Then str_filtro &= " and [valor] <= " & txt_valor_bus.Text
+        If txt_valor.Text <> "" AndAlso IsNumeric(txt_valor.Text) Then str_filtro &= " and [valor] >= " & CDbl(txt_valor.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        If txt_valor_bus.Text <> "" AndAlso IsNumeric(txt_valor_bus.Text) Then str_filtro &= " and [valor] <= " & CDbl(txt_valor_bus.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
         Return str_filtro
     End Function
