@@ -200,14 +200,14 @@ Partial Class controles_gen_inc_familia
             End If
         Next
         If p_int_value = 0 And l_bol_tieneIdFamilia Then
-            l_dvi_nodos = New DataView(m_dtt_familia, a_str_filtro, "", DataViewRowState.CurrentRows)
+            l_dvi_nodos = New DataView(m_dtt_familia, LimpiarAndInicio(a_str_filtro), "", DataViewRowState.CurrentRows)
         Else
 
             l_dvi_nodos = New DataView(m_dtt_familia, "id_familia=" & p_int_value, "", DataViewRowState.CurrentRows)
 
         End If
         If l_dvi_nodos.Count <> m_dtt_familia.Rows.Count And a_str_filtro <> "1=1" And a_str_filtro <> "" And p_int_value = 0 Then
-            l_dvi_nodos = New DataView(m_dtt_familia, a_str_filtro, "", DataViewRowState.CurrentRows)
+            l_dvi_nodos = New DataView(m_dtt_familia, LimpiarAndInicio(a_str_filtro), "", DataViewRowState.CurrentRows)
         End If
 
 
