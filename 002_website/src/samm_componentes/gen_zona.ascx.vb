@@ -245,7 +245,7 @@ Namespace samm_componentes
             txt_tiempoDesplazamiento.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_tiempoDesplazamiento") & "')"
             txt_tiempoDesplazamiento.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_tiempoDesplazamiento") & "')"
             txt_tiempoDesplazamiento.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-            txt_tiempoDesplazamiento.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+            txt_tiempoDesplazamiento.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = ",", " pulsaNumero(event,this.id);", "")
 
             txt_nivel.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_nivel") & "')"
             txt_nivel.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_nivel") & "')"

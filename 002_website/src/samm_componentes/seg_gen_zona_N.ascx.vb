@@ -276,7 +276,7 @@ Partial Class controles_seg_gen_zona_N
         txt_tiempoDesplazamiento.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_tiempoDesplazamiento") & "')"
         txt_tiempoDesplazamiento.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_tiempoDesplazamiento") & "')"
         txt_tiempoDesplazamiento.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_tiempoDesplazamiento.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_tiempoDesplazamiento.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_tiempoDesplazamiento.ValidChars = ",", " pulsaNumero(event,this.id);", "")
 
         txt_nivel.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_nivel") & "')"
         txt_nivel.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "gen_zona_nivel") & "')"
