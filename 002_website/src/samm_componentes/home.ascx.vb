@@ -847,12 +847,14 @@ Partial Class controles_home
             t_dtt_retorno.Columns.Add(t_colum)
 
             Dim dv_Row As New DataView(t_dtt_retorno, "", "valor desc", DataViewRowState.CurrentRows)
-            Dim dat_fechaMayor As Date = dv_Row.ToTable.Rows(0).Item("valor")
-            Dim dat_fechaMNenor As Date = dv_Row.ToTable.Rows(dv_Row.ToTable.Rows.Count - 1).Item("valor")
-            Dim int_tamaño As Double = Fix(DateDiff(f_int_intervalo(t_detalle.a_int_estrategiaFecha), dat_fechaMNenor, dat_fechaMayor) / t_detalle.a_int_itemsTab) + 1
+            If dv_Row.Count > 0 Then
+                Dim dat_fechaMayor As Date = dv_Row.ToTable.Rows(0).Item("valor")
+                Dim dat_fechaMNenor As Date = dv_Row.ToTable.Rows(dv_Row.ToTable.Rows.Count - 1).Item("valor")
+                Dim int_tamaño As Double = Fix(DateDiff(f_int_intervalo(t_detalle.a_int_estrategiaFecha), dat_fechaMNenor, dat_fechaMayor) / t_detalle.a_int_itemsTab) + 1
 
-            t_dtt_retorno = f_dtt_acomodarFechas(dat_fechaMayor, 1, dv_Row, int_tamaño, t_detalle.a_int_itemsTab, "valor", t_detalle.a_int_estrategiaFecha)
-            t_dtt_retorno = f_dtt_formatoAdecuado(t_dtt_retorno, "valor", t_detalle.a_int_estrategiaFecha)
+                t_dtt_retorno = f_dtt_acomodarFechas(dat_fechaMayor, 1, dv_Row, int_tamaño, t_detalle.a_int_itemsTab, "valor", t_detalle.a_int_estrategiaFecha)
+                t_dtt_retorno = f_dtt_formatoAdecuado(t_dtt_retorno, "valor", t_detalle.a_int_estrategiaFecha)
+            End If
         ElseIf dr_atributo.a_int_id_tipoAtributo = enu_tipoAtributo.combo Or dr_atributo.a_int_id_tipoAtributo = enu_tipoAtributo.radiobutton Then
             Dim dtt_opciones As DataTable = equ_opcionAtributo.f_dttequ_opcionAtributos("id_atributo=" & dr_atributo.a_int_id, "1", "id,opcionAtributo", web.f_str_empresaActual("equ_opcionAtributo"))
             dtt_opciones.Columns.Add("cantidad", GetType(Integer))
@@ -1036,9 +1038,9 @@ Partial Class controles_home
     Public Function f_str_FormatoFinal(ByVal p_dat_fecha As Date, p_int_estrategia As Integer) As String
         Select Case p_int_estrategia
             Case 1
-                Return Format(p_dat_fecha, "hh:mm")
+                Return Format(p_dat_fecha, "HH:mm")
             Case 2
-                Return Format(p_dat_fecha, "ddd dd hh:mm")
+                Return Format(p_dat_fecha, "ddd dd HH:mm")
             Case 3
                 Return Format(p_dat_fecha, "yyyy/") + CStr(samm_logica.Miscelanea.f_int_numerosemanaAño(p_dat_fecha))
             Case 4
@@ -1053,18 +1055,18 @@ Partial Class controles_home
         p_dat_fecha = p_dat_fecha.AddHours(p_int_add)
         Select Case p_int_estrategia
             Case 1 'enu_EstrategiaFecha.Horas
-                Return Format(p_dat_fecha.AddHours(p_int_tamaño), "MM/dd/yyyy hh:mm")
+                Return Format(p_dat_fecha.AddHours(p_int_tamaño), "MM/dd/yyyy HH:mm")
             Case 2 'enu_EstrategiaFecha.Dia
 
-                Return Format(p_dat_fecha.AddDays(p_int_tamaño), "MM/dd/yyyy hh:mm")
+                Return Format(p_dat_fecha.AddDays(p_int_tamaño), "MM/dd/yyyy HH:mm")
             Case 3 'enu_EstrategiaFecha.Semana
-                Return Format(p_dat_fecha.AddDays(p_int_tamaño * 7), "MM/dd/yyyy hh:mm")
+                Return Format(p_dat_fecha.AddDays(p_int_tamaño * 7), "MM/dd/yyyy HH:mm")
             Case 4 'enu_EstrategiaFecha.Mes
-                Return Format(p_dat_fecha.AddMonths(p_int_tamaño), "MM/dd/yyyy hh:mm")
+                Return Format(p_dat_fecha.AddMonths(p_int_tamaño), "MM/dd/yyyy HH:mm")
             Case 5 'enu_EstrategiaFecha.Año
-                Return Format(p_dat_fecha.AddYears(p_int_tamaño), "MM/dd/yyyy hh:mm")
+                Return Format(p_dat_fecha.AddYears(p_int_tamaño), "MM/dd/yyyy HH:mm")
             Case Else
-                Return Format(p_dat_fecha.AddYears(p_int_tamaño), "MM/dd/yyyy hh:mm")
+                Return Format(p_dat_fecha.AddYears(p_int_tamaño), "MM/dd/yyyy HH:mm")
         End Select
     End Function
 
