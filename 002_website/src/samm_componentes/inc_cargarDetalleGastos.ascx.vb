@@ -52,6 +52,7 @@ Partial Class controles_gas_inc_cargarDetalleGastos
         Dim valores As String = ""
         Dim linea As Integer = 0
         Dim noExistentes As Integer = 0
+        Dim noInsertados As Integer = 0
         Dim NoEncontradosText As String = ""
         Me.txtLog.Text = ""
         txtLog.Text += f_str_cargarHoja("*", txt_hoja.Text)
@@ -60,7 +61,11 @@ Partial Class controles_gas_inc_cargarDetalleGastos
             If Me.txtLog.Text = "" Then
                 s_removerFilasVacias()
                 s_obtenerIdsDetalle()
-                Dim indexOt As Integer = CInt(Me.drp_ot.SelectedValue)
+                Dim indexOt As Integer = f_int_valorSeleccionadoDRP(Me.drp_ot)
+                If indexOt < 0 Then
+                    Me.txtLog.Text = Resources.res_controles.seleccione & " " & lbl_ot.Text
+                    Return
+                End If
 
 
                 For Each fila As DataRow In Me.m_dtt_archivo.Rows
@@ -77,13 +82,19 @@ Partial Class controles_gas_inc_cargarDetalleGastos
                     ElseIf fila("id_catalogo") = 0 Then
                         valores &= "no existe el catalogo:" & fila("catalogo") & vbCrLf
                         noExistentes += 1
-                    ElseIf f_str_registrarDetalleGasto(fila) = "" Then
-
-                        linea += 1
+                    Else
+                        Dim resultadoRegistro As String = f_str_registrarDetalleGasto(fila)
+                        If resultadoRegistro = "" Then
+                            linea += 1
+                        Else
+                            valores &= resultadoRegistro & vbCrLf
+                            noInsertados += 1
+                        End If
                     End If
-
+                    NoEncontradosText &= valores
                 Next
-                valores += linea.ToString + " registro(s) insertados" + vbCrLf
+                valores = linea.ToString + " registro(s) insertados" + vbCrLf
+                valores += noInsertados.ToString + " registro(s) con error" + vbCrLf
                 valores += noExistentes.ToString + " registro(s) no encontrados" + vbCrLf + "CODIGOS NO ENCONTRADOS" + vbCrLf + NoEncontradosText
                 campos = valores + campos
                 Me.txtLog.Text += f_str_guardarArchivoPlano(Me.Server.MapPath("../../plantillas/temp") & "/log" & Right(Me.m_str_tabla, Me.m_str_tabla.Length - 4) & "_" & f_int_usuarioActual() & ".txt", campos)
@@ -148,7 +159,7 @@ Partial Class controles_gas_inc_cargarDetalleGastos
         End If
         If idsDetalle <> "" Then
             idsDetalle = idsDetalle.Remove(0, 1)
-            otDataTable = f_dtt_consultar("doc_documento_ot", "id in(" & idsDetalle & ")", "")
+            otDataTable.Merge(f_dtt_consultar("doc_documento_ot", "id in(" & idsDetalle & ")", ""))
         End If
         If catalogo <> "" Then
             catalogo = catalogo.Remove(0, 1)
@@ -163,8 +174,10 @@ Partial Class controles_gas_inc_cargarDetalleGastos
             otView.RowStateFilter = DataViewRowState.CurrentRows
             If IsNumeric(fila(indexOT)) Then
                 otView.RowFilter = "id=" & fila(indexOT)
-            Else
+            ElseIf fila(indexOT).ToString.Contains("-") Then
                 otView.RowFilter = "doc_documento_ot_prefijo='" & fila(indexOT).ToString.Split("-")(0) & "' and doc_documento_ot_documento_numero=" & fila(indexOT).ToString.Split("-")(1)
+            Else
+                otView.RowFilter = "1=0"
             End If
             If otView.ToTable().Rows.Count > 0 Then
                 fila("id_documento.ot") = otView.ToTable.Rows(0)("id")
@@ -184,7 +197,7 @@ Partial Class controles_gas_inc_cargarDetalleGastos
                 If catalogoView.ToTable.Rows.Count > 0 Then
                     fila("id_catalogo") = catalogoView.ToTable().Rows(0)("id")
                 Else
-                    catalogoView.RowFilter = "catalogo.otro='" & fila("catalogo") & "'"
+                    catalogoView.RowFilter = "[catalogo.otro]='" & fila("catalogo") & "'"
                     If catalogoView.ToTable.Rows.Count > 0 Then
                         fila("id_catalogo") = catalogoView.ToTable().Rows(0)("id")
                     Else
@@ -247,6 +260,9 @@ Partial Class controles_gas_inc_cargarDetalleGastos
         Dim resultado As String = ""
         Dim detalleGasto As New gas_detalleGasto(samm_web.web.f_int_usuarioActual)
         Dim otdetalleGasto = New gas_documento_ot_detalleGasto(f_int_clienteAutenticado)
+        If f_int_valorSeleccionadoDRP(drp_valor) < 0 OrElse f_int_valorSeleccionadoDRP(drp_fecha) < 0 OrElse f_int_valorSeleccionadoDRP(drp_cantidad) < 0 OrElse f_int_valorSeleccionadoDRP(drp_detalle) < 0 Then
+            Return Resources.res_controles.seleccione
+        End If
         With detalleGasto
             .a_dbl_valor = CDbl(p_dtr_fila(f_int_valorSeleccionadoDRP(drp_valor)))
             .a_dat_fecha_ff = CDate(p_dtr_fila(f_int_valorSeleccionadoDRP(drp_fecha)))
