@@ -369,6 +369,7 @@ Partial Class controles_doc_inc_cargarItemDocumento
                     For Each dtr_fila As DataRow In m_dtt_archivo.Rows
                         str_resultado = ""
                         str_columnasNoCorrectas = ""
+                        str_descripcionEspecial = ""
 
                         If Request.QueryString("d") > 0 Then 'documentos
 
@@ -422,7 +423,7 @@ Partial Class controles_doc_inc_cargarItemDocumento
                                         prefijo = partes(0)
                                     End If
 
-                                    Dim dt As DataTable = doc_documento.f_dttdoc_documentos(" prefijo like '%" & prefijo.Replace(" ", "").Replace("'", "''") & "%' and documento_numero like '%" & str_numero.Split("-")(partes.Length - 1).Replace(" ", "").Replace("'", "''") & "%' or documento_codigo = '" & str_numero.Replace("'", "''") & "'", "", "", "")
+                                    Dim dt As DataTable = doc_documento.f_dttdoc_documentos(" prefijo = '" & prefijo.Replace(" ", "").Replace("'", "''") & "' and documento_numero = '" & str_numero.Split("-")(partes.Length - 1).Replace(" ", "").Replace("'", "''") & "' or documento_codigo = '" & str_numero.Replace("'", "''") & "'", "", "", "")
                                     If dt.Rows.Count > 0 Then
                                         If dtr_fila.Table.Columns.Contains("id_documento") Then
                                             dtr_fila("id_documento") = dt.Rows(0)("id")
@@ -538,7 +539,7 @@ Partial Class controles_doc_inc_cargarItemDocumento
                         End If
                         Dim dr_cantidad() As DataRow = dtt_correspondencias.Select("columna = 'cantidadPlaneado'")
                         Dim dr_valor() As DataRow = dtt_correspondencias.Select("columna = 'valorUnitarioPlaneado'")
-                        If dr_cantidad.Length > 0 And dr_valor.Length > 0 Then
+                        If dr_cantidad.Length > 0 AndAlso dr_valor.Length > 0 AndAlso Not IsDBNull(dtr_fila(dr_valor(0)("campoArchivo"))) AndAlso Not IsDBNull(dtr_fila(dr_cantidad(0)("campoArchivo"))) Then
                             Dim dr_total() As DataRow = dtt_correspondencias.Select("columna = 'totalPlaneado'")
                             If dr_total.Length = 0 Then
                                 If Not dtr_fila.Table.Columns.Contains("totalPlaneado") Then
@@ -562,6 +563,10 @@ Partial Class controles_doc_inc_cargarItemDocumento
                                     str_descripcionEspecial = dtr_fila(dr_valor(0)("campoArchivo")) * dtr_fila(dr_cantidad(0)("campoArchivo"))
                                 End If
                             End If
+                        End If
+                        Dim dr_totalFila() As DataRow = dtt_correspondencias.Select("columna = 'totalPlaneado'")
+                        If dr_totalFila.Length > 0 AndAlso IsNumeric(dtr_fila(dr_totalFila(0)("campoArchivo"))) Then
+                            str_descripcionEspecial = Convert.ToString(dtr_fila(dr_totalFila(0)("campoArchivo")))
                         End If
                         'valida si el campo id no está vacío y si es numerico para que verifique la existencia de la columna y el valor es numerico
                         If m_dtt_archivo.Columns.Contains("id") Then
@@ -589,9 +594,9 @@ Partial Class controles_doc_inc_cargarItemDocumento
                         End If
 
 
-                        If (str_resultado = "" Or IsNumeric(str_resultado)) And str_descripcionEspecial <> "" Then
+                        If (str_resultado = "" Or IsNumeric(str_resultado)) And str_descripcionEspecial <> "" AndAlso int_idDocumento > 0 Then
                             Dim doc As New doc_documento(int_idDocumento, f_int_usuarioActual)
-                            doc.a_dbl_subtotal = Convert.ToDouble(str_descripcionEspecial)
+                            doc.a_dbl_subtotal += Convert.ToDouble(str_descripcionEspecial)
                             doc.f_strActualizar(Nothing)
                         End If
                         If str_resultado <> "" Then
