@@ -42,6 +42,7 @@ Partial Class controles_doc_inc_checkListOT
         For Each fila As GridViewRow In dtlDatos.Rows
             str_resultado &= f_str_guardarDato(fila, prueba.a_int_id_pruebaCheckList)
         Next
+        lbl_mensaje.Text &= str_resultado
         s_seleccionarListdeGrilla()
     End Sub
 
@@ -132,8 +133,8 @@ Partial Class controles_doc_inc_checkListOT
             chb_fechas.Attributes("onclick") = "javascript:CopiarFechas('" & chb_fechas.ClientID & "','" & DirectCast(FechaCopia.FindControl("txt_fecha"), TextBox).ClientID & "',[" & str_foco & "])"
         End If
 
-        chb_fechas.Visible = True
-        FechaCopia.Visible = True
+        chb_fechas.Visible = (id_prueba > 0)
+        FechaCopia.Visible = (id_prueba > 0)
     End Sub
 
     Protected Sub drp_check_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drp_check.SelectedIndexChanged
@@ -377,8 +378,8 @@ Partial Class controles_doc_inc_checkListOT
                         horaValor.Visible = False
                         txtValor.Visible = False
                         s_bindControl(e.Row.DataItem("id_atributo"), drpValor)
-                        drpValor.SelectedValue = e.Row.DataItem("id_opcionatributo")
-                        txtDescList.Text = e.Row.DataItem("valor")
+                        drpValor.SelectedValue = IIf(IsDBNull(e.Row.DataItem("id_opcionatributo")), "0", e.Row.DataItem("id_opcionatributo"))
+                        txtDescList.Text = str_valor
                     Case 5
                         'lista desplegable multiple
                         txtDescList.Visible = True
@@ -388,13 +389,14 @@ Partial Class controles_doc_inc_checkListOT
                         ' fields split by "&" whose third field is the free-text detail. For
                         ' "12||15&x&note" the detail is "note". A value holding "&" or "|" must
                         ' have at least three such fields.
-                        Dim s_valor As String = e.Row.DataItem("valor")
+                        Dim s_valor As String = str_valor
 
                         If s_valor <> "" Then
                             If s_valor.Contains("&") Then
-                                s_valor = s_valor.Split("&")(2)
+                                Dim arr_partes() As String = s_valor.Split("&")
+                                s_valor = If(arr_partes.Length > 2, arr_partes(2), "")
                             ElseIf s_valor.Contains("|") Then
-                                s_valor = s_valor.Split("|")(2)
+                                s_valor = ""
                             End If
                         End If
 
@@ -461,7 +463,7 @@ Partial Class controles_doc_inc_checkListOT
                     Case 7, 11
                         Dim odoc_documento_ot = New doc_documento_ot(a_int_idRegistro, web.f_int_usuarioActual)
 
-                        Dim dttRepIngreso As DataTable = equ_equipoAtributo.f_dttequ_equipoAtributos(" [id_documento.ot] = " & odoc_documento_ot.a_int_id & " and id_atributo = " & 7 & " ", "", "", "01")
+                        Dim dttRepIngreso As DataTable = equ_equipoAtributo.f_dttequ_equipoAtributos(" [id_documento.ot] = " & odoc_documento_ot.a_int_id & " and id_atributo = " & e.Row.DataItem("id_atributo") & " ", "", "", web.f_str_empresaActual("equ_equipoAtributo"))
                         If dttRepIngreso.Rows.Count > 0 AndAlso dttRepIngreso.Rows(0)("id_reporteTecnico") > 0 Then
                             ' The link becomes visible whenever a report id exists. Its text and
                             ' URL come only from the first file listed, and only if the folder has
