@@ -921,14 +921,14 @@ Partial Public Class forms_doc_documentoComentario
                     DocumentoId = documentos("id")
                     Dim Resultaddo As String = New doc_documentoComentario(CInt(DocumentoId), samm_web.web.f_int_usuarioActual()) With {.a_dat_fechaOrden = Now}.f_strActualizar(Nothing)
                     If Resultaddo <> "" Then
-                        Exit For
+                        Throw New Exception(Resultaddo)
                     End If
                 ElseIf documentos("ids_documentocomentario") > 0 Then
                     Dim DocumentoId As String
                     DocumentoId = documentos("id")
                     Dim Resultaddo As String = New doc_documentoComentario(CInt(DocumentoId), samm_web.web.f_int_usuarioActual()) With {.a_dat_fechaOrden = Now}.f_strActualizar(Nothing)
                     If Resultaddo <> "" Then
-                        Exit For
+                        Throw New Exception(Resultaddo)
                     End If
                 End If
             Next

@@ -264,7 +264,7 @@ Partial Public Class controles_doc_inc_comentarios
                             If x_ter_contacto.a_int_id <> 0 Then
                                 str_contenido &= "<p> <span style=color:Red>" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "ter_sucursal_contacto") & ":   </span><b>" & f_str_textoBocadillo(x_ter_contacto.a_str_contacto) & "</b> </p>"
                             End If
-                            If DirectCast(t_gvr.FindControl("lbl_cerrada"), Label).Text = False Or DirectCast(t_gvr.FindControl("lbl_cerrada"), Label).Text = False Then
+                            If CDbl(DirectCast(t_gvr.FindControl("lbl_respuesta"), Label).Text) = 0 Or DirectCast(t_gvr.FindControl("lbl_cerrada"), Label).Text = False Then
                                 If CDbl(DirectCast(t_gvr.FindControl("lbl_idUsuarioRecordatorio"), Label).Text) = web.f_int_usuarioActual Then
                                     If CDbl(DirectCast(t_gvr.FindControl("lbl_relevante"), Label).Text) = 1 Then
                                         If CDate(DirectCast(t_gvr.FindControl("lbl_fechaRecordar"), Label).Text) < Date.Now Then
@@ -1447,7 +1447,7 @@ Partial Public Class controles_doc_inc_comentarios
                                             imb_detalleComentarioVencido.Attributes("onmouseout") = "javascript:ocultar_bocadillo(); return false;"
                                             imb_detalleComentarioVencido.Visible = True
                                         Else
-                                            Dim imb_detalleComentariosVenRecordatorioOTRP As ImageButton = CType(t_gvr.FindControl("imb_detalleComentariosVenRecordatorioOTRP"), ImageButton)
+                                            Dim imb_detalleComentariosVenRecordatorioOTRP As ImageButton = CType(t_gvr.FindControl("imb_detalleComentariosVenRecordatorioOTRPadre"), ImageButton)
                                             imb_detalleComentariosVenRecordatorioOTRP.Attributes("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & str_contenido & "',10)}else {ocultar_bocadillo();}; return false;"
                                             imb_detalleComentariosVenRecordatorioOTRP.Attributes("onmouseout") = "javascript:ocultar_bocadillo(); return false;"
                                             imb_detalleComentariosVenRecordatorioOTRP.Visible = True
@@ -1459,7 +1459,7 @@ Partial Public Class controles_doc_inc_comentarios
                                             imb_detalleComentarioNoVencido.Attributes("onmouseout") = "javascript:ocultar_bocadillo(); return false;"
                                             imb_detalleComentarioNoVencido.Visible = True
                                         Else
-                                            Dim imb_detalleComentariosNoVenRecordatorioOTRP As ImageButton = CType(t_gvr.FindControl("imb_detalleComentariosNoVenRecordatorioOTRP"), ImageButton)
+                                            Dim imb_detalleComentariosNoVenRecordatorioOTRP As ImageButton = CType(t_gvr.FindControl("imb_detalleComentariosNoVenRecordatorioOTRPadre"), ImageButton)
                                             imb_detalleComentariosNoVenRecordatorioOTRP.Attributes("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & str_contenido & "',10)}else {ocultar_bocadillo();}; return false;"
                                             imb_detalleComentariosNoVenRecordatorioOTRP.Attributes("onmouseout") = "javascript:ocultar_bocadillo(); return false;"
                                             imb_detalleComentariosNoVenRecordatorioOTRP.Visible = True
@@ -1835,7 +1835,7 @@ Partial Public Class controles_doc_inc_comentarios
             Return t_dtt_origen
         Catch ex As Exception
 
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -1894,7 +1894,7 @@ Partial Public Class controles_doc_inc_comentarios
                     x_doc_documentoComentario1.a_dat_fechaOrden = Date.Now
                     t_mensaje = x_doc_documentoComentario1.f_strActualizar(Nothing)
                     If t_mensaje <> "" Then
-                        Exit For
+                        Throw New Exception(t_mensaje)
                     End If
 
 
@@ -1905,7 +1905,7 @@ Partial Public Class controles_doc_inc_comentarios
                     x_doc_documentoComentario1.a_dat_fechaOrden = web.f_dta_fechaConfigurada
                     t_mensaje = x_doc_documentoComentario1.f_strActualizar(Nothing)
                     If t_mensaje <> "" Then
-                        Exit For
+                        Throw New Exception(t_mensaje)
                     End If
 
                 End If

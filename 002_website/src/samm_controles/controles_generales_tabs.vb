@@ -157,7 +157,7 @@ Public Class controles_generales_tabs
     ''' <summary>
     ''' Returns a copy of the top-level comments only; its row count becomes the number shown on the
     ''' comments tab. As a side effect it appends rows to t_dtt_recordados and t_dtt_aplazados. Any
-    ''' exception returns Nothing.
+    ''' exception is passed on to the caller.
     ''' </summary>
     Private Function f_dtt_comentariosaplazados(p_dtt_comentarios As DataTable) As DataTable
         Try
@@ -253,7 +253,7 @@ Public Class controles_generales_tabs
             Next
             Return dtt_comentariosid
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
