@@ -1105,6 +1105,7 @@ Partial Public Class controles_doc_inc_comentarios
 
         gri_motivosCOT.DataSource = f_dtt_comentariosaplazados(f_dtt_comentariosEnTab(lnk_comentarioAbuelo.CommandArgument, web.f_str_empresaActual))
         gri_motivosCOT.DataBind()
+        s_motivospadre_enlazar(gri_motivosCOT, CInt(lnk_comentarioAbuelo.CommandArgument))
         gri_motivosCOT = Nothing
     End Sub
     Sub s_motivospadre_enlazar(ByVal p_gri_motivospadre As GridView, ByVal p_int_padre As Integer)
@@ -1153,8 +1154,7 @@ Partial Public Class controles_doc_inc_comentarios
                                 End If
                             End If
 
-                        End If
-                    ElseIf t_dtt_recordados IsNot Nothing Then
+                        ElseIf t_dtt_recordados IsNot Nothing Then
                         If t_dtt_recordados.Rows.Count > 0 Then
                             Dim t_dtv_recordados As DataView = t_dtt_recordados.DefaultView
                             t_dtv_recordados.RowStateFilter = DataViewRowState.CurrentRows
@@ -1170,6 +1170,7 @@ Partial Public Class controles_doc_inc_comentarios
 
                             End If
                             t_dtv_recordados = Nothing
+                        End If
                         End If
                     End If
                     int_usuario = x_doc_documentoComentarioPadre.a_int_id

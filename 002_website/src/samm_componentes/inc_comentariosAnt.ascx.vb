@@ -719,6 +719,7 @@ Partial Class controles_doc_inc_comentariosAnt
         End If
         t_gri_motivosPadre.DataSource = f_dtt_comentariosaplazados(f_dtt_comentariosEnTab(t_lnk_abuelo.CommandArgument, web.f_str_empresaActual))
         t_gri_motivosPadre.DataBind()
+        s_motivospadre_enlazar(t_gri_motivosPadre, CType(t_lnk_abuelo.CommandArgument, Integer))
         t_gri_motivosPadre = Nothing
 
     End Sub
@@ -769,8 +770,7 @@ Partial Class controles_doc_inc_comentariosAnt
                             t_dvi_fecha = Nothing
                         End If
 
-                    End If
-                Else
+                    Else
                     If t_dtt_recordados IsNot Nothing AndAlso t_dtt_recordados.Rows.Count > 0 Then
 
                         Dim t_dvi_fecha As DataView = t_dtt_recordados.DefaultView
@@ -963,6 +963,7 @@ Partial Class controles_doc_inc_comentariosAnt
                 End If
                 Dim t_com2 As Label = CType(t_row.FindControl("lbl_comentarioPadre"), Label)
                 t_com2.Text = samm_logica.Miscelanea.f_str_textoLargoCompleto(t_com2.Text, 100)
+                End If
                 If t_ter_contacto IsNot Nothing AndAlso t_ter_contacto.a_int_id > 0 Then
                     t_str_informacionGeneralContacto = "<br><b>" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_contacto_documento_contacto") & ": </b>" & f_str_html(t_ter_contacto.a_str_contacto)
 
@@ -1189,7 +1190,7 @@ Partial Class controles_doc_inc_comentariosAnt
                                     Dim t_str_id_str_usuarios As String() = t_str_usuariosRecordados.Split(",")
                                     For Each t_str_item As String In t_str_id_str_usuarios
                                         If t_str_item <> "" Then
-                                            If CInt(t_str_item.Split("|")(0)) = CInt(t_row2("id_usuario")) And CInt(t_str_item.Split("|")(1)) = CInt(t_row2("id_documentoComentario")) Then
+                                            If CInt(t_str_item.Split("|")(0)) = CInt(t_row2("id_usuario")) And CInt(t_str_item.Split("|")(1)) = If(CInt(t_row2("id_documentoComentario")) = 0, CInt(t_row2("id")), CInt(t_row2("id_documentoComentario"))) Then
                                                 cont += 1 'si existe el id del usuario y el idDocumento en la cadena, ya se agregó!!
                                             End If
                                         End If
@@ -1335,10 +1336,10 @@ Partial Class controles_doc_inc_comentariosAnt
             Return t_dtt_comentariosaplazados
 
         Catch ex As Exception
-            ' Any error in the loop, such as CInt on a null id_documentoComentario, ends here, and
-            ' the caller gets Nothing instead of a table. grd_padreComentario_DataBound and
+            ' Any error in the loop, such as CInt on a null id_documentoComentario, ends here and
+            ' is passed on to the caller. grd_padreComentario_DataBound and
             ' grd_cotsHermanas_DataBound test for Nothing before binding.
-            Return Nothing
+            Throw
         End Try
 
 
