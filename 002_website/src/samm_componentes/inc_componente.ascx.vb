@@ -152,7 +152,10 @@ Partial Class controles_seguridad_inc_componente
     End Function
 
     Protected Sub btn_actualizar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btn_actualizar.Click
-        f_str_Actualizar()
+        Dim str_error As String = f_str_Actualizar()
+        If str_error <> "" Then
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "errorActualizar", "alert(" & System.Web.HttpUtility.JavaScriptStringEncode(str_error, True) & ");", True)
+        End If
         Me.bus_componentes.a_str_texto = ""
         Me.bus_componentes.ValorSeleccionado = -1
         ' The grid is rebound from the database so it shows what was actually stored.
