@@ -84,7 +84,7 @@ Public Class controles_paginaInicio_inc_grafica
         Dim a_str_array As String = ""
 
         For Each a_drw_registro As DataRow In p_dtt_datos.Rows
-            a_str_array = a_str_array & "" & HttpUtility.JavaScriptStringEncode("'" & Convert.ToString(a_drw_registro("cantidad")) & "(" & Convert.ToString(a_drw_registro("porh")) & "%)-" & Convert.ToString(a_drw_registro("texto")) & "'" & "," & Convert.ToString(a_drw_registro("cantidad")) & "," & Convert.ToString(a_drw_registro("link")), True) & ","
+            a_str_array = a_str_array & "" & HttpUtility.JavaScriptStringEncode(Convert.ToString(a_drw_registro("cantidad")) & "(" & Convert.ToString(a_drw_registro("porh")) & "%)-" & Convert.ToString(a_drw_registro("texto")), True) & "," & Convert.ToString(a_drw_registro("cantidad")) & "," & HttpUtility.JavaScriptStringEncode(Convert.ToString(a_drw_registro("link")), True) & ","
         Next
 
         Return a_str_array
@@ -139,7 +139,7 @@ Public Class controles_paginaInicio_inc_grafica
             a_htc_columna.Width = 15
 
             a_htc_columna.Height = 15
-            a_htc_columna.BgColor = "#" & a_Str_colores(a_int_i)
+            a_htc_columna.BgColor = "#" & a_Str_colores(a_int_i Mod a_Str_colores.Length)
 
 
             a_htc_columna.Attributes("onclick") = "javascript:window.open('" & HttpUtility.JavaScriptStringEncode(Convert.ToString(a_drw_registro("link"))) & "','','location=1,status=1,scrollbars=1,toolbar=1');"
