@@ -99,7 +99,7 @@ Public Class controles_gen_inc_localizacion
         Dim la_txtLoc As TextBox
         If e.CommandName = "Select" Then
             For Each gvr As GridViewRow In gri_localizacion.Rows
-                la_txtLoc = gri_localizacion.Rows(CInt(e.CommandArgument)).FindControl("txt_localizacion")
+                la_txtLoc = gvr.FindControl("txt_localizacion")
                 If Not gvr.RowIndex = e.CommandArgument Then
                     la_txtLoc.CssClass = "lbl"
                 End If
