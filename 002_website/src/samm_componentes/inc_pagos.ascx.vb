@@ -42,7 +42,7 @@ Partial Class controles_cnt_inc_pagos
 
     Private Sub s_cargarGrilla()
         ' Only active payments of this contract are listed, ordered by fecha_ff.
-        Dim l_dtt As DataTable = cnt_pagosContrato.f_dttcnt_pagosContratos("active = 'true' and id_contrato=" & a_int_idRegistro, "fecha_ff", "id,pagoscontrato,valor,fecha_ff", f_str_empresaActual("cnt_pagosaContrato"))
+        Dim l_dtt As DataTable = cnt_pagosContrato.f_dttcnt_pagosContratos("active = 'true' and id_contrato=" & a_int_idRegistro, "fecha_ff", "id,pagoscontrato,valor,fecha_ff", f_str_empresaActual("cnt_pagosContrato"))
         gri_pagos.s_enlazar(l_dtt, False)
     End Sub
 
