@@ -199,7 +199,7 @@ Partial Class controles_doc_inc_pendientes
         busTipoDocumento.s_limpiar()
         busCatalogo.s_limpiar()
 
-        btiGuardar.Visible = True
+        btiGuardar.Visible = btiGuardar.Enabled And grvElementos.Rows.Count > 0
 
     End Sub
 
@@ -287,6 +287,9 @@ Partial Class controles_doc_inc_pendientes
 
     End Sub
     Public Sub s_eliminar()
+        If grvElementos.SelectedIndex < 0 OrElse Me.a_int_indiceSeleccionado >= grvElementos.Rows.Count Then
+            Exit Sub
+        End If
         Dim ltxt_id As Label = CType(grvElementos.Rows.Item(Me.a_int_indiceSeleccionado).FindControl("lblId"), Label)
         Dim lobj_pendiente As New capadatos.samm_datos.doc_pendienteDocumento(CInt(ltxt_id.Text), web.f_int_usuarioActual)
         lobj_pendiente.a_bol_active = False
