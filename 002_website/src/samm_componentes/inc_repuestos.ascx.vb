@@ -1,4 +1,5 @@
 Imports capadatos.samm_datos
+Imports System.Web
 Imports System.Web.UI
 Imports website.samm_web
 Imports website.samm_web.web
@@ -61,7 +62,10 @@ Partial Class controles_cnt_inc_repuestos
 
     Private Sub s_eliminar()
         ' "0" deactivates the line, and the active filter drops it from the reloaded grid.
-        cnt_contrato_catalogo.f_strActivarXID(gri_repuestos.a_int_valorSeleccionado, "0", f_int_usuarioActual, Nothing)
+        Dim l_str_error As String = cnt_contrato_catalogo.f_strActivarXID(gri_repuestos.a_int_valorSeleccionado, "0", f_int_usuarioActual, Nothing)
+        If Not String.IsNullOrEmpty(l_str_error) Then
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "errorEliminarRepuesto", "alert(" & HttpUtility.JavaScriptStringEncode(l_str_error, True) & ");", True)
+        End If
         s_enlazar(a_int_idRegistro)
     End Sub
 
