@@ -132,7 +132,7 @@ Partial Class controles_doc_inc_subDocumentos
         ' Columns are hidden by position. Reordering the grid's columns in the markup changes what
         ' a user without "verValores" can see. Both branches set visibility explicitly, so a
         ' previous state does not carry over.
-        If Not a_obj_seguridad.f_bol_tienePermisoItemDocumento(CType(documento.a_int_id_subtipoDocumento, enu_tipoDocumento), "verValores") Then
+        If Not a_obj_seguridad.f_bol_tienePermisoItemDocumento(CType(documento.a_int_id_tipodocumento(), enu_tipoDocumento), "verValores") Then
             grd_items.Columns(2).Visible = False
             grd_items.Columns(4).Visible = False
         Else
