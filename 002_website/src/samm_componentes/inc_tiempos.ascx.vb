@@ -90,10 +90,12 @@ Partial Class controles_ort_inc_tiempos
 
         ' The column is added before the columns are copied, so the grouped grid table also
         ' carries hasta_h.
-        m_dtt_programacion.Columns.Add("hasta_h", GetType(Date))
-        For Each columna As DataColumn In m_dtt_programacion.Columns
-            m_dtt_programacionGrupo.Columns.Add(columna.ColumnName, columna.DataType)
-        Next
+        If Not m_dtt_programacion Is Nothing Then
+            m_dtt_programacion.Columns.Add("hasta_h", GetType(Date))
+            For Each columna As DataColumn In m_dtt_programacion.Columns
+                m_dtt_programacionGrupo.Columns.Add(columna.ColumnName, columna.DataType)
+            Next
+        End If
 
         If Not m_dtt_programacion Is Nothing AndAlso m_dtt_programacion.Rows.Count > 0 Then
             ' Rows come sorted by desde_fh then user, so the first row seen for each activity is
