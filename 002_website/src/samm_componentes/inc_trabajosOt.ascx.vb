@@ -534,7 +534,7 @@ Public Class controles_ort_inc_trabajosOt
         End If
 
         If str_ids_unicos.Length > int_restriccion Then
-            str_ids_unicos = str_ids_unicos.Substring(0, 7000 + str_ids_unicos.Substring(int_restriccion, str_ids_unicos.Length - int_restriccion).IndexOf(",")) 'BORRAR ULTIMO ID REPETIDO INCOMPLETO
+            str_ids_unicos = str_ids_unicos.Substring(0, int_restriccion + str_ids_unicos.Substring(int_restriccion, str_ids_unicos.Length - int_restriccion).IndexOf(",") + 1) 'BORRAR ULTIMO ID REPETIDO INCOMPLETO
         End If
         Return str_ids_unicos.Substring(0, str_ids_unicos.Length - 1)
     End Function
@@ -712,8 +712,8 @@ Public Class controles_ort_inc_trabajosOt
 
 
     ''' <summary>
-    ''' Edit and delete need both an editable order and the permission. Report access here depends
-    ''' only on whether the order is editable.
+    ''' Edit and delete need both an editable order and the permission. Report access here needs
+    ''' an editable order and the informe permission.
     ''' </summary>
     Protected Sub s_permiteEditar()
         Dim puedeEditar As Boolean = samm_logica.Documento.f_bln_puedeEditar(a_int_idRegistro)
@@ -723,7 +723,7 @@ Public Class controles_ort_inc_trabajosOt
         btn_editar.Enabled = (puedeEditar And obj_seg.f_bln_tienePermiso("ort_reporteTecnico", "editar"))
         btn_eliminar.Enabled = (puedeEditar And obj_seg.f_bln_tienePermiso("ort_reporteTecnico", "eliminar"))
 
-        btn_informe.Enabled = puedeEditar
+        btn_informe.Enabled = (puedeEditar And obj_seg.f_bln_tienePermiso("inc_trabajosOt", "informe"))
     End Sub
 
     ''' <summary>

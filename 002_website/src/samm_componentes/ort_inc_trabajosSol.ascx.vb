@@ -569,7 +569,7 @@ Partial Class controles_ort_inc_trabajosSol
             If vl_str_consulta.Length > vl_int_limiteCaracteres Then
 
                 'hallar el índice donde finaliza
-                vl_str_consulta = vl_str_consulta.Substring(0, 7000 + vl_str_consulta.Substring(vl_int_limiteCaracteres, vl_str_consulta.Length - vl_int_limiteCaracteres).IndexOf(","))
+                vl_str_consulta = vl_str_consulta.Substring(0, vl_int_limiteCaracteres + vl_str_consulta.Substring(vl_int_limiteCaracteres, vl_str_consulta.Length - vl_int_limiteCaracteres).IndexOf(",") + 1)
 
             End If
 
