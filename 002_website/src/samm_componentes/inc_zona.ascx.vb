@@ -125,6 +125,7 @@ Partial Class controles_gen_inc_zona
         MyBase.s_enlazar(p_int_id)
         'obtener data de todas las zona
         m_dtt_zona = gen_zona.f_dttgen_zonas("", "", "id, zona, id_zona", IIf(Aplicacion.f_bol_tablaMultiempresa("gen_zona"), f_str_empresaActual, ""))
+        Call s_establecerVariablesFiltro()
         Call s_inicializarControles()
         Call s_crearArbol()
         Call s_ocultarInnecesarios()
@@ -153,14 +154,14 @@ Partial Class controles_gen_inc_zona
 
     Private Sub s_establecerVariablesFiltro()
         Dim l_str_filtro() As String
-        l_str_filtro = Split(a_str_filtro, "and", 3)
+        l_str_filtro = Split(a_str_filtro, " and ")
         For Each l_str As String In l_str_filtro
             If l_str.Contains("id_zona") Then
                 m_int_idZonaFiltro = CInt(l_str.Split("=")(1))
             ElseIf l_str.Contains("zona_codigo") Then
                 m_str_codigoFiltro = l_str.Split("%")(1)
             ElseIf l_str.Contains("tiempoDesplazamiento") Then
-                m_dbl_tiempoDesplazamiento = CDbl(l_str.Split("=")(1))
+                m_dbl_tiempoDesplazamiento = Val(l_str.Split("=")(1))
             ElseIf l_str.Contains("nivel") Then
                 m_int_nivelFiltro = CInt(l_str.Split("=")(1))
             ElseIf l_str.Contains("zona") Then
@@ -232,7 +233,7 @@ Partial Class controles_gen_inc_zona
                 m_str_filtrados.Add(l_trn_nodo.ValuePath)
             End If
             If a_int_nivelXDefecto = l_trn_nodo.Depth - 1 Then
-                l_trn_nodo.Text = "<span class='trv_zona'>" & l_dvw(i)("zona") & "</spam>"
+                l_trn_nodo.Text = "<span class='trv_zona'>" & l_dvw(i)("zona") & "</span>"
             End If
         Next
     End Sub
@@ -315,7 +316,7 @@ Partial Class controles_gen_inc_zona
         For i = 0 To l_dvw.Count - 1
             l_trn_nodo = New TreeNode(l_dvw(i)("zona"), l_dvw(i)("id"))
             If f_bol_zonaBusqueda(l_trn_nodo.Value) Then
-                l_trn_nodo.Text = "<span class='trv_zona'>" & l_trn_nodo.Text & "</spam>"
+                l_trn_nodo.Text = "<span class='trv_zona'>" & l_trn_nodo.Text & "</span>"
 
             End If
             l_trn_nodo.Expand()
