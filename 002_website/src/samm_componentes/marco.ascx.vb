@@ -100,7 +100,11 @@ Public Class controles_paginaInicio_marco
         Dim a_str_url As String
         a_str_url = Me.a_str_urlNuevo
 
-        a_str_url = a_str_url.Substring(a_str_url.IndexOf("nc=") + 3, a_str_url.Length - (a_str_url.IndexOf("nc=") + 3))
+        If a_str_url.IndexOf("nc=") >= 0 Then
+            a_str_url = a_str_url.Substring(a_str_url.IndexOf("nc=") + 3, a_str_url.Length - (a_str_url.IndexOf("nc=") + 3))
+        Else
+            a_str_url = ""
+        End If
 
         If a_str_url = "doc_documento_solicitud" Or a_str_url = "doc_documento_ot" Or a_str_url = "doc_documento_cotizacion" Then
             Me.lnkNuevo.Attributes("onclick") = "popup_ventanaNuevo('" & a_str_url & "','','','','');return false;"
