@@ -62,11 +62,13 @@ Public Class controles_alq_pop_tarifa
 
 
         ' When the element has catalogue-linked rates, the rate search is narrowed to rates linked
-        ' to a_int_catalogo. Otherwise it offers active items with a rental period above 1.
-        If capadatos.samm_datos.cat_tarifaCatalogo.f_dttcat_tarifaCatalogos("id_catalogo_elemento=" & IIf(a_bol_esequipo,
-              New capadatos.samm_datos.equ_equipo(t_obj_detalleAlquiler.a_int_id_equipo, -1).a_int_id_catalogo_equipo, a_int_catalogo), "", "", "").Rows.Count > 0 Then
+        ' to the element's catalogue (the equipment catalogue for equipment, else a_int_catalogo).
+        ' Otherwise it offers active items with a rental period above 1.
+        Dim t_int_catalogoElemento As Integer = CInt(IIf(a_bol_esequipo,
+              New capadatos.samm_datos.equ_equipo(t_obj_detalleAlquiler.a_int_id_equipo, -1).a_int_id_catalogo_equipo, a_int_catalogo))
+        If capadatos.samm_datos.cat_tarifaCatalogo.f_dttcat_tarifaCatalogos("id_catalogo_elemento=" & CStr(t_int_catalogoElemento), "", "", "").Rows.Count > 0 Then
             t_str_filtro = " id in(select id_catalogo_tarifa from cat_tarifacatalogo where active=1 and " &
-        " id_catalogo_elemento=" & CStr(a_int_catalogo) & ")"
+        " id_catalogo_elemento=" & CStr(t_int_catalogoElemento) & ")"
         End If
 
         lbl_tarifa.Text = samcore.Aplicacion.f_str_textoRecurso("res_etiquetas_alq", "tarifa")
