@@ -215,6 +215,9 @@ Partial Class controles_ort_ort_actividades
         End If
 
         s_mostrarPlaneadas()
+        If Me.trv_items.Nodes(0).ChildNodes.Count = 0 Then
+            Me.trv_items.Attributes("style") = "display:none"
+        End If
 
         ' The style attribute works as the visibility flag. "display:" shows a tree, and
         ' "display:none" hides it while keeping it in the page.
@@ -278,6 +281,7 @@ Partial Class controles_ort_ort_actividades
             Me.busActividades.a_bol_deshabilitar = Not l_bol_estado
             Me.rblFiltroActividades.Enabled = l_bol_estado
             Me.trv_items.Enabled = l_bol_estado
+            Me.trv_temparios.Enabled = l_bol_estado
             Me.lbl_actividadDefecto.Enabled = l_bol_estado
 
         End If
@@ -319,6 +323,7 @@ Partial Class controles_ort_ort_actividades
             Exit Sub
         End If
         Dim l_dttActividades As DataTable = Nothing
+        Me.m_int_idTempario = CInt(p_node.Parent.Value)
         ' For document type 2 the activities are limited to the node's system. When the equipment
         ' also has a version, they are limited to details active for that version. Other document
         ' types list all top-level details of the catalog.
@@ -445,7 +450,11 @@ Partial Class controles_ort_ort_actividades
             If l_treenode.Text.Length > 79 Then
                 ' The tooltip keeps the full text without the span markup.
                 l_treenode.ToolTip = Replace(Replace(l_treenode.Text, "<span class='lblActRep'>", ""), "</span>", "")
-                l_treenode.Text = Left(l_treenode.Text, 79)
+                If l_treenode.Text.StartsWith("<span class='lblActRep'>") Then
+                    l_treenode.Text = "<span class='lblActRep'>" & Left(l_treenode.ToolTip, 79) & "</span>"
+                Else
+                    l_treenode.Text = Left(l_treenode.Text, 79)
+                End If
             End If
             p_treenodes.Add(l_treenode)
         Next
@@ -719,7 +728,7 @@ Partial Class controles_ort_ort_actividades
             If l_nodo.Value.Contains("/") Then
                 dtv.RowFilter = "actividad=" + l_nodo.Value.Split("/")(1).Replace(",", ".")
             ElseIf l_nodo.Value.Contains("@") Then
-                dtv.RowFilter = "actividad=" + l_nodo.Value.Split("@")(1).Replace(",", ".")
+                dtv.RowFilter = "actividad=" + l_nodo.Value.Split("@")(0).Replace(",", ".")
             Else
                 dtv.RowFilter = "actividad=" + l_nodo.Value
             End If
