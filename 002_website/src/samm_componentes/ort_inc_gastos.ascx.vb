@@ -193,7 +193,6 @@ Namespace samm_componentes
             Dim m_obj_gas_gasto As gas_gasto
 
             If bus_gasto.ValorSeleccionado > 0 Then
-                s_cargarDetalleGasto(bus_gasto.ValorSeleccionado)
                 grd_detalleGasto.Visible = True
                 bti_aprobar.Visible = True
                 bti_guardarGasto.Visible = True
@@ -210,6 +209,7 @@ Namespace samm_componentes
                     lbl_gasto.Text = f_str_textoDesdeArchivoRecurso("res_metadata", "gas_gasto_gasto") & ": " & m_obj_gas_gasto.a_int_numero
 
                 End If
+                s_cargarDetalleGasto(bus_gasto.ValorSeleccionado)
 
             Else
 
