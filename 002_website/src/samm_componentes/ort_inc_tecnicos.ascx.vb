@@ -70,6 +70,7 @@ Partial Class controles_ort_inc_tecnicos
 
         Dim l_int_tercero As Integer = samm_logica.Perfil.f_int_terceroAutenticado(samm_web.web.f_int_usuarioActual, samm_web.web.f_str_empresaActual)
         Dim l_str_OTs As String = f_str_OTsPorReporte(a_int_idReporte)
+        If l_str_OTs = "" Then l_str_OTs = "0"
 
         Dim l_dtt_tecnicos As DataTable = Nothing
 
@@ -102,9 +103,9 @@ Partial Class controles_ort_inc_tecnicos
             If samm_logica.Perfil.f_bool_esProveedor(samm_web.web.f_str_rolActual, samm_web.web.f_str_empresaActual) Then
                 ' Search candidates exclude users already active on this report; suppliers are
                 ' further limited to their own contacts.
-                Me.busTecnicos.a_str_filtroTemporal = "habilitado=1 and id not in (select distinct id_usuario from ort_programacion where active=1 and id_reporteTecnico=" & a_int_idRegistro & ") and id_usuario in (select id_usuario from view_ter_contacto where id_tercero=" & l_int_tercero & " )"
+                Me.busTecnicos.a_str_filtroTemporal = "habilitado=1 and id not in (select distinct id_usuario from ort_programacion where active=1 and id_reporteTecnico=" & a_int_idRegistro & ") and id_cargo in (select id from seg_cargo where estecnico=1) " & " and id_usuario in (select id_usuario from view_ter_contacto where id_tercero=" & l_int_tercero & " )"
             Else
-                Me.busTecnicos.a_str_filtroTemporal = "habilitado=1 and id not in (select distinct id_usuario from ort_programacion where active=1 and id_reporteTecnico=" & a_int_idRegistro & ")"
+                Me.busTecnicos.a_str_filtroTemporal = "habilitado=1 and id not in (select distinct id_usuario from ort_programacion where active=1 and id_reporteTecnico=" & a_int_idRegistro & ") and id_cargo in (select id from seg_cargo where estecnico=1)"
             End If
 
 
@@ -284,7 +285,7 @@ Partial Class controles_ort_inc_tecnicos
             Next
             ' Drops the leading comma: items 5 and 9 checked give ",5,9", returned as "5,9"; none
             ' checked gives "".
-            l_str_tecnicos = IIf(l_str_coleccion = "", "", l_str_coleccion.Substring(1))
+            l_str_tecnicos = If(l_str_coleccion = "", "", l_str_coleccion.Substring(1))
         Else
             l_str_tecnicos = busTecnicos.ValorSeleccionado
         End If
@@ -353,7 +354,7 @@ Partial Class controles_ort_inc_tecnicos
             Next
         End If
 
-        Return IIf(l_str_ots = "", "", l_str_ots.Substring(1))
+        Return If(l_str_ots = "", "", l_str_ots.Substring(1))
     End Function
 
     Private Sub s_cambiarEstadoControlesTecnicos(p_int_reporte As Integer)
