@@ -306,7 +306,7 @@ Partial Class controles_ort_pop_detalleProgramacion
         If dtt_sugerido.Rows.Count > 0 _
                 AndAlso dtt_sugerido.Rows(0)("valor") <> "" Then
             If dtt_sugerido.Rows(0)("valor") <> 0 Then
-                Me.slider1.txt_horaFintxt = m_dat_fechaSeleccionada.AddHours(Replace(dtt_sugerido.Rows(0)("valor"), ".", ",")).TimeOfDay.ToString.Substring(0, 5)
+                Me.slider1.txt_horaFintxt = m_dat_fechaSeleccionada.AddHours(Double.Parse(Replace(dtt_sugerido.Rows(0)("valor"), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture)).TimeOfDay.ToString.Substring(0, 5)
                 slider1.Slider2txt = Replace(dtt_sugerido.Rows(0)("valor"), ",", ".")
             End If
         Else
@@ -649,7 +649,7 @@ Partial Class controles_ort_pop_detalleProgramacion
             lbl_fechalimite.Text = obj_ot.a_dat_fechaLimite_fh
             lbl_fechasugerida.Text = obj_ot.a_dat_fechaSugerida_fh
 
-            imbImprimir.Enabled = True
+            imbImprimir.Enabled = bln_editable AndAlso p_bol_nuevo
 
             Dim obj_progr As New ort_programacion(m_int_idProgramacion, f_int_usuarioActual())
             imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('doc_documento_ot','imp',null,null,'&id=" & obj_ot.a_int_id & "&qry=id_p=" & m_int_idProgramacion & "');return false;"
@@ -858,7 +858,7 @@ Partial Class controles_ort_pop_detalleProgramacion
         Else
             Dim str_duracion = slider1.Slider2txt
             str_duracion = str_duracion.Replace(".", ",")
-            If CDbl(str_duracion) <= 0 And CDbl(str_duracion) >= 24 Then
+            If CDbl(str_duracion) <= 0 OrElse CDbl(str_duracion) > 24 Then
                 lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas_ort", "slider_horanovalida")
             End If
         End If
@@ -1057,7 +1057,7 @@ Partial Class controles_ort_pop_detalleProgramacion
         Dim dtt_programacionHistorico = ort_programacionHistorico.f_dttort_programacionHistoricos(" id_programacion = '" & m_int_idProgramacion & "'", "", "", "")
 
         If dtt_programacionHistorico.Rows.Count > 0 Then
-            Dim hora_fin As Integer
+            Dim hora_fin As Double
             Dim dat_fechaPrimera, dat_fechaSegunda As DateTime
             dtt_programacionHistorico.Columns.Add("programacion_hora_fin", GetType(String))
             dtt_programacionHistorico.Columns.Add("programacion_new_hora_fin", GetType(String))
@@ -1131,21 +1131,21 @@ Partial Class controles_ort_pop_detalleProgramacion
 
         l_str_html &= Resources.res_mensajes.cruzaHorarioTecnico & "<br/>"
 
-        l_str_html &= Resources.res_metadata.seg_usuario_nombre & ": " & v_objUsuario.a_str_nombre & "<br/>"
+        l_str_html &= Resources.res_metadata.seg_usuario_nombre & ": " & System.Web.HttpUtility.HtmlEncode(v_objUsuario.a_str_nombre) & "<br/>"
         l_str_html &= Resources.res_metadata.ort_programacion_desde_fh & ": " & v_programacion.a_dat_desde_fh & " - " & v_programacion.a_dat_desde_fh.AddHours(v_programacion.a_dbl_duracion) & "<br/>"
 
         If v_programacion.a_int_id_programacion > 0 Then
             ' Es una actividad, se consulta la disponibilidad
 
             Dim obj_programacion As New ort_programacion(v_programacion.a_int_id_programacion, 0)
-            l_str_html &= f_str_textoDesdeArchivoRecurso("res_etiquetas_ort", "motivoDisponibilidad") & obj_programacion.a_str_programacion & "<br/>"
+            l_str_html &= f_str_textoDesdeArchivoRecurso("res_etiquetas_ort", "motivoDisponibilidad") & System.Web.HttpUtility.HtmlEncode(obj_programacion.a_str_programacion) & "<br/>"
         End If
 
         If v_programacion.a_int_id_tipoProgramacion = 6 Then
             '6 - reporte técnico
-            l_str_html &= Resources.res_metadata.ort_reportetecnico_trabajos & ": " & v_reporteTecnico.a_str_trabajos & "<br/>"
+            l_str_html &= Resources.res_metadata.ort_reportetecnico_trabajos & ": " & System.Web.HttpUtility.HtmlEncode(v_reporteTecnico.a_str_trabajos) & "<br/>"
         Else
-            l_str_html &= Resources.res_metadata.ort_reportetecnico_trabajos & ": " & v_programacion.a_str_programacion & "<br/>"
+            l_str_html &= Resources.res_metadata.ort_reportetecnico_trabajos & ": " & System.Web.HttpUtility.HtmlEncode(v_programacion.a_str_programacion) & "<br/>"
         End If
 
         If v_programacion.a_int_id_documento_ot > 0 Then
@@ -1256,7 +1256,7 @@ Partial Class controles_ort_pop_detalleProgramacion
         Dim txtHoraFin As TextBox = CType(slider1.FindControl("txt_horaFin"), TextBox)
         Dim dat_Fecha As DateTime = CType(fec_diaPuntual.FindControl("txt_hora"), TextBox).Text
         dat_Fecha = dat_Fecha.AddHours(dbl_duracion)
-        txtHoraFin.Text = dat_Fecha.ToString("hh:mm")
+        txtHoraFin.Text = dat_Fecha.ToString("HH:mm")
     End Sub
 
     ''' <summary>
