@@ -11,8 +11,9 @@ Partial Public Class controles_ort_pop_eliminarProgramacion
         a_obj_pop.a_str_parametro = p_str
     End Sub
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Setup runs whenever the grid has no rows, so a postback that finds nothing resets the
-        ' dates to their defaults and hides the action controls again.
+        ' Setup runs whenever the grid has no rows, so a postback that finds nothing hides the
+        ' action controls again. The dates get their defaults here; on a postback the dates the
+        ' user posted are loaded after this and replace them.
         If Me.grv_programacion.Rows.Count = 0 Then
             Me.bus_tecnico.a_str_filtros = " 1 = 1"
             bus_tecnico.s_enlazar()
@@ -74,7 +75,7 @@ Partial Public Class controles_ort_pop_eliminarProgramacion
     End Sub
     Function s_filtro() As String
         Dim filtro As String = ""
-        If CDbl(Me.bus_tecnico.ValorSeleccionado) > 0 Then
+        If Me.bus_tecnico.ValorSeleccionado <> "" AndAlso (Not IsNumeric(Me.bus_tecnico.ValorSeleccionado) OrElse CDbl(Me.bus_tecnico.ValorSeleccionado) > 0) Then
             Dim lstr_ids As String = f_str_listaIds(CStr(Me.bus_tecnico.ValorSeleccionado))
             If lstr_ids <> "" Then
                 filtro = filtro & "and id_usuario in (" & lstr_ids & ") "
