@@ -223,7 +223,7 @@ Partial Class controles_ort_pop_progAuto
                 If doe.a_int_orden < dott.a_int_orden Then
                     str_info = (New Documento).f_str_cambiarEstadoDocumento(dot2, dott.a_int_id, web.f_str_empresaActual("doc_documento"), web.f_str_licencia(), web.f_int_usuarioActual, web.f_str_empresaActual("gen_config"),
                                                                   web.f_str_empresaActual("doc_estadoTipoDocumento"), , , True)
-                    Me.lbl_mensaje.Text &= web.f_str_textoDesdeArchivoRecurso("res_mensajes", str_info & " - " & int_id_documento)
+                    Me.lbl_mensaje.Text &= web.f_str_textoDesdeArchivoRecurso("res_mensajes", str_info) & " - " & int_id_documento
                 End If
             Else
                 Me.lbl_mensaje.Text &= web.f_str_textoDesdeArchivoRecurso("res_mensajes", str_info)
