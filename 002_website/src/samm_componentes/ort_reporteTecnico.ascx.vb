@@ -1142,7 +1142,7 @@ Partial Class controles_formsV_ort_reporteTecnico
         If ort_actividades.valorSeleccionado <> "" And p_dbl_duracion > 0 Then
             slider3.txtDuraciontxt = p_dbl_duracion.ToString.Replace(",", ".")
             slider3.Slider2txt = slider3.txtDuraciontxt
-            slider3.txt_horaFintxt = FormatDateTime(fecFecha.FechaSeleccionada.AddHours(slider3.Slider2txt), DateFormat.ShortTime)
+            slider3.txt_horaFintxt = FormatDateTime(fecFecha.FechaSeleccionada.AddHours(p_dbl_duracion), DateFormat.ShortTime)
         End If
     End Sub
     Public Function f_dbl_duracionActividades() As Double
@@ -1201,7 +1201,7 @@ Partial Class controles_formsV_ort_reporteTecnico
         For Each Usuario As String In p_str_tecnicos.Split(",")
             p_obj_programacion = New capadatos.samm_datos.ort_programacion(samm_web.web.f_int_usuarioActual)
             p_obj_programacion.a_dat_desde_fh = CDate(p_str_fecha & " " & p_str_horaIni)
-            p_obj_programacion.a_dbl_duracion = CDbl(p_str_duracion.Replace(".", ","))
+            p_obj_programacion.a_dbl_duracion = Double.Parse(p_str_duracion.Replace(",", "."), CultureInfo.InvariantCulture)
             p_obj_programacion.a_int_id_usuario = CInt(Usuario)
             p_obj_programacion.a_int_id_tipoProgramacion = 6
 
@@ -1233,11 +1233,11 @@ Partial Class controles_formsV_ort_reporteTecnico
                 p_obj_programacion = New capadatos.samm_datos.ort_programacion(p_int_idProgramacion, samm_web.web.f_int_usuarioActual)
 
                 fechaProgramacion = CDate(p_str_fecha & " " & p_str_horaIni)
-                fechaNProgramacion = fechaProgramacion.AddHours(CDbl(p_str_duracion.Replace(".", ",")))
+                fechaNProgramacion = fechaProgramacion.AddHours(Double.Parse(p_str_duracion.Replace(",", "."), CultureInfo.InvariantCulture))
 
                 'Si el horario propuesto quedó dentro de un rango de la disponibilidad, es válido
                 If fechaProgramacion >= p_obj_programacion.a_dat_desde_fh And
-                   fechaNProgramacion < p_obj_programacion.a_dat_desde_fh.AddHours(p_obj_programacion.a_dbl_duracion) Then
+                   fechaNProgramacion <= p_obj_programacion.a_dat_desde_fh.AddHours(p_obj_programacion.a_dbl_duracion) Then
                     Continue For
                 End If
                 p_str_mensajeErrorDisponibilidad &= "," & New capadatos.samm_datos.seg_usuario(p_obj_programacion.a_int_id_usuario, samm_web.web.f_int_usuarioActual).a_str_nombre &
@@ -1259,7 +1259,7 @@ Partial Class controles_formsV_ort_reporteTecnico
         dt = capadatos.samm_datos.doc_documento.f_dttdoc_documentos("id in(" & p_str_otsValidas & ")", "id asc", "id,fecha_fh", samm_web.web.f_str_empresaActual)
         For Each Fila As DataRow In dt.Rows
             If Not Fila("id") = 0 Then
-                If p_str_fecha < CDate(Fila("fecha_fh")).ToShortDateString Then
+                If CDate(p_str_fecha) < CDate(Fila("fecha_fh")).Date Then
                     p_int_err = p_int_err + 1
                 End If
             End If
@@ -1433,7 +1433,8 @@ Partial Class controles_formsV_ort_reporteTecnico
                                                                                         (txt_recomendaciones.Texto, txt_recomendaciones.TextoEnriquecido()),
                                                                                         (txt_compromisos.Texto, txt_compromisos.TextoEnriquecido()),
                                                                                 chb_recordarRecomendaciones.Checked, chb_recordarCompromiso.Checked,
-                                                                                txt_numero.Text, "", txt_comentario.Texto, hdd_oriY.Value, hdd_oriX.Value)
+                                                                                "", txt_numero.Text, txt_comentario.Texto, hdd_oriY.Value, hdd_oriX.Value)
+                lblmensaje.Text = t_str
 
             ElseIf Request.QueryString("prog") <> "" Then
                 lblmensaje.Text = f_str_validarFecha()
@@ -1450,6 +1451,8 @@ Partial Class controles_formsV_ort_reporteTecnico
                                 t_arr_otsPrevent.Add(t_lit.Value)
                             End If
                         Next
+                        Dim p_obj_progPreventivo As New capadatos.samm_datos.ort_programacion(Request.QueryString("prog"), samm_web.web.f_int_usuarioActual)
+                        m_obj_reporte = New capadatos.samm_datos.ort_reporteTecnico(p_obj_progPreventivo.a_int_id_reporteTecnico, samm_web.web.f_int_usuarioActual)
                         ' The checked values are strings. Each is converted to Integer by the loop
                         ' variable.
                         For Each p_int_idOt As Integer In t_arr_otsPrevent
@@ -1467,10 +1470,11 @@ Partial Class controles_formsV_ort_reporteTecnico
                                                                                         (txt_compromisos.Texto, txt_compromisos.TextoEnriquecido()),
                                                                                                          chb_recordarRecomendaciones.Checked, chb_recordarCompromiso.Checked,
                                                                                                          "", txt_numero.Text, txt_comentario.Texto, hdd_oriY.Value, hdd_oriX.Value)
+                                    lblmensaje.Text = t_str
                                 Else
                                     ' Attaches this OT to the existing report with an equal share
                                     ' of the duration.
-                                    f_str_asignarOtReporte(m_obj_reporte.a_int_id, p_int_idOt, sc.Miscelanea.f_dbl_stringADouble(slider3.txtDuraciontxt), ort_actividades.valorSeleccionado, f_str_tecnicosAsignados, fecFecha.FechaSeleccionada, p_int_totalOts)
+                                    lblmensaje.Text = f_str_asignarOtReporte(m_obj_reporte.a_int_id, p_int_idOt, sc.Miscelanea.f_dbl_stringADouble(slider3.txtDuraciontxt), ort_actividades.valorSeleccionado, f_str_tecnicosAsignados, fecFecha.FechaSeleccionada, p_int_totalOts)
                                 End If
                             End If
                         Next
@@ -1489,10 +1493,12 @@ Partial Class controles_formsV_ort_reporteTecnico
                                                                                         chb_recordarRecomendaciones.Checked, chb_recordarCompromiso.Checked,
                                                                                         "", txt_numero.Text, txt_comentario.Texto, hdd_oriY.Value, hdd_oriX.Value)
 
+                        lblmensaje.Text = t_str
+                        If t_str.StartsWith(sc.respuesta.multiple.ToString & "|") Then m_obj_reporte = New capadatos.samm_datos.ort_reporteTecnico(t_str.Split("|")(1), samm_web.web.f_int_usuarioActual)
                     End If
 
-                    If ort_gastos.valorSeleccionado <> "" Then
-                        s_crearGasto(ort_gastos.valorSeleccionado, Request.QueryString("ot"))
+                    If ort_gastos.valorSeleccionado <> "" AndAlso m_obj_reporte IsNot Nothing Then
+                        s_crearGasto(ort_gastos.valorSeleccionado, New capadatos.samm_datos.ort_programacion(Request.QueryString("prog"), samm_web.web.f_int_usuarioActual).a_int_id_documento_ot)
                     End If
                 End If
             Else
