@@ -93,6 +93,27 @@ Namespace sitio_pruebas.seguimiento
             Assert.True(CBool(f_obj_sql("select active from ort_programacion where id = @id", "@id", l_int_dos)))
         End Sub
 
+        ' Con tres técnicos elegidos en el filtro de la ventana de eliminar, buscar lista las programaciones de los tres.
+        <Fact>
+        Public Sub EliminarProgramaciones_VariosTecnicos_ListaLasDeCadaUno()
+            Const RUTA As String = "/forms/seg/asignarTurnos.aspx"
+            Dim l_intV_tecnicos() As Integer = {f_int_tecnico(), f_int_tecnico(), f_int_tecnico()}
+            For Each l_int_tecnico As Integer In l_intV_tecnicos
+                f_int_programacion(l_int_tecnico, Today.AddDays(-1).AddHours(9), 2, 1)
+                f_obj_sql("update ort_programacion set id_motivoCancelacion = 0 where id_usuario = @u", "@u", l_int_tecnico)
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{"ctl00$cph_general$btnEliminar.x", "2"}, {"ctl00$cph_general$btnEliminar.y", "2"}})
+                Dim l_str_boton As String = f_str_nombreControl(l_str_html, "pop_eliminarProgramacion.ascx$imbAceptar")
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$bus_tecnico$hdd_valorSeleccionado_unresultado"), String.Join(",", l_intV_tecnicos)}, {l_str_boton & ".x", "2"}, {l_str_boton & ".y", "2"}})
+                For Each l_int_tecnico As Integer In l_intV_tecnicos
+                    Assert.Contains(CStr(f_obj_sql("select nombre from seg_usuario where id = @id", "@id", l_int_tecnico)) & "</td>", l_str_html)
+                Next
+            End Using
+        End Sub
+
         <Fact>
         Public Sub EditarProgramacion_MueveLaProgramacionYGuardaElHistorico()
             Dim l_int_tecnico As Integer = f_int_tecnico()
@@ -192,6 +213,27 @@ Namespace sitio_pruebas.seguimiento
                 For Each l_int_reporte As Integer In l_intV_reportes
                     Assert.DoesNotMatch("grd_ot_ctl\d+_lbl_id""[^>]*>" & l_int_reporte & "<", l_str_html)
                 Next
+            End Using
+        End Sub
+
+        ' Con el número de la OT y un técnico que no tiene reportes, la búsqueda de reportes por firmar no trae los de otro técnico.
+        <Fact>
+        Public Sub FirmarReportes_TecnicoSinReportes_NoListaLosDeOtroTecnico()
+            Const RUTA As String = "/forms/doc/firmarReportes.aspx"
+            Const BUS As String = "ctl00$cph_general$buscarReportes$"
+            Dim l_int_tecnico As Integer = f_int_tecnico(), l_int_otro As Integer = f_int_tecnico()
+            Dim l_int_ot As Integer = f_int_ot()
+            Dim l_int_numero As Integer = 900000 + New Random().Next(99999)
+            f_obj_sql("update doc_documento set documento_numero = @n where id = @id", "@n", l_int_numero, "@id", l_int_ot)
+            Dim l_int_reporte As Integer = f_int_insertar("insert into ort_reporteTecnico(eid, uid, active, fechaCreacion, reporteTecnico, reporteTecnico_codigo, `id_documento.ot`) values ('01', '', 1, now(), 'reporte prueba', 'RT', @ot)", "@ot", l_int_ot)
+            f_int_insertar("insert into ort_programacion(eid, uid, active, id_usuario, desde_fh, duracion, id_tipoProgramacion, id_reporteTecnico, `id_documento.ot`) values ('01', '', 1, @u, now(), 1, 1, @r, @ot)",
+                           "@u", l_int_tecnico, "@r", l_int_reporte, "@ot", l_int_ot)
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                s_superioresSinNulos()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = sitio_pruebas.alquiler.f_str_elegir(l_obj, RUTA, l_str_html, BUS & "bus_tecnico", CStr(l_int_otro), CStr(f_obj_sql("select nombre from seg_usuario where id = @id", "@id", l_int_otro)))
+                l_str_html = l_obj.f_str_post(RUTA, l_str_html, New Dictionary(Of String, String) From {{BUS & "txt_documento_numero", CStr(l_int_numero)}, {BUS & "bti_aceptar.x", "1"}, {BUS & "bti_aceptar.y", "1"}})
+                Assert.DoesNotMatch("grd_ot_ctl\d+_lbl_id""[^>]*>" & l_int_reporte & "<", l_str_html)
             End Using
         End Sub
 
