@@ -384,6 +384,24 @@ Namespace sitio_pruebas.documentos
             s_verificarDocumento(f_int_documento(l_int_subtipo), l_int_subtipo, 1, l_int_estado)
         End Sub
 
+        ''' <summary>La ventana de OT nueva: un cliente sin nombre de contacto toma el de su contacto, que no tiene fax ni cargo.</summary>
+        <Fact>
+        Public Sub OT_VentanaNueva_ClienteSinContacto_TomaElDeSuContactoSinFax()
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, active, tercero, esCliente, contacto) values ('01', 1, @t, 1, '')", "@t", l_str_cliente)
+            Dim l_int_cliente As Integer = f_int_consultar("select id from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            f_obj_consultar("insert into ter_contacto (eid, active, contacto, id_usuario, id_tercero, telefono) values ('01', 1, 'Ana Ruiz', 0, @t, '3001234567')", "@t", l_int_cliente)
+            Const FORM As String = "ctl00$cph_general$doc_documento_ot$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_ruta As String = "/formNuevo.aspx?nc=doc_documento_ot"
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", FORM & "bus_tercero_cliente$drpListado"}, {"__EVENTARGUMENT", ""}, {FORM & "bus_tercero_cliente$drpListado", CStr(l_int_cliente)}})
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal("Ana Ruiz", f_str_valorCampo(l_str_html, "doc_documento_ot", "txt_contacto"))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub Cotizacion_NuevoYGuardar_CreaLaCotizacionNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(COTIZACION, 1, True)
