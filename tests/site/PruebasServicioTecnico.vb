@@ -49,6 +49,22 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
+        ' F9: el horario que termina justo al cerrar la disponibilidad del técnico (8:00 a 12:00) cabe en ella, y una OT con
+        ' fecha posterior a la del reporte se avisa aunque el texto de su fecha sea menor (15/01/2027 frente a 23/12/2026).
+        <Fact>
+        Public Sub ValidarHorarioDelReporte_FinDeLaDisponibilidadYOTPosterior()
+            Dim l_int_tecnico As Integer = f_int_tecnico()
+            f_int_programacion(l_int_tecnico, New Date(2026, 12, 23, 8, 0, 0), 4, 2)
+            Dim l_int_ot As Integer = f_int_documento(2)
+            f_obj_sql("update doc_documento set fecha_fh = @f where id = @id", "@f", New Date(2027, 1, 15), "@id", l_int_ot)
+            Const RUTA As String = "/forms/ort/ort_reporteTecnico.aspx/f_str_validarHorario"
+            Dim l_fnc_json = Function(p_int_ot As Integer) "{""p_str_ot"":""" & p_int_ot & """,""p_str_fecha"":""23/12/2026"",""p_str_horaIni"":""10:30"",""p_str_duracion"":""1.5"",""p_str_tecnicos"":""" & l_int_tecnico & """}"
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Assert.Equal("{""d"":""""}", l_obj.f_str_metodoPagina(RUTA, l_fnc_json(0)))
+                Assert.Contains("Fecha ot mayor", l_obj.f_str_metodoPagina(RUTA, l_fnc_json(l_int_ot)))
+            End Using
+        End Sub
+
         ' F3: la grilla de la semana en curso pinta al usuario de cargo técnico con su programación no disponible (2) del lunes
         ' de 9 a 11 en la celda del lunes, ocupando dos horas.
         <Fact>
