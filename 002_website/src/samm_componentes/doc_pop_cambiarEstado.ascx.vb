@@ -128,14 +128,17 @@ Partial Class controles_doc_pop_cambiarEstado
     End Sub
 
     ''' <summary>
-    ''' The parent is cancelled only after this document's change, and only when the box is checked
-    ''' and f_bol_puedeCancelarPadre allows it. The document is reloaded to read its parent id.
+    ''' The parent is cancelled only after this document's change took place, and only when the box is
+    ''' checked and f_bol_puedeCancelarPadre allows it. The document is reloaded to read its state and
+    ''' parent id.
     ''' </summary>
     Private Sub s_aceptar()
         s_cambiarDeEstado()
         If chb_cancelaPadre.Checked And Documento.f_bol_puedeCancelarPadre(a_int_idRegistro) Then
             Dim t_obj_actualizacion As New capadatos.samm_datos.doc_documento(a_int_idRegistro, web.f_int_usuarioActual())
-            s_cancelarPadre(t_obj_actualizacion.a_int_id_documento)
+            If t_obj_actualizacion.a_int_id_estadoTipoDocumento = a_int_idEstado Then
+                s_cancelarPadre(t_obj_actualizacion.a_int_id_documento)
+            End If
         End If
     End Sub
     ''' <summary>
@@ -1012,7 +1015,14 @@ Partial Class controles_doc_pop_cambiarEstado
             For Each t_lit As ListItem In cbl_ItemsCotizacion.Items
                 If t_lit.Selected Then
                     If t_lit.Value.IndexOf(web.f_str_sitioWeb()) <> -1 Then
-                        t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") & t_lit.Text.Split("-")(1))
+                        Dim t_str_archivoItem As String = t_lit.Text.Substring(t_lit.Text.IndexOf("-") + 1)
+                        For Each t_dtr_item As DataRow In capadatos.samm_datos.doc_itemDocumento.f_dttdoc_itemDocumentos("id_documento in(" & a_int_idRegistro & ") and active =1").Rows
+                            Dim t_str_prefijoItem As String = t_dtr_item("itemdocumento").ToString() & "-"
+                            If t_lit.Text.StartsWith(t_str_prefijoItem) AndAlso t_lit.Text.Length - t_str_prefijoItem.Length < t_str_archivoItem.Length Then
+                                t_str_archivoItem = t_lit.Text.Substring(t_str_prefijoItem.Length)
+                            End If
+                        Next
+                        t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") & t_str_archivoItem)
                     Else
                         t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath(t_lit.Value))
                     End If
@@ -1021,7 +1031,7 @@ Partial Class controles_doc_pop_cambiarEstado
             For Each t_lit As ListItem In cbl_adjuntos.Items
                 If t_lit.Selected Then
                     If t_lit.Value.IndexOf(web.f_str_sitioWeb()) <> -1 Then
-                        t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") & t_lit.Text)
+                        t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") & t_lit.Text.Split(">")(1).Split("<")(0))
                     Else
                         ' The item text was wrapped in an anchor by s_cargarArchivosAdjuntos and
                         ' kept in view state, so the name is taken between ">" and "<". "<a
@@ -1146,10 +1156,9 @@ Partial Class controles_doc_pop_cambiarEstado
         ElseIf p_str_error.Contains("|") Then
             lbl_listadoDocumentos.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_doc", "documentosAfectados") & "<br/>" & f_str_documentosAfectados(p_str_error)
             ' For "|" the message is a comma list of "affected|principal" pairs. With
-            ' "15|40,16|40" the second piece gives principal 40, and f_str_documentosAfectados
-            ' lists 15 and 16. The text must have at least two comma pieces, or index 1 of the
-            ' split does not exist.
-            lbl_docPrincipal.Text = CInt(p_str_error.Split(CChar(","))(1).Split(CChar("|"))(1))
+            ' "15|40,16|40" the text after the first "|" gives principal 40, and
+            ' f_str_documentosAfectados lists 15 and 16. A single pair "15|40" is enough.
+            lbl_docPrincipal.Text = CInt(p_str_error.Split(CChar("|"))(1).Split(CChar(","))(0))
             tbl_actualizarDocumentos.Visible = True
         ElseIf p_str_error.Contains("$") Then
             ' For "$" the format is "principal$doc,doc". "40$OT-12,OT-13" shows principal 40 and
@@ -1247,7 +1256,9 @@ Partial Class controles_doc_pop_cambiarEstado
                 'cargar archivos de item documento
                 If Not t_str_carpeta = "" Then
                     If CBool(t_str_carpeta) Then
-                        For Each t_dtr As DataRow In dttArchivosItem.Rows
+                        Dim t_dtt_itemsDoc As DataTable = dttArchivosItem
+                        dttArchivosItem = New DataTable
+                        For Each t_dtr As DataRow In t_dtt_itemsDoc.Rows
                             t_str_ruta = ""
                             Dim t_obj_cat As New cat_catalogo(CInt(t_dtr("id_catalogo")))
                             ' Catalogue types outside 1 to 6 leave t_str_ruta empty and add no
@@ -1353,7 +1364,9 @@ Partial Class controles_doc_pop_cambiarEstado
                 'cargar archivos de item documento
                 If Not t_str_carpeta = "" Then
                     If CBool(t_str_carpeta) Then
-                        For Each t_dtr As DataRow In dttArchivosItem.Rows
+                        Dim t_dtt_itemsDoc As DataTable = dttArchivosItem
+                        dttArchivosItem = New DataTable
+                        For Each t_dtr As DataRow In t_dtt_itemsDoc.Rows
                             t_str_ruta = ""
                             Dim t_obj_cat As New cat_catalogo(CInt(t_dtr("id_catalogo")))
                             If t_obj_cat.a_int_id_tipoCatalogo = 3 Then
