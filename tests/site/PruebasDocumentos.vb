@@ -798,6 +798,37 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ' Reorden: la cantidad borrada de la primera fila cuenta como cero; las demás filas se agregan igual.
+        <Fact>
+        Public Sub Solicitud_Reorden_CantidadBorrada_AgregaLasDemasFilas()
+            Dim l_int_subtipo As Integer = f_int_subtipo(SOLICITUD, 0, f_int_estado(SOLICITUD, 1, True))
+            Dim l_str_articulo As String = "Reorden" & f_str_unico()
+            Dim l_lst_catalogos As List(Of Integer) = f_lst_articulos(l_str_articulo, CInt(samm_logica.enu_tipoCatalogo.repuesto), 10, 4)
+            f_obj_consultar("update cat_catalogo_bodega set existenciaMinima = 15, reservado = 0, enOrdenes = 0 where id_catalogo in (@a, @b)", "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1))
+            Dim l_int_bodega As Integer = f_int_consultar("select id from gen_bodega where bodega = @n", "@n", l_str_articulo)
+            Const POP As String = "ctl00$cph_general$pop$doc/pop_reorden.ascx$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_solicitud", l_int_subtipo, New Dictionary(Of String, String))
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                Dim l_str_ruta As String = "/forms/doc/itemDocumento.aspx?d=" & l_int_doc
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), f_dic_boton("ctl00$cph_general$bti_reorden"))
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", POP & "bus_bodega$drpListado"}, {"__EVENTARGUMENT", ""}, {POP & "bus_bodega$drpListado", CStr(l_int_bodega)}, {POP & "bus_bodega$hdi_drpselect", CStr(l_int_bodega)}})
+
+                ' sugerido 5 (existencia 10) y 11 (existencia 4): se borra la caja de la primera fila
+                Dim l_obj_primera As Match = Regex.Match(l_str_html, "value=""(5|11)"" name=""([^""]*grd_items\$ctl\d+\$txt_sugerido)""")
+                Assert.True(l_obj_primera.Success, "sin las filas de la bodega")
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(POP & "bti_aceptar")
+                l_dic(l_obj_primera.Groups(2).Value) = ""
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, l_dic)
+
+                Dim l_int_otra As Integer = If(l_obj_primera.Groups(1).Value = "5", 1, 0)
+                Assert.Equal(If(l_int_otra = 1, 11.0, 5.0), CDbl(f_obj_consultar("select cantidadPlaneado from doc_itemDocumento where active = 1 and id_documento = @d and id_catalogo = @c", "@d", l_int_doc, "@c", l_lst_catalogos(l_int_otra))))
+                Assert.Equal(0, f_int_consultar("select count(*) from doc_itemDocumento where id_documento = @d and id_catalogo = @c", "@d", l_int_doc, "@c", l_lst_catalogos(1 - l_int_otra)))
+            End Using
+        End Sub
+
         ' Seriales de la entrada: la línea de un equipo muestra su botón de seriales; en la ventana se busca y marca el equipo
         ' recibido, aceptar lo asocia a la línea y lo lista con su serial, que se corrige y se guarda en el equipo.
         <Fact>
