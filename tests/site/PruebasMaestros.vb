@@ -130,6 +130,22 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Subtipo nuevo de OT por la ventana nueva: guarda la opción de archivos adjuntos de la app que se eligió.
+        <Fact>
+        Public Sub FormNuevo_SubtipoDeOT_GuardaLosAdjuntosDeLaAppElegidos()
+            Const RUTA As String = "/forms/general/formNuevo.aspx?nc=doc_subtipoDocumento", FORM As String = "ctl00$cph_general$doc_subtipoDocumento$"
+            Dim l_str_subtipo As String = FormularioSitio.f_str_unico("Subtipo ")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_subtipoDocumento", l_str_subtipo}, {FORM & "txt_prefijo", "SOT"}, {FORM & "txt_consecutivo", "1"}, {FORM & "bus_tipoDocumento$drpListado", "2"},
+                    {FORM & "bus_tipoDocumento$hdi_drpselect", "2"}, {FORM & "rbl_programar", "0"}, {FORM & "rbl_carg_solicitante", "0"}, {FORM & "drp_archivosAdjuntosApp", "2"}})
+            End Using
+            Dim l_obj_adjuntos As Object = ClienteSitio.f_obj_escalar("select archivosAdjuntosApp from doc_subtipoDocumento where subtipoDocumento = @s", "@s", l_str_subtipo)
+            ClienteSitio.f_obj_escalar("update doc_subtipoDocumento set active = 0 where subtipoDocumento = @s", "@s", l_str_subtipo)
+            Assert.Equal("2", Convert.ToString(l_obj_adjuntos))
+        End Sub
+
         ' C2: las ventanas nuevas que ocultan una fila al cargar (el nombre de control del atributo, el subtipo de cotización del
         ' tercero, los permisos del estado que se edita, el equipo padre de un modelo que no es del subtipo 11) muestran Guardar fuera de
         ' ella; y tras un envío (elegir el modelo del equipo: la ventana se recarga entera) siguen cargados los scripts que llaman sus
