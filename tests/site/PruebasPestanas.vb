@@ -797,6 +797,30 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' La ventana de edición de una variable no guarda el valor de una fila a la que se le borró la fecha: la fila queda como estaba.
+        <Fact>
+        Public Sub Equipo_Variables_ValorSinFecha_NoCambiaLaFila()
+            Dim l_str As String = FormularioSitio.f_str_unico("V")
+            Dim l_int_mod As Integer = CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 1, 0, 0); select last_insert_id()", "@n", l_str))
+            f_obj_sql("insert into `cat_catalogo.equipo` (id, eid, uid, active, `catalogo.equipo`, id_marca, manejaHorometro) values (@id, '01', '', 1, @n, 0, 0)", "@id", CStr(l_int_mod), "@n", l_str)
+            Dim l_int_equ As Integer = CInt(f_obj_sql("insert into equ_equipo (eid, uid, active, equipo, equipo_serial, id_tercero, id_sucursal, id_equipo, `id_catalogo.equipo`) values ('01', '', 1, @n, @n, 0, 0, 0, @m); select last_insert_id()", "@n", l_str, "@m", CStr(l_int_mod)))
+            Dim l_str_a As String = CStr(f_obj_sql("insert into cat_atributo (eid, uid, active, atributo, id_tipoAtributo, esVariable, id_seccionAtributo, ValorMaximo, valorMinimo) values ('01', '', 1, @n, 1, 1, 0, 100, 0); select last_insert_id()", "@n", "Presion" & l_str))
+            f_obj_sql("insert into `cat_catalogo.equipo_atributo` (eid, uid, active, id_atributo, `id_catalogo.equipo`, orden) values ('01', '', 1, @a, @m, 1);" &
+                      " insert into equ_equipoAtributo (eid, uid, active, equipoAtributo, id_atributo, id_equipo, fecha_ff) values ('01', '', 1, '40', @a, @e, date(now() - interval 1 day))",
+                      "@a", l_str_a, "@m", CStr(l_int_mod), "@e", CStr(l_int_equ))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equ
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_variablesEquipo")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "imb_editarVariable")(0))
+                Dim l_str_valor As String = Regex.Match(l_str_html, "name=""([^""]*grd_variable\$ctl\d+\$)txt_valor""").Groups(1).Value
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "doc/pop_editarVariables\.ascx\$imbGuardar")(0), New Dictionary(Of String, String) From {
+                    {l_str_valor & "txt_valor", "45"}, {l_str_valor & "txt_fecha_ff$txt_fecha", ""}, {l_str_valor & "txt_fecha_ff$txt_hora", ""}})
+            End Using
+            Assert.Equal("40", CStr(f_obj_sql("select equipoAtributo from equ_equipoAtributo where id_atributo = @a", "@a", l_str_a)))
+            Assert.Equal(1, CInt(f_obj_sql("select count(*) from equ_equipoAtributo where id_atributo = @a and fecha_ff = date(now() - interval 1 day)", "@a", l_str_a)))
+        End Sub
+
         ' Issue 32: el botón de la fila quita el vínculo tercero-lista de precios, desde la lista (pestaña Terceros) y desde
         ' el tercero (pestaña Listas); los demás vínculos siguen activos.
         <Fact>
