@@ -897,7 +897,8 @@ Namespace sitio_pruebas.alquiler
         ''' H4: el botón Prestar de la barra del préstamo solicitado abre la ventana con cada herramienta y su horómetro; al
         ''' elegir la sucursal del cliente, escribir la lectura y aceptar, el préstamo queda prestado y las herramientas en la
         ''' sucursal. En la pestaña Herramientas, la primera se elige y se devuelve a otra sucursal con su lectura y la fecha de
-        ''' hoy: vuelve allí con esa lectura y el préstamo sigue prestado mientras la otra no vuelva.
+        ''' hoy (sin lectura avisa y no la devuelve): vuelve allí con esa lectura y el préstamo sigue prestado mientras la otra
+        ''' no vuelva.
         ''' </summary>
         <Fact>
         Public Sub Prestamo_PrestarYDevolverUnaHerramienta_LasMueveYElPrestamoSiguePrestado()
@@ -938,6 +939,14 @@ Namespace sitio_pruebas.alquiler
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_devolver & ".x", "2"}, {l_str_devolver & ".y", "2"}}))
                 l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "pop_devolver.ascx$bus_sucursal", CStr(l_intV_sucursales(1)), l_strV_sucursales(1), f_dic_campos(l_str_html, New Dictionary(Of String, String)))
                 l_str_aceptar = f_str_nombreControl(l_str_html, "pop_devolver.ascx$bti_aceptar")
+                ' sin lectura de horómetro avisa y no devuelve
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "pop_devolver.ascx$grd_horometro$ctl02$chb_habilitar"), "on"},
+                    {f_str_nombreControl(l_str_html, "pop_devolver.ascx$grd_horometro$ctl02$txt_horometro"), ""},
+                    {f_str_nombreControl(l_str_html, "pop_devolver.ascx$fec_fecha$txt_fecha"), Today.ToString("dd/MM/yyyy")},
+                    {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "horometroInvalido")))
+                Assert.Equal(l_intV_sucursales(0), CInt(f_obj_escalar("SELECT id_sucursal FROM equ_equipo WHERE id = @p0", l_intV_equipos(0))))
                 l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
                     {f_str_nombreControl(l_str_html, "pop_devolver.ascx$grd_horometro$ctl02$chb_habilitar"), "on"},
                     {f_str_nombreControl(l_str_html, "pop_devolver.ascx$grd_horometro$ctl02$txt_horometro"), "130"},
