@@ -735,6 +735,26 @@ Namespace sitio_pruebas.alquiler
         End Function
 
         ''' <summary>
+        ''' Ventana del pago de alquiler (formNuevo con nc=equ_pagoAlquiler): un pago aún sin facturar (fecha de factura
+        ''' 1900-01-01) deja cambiar el valor por cobrar y uno facturado no; un pago nuevo deja elegir el alquiler.
+        ''' </summary>
+        <Fact>
+        Public Sub PagoAlquiler_SinFacturar_DejaCambiarElValorPorCobrar()
+            Const RUTA As String = "/forms/general/formNuevo.aspx?nc=equ_pagoAlquiler"
+            Dim l_intV_pagos(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                l_intV_pagos(l_int_i) = f_int_insertar("equ_pagoAlquiler", "pagoAlquiler", f_str_unico("Pago"), "valorPorCobrar", 500, "valorFacturado", 0, "id_documento.alquiler", 0,
+                                                       "fechaEsperadaPago_ff", Today, "fecha_factura_ff", If(l_int_i = 0, New Date(1900, 1, 1), Today))
+                s_ejecutar("UPDATE equ_pagoAlquiler SET uid = '' WHERE id = @p0", l_intV_pagos(l_int_i))
+            Next
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Assert.Matches("<input(?![^>]*disabled)[^>]*_txt_valorPorCobrar""", l_obj.f_str_get(RUTA & "&id=" & l_intV_pagos(0)))
+                Assert.Matches("<input[^>]*disabled[^>]*_txt_valorPorCobrar""", l_obj.f_str_get(RUTA & "&id=" & l_intV_pagos(1)))
+                Assert.Matches("<select(?![^>]*aspNetDisabled)[^>]*_bus_alquiler_drpListado""", l_obj.f_str_get(RUTA))
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G8, regla del periodo a liquidar (la que carga liquidacionAlquiler.aspx): con una factura anterior, el periodo empieza
         ''' el día siguiente a ella (no en el inicio de facturación) y en mes vencido llega a hoy, ambos días incluidos, a la
         ''' tarifa diaria del ítem del documento (tarifa Producción).
