@@ -621,6 +621,32 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Desagrupar repuestos (botón de la barra del repuesto): en la bodega elegida el kit tiene existencia y uno de sus dos
+        ' componentes no tiene registro; la ventana lista los dos componentes, ese con existencia 0.
+        <Fact>
+        Public Sub Repuesto_Desagrupar_ComponenteSinRegistroEnLaBodegaTieneExistenciaCero()
+            Dim l_str As String = FormularioSitio.f_str_unico("D")
+            Dim l_intV As New List(Of Integer)
+            For Each l_str_n As String In {"Kit ", "Pastilla ", "Disco "}
+                l_intV.Add(CInt(f_obj_sql("insert into cat_catalogo (eid, uid, active, catalogo, catalogo_codigo, codigoInventario, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, @n, @n, 2, 0, 0); select last_insert_id()", "@n", l_str_n & l_str)))
+                f_obj_sql("insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, peso, garantiaDias, garantiaHoras, vigente, id_marca, codigoInventario) values (@id, '01', '', 1, @n, 0, 0, 0, 1, 0, @n)", "@id", CStr(l_intV.Last()), "@n", l_str_n & l_str)
+            Next
+            Dim l_int_bodega As Integer = CInt(f_obj_sql("insert into gen_bodega (eid, uid, active, bodega, usaLocalizacion, id_sucursal) values ('01', '', 1, @n, 0, 0); select last_insert_id()", "@n", "Bodega " & l_str))
+            f_obj_sql("insert into cat_detalleRepuesto (eid, uid, active, `id_catalogo.repuesto`, `id_catalogo.repuesto_hijo`, cantidad) values ('01', '', 1, @k, @p, 2), ('01', '', 1, @k, @d, 1);" &
+                      " insert into cat_catalogo_bodega (eid, uid, active, id_bodega, id_catalogo, existencia, disponible) values ('01', '', 1, @b, @k, 3, 3), ('01', '', 1, @b, @p, 5, 5)",
+                      "@k", CStr(l_intV(0)), "@p", CStr(l_intV(1)), "@d", CStr(l_intV(2)), "@b", CStr(l_int_bodega))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/cat/cat_catalogo_repuesto.aspx?id=" & l_intV(0)
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), "ctl00$cph_botones$barraHerramientas$imb_desagrupar")
+                Dim l_str_bodega As String = f_lst_botones(l_str_html, "bus_bodegaDestino\$drpListado")(0)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_str_bodega}, {"__EVENTARGUMENT", ""}, {l_str_bodega, CStr(l_int_bodega)}})
+                Assert.Contains("<td>Pastilla " & l_str & "</td><td>Pastilla " & l_str & "</td><td>2</td><td>5</td>", l_str_html)
+                Assert.Contains("<td>Disco " & l_str & "</td><td>Disco " & l_str & "</td><td>1</td><td>0</td>", l_str_html)
+            End Using
+        End Sub
+
         ' Issue 38: en un modelo de equipo, la pestaña Archivos lista los dos archivos de su carpeta (Eliminar quita uno) y la pestaña Posiciones sus dos
         ' componentes (cat_posicion), y Actualizar guarda el nombre escrito en la posición de la fila.
         <Fact>
