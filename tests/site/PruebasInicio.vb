@@ -62,6 +62,26 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' B1: un bloque sin enlace de nuevo (urlNuevo vacío) se muestra como los demás.
+        <Fact>
+        Public Sub Inicio_MuestraElBloqueSinEnlaceDeNuevo()
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pn"), {c_int_inicio})
+            Dim l_str_bloque As String = f_str_nombre("Sin nuevo ")
+            Dim l_int_bloque As Integer = f_int_crearBloque(l_int_perfil, l_str_bloque, "equ_equipo", True, 1)
+            s_ejecutar("update gui_bloqueHome set urlNuevo = '' where id = @id", "@id", l_int_bloque)
+            Assert.Equal("", New capadatos.samm_datos.seg_perfil_bloqueHome(1).f_str_actualizarXperfil({l_int_bloque}, l_int_perfil, "01", ""))
+            Dim l_str_usuario As String = f_str_nombre("in")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                Assert.Equal(New String() {l_str_bloque}, f_lst_titulosBloques(l_str_html).ToArray())
+            End Using
+        End Sub
+
         ' B1: el bloque Sugeridos abre, por tipo de documento, la ventana con los elementos pendientes de ese tipo; las casillas
         ' del título marcan su columna con funciones que los scripts de la página definen.
         <Fact>
