@@ -159,6 +159,26 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' La pestaña Sucursales del contacto, al abrir su árbol, marca la sucursal que el contacto ya tiene, y aceptar la conserva.
+        <Fact>
+        Public Sub Contacto_Sucursales_MarcaYConservaLaSucursalDelContacto()
+            Dim l_str As String = FormularioSitio.f_str_unico("K")
+            Dim l_int_ter As Integer = CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_str))
+            Dim l_int_suc As Integer = CInt(f_obj_sql("insert into ter_sucursal (eid, uid, active, sucursal, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva) values ('01', '', 1, @n, @t, 1, 0, 0, ''), ('01', '', 1, @n, @t, 1, 0, 0, ''); select last_insert_id()", "@n", l_str, "@t", CStr(l_int_ter)))
+            Dim l_int_con As Integer = CInt(f_obj_sql("insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario) values ('01', '', 1, @n, @t, 0); select last_insert_id()", "@n", l_str, "@t", CStr(l_int_ter)))
+            f_obj_sql("insert into ter_contacto_sucursal (eid, uid, active, id_contacto, id_sucursal) values ('01', '', 1, @c, @s)", "@c", CStr(l_int_con), "@s", CStr(l_int_suc))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/ter/ter_contacto.aspx?id=" & l_int_con
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_sucursalesContactos")
+                l_str_html = f_str_postback(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_sucursalesContactos$trv_sucursales", "ec|0")
+                Assert.Matches("trv_sucursales_cs_0_0""[^>]*checked", l_str_html)
+                Assert.DoesNotMatch("trv_sucursales_cs_0_1""[^>]*checked", l_str_html)
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_sucursalesContactos$btn_aceptar")
+            End Using
+            Assert.Equal(CStr(l_int_suc), CStr(f_obj_sql("select group_concat(id_sucursal) from ter_contacto_sucursal where id_contacto = @c and active = 1", "@c", CStr(l_int_con))))
+        End Sub
+
         ' Issue 38: las pestañas Contactos internos y Sucursales de la sucursal listan sus dos contactos usuarios y sus dos
         ' sucursales hijas; eliminar una hija (confirmado) desactiva solo esa.
         <Fact>
