@@ -263,8 +263,8 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' Pestaña Generar clave de un usuario (perfil que no es el de superadministrador, que solo cambia su propia clave): Guardar
-        ' con las dos claves iguales guarda el hash con que compara el login; distintas, marca cmv_contraseña y no guarda; la clave
-        ' aleatoria la cambia y avisa lo que dijo el correo.
+        ' con las dos claves iguales guarda el hash con que compara el login; vacías o distintas, no guarda (distintas marcan
+        ' cmv_contraseña); la clave aleatoria la cambia y avisa lo que dijo el correo.
         <Fact>
         Public Sub Usuario_GenerarClave_GuardaLaClaveYMarcaLaConfirmacionDistinta()
             Const RUTA As String = "/forms/seg/seg_usuario.aspx?id="
@@ -280,6 +280,9 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_html As String = l_obj.f_str_get(RUTA & l_str_id)
                 Dim l_str_pestana As String = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_usuarioGenerarClave)&#39;").Groups(1).Value
                 l_str_html = l_obj.f_str_post(RUTA & l_str_id, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_str_pestana}, {"__EVENTARGUMENT", ""}})
+                FormularioSitio.f_str_enviar(l_obj, RUTA & l_str_id, l_str_html, FORM & "btn_guardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_contraseña", ""}, {FORM & "txt_confirmarContraseña", ""}})
+                Assert.Equal("X", l_fun_clave())
                 Dim l_str_distinta As String = FormularioSitio.f_str_enviar(l_obj, RUTA & l_str_id, l_str_html, FORM & "btn_guardar", New Dictionary(Of String, String) From {
                     {FORM & "txt_contraseña", "Nueva123"}, {FORM & "txt_confirmarContraseña", "Nueva124"}})
                 Assert.True(PruebasConfiguracion.f_bol_marcaVisible(l_str_distinta, "cmv_contraseña"))
