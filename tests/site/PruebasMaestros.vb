@@ -225,6 +225,39 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 58: buscar impuestos por un rango de valor escrito con coma decimal (es-CO) encuentra el de 19,5.
+        <Fact>
+        Public Sub Impuesto_BuscarPorValorConComa_EncuentraElImpuesto()
+            Const RUTA As String = "/forms/gen/gen_impuesto.aspx"
+            Const FORM As String = "ctl00$cph_general$gen_impuesto$"
+            Dim l_str_impuesto As String = FormularioSitio.f_str_unico("IVA ")
+            ClienteSitio.f_obj_escalar("insert into gen_impuesto (eid, uid, active, impuesto, impuesto_codigo, valor) values ('01', '', 1, @i, @i, 19.5)", "@i", l_str_impuesto)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, BARRA & "imbBuscar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_impuesto", l_str_impuesto}, {FORM & "txt_valor", "19,5"}, {FORM & "txt_valor_bus", "19,5"}})
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Equal(l_str_impuesto, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_impuesto"))
+            End Using
+        End Sub
+
+        ' Issue 58: la moneda abierta muestra su tasa de cambio con todos sus decimales y guardarla no la redondea.
+        <Fact>
+        Public Sub Moneda_GuardarAbierta_ConservaLosDecimalesDeLaTasa()
+            Const RUTA As String = "/forms/gen/gen_moneda.aspx"
+            Const FORM As String = "ctl00$cph_general$gen_moneda$"
+            Dim l_str_moneda As String = FormularioSitio.f_str_unico("Moneda ")
+            Dim l_str_ruta As String = RUTA & "?id=" & CStr(ClienteSitio.f_obj_escalar("insert into gen_moneda (eid, uid, active, moneda, moneda_codigo, abreviatura, cambio) values ('01', '', 1, @m, @m, 'M', 3912.4567); select last_insert_id()", "@m", l_str_moneda))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Equal("3912,4567", FormularioSitio.f_str_valorCampo(l_str_html, "$txt_cambio"))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, FORM & "imbGuardar")
+            End Using
+            Assert.Equal(3912.4567, CDbl(ClienteSitio.f_obj_escalar("select cambio from gen_moneda where moneda = @m", "@m", l_str_moneda)))
+        End Sub
+
         ' Issue 35: el correo del usuario (rev_email) admite una dirección, y el usuario (sin acceso: el activo pide la licencia)
         ' se guarda; marca un correo sin dominio.
         <Fact>
@@ -557,6 +590,23 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_respuesta As String = FormularioSitio.f_str_enviar(l_obj, "/forms/gen/gen_zona.aspx", l_str_html, "", New Dictionary(Of String, String) From {
                     {"__CALLBACKID", "ctl00$cph_general$Inc_zona1$trv"}, {"__CALLBACKPARAM", l_obj_nodo.Groups(1).Value & "|" & l_str_idPadre & "|||"}})
                 Assert.Contains(l_str_padre & "H", l_str_respuesta)
+            End Using
+        End Sub
+
+        ' Issue 58: buscar zonas por nombre y nivel resalta en el árbol la zona de ese nivel y no la de otro nivel.
+        <Fact>
+        Public Sub Zona_BuscarPorNombreYNivel_ResaltaLaZonaEnElArbol()
+            Const RUTA As String = "/forms/gen/gen_zona.aspx", FORM As String = "ctl00$cph_general$gen_zona$"
+            Dim l_str_zona As String = FormularioSitio.f_str_unico("ZB")
+            ClienteSitio.f_obj_escalar("insert into gen_zona (eid, active, zona, zona_codigo, id_zona, nivel) values ('01', 1, @v, @v, 0, 1), ('01', 1, concat(@v, 'N2'), concat(@v, 'N2'), 0, 2)", "@v", l_str_zona)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, BARRA & "imbBuscar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_zona", l_str_zona}, {FORM & "txt_nivel", "1"}, {FORM & "txt_nivel_bus", "1"}})
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Contains("<b>" & l_str_zona & "</b>", WebUtility.HtmlDecode(l_str_html))
+                Assert.DoesNotContain("<b>" & l_str_zona & "N2</b>", WebUtility.HtmlDecode(l_str_html))
             End Using
         End Sub
 
