@@ -1168,6 +1168,28 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
+        ''' <summary>Issue 58: quien no tiene el permiso de eliminar las líneas del gasto elige una en la pestaña Detalle y pulsa
+        ''' Eliminar: la línea sigue activa.</summary>
+        <Fact>
+        Public Sub Gasto_PestanaDetalle_SinPermisoDeEliminar_NoEliminaLaLinea()
+            Dim l_int_gasto As Integer = f_int_insertar("gas_gasto", "gasto", f_str_unico("Viaje"), "fecha_ff", Today, "valor", 500, "id_estadoTipoDocumento", 0, "id_tipogasto", 0, "id_usuario_solicitante", 1)
+            Dim l_int_linea As Integer = f_int_insertar("gas_detalleGasto", "id_gasto", l_int_gasto, "detalleGasto", f_str_unico("Hotel"), "fecha_ff", Today, "valor", 40, "cantidad", 1, "id_catalogo", 0)
+            Dim l_int_pestana As Integer = CInt(f_obj_escalar("SELECT id FROM gui_funcionalidad WHERE id_funcionalidad = 179 AND nombreControl = 'inc_detalleGasto'"))
+            Dim l_str_usuario As String = acceso.f_str_nombre("ug")
+            acceso.f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, acceso.f_int_crearPerfil(acceso.f_str_nombre("pg"), {179, 1056, l_int_pestana}))
+            Dim l_str_ruta As String = "/forms/gas/gas_gasto.aspx?id=" & l_int_gasto
+            Using l_obj As New ClienteSitio()
+                acceso.s_entrar(l_obj, l_str_usuario, "Clave.17")
+                Dim l_str_html As String = f_str_pestana(l_obj, l_str_ruta, "inc_detalleGasto")
+                Dim l_str_grilla As String = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$gri_detalle\$grvLista)&#39;").Groups(1).Value
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_str_grilla}, {"__EVENTARGUMENT", "Select$0"}})
+                Assert.Contains("'&id=" & l_int_linea & "')", WebUtility.HtmlDecode(l_str_html))
+                Dim l_str_eliminar As String = f_str_nombreControl(l_str_html, "inc_detalleGasto$bti_eliminar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{l_str_eliminar & ".x", "2"}, {l_str_eliminar & ".y", "2"}})
+            End Using
+            Assert.True(CBool(f_obj_escalar("SELECT active FROM gas_detalleGasto WHERE id = @p0", l_int_linea)))
+        End Sub
+
         ''' <summary>
         ''' Pestañas de la obra y del evento: en la obra, la de equipos lista sus dos equipos y la de cantidades sus dos conceptos,
         ''' y guarda la cantidad escrita para el primero (la fila lleva su id); en un evento del primer equipo, la de detalle
