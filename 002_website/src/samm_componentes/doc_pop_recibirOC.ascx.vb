@@ -42,7 +42,6 @@ Partial Public Class controles_doc_pop_recibirOC
         ' A document whose currency id is not above 0 cannot be received, so posting and
         ' observations are disabled.
         If (New samm_datos.doc_documento(a_int_idRegistro, web.f_str_empresaActual)).a_int_id_moneda > 0 Then
-            bti_aceptar.Enabled = True
             bus_bodega.a_bol_deshabilitar = False
         Else
             lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "sinmoneda")
