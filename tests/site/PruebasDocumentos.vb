@@ -447,6 +447,37 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ' La ventana de cotización nueva: una tasa escrita que no es un número se cambia por la de la moneda al pulsar su botón.
+        <Fact>
+        Public Sub Cotizacion_VentanaNueva_TasaNoNumerica_TomaLaDeLaMoneda()
+            Const RUTA As String = "/formNuevo.aspx?nc=doc_documento_cotizacion", FORM As String = "ctl00$cph_general$doc_documento_cotizacion$"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_dic As New Dictionary(Of String, String) From {{FORM & "bus_moneda$drpListado", "1"}, {FORM & "txt_cot_trm", "abc"}, {FORM & "bus_moneda_valor", ""}}
+                Dim l_str_html As String = f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), l_dic)
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal(CDbl(f_obj_consultar("select cambio from gen_moneda where id = 1")).ToString(), f_str_valorCampo(l_str_html, "doc_documento_cotizacion", "txt_cot_trm"))
+            End Using
+        End Sub
+
+        ' La búsqueda de órdenes de compra con un valor escrito con separadores de miles (999.999.999) no hace fallar la consulta.
+        <Fact>
+        Public Sub OrdenCompra_BuscarPorTotalConSeparadoresDeMiles_NoFalla()
+            Const RUTA As String = "/forms/doc/doc_documento_ordenCompra.aspx"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), f_dic_boton(BARRA & "imbBuscar"))
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(BARRA & "imbBuscar")
+                l_dic("ctl00$cph_general$doc_documento_ordenCompra$txt_total") = "999.999.999"
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, l_dic)
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.NotEqual("", f_str_etiqueta(l_str_html, "lbl_NumeroRegistros_vistaVertical"))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub OrdenCompra_NuevoYGuardar_CreaLaOrdenNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(ORDEN_COMPRA, 1, True)
