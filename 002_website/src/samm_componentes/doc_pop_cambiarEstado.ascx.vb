@@ -1015,14 +1015,7 @@ Partial Class controles_doc_pop_cambiarEstado
             For Each t_lit As ListItem In cbl_ItemsCotizacion.Items
                 If t_lit.Selected Then
                     If t_lit.Value.IndexOf(web.f_str_sitioWeb()) <> -1 Then
-                        Dim t_str_archivoItem As String = t_lit.Text.Substring(t_lit.Text.IndexOf("-") + 1)
-                        For Each t_dtr_item As DataRow In capadatos.samm_datos.doc_itemDocumento.f_dttdoc_itemDocumentos("id_documento in(" & a_int_idRegistro & ") and active =1").Rows
-                            Dim t_str_prefijoItem As String = t_dtr_item("itemdocumento").ToString() & "-"
-                            If t_lit.Text.StartsWith(t_str_prefijoItem) AndAlso t_lit.Text.Length - t_str_prefijoItem.Length < t_str_archivoItem.Length Then
-                                t_str_archivoItem = t_lit.Text.Substring(t_str_prefijoItem.Length)
-                            End If
-                        Next
-                        t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") & t_str_archivoItem)
+                        t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath("../../archivos/temp/") & IO.Path.GetFileName(t_lit.Value))
                     Else
                         t_ListArchivosAdjuntos.Add(System.Web.HttpContext.Current.Server.MapPath(t_lit.Value))
                     End If
