@@ -400,8 +400,10 @@ Partial Public Class controles_seg_doc_documento_ot
                 fec_fechaCierre_ff.FechaSeleccionada = l_obj_documento_2.a_dat_fechaCierre_ff
                 fec_fechaLimite_fh.FechaSeleccionada = l_obj_documento_2.a_dat_fechaLimite_fh
 
+                bus_subtipoDocumento.ValorSeleccionado = l_obj_documento_2.a_int_id_subtipoDocumento
                 ' The page must be a FormularioDocumento, or CType throws InvalidCastException.
                 CType(Me.Page, FormularioDocumento).s_setPrefijo(bus_subtipoDocumento, txt_prefijo, True, True) 'asocia el evento onItemDataBound de la fuente de datos para setear el prefijo
+                bus_subtipoDocumento.s_enlazar()
 
 
                 bus_tercero_proveedor.ValorSeleccionado = l_obj_documento_2.a_int_id_tercero_proveedor
