@@ -104,22 +104,25 @@ Partial Class controles_doc_pop_overhall
         ' saved.
         If fec_fecha.FechaSeleccionada < Now Then
             objEquipo.a_dbl_horometroActual = txt_horometro.Text
-            If rbl_reiniciar.SelectedValue IsNot Nothing Or rbl_reparar.SelectedValue IsNot Nothing Then
+            If rbl_reiniciar.SelectedValue <> "" Or rbl_reparar.SelectedValue <> "" Then
                 ' The flags compare SelectedValue with 1, so the item values in the markup decide
                 ' true, not the item positions. When reset is not chosen, -1 is sent as the new
                 ' hour meter.
                 str_resultado = samm_logica.Equipo.f_str_registrarOverhall(objEquipo.a_int_id, _
                                                                            a_int_idRegistro, _
                                                                            chb_proyeccion.Checked, _
-                                                                           IIf(rbl_reparar.SelectedValue = 1, True, False), _
-                                                                           IIf(rbl_reiniciar.SelectedValue = 1, True, False), _
+                                                                           IIf(rbl_reparar.SelectedValue = "1", True, False), _
+                                                                           IIf(rbl_reiniciar.SelectedValue = "1", True, False), _
                                                                            txt_horometro.Text, _
-                                                                           IIf(rbl_reiniciar.SelectedValue = 1, txt_nuevoHorometro.Text, -1), _
+                                                                           IIf(rbl_reiniciar.SelectedValue = "1", txt_nuevoHorometro.Text, -1), _
                                                                            fec_fecha.FechaSeleccionada, _
                                                                            txt_observaciones.Texto, _
                                                                            samm_web.web.f_int_usuarioActual, _
                                                                            samm_web.web.f_str_licencia(True), _
                                                                            samm_web.web.f_str_empresaActual("equ_equipo"))
+            Else
+                lbl_mensaje.Text = samm_web.web.f_str_textoDesdeArchivoRecurso("res_mensajes", "debeDiligenciar")
+                Exit Sub
             End If
         Else
             lbl_mensaje.Text = Resources.res_mensajes.horometroInvalido

@@ -92,8 +92,8 @@ Partial Public Class controles_equ_inc_overhallsEquipo
         lblmensaje.Text = ""
         ' Saving needs a choice in either the reset or the major-repair list, plus a date after 31
         ' Dec 1899 and before the current moment; a date of today or later fails.
-        If (rbl_reiniciar.SelectedValue IsNot Nothing And fecFecha.FechaSeleccionada > #12/31/1899# And fecFecha.FechaSeleccionada < Now()) Or _
-            (rbl_reparar.SelectedValue IsNot Nothing And fecFecha.FechaSeleccionada > #12/31/1899# And fecFecha.FechaSeleccionada < Now()) Then
+        If (rbl_reiniciar.SelectedValue <> "" And fecFecha.FechaSeleccionada > #12/31/1899# And fecFecha.FechaSeleccionada < Now()) Or _
+            (rbl_reparar.SelectedValue <> "" And fecFecha.FechaSeleccionada > #12/31/1899# And fecFecha.FechaSeleccionada < Now()) Then
 
             ' Choosing to reset the meter makes the starting value required.
             If rbl_reiniciar.Items(0).Selected And (txtHorometroInicial.Text = "") Then
@@ -110,9 +110,9 @@ Partial Public Class controles_equ_inc_overhallsEquipo
         If lblmensaje.Text = "" Then
             lblmensaje.Text = Equipo.f_str_registrarOverhall(a_int_idRegistro, _
                                     0, _
-                                    IIf(rbl_afectarProyeccion.SelectedValue = 1, True, False), _
-                                    IIf(rbl_reparar.SelectedValue = 1, True, False), _
-                                    IIf(rbl_reiniciar.SelectedValue, True, False), _
+                                    IIf(rbl_afectarProyeccion.SelectedValue = "1", True, False), _
+                                    IIf(rbl_reparar.SelectedValue = "1", True, False), _
+                                    IIf(rbl_reiniciar.SelectedValue = "1", True, False), _
                                     txtNuevoHorometro.Text, txtHorometroInicial.Text, _
                                     fecFecha.FechaSeleccionada, _
                                     "", _
