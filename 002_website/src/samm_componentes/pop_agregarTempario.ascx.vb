@@ -387,7 +387,7 @@ Partial Class controles_doc_pop_agregarTempario
             If t_documento_temparios.Rows.Count > 0 Then
                 Dim t_doc_temp As New doc_documento_catalogo_tempario(CInt(t_documento_temparios.Rows(0)("id")), p_int_idUsuario)
                 t_doc_temp.a_bol_active = True
-                lbl_mensaje.Text = t_doc_temp.f_strActivar(Nothing)
+                lbl_mensaje.Text &= t_doc_temp.f_strActivar(Nothing)
             Else
                 Dim t_tempario_doc As New doc_documento_catalogo_tempario(p_int_idUsuario)
                 t_tempario_doc.a_int_id_catalogo_tempario = t_node.Value.Split("|")(0)
