@@ -129,7 +129,7 @@ Partial Class controles_doc_pop_asociarDocumento
             Dim document As DataTable = capadatos.samm_datos.doc_documento.f_dtt_documentoshijos(a_int_idRegistro)
 
             If document.Rows.Count > 0 Then
-                Dim _str_idNotIn = " id not in(" & Miscelanea.f_str_campoToComas(document.DefaultView.Table, "id", ",") & "," & a_int_idRegistro & ")"
+                a_str_filtrotemp = " id not in(" & Miscelanea.f_str_campoToComas(document.DefaultView.Table, "id", ",") & "," & a_int_idRegistro & ")"
             End If
 
             document = Nothing
