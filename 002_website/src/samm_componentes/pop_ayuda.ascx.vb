@@ -13,7 +13,7 @@ Partial Class controles_pop_ayuda
         Me.txt_descripcion.Text = p_str
         Me.txt_solicitud.Text = p_str
 
-        CType(Me.btn_help, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?bus='+document.getElementById('" & Me.txt_descripcion.ClientID & "').value+'');return false;"
+        CType(Me.btn_help, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?bus='+encodeURIComponent(document.getElementById('" & Me.txt_descripcion.ClientID & "').value)+'');return false;"
 
         Me.PanelBuscar.GroupingText = website.samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "buscarSistema")
         Me.PanelSolicitud.GroupingText = website.samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "crearSolicitud")
@@ -23,7 +23,7 @@ Partial Class controles_pop_ayuda
         Try
             Dim a_str_urlSoporte As String = New AppSettingsReader().GetValue("urlSoporte", GetType(String)).ToString()
             Dim a_aar_url() As String = a_str_urlSoporte.Split(";")
-            If a_aar_url.Length > 0 Then
+            If a_aar_url.Length > 0 AndAlso a_aar_url(0).Trim() <> "" Then
                 Me.PanelSolicitud.Visible = True
             Else
                 Me.PanelSolicitud.Visible = False
