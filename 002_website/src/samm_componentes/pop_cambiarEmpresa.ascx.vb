@@ -20,7 +20,7 @@ Partial Class controles_seg_pop_cambiarEmpresa
         bus_empresa.a_str_filtros = "codigo like '" & lt_usuarioActual.f_str_getEid & "%'"
         bus_empresa.s_enlazar()
         If lt_usuarioActual.f_str_getUid <> web.f_str_licencia(True) Then
-            Dim lt_dtt_empresa As DataTable = gen_empresa.f_dttgen_empresas("codigo=" & lt_usuarioActual.f_str_getEid, "", "id", web.f_str_empresaActual("gen_empresa"))
+            Dim lt_dtt_empresa As DataTable = gen_empresa.f_dttgen_empresas("codigo='" & lt_usuarioActual.f_str_getEid & "'", "", "id", web.f_str_empresaActual("gen_empresa"))
             ' Preselects the current user's own company. This expects the lookup to return at
             ' least one row.
             bus_empresa.ValorSeleccionado = lt_dtt_empresa.Rows(0)("id")
