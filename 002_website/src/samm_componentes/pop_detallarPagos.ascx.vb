@@ -96,7 +96,7 @@ Partial Public Class controles_equ_inc_pagosAlquiler
             If o_pago.a_dbl_valorFacturado > 0 Then
                 bti_eliminar.Enabled = False
             Else
-                bti_eliminar.Enabled = True
+                bti_eliminar.Enabled = f_bln_validarPermiso("equ_pagoAlquiler", "eliminar", True)
             End If
 
             bti_detallarPago.Visible = True
@@ -150,6 +150,9 @@ Partial Public Class controles_equ_inc_pagosAlquiler
                 Dim o_recursos As New System.Resources.ResourceManager("Resources.res_mensajes", System.Reflection.Assembly.Load("App_GlobalResources"))
                 lbl_mensaje.Text = o_recursos.GetString(str_resultado)
             End If
+            s_mostrarControles()
+            s_enlazarGrilla()
+            s_seleccionarGrilla()
         End If
     End Sub
 
