@@ -44,6 +44,7 @@ Partial Class controles_alq_pop_equipo
     Private Sub CrearConfiguracion()
         ' One rental detail is inserted for each selected equipment id, and all of them share the
         ' chosen branch and dates. Every segment must parse as an integer.
+        If String.IsNullOrEmpty(bus_equipo.ValorSeleccionado) Then Return
         For Each l_str_id As String In bus_equipo.ValorSeleccionado.Split(CChar(","))
             Dim l_estadoalquiler As New equ_detalleAlquiler(samm_web.web.f_int_usuarioActual)
             l_estadoalquiler.a_int_id_equipo = CInt(l_str_id)
