@@ -118,7 +118,7 @@ Partial Public Class controles_ort_pop_generaDisponibilidad
 
                 ' A suggested date before the limit gives a range. 1/1/1900 counts as no suggested
                 ' date, giving today to tomorrow. Otherwise both ends are the suggested date.
-                If obj_ot.a_dat_fechaSugerida_fh < obj_ot.a_dat_fechaLimite_fh Then
+                If obj_ot.a_dat_fechaSugerida_fh < obj_ot.a_dat_fechaLimite_fh AndAlso obj_ot.a_dat_fechaSugerida_fh.Date <> #1/1/1900# Then
                     fecFechaIni.FechaSeleccionada = obj_ot.a_dat_fechaSugerida_fh
                     fecFechaFin.FechaSeleccionada = obj_ot.a_dat_fechaLimite_fh
                 ElseIf obj_ot.a_dat_fechaSugerida_fh.Date = #1/1/1900# Then
@@ -331,7 +331,7 @@ Partial Public Class controles_ort_pop_generaDisponibilidad
             If busTecnicos.ValorSeleccionado <> "" Then
                 ' The existing group is deactivated before the new one is generated. It stays
                 ' deactivated even when clashes keep the popup open.
-                If a_int_idRegistro > 0 Then
+                If a_int_idRegistro > 0 AndAlso fecFechaIni.FechaSeleccionada.CompareTo(fecFechaFin.FechaSeleccionada) <= 0 Then
                     s_quitarProgramacionesAsociadas()
                 End If
                 s_crearNuevoGrupoProgramaciones()
@@ -394,8 +394,9 @@ Partial Public Class controles_ort_pop_generaDisponibilidad
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If m_str_iniciado Is Nothing Then
             s_establecerParametro(a_obj_pop.a_str_parametro)
+        ElseIf cblDiasSemana.Items.Count = 0 Then
+            s_enlazarDias()
         End If
-        s_enlazarDias()
     End Sub
     Protected Sub ort_activida_Seleccionar(sender As Object, e As EventArgs) Handles ort_activida.Seleccionar
         Dim dbl_tiempoTotal As Double
