@@ -281,7 +281,7 @@ Partial Public Class controles_equ_pop_montarEquipo
         ' The average and the tempario are required only when expected hours are entered. The same
         ' condition in f_bln_registrarVisita triggers visit creation.
         If txt_horometroFuturo.Text <> "" Then
-            If Not IsNumeric(txt_promedio.Text) Then
+            If Not IsNumeric(txt_promedio.Text) OrElse CDbl(txt_promedio.Text) = 0 Then
                 _bol_validado = False
             End If
 
@@ -390,7 +390,7 @@ Partial Public Class controles_equ_pop_montarEquipo
                     _obj_visita.a_dat_fechaCreada_ff = Now
                     ' The visit's meter target is the parent's current reading plus the expected
                     ' hours. For example, a parent at 1200 with 400 expected hours gives 1600.
-                    _obj_visita.a_dbl_horometro = CDbl(txt_horometroFuturo.Text.Replace(",", ".")) + p_obj_equipoPadre.a_dbl_horometroActual
+                    _obj_visita.a_dbl_horometro = Double.Parse(txt_horometroFuturo.Text.Replace(",", "."), Globalization.CultureInfo.InvariantCulture) + p_obj_equipoPadre.a_dbl_horometroActual
                     _obj_visita.a_int_id_catalogo_tempario = bus_tempario.ValorSeleccionado
                     _obj_visita.a_int_id_contratoEquipo = _int_idContratoEquipo.Rows(0).Item("id")
                     _obj_visita.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual("cnt_visitaFija"), Nothing)
