@@ -101,11 +101,13 @@ Inherits Componente
         Dim fila As DataRow
 
         While o IsNot Nothing
-            fila = ldtt_borradores.NewRow
+            If o.Path <> "respuesta" Then
+                fila = ldtt_borradores.NewRow
 
-            fila.Item("id_programacion") = o.Path
+                fila.Item("id_programacion") = o.Path
 
-            ldtt_borradores.Rows.Add(fila)
+                ldtt_borradores.Rows.Add(fila)
+            End If
             o = o.Next
         End While
 
@@ -160,7 +162,7 @@ Inherits Componente
             'Pasar la latitud y longitud en un hyperlink para que abra el google maps
             Dim str_web As String = "https://www.google.com/maps/search/?api=1&query={0}%2C{1}"
             str_web = String.Format(str_web, a_str_latitud.Replace(",", "."), a_str_longitud.Replace(",", "."))
-            ScriptManager.RegisterStartupScript(Page, GetType(Page), "", "window.open('" + str_web + "','_blank');", True)
+            ScriptManager.RegisterStartupScript(Page, GetType(Page), "", "window.open('" + HttpUtility.JavaScriptStringEncode(str_web) + "','_blank');", True)
         End If
     End Sub
 
@@ -253,6 +255,10 @@ Inherits Componente
         a_dtt_repuestosEjecutados.Clear()
         a_str_latitud = (a_str_longitud = String.Empty)
         bti_ubicacion.Visible = False
+        For Each lrpt As Repeater In New Repeater() {rpt_actividades, rpt_actividadesAdicionales, rpt_lista, rpt_tiposDocumento, rpt_bodegas, rpt_detallesGasto, rpt_tecnicos, rpt_adjuntos}
+            lrpt.DataSource = New DataTable
+            lrpt.DataBind()
+        Next
     End Sub
 
     Public Sub s_llenarContenidoReporte(p_job_reporte As JObject)
@@ -277,9 +283,9 @@ Inherits Componente
                 lbl_alturaValor.Text = ljtk_atura.ToString()
             End If
 
-            lbl_trabajosValor.InnerHtml = IIf(p_jtk_reporte.Item("trabajos").ToString() <> String.Empty, p_jtk_reporte.Item("trabajos").ToString(), "")
-            lbl_compromisosValor.InnerHtml = IIf(p_jtk_reporte.Item("compromisos").ToString() <> String.Empty, p_jtk_reporte.Item("compromisos").ToString(), "")
-            lbl_recomendacionesValor.InnerHtml = IIf(p_jtk_reporte.Item("recomendaciones").ToString() <> String.Empty, p_jtk_reporte.Item("recomendaciones").ToString(), "")
+            lbl_trabajosValor.InnerHtml = HttpUtility.HtmlEncode(CStr(IIf(p_jtk_reporte.Item("trabajos").ToString() <> String.Empty, p_jtk_reporte.Item("trabajos").ToString(), "")))
+            lbl_compromisosValor.InnerHtml = HttpUtility.HtmlEncode(CStr(IIf(p_jtk_reporte.Item("compromisos").ToString() <> String.Empty, p_jtk_reporte.Item("compromisos").ToString(), "")))
+            lbl_recomendacionesValor.InnerHtml = HttpUtility.HtmlEncode(CStr(IIf(p_jtk_reporte.Item("recomendaciones").ToString() <> String.Empty, p_jtk_reporte.Item("recomendaciones").ToString(), "")))
             lbl_reporteTerminadoValor.Text = IIf(p_jtk_reporte.Item("reporteTerminado").ToString(), "Si", "No")
 
             '------------------------------------CoordenadasDDMUTM---------------------------------------------------'
@@ -382,7 +388,7 @@ Inherits Componente
             ldtt_actividades.Columns.Add("duracion_etiqueta", GetType(String))
             ldtt_actividades.Columns.Add("duracion", GetType(String))
             ldtt_actividades.Columns.Add("orden_etiqueta", GetType(String))
-            ldtt_actividades.Columns.Add("orden", GetType(String))
+            ldtt_actividades.Columns.Add("orden", GetType(Integer))
 
             For Each ljobj_actividad As JObject In Newtonsoft.Json.Linq.JArray.Parse(p_jtk_actividades.ToString())
                 Dim ljtk_actividad As JToken = ljobj_actividad.Item("id")
