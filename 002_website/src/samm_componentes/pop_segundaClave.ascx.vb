@@ -24,12 +24,12 @@ Partial Class controles_pop_segundaClave
             bol_esClaveCorrecta = txt_clave.Text = str_segundaClave
         End If
 
-        ' Only a match raises Aceptar. A failure appends the incorrect-password text to the
+        ' Only a match raises Aceptar. A failure shows the incorrect-password text in the
         ' message label.
         If bol_esClaveCorrecta Then
             Me.OnAceptar(New CommandEventArgs("segundaClave", bol_esClaveCorrecta))
         Else
-            lbl_mensaje.Text += Resources.res_mensajes.contraseñaIncorrecta
+            lbl_mensaje.Text = Resources.res_mensajes.contraseñaIncorrecta
         End If
 
     End Sub
