@@ -51,8 +51,9 @@ Partial Public Class controles_paginaInicio_recordatorios
 #End Region
 
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim intIdRegistro As Integer = CInt(gui_bloqueHome.f_dttgui_bloqueHomes("nombreControl='recordatorios'", "", "id", web.f_str_empresaActual()).Rows(0).Item("id"))
-        If gui_bloqueHome.f_dttgui_bloqueHomes("nombreControl='recordatorios'", "", "id", web.f_str_empresaActual()).Rows.Count = 1 Then
+        Dim dtt_bloque As DataTable = gui_bloqueHome.f_dttgui_bloqueHomes("nombreControl='recordatorios'", "", "id", web.f_str_empresaActual())
+        If dtt_bloque.Rows.Count = 1 Then
+            Dim intIdRegistro As Integer = CInt(dtt_bloque.Rows(0).Item("id"))
             If Not IsPostBack Then
                 Me.a_bol_aplicaFiltro = False
                 ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(Page), "barraHerramientas", "../../js/Interfaz/barraHerramientas.js?" & samm_logica.Aplicacion.f_str_version)
