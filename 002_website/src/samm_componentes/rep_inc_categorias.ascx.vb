@@ -148,18 +148,20 @@ Partial Class controles_rep_inc_categorias
             End If
             bitacora &= "," & int_categoria
         Next
-        ' With nothing checked the list is empty, so no assignment is deactivated.
+        ' With nothing checked the list is empty, so every active assignment of the report is deactivated.
         If bitacora.Contains(",") Then
             ' Drops the leading comma, so ",3,7" becomes "3,7" for the NOT IN filter.
             bitacora = bitacora.Remove(0, 1)
             dtv_reporteCategorias.RowFilter = "id_categoria not in(" & bitacora & ")  and id_reporte=" & Me.a_int_idRegistro
-            Dim dtr_fila As DataRow
-            For Each dtr_fila In dtv_reporteCategorias.ToTable.Rows
-                Dim obj_reporteCategoria As New rep_reporte_categoria(CType(dtr_fila.Item("id"), Integer), p_int_usuario)
-                obj_reporteCategoria.a_bol_active = False
-                mensaje = obj_reporteCategoria.f_strActivar(Nothing)
-            Next
+        Else
+            dtv_reporteCategorias.RowFilter = "id_reporte=" & Me.a_int_idRegistro
         End If
+        Dim dtr_fila As DataRow
+        For Each dtr_fila In dtv_reporteCategorias.ToTable.Rows
+            Dim obj_reporteCategoria As New rep_reporte_categoria(CType(dtr_fila.Item("id"), Integer), p_int_usuario)
+            obj_reporteCategoria.a_bol_active = False
+            mensaje = obj_reporteCategoria.f_strActivar(Nothing)
+        Next
         Return mensaje
     End Function
     Private Function f_arr_categorias() As ArrayList
