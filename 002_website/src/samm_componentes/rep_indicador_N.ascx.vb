@@ -316,7 +316,10 @@ Partial Class controles_seg_rep_indicador_N
         ' The linked report is renamed with the indicator's title. This runs after the save
         ' succeeds, so a failed save never renames the report.
         l_rep_reporte.a_str_reporte = l_rep_indicador.a_str_titulo
-        l_rep_reporte.f_strActualizar(Nothing)
+        l_str_resultado = l_rep_reporte.f_strActualizar(Nothing)
+        If l_str_resultado <> "" AndAlso l_rep_reporte.a_int_id <> 0 Then
+            Throw New Exception(Resources.res_mensajes.errorGuardar & l_str_resultado)
+        End If
 
         ' Runs only after the indicator and the report have both been saved. An exception from the
         ' save leaves the window open.
