@@ -108,6 +108,7 @@ Public Class controles_formsN_doc_responderConversacion_N
             OnActualizaGrilla(New System.Web.UI.WebControls.CommandEventArgs("guardarRegistro", ""))
 
         ElseIf a_enu_estadoFormulario = enu_estadoFormulario.Edicion_Registro Then
+            s_editarComentario_usuario()
             OnActualizaGrilla(New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", f_str_obtenerFiltro))
 
         End If
@@ -147,7 +148,7 @@ Public Class controles_formsN_doc_responderConversacion_N
                     chb_finalizar.Visible = False
                 Else
                     'Primero se verifica si el comentario tiene un recordatorio sin finalizar se muestra el checkbox
-                    If Not f_bol_verificarExistenciaRecordatorios(a_int_idRegistroSeleccionado) Then
+                    If f_bol_verificarExistenciaRecordatorios(a_int_idRegistroSeleccionado) Then
                         lbl_chbFinalizar.Visible = True
                         chb_finalizar.Visible = True
                         chb_finalizar.Checked = False
@@ -252,7 +253,7 @@ Public Class controles_formsN_doc_responderConversacion_N
         End If
 
         If fec_fecha_recordatorio.FechaSeleccionada <> Nothing And fec_fecha_recordatorio.FechaSeleccionada <> #1/1/1900# Then
-            lstr_filtro += " and [fechaRecordar_fh] = " & fec_fecha_recordatorio.FechaSeleccionada
+            lstr_filtro += " and [fechaRecordar_fh] = " & capadatos.samm_datos.Idae.f_str_fechaBD_hora(fec_fecha_recordatorio.FechaSeleccionada)
         End If
 
         Return lstr_filtro
@@ -430,7 +431,7 @@ Public Class controles_formsN_doc_responderConversacion_N
                     Else
                         lbl_mensaje.Attributes("style") = "display:none"
 
-                        a_int_idRegistroSeleccionado = objdocumentoComentario2.a_int_id
+                        a_int_idRegistroSeleccionado = id_registroSelect
                         If Request.QueryString("nx") <> "" Then
                             CType(Me.Page.Master, samm_web.MasterPage).s_aplicarScript(Me, "window.opener.capturarNuevoID('" & Me.a_int_idRegistroSeleccionado & "','s_busquedaAvanzada_" + System.Web.HttpUtility.JavaScriptStringEncode(Request.QueryString("nx")) + "()');window.close()", False)
                         Else
@@ -937,7 +938,7 @@ Public Class controles_formsN_doc_responderConversacion_N
             For Each comentario As DataRow In dt_hilo_del_comentario.Rows
 
 
-                ldtt_comentarios = capadatos.samm_datos.doc_documentoComentario.f_dttdoc_documentoComentarios("active = 1 and id = " & comentario("id") & " or id_documentocomentario = " & comentario("id") & " ", "  id_documentoComentario asc ,doc_documento_fecha_fh desc", "id as id,documentoComentario as doc_documentocomentario_documentocomentario,comentario as doc_documentocomentario_comentario,fechaCreacion as doc_documento_fecha_fh,seg_usuario_creo_nombre  as seg_usuario_nombre, Case when id_documentocomentario =0 then id else id_documentocomentario end as id_documentocomentario,id_usuario,cerrada,recordar,fechaRecordar_fh,fechaOrden,id_documentoComentario as ids_documentocomentario", web.f_str_empresaActual)
+                ldtt_comentarios = capadatos.samm_datos.doc_documentoComentario.f_dttdoc_documentoComentarios("active = 1 and (id = " & comentario("id") & " or id_documentocomentario = " & comentario("id") & ") ", "  id_documentoComentario asc ,doc_documento_fecha_fh desc", "id as id,documentoComentario as doc_documentocomentario_documentocomentario,comentario as doc_documentocomentario_comentario,fechaCreacion as doc_documento_fecha_fh,seg_usuario_creo_nombre  as seg_usuario_nombre, Case when id_documentocomentario =0 then id else id_documentocomentario end as id_documentocomentario,id_usuario,cerrada,recordar,fechaRecordar_fh,fechaOrden,id_documentoComentario as ids_documentocomentario", web.f_str_empresaActual)
 
                 For Each row As DataRow In ldtt_comentarios.Rows
                     If row("ids_documentocomentario") = 0 Then
@@ -1155,7 +1156,7 @@ Public Class controles_formsN_doc_responderConversacion_N
 
                 a_dtt_tecnicos.Rows.Add(a_dtt_tecnicos.NewRow)
                 a_dtt_tecnicos.Rows(a_dtt_tecnicos.Rows.Count - 1)("tecnico") = dtv_usuariosAsignados(0)("nombre")
-                a_dtt_tecnicos.Rows(a_dtt_tecnicos.Rows.Count - 1)("id") = lobj_usuario_creacion.a_int_id_usuario
+                a_dtt_tecnicos.Rows(a_dtt_tecnicos.Rows.Count - 1)("id") = lobj_usuario.a_int_id
             ElseIf Request.QueryString("d") <> Nothing Then
                 Dim lobj_usuario_creacions As capadatos.samm_datos.doc_documentoComentario = New capadatos.samm_datos.doc_documentoComentario(Integer.Parse(Request.QueryString("d")), web.f_int_usuarioActual)
                 lobj_usuario = New capadatos.samm_datos.seg_usuario(lobj_usuario_creacions.a_int_id_usuarioOriginal, -1)
@@ -1237,14 +1238,20 @@ Public Class controles_formsN_doc_responderConversacion_N
     Private Sub quitarToolTipAyuda()
         txt_documentoComentario.Attributes.Item("onclick") = ""
         txt_documentoComentario.Attributes.Item("onfocus") = ""
+        txt_documentoComentario.Attributes.Item("onblur") = ""
+        txt_documentoComentario.Attributes.Item("onkeypress") = ""
 
         txt_documentoComentario_codigo.Attributes.Item("onclick") = ""
         txt_documentoComentario_codigo.Attributes.Item("onfocus") = ""
+        txt_documentoComentario_codigo.Attributes.Item("onblur") = ""
+        txt_documentoComentario_codigo.Attributes.Item("onkeypress") = ""
 
         txt_documentoComentario_responder.TextoBocadillo = ""
 
         rbl_recordar.Attributes.Item("onclick") = ""
         rbl_recordar.Attributes.Item("onfocus") = ""
+        rbl_recordar.Attributes.Item("onmouseover") = ""
+        rbl_recordar.Attributes.Item("onmouseout") = ""
 
         bus_documento.textoBocadillo = ""
     End Sub
