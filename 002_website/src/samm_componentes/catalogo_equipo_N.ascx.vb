@@ -445,9 +445,7 @@ Partial Class controles_seg_cat_catalogo_equipo_N
         txt_precioVenta.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        ' This replaces the pulsaNumero keypress handler that s_inicializarControles may have set
-        ' on this box.
-        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
         txt_tiempoConsecucion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
         txt_tiempoConsecucion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"

@@ -548,8 +548,7 @@ Public Class controles_jalvirio_cat_catalogo_repuesto_N
 
     ''' <summary>
     ''' Help bubbles are shown on click or focus and hidden on blur or a key press. The resource
-    ''' text is placed inside a single-quoted script string. Setting onkeypress here replaces any
-    ''' pulsaNumero handler attached earlier.
+    ''' text is placed inside a single-quoted script string.
     ''' </summary>
     Private Sub establecerToolTipAyuda()
         txt_catalogo_repuesto.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_repuesto_catalogo_repuesto & "')")
@@ -584,7 +583,7 @@ Public Class controles_jalvirio_cat_catalogo_repuesto_N
         txt_precioVenta.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')")
         txt_precioVenta.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')")
         txt_precioVenta.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")
-        txt_precioVenta.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');")
+        txt_precioVenta.Attributes.Add("onkeypress", "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", ""))
         txt_tiempoConsecucion.Attributes.Add("onclick", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')")
         txt_tiempoConsecucion.Attributes.Add("onfocus", "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')")
         txt_tiempoConsecucion.Attributes.Add("onblur", "javascript: ocultar('tbl_bocadillo');")

@@ -607,9 +607,7 @@ Partial Class controles_seg_cat_catalogo_equipo
         txt_precioVenta.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & website.Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & website.Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        ' This replaces any onkeypress set on the price box in s_inicializarControles, and
-        ' quitarToolTipAyuda does not put it back.
-        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
         txt_tiempoConsecucion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & website.Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
         txt_tiempoConsecucion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & website.Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"

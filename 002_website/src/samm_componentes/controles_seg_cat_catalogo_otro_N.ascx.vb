@@ -473,7 +473,7 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
         txt_costo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_otro_costo & "')"
         txt_costo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_otro_costo & "')"
         txt_costo.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_costo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_costo.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_costo.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
 
         txt_catalogo_codigo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_catalogo_codigo & "')"
@@ -489,7 +489,7 @@ Public Partial Class controles_seg_cat_catalogo_otro_N
         txt_precioVenta.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
         txt_tiempoConsecucion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
         txt_tiempoConsecucion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"

@@ -123,8 +123,6 @@ Public Class controles_seg_cat_catalogo_producto
             ftb_precioVenta.ValidChars = CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
             ftb_precioVenta_bus.ValidChars = CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
 
-            ' establecerToolTipAyuda also assigns onkeypress on txt_precioVenta, so turning help
-            ' on replaces this handler, and quitarToolTipAyuda does not put it back.
             If ftb_precioVenta.ValidChars = "," Then
                 txt_precioVenta.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
                 txt_precioVenta_bus.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
@@ -408,7 +406,7 @@ Public Class controles_seg_cat_catalogo_producto
         txt_precioVenta.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
         txt_tiempoConsecucion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
         txt_tiempoConsecucion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
         txt_tiempoConsecucion.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"

@@ -905,9 +905,7 @@ Public Class controles_seg_seg_usuario
         txt_costoHora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_costohora") & "')"
         txt_costoHora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_costohora") & "')"
         txt_costoHora.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        ' This replaces the pulsaNumero key handler that s_inicializarControles set for comma
-        ' cultures. quitarToolTipAyuda does not put it back.
-        txt_costoHora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_costoHora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_costoHora.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
         txt_porcentajeComision.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_porcentajecomision") & "')"
         txt_porcentajeComision.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & samm_web.web.f_str_textoRecurso("res_campoAyuda", "seg_usuario_porcentajecomision") & "')"
         txt_porcentajeComision.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"

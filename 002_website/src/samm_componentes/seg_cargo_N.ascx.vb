@@ -322,7 +322,11 @@ Public Class controles_seg_seg_cargo_N
         txt_valorHora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & website.Resources.res_campoAyuda.seg_cargo_valorhora & "')"
         txt_valorHora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & website.Resources.res_campoAyuda.seg_cargo_valorhora & "')"
         txt_valorHora.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_valorHora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        If ftb_valorHora.ValidChars = "," Then
+            txt_valorHora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');pulsaNumero(event,this.id);"
+        Else
+            txt_valorHora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        End If
         rbl_esAdministrativo.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + website.samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "seg_cargo_esadministrativo") + "')"
         rbl_esAdministrativo.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + website.samm_web.web.f_str_textoDesdeArchivoRecurso("res_campoAyuda", "seg_cargo_esadministrativo") + "')"
         rbl_esAdministrativo.Attributes("onmouseover") = "document.onmousedown = null;"

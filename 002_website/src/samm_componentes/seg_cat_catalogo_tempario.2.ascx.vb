@@ -859,7 +859,7 @@ Partial Class controles_seg_cat_catalogo_tempario
       txt_duracionEstimada.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_duracionestimada & "')"
       txt_duracionEstimada.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_duracionestimada & "')"
       txt_duracionEstimada.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-      txt_duracionEstimada.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+      txt_duracionEstimada.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_duracionEstimada.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
       
       rbl_enTaller.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_entaller & "')"
       rbl_enTaller.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_entaller & "')"
@@ -892,7 +892,7 @@ Partial Class controles_seg_cat_catalogo_tempario
       txt_horasDetencion.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_horasdetencion & "')"
       txt_horasDetencion.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_horasdetencion & "')"
       txt_horasDetencion.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-      txt_horasDetencion.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+      txt_horasDetencion.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_horasDetencion.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
       txt_periodoHoras.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_periodohoras & "')"
       txt_periodoHoras.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tempario_periodohoras & "')"
@@ -925,7 +925,7 @@ Partial Class controles_seg_cat_catalogo_tempario
       txt_precioVenta.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
       txt_precioVenta.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_precioventa & "')"
       txt_precioVenta.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
-      txt_precioVenta.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+      txt_precioVenta.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
       
       txt_tiempoConsecucion.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"
       txt_tiempoConsecucion.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & Resources.res_campoAyuda.cat_catalogo_tiempoconsecucion & "')"

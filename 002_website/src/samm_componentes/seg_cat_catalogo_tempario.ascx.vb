@@ -714,7 +714,7 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
         txt_duracionEstimada.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_duracionestimada & "')"
         txt_duracionEstimada.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_duracionestimada & "')"
         txt_duracionEstimada.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_duracionEstimada.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_duracionEstimada.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_duracionEstimada.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
         rbl_enTaller.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_entaller & "')"
         rbl_enTaller.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_entaller & "')"
         ' While the pointer is over a list, the document's mousedown hide handler is removed, so
@@ -748,7 +748,7 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
         txt_horasDetencion.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_horasdetencion & "')"
         txt_horasDetencion.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_horasdetencion & "')"
         txt_horasDetencion.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_horasDetencion.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_horasDetencion.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_horasDetencion.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
         txt_periodoHoras.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_periodohoras & "')"
         txt_periodoHoras.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_periodohoras & "')"
@@ -781,7 +781,7 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
         txt_precioVenta.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_precioventa & "')"
         txt_precioVenta.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        txt_precioVenta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');" & If(ftb_precioVenta.ValidChars = ",", " return pulsaNumero(event,this.id);", "")
 
         drp_modoAjuste.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_modoajuste & "')"
         drp_modoAjuste.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_catalogo_tempario_modoajuste & "')"
