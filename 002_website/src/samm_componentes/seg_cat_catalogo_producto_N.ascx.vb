@@ -134,7 +134,7 @@ Public Class controles_seg_cat_catalogo_producto_N
 
         ' Checked again here because ValidChars may have been reassigned above.
         If ftb_precioVenta.ValidChars = "," Then
-            txt_precioVenta.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+            txt_precioVenta.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
         End If
 
     End Sub
