@@ -203,7 +203,7 @@ Partial Public Class controles_seg_cat_catalogo_tempario_N
         ' line, s_inicializarControles and establecerToolTipAyuda all write onkeypress on the same
         ' boxes.
         If ftb_precioVenta.ValidChars = "," Then
-            txt_precioVenta.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+            txt_precioVenta.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id);"
         End If
 
         ' Order matters: the mode list is rebuilt first, then visibility is set from the current
