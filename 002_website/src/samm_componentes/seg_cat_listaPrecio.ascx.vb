@@ -363,7 +363,11 @@ Public Class controles_seg_cat_listaPrecio
         txt_porcentajeDescuento.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_listaprecio_porcentajedescuento & "')"
         txt_porcentajeDescuento.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & res_campoAyuda.cat_listaprecio_porcentajedescuento & "')"
         txt_porcentajeDescuento.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
-        txt_porcentajeDescuento.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        If (a_enu_estadoFormulario = enu_estadoFormulario.nuevo Or a_enu_estadoFormulario = enu_estadoFormulario.duplicado) Then
+            txt_porcentajeDescuento.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo'); return pulsaNumero(event,this.id,true,false,'" & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator & "');"
+        Else
+            txt_porcentajeDescuento.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
+        End If
 
     End Sub
 
