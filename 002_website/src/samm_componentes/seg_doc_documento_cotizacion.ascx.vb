@@ -354,8 +354,11 @@ Partial Public Class controles_seg_doc_documento_cotizacion
         If Sucursal.f_bol_esComercial_esCotClientesAsociados(web.f_int_usuarioActual, web.f_str_empresaActual) AndAlso
             ter_contacto_sucursal.f_dttter_contacto_sucursales("ter_contacto_id_usuario = " & web.f_int_usuarioActual _
                                                                & " and active=1", "id_sucursal", "distinct id_sucursal", IIf(Aplicacion.f_bol_tablaMultiempresa("ter_sucursal"), web.f_str_empresaActual, "")).Rows.Count <= 0 Then
-            ter_contacto_sucursal.f_dttter_contacto_sucursales(" ter_contacto_id_tercero in (select id_tercero from ter_contacto where id_usuario =  " & web.f_int_usuarioActual & " and active=1) ",
+            Dim v_dtt_sucursalesAsociadas As DataTable = ter_contacto_sucursal.f_dttter_contacto_sucursales(" ter_contacto_id_tercero in (select id_tercero from ter_contacto where id_usuario =  " & web.f_int_usuarioActual & " and active=1) ",
                                                                 "id_sucursal", "distinct id_sucursal", IIf(Aplicacion.f_bol_tablaMultiempresa("ter_sucursal"), web.f_str_empresaActual, ""))
+            If v_dtt_sucursalesAsociadas.Rows.Count > 0 Then
+                v_filtro = p_str_columna & " in (" & Miscelanea.f_str_campoToComas(v_dtt_sucursalesAsociadas, "id_sucursal", ",") & ")"
+            End If
 
         End If
         Return v_filtro
@@ -386,7 +389,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion
 
 
         ' The percentages are read from company "01", not from the current company.
-        Dim v_dtt_config As DataTable = gen_config.f_dttgen_configes("config = 'porcentajeAdministracion' or config= 'porcentajeImprevistos' or config= 'porcentajeUtilidad' and modulo = 'documentos'", "", "", "01")
+        Dim v_dtt_config As DataTable = gen_config.f_dttgen_configes("(config = 'porcentajeAdministracion' or config= 'porcentajeImprevistos' or config= 'porcentajeUtilidad') and modulo = 'documentos'", "", "", "01")
 
         ' Each box is written only if its config row is found. A missing row leaves the box's
         ' previous text.
