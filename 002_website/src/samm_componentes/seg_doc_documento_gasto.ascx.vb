@@ -126,7 +126,6 @@ Partial Class controles_seg_doc_documento_gasto
 
             If t_dtt_flujoDoc.Rows.Count > 1 Then
                 bus_subtipoDocumento.ValorSeleccionado = CInt(t_dtt_flujoDoc.Rows(0)("id_destino"))
-                Exit Sub
             End If
 
 
@@ -775,7 +774,7 @@ Partial Class controles_seg_doc_documento_gasto
 
         '' Gets the selected Id
         If bus_subtipoDocumento.ValorSeleccionado <> 0 And bus_subtipoDocumento.ValorSeleccionado <> -1 Then
-            t_str_filtro = t_str_filtro & " and [doc_documento_gasto_id_subtipoDocumento] like '%" & bus_subtipoDocumento.ValorSeleccionado & "%'"
+            t_str_filtro = t_str_filtro & " and [doc_documento_gasto_id_subtipoDocumento] = " & bus_subtipoDocumento.ValorSeleccionado
         End If
 
         If txt_documento_codigo.Text <> "" Then
@@ -809,7 +808,7 @@ Partial Class controles_seg_doc_documento_gasto
         End If
 
         If busSolicitante.TextoSeleccionado <> "" Then
-            t_str_filtro = t_str_filtro & " and [id_usuario_solicitante]  like '%" & busSolicitante.ValorSeleccionado & "%'"
+            t_str_filtro = t_str_filtro & " and [id_usuario_solicitante] = " & busSolicitante.ValorSeleccionado
         End If
 
         If txt_documentoGasto.Texto <> "" Then
