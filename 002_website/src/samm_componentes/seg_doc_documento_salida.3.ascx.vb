@@ -63,7 +63,7 @@ Partial Class controles_seg_doc_documento_salida
                 txt_direccionEntrega.Texto = l_obj_documento_req.a_str_direccionEntrega
             Case enu_tipoDocumento.enu_6_ordenSalida
                 bus_documento.ValorSeleccionado = Request.QueryString("src")
-                Dim l_obj_documento_sal As New capadatos.samm_datos.doc_documento_entrada(l_obj_doc_documento.a_int_id)
+                Dim l_obj_documento_sal As New capadatos.samm_datos.doc_documento_salida(l_obj_doc_documento.a_int_id, samm_web.web.f_int_usuarioActual)
                 bus_sucursal.ValorSeleccionado = l_obj_documento_sal.a_int_id_sucursal
                 ' True fills address and phone from the branch. In traditional state it also sets
                 ' the client from the branch, and it narrows the contacts to those of the branch.
