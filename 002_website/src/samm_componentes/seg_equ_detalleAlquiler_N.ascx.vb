@@ -82,9 +82,10 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
         If dtt_detalle.Rows.Count > 0 Then
 
             For Each dtr_detalle As DataRow In dtt_detalle.Rows
-                str_mensaje &= samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_alq", LCase(dtr_detalle.Item("detalleAlquiler_codigo"))) & " " & dtr_detalle.Item("doc_documento_alquiler_prefijo") & "-" & dtr_detalle.Item("doc_documento_alquiler_documento_numero") & " " & dtr_detalle.Item("ter_tercero_tercero") & ", Despacho para: " & dtr_detalle.Item("fechaDespacho_ff") & "  </br> "
+                str_mensaje &= HttpUtility.HtmlEncode(samm_web.web.f_str_textoDesdeArchivoRecurso("res_etiquetas_alq", LCase(dtr_detalle.Item("detalleAlquiler_codigo"))) & " " & dtr_detalle.Item("doc_documento_alquiler_prefijo") & "-" & dtr_detalle.Item("doc_documento_alquiler_documento_numero") & " " & dtr_detalle.Item("ter_tercero_tercero") & ", Despacho para: " & dtr_detalle.Item("fechaDespacho_ff")) & "  </br> "
             Next 'realiza un ciclo recorriendo cada fila de la tabla dtr_detalle
             lbl_mensaje.InnerHtml = str_mensaje
+            lbl_mensaje.Visible = True
         Else
             lbl_mensaje.Visible = False
         End If
@@ -200,7 +201,7 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
             fec_fechaDespacho_ff.CssClassHora = "txt_hora"
             fec_fechaDevolucion_ff.CssClass = "txt_fecha"
             fec_fechaDevolucion_ff.CssClassHora = "txt_hora"
-            ftb_valorMulta.ValidChars = Aplicacion.f_str_validarCaracteres
+            ftb_ValorHoraStandBy.ValidChars = Aplicacion.f_str_validarCaracteres
             ftb_valorMulta.ValidChars = Aplicacion.f_str_validarCaracteres
             ftb_valorPeriodo.ValidChars = Aplicacion.f_str_validarCaracteres
         End If
@@ -475,7 +476,7 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
             str_filtro &= " and [fechaInicioFactura_ff]<= convert(smalldatetime, '" & Format(fec_fechaInicioFacturacion_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If fec_fechaDevolucion_ff.Texto <> "" Then
-            str_filtro &= " and [fechaDespacho_ff] >= convert(smalldatetime, '" & Format(fec_fechaDespacho_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            str_filtro &= " and [fechaDevolucion_ff] >= convert(smalldatetime, '" & Format(fec_fechaDevolucion_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
 
         Return str_filtro
@@ -519,7 +520,7 @@ Partial Public Class controles_seg_equ_detalleAlquiler_N
         txt_valorMulta.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
 
         fec_fechaDespacho_ff.TextoBocadillo = Resources.res_campoAyuda.equ_detallealquiler_fechadespacho_ff
-        fec_fechaDevolucion_ff.TextoBocadillo = Resources.res_campoAyuda.equ_detallealquiler_fechadespacho_ff
+        fec_fechaDevolucion_ff.TextoBocadillo = Resources.res_campoAyuda.equ_detallealquiler_fechadevolucion_ff
     End Sub
 
     Private Sub quitarToolTipAyuda()
