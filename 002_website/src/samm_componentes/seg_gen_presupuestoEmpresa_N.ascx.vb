@@ -260,17 +260,17 @@ Public Class controles_seg_gen_presupuestoEmpresa_N
         If fec_fechaInicio_ff.Texto <> "" Then
             ' The main date field is the lower bound and the _bus field is the upper bound, both
             ' inclusive. Dates are written as dd/MM/yyyy to match convert style 103. Only the date
-            ' part is sent, so the upper bound is midnight of that day.
+            ' part is sent, so the upper bound is written as before midnight of the next day.
             mstr_sql = mstr_sql & " and [fechaInicio_ff] >= convert(smalldatetime, '" & Format(fec_fechaInicio_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If fec_fechaInicio_ff_bus.Texto <> "" Then
-            mstr_sql = mstr_sql & " and [fechaInicio_ff] <= convert(smalldatetime, '" & Format(fec_fechaInicio_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            mstr_sql = mstr_sql & " and [fechaInicio_ff] < convert(smalldatetime, '" & Format(DateAdd(DateInterval.Day, 1, fec_fechaInicio_ff_bus.FechaSeleccionada), "dd/MM/yyyy") & "',103)"
         End If
         If fec_fechaFin_ff.Texto <> "" Then
             mstr_sql = mstr_sql & " and [fechaFin_ff] >= convert(smalldatetime, '" & Format(fec_fechaFin_ff.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
         End If
         If fec_fechaFin_ff_bus.Texto <> "" Then
-            mstr_sql = mstr_sql & " and [fechaFin_ff] <= convert(smalldatetime, '" & Format(fec_fechaFin_ff_bus.FechaSeleccionada, "dd/MM/yyyy") & "',103)"
+            mstr_sql = mstr_sql & " and [fechaFin_ff] < convert(smalldatetime, '" & Format(DateAdd(DateInterval.Day, 1, fec_fechaFin_ff_bus.FechaSeleccionada), "dd/MM/yyyy") & "',103)"
         End If
         If txt_Valor.Text <> "" And IsNumeric(txt_Valor.Text) Then
             ' Read in the current culture and written invariantly, so "1234,5" under a comma
@@ -311,7 +311,7 @@ Public Class controles_seg_gen_presupuestoEmpresa_N
 
     ''' <summary>
     ''' Removes only the show handlers. The onblur and onkeypress handlers that hide the bubble stay
-    ''' in place.
+    ''' in place, except that txt_Valor gets pulsaNumero back when the separator is a comma.
     ''' </summary>
     Private Sub quitarToolTipAyuda()
         txt_presupuestoEmpresa.Attributes("onclick") = ""
@@ -323,6 +323,9 @@ Public Class controles_seg_gen_presupuestoEmpresa_N
         fec_fechaFin_ff.TextoBocadillo = ""
         txt_Valor.Attributes("onclick") = ""
         txt_Valor.Attributes("onfocus") = ""
+        If ftb_Valor.ValidChars = "," Then
+            txt_Valor.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
+        End If
     End Sub
 
     ''' <summary>
