@@ -127,9 +127,8 @@ Partial Class controles_ort_inc_seleccionarTecnico
     End Sub
 
     Protected Sub rbl_habilitado_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbl_habilitado.SelectedIndexChanged
-        ' Rebuilt from scratch, so the a_str_filtroOt condition added during initialization is not
-        ' part of this filter.
-        busTecnicos.a_str_filtros = "habilitado=" & rbl_habilitado.SelectedValue & " and seg_cargo_esTecnico=1"
+        ' Rebuilt from scratch, with the a_str_filtroOt condition added as during initialization.
+        busTecnicos.a_str_filtros = "habilitado=" & rbl_habilitado.SelectedValue & " and seg_cargo_esTecnico=1" & a_str_filtroOt
         s_ejecutarFiltro()
     End Sub
 
