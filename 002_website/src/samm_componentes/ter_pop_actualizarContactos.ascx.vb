@@ -40,24 +40,27 @@ Partial Class controles_ter_pop_actualizarContactos
         Dim l_obj_sucursal As samm_datos.ter_sucursal = Nothing
         Dim l_obj_tercero As samm_datos.ter_tercero = Nothing
 
-        Dim l_str_dato As String = ""
+        Dim l_str_dir As String = ""
+        Dim l_str_tel As String = ""
 
         If Page.Request.Path.Contains("ter_tercero.aspx") Then
             l_obj_tercero = New samm_datos.ter_tercero(a_int_idRegistro, -1)
-            l_str_dato = l_obj_tercero.a_str_direccion + "|" + l_obj_tercero.a_str_telefono
+            l_str_dir = l_obj_tercero.a_str_direccion
+            l_str_tel = l_obj_tercero.a_str_telefono
         Else
             l_obj_sucursal = New samm_datos.ter_sucursal(a_int_idRegistro, -1)
-            l_str_dato = l_obj_sucursal.a_str_Direccion + "|" + l_obj_sucursal.a_str_telefono
+            l_str_dir = l_obj_sucursal.a_str_Direccion
+            l_str_tel = l_obj_sucursal.a_str_telefono
         End If
 
         If chk_dir.Checked Then
-            l_str_set = "[direccion]='" + l_str_dato.Split("|")(0).Replace("'", "''") + "'"
+            l_str_set = "[direccion]='" + (l_str_dir & "").Replace("'", "''") + "'"
         End If
         If chk_tel.Checked Then
             If l_str_set <> "" Then
-                l_str_set += ",[telefono]='" + l_str_dato.Split("|")(1).Replace("'", "''") + "'"
+                l_str_set += ",[telefono]='" + (l_str_tel & "").Replace("'", "''") + "'"
             Else
-                l_str_set = "[telefono]='" + l_str_dato.Split("|")(1).Replace("'", "''") + "'"
+                l_str_set = "[telefono]='" + (l_str_tel & "").Replace("'", "''") + "'"
             End If
         End If
         If l_str_set = "" Then
