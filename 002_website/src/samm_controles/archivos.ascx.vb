@@ -70,6 +70,7 @@ Partial Class controles_general_archivos
                 End If
             End If
             hlk_archivoLink = row.FindControl("archivo_link")
+            p_strNombreArchivo = hlk_archivoLink.Text
             txt_editaArchivo = row.FindControl("txt_editar_archivo")
 
             'valida que la descripcion no este vacio
@@ -96,6 +97,7 @@ Partial Class controles_general_archivos
                 Else
 
                     Dim p_str_extensionArchivo As String = "." & p_str_nombreAnterior.Split(".")(p_str_nombreAnterior.Split(".").Length - 1)
+                    If txt_editaArchivo.Text.EndsWith(p_str_extensionArchivo, StringComparison.OrdinalIgnoreCase) Then p_str_extensionArchivo = ""
                     Try
                         If Not f_bln_rutaEnCarpeta(Server.MapPath("../../archivos/" & a_str_tabla & "/" & a_int_id & ""), p_str_nuevoNombreArchivo & p_str_extensionArchivo) Then
                             lbl_mensaje.Text = Aplicacion.f_str_textoRecurso("res_mensajes", "existeArchivo") & txt_editaArchivo.Text
@@ -261,8 +263,9 @@ Partial Class controles_general_archivos
             If Not Row("archivoBinario") Is DBNull.Value And p_archivos_eliminar.Rows.Count > p_filaArchivo Then
                 p_archivos_eliminar.Rows.RemoveAt(p_filaArchivo)
 
+            Else
+                p_filaArchivo += 1
             End If
-            p_filaArchivo += 1
         Next
         'treae los archivos y pregunta si eliminalos compara la tabla que se envio en cuanto
         If p_archivos_eliminar.Rows.Count > 0 And grvArchivos.Rows.Count > 0 Then
@@ -428,7 +431,7 @@ Partial Class controles_general_archivos
         If p_int_tamanoArchivoSubida <= p_int_tamanoMaximoArchivo Then
             lbl_tamanoArchivos.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & p_int_tamanoArchivoSubida & " Kb"
         Else
-            lbl_tamanoArchivos.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & String.Format("{0:F2}", (p_int_tamanoArchivoSubida / 1024)) & " kb"
+            lbl_tamanoArchivos.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & p_int_tamanoArchivoSubida & " Kb"
         End If
         If p_int_tamanoArchivoSubida <= p_int_tamanoMaximoArchivo Then
             lbl_tamanoArchivos.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & p_int_tamanoArchivoSubida & " Kb"
@@ -444,6 +447,11 @@ Partial Class controles_general_archivos
                     p_str_nombreArchivo = p_arr_extensionArchivo(p_arr_extensionArchivo.Length - 1)
                 Else
                     p_str_nombreArchivo = p_UploadedFile.FileName
+                End If
+                p_str_nombreArchivo = Path.GetFileName(p_str_nombreArchivo)
+                If f_bln_esExtensionNoPermitida(p_str_nombreArchivo) Then
+                    lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_mensajes", "extensionInvalida") & p_str_nombreArchivo
+                    Continue For
                 End If
 
                 Dim p_str_rutaArchivo As String = Server.MapPath("../../archivos/" & a_str_tabla) & "/" & IIf(a_int_id > 0, a_int_id & "/", "") & p_str_nombreArchivo
@@ -461,7 +469,7 @@ Partial Class controles_general_archivos
                 End If
             Next
         Else
-            lbl_tamanoArchivos.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & String.Format("{0:F2}", (p_int_tamanoArchivoSubida / 1024)) & " kb"
+            lbl_tamanoArchivos.Text = f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & p_int_tamanoArchivoSubida & " Kb"
         End If
 
     End Sub
@@ -645,8 +653,12 @@ Partial Class controles_general_archivos
                         End If
 
                         File.Delete(p_str_archivoEnRuta)
-                        p_archivos.a_bol_esPrincipal = False
-                        p_archivos.f_strActualizar()
+                        Dim p_dtt_anterior As DataTable = gen_archivo.f_dttgen_archivos("idObjeto=" & a_int_id & " and tabla='" & Replace(a_str_tabla, "'", "''") & "' and archivo = '" & Replace(Path.GetFileName(p_str_archivoEnRuta), "'", "''") & "' and active = 1 ", "", "id", f_str_empresaActual("gen_archivo"))
+                        For Each p_row_anterior As DataRow In p_dtt_anterior.Rows
+                            Dim p_archivoAnterior As New gen_archivo(CInt(p_row_anterior("id")), f_int_usuarioActual)
+                            p_archivoAnterior.a_bol_esPrincipal = False
+                            p_archivoAnterior.f_strActualizar()
+                        Next
                     Next
                 End If
 
@@ -673,6 +685,13 @@ Partial Class controles_general_archivos
             lbl_mensaje.Text = f_str_textoDesdeArchivoRecurso("res_mensajes", "subirImagenes")
         End If
     End Sub
+
+    Friend Shared Function f_bln_esExtensionNoPermitida(ByVal p_str_nombre As String) As Boolean
+        If p_str_nombre.Contains(":") Then Return True
+        Dim p_str_extension As String = Path.GetExtension(p_str_nombre.TrimEnd("."c, " "c)).ToLowerInvariant()
+        Dim p_arr_extensiones As String() = {".aspx", ".asp", ".ascx", ".ashx", ".asmx", ".asax", ".axd", ".config", ".cshtml", ".vbhtml", ".svc", ".master", ".shtml", ".shtm", ".stm", ".php"}
+        Return Array.IndexOf(p_arr_extensiones, p_str_extension) >= 0
+    End Function
 
     Public Function f_bln_esImagen(ByVal p_str As String) As Boolean
         p_str = p_str.ToLower
