@@ -137,7 +137,9 @@ Partial Public Class controles_general_archivosBD
         grvArchivos.Columns(4).Visible = trCargar.Visible
         grvArchivos.Columns(3).Visible = trCargar.Visible
         s_inicializarControles()
-        s_bindArchivos()
+        If Not IsPostBack Then
+            s_bindArchivos()
+        End If
     End Sub
     Sub s_inicializarControles()
         lbl_tamanioArchivo.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamañoArchivos")
@@ -211,11 +213,16 @@ Partial Public Class controles_general_archivosBD
         If tam <= a_tamanoA Then
             lbl_tamanoArchivos.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & CStr(tam) & " Kb"
         Else
-            lbl_tamanoArchivos.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & String.Format("{0:F2}", (tam / 1024)) & " kb"
+            lbl_tamanoArchivos.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas", "tamanoArchivos") & CStr(tam) & " Kb"
+            lbl_mensaje.Text = lbl_tamanioArchivo.Text & valFile.Text & tipoTamano.Text
             Exit Sub
         End If
         For i As Int32 = 0 To hfc.Count - 1
             Dim hpf As HttpPostedFile = hfc(i)
+            If controles_general_archivos.f_bln_esExtensionNoPermitida(IO.Path.GetFileName(hpf.FileName.Replace("\", "/"))) Then
+                lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "extensionInvalida") & hpf.FileName
+                Continue For
+            End If
             s_validarDuplicados(hpf.FileName)
             If ((a_int_id > 0) And (fulNuevoArchivo.PostedFile.FileName <> "") And (lbl_duplicado.Text <> (web.f_str_textoDesdeArchivoRecurso("res_mensajes", "existeArchivo") & hpf.FileName))) Then
                 lbl_mensaje.Text = web.f_str_guardarArchivoBD(hpf, a_str_tabla, a_int_id, hpf.FileName, a_str_pathArch, a_int_usu_act,
@@ -246,7 +253,7 @@ Partial Public Class controles_general_archivosBD
             Dim dtr As DataRow
             For Each dtr In dttArchivosAdjuntos.Rows
                 Dim dttBuscarArchivos As DataTable = _
-                    gen_archivo.f_dttgen_archivos(" archivo = '" & Convert.ToString(dtr("archivo")).Replace("'", "''") & "'", "", "", "")
+                    gen_archivo.f_dttgen_archivos(" archivo = '" & Convert.ToString(dtr("archivo")).Replace("'", "''") & "' and idObjeto=" & CStr(a_int_id) & " and tabla='" & f_str_literalSql(a_str_tabla) & "'", "", "", "")
                 If dttBuscarArchivos.Rows.Count = 0 Then
                     Dim objArchivoIns As New gen_archivo(web.f_int_usuarioActual)
                     objArchivoIns.a_int_idObjeto = a_int_id
@@ -323,9 +330,9 @@ Partial Public Class controles_general_archivosBD
             Dim str_pathActual As String = HttpContext.Current.Server.MapPath("../../archivos/temp/" &
                                                            objArchivoEscogido.a_int_id.ToString & "_" &
                                                            objArchivoEscogido.a_str_archivo)
-            str_mensaje = Miscelanea.f_str_redimencionarImagen(str_pathActual, 140, 90)
+            str_mensaje = str_mensaje & Miscelanea.f_str_redimencionarImagen(str_pathActual, 140, 90)
             Dim f As New System.IO.FileStream(str_pathActual, IO.FileMode.Open)
-            Dim filebytes(CInt(f.Length)) As Byte
+            Dim filebytes(CInt(f.Length) - 1) As Byte
             f.Read(filebytes, 0, Convert.ToInt32(f.Length))
             f.Close()
             If objArchivoEscogido.a_str_archivoBinario.Length > 1 Then
@@ -347,6 +354,7 @@ Partial Public Class controles_general_archivosBD
                 str_mensaje = str_mensaje & objArchivoLogo.f_strActualizar(Nothing)
             End If
         End If
+        lbl_mensaje.Text = str_mensaje
     End Sub
     Private Sub s_marcarArchivoComoPrincipal(ByVal p_int_indice As Integer)
         Dim lbl_id As Label = CType(grvArchivos.Rows(p_int_indice).FindControl("lbl_id"), Label)
@@ -371,9 +379,9 @@ Partial Public Class controles_general_archivosBD
             Dim str_pathActual As String = HttpContext.Current.Server.MapPath("../../archivos/temp/" &
                                                            objArchivoEscogido.a_int_id.ToString & "_" &
                                                            objArchivoEscogido.a_str_archivo)
-            str_mensaje = Miscelanea.f_str_redimencionarImagen(str_pathActual, 140, 90)
+            str_mensaje = str_mensaje & Miscelanea.f_str_redimencionarImagen(str_pathActual, 140, 90)
             Dim f As New System.IO.FileStream(str_pathActual, IO.FileMode.Open)
-            Dim filebytes(CInt(f.Length)) As Byte
+            Dim filebytes(CInt(f.Length) - 1) As Byte
             f.Read(filebytes, 0, Convert.ToInt32(f.Length))
             f.Close()
             If objArchivoEscogido.a_str_archivoBinario.Length > 1 Then
