@@ -261,7 +261,7 @@ Partial Class controles_barraHerramientas
         Dim td2 As HtmlControls.HtmlTableCell
         ' Uses a case-sensitive split, unlike the case-insensitive lookup in
         ' s_cargarBotonesDesdeBD, so ".ASPX" pages keep the extension here.
-        Dim str_ventana = Split(Request.RawUrl.Split(CType("/", Char()))(Request.RawUrl.Split(CType("/", Char())).Length - 1), ".aspx", -1, CompareMethod.Binary)(0)
+        Dim str_ventana = HttpUtility.JavaScriptStringEncode(Split(Request.RawUrl.Split(CType("/", Char()))(Request.RawUrl.Split(CType("/", Char())).Length - 1), ".aspx", -1, CompareMethod.Binary)(0))
         p_bol_mostrarControl = f_bol_mostrarControl(p_bol_enable, p_str_commando)
         td2 = New HtmlControls.HtmlTableCell
         If p_str_urlPagina = "" Then 'no tiene pagina, solo imagen
