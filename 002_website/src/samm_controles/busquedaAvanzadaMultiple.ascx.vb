@@ -330,7 +330,7 @@ Partial Class controles_general_busquedaAvanzadaMultiple
         imb_aceptar.Attributes.Add("onmouseout", "MM_swapImgRestore();")
         imb_aceptar.Attributes.Add("onmouseover", "MM_swapImage('" & imb_aceptar.ClientID & "','','../../images/botones_rol/aceptar.png',1);")
 
-        If Request.Url.PathAndQuery.Contains("/formNuevo.aspx") Then
+        If Request.Url.PathAndQuery.Contains("/formNuevo.aspx") AndAlso Not bti_busqueda.OnClientClick.Contains("s_maximizar();") Then
             bti_busqueda.OnClientClick += "s_maximizar();"
         End If
 
@@ -432,7 +432,7 @@ Partial Class controles_general_busquedaAvanzadaMultiple
         If Me.hdd_valorSeleccionado_unresultado.Value = "" Then
             ScriptManager.RegisterStartupScript(Me, Me.GetType(), "FocusScript", "function llamaUbicarPop(){try {pCerrado" & Me.ClientID.Replace("/", "_").Replace(".", "_") & "=false; ubicarPop('" & tbl_popup.ClientID & "','" & DirectCast(Page.Master, samm_web.MasterPage).s_clientHiddenPOPUP & "','" & hdd_tbl_posX.ClientID & "','" & hdd_tbl_posY.ClientID & "');} catch (ex) {alert(ex)}}window.setTimeout('llamaUbicarPop()', 0);", True)
         Else
-            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "FocusScript", "function llamaUbicarPop(){pCerrado" & Me.ClientID.Replace("/", "_").Replace(".", "_") & "=false; }}window.setTimeout('llamaUbicarPop()', 0);", True)
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "FocusScript", "function llamaUbicarPop(){pCerrado" & Me.ClientID.Replace("/", "_").Replace(".", "_") & "=false; }window.setTimeout('llamaUbicarPop()', 0);", True)
 
         End If
     End Sub
@@ -950,7 +950,7 @@ Partial Class controles_general_busquedaAvanzadaMultiple
             Dim bol_executePostback As Boolean = True
             If Not txt_busqueda.Text = String.Empty And txt_busqueda.Text.Contains(f_str_obtenerCaracteBusqueda()) Then
                 s_obtenerIdBusqueda()
-                If Not ValorSeleccionado.Equals(String.Empty) Then
+                If Not String.IsNullOrEmpty(ValorSeleccionado) Then
                     bol_executePostback = False
                 End If
             ElseIf txt_busqueda.Text = String.Empty Then
