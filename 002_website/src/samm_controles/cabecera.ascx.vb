@@ -20,10 +20,10 @@ Namespace samm_controles
 
         Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
+            ' The version in the query string makes browsers fetch the script again after each
+            ' new release.
+            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "cabecera", "../../js/Interfaz/cabecera.js?" & New web().strVersion)
             If Not Page.IsPostBack Then
-                ' The version in the query string makes browsers fetch the script again after each
-                ' new release.
-                ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "cabecera", "../../js/Interfaz/cabecera.js?" & New web().strVersion)
 
                 s_inicializarDRP()
                 s_infoUsuario()
@@ -126,6 +126,7 @@ Namespace samm_controles
                     Else
                         img_cliente.Src = f_str_fotoDesdeBDLogo("ter_tercero", int_id_tercero_ter)
                     End If
+                    img_clienteT.Src = img_cliente.Src
 
                 Else
 
