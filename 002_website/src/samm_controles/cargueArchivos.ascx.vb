@@ -342,7 +342,7 @@ Public Class cargueArchivos
                         t_str_error = "Debe ingresar datos para el Subtipo"
                     End If
 
-                    If m_str_tabla.Contains("doc_documento") Then
+                    If t_str_error = "" AndAlso m_str_tabla.Contains("doc_documento") Then
                         Dim subtipo As capadatos.samm_datos.doc_subtipoDocumento
                         subtipo = New capadatos.samm_datos.doc_subtipoDocumento(CInt(dato), -1)
                         str_valorDocumento = subtipo.a_int_id.ToString
@@ -361,7 +361,7 @@ Public Class cargueArchivos
                         t_str_error = "Debe ingresar datos para el Estado"
                     End If
 
-                    If m_str_tabla.Contains("doc_documento") Then
+                    If t_str_error = "" AndAlso m_str_tabla.Contains("doc_documento") Then
                         Dim estado As capadatos.samm_datos.doc_estadoTipoDocumento
                         estado = New capadatos.samm_datos.doc_estadoTipoDocumento(CInt(dato), -1)
                         Dim nombreDocumento As String = System.Enum.GetName(GetType(enu_tipoDocumento), estado.a_int_id_tipoDocumento)
@@ -405,15 +405,15 @@ Public Class cargueArchivos
 
             t_str_insertarColumnas = t_str_insertarColumnas & ",codigorecursiva"
 
-            If t_str_insertarColumnas.Contains("id_tercero") Then
-                If t_str_insertarValores.Split(",")(Array.IndexOf(t_str_insertarColumnas.Split(","), "[id_tercero]")) <> "" Then
-                    p_int_tercero = CType(t_str_insertarValores.Split(",")(Array.IndexOf(t_str_insertarColumnas.Split(","), "[id_tercero]")), Integer)
+            If p_dtt_columnas.Select("columna='id_tercero'").Length > 0 Then
+                If f_str_valorRegistro(p_dtt_columnas.Select("columna='id_tercero'")(0), p_dtr, t_str_error, enu_tipoConsulta.INSERTAR) <> "" Then
+                    p_int_tercero = CType(f_str_valorRegistro(p_dtt_columnas.Select("columna='id_tercero'")(0), p_dtr, t_str_error, enu_tipoConsulta.INSERTAR), Integer)
                 End If
             End If
 
-            If t_str_insertarColumnas.Contains("id_sucursal") Then
-                If t_str_insertarValores.Split(",")(Array.IndexOf(t_str_insertarColumnas.Split(","), "[id_sucursal]")) <> "" Then
-                    p_int_sucursal = CType(t_str_insertarValores.Split(",")(Array.IndexOf(t_str_insertarColumnas.Split(","), "[id_sucursal]")), Integer)
+            If p_dtt_columnas.Select("columna='id_sucursal'").Length > 0 Then
+                If f_str_valorRegistro(p_dtt_columnas.Select("columna='id_sucursal'")(0), p_dtr, t_str_error, enu_tipoConsulta.INSERTAR) <> "" Then
+                    p_int_sucursal = CType(f_str_valorRegistro(p_dtt_columnas.Select("columna='id_sucursal'")(0), p_dtr, t_str_error, enu_tipoConsulta.INSERTAR), Integer)
                 End If
             End If
 
@@ -456,7 +456,7 @@ Public Class cargueArchivos
             Dim Tercero As capadatos.samm_datos.ter_tercero = New capadatos.samm_datos.ter_tercero(CInt(resultado), web.f_int_usuarioActual)
             samm_logica.Tercero.f_str_crearSucursalParaCliente(Tercero, web.f_int_usuarioActual)
         End If
-        Return IIf(p_int_idPadre > 0, p_int_idPadre.ToString, resultado + t_str_imagen)
+        Return IIf(p_int_idPadre > 0 AndAlso IsNumeric(resultado), p_int_idPadre.ToString, resultado + t_str_imagen)
 
     End Function
 
@@ -676,7 +676,7 @@ Public Class cargueArchivos
                 If p_dtr_valor.Item(p_dtr_defColumna.Item("campoArchivo")).GetType().ToString() <> "System.DBNull" Then
                     t_str_resultado = "'" & samm_logica.Seguridad.f_str_AsegurarSQL(p_dtr_valor.Item(p_dtr_defColumna.Item("campoArchivo")), False, p_enu_consulta) & "'"
                     If t_str_resultado.Length > 3 Then
-                        If t_str_resultado.EndsWith("e+" & Microsoft.VisualBasic.Right(t_str_resultado, 4)) Then
+                        If Regex.IsMatch(t_str_resultado, "[0-9][eE]\+[0-9]+'$") Then
                             p_str_error = "El valor que se intenta insertar es '" & t_str_resultado & "', el cual puede no ser correcto"
                         End If
                     End If
@@ -797,7 +797,8 @@ Public Class cargueArchivos
                 End If
             End If
         Else
-            Return "Tipo de dato no incluido en la herramienta de cargue. Columna: " & p_dtr_defColumna.Item("columna") & "(" & p_dtr_defColumna.Item("tipo") & ")"
+            p_str_error = "Tipo de dato no incluido en la herramienta de cargue. Columna: " & p_dtr_defColumna.Item("columna") & "(" & p_dtr_defColumna.Item("tipo") & ")"
+            Return ""
         End If
 
         If p_dtr_defColumna.Item("campoForanea") = "nueva_sucursal" Then
@@ -894,7 +895,7 @@ Public Class cargueArchivos
                 Return 0
             End If
 
-            If Not IsDBNull(m_dtt_archivo.Rows(i).Item(p_str_columnaBusquedaArchivo)) Or IsDBNull(m_dtt_archivo.Rows(i).Item(p_str_columnaBusquedaArchivo)) Then
+            If IsDBNull(m_dtt_archivo.Rows(i).Item(p_str_columnaBusquedaArchivo)) Then
                 If t_int_contadorRepetidos > 0 Then
                     t_int_contadorGeneral = t_int_contadorGeneral + t_int_contadorRepetidos
                     m_dtt_archivo.Rows.RemoveAt(i)
@@ -905,7 +906,7 @@ Public Class cargueArchivos
             End If
 
 
-            k = 0
+            k = i + 1
 
             While k < m_dtt_archivo.Rows.Count
 
@@ -913,9 +914,10 @@ Public Class cargueArchivos
                     m_dtt_archivo.Rows.RemoveAt(k)
                     m_dtt_archivo.AcceptChanges()
                     t_int_contadorRepetidos = t_int_contadorRepetidos + 1
+                Else
+                    k = k + 1
                 End If
 
-                k = k + 1
             End While
 
             If t_int_contadorRepetidos > 0 Then
@@ -957,8 +959,9 @@ Public Class cargueArchivos
                         m_dtt_archivo.Rows.RemoveAt(k)
                         m_dtt_archivo.AcceptChanges()
                         t_int_contadorRepetidos = t_int_contadorRepetidos + 1
+                    Else
+                        k = k + 1
                     End If
-                    k = k + 1
                 Else
                     k = k + 1
                 End If
@@ -1073,7 +1076,7 @@ Public Class cargueArchivos
 
     Public Function f_bol_compararEnumeraciones(ByVal p_str As String) As Boolean
         Dim resultado As Boolean = False
-        For Each valor As Integer In System.Enum.GetValues(GetType(enu_tipoCatalogo))
+        For Each valor As String In System.Enum.GetNames(GetType(enu_tipoCatalogo))
             If f_str_singularTipoCatalogo(valor) = p_str Then
                 resultado = True
             End If
@@ -1088,7 +1091,7 @@ Public Class cargueArchivos
         If p_str_nombreImg <> "" Then
             Dim str_ruta As String = Server.MapPath("../../archivos/" & p_str_tabla) & "/" & IIf(p_int_idequipo > 0, CType(p_int_idequipo, String) & "/", "") & p_str_nombreImg
             Dim rutaImagen As String = Server.MapPath("../../archivos/imagenes/") & p_str_nombreImg
-            If IO.File.Exists(rutaImagen) Then
+            If IO.File.Exists(rutaImagen) AndAlso IO.Path.GetFullPath(rutaImagen).StartsWith(IO.Path.GetFullPath(Server.MapPath("../../archivos/imagenes/")), StringComparison.OrdinalIgnoreCase) Then
                 If (p_int_idequipo > 0 AndAlso Not IO.Directory.Exists(Server.MapPath("../../archivos/" & p_str_tabla) & "/" & CType(p_int_idequipo, String))) Then
                     IO.Directory.CreateDirectory(Server.MapPath("../../archivos/" & p_str_tabla) & "/" & CType(p_int_idequipo, String))
                 End If
