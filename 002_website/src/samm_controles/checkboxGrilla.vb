@@ -30,7 +30,7 @@ Namespace samm_controles
                 ' plus the column id supplies the tooltip, so column 3 reads "tooltip3". Without
                 ' that column the tooltip is an empty string.
                 If CType(CType(l.NamingContainer, GridViewRow).DataItem, System.Data.DataRowView).Row.Table.Columns.Contains("tooltip" & a_int_idColumna.ToString) Then
-                    If CType(l.NamingContainer, GridViewRow).DataItem("tooltip" & a_int_idColumna.ToString) IsNot Nothing Then
+                    If CType(l.NamingContainer, GridViewRow).DataItem("tooltip" & a_int_idColumna.ToString) IsNot Nothing AndAlso CType(l.NamingContainer, GridViewRow).DataItem("tooltip" & a_int_idColumna.ToString) IsNot DBNull.Value Then
                         tooltipFila = CType(l.NamingContainer, GridViewRow).DataItem("tooltip" & a_int_idColumna.ToString)
                     End If
                 End If
