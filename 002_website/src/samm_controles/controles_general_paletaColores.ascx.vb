@@ -81,8 +81,9 @@ Partial Class controles_general_paletaColores
     ''' </summary>
     ''' <param name="p_str_ayuda">Texto a mostrar</param>
     Private Sub s_establecerToolTipAyuda(ByVal p_str_ayuda As String)
-        txt_principal.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
-        txt_principal.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
+        Dim l_str_ayuda As String = p_str_ayuda.Replace("\", "\\").Replace("'", "\'")
+        txt_principal.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & l_str_ayuda & "')"
+        txt_principal.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & l_str_ayuda & "')"
         txt_principal.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
         txt_principal.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
     End Sub
@@ -102,17 +103,18 @@ Partial Class controles_general_paletaColores
     ''' Registra los scripts de la paleta y muestra el color elegido.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Each include is keyed by name on the Page type, so several palettes on one page
+        ' register each script only once. The version query string changes the URL whenever
+        ' the application version changes.
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "jquery", "../../js/paletaColor/jquery.js?" & samm_logica.Aplicacion.f_str_version())
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "ifx", "../../js/paletaColor/ifx.js?" & samm_logica.Aplicacion.f_str_version())
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "idrop", "../../js/paletaColor/idrop.js?" & samm_logica.Aplicacion.f_str_version())
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "idrag", "../../js/paletaColor/idrag.js?" & samm_logica.Aplicacion.f_str_version())
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "iutil", "../../js/paletaColor/iutil.js?" & samm_logica.Aplicacion.f_str_version())
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "islider", "../../js/paletaColor/islider.js?" & samm_logica.Aplicacion.f_str_version())
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "color_picker", "../../js/paletaColor/color_picker.js?" & samm_logica.Aplicacion.f_str_version())
+
         If Not IsPostBack Then
-            ' Each include is keyed by name on the Page type, so several palettes on one page
-            ' register each script only once. The version query string changes the URL whenever
-            ' the application version changes.
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "jquery", "../../js/paletaColor/jquery.js?" & samm_logica.Aplicacion.f_str_version())
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "ifx", "../../js/paletaColor/ifx?" & samm_logica.Aplicacion.f_str_version())
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "idrop", "../../js/paletaColor/idrop.js?" & samm_logica.Aplicacion.f_str_version())
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "idrag", "../../js/paletaColor/idrag.js?" & samm_logica.Aplicacion.f_str_version())
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "iutil", "../../js/paletaColor/iutil.js?" & samm_logica.Aplicacion.f_str_version())
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "islider", "../../js/paletaColor/islider.js?" & samm_logica.Aplicacion.f_str_version())
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "color_picker", "../../js/paletaColor/color_picker.js?" & samm_logica.Aplicacion.f_str_version())
 
             ' The picker reads its settings from the rel attribute: objcode is the text box that
             ' receives the code and objshow is the preview element. Both use ClientID so they
