@@ -511,10 +511,10 @@ Public Class controles_grilla
 
             m_str_mensajeFiltro = m_str_mensajeFiltro.Replace("1=1", "")
             m_str_mensajeFiltro = m_str_mensajeFiltro.Replace("%", "")
-            m_str_mensajeFiltro = m_str_mensajeFiltro.Replace("and", ",")
+            m_str_mensajeFiltro = m_str_mensajeFiltro.Replace(" and ", " , ")
 
 
-            m_str_mensajeFiltro = m_str_mensajeFiltro.Replace("like", Resources.res_etiquetas.contiene)
+            m_str_mensajeFiltro = m_str_mensajeFiltro.Replace(" like ", " " & Resources.res_etiquetas.contiene & " ")
 
             If (m_str_mensajeFiltro.Contains("id in(select id_documento from doc_documentoatributo")) Then
                 m_str_mensajeFiltro = m_str_mensajeFiltro.Replace("id in(select id_documento from doc_documentoatributo", "[id in(select id_documento from doc_documentoatributo")
@@ -950,7 +950,7 @@ Public Class controles_grilla
 
             'Se destruyó el botón que se habia creado. Toca corregirlo después.
             'Se utiliza para hacer que el botón no desoculte el contenido 
-            If Page.FindControl("upp_detalle") IsNot Nothing Then
+            If Page.Master IsNot Nothing AndAlso Page.Master.FindControl("upp_detalle") IsNot Nothing Then
                 lnk_link.OnClientClick = "s_postbackGrilla('" & Page.Master.FindControl("upp_detalle").ClientID & "');"
             End If
 
