@@ -82,6 +82,7 @@ Public Class controles_general_editarColumnas
         dtt_tabla.Columns.Add(col_n_columna)
 
         For Each dtr_rowTabla As DataRow In dtt_tabla.Rows
+            str_columna = ""
 
             ' strV_columnas keeps the original names in row order, before they are translated
             ' below. s_actualizarColumnaPosicion relies on this list index being the same as the
@@ -216,6 +217,11 @@ Public Class controles_general_editarColumnas
                 Else
                     CType(grd_columnas.Rows(i).FindControl("drp_posicion"), DropDownList).SelectedValue = "0"
                 End If
+            Next
+        Else
+            ' With no saved order, each row keeps its current place.
+            For i As Integer = 0 To grd_columnas.Rows.Count - 1
+                CType(grd_columnas.Rows(i).FindControl("drp_posicion"), DropDownList).SelectedValue = (i + 1) & ""
             Next
         End If
     End Sub
