@@ -89,11 +89,16 @@ Partial Class controles_general_enviarmail
     Protected Sub btiAceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btiAceptar.Click
         Dim m As New MailMessage
         ' A comma-separated string adds several recipients; a malformed address throws a
-        ' FormatException here.
-        m.To.Add(txtPara.Text)
-        If txtCC.Text <> "" Then
-            m.CC.Add(txtCC.Text)
-        End If
+        ' FormatException, whose text is shown instead of sending.
+        Try
+            m.To.Add(txtPara.Text)
+            If txtCC.Text <> "" Then
+                m.CC.Add(txtCC.Text)
+            End If
+        Catch ex As FormatException
+            lbl_mensaje.Text = ex.Message
+            Exit Sub
+        End Try
         m.Subject = txtAsunto.Text
         m.Body = texMensaje.Texto
         Dim cnotify As New Correo(web.f_str_sitioWeb, web.f_str_empresaActual)

@@ -70,11 +70,16 @@ Partial Class forms_general_enviarMail
         Dim a_oMail As New MailMessage
         ' MailAddressCollection.Add splits a comma-separated string into separate addresses, which
         ' is why the selection handlers join everything with commas.
-        a_oMail.To.Add(txtPara.Text)
-        ' Adding an empty string would throw, so an empty CC is skipped.
-        If txtCC.Text <> "" Then
-            a_oMail.CC.Add(txtCC.Text)
-        End If
+        Try
+            a_oMail.To.Add(txtPara.Text)
+            ' Adding an empty string would throw, so an empty CC is skipped.
+            If txtCC.Text <> "" Then
+                a_oMail.CC.Add(txtCC.Text)
+            End If
+        Catch ex As FormatException
+            lbl_mensaje.Text = ex.Message
+            Exit Sub
+        End Try
         a_oMail.Subject = txtAsunto.Text
 
         a_oMail.Body = texMensaje.Texto
