@@ -6,8 +6,8 @@ Partial Class controles_general_error
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
         hprRecargar.NavigateUrl = Request.RawUrl
-        ' The raw path and query are passed to logout as the url value.
-        hprReingresar.NavigateUrl = "../../forms/publica/logout.aspx?url=" & Request.RawUrl
+        ' The raw path and query are URL-encoded and passed to logout as the url value.
+        hprReingresar.NavigateUrl = "../../forms/publica/logout.aspx?url=" & HttpUtility.UrlEncode(Request.RawUrl)
     End Sub
 
 End Class
