@@ -189,15 +189,15 @@ Namespace samm_controles
         ''' </summary>
         Public ReadOnly Property Texto() As String
             Get
-                Return IIf(txt_fecha.Visible = True, txt_fecha.Text, "") & IIf(txt_hora.Visible = True, " " + txt_hora.Text, "").ToString.Trim
+                Return (IIf(txt_fecha.Visible = True, txt_fecha.Text, "") & IIf(txt_hora.Visible = True, " " + txt_hora.Text, "")).ToString.Trim
             End Get
         End Property
         Public Property a_bln_obligatorio() As Boolean
             Get
                 If txt_fecha.Visible Then
-                    Return rfv_fecha.Visible
+                    Return rfv_fecha.Enabled
                 Else
-                    Return rfv_hora.Visible
+                    Return rfv_hora.Enabled
                 End If
             End Get
             Set(ByVal value As Boolean)
@@ -211,9 +211,9 @@ Namespace samm_controles
         Public Property a_bol_deshabilitar() As Boolean
             Get
                 If txt_fecha.Visible Then
-                    Return txt_fecha.ReadOnly
+                    Return txt_fecha.Attributes("readonly") = "readonly"
                 Else
-                    Return txt_hora.ReadOnly
+                    Return txt_hora.Attributes("readonly") = "readonly"
                 End If
 
             End Get
@@ -352,12 +352,10 @@ Namespace samm_controles
 
             s_establecerPrefijo()
 
-            If Page.IsPostBack = False Then
-                ' Registered under the key "fechaAvanzada", so several instances on a page share
-                ' one include. The version query string makes browsers fetch the script again when
-                ' the version changes. The relative path resolves against the page URL.
-                System.Web.UI.ScriptManager.RegisterClientScriptInclude(Page, GetType(System.Web.UI.Page), "fechaAvanzada", "../../js/Interfaz/fechaAvanzada.js?" & samm_logica.Aplicacion.f_str_version())
-            End If
+            ' Registered under the key "fechaAvanzada", so several instances on a page share
+            ' one include. The version query string makes browsers fetch the script again when
+            ' the version changes. The relative path resolves against the page URL.
+            System.Web.UI.ScriptManager.RegisterClientScriptInclude(Page, GetType(System.Web.UI.Page), "fechaAvanzada", "../../js/Interfaz/fechaAvanzada.js?" & samm_logica.Aplicacion.f_str_version())
 
             ' No range was configured, so keep the validator off but give it a target, as the
             ' disabled branches of a_bol_validarRango do.
@@ -415,7 +413,7 @@ Namespace samm_controles
                 ' Uses the time box ClientID as it stands when this is called.
                 txt_hora.Attributes("onchange") += "f_formatoHora('" + txt_hora.ClientID + "','" + p_str_Idlbl + "');"
             Else
-                txt_hora.Attributes("onchange") = "javascript:f_formatoHora('" + txt_hora.ClientID + "','" + p_str_Idlbl + "')"
+                txt_hora.Attributes("onchange") = "javascript:f_formatoHora('" + txt_hora.ClientID + "','" + p_str_Idlbl + "');"
             End If
         End Sub
 

@@ -177,7 +177,7 @@ Namespace samm_controles
         End Property
         Public ReadOnly Property Texto() As String
             Get
-                Texto = IIf(txt_fecha.Visible, txt_fecha.Text, "") & (IIf(txt_hora.Visible, " " & txt_hora.Text, "")).ToString.Trim
+                Texto = (IIf(txt_fecha.Visible, txt_fecha.Text, "") & IIf(txt_hora.Visible, " " & txt_hora.Text, "")).ToString.Trim
             End Get
         End Property
         Public Property a_bln_obligatorio() As Boolean
