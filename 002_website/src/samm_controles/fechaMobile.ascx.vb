@@ -182,7 +182,7 @@ Namespace samm_controles
         End Property
         Public Property a_bln_obligatorio() As Boolean
             Get
-                a_bln_obligatorio = IIf(txt_fecha.Visible = True, rfv_fecha.Visible, rfv_hora.Visible)
+                a_bln_obligatorio = IIf(txt_fecha.Visible = True, rfv_fecha.Enabled, rfv_hora.Enabled)
             End Get
             Set(ByVal value As Boolean)
                 rfv_fecha.Enabled = value
@@ -191,7 +191,7 @@ Namespace samm_controles
         End Property
         Public Property a_bol_deshabilitar() As Boolean
             Get
-                a_bol_deshabilitar = IIf(txt_fecha.Visible = True, txt_fecha.ReadOnly, txt_hora.ReadOnly)
+                a_bol_deshabilitar = IIf(txt_fecha.Visible = True, txt_fecha.Attributes("readonly") = "readonly", txt_hora.Attributes("readonly") = "readonly")
             End Get
             Set(ByVal value As Boolean)
                 ' This uses the HTML attribute, not TextBox.ReadOnly, so posted text is still read
@@ -308,7 +308,7 @@ Namespace samm_controles
             ' a_bol_ignorarHora even if that flag changed after the prefix was set. It overwrites
             ' onblur, and onkeypress on the date box, on the visible boxes.
             Call s_establecerPrefijo()
-            If IsPostBack = False Then
+            If IsPostBack = False OrElse ScriptManager.GetCurrent(Page) Is Nothing OrElse Not ScriptManager.GetCurrent(Page).IsInAsyncPostBack Then
                 ' The version query string changes the script address, so browsers do not reuse an
                 ' older cached copy.
                 Call ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "fechaAvanzada", "../../js/Interfaz/fechaAvanzada.js?" & f_str_version())
@@ -363,7 +363,7 @@ Namespace samm_controles
             If txt_hora.Attributes.Item("onchange") <> "" Then
                 txt_hora.Attributes.Item("onchange") += "f_formatoHora('" & txt_hora.ClientID & "','" & p_str_Idlbl & "');"
             Else
-                txt_hora.Attributes.Item("onchange") = "javascript:f_formatoHora('" & txt_hora.ClientID & "','" & p_str_Idlbl & "')"
+                txt_hora.Attributes.Item("onchange") = "javascript:f_formatoHora('" & txt_hora.ClientID & "','" & p_str_Idlbl & "');"
             End If
         End Sub
 
