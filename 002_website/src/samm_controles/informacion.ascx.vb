@@ -535,9 +535,10 @@ Public Class controles_general_informacion
             ' quarter turn counter-clockwise on each click. For the URL
             ' "../../archivos/equ_equipo/15/principal/foto.jpg", Directorio3 is "equ_equipo" and
             ' Directorio2 is "15", so this path is archivos\equ_equipo\15\principal\foto.jpg.
-            Dim img As New Bitmap(New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)))
-            img.RotateFlip(RotateFlipType.Rotate270FlipNone)
-            img.Save(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)
+            Using ms As New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)), img As New Bitmap(ms)
+                img.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                img.Save(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)
+            End Using
             Dim r As New Random()
             Dim number As Integer = r.Next()
             Dim num As String = number.ToString()
@@ -554,9 +555,10 @@ Public Class controles_general_informacion
             RelativoDirectorio = "../../archivos/" & Directorio2
             Dim PhysicalDirectorio As String = ""
             PhysicalDirectorio = HttpContext.Current.Server.MapPath(RelativoDirectorio)
-            Dim img As New Bitmap(New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\" & NombreArchivo)))
-            img.RotateFlip(RotateFlipType.Rotate270FlipNone)
-            img.Save(PhysicalDirectorio & "\" & NombreArchivo)
+            Using ms As New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\" & NombreArchivo)), img As New Bitmap(ms)
+                img.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                img.Save(PhysicalDirectorio & "\" & NombreArchivo)
+            End Using
             Dim r As New Random()
             Dim number As Integer = r.Next()
             Dim num As String = number.ToString()
@@ -570,7 +572,7 @@ Public Class controles_general_informacion
     End Sub
 
     ''' <summary>
-    ''' Only file mode is handled here. In database mode a click changes nothing.
+    ''' In database mode the rotated file is also written back to the gen_archivo record a_int_id_img.
     ''' </summary>
     Protected Sub button_imagenH_Click(sender As Object, e As ImageClickEventArgs) Handles button_imagenH.Click
         Dim t_str_url As String = ""
@@ -590,13 +592,27 @@ Public Class controles_general_informacion
             RelativoDirectorio = "../../archivos/" & Directorio3 & "/" & Directorio2
             Dim PhysicalDirectorio As String = ""
             PhysicalDirectorio = HttpContext.Current.Server.MapPath(RelativoDirectorio)
-            Dim img As New Bitmap(New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)))
-            img.RotateFlip(RotateFlipType.Rotate270FlipNone)
-            img.Save(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)
+            Using ms As New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)), img As New Bitmap(ms)
+                img.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                img.Save(PhysicalDirectorio & "\principal" & "\" & NombreArchivo)
+            End Using
             Dim r As New Random()
             Dim number As Integer = r.Next()
             Dim num As String = number.ToString()
             imgH.ImageUrl = RelativoDirectorio & "/principal/" & NombreArchivo & "?a=" + num
+        Else
+            Dim Directorio2 As String = t_str_urlImagen(t_str_urlImagen.Length - 2)
+            Dim RelativoDirectorio As String = "../../archivos/" & Directorio2
+            Dim PhysicalDirectorio As String = HttpContext.Current.Server.MapPath(RelativoDirectorio)
+            Using ms As New MemoryStream(File.ReadAllBytes(PhysicalDirectorio & "\" & NombreArchivo)), img As New Bitmap(ms)
+                img.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                img.Save(PhysicalDirectorio & "\" & NombreArchivo)
+            End Using
+            Dim r As New Random()
+            imgH.ImageUrl = RelativoDirectorio & "/" & NombreArchivo & "?a=" + r.Next().ToString()
+            Dim objArchivo As New gen_archivo(Me.a_int_id_img, f_int_usuarioActual())
+            objArchivo.a_str_archivoBinario = File.ReadAllBytes(PhysicalDirectorio & "\" & NombreArchivo)
+            objArchivo.f_strActualizar(Nothing)
         End If
 
     End Sub
