@@ -198,8 +198,9 @@ Public Class controles_general_informacion
             Dim r As New Random()
             Dim number As Integer = r.Next()
             Dim num As String = number.ToString()
+            Dim t_str_urlVisible As String = IIf(imgV.ImageUrl = "", imgH.ImageUrl, imgV.ImageUrl)
             If t_str_url = "equ_equipo.aspx" Then
-                If imgV.ImageUrl = "../../images/informacion/noimagen.jpg" Then
+                If t_str_urlVisible = "../../images/informacion/noimagen.jpg" Then
                     Me.button_imagen.Visible = False
                     Me.button_imagenH.Visible = False
                 Else
@@ -207,7 +208,7 @@ Public Class controles_general_informacion
                     ' names the owning table's folder. In
                     ' "../../archivos/equ_equipo/15/principal/foto.jpg" that segment is
                     ' "equ_equipo".
-                    Dim t_str_urlImagen As String() = Split(imgV.ImageUrl, "/")
+                    Dim t_str_urlImagen As String() = Split(t_str_urlVisible, "/")
                     If t_str_urlImagen(t_str_urlImagen.Length - 4) = "equ_equipo" Then
                         Me.button_imagen.Visible = True
                         Me.button_imagenH.Visible = True
@@ -225,11 +226,11 @@ Public Class controles_general_informacion
 
             End If
             If t_str_url = "doc_documento_ot.aspx" Then
-                If imgV.ImageUrl = "../../images/informacion/noimagen.jpg" Then
+                If t_str_urlVisible = "../../images/informacion/noimagen.jpg" Then
                     Me.button_imagen.Visible = False
                     Me.button_imagenH.Visible = False
                 Else
-                    Dim t_str_urlImagen As String() = Split(imgV.ImageUrl, "/")
+                    Dim t_str_urlImagen As String() = Split(t_str_urlVisible, "/")
                     If t_str_urlImagen(t_str_urlImagen.Length - 4) = "equ_equipo" Then
                         Me.button_imagen.Visible = False
                         Me.button_imagenH.Visible = True

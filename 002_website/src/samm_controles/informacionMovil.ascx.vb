@@ -66,7 +66,7 @@ Partial Public Class controles_general_informacionMovil
                 tblH.Visible = False
                 imgV.ImageUrl = t_str_urlImagen
             Else
-                tblH.Visible = False
+                tblH.Visible = True
                 tblV.Visible = False
                 imgH.ImageUrl = t_str_urlImagen
             End If
@@ -237,12 +237,13 @@ Partial Public Class controles_general_informacionMovil
                 Dim t_obj_random As New Random
                 Dim t_str_unic As String = t_obj_random.Next.ToString
 
+                Dim t_str_urlVisible As String = IIf(imgV.ImageUrl = "", imgH.ImageUrl, imgV.ImageUrl)
                 If t_str_pageRequest = "equ_equipo.aspx" Then
-                    If imgV.ImageUrl = "../../images/informacion/noimagen.jpg" Then
+                    If t_str_urlVisible = "../../images/informacion/noimagen.jpg" Then
                         Me.button_imagen.Visible = False
                         Me.button_imagenH.Visible = False
                     Else
-                        Dim array2 As String() = Split(imgV.ImageUrl, "/")
+                        Dim array2 As String() = Split(t_str_urlVisible, "/")
 
                         ' For a file photo such as
                         ' "../../archivos/equ_equipo/15/principal/foto.jpg", the fourth segment
@@ -266,12 +267,12 @@ Partial Public Class controles_general_informacionMovil
                 End If
 
                 If t_str_pageRequest = "doc_documento_ot.aspx" Then
-                    If imgV.ImageUrl = "../../images/informacion/noimagen.jpg" Then
+                    If t_str_urlVisible = "../../images/informacion/noimagen.jpg" Then
                         Me.button_imagen.Visible = False
                         Me.button_imagenH.Visible = False
                         Exit Sub
                     Else
-                        Dim array2 As String() = Split(imgV.ImageUrl, "/")
+                        Dim array2 As String() = Split(t_str_urlVisible, "/")
 
                         If array2(array2.Length - 4) = "equ_equipo" Then
                             Me.button_imagen.Visible = False
@@ -615,11 +616,15 @@ Partial Public Class controles_general_informacionMovil
             t_str_urlImagenFisica = System.Web.HttpContext.Current.Server.MapPath(t_str_urlImagenCarpeta)
 
             Dim t_bmp_img As Drawing.Bitmap
-            t_bmp_img = New Drawing.Bitmap(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)
+            t_bmp_img = New Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)))
             ' Rotate270FlipNone turns the image 270° clockwise, that is, a quarter turn
             ' counter-clockwise on each click. The file is overwritten in place.
-            t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
-            t_bmp_img.Save(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)
+            Try
+                t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
+                t_bmp_img.Save(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)
+            Finally
+                t_bmp_img.Dispose()
+            End Try
 
             Dim randomIdImg As Random = New Random()
             Dim sfromdom As Integer = randomIdImg.Next()
@@ -643,9 +648,13 @@ Partial Public Class controles_general_informacionMovil
             t_str_urlImagenFisica = System.Web.HttpContext.Current.Server.MapPath(t_str_urlImagenCarpeta)
 
             Dim t_bmp_img As Drawing.Bitmap
-            t_bmp_img = New Drawing.Bitmap(t_str_urlImagenFisica & "\" & t_str_nombreImagen)
-            t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
-            t_bmp_img.Save(t_str_urlImagenFisica & "\" & t_str_nombreImagen)
+            t_bmp_img = New Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(t_str_urlImagenFisica & "\" & t_str_nombreImagen)))
+            Try
+                t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
+                t_bmp_img.Save(t_str_urlImagenFisica & "\" & t_str_nombreImagen)
+            Finally
+                t_bmp_img.Dispose()
+            End Try
 
             Dim randomIdImg As Random = New Random()
             Dim sfromdom As Integer = randomIdImg.Next()
@@ -676,8 +685,8 @@ Partial Public Class controles_general_informacionMovil
         Dim urlpagina() As String = Split(t_str_surlImag, "/")
         Dim t_str_nombreImagen As String = ""
         t_str_nombreImagen = urlpagina(urlpagina.Length - 1)
-        ' This handler rotates only file photos. When a_int_db is not 0, clicking it changes
-        ' nothing.
+        ' A file photo is rotated in its record folder. When a_int_db is not 0, the temp copy is
+        ' rotated and written back to the database row.
         If Me.a_int_db = 0 Then
             Dim t_str_idArchivo As String = ""
             t_str_idArchivo = urlpagina(urlpagina.Length - 3)
@@ -693,15 +702,48 @@ Partial Public Class controles_general_informacionMovil
             t_str_urlImagenFisica = System.Web.HttpContext.Current.Server.MapPath(t_str_urlImagenCarpeta)
 
             Dim t_bmp_img As Drawing.Bitmap
-            t_bmp_img = New Drawing.Bitmap(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)
-            t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
-            t_bmp_img.Save(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)
+            t_bmp_img = New Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)))
+            Try
+                t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
+                t_bmp_img.Save(t_str_urlImagenFisica & "\principal\" & t_str_nombreImagen)
+            Finally
+                t_bmp_img.Dispose()
+            End Try
 
             Dim randomIdImg As Random = New Random()
             Dim sfromdom As Integer = randomIdImg.Next()
             Dim uniqueImg As String = sfromdom.ToString()
 
             Me.imgH.ImageUrl = t_str_urlImagenCarpeta & "/principal/" & t_str_nombreImagen & "?a=" & uniqueImg
+        Else
+            Dim t_str_NameArchivoCarpeta As String = ""
+            t_str_NameArchivoCarpeta = urlpagina(urlpagina.Length - 2)
+
+            Dim t_str_urlImagenCarpeta As String = ""
+            t_str_urlImagenCarpeta = "../../archivos/" & t_str_NameArchivoCarpeta
+
+            Dim t_str_urlImagenFisica As String = ""
+            t_str_urlImagenFisica = System.Web.HttpContext.Current.Server.MapPath(t_str_urlImagenCarpeta)
+
+            Dim t_bmp_img As Drawing.Bitmap
+            t_bmp_img = New Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(t_str_urlImagenFisica & "\" & t_str_nombreImagen)))
+            Try
+                t_bmp_img.RotateFlip(Drawing.RotateFlipType.Rotate270FlipNone)
+                t_bmp_img.Save(t_str_urlImagenFisica & "\" & t_str_nombreImagen)
+            Finally
+                t_bmp_img.Dispose()
+            End Try
+
+            Dim randomIdImg As Random = New Random()
+            Dim sfromdom As Integer = randomIdImg.Next()
+            Dim uniqueImg As String = sfromdom.ToString()
+
+            Me.imgH.ImageUrl = t_str_urlImagenCarpeta & "/" & t_str_nombreImagen & "?a=" & uniqueImg
+
+            'Grabado en base de datos
+            Dim t_gen_archivo As New gen_archivo(Me.a_int_id_img, f_int_usuarioActual())
+            t_gen_archivo.a_str_archivoBinario = System.IO.File.ReadAllBytes(t_str_urlImagenFisica & "\" & t_str_nombreImagen)
+            t_gen_archivo.f_strActualizar(Nothing)
         End If
     End Sub
 End Class
