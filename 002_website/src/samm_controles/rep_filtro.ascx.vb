@@ -84,7 +84,7 @@ Partial Class controles_rep_filtro
 
                     fec = c.FindControl("fec_fecha")
                     If fec.Visible AndAlso CType(c.FindControl("lbl_campo"), Label).Text.Contains(key) Then
-                        Dim vValor As String = p(1).ToString.Replace("%2f", "/").ToString
+                        Dim vValor As String = HttpUtility.UrlDecode(p(1).ToString)
                         vValor = vValor.Replace("+", "")
                         fec.FechaSeleccionada = Format(CDate(vValor), "dd/MM/yyyy")
                         Exit For
@@ -109,7 +109,7 @@ Partial Class controles_rep_filtro
 
                     rad = c.FindControl("rbl_bit")
 
-                    If rad.Visible Then
+                    If rad.Visible AndAlso CType(c.FindControl("lbl_campo"), Label).Text.Contains(key) Then
                         Dim vValor As String = p(1).ToString.Replace("%2c", ",").ToString
                         rad.SelectedValue = p(1).ToString
                     End If
@@ -298,8 +298,8 @@ Partial Class controles_rep_filtro
                 For Each ddi As DataListItem In grd_filtro.Items
                     Dim lbl_filtro As Label = ddi.FindControl("lbl_filtro")
                     Dim bus_avanzada As controles_general_busquedaAvanzadaMultiple = ddi.FindControl("bus_avanzada")
-                    If lbl_filtro.Text.Contains("=") And lbl_filtro.Text <> "1=1" And bus_avanzada.Visible AndAlso samm_logica.Aplicacion.f_str_nombreTabla(lbl_filtro.Text.Split("=")(0).Substring(3)) = bus.a_str_tabla Then
-                        bus_avanzada.a_str_filtros = lbl_filtro.Text & bus.ValorSeleccionado
+                    If lbl_filtro.Text.Contains("=") And lbl_filtro.Text <> "1=1" And bus_avanzada.Visible AndAlso samm_logica.Aplicacion.f_str_nombreTabla(lbl_filtro.Text.Split("=")(0).Substring(3)) = bum.a_str_tabla Then
+                        bus_avanzada.a_str_filtros = lbl_filtro.Text & bum.ValorSeleccionado
                         bus_avanzada.a_bln_obligatorio = False
                         bus_avanzada.s_enlazar()
                     End If
@@ -334,11 +334,11 @@ Partial Class controles_rep_filtro
                             End If
                         Next
                     Else
-                        Dim bus_multiple As controles_general_busquedaAvanzadaMultiple = sender
+                        Dim bus_multiple As controles_general_busquedaAvanzadaMultiple = TryCast(sender, controles_general_busquedaAvanzadaMultiple)
                         For Each ddi As DataListItem In grd_filtro.Items
                             Dim bus_avanzada As busquedaAvanzada = ddi.FindControl("bus_avanzada")
                             If bus_avanzada.a_str_tabla = "ter_sucursal" Then
-                                bus_avanzada.a_str_filtros = " id_tercero in (" + bus_multiple.ValorSeleccionado + ")"
+                                bus_avanzada.a_str_filtros = " id_tercero in (" + If(bus_multiple IsNot Nothing, bus_multiple.ValorSeleccionado, bus.ValorSeleccionado.ToString) + ")"
                                 bus_avanzada.s_enlazar()
                             End If
                             Dim bus_avanzada1 As controles_general_busquedaAvanzadaMultiple = ddi.FindControl("bus_multiple")
@@ -369,11 +369,11 @@ Partial Class controles_rep_filtro
                             End If
                         Next
                     Else
-                        Dim bus_multiple As controles_general_busquedaAvanzadaMultiple = sender
+                        Dim bus_multiple As controles_general_busquedaAvanzadaMultiple = TryCast(sender, controles_general_busquedaAvanzadaMultiple)
                         For Each ddi As DataListItem In grd_filtro.Items
                             Dim bus_avanzada As busquedaAvanzada = ddi.FindControl("bus_avanzada")
                             If bus_avanzada.a_str_tabla = "equ_equipo" Then
-                                bus_avanzada.a_str_filtros = " id_sucursal in (" + bus_multiple.ValorSeleccionado + ")"
+                                bus_avanzada.a_str_filtros = " id_sucursal in (" + If(bus_multiple IsNot Nothing, bus_multiple.ValorSeleccionado, bus.ValorSeleccionado.ToString) + ")"
                                 bus_avanzada.s_enlazar()
                             End If
 
@@ -496,7 +496,7 @@ Partial Class controles_rep_filtro
             If txt.Visible Then
                 If txt.Text <> "" Then
                     lbl = dli.FindControl("lbl_campo")
-                    vstr_filtro = vstr_filtro & "&" & lbl.Text & "=" & txt.Text
+                    vstr_filtro = vstr_filtro & "&" & lbl.Text & "=" & HttpUtility.UrlEncode(txt.Text)
                 End If
             Else
                 txt = dli.FindControl("txt_numero")
@@ -748,7 +748,7 @@ Partial Class controles_rep_filtro
                 End If
                 Dim lbl_valor As Label = ddi.FindControl("lbl_valor")
                 If IsNumeric(lbl_valor.Text) Then
-                    bus_avanzada.ValorSeleccionado = lbl_valor.Text
+                    bus_multiple.ValorSeleccionado = lbl_valor.Text
                 End If
             End If
             Dim txtNumero As TextBox = ddi.FindControl("txt_numero")
