@@ -157,7 +157,7 @@ Class controles_general_taxonomia
             End If
         End Set
         Get
-            Return If(txt_taxonomia.Visible = True, txt_taxonomia.ReadOnly, Nothing)
+            Return If(txt_taxonomia.Visible = True, txt_taxonomia.Attributes("readonly") = "readonly", Nothing)
         End Get
     End Property
 #End Region
