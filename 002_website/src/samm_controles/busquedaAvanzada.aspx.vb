@@ -1219,15 +1219,14 @@ Partial Class controles_busquedaAvanzada
     Private Sub s_establecerToolTipAyuda(ByVal p_str_ayuda As String)
 
         If a_bol_muchosRegistros Then
-            ' p_str_ayuda is placed inside a single-quoted script string as is, so it cannot
-            ' contain an unescaped single quote.
-            txt_busqueda.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
-            txt_busqueda.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
+            ' p_str_ayuda is escaped for the single-quoted script string.
+            txt_busqueda.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
+            txt_busqueda.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
             txt_busqueda.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
             txt_busqueda.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
         Else
-            drpListado.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
-            drpListado.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
+            drpListado.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
+            drpListado.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
             drpListado.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
             drpListado.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
         End If

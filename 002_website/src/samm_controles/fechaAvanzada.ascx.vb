@@ -272,15 +272,15 @@ Namespace samm_controles
 
         End Sub
         Private Sub s_establecerToolTipAyuda(ByVal p_str_ayuda As String)
-            txt_fecha.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
-            txt_fecha.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
+            txt_fecha.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
+            txt_fecha.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
             ' On visible boxes, s_establecerPrefijo rewrites onblur, and also onkeypress on the
             ' date box, every time Page_Load runs. The hide handlers set here are therefore
             ' overwritten on the next load.
             txt_fecha.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
             txt_fecha.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-            txt_hora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
-            txt_hora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
+            txt_hora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
+            txt_hora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
             txt_hora.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
             txt_hora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
         End Sub

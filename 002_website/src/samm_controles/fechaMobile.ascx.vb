@@ -246,13 +246,13 @@ Namespace samm_controles
             cal_fecha.Format = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern()
         End Sub
         Private Sub s_establecerToolTipAyuda(ByVal p_str_ayuda As String)
-            txt_fecha.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
-            txt_fecha.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
+            txt_fecha.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
+            txt_fecha.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
             txt_fecha.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
             txt_fecha.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
 
-            txt_hora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
-            txt_hora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + p_str_ayuda + "')"
+            txt_hora.Attributes("onclick") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
+            txt_hora.Attributes("onfocus") = "javascript:s_mostrarBocadillo(event,'" + System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) + "')"
             txt_hora.Attributes("onblur") = "javascript: ocultar('tbl_bocadillo');"
             txt_hora.Attributes("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
 

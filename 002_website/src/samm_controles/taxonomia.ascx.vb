@@ -191,12 +191,12 @@ Class controles_general_taxonomia
 #Region "Metodos y funciones"
 #Region "Metodos - Desde la interface"
     Private Sub s_establecerToolTipAyuda(ByVal p_str_ayuda As String)
-        Me.txt_taxonomia.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
-        Me.txt_taxonomia.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
+        Me.txt_taxonomia.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
+        Me.txt_taxonomia.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
         Me.txt_taxonomia.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
         Me.txt_taxonomia.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
-        Me.txt_taxonomia.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
-        Me.txt_taxonomia.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
+        Me.txt_taxonomia.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
+        Me.txt_taxonomia.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
         Me.txt_taxonomia.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
         Me.txt_taxonomia.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
     End Sub

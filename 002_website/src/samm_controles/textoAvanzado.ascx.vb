@@ -206,8 +206,8 @@ Namespace samm_controles
 #Region "Procedures"
 
         Private Sub s_establecerToolTipAyuda(ByVal p_str_ayuda As String)
-            Me.txt_texto.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
-            Me.txt_texto.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & p_str_ayuda & "')"
+            Me.txt_texto.Attributes.Item("onclick") = "javascript:s_mostrarBocadillo(event,'" & HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
+            Me.txt_texto.Attributes.Item("onfocus") = "javascript:s_mostrarBocadillo(event,'" & HttpUtility.JavaScriptStringEncode(p_str_ayuda) & "')"
 
             Me.txt_texto.Attributes.Item("onblur") = "javascript: ocultar('tbl_bocadillo');"
             Me.txt_texto.Attributes.Item("onkeypress") = "javascript: ocultar('tbl_bocadillo');"
@@ -386,10 +386,10 @@ Namespace samm_controles
             Me.cvf_maxLength.Enabled = p_bol_deshabilitar
             Me.rev_texto.Enabled = p_bol_deshabilitar
             Me.rfv_texto.Enabled = p_bol_deshabilitar
-            Me.grvTextoDefecto.Enabled = Not p_bol_deshabilitar
-            If Not p_bol_deshabilitar AndAlso Me.a_bol_enriquecido Then
+            Me.grvTextoDefecto.Enabled = p_bol_deshabilitar
+            If p_bol_deshabilitar AndAlso Me.a_bol_enriquecido Then
                 Me.rev_texto.Enabled = False
-            ElseIf Not p_bol_deshabilitar AndAlso Not Me.a_bol_enriquecido Then
+            ElseIf p_bol_deshabilitar AndAlso Not Me.a_bol_enriquecido Then
                 Me.cvf_maxLength.Enabled = False
             End If
         End Sub
