@@ -76,6 +76,7 @@ Partial Class controles_general_unificar
 #Region "Eventos"
     Protected Sub bti_aceptar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles bti_aceptar.Click
 
+        lbl_respuesta.Text = ""
         If f_bln_unificarRegistros() Then
             lbl_respuesta.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "actualizacionSatisfactoria")
         Else
@@ -102,7 +103,7 @@ Partial Class controles_general_unificar
             bln_ok = Aplicacion.f_bol_unificarRegistros(Me.a_str_tabla, bus_Origen.ValorSeleccionado, bus_Destino.ValorSeleccionado, Me.a_bol_eliminarOrigen)
             ' AndAlso means files are copied only when the box is ticked. Any copy error sets the
             ' result to False and skips the catalogue, deletion and stock steps below.
-            If chb_copiarArchivos.Checked AndAlso f_str_copiarArchivos() <> "" Then
+            If Not bln_ok OrElse (chb_copiarArchivos.Checked AndAlso f_str_copiarArchivos() <> "") Then
                 bln_ok = False
             Else
                 If Me.a_str_tabla.Contains("catalogo") Then
@@ -122,6 +123,7 @@ Partial Class controles_general_unificar
                 If Me.a_str_tabla.Contains("catalogo") Then
                     If New cat_tipoCatalogo(New cat_catalogo(bus_Origen.ValorSeleccionado, -1).a_int_id_tipoCatalogo).a_bol_afectaInventario Then
                         s_unificarCatalogo()
+                        If lbl_respuesta.Text <> "" Then bln_ok = False
                     End If
                 End If
 
