@@ -252,6 +252,7 @@ Public Class FormularioASPX
             _formatter.Serialize(writer, viewState)
         Catch ex As Exception
             Me.Response.Write("Error serializando viewstate: " + ex.Message)
+            Throw
         End Try
 
         'Almacena el viewstate serializado en el servidor y obtiene la llave
@@ -528,7 +529,7 @@ Public Class FormularioASPX
         strError = strError & "Link: " & HttpContext.Current.Request.RawUrl & vbCrLf
         strError = strError & "Usuario: " & web.f_int_usuarioActual & vbCrLf
 
-        If p_str_error <> "" Then
+        If p_str_errorMail <> "" Then
             strError = strError & "Al enviar mail a soporte Quavavan: " & p_str_errorMail & vbCrLf
         End If
 
@@ -840,7 +841,7 @@ Public Class FormularioASPX
 
             Return p_str_detalleAvance.Replace("#", " ")
         Catch ex As Exception
-            Return ex.InnerException.ToString
+            Return If(ex.InnerException Is Nothing, ex.Message, ex.InnerException.ToString)
         End Try
 
     End Function
