@@ -104,8 +104,8 @@ Public MustInherit Class FormularioDocumento
             ' a_str_color is put after '#', so it must hold bare hex digits, e.g. "FF0000", with
             ' no '#'.
             tc_celda.Controls.Add(New LiteralControl("<td style='width:100%;background-color:#" & obj_estado.a_str_color & "'>"))
-            tc_celda.Controls.Add(New LiteralControl("</td>"))
             tc_celda.Controls.Add(New LiteralControl("<img alt='' src='../../images/interfaz/spacer.gif' style='height:10px'/>"))
+            tc_celda.Controls.Add(New LiteralControl("</td>"))
             tc_celda.Controls.Add(New LiteralControl("</tr>"))
             tc_celda.Controls.Add(New LiteralControl("</table>"))
         End If
@@ -144,8 +144,8 @@ Public MustInherit Class FormularioDocumento
             End If
             tc_celda.Controls.Add(New LiteralControl("<tr>"))
             tc_celda.Controls.Add(New LiteralControl("<td style='width:100%;background-color:#" & obj_estado.a_str_color & "'>"))
-            tc_celda.Controls.Add(New LiteralControl("</td>"))
             tc_celda.Controls.Add(New LiteralControl("<img alt='' src='../../images/interfaz/spacer.gif' style='height:10px'/>"))
+            tc_celda.Controls.Add(New LiteralControl("</td>"))
             tc_celda.Controls.Add(New LiteralControl("</tr>"))
             tc_celda.Controls.Add(New LiteralControl("</table>"))
         End If
@@ -285,7 +285,7 @@ Public MustInherit Class FormularioDocumento
                 If int_docAnt = 0 Then
                     tc_celda = New TableCell
                     lkb_pop = New LinkButton
-                    lkb_pop.ID = "lkb_asociar"
+                    lkb_pop.ID = "lkb_asociar" & If(dtt_relacionados.Rows.Count > 1, "_" & dtt_relacionados.Rows.Count, "")
                     lkb_pop.CssClass = "lnk"
                     lkb_pop.CommandArgument = m_obj_documento.a_int_id
                     lkb_pop.CommandName = "pop_asociar"
@@ -459,7 +459,7 @@ Public MustInherit Class FormularioDocumento
                 If int_docAnt = 0 Then
                     tc_celda = New TableCell
                     lkb_pop = New LinkButton
-                    lkb_pop.ID = "lkb_asociar"
+                    lkb_pop.ID = "lkb_asociar" & If(dtt_relacionados.Rows.Count > 1, "_" & dtt_relacionados.Rows.Count, "")
                     lkb_pop.CssClass = "lnk"
                     lkb_pop.CommandArgument = m_obj_documento.a_int_id
                     lkb_pop.CommandName = "pop_asociar"
@@ -682,6 +682,8 @@ Public MustInherit Class FormularioDocumento
                     enu_pref = enu_preferencias.PredSol
                 Case enu_tipoDocumento.OrdenTrabajoInterno
                     enu_pref = enu_preferencias.PredOTI
+                Case enu_tipoDocumento.OrdenTrabajoExterno
+                    enu_pref = enu_preferencias.PredOTE
             End Select
 
             Dim str_preferencia As String = f_str_leerPreferencia(enu_pref.ToString)

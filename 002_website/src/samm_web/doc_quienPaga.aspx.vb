@@ -337,8 +337,8 @@ Partial Class forms_doc_quienPaga
 
             l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("<tr>"))
             l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("<td style='width:100%;background-color:#" & l_obj_estadoDoc.a_str_color & "'>"))
-            l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("</td>"))
             l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("<img alt='' src='../../images/interfaz/spacer.gif' style='height:10px'/>"))
+            l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("</td>"))
             l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("</tr>"))
             l_tce_datos.Controls.Add(New System.Web.UI.LiteralControl("</table>"))
         End If
