@@ -18,11 +18,12 @@ Public Class forms_publica_LoginToken
             t_obj_criptografia = samcore.FabricaCriptografia.f_obj_obtenerCriptografia()
         End If
 
+        If Request.QueryString("aut") Is Nothing OrElse Not Request.QueryString("aut").Contains("tkn=") Then Exit Sub
         Dim token As String = Request.QueryString("aut").Replace("tkn=", "#").Split(New Char() {"#"c})(1)
         Dim autenticacion As String = t_obj_criptografia.f_str_decriptar(Request.QueryString("aut").Replace("tkn=", "#").Split(New Char() {"#"c})(0), t_obj_licencia.f_str_obtenerLicencia(False))
-        Dim clave As String = autenticacion.Replace("clv=", "#").Split(New Char() {"#"c})(1)
+        Dim clave As String = autenticacion.Split(New String() {"clv="}, 2, StringSplitOptions.None)(1)
 
-        Dim usuario As String = autenticacion.Replace("clv=", "#").Split(New Char() {"#"c})(0).Replace("usr=", "")
+        Dim usuario As String = autenticacion.Split(New String() {"clv="}, 2, StringSplitOptions.None)(0).Replace("usr=", "")
 
         web.s_crearTicket(t_obj_usuario.f_est_validarUsuario(usuario, clave, samm_logica.Aplicacion.f_str_EmpresaPorDefecto(), Session.SessionID, token), samm_logica.Aplicacion.f_str_EmpresaPorDefecto())
 
