@@ -1064,7 +1064,7 @@ Partial Class forms_alq_alq_DevolucionEquipos
 
             If p_str_componentes <> "" Then
                 ' The components HTML is placed inside a single-quoted script literal.
-                p_chk_componente.Attributes("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & p_str_componentes & "',40)}window.scrollTo(screen.height, screen.width); return false;"
+                p_chk_componente.Attributes("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(p_str_componentes) & "',40)}window.scrollTo(screen.height, screen.width); return false;"
                 p_chk_componente.Attributes("onblur") = "javascript:ocultar_bocadillo();"
                 p_chk_componente.Attributes("onmouseout") = "javascript:ocultar_bocadillo();"
             Else
@@ -1108,10 +1108,10 @@ Partial Class forms_alq_alq_DevolucionEquipos
 
         For Each l_drw_componente As DataRow In p_dtt_componentes.Rows
             p_str_componentesHTML &= "<tr  class=gri_item>" & _
-                                    "<td>" & l_drw_componente("serial") & "</td>" & _
-                                    "<td>" & l_drw_componente("modelo") & "</td>" & _
-                                    "<td>" & l_drw_componente("sucursal") & "</td>" & _
-                                    "<td>" & l_drw_componente("ubicacion") & "</td></tr>"
+                                    "<td>" & System.Web.HttpUtility.HtmlEncode(l_drw_componente("serial").ToString()) & "</td>" & _
+                                    "<td>" & System.Web.HttpUtility.HtmlEncode(l_drw_componente("modelo").ToString()) & "</td>" & _
+                                    "<td>" & System.Web.HttpUtility.HtmlEncode(l_drw_componente("sucursal").ToString()) & "</td>" & _
+                                    "<td>" & System.Web.HttpUtility.HtmlEncode(l_drw_componente("ubicacion").ToString()) & "</td></tr>"
         Next
         If p_str_componentesHTML <> "" Then
             p_str_componentesHTML = "<table>" & _
@@ -1190,8 +1190,8 @@ Partial Class forms_alq_alq_DevolucionEquipos
                         ' can be read here.
                         If l_rowrep("candoc") > 0 And CDbl(l_rowrep("candoc")) - (CDbl(l_rowrep("cantidad")) + CDbl(l_rowrep("cantidadfalta"))) < 0 Then
                             p_str_cantidades &= samcore.Aplicacion.f_str_textoRecurso("res_mensajes", "cantidadmenordocdesp") & " " & (New equ_detalleAlquiler(l_rowrep("id"), -1)).a_str_detalleAlquiler & " " & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "doc_documento_documento") & " " & p_doc_despacho.a_str_prefijo & "-" & p_doc_despacho.a_int_documento_numero & " cant:" & l_rowrep("candoc") & " </br>"
+                            Exit For
                         End If
-                        Exit For
                     End If
 
                 Else
@@ -1242,10 +1242,10 @@ Partial Class forms_alq_alq_DevolucionEquipos
     Protected Sub chk_CheckedChanged(sender As Object, e As EventArgs)
         If CType(sender, CheckBox).ID = "chk_todosot" Then
             For Each l_dtr_equipo As DataRow In a_dtt_equipos.Rows
-                l_dtr_equipo("chkot") = False
+                l_dtr_equipo("chkot") = CType(sender, CheckBox).Checked
             Next
         Else
-            a_dtt_equipos.Select("id_eqdetalleAlquiler=" & CType(CType(sender, CheckBox).NamingContainer.FindControl("lbl_eqidDetalle"), Label).Text)(0)("chkot") = False
+            a_dtt_equipos.Select("id_eqdetalleAlquiler=" & CType(CType(sender, CheckBox).NamingContainer.FindControl("lbl_eqidDetalle"), Label).Text)(0)("chkot") = CType(sender, CheckBox).Checked
         End If
 
         grv_devequipos.DataSource = a_dtt_equipos

@@ -614,7 +614,7 @@ Partial Public Class forms_alq_alq_despachoEquipos
 
             ' The component hover is attached only when the equipment has components.
             If Not lt_bocadillo = "" Then
-                lt_chk_componente.Attributes("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & lt_bocadillo & "',40)}window.scrollTo(screen.height, screen.width); return false;"
+                lt_chk_componente.Attributes("onmouseover") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & System.Web.HttpUtility.JavaScriptStringEncode(lt_bocadillo) & "',40)}window.scrollTo(screen.height, screen.width); return false;"
                 lt_chk_componente.Attributes("onblur") = "javascript:ocultar_bocadillo();"
                 lt_chk_componente.Attributes("onmouseout") = "javascript:ocultar_bocadillo();"
             End If
@@ -1140,7 +1140,7 @@ Partial Public Class forms_alq_alq_despachoEquipos
         Dim lt_dtt As DataTable = equ_equipo.f_dttequ_equipos("id_equipo>0 and active=1 and id_equipo in(" & p_int_equipo & ")", "", "equipo_serial as 'serial',[cat_catalogo.equipo_catalogo.equipo] as 'modelo',ter_sucursal_sucursal as 'sucursal',ubicacion", "")
         Dim lt_str_tabla As String = ""
         For Each lt_row As DataRow In lt_dtt.Rows
-            lt_str_tabla &= "<tr  class=gri_item><td>" & lt_row("serial") & "</td><td>" & lt_row("modelo") & "</td><td>" & lt_row("sucursal") & "</td><td>" & lt_row("ubicacion") & "</td></tr>"
+            lt_str_tabla &= "<tr  class=gri_item><td>" & System.Web.HttpUtility.HtmlEncode(lt_row("serial").ToString()) & "</td><td>" & System.Web.HttpUtility.HtmlEncode(lt_row("modelo").ToString()) & "</td><td>" & System.Web.HttpUtility.HtmlEncode(lt_row("sucursal").ToString()) & "</td><td>" & System.Web.HttpUtility.HtmlEncode(lt_row("ubicacion").ToString()) & "</td></tr>"
         Next
         If lt_str_tabla <> "" Then
             lt_str_tabla = "<table><tr  class=gri_titulo><td>" & f_str_textoDesdeArchivoRecurso("res_metadata", "equ_equipo_equipo_serial") & "</td>" &
