@@ -181,6 +181,8 @@ Partial Class forms_alq_produccion
         grd_detalle.DataBind()
 
         Dim str_fechas As String = ""
+        lbl_detalleequipo.Text = ""
+        lbl_fechasMenu.Text = ""
 
         If bus_equipo.ValorSeleccionado > 0 Then
 
