@@ -218,15 +218,17 @@ Partial Public Class forms_alq_alq_tarifas
     End Sub
     Public Sub s_tarifasEliminar(ByVal sender As Object, ByVal e As GridViewDeleteEventArgs)
         ' The outer grid row (the nested grid's NamingContainer) supplies the detail id. The
-        ' deleted nested row supplies the item document id. A stored rate is deactivated in the
-        ' database right away, not at save time. If no row matches, Select(...)(0) throws.
-        If a_dtt_tarifas.Select("id_detalle='" & CType(CType(sender, GridView).NamingContainer.FindControl("lbl_iddetalle"), Label).Text & "' and id_itemdocumento='" & CType(CType(sender, GridView).Rows(e.RowIndex).FindControl("lbl_iditem"), Label).Text & "'")(0)("id") > 0 Then
-            Dim l_tarifa As New alq_tarifa(CType(a_dtt_tarifas.Select("id_detalle='" & CType(CType(sender, GridView).NamingContainer.FindControl("lbl_iddetalle"), Label).Text & "' and id_itemdocumento='" & CType(CType(sender, GridView).Rows(e.RowIndex).FindControl("lbl_iditem"), Label).Text & "'")(0)("id"), Integer), f_int_usuarioActual)
+        ' deleted nested row's position among that detail's rates picks the rate, matching the
+        ' order the nested grid was bound in. A stored rate is deactivated in the
+        ' database right away, not at save time. If no row is at that position, Select(...) throws.
+        Dim l_row_tarifa As DataRow = a_dtt_tarifas.Select("id_detalle='" & CType(CType(sender, GridView).NamingContainer.FindControl("lbl_iddetalle"), Label).Text & "'")(e.RowIndex)
+        If l_row_tarifa("id") > 0 Then
+            Dim l_tarifa As New alq_tarifa(CType(l_row_tarifa("id"), Integer), f_int_usuarioActual)
             l_tarifa.a_bol_active = False
             l_tarifa.f_strActivar(Nothing)
         End If
 
-        a_dtt_tarifas.Rows.Remove(a_dtt_tarifas.Select("id_detalle='" & CType(CType(sender, GridView).NamingContainer.FindControl("lbl_iddetalle"), Label).Text & "' and id_itemdocumento='" & CType(CType(sender, GridView).Rows(e.RowIndex).FindControl("lbl_iditem"), Label).Text & "'")(0))
+        a_dtt_tarifas.Rows.Remove(l_row_tarifa)
         a_dtt_tarifas.DefaultView.RowFilter = "id_detalle='" & CType(CType(sender, GridView).NamingContainer.FindControl("lbl_iddetalle"), Label).Text & "'"
         CType(sender, GridView).DataSource = a_dtt_tarifas.DefaultView.ToTable
         CType(sender, GridView).DataBind()
