@@ -81,7 +81,7 @@ Public Class forms_general_auditoria
             Dim v_dte_FechaDesdeHasta As Date = Date.Now
             Dim v_dte_FechaHasta As Date = v_dte_FechaDesdeHasta
             Dim v_dte_FechaDesde As Date = v_dte_FechaDesdeHasta.AddMonths(-1)
-            v_dte_FechaDesde = New Date(v_dte_FechaDesde.Year, v_dte_FechaDesde.Month, v_dte_FechaDesde.Day, 23, 59, 59)
+            v_dte_FechaDesde = New Date(v_dte_FechaDesde.Year, v_dte_FechaDesde.Month, v_dte_FechaDesde.Day, 0, 0, 0)
 
             fec_hasta.FechaSeleccionada = v_dte_FechaHasta
             v_dte_FechaHasta = New Date(v_dte_FechaHasta.Year, v_dte_FechaHasta.Month, v_dte_FechaDesdeHasta.Day, 0, 0, 0)
@@ -306,7 +306,7 @@ Public Class forms_general_auditoria
                             dr("usuario") = dr("usuarioModifico")
                         Else
                             dr("fechaMovimiento") = CDate(dr("fechaCreacion"))
-                            dr("usuario") = dr("usuarioModifico")
+                            dr("usuario") = dr("usuarioCreo")
                         End If
                     Next
             End Select
@@ -429,6 +429,7 @@ Public Class forms_general_auditoria
             lbl_mensaje.Visible = True
         Catch ex As Exception
             lbl_mensaje.Text = ex.Message
+            lbl_mensaje.Visible = True
         End Try
     End Sub
 End Class
