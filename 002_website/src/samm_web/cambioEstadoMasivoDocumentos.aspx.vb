@@ -72,7 +72,7 @@ Partial Class forms_doc_cambioEstadoMasivoDocumentos
                 s_enlazarBuscar()
                 mvw_modulos.ActiveViewIndex = 0
             Case "cer"
-                tabs.a_str_tabActivo = "confirmarCambioEstado"
+                tabs.a_str_tabActivo = "cambiarestadoDocumentos"
                 mvw_modulos.ActiveViewIndex = 1
         End Select
     End Sub
