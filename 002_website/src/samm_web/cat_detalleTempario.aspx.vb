@@ -302,9 +302,14 @@ Public Class forms_cat_detalleTempario
             Dim cb As CheckBox = row.FindControl("chb_habilitar")
             data_key = grvLista.DataKeys(row.RowIndex)
 
-            ' Each checked row is deactivated as a cat_detalleTempario. Messages from f_strActivar
-            ' are discarded, and the grid is rebound once after the loop.
-            If cb.Checked Then
+            ' Each checked support row is deactivated as a cat_soporteActividad, any other as a
+            ' cat_detalleTempario. Messages from f_strActivar are discarded, and the grid is
+            ' rebound once after the loop.
+            If cb.Checked AndAlso CBool(data_key("esSoporte")) Then
+                Dim soporte As New capadatos.samm_datos.cat_soporteActividad(data_key("id"), f_int_usuarioActual)
+                soporte.a_bol_active = False
+                soporte.f_strActivar(Nothing)
+            ElseIf cb.Checked Then
                 Dim detalleT As New capadatos.samm_datos.cat_detalleTempario(data_key("id"), f_int_usuarioActual)
                 detalleT.a_bol_active = False
                 detalleT.f_strActivar(Nothing)
@@ -598,7 +603,7 @@ Public Class forms_cat_detalleTempario
             Dim cb As CheckBox = row.FindControl("chb_habilitar")
             data_key = grvLista.DataKeys(row.RowIndex)
 
-            If cb.Checked Then
+            If cb.Checked AndAlso Not CBool(data_key("esSoporte")) Then
                 str_parametro = str_parametro & data_key("id") & ","
             End If
         Next
@@ -669,8 +674,8 @@ Public Class forms_cat_detalleTempario
             detalleT.a_int_id_detalleTempario_padre = 0
             lblMensaje.Text = detalleT.f_strInsertar(f_str_licencia(True), f_str_empresaActual("cat_catalogo.tempario"), Nothing)
 
-            s_agregarVersiones(detalleT.a_int_id)
             If lblMensaje.Text = "" Then
+                s_agregarVersiones(detalleT.a_int_id)
                 s_bindTodo()
 
             End If
@@ -823,7 +828,7 @@ Public Class forms_cat_detalleTempario
                     bus_catalogo.a_str_filtroTemporal += str_filtroEquipoTemp
 
                 ElseIf bus_familia.ValorSeleccionado > 0 Then
-                    str_filtro = "cat_catalogo_otro_id_familia="
+                    str_filtro = " and cat_catalogo_otro_id_familia="
                     bus_catalogo.a_str_filtroTemporal += str_filtro & bus_familia.ValorSeleccionado
 
                 End If
@@ -843,7 +848,7 @@ Public Class forms_cat_detalleTempario
                     bus_catalogo.a_str_filtroTemporal += str_filtroEquipoTemp
 
                 ElseIf bus_familia.ValorSeleccionado > 0 Then
-                    str_filtro = "cat_catalogo_producto_id_familia="
+                    str_filtro = " and cat_catalogo_producto_id_familia="
                     bus_catalogo.a_str_filtroTemporal += str_filtro & bus_familia.ValorSeleccionado
 
                 End If
@@ -862,7 +867,7 @@ Public Class forms_cat_detalleTempario
                     bus_catalogo.a_str_filtroTemporal += str_filtroEquipoTemp
 
                 ElseIf bus_familia.ValorSeleccionado > 0 Then
-                    str_filtro = "cat_catalogo_repuesto_id_familia="
+                    str_filtro = " and cat_catalogo_repuesto_id_familia="
                     bus_catalogo.a_str_filtroTemporal += str_filtro & bus_familia.ValorSeleccionado
 
                 End If
@@ -887,7 +892,7 @@ Public Class forms_cat_detalleTempario
                     bus_catalogo.a_str_filtroTemporal += str_filtroEquipoTemp
 
                 ElseIf bus_familia.ValorSeleccionado > 0 Then
-                    str_filtro = "id_familia="
+                    str_filtro = " and id_familia="
 
                     bus_catalogo.a_str_filtroTemporal += str_filtro & bus_familia.ValorSeleccionado
                 End If
