@@ -149,7 +149,7 @@ Partial Public Class frm_cat_catalogo_producto
         imbBuscar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
-        IIf(Not IsPostBack, imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", imbImprimir.OnClientClick = imbImprimir.OnClientClick)
+        If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
             imbNuevo.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
@@ -177,7 +177,7 @@ Partial Public Class frm_cat_catalogo_producto
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & HttpUtility.UrlEncode(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0)).Replace("'", "%27") & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
@@ -280,7 +280,7 @@ Partial Public Class frm_cat_catalogo_producto
         Dim objView As DataRow, objFuncionalidadDatatable As DataTable
         Dim int_idFuncionalidad As Integer
 
-        objFuncionalidad = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & m_str_tabla & "'", "", "", "")
+        objFuncionalidad = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
 
         If objFuncionalidad.Rows.Count > 0 Then
             int_idFuncionalidad = CInt(objFuncionalidad.Rows(0)("id"))

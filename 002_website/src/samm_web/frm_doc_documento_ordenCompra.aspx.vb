@@ -196,7 +196,7 @@ Namespace samm_web
             imbExportar.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
             imbBuscar.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
             m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
-            IIf(Not IsPostBack, imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;", imbImprimir.OnClientClick = imbImprimir.OnClientClick)
+            If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
 
             'Se verifica si la empresa actual es HOJA
             If f_bln_empresaActualEsHoja() Then

@@ -151,7 +151,7 @@ Partial Class frm_rep_categoria
 
 
         'Preservar estado de la barra de herramientas
-        IIf(Not IsPostBack, imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", imbImprimir.OnClientClick = imbImprimir.OnClientClick)
+        If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         'Nuevo y compartir
         If f_bln_empresaActualEsHoja() Then
