@@ -243,7 +243,9 @@ Partial Public Class forms_cnt_cronogramaMantenimientoLight
             'Verificar si el formulario debe cargar parametros por url
             If Request.QueryString("t") <> "" Then
                 bus_tercero.ValorSeleccionado = Request.QueryString("t").Split("&")(0)
-                Calendario4meses1.a_dat_fechaSeleccionada = Request.QueryString("f").Split("&")(1).Split("=")(1)
+                If Request.QueryString("f") IsNot Nothing AndAlso Request.QueryString("f").Split("&").Length > 1 Then
+                    Calendario4meses1.a_dat_fechaSeleccionada = Request.QueryString("f").Split("&")(1).Split("=")(1)
+                End If
                 t_bln_proceso = True
             End If
             If Request.QueryString("z") <> "" Then
@@ -411,7 +413,11 @@ Partial Public Class forms_cnt_cronogramaMantenimientoLight
 
             ' The default time parameter is read as "HH:mm", and its hour becomes the start on the
             ' selected day, e.g. "08:00" gives 8.
-            fecFechaIni.FechaSeleccionada = New Date(t_dat_fecha.Year, t_dat_fecha.Month, t_dat_fecha.Day, Aplicacion.f_str_parametroGeneral(enu_config.defaultHoraOT.ToString, "ots", f_str_empresaActual).Split(":")(0), 0, 0)
+            If t_string_ots_default <> "" Then
+                fecFechaIni.FechaSeleccionada = New Date(t_dat_fecha.Year, t_dat_fecha.Month, t_dat_fecha.Day, t_string_ots_default.Split(":")(0), 0, 0)
+            Else
+                fecFechaIni.FechaSeleccionada = t_dat_fecha
+            End If
             fecFechaFin.FechaSeleccionada = fecFechaIni.FechaSeleccionada
         End If
         If t_string_ots_default <> "" Then
@@ -607,50 +613,50 @@ Partial Public Class forms_cnt_cronogramaMantenimientoLight
 
         ' The preference is a "|"-separated list. Matching with a "|" on the joined side keeps one
         ' entry from matching inside a longer one.
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.contrato & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.contrato) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.contrato & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.contrato & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.contrato & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.contrato) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.contrato & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("contrato") & " - " & t_dtr_visita("numero_contrato"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.equipo & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("equipo"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.categoria_equipo & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.categoria_equipo) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.categoria_equipo & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.categoria_equipo & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.categoria_equipo & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.categoria_equipo) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.categoria_equipo & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("cat_equ"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo_serial & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo_serial) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo_serial & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.equipo_serial & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo_serial & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo_serial) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo_serial & "|") Then
             ' The serial is styled the opposite way and does not move the alternation. A ByRef
             ' argument given as the expression "Not t_bol_estilo" receives a temporary, so the
             ' next field keeps the current style.
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("equipo_serial"), Not t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo_direccion & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo_direccion) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo_direccion & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.equipo_direccion & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo_direccion & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo_direccion) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo_direccion & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("equipo_direccion"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo_telefono & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo_telefono) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo_telefono & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.equipo_telefono & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.equipo_telefono & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.equipo_telefono) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.equipo_telefono & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("equipo_telefono"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.horometro & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.horometro) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.horometro & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.horometro & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.horometro & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.horometro) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.horometro & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("horometro"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.tercero_nombrecorto & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.tercero_nombrecorto) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.tercero_nombrecorto & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.tercero_nombrecorto & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.tercero_nombrecorto & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.tercero_nombrecorto) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.tercero_nombrecorto & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("tercero_nombrecorto"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.sucursal & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.sucursal) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.sucursal & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.sucursal & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.sucursal & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.sucursal) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.sucursal & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("sucursal"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.zona & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.zona) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.zona & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.zona & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.zona & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.zona) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.zona & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("zona"), t_bol_estilo)
         End If
 
-        If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.horometroEsperado & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.horometroEsperado) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.horometroEsperado & "|") Then
+        If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.horometroEsperado & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.horometroEsperado & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.horometroEsperado) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.horometroEsperado & "|") Then
             t_lbl_contenido.Text += f_str_ajusteEstilofila(t_dtr_visita("horometroEsperado"), t_bol_estilo)
         End If
 
@@ -674,7 +680,7 @@ Partial Public Class forms_cnt_cronogramaMantenimientoLight
             t_tblCel_visita.Style("white-space") = "normal"
             t_lbl_contenidoTempario.CssClass = "lbl_textoCronograma"
             t_lbl_contenidoTempario.Text = IIf(t_lbl_contenidoTempario.Text = "", "", "<br/>")
-            If t_bol_verDetalles OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.tempario & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.tempario) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.tempario & "|") Then
+            If t_bol_verDetalles OrElse a_str_Detalles = enu_detalleVisitaCronogramaLight.tempario & "" OrElse a_str_Detalles.StartsWith(enu_detalleVisitaCronogramaLight.tempario & "|") OrElse a_str_Detalles.EndsWith("|" & enu_detalleVisitaCronogramaLight.tempario) OrElse a_str_Detalles.Contains("|" & enu_detalleVisitaCronogramaLight.tempario & "|") Then
                 t_lbl_contenidoTempario.Text &= "<span style=""color:black"" ><b>" & System.Web.HttpUtility.HtmlEncode(Convert.ToString(dtr_visita("tempario"))) & "</b></span><br/>"
             End If
             'Reescribir estilos del label
