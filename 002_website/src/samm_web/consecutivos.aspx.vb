@@ -83,6 +83,8 @@ Partial Class forms_doc_consecutivos
 
         Dim lbl_label As Label
 
+        lbl_mensaje.Text = ""
+
         For Each dgr_row As GridViewRow In grd_consecutivos.Rows
             lbl_label = CType(dgr_row.FindControl("lbl_id"), Label)
 
