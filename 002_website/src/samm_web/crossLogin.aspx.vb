@@ -82,6 +82,9 @@ Partial Class forms_publica_crossLogin
             t_msg_mail.Subject = samcore.Aplicacion.f_str_textoRecurso("res_controles", "recordarContraseña")
             t_msg_mail.IsBodyHtml = True
             t_str_clave = Seguridad.f_str_GenerarClave(7)
+            If t_obj_criptografia Is Nothing Then
+                t_obj_criptografia = FabricaCriptografia.f_obj_obtenerCriptografia()
+            End If
             t_str_claveCifrada = t_obj_criptografia.f_str_crearHASH(t_str_clave)
             t_correoModel.m_msg_mail = t_msg_mail
             t_str_resultado = t_obj_correo.f_str_enviarEMail(t_correoModel, Global.website.Resources.res_plantillaMail.cuerpo_recordarClave, {p_str_usuario, t_str_clave}, web.f_int_usuarioActual())
