@@ -77,7 +77,7 @@ Namespace samm_web
 
                 End If
             Next
-            If m_bol_paso Then      '/// se crea el pagoAlquiler
+            If m_bol_paso AndAlso m_str_error = "" Then      '/// se crea el pagoAlquiler
                 ' Value 0 bills the rental being edited (a_int_registro). Any other value takes
                 ' the rental id from each row's lbl_idAlquiler.
                 If CDbl(Me.rbl_alquiler.SelectedValue) = 0 Then
@@ -240,6 +240,7 @@ Namespace samm_web
                     End If
                     m_str_error = m_str_error + m_equ_pagoAlquiler.f_strActualizar(Nothing)
                 Else
+                    Dim m_dbl_valorStandByDescontado As Double = 0
                     ' In this mode every row, checked or not, rewrites the payment's rental id and
                     ' invoice number and reloads both views for that row's rental.
                     For Each m_fila As GridViewRow In p_grid.Rows
@@ -362,9 +363,10 @@ Namespace samm_web
                         m_equ_pagoAlquiler.a_dbl_valorFacturado = m_dbl_valorFacturadoPagoAlquiler + m_dbl_valorStandByFacturado
                         '/// si el valor de recaudo es positivo se resta lo facturado
                         If m_equ_pagoAlquiler.a_dbl_valorPorCobrar > 0 Then
-                            m_equ_pagoAlquiler.a_dbl_valorPorCobrar -= m_dbl_valorStandByFacturado
+                            m_equ_pagoAlquiler.a_dbl_valorPorCobrar -= m_dbl_valorStandByFacturado - m_dbl_valorStandByDescontado
                             If m_equ_pagoAlquiler.a_dbl_valorPorCobrar < 0 Then m_equ_pagoAlquiler.a_dbl_valorPorCobrar = 0
                         End If
+                        m_dbl_valorStandByDescontado = m_dbl_valorStandByFacturado
                         m_str_error = m_str_error + m_equ_pagoAlquiler.f_strActualizar(Nothing)
 
                     Next
