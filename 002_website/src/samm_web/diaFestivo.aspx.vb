@@ -253,9 +253,9 @@ Partial Class forms_gen_diaFestivo
         drp_paises.Items(0).Value = "0"
         For Each f_str_ruta As String In System.IO.Directory.GetFiles(Server.MapPath("../../plantillas/festivos"))
             If f_str_ruta.Split(".")(f_str_ruta.Split(".").Length - 1) = "hol" Then
-                ' The item text is the file name without folder and everything after its first
-                ' dot. It is reused to rebuild the file path when importing.
-                drp_paises.Items.Add(f_str_ruta.Split("\")(f_str_ruta.Split("\").Length - 1).Split(".")(0))
+                ' The item text is the file name without folder and extension. It is reused to
+                ' rebuild the file path when importing.
+                drp_paises.Items.Add(Path.GetFileNameWithoutExtension(f_str_ruta))
             End If
         Next
 
@@ -357,6 +357,8 @@ Partial Class forms_gen_diaFestivo
         Dim f_str_motivo As String
         Dim f_dat_fecha As Date
         Dim f_int_existeFestivo As Integer
+        Dim f_dfi_fecha As Globalization.DateTimeFormatInfo = CType(Globalization.CultureInfo.InvariantCulture.DateTimeFormat.Clone(), Globalization.DateTimeFormatInfo)
+        f_dfi_fecha.ShortDatePattern = "dd/MM/yyyy"
 
         'consultar los festivos qever 
 
@@ -379,8 +381,9 @@ Partial Class forms_gen_diaFestivo
 
             ' Each line is read as reason, date; the reason is the text before the first comma and
             ' any further fields are ignored.
+            If f_str_Linea.Split(",").Length < 2 Then Continue For
             f_str_motivo = f_str_Linea.Split(",")(0)
-            f_dat_fecha = CDate(Format(DateTime.Parse("#" + f_str_Linea.Split(",")(1).Trim + "#").Date, "dd/MM/yyyy"))
+            f_dat_fecha = DateTime.Parse("#" + f_str_Linea.Split(",")(1).Trim + "#", f_dfi_fecha).Date
             ' The date goes through the view-state property because f_int_existeBD and
             ' s_agregarFechaFestivo read it from there. After an import it holds the date of the
             ' file's last line.
@@ -418,7 +421,7 @@ Partial Class forms_gen_diaFestivo
 
 
         For Each f_drw_fila As DataRow In p_dtt_tabla.Rows
-            If Format(f_drw_fila("fecha_ff"), "dd/MM/yyyy") = CStr(a_dat_fechaSeleccionada) Then
+            If CDate(f_drw_fila("fecha_ff")).Date = a_dat_fechaSeleccionada.Date Then
 
                 Return CInt(f_drw_fila("id"))
 
