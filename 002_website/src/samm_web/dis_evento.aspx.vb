@@ -1289,6 +1289,7 @@ Partial Class forms_dis_evento
             CType(grd_eventosAbiertos.HeaderRow.FindControl("lbl_horaEventoAbierto"), Label).Text = f_str_textoDesdeArchivoRecurso("res_etiquetas_dis", "fechaHoraFin")
             CType(grd_eventosAbiertos.HeaderRow.FindControl("lbl_horaInicioEventoAbierto"), Label).Text = f_str_textoDesdeArchivoRecurso("res_etiquetas_dis", "fechaInicio")
             Me.lbl_estadoEquipoEventosAbiertos.Text = f_str_textoDesdeArchivoRecurso("res_metadata", "equ_estadoequipo_estadoequipo")
+            Me.lbl_estadoEquipoEventosAbiertos.Visible = True
             Me.bus_estadoEquipoEventosAbiertos.Visible = True
             Me.bus_estadoEquipoEventosAbiertos.ValorSeleccionado = obj_equipo.a_int_id_estadoEquipo
             Me.bus_estadoEquipoEventosAbiertos.s_enlazar()
