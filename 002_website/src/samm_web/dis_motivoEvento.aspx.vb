@@ -31,7 +31,7 @@ Partial Public Class frm_dis_motivoEvento
 #Region "Eventos de Formulario"
 
     Protected Sub Page_Init(sender As Object, e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -139,19 +139,19 @@ Partial Public Class frm_dis_motivoEvento
         objSeguridad.s_setPermisos(f_str_rolActual)
         'eliminar
         m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(Split(
-                                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+                                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
         'imprimir
         imbImprimir.Enabled = objSeguridad.f_bln_tienePermiso(Split(
-                                    Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
+                                    Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
         'exportar
         imbExportar.Enabled = objSeguridad.f_bln_tienePermiso(
             Split(
-                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
         ' duplicar
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
         imbBuscar.Enabled = objSeguridad.f_bln_tienePermiso(
             Split(
-                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If Not IsPostBack Then
             imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
@@ -161,13 +161,13 @@ Partial Public Class frm_dis_motivoEvento
         If f_bln_empresaActualEsHoja() Then
             imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(
             Split(
-                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
+                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
             imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(
             Split(
-                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(
             Split(
-                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("dis_motivoEvento") = True Then
                 imbNuevo.Enabled = False
@@ -175,13 +175,13 @@ Partial Public Class frm_dis_motivoEvento
             Else
                 imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(
                 Split(
-                    Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
+                    Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
                 imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(
                 Split(
-                    Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                    Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
                 imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(
                 Split(
-                    Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                    Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
             End If
         End If
 
@@ -190,7 +190,7 @@ Partial Public Class frm_dis_motivoEvento
         'editar
         m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(
             Split(
-                Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+                Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
         If f_bol_formularioHorizontal() = True Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
