@@ -28,7 +28,6 @@ Public Class frm_doc_documento_ot
 
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        Session("a_int_idRegistroSeleccionado") = a_int_idRegistroSeleccionado
 
         Dim str_urlToken As String = String.Empty
         Dim str_urlReporte As String = String.Empty
@@ -59,6 +58,7 @@ Public Class frm_doc_documento_ot
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Session("a_int_idRegistroSeleccionado") = a_int_idRegistroSeleccionado
 
 
         s_inicializarBotones()
@@ -563,7 +563,8 @@ Public Class frm_doc_documento_ot
             End If
         Catch ex As Exception
 
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Dim ex_interna As Exception = If(ex.InnerException, ex)
+            Throw New Exception("Error no controlado: " & ex_interna.Message, ex_interna)
         End Try
 
     End Sub
@@ -791,7 +792,7 @@ Public Class frm_doc_documento_ot
 
             str_hack = f_str_ocultarColumnas(str_hack)
 
-            dtt_ots = capadatos.samm_datos.doc_documento_ot.f_dttdoc_documento_otes(a_str_filtro, "fechaModificacion DESC", samm_logica.Aplicacion.f_str_topBusquedas(a_str_filtro, griPrincipal.s_obtenerNumeroRegistros) & f_str_columnasGrilla("doc_documento.ot", False, True, False), IIf(samm_logica.Aplicacion.f_bol_tablaMultiempresa("doc_documento.ot"), f_str_empresaActual, ""))
+            dtt_ots = capadatos.samm_datos.doc_documento_ot.f_dttdoc_documento_otes(a_str_filtro, "fechaModificacion DESC", samm_logica.Aplicacion.f_str_topBusquedas(a_str_filtro, griPrincipal.s_obtenerNumeroRegistros) & str_hack, IIf(samm_logica.Aplicacion.f_bol_tablaMultiempresa("doc_documento.ot"), f_str_empresaActual, ""))
 
             griPrincipal.a_str_filtro = a_str_filtro
             griPrincipal.s_enlazar(dtt_ots, False)
