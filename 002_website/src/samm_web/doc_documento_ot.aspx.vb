@@ -759,15 +759,15 @@ Public Class frm_doc_documento_ot
             If bln_esCliente Then
                 If a_int_terceroAutenticado > 0 Then
                     If a_str_sucursalAutenticado <> "" Then
-                        a_str_filtro &= " and (equ_equipo_id_tercero_servicio=" & a_int_terceroAutenticado & "  and " & a_str_sucursalAutenticado & " or doc_documento_ot_id_tercero_cliente=" & a_int_terceroAutenticado & ")  and " & a_str_sucursalAutenticado
+                        a_str_filtro = "(" & a_str_filtro & ") and (equ_equipo_id_tercero_servicio=" & a_int_terceroAutenticado & "  and " & a_str_sucursalAutenticado & " or doc_documento_ot_id_tercero_cliente=" & a_int_terceroAutenticado & ")  and " & a_str_sucursalAutenticado
                     Else
-                        a_str_filtro &= " and (equ_equipo_id_tercero_servicio=" & a_int_terceroAutenticado & " or doc_documento_ot_id_tercero_cliente=" & a_int_terceroAutenticado & ")"
+                        a_str_filtro = "(" & a_str_filtro & ") and (equ_equipo_id_tercero_servicio=" & a_int_terceroAutenticado & " or doc_documento_ot_id_tercero_cliente=" & a_int_terceroAutenticado & ")"
                     End If
 
                 End If
             ElseIf bln_esProveedor Then
                 If a_int_terceroAutenticado > 0 Then
-                    a_str_filtro &= " and (equ_equipo_id_tercero_servicio=" & a_int_terceroAutenticado & " or doc_documento_ot_id_tercero_proveedor=" & a_int_terceroAutenticado & ")"
+                    a_str_filtro = "(" & a_str_filtro & ") and (equ_equipo_id_tercero_servicio=" & a_int_terceroAutenticado & " or doc_documento_ot_id_tercero_proveedor=" & a_int_terceroAutenticado & ")"
                 End If
             End If
         End If

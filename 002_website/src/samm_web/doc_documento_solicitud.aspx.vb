@@ -225,7 +225,7 @@ Partial Class frm_doc_documento_solicitud
         imbBuscar.Enabled = l_sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
-        IIf(Not IsPostBack, imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", imbImprimir.OnClientClick = imbImprimir.OnClientClick)
+        If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         If web.f_bln_empresaActualEsHoja() Then
             imbNuevo.Enabled = l_sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
             imbCompartir.Enabled = l_sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
@@ -565,7 +565,8 @@ Partial Class frm_doc_documento_solicitud
                 s_bloquearPorEstado(m_obj_formulario, a_int_idRegistroSeleccionado)
             End If
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Dim l_ex_causa As Exception = If(ex.InnerException, ex)
+            Throw New Exception("Error no controlado: " & l_ex_causa.Message, l_ex_causa)
         End Try
     End Sub
 
@@ -770,7 +771,7 @@ Partial Class frm_doc_documento_solicitud
                     ElseIf l_str_filtro = String.Empty Then
                         l_str_filtro = " " & "equ_equipo_id_tercero=" & l_int_tercero & " or doc_documento_solicitud_id_tercero_cliente=" & l_int_tercero
                     Else
-                        l_str_filtro = l_str_filtro & " and doc_documento_solicitud_id_tercero_cliente=" & l_int_tercero
+                        l_str_filtro = "(" & l_str_filtro & ") and doc_documento_solicitud_id_tercero_cliente=" & l_int_tercero
                     End If
                 End If
 
@@ -783,7 +784,7 @@ Partial Class frm_doc_documento_solicitud
             End If
         Else
             If l_esProveedor Then
-                l_str_filtro = l_str_filtro & " and (equ_equipo_id_tercero_servicio=" & l_int_tercero & " or doc_documento_solicitud_id_tercero_proveedor=" & l_int_tercero & ")"
+                l_str_filtro = "(" & l_str_filtro & ") and (equ_equipo_id_tercero_servicio=" & l_int_tercero & " or doc_documento_solicitud_id_tercero_proveedor=" & l_int_tercero & ")"
             End If
         End If
         If l_str_filtro Is Nothing Then

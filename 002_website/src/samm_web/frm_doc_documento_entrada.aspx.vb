@@ -742,14 +742,14 @@ Public Class frm_doc_documento_entrada
             If bln_esCliente Then
                 If int_terceroActual > 0 Then
                     If str_filtroPermisosEmpresa <> "" Then
-                        strFiltro = strFiltro & " and doc_documento_entrada_id_tercero_cliente=" & int_terceroActual & " and " & str_filtroPermisosEmpresa
+                        strFiltro = "(" & strFiltro & ") and doc_documento_entrada_id_tercero_cliente=" & int_terceroActual & " and " & str_filtroPermisosEmpresa
                     Else
-                        strFiltro = strFiltro & " and doc_documento_entrada_id_tercero_cliente=" & int_terceroActual
+                        strFiltro = "(" & strFiltro & ") and doc_documento_entrada_id_tercero_cliente=" & int_terceroActual
                     End If
                 End If
             ElseIf bln_esProveedor Then
                 If int_terceroActual > 0 Then
-                    strFiltro = strFiltro & " and doc_documento_entrada_id_tercero_proveedor=" & int_terceroActual
+                    strFiltro = "(" & strFiltro & ") and doc_documento_entrada_id_tercero_proveedor=" & int_terceroActual
                 End If
             End If
         End If

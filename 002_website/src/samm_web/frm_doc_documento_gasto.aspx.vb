@@ -290,14 +290,14 @@ Partial Public Class frm_doc_doc_documento_gasto
             If bln_esCliente Then
                 If int_idTercero > 0 Then
                     If sucursal <> "" Then
-                        str_filtro &= " and (equ_equipo_id_tercero_servicio=" & int_idTercero & "  and " & sucursal & " or doc_documento_ot_id_tercero_cliente=" & int_idTercero & ")  and " & sucursal
+                        str_filtro = "(" & str_filtro & ") and (equ_equipo_id_tercero_servicio=" & int_idTercero & "  and " & sucursal & " or doc_documento_ot_id_tercero_cliente=" & int_idTercero & ")  and " & sucursal
                     Else
-                        str_filtro &= " and (equ_equipo_id_tercero_servicio=" & int_idTercero & " or doc_documento_ot_id_tercero_cliente=" & int_idTercero & ")"
+                        str_filtro = "(" & str_filtro & ") and (equ_equipo_id_tercero_servicio=" & int_idTercero & " or doc_documento_ot_id_tercero_cliente=" & int_idTercero & ")"
                     End If
                 End If
             ElseIf bln_esProveedor Then
                 If int_idTercero > 0 Then
-                    str_filtro &= " and (equ_equipo_id_tercero_servicio=" & int_idTercero & " or doc_documento_ot_id_tercero_proveedor=" & int_idTercero & ")"
+                    str_filtro = "(" & str_filtro & ") and (equ_equipo_id_tercero_servicio=" & int_idTercero & " or doc_documento_ot_id_tercero_proveedor=" & int_idTercero & ")"
                 End If
             End If
         End If

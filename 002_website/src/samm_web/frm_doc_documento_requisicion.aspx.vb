@@ -630,15 +630,15 @@ Partial Public Class frm_doc_documento_requisicion
             If esCliente Then
                 If li_terceroAutenticado > 0 Then
                     If Not ls_filtroSucursal = "" Then
-                        p_str_filtro &= " and doc_documento_requisicion_id_tercero_cliente=" & li_terceroAutenticado & " and " & ls_filtroSucursal
+                        p_str_filtro = "(" & p_str_filtro & ") and doc_documento_requisicion_id_tercero_cliente=" & li_terceroAutenticado & " and " & ls_filtroSucursal
                     Else
-                        p_str_filtro &= " and doc_documento_requisicion_id_tercero_cliente=" & li_terceroAutenticado
+                        p_str_filtro = "(" & p_str_filtro & ") and doc_documento_requisicion_id_tercero_cliente=" & li_terceroAutenticado
 
                     End If
                 End If
             ElseIf esProveedor Then
                 If li_terceroAutenticado > 0 Then
-                    p_str_filtro &= " and doc_documento_requisicion_id_tercero_proveedor=" & li_terceroAutenticado
+                    p_str_filtro = "(" & p_str_filtro & ") and doc_documento_requisicion_id_tercero_proveedor=" & li_terceroAutenticado
                 End If
             End If
         End If

@@ -1128,6 +1128,7 @@ Partial Public Class frm_ort_reporteTecnico
             If str_filtro = "" Then
                 str_filtro = " 1=1 "
             End If
+            str_filtro = "(" & str_filtro & ")"
             If m_str_prog <> "" Then
                 str_filtro += " and id in (select id_reportetecnico from view_ort_programacion where [id_documento.ot]=(select[id_documento.ot] from view_ort_programacion where id=" & int_prog & ")and id_reporteTecnico>0) "
             End If
