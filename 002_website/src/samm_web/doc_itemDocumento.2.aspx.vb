@@ -111,7 +111,7 @@ Partial Public Class forms_doc_itemDocumento
                                                         Next
                                                     End If
                                                 End If
-                                                If str_dto <> "" Then
+                                                If str_dto <> "0" Then
                                                     Exit For
                                                 End If
                                             Next
@@ -211,7 +211,7 @@ Partial Public Class forms_doc_itemDocumento
                                                     Next
                                                 End If
                                             End If
-                                            If str_dto <> "" Then
+                                            If str_dto <> "0" Then
                                                 Exit For
                                             End If
                                         Next
@@ -301,7 +301,7 @@ Partial Public Class forms_doc_itemDocumento
                                                 Next
                                             End If
                                         End If
-                                        If str_dto <> "" Then
+                                        If str_dto <> "0" Then
                                             Exit For
                                         End If
                                     Next
