@@ -47,7 +47,7 @@ Partial Public Class forms_doc_itemDocumento
         End If
 
         ' Column 13 holds the base value and needs the "valorbase" item permission.
-        If m_enu_tipoDocumento = enu_tipoDocumento.contrato And m_enu_tipoDocumento = enu_tipoDocumento.cotizacion Then
+        If m_enu_tipoDocumento = enu_tipoDocumento.contrato Or m_enu_tipoDocumento = enu_tipoDocumento.cotizacion Then
             If l_obj_seg.f_bol_tienePermisoItemDocumento(m_enu_tipoDocumento, "valorbase") Then
                 grd_itemDocumento.Columns(13).Visible = True
             Else
