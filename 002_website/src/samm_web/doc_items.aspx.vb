@@ -208,7 +208,7 @@ Partial Class forms_doc_itemDocumento
 
 
                 l_bus_Control = CType(rowGrilla.FindControl("bus_centrocosto"), busquedaAvanzada)
-                l_drw_itemDoc("id_incoterm") = 0
+                l_drw_itemDoc("id_centroCosto") = 0
                 If l_bus_Control.ValorSeleccionado > 0 Then
                     l_drw_itemDoc("id_centroCosto") = l_bus_Control.ValorSeleccionado
                 End If
@@ -445,7 +445,7 @@ Partial Class forms_doc_itemDocumento
         drp_modelos.Items.Insert(l_int_cont, New ListItem("-seleccione-", l_int_cont))
 
         For Each row As DataRow In l_dtt_modelos.Rows
-            drp_modelos.Items.Insert(l_int_cont, New ListItem(row("catalogo"), row("id_catalogo")))
+            drp_modelos.Items.Add(New ListItem(row("catalogo"), row("id_catalogo")))
             l_int_cont += 1
         Next
 
