@@ -581,7 +581,7 @@ Partial Class forms_doc_localizacion
                                     'carga la lista de locaalicaiones con la misma existencia que el catalogo
 
                                     l_dtt_localizacionesItemDocumento.DefaultView.RowStateFilter = DataViewRowState.CurrentRows
-                                    l_dtt_localizacionesItemDocumento.DefaultView.RowFilter = "id_catalogo=" & Rec_itemDocumento("id_catalogo") & " and localizacion='" & rec_Localizacion("localizacion") & "'"
+                                    l_dtt_localizacionesItemDocumento.DefaultView.RowFilter = "id_catalogo=" & Rec_itemDocumento("id_catalogo") & " and localizacion='" & rec_Localizacion("localizacion").ToString.Replace("'", "''") & "'"
                                     If l_dtt_localizacionesItemDocumento.DefaultView.ToTable.Rows.Count > 0 Then
                                         .Rows(l_dtt.Rows.Count - 1)("id_localizacion") = l_dtt_localizacionesItemDocumento.DefaultView.ToTable.Rows(0)("id")
                                         .Rows(l_dtt.Rows.Count - 1)("existencia") = l_dtt_localizacionesItemDocumento.DefaultView.ToTable.Rows(0)("existencia")
@@ -726,6 +726,7 @@ Partial Class forms_doc_localizacion
 
 
         '----------pregunta si es un ajuste de catalogo------------------------
+        If a_dtt_localizacion Is Nothing Then Exit Sub
         Me.lbl_mensaje.Text = ""
 
         For Each rec_item As DataRow In a_dtt_localizacion.Select("cantidad is null")
@@ -869,7 +870,7 @@ Partial Class forms_doc_localizacion
                             'saca las bodegas cantidades que no uitilizan localizaciones de la plantila para insertarlas 
                             a_dtt_localizacion.DefaultView.RowFilter = "id_localizacion= -1 and  id_item=" & rec_itemlocalizacion("id_item")
                             For Each l_dwr_itemLocalizacion As DataRow In a_dtt_localizacion.DefaultView.ToTable.Rows
-                                l_doc_itemDocumento.a_dbl_cantidadPlaneado = l_dwr_itemLocalizacion("cantidad")
+                                l_doc_itemDocumento.a_dbl_cantidadPlaneado += CDbl(l_dwr_itemLocalizacion("cantidad"))
                                 l_doc_itemDocumento.a_int_id_bodega = l_dwr_itemLocalizacion("id_bodega")
                             Next
 
@@ -970,7 +971,7 @@ Partial Class forms_doc_localizacion
                                 End If
                                 l_doc_itemDocumento.a_dbl_cantidadPlaneado += CDbl(l_dwr_itemLocalizacion("cantidad"))
                             Next
-                            lbl_mensaje.Text = l_doc_itemDocumento.f_strActualizar(Nothing)
+                            lbl_mensaje.Text &= l_doc_itemDocumento.f_strActualizar(Nothing)
                         Else
                             'si es salida 
                             'saca las bodegas cantidades que no uitilizan localizaciones de la plantila para insertarlas 
@@ -1103,11 +1104,16 @@ Partial Class forms_doc_localizacion
     Sub s_actualizarDatos()
         Dim l_txt_cantidad As TextBox
         Dim l_lbl_id As Label
+        Dim l_dbl_cantidad As Double
         'recorre el gridview para actualizar los datos antes de paginar 
         For Each l_grw_row As GridViewRow In Me.grd_localizaciones.Rows
             l_txt_cantidad = l_grw_row.FindControl("txt_cantidad")
             l_lbl_id = l_grw_row.FindControl("lbl_id")
-            Me.a_dtt_localizacion.Select("id=" & l_lbl_id.Text)(0)("cantidad") = l_txt_cantidad.Text
+            If Double.TryParse(l_txt_cantidad.Text, l_dbl_cantidad) Then
+                Me.a_dtt_localizacion.Select("id=" & l_lbl_id.Text)(0)("cantidad") = l_dbl_cantidad
+            Else
+                Me.a_dtt_localizacion.Select("id=" & l_lbl_id.Text)(0)("cantidad") = DBNull.Value
+            End If
 
         Next
     End Sub
