@@ -734,12 +734,16 @@ Partial Class forms_doc_quienPaga
         For Each l_grr_data As GridViewRow In grd_centroCosto.Rows
             Dim l_lbl_id As Label = l_grr_data.FindControl("lbl_id")
             Dim l_txt_porcentaje As TextBox = l_grr_data.FindControl("txt_porcentaje")
-            Dim l_obj_documento_ot_centroCosto As New capadatos.samm_datos.doc_documento_ot_centroCosto(CInt(l_lbl_id.Text), l_int_idUsuario)
+            Dim l_obj_documento_ot_centroCosto As New capadatos.samm_datos.doc_documento_ot_centroCosto(CInt(l_lbl_id.Text), f_int_usuarioActual())
             ' The stored value is the Double from the box, not the integer that passed the sum
             ' check.
             l_obj_documento_ot_centroCosto.a_dbl_porcentaje = CDbl(l_txt_porcentaje.Text)
             l_str_mensaje += l_obj_documento_ot_centroCosto.f_strActualizar(Nothing)
         Next
+
+        If l_str_mensaje <> "" Then
+            lbl_mensajeCentro.Text = l_str_mensaje
+        End If
     End Sub
 
     ''' <summary>
@@ -775,7 +779,7 @@ Partial Class forms_doc_quienPaga
         Dim l_str_mensaje As String = ""
         Dim l_txt_porcentaje As TextBox
         Dim l_doc_ot As capadatos.samm_datos.doc_documento_ot
-        Dim l_int_idUsuario As Integer
+        Dim l_int_idUsuario As Integer = f_int_usuarioActual()
 
         Dim l_dbl_total As Double = 0
         m_dtv_items.RowStateFilter = DataViewRowState.CurrentRows
@@ -806,10 +810,10 @@ Partial Class forms_doc_quienPaga
 
                 l_txt_porcentaje = l_grr_data.FindControl("txt_cliente" & p_str)
                 l_doc_ot.a_dbl_porcentajeCliente = CDbl(l_txt_porcentaje.Text)
-            Else
+            ElseIf l_dbl_total <> 0 Then
                 l_txt_porcentaje = l_grr_data.FindControl("txt_proveedor" & p_str)
                 ' Amounts become percentages of the order total, so 250 of 1000 gives 25. With a
-                ' zero total the Double division yields infinity or NaN instead of throwing.
+                ' zero total the shares are left as they are.
                 l_doc_ot.a_dbl_porcentajeDistribuidor = CDbl(l_txt_porcentaje.Text) * 100 / l_dbl_total
 
                 l_txt_porcentaje = l_grr_data.FindControl("txt_otro" & p_str)
@@ -820,6 +824,10 @@ Partial Class forms_doc_quienPaga
             End If
             l_str_mensaje += l_doc_ot.f_strActualizar(Nothing)
         Next
+
+        If l_str_mensaje <> "" Then
+            lbl_errorSuma.Text = l_str_mensaje
+        End If
     End Sub
 
     Protected Sub s_guardarItemXItem(p_str As String)
@@ -829,7 +837,7 @@ Partial Class forms_doc_quienPaga
         Dim l_obj_itemDoc As capadatos.samm_datos.doc_itemDocumento
         Dim l_chb_habilitar As CheckBox
         Dim l_doc_ot As capadatos.samm_datos.doc_documento_ot
-        Dim l_int_idUsuario As Integer
+        Dim l_int_idUsuario As Integer = f_int_usuarioActual()
 
         Dim l_dbl_total As Double = 0
         For Each l_grr_data As GridViewRow In grd_porcentaje.Rows
@@ -843,18 +851,18 @@ Partial Class forms_doc_quienPaga
             ' s_actualizarHijos has already recorded them in m_intV_idItemsActualizados. This
             ' keeps a parent's pushed shares from being overwritten by the child's own boxes.
             If l_chb_habilitar.Visible Then
-                If l_chb_habilitar.Checked Then
+                If l_chb_habilitar.Checked AndAlso (p_str = "" OrElse l_dbl_total <> 0) Then
                     Dim l_lbl_id As Label = l_grr_data.FindControl("lbl_id_item")   'Obtiene el ID del Item
                     l_obj_itemDoc = New capadatos.samm_datos.doc_itemDocumento(CInt(l_lbl_id.Text), l_int_idUsuario)
 
                     l_txt_porcentaje = l_grr_data.FindControl("txt_proveedor" & p_str)
-                    l_obj_itemDoc.a_dbl_porcentajeDistribuidor = CDbl(l_txt_porcentaje.Text)
+                    l_obj_itemDoc.a_dbl_porcentajeDistribuidor = CDbl(l_txt_porcentaje.Text) * If(p_str = "", 1, 100 / l_dbl_total)
 
                     l_txt_porcentaje = l_grr_data.FindControl("txt_otro" & p_str)
-                    l_obj_itemDoc.a_dbl_porcentajeFabricante = CDbl(l_txt_porcentaje.Text)
+                    l_obj_itemDoc.a_dbl_porcentajeFabricante = CDbl(l_txt_porcentaje.Text) * If(p_str = "", 1, 100 / l_dbl_total)
 
                     l_txt_porcentaje = l_grr_data.FindControl("txt_cliente" & p_str)
-                    l_obj_itemDoc.a_dbl_porcentajeCliente = CDbl(l_txt_porcentaje.Text)
+                    l_obj_itemDoc.a_dbl_porcentajeCliente = CDbl(l_txt_porcentaje.Text) * If(p_str = "", 1, 100 / l_dbl_total)
                     l_str_mensaje += l_obj_itemDoc.f_strActualizar(Nothing)
 
                     s_actualizarHijos(l_obj_itemDoc)
@@ -873,7 +881,7 @@ Partial Class forms_doc_quienPaga
                         l_txt_porcentaje = l_grr_data.FindControl("txt_cliente")
                         l_obj_itemDoc.a_dbl_porcentajeCliente = CDbl(l_txt_porcentaje.Text)
                         l_str_mensaje += l_obj_itemDoc.f_strActualizar(Nothing)
-                    Else
+                    ElseIf l_dbl_total <> 0 Then
                         l_txt_porcentaje = l_grr_data.FindControl("txt_proveedor" & p_str)
                         ' Amounts become percentages of this row's total, so 150 of 600 gives 25.
                         l_obj_itemDoc.a_dbl_porcentajeDistribuidor = CDbl(l_txt_porcentaje.Text) * 100 / l_dbl_total
@@ -888,6 +896,10 @@ Partial Class forms_doc_quienPaga
                 End If
             End If
         Next
+
+        If l_str_mensaje <> "" Then
+            lbl_errorSuma.Text = l_str_mensaje
+        End If
 
         ' Parents are rebuilt from their children after the items are written.
         s_actualizarcategorasPorcentaje()
@@ -1092,14 +1104,14 @@ Partial Class forms_doc_quienPaga
     End Sub
 
     Private Function s_VerificarSumaCentrocosto() As Boolean
-        Dim l_int_sumaPorcentaje As Integer
+        Dim l_int_sumaPorcentaje As Double
         For Each l_grr_data As GridViewRow In grd_centroCosto.Rows
             Dim l_txt_porcentaje As TextBox = l_grr_data.FindControl("txt_porcentaje")
-            ' Each box goes through CInt before summing, so fractions are rounded half to even.
-            ' For example, 33.5 counts as 34 and 32.5 counts as 32.
-            l_int_sumaPorcentaje += CInt(l_txt_porcentaje.Text)
+            ' Each box is summed as a Double, the same value that is stored, so fractions count
+            ' as entered.
+            l_int_sumaPorcentaje += CDbl(l_txt_porcentaje.Text)
         Next
-        If l_int_sumaPorcentaje <> 100 Then
+        If Math.Round(l_int_sumaPorcentaje, 6) <> 100 Then
             Return False
         Else
             Return True
@@ -1338,7 +1350,7 @@ Partial Class forms_doc_quienPaga
             l_txt_dato = l_grd_row.FindControl("txt_proveedorValor")
             l_dttd_items.Rows(l_dttd_items.Rows.Count - 1)("valorDistribuidor") = l_txt_dato.Text
 
-            l_txt_dato = l_grd_row.FindControl("txt_otro")
+            l_txt_dato = l_grd_row.FindControl("txt_otroValor")
             l_dttd_items.Rows(l_dttd_items.Rows.Count - 1)("valorOtro") = l_txt_dato.Text
 
 
@@ -1424,7 +1436,7 @@ Partial Class forms_doc_quienPaga
                 l_txt_dato = l_grd_row.FindControl("txt_proveedorValor")
                 l_txt_dato.Text = l_dttv_items.ToTable.Rows(0)("valorDistribuidor")
 
-                l_txt_dato = l_grd_row.FindControl("txt_otro")
+                l_txt_dato = l_grd_row.FindControl("txt_otroValor")
                 l_txt_dato.Text = l_dttv_items.ToTable.Rows(0)("valorOtro")
             End If
 
