@@ -70,7 +70,7 @@ Partial Public Class forms_doc_itemDocumento
                     bus_catalogo_actividad.a_str_filtroTemporal += l_str_filtroEstatico
                 Else
                     If bus_familia.ValorSeleccionado > 0 Then
-                        l_str_areaValorCatalogos = "cat_catalogo_actividad_id_familia="
+                        l_str_areaValorCatalogos = " and cat_catalogo_actividad_id_familia="
                         bus_catalogo_actividad.a_str_filtroTemporal += l_str_areaValorCatalogos & bus_familia.ValorSeleccionado
                     End If
                 End If
@@ -138,7 +138,7 @@ Partial Public Class forms_doc_itemDocumento
 
                 Else
                     If bus_familia.ValorSeleccionado > 0 Then
-                        l_str_areaValorCatalogos = "cat_catalogo_otro_id_familia="
+                        l_str_areaValorCatalogos = " and cat_catalogo_otro_id_familia="
                         bus_catalogo_otro.a_str_filtroTemporal += l_str_areaValorCatalogos & bus_familia.ValorSeleccionado
                     End If
                 End If
@@ -168,7 +168,7 @@ Partial Public Class forms_doc_itemDocumento
                     bus_catalogo_producto.a_str_filtroTemporal += l_str_filtroEstatico
                 Else
                     If bus_familia.ValorSeleccionado > 0 Then
-                        l_str_areaValorCatalogos = "cat_catalogo_producto_id_familia="
+                        l_str_areaValorCatalogos = " and cat_catalogo_producto_id_familia="
                         bus_catalogo_producto.a_str_filtroTemporal += l_str_areaValorCatalogos & bus_familia.ValorSeleccionado
                     End If
                 End If
@@ -199,7 +199,7 @@ Partial Public Class forms_doc_itemDocumento
                     bus_catalogo_repuesto.a_str_filtroTemporal += l_str_filtroEstatico
                 Else
                     If bus_familia.ValorSeleccionado > 0 Then
-                        l_str_areaValorCatalogos = "cat_catalogo_repuesto_id_familia="
+                        l_str_areaValorCatalogos = " and cat_catalogo_repuesto_id_familia="
                         bus_catalogo_repuesto.a_str_filtroTemporal += l_str_areaValorCatalogos & bus_familia.ValorSeleccionado
                     End If
                 End If
@@ -261,7 +261,7 @@ Partial Public Class forms_doc_itemDocumento
                     bus_catalogo.a_str_filtroTemporal += l_str_filtroEstatico
                 Else
                     If bus_familia.ValorSeleccionado > 0 Then
-                        l_str_areaValorCatalogos = "id_familia="
+                        l_str_areaValorCatalogos = " and id_familia="
                         bus_catalogo.a_str_filtroTemporal += l_str_areaValorCatalogos & bus_familia.ValorSeleccionado
                     End If
                 End If
