@@ -61,9 +61,7 @@ Partial Class forms_equ_detalleAlquiler
                     l_str_resultado += Equipo.f_str_horometroValido(l_txt_horometro.Text, l_lbl_idEquipo.Text, l_fec_ultimaLectura.FechaSeleccionada)
                 End If
 
-                If l_str_resultado = "" Then
-                    l_bol_continuar = True
-                End If
+                l_bol_continuar = (l_str_resultado = "")
             End If
         Next
 
@@ -107,7 +105,7 @@ Partial Class forms_equ_detalleAlquiler
                         ' Rental portion of the line, worked out from the row's value, period,
                         ' date range from the last invoice to the billing date, stand-by, machine,
                         ' reading and hidden id.
-                        l_dbl_porcentajes = f_dbl_totalXPeriodo(l_dbl_valor, New doc_itemDocumento(l_drp_periodoAlquiler.SelectedValue), l_fec_fechaUltimaFactura, l_fec_fechaFacturar.FechaSeleccionada, CDbl(l_txt_standBy.Text), CType(CType(gvr_row.FindControl("lbl_idEquipo"), Label).Text, Integer), CDbl(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), CType(CType(gvr_row.FindControl("hdd_id"), HiddenField).Value, Integer))
+                        l_dbl_porcentajes = f_dbl_totalXPeriodo(l_dbl_valor, New doc_itemDocumento(l_drp_periodoAlquiler.SelectedValue), l_fec_fechaUltimaFactura, l_fec_fechaFacturar.FechaSeleccionada, CDbl(l_txt_standBy.Text), CType(CType(gvr_row.FindControl("lbl_idEquipo"), Label).Text, Integer), If(IsNumeric(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), CDbl(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), 0), CType(CType(gvr_row.FindControl("hdd_id"), HiddenField).Value, Integer))
 
                         l_dbl_ValorTotalAlquiler += l_dbl_porcentajes
                         ' Stand-by charge is quantity times unit value. For example, 4 × 25 = 100.
@@ -153,7 +151,7 @@ Partial Class forms_equ_detalleAlquiler
                                 l_equ_equipo, p_id_preliquidacion, l_equ_detallepagoAlquiler.a_dbl_valor + l_equ_detallepagoAlquiler.a_dbl_valorMulta, l_equ_detallepagoAlquiler,
                                 web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoAlquiler") & " - " & l_cat_catalogoEquipo.a_str_catalogo & " ",
                                 CDbl(CType(gvr_row.FindControl("drp_periodoAlquiler"), DropDownList).SelectedValue), CType(CType(gvr_row.FindControl("hdd_id"), HiddenField).Value, Integer), _
-                                CDbl(CType(gvr_row.FindControl("txt_standBy"), TextBox).Text), CDbl(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), l_dbl_valor, l_fec_fechaUltimaFactura, p_int_idUsuario, p_str_eid, p_str_uid
+                                CDbl(CType(gvr_row.FindControl("txt_standBy"), TextBox).Text), If(IsNumeric(l_txt_horometro.Text), CDbl(l_txt_horometro.Text), 0), l_dbl_valor, l_fec_fechaUltimaFactura, p_int_idUsuario, p_str_eid, p_str_uid
                             )
 
                             l_str_resultado += l_equ_detalleAlquiler.f_strActualizar()
@@ -214,16 +212,18 @@ Partial Class forms_equ_detalleAlquiler
                     l_str_resultado += l_equ_pagoAlquiler.f_strActualizar
                 End If
             Else
-                ' This loop runs for every grid row, checked or not. Each row inserts a payment
-                ' through the same object for its own rental document and then updates it with the
-                ' running totals.
+                ' This loop skips unchecked rows. Each checked row inserts a payment through the
+                ' same object for its own rental document and then updates it with that row's
+                ' amounts.
                 For Each gvr_row As GridViewRow In p_grid.Rows
+                    If Not CType(gvr_row.FindControl("chb_seleccionar"), CheckBox).Checked Then Continue For
                     Dim l_lbl_idDocumentoAlquiler As Label = CType(gvr_row.FindControl("lbl_idAlquiler"), Label)
                     Dim l_lbl_id_catalogo As Label = CType(gvr_row.FindControl("lbl_id_catalogo"), Label)
                     l_equ_pagoAlquiler.a_int_id_documento_alquiler = CInt(l_lbl_idDocumentoAlquiler.Text)
                     l_equ_pagoAlquiler.a_str_numeroFactura = txt_numFactura.Text
                     l_equ_pagoAlquiler.a_str_pagoAlquiler = txt_numFactura.Text
                     l_str_resultado += l_equ_pagoAlquiler.f_strInsertar(p_str_uid, p_str_eid)
+                    p_idPagoAlquiler = l_equ_pagoAlquiler.a_int_id
                     Dim l_dtv_dataView2 As New DataView(f_dtt_equiposXfacturar(CInt(l_lbl_idDocumentoAlquiler.Text), p_str_eid))
                     If CType(gvr_row.FindControl("chb_seleccionar"), CheckBox).Checked = True Then
                         l_int_facturados += 1
@@ -242,7 +242,7 @@ Partial Class forms_equ_detalleAlquiler
                         Dim l_drp_periodoAlquilerXActivo As DropDownList = CType(gvr_row.FindControl("drp_periodoAlquiler"), DropDownList)
                         Dim l_int_valor As Integer = CInt(l_drp_periodoAlquilerXActivo.SelectedValue)
 
-                        l_dbl_porcentajes = f_dbl_totalXPeriodo(l_dbl_valor, New doc_itemDocumento(l_drp_periodoAlquilerXActivo.SelectedValue), l_fec_fechaUltimaFactura, l_fec_fechaFacturar.FechaSeleccionada, CDbl(l_txt_standBy.Text), CType(CType(gvr_row.FindControl("lbl_idEquipo"), Label).Text, Integer), CDbl(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), CType(CType(gvr_row.FindControl("hdd_id"), HiddenField).Value, Integer))
+                        l_dbl_porcentajes = f_dbl_totalXPeriodo(l_dbl_valor, New doc_itemDocumento(l_drp_periodoAlquilerXActivo.SelectedValue), l_fec_fechaUltimaFactura, l_fec_fechaFacturar.FechaSeleccionada, CDbl(l_txt_standBy.Text), CType(CType(gvr_row.FindControl("lbl_idEquipo"), Label).Text, Integer), If(IsNumeric(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), CDbl(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), 0), CType(CType(gvr_row.FindControl("hdd_id"), HiddenField).Value, Integer))
 
                         l_dbl_ValorTotalAlquiler += l_dbl_porcentajes
                         l_dbl_porcentajestandBy = CDbl(l_txt_standBy.Text) * l_dbl_valorstandBy
@@ -277,10 +277,10 @@ Partial Class forms_equ_detalleAlquiler
                             l_equ_detalleAlquiler.a_dat_fechaUltimaFactura_fh = l_equ_detallepagoAlquiler.a_dat_fechaFin_ff
 
                             l_cat_catalogoEquipo = New cat_catalogo_equipo(l_equ_equipo.a_int_id_catalogo_equipo, web.f_int_usuarioActual())
-                            l_str_resultado += Alquiler.f_str_insertarSerialADocumento(New equ_equipo(l_equ_detalleAlquiler.a_int_id_equipo, p_int_idUsuario), l_int_id_equipoAjustaHorometro, l_equ_detallepagoAlquiler.a_dbl_valor + l_equ_detallepagoAlquiler.a_dbl_valorMulta, l_equ_detallepagoAlquiler,
+                            l_str_resultado += Alquiler.f_str_insertarSerialADocumento(New equ_equipo(l_equ_detalleAlquiler.a_int_id_equipo, p_int_idUsuario), p_id_preliquidacion, l_equ_detallepagoAlquiler.a_dbl_valor + l_equ_detallepagoAlquiler.a_dbl_valorMulta, l_equ_detallepagoAlquiler,
                                 web.f_str_textoDesdeArchivoRecurso("res_etiquetas_equ", "equipoAlquiler") & " - " & l_cat_catalogoEquipo.a_str_catalogo & " ",
                                 CDbl(CType(gvr_row.FindControl("drp_periodoAlquiler"), DropDownList).SelectedValue), CType(CType(gvr_row.FindControl("hdd_id"), HiddenField).Value, Integer),
-                                CDbl(CType(gvr_row.FindControl("txt_standBy"), TextBox).Text), CDbl(CType(gvr_row.FindControl("txt_horometro"), TextBox).Text), l_dbl_valor, l_fec_fechaUltimaFactura, p_int_idUsuario, p_str_eid, p_str_uid
+                                CDbl(CType(gvr_row.FindControl("txt_standBy"), TextBox).Text), If(IsNumeric(l_txt_horometro.Text), CDbl(l_txt_horometro.Text), 0), l_dbl_valor, l_fec_fechaUltimaFactura, p_int_idUsuario, p_str_eid, p_str_uid
                             )
                             l_str_resultado += l_equ_detalleAlquiler.f_strActualizar()
                         Else
@@ -288,9 +288,10 @@ Partial Class forms_equ_detalleAlquiler
                         End If
 
 
-                        ' In this branch the reading is stored without checking whether the
-                        ' catalogue item keeps an hour meter.
+                        ' The reading is stored only for catalogue items that keep an hour
+                        ' meter.
                         If IsNumeric(l_txt_horometro.Text) And l_txt_horometro.Text <> "" Then
+                            If New cat_catalogo_equipo(l_equ_equipo.a_int_id_catalogo_equipo).a_bol_manejaHorometro Then
                             l_equ_detallepagoAlquiler.a_dbl_horometro = CDbl(l_txt_horometro.Text)
                             l_fec_ultimaLectura = DirectCast(gvr_row.FindControl("fec_ultimaLectura"), samm_controles.fechaAvanzada)
                             ' As above, 1/1/1900 counts as no date, and this overwrites the
@@ -303,6 +304,7 @@ Partial Class forms_equ_detalleAlquiler
                             Else
                                 l_str_resultado = "fechaInvalidaParaHorometro"
                             End If
+                            End If
 
 
                         Else
@@ -311,11 +313,11 @@ Partial Class forms_equ_detalleAlquiler
                         End If
                     End If
 
-                    ' These totals add up across rows, so each update writes the sum of every row
-                    ' billed so far, not just this row's amount.
-                    l_equ_pagoAlquiler.a_dbl_valorFacturado = l_dbl_ValorTotal + l_dbl_ValorTotalAlquiler
+                    ' Each update writes only this row's billed amount and lowers the receivable by
+                    ' this row's rental portion.
+                    l_equ_pagoAlquiler.a_dbl_valorFacturado = l_equ_detallepagoAlquiler.a_dbl_valor + l_equ_detallepagoAlquiler.a_dbl_valorMulta
                     If l_equ_pagoAlquiler.a_dbl_valorPorCobrar > 0 Then
-                        l_equ_pagoAlquiler.a_dbl_valorPorCobrar -= l_dbl_ValorTotalAlquiler
+                        l_equ_pagoAlquiler.a_dbl_valorPorCobrar -= l_dbl_porcentajes
                     End If
                     l_str_resultado += l_equ_pagoAlquiler.f_strActualizar
                 Next
