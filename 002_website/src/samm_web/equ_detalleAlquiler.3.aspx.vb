@@ -272,9 +272,9 @@ Partial Public Class forms_equ_detalleAlquiler
         Dim l_str_filtro As String = "active=1 and  id in(select id_detallealquiler from alq_tarifa where active=1 and id_itemdocumento in (select id from doc_itemdocumento where active=1 and id_documento=" & p_int_idAlquiler & ")  ) and id_equipo>0 and id_catalogo=0 and fechadespacho_ff> " & Idae.f_str_fechaBD(New DateTime(1900, 1, 1, 0, 0, 0)) & " and [id_documento.alquiler]=" & p_int_idAlquiler & " and ((fechaDevolucion_ff=" & Idae.f_str_fechaBD(New DateTime(1900, 1, 1)) & ") or (fechaUltimaFactura_fh<fechaDevolucion_ff))"
         If p_int_idPago > 0 Then
             If bus_zona.ValorSeleccionado.ToString() > 0 Then
-                l_str_filtro += "id_equipo in (select id_equipo from view_equ_detallePagoAlquiler where id_pagoAlquiler=" & p_int_idPago & " and facturado=0 ) and [equ_equipo_id_zona] in(" & f_str_listaIds(bus_zona.ValorSeleccionado.ToString()) & ")"
+                l_str_filtro += " and id_equipo in (select id_equipo from view_equ_detallePagoAlquiler where id_pagoAlquiler=" & p_int_idPago & " and facturado=0 ) and [equ_equipo_id_zona] in(" & f_str_listaIds(bus_zona.ValorSeleccionado.ToString()) & ")"
             Else
-                l_str_filtro = "id_equipo in (select id_equipo from view_equ_detallePagoAlquiler where id_pagoAlquiler=" & p_int_idPago & " and facturado=0 and ) " + l_str_filtro
+                l_str_filtro = "id_equipo in (select id_equipo from view_equ_detallePagoAlquiler where id_pagoAlquiler=" & p_int_idPago & " and facturado=0 ) and " + l_str_filtro
             End If
         ElseIf bus_zona.ValorSeleccionado.ToString() > 0 Then
             l_str_filtro += "and  [equ_equipo_id_zona] in(" & f_str_listaIds(bus_zona.ValorSeleccionado.ToString()) & ") "
