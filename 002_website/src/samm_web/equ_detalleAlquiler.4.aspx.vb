@@ -300,8 +300,8 @@ Namespace samm_web
                                                                          "id,[id_documento.alquiler] as id_alquiler,id_equipo,equ_equipo_equipo as equipo,equ_equipo_equipo_serial as serial,[equ_equipo_id_catalogo.equipo] as id_modelo,(select top 1 valorunitarioplaneado from doc_itemdocumento inner join alq_tarifa on alq_tarifa.id_itemdocumento = doc_itemdocumento.id where alq_tarifa.id_detallealquiler=view_equ_detallealquiler.id  )valorPeriodo,(select top 1 porcdto from doc_itemdocumento inner join alq_tarifa on alq_tarifa.id_itemdocumento = doc_itemdocumento.id where alq_tarifa.id_detallealquiler=view_equ_detallealquiler.id  )porcdto,(select top 1 porciva from doc_itemdocumento inner join alq_tarifa on alq_tarifa.id_itemdocumento = doc_itemdocumento.id where alq_tarifa.id_detallealquiler=view_equ_detallealquiler.id  )porciva,cast (valorPeriodo as int) as periodoAlquiler,valorHora,valorMes,fechaDespacho_ff as despacho,fechaDevolucion_ff," & str_campos & "fechaDevolucion_ff as fechaAFacturar,valorMulta,valorHoraStandBy as valorStandBy,0 as checked, equ_equipo_horometroActual as horometro,detalleAlquiler,cantidadSolicitada,id_catalogo,cantidadAlquilada",
                                                                          f_str_empresaActual())
             Dim doc_documentoAlquiler As New doc_documento_alquiler(a_int_registro, f_str_empresaActual())
-            ' With no rows the grid is not rebound, so it keeps any earlier data, and the accept
-            ' button is left as it was.
+            ' With no rows the grid is bound to the empty table, so no earlier rows stay. The
+            ' accept button is left as the other grids set it.
             If dtt_alquiler.Rows.Count > 0 Then
                 For Each dtr_fila As DataRow In dtt_alquiler.Rows()
                     ' A year of 1900 marks an unset date, so billing defaults to the current
@@ -336,6 +336,9 @@ Namespace samm_web
                 ' The header checkbox starts cleared on every bind.
                 CType(grd_noSerializados.HeaderRow.FindControl("chb_seleccionar"), CheckBox).Checked = False
                 CType(bti_aceptar, ImageButton).Enabled = True
+            Else
+                grd_noSerializados.DataSource = dtt_alquiler
+                grd_noSerializados.DataBind()
             End If
 
         End Sub
@@ -424,8 +427,11 @@ Namespace samm_web
 
                 dbl_valor = CDbl(CType(e.Row.FindControl("txt_valor"), TextBox).Text)
 
-                ' Assumes the rate list has a selected item. An empty selection cannot be
-                ' converted to an integer.
+                ' A row whose rate list has no selected item gets no breakdown, since an empty
+                ' selection cannot be converted to an integer.
+                If drp_tarifas.SelectedIndex < 0 Then
+                    Exit Sub
+                End If
                 Dim doc_itemDocumento2 As New doc_itemDocumento(CInt(drp_tarifas.SelectedValue), 0)
                 dtt_tarifasitem = alq_tarifa.f_dttalq_tarifas("active=1 and id_detallealquiler=" & CInt(CType(e.Row.FindControl("hdd_id"), HiddenField).Value) & " and id_itemdocumento=" & doc_itemDocumento2.a_int_id, String.Empty, String.Empty, String.Empty)
                 If dtt_tarifasitem.Rows.Count > 0 Then
