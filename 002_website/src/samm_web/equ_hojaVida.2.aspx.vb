@@ -50,7 +50,7 @@ Namespace samm_web
                 Case 2, 3, 7, 5, 6, 8
 
                     dtt_documento = doc_itemDocumento.f_dttdoc_itemDocumentos("cantidadEjecutado > 0 and id_documento= " + str_idDocumento, "", "id,itemdocumento, cat_catalogo_codigoinventario, valorunitarioejecutado,cantidadejecutado, totalejecutado", "")
-                    gri_detalleDocumento.a_str_columnasTextoCompleto = "cat_catalogo_codigoinventario, valorunitarioejecutado,cantidadejecutado, totalejecutado"
+                    gri_detalleDocumento2.a_str_columnasTextoCompleto = "cat_catalogo_codigoinventario, valorunitarioejecutado,cantidadejecutado, totalejecutado"
                     gri_detalleDocumento2.a_bln_paginacionNormal = True
                     gri_detalleDocumento2.a_bln_tamanioMedio = True
                     gri_detalleDocumento2.a_bln_noSeleccionable = True
@@ -338,7 +338,7 @@ Namespace samm_web
         Public Sub s_duracion(ByRef p_dtt_reporte As DataTable)
             Dim dtt_dur As DataTable
             For Each dtr_trab As DataRow In p_dtt_reporte.Rows
-                dtt_dur = ort_programacion.f_dttort_programaciones("id_tipoProgramacion=" & 6 & " and id_reporteTecnico =  " & dtr_trab("reporteTecnico ") & ") group by duracion --", "", "sum (duracion) as duracion", "")
+                dtt_dur = ort_programacion.f_dttort_programaciones("id_tipoProgramacion=" & 6 & " and id_reporteTecnico =  " & dtr_trab("reporteTecnico ") & ") group by id_reporteTecnico --", "", "sum (duracion) as duracion", "")
                 If dtt_dur.Rows.Count > 0 Then
                     dtr_trab("ort_programacion_duracion") = dtt_dur.Rows(0).Item("duracion").ToString
                 Else
