@@ -139,7 +139,7 @@ Partial Public Class forms_equ_hojavida
         Dim dat_fechaCreacion As Date
         Dim dtt_listaDocumentos As DataTable
         l_dtt_informacion.Columns.Add("documento")
-        l_dtt_informacion.Columns.Add("fecha")
+        l_dtt_informacion.Columns.Add("fecha", GetType(Date))
         l_dtt_informacion.Columns.Add("archivo")
         dtt_listaDocumentos = New DataTable
 
@@ -216,8 +216,7 @@ Partial Public Class forms_equ_hojavida
                     End If
                 Next
         End Select
-        ' Columns added without a type hold text, so "fecha" sorts by its text in the current
-        ' culture's format, not by date.
+        ' The "fecha" column is typed as a date, so it sorts chronologically.
         l_dtt_informacion.DefaultView.Sort = "fecha ASC"
         ' ToTable copies the rows in sorted order.
         l_dtt_informacion = l_dtt_informacion.DefaultView.ToTable
