@@ -10,7 +10,7 @@ Partial Class forms_equ_hojavida
     Private Property a_str_id_parametro As String
         Get
             If String.IsNullOrEmpty(a_str_id_parametroValor) Then
-                Return a_str_id_parametroValor
+                Return "NULL"
             End If
             Dim a_lng_id As Long
             If Long.TryParse(a_str_id_parametroValor.Trim(), NumberStyles.Integer, CultureInfo.InvariantCulture, a_lng_id) Then
