@@ -146,7 +146,7 @@ Public Class forms_equ_horometros
                 Dim lftxt_caracteres As AjaxControlToolkit.FilteredTextBoxExtender = p_fila.FindControl("ftb_" & dia)
                 ' The filtered box accepts the current culture's decimal separator, which matches
                 ' the CDbl conversion on save.
-                lftxt_caracteres.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+                lftxt_caracteres.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
                 If lftxt_caracteres.ValidChars = "," Then
                     ltxt_dia.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id);"
                 End If
@@ -213,12 +213,13 @@ Public Class forms_equ_horometros
                 If lcol_metadata.ColumnName <> "id" Then
                     'No deja escribir dentro del rowgroup porque se pierden los datos leidos
                     Dim ltxt_dia As TextBox = rowGroup.FindControl("txt_" & lcol_metadata.ColumnName)
-                    If ltxt_dia.Text <> "" Then
-                        ' CDbl uses the current culture, so the separator typed must match it.
-                        lrow(lcol_metadata.ColumnName) = CDbl(ltxt_dia.Text)
+                    Dim ldbl_valor As Double
+                    If ltxt_dia.Text <> "" AndAlso Double.TryParse(ltxt_dia.Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, ldbl_valor) Then
+                        ' The conversion uses the current culture, so the separator typed must match it.
+                        lrow(lcol_metadata.ColumnName) = ldbl_valor
                     Else
-                        ' -1 marks an empty day. f_str_actualizarEquipo only saves values greater
-                        ' than -1, so empty days are skipped.
+                        ' -1 marks an empty or unreadable day. f_str_actualizarEquipo only saves values greater
+                        ' than -1, so such days are skipped.
                         lrow(lcol_metadata.ColumnName) = -1
                     End If
                 End If
