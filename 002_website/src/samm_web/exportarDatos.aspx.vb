@@ -86,6 +86,8 @@ Partial Class forms_general_exportarDatos
 
         End If
 
+        If m_dtt_tabla Is Nothing Then Exit Sub
+
         If f_str_rolActual() <> 1 Then
             'Si existen las columnas, se remueven desde el código. Se usan desde el combo de columnas para ordenar la informacion
             'y las columnas se deben poder exportar también a Excel.
@@ -131,7 +133,7 @@ Partial Class forms_general_exportarDatos
         Dim m_dtt_auditoriaTodos As DataTable = Nothing
         Dim m_str_desc As String = ""
 
-        If Request.QueryString("desc") Is Nothing AndAlso Request.QueryString("au") <> "desc" Then
+        If Request.QueryString("desc") IsNot Nothing AndAlso Request.QueryString("au") <> "desc" Then
             m_str_desc = Request.QueryString("desc")
         End If
 
@@ -328,6 +330,7 @@ Partial Class forms_general_exportarDatos
             Dim m_int_cliente As Integer = f_int_clienteAutenticado()
 
             If m_str_filtro <> "" Then
+                m_str_filtro = "(" & m_str_filtro & ")"
                 m_str_and = " and "
             End If
 
@@ -340,6 +343,7 @@ Partial Class forms_general_exportarDatos
                 Dim m_str_locaciones As String = Perfil.f_str_sucursalAutenticado(f_int_usuarioActual(), f_str_empresaActual())
                 If m_str_locaciones <> "" Then
                     m_str_filtro += m_str_and + m_str_locaciones
+                    m_str_and = " and "
                 End If
 
                 m_str_filtro += m_str_and & "(equ_equipo_id_tercero=" & m_int_cliente & " or doc_documento_cotizacion_id_tercero_cliente=" & m_int_cliente & ")"
@@ -349,6 +353,7 @@ Partial Class forms_general_exportarDatos
                 Dim m_str_locaciones As String = Perfil.f_str_sucursalAutenticado(f_int_usuarioActual(), f_str_empresaActual())
                 If m_str_locaciones <> "" Then
                     m_str_filtro += m_str_and + m_str_locaciones
+                    m_str_and = " and "
                 End If
 
                 m_str_filtro += m_str_and & "(equ_equipo_id_tercero=" & m_int_cliente & " or doc_documento_entrada_id_tercero_cliente=" & m_int_cliente & ")"
@@ -363,6 +368,7 @@ Partial Class forms_general_exportarDatos
                 Dim m_str_locaciones As String = Perfil.f_str_sucursalAutenticado(f_int_usuarioActual(), f_str_empresaActual())
                 If m_str_locaciones <> "" Then
                     m_str_filtro += m_str_and + m_str_locaciones
+                    m_str_and = " and "
                 End If
 
                 m_str_filtro += m_str_and & "(equ_equipo_id_tercero=" & m_int_cliente & " or doc_documento_ot_id_tercero_cliente=" & m_int_cliente & ")"
@@ -374,6 +380,7 @@ Partial Class forms_general_exportarDatos
                 Dim m_str_locaciones As String = Perfil.f_str_sucursalAutenticado(f_int_usuarioActual(), f_str_empresaActual())
                 If m_str_locaciones <> "" Then
                     m_str_filtro += m_str_and + m_str_locaciones
+                    m_str_and = " and "
                 End If
                 m_str_filtro += m_str_and & "(doc_documento_requisicion_id_tercero_cliente=" & m_int_cliente & ")"
 
@@ -386,6 +393,7 @@ Partial Class forms_general_exportarDatos
                 Dim m_str_locaciones As String = Perfil.f_str_sucursalAutenticado(f_int_usuarioActual(), f_str_empresaActual())
                 If m_str_locaciones <> "" Then
                     m_str_filtro += m_str_and + m_str_locaciones
+                    m_str_and = " and "
                 End If
                 m_str_filtro += m_str_and & "(doc_documento_salida_id_tercero_cliente=" & m_int_cliente & ")"
 
@@ -397,6 +405,7 @@ Partial Class forms_general_exportarDatos
                 Dim m_str_locaciones As String = Perfil.f_str_sucursalAutenticado(f_int_usuarioActual(), f_str_empresaActual())
                 If m_str_locaciones <> "" Then
                     m_str_filtro += m_str_and + m_str_locaciones
+                    m_str_and = " and "
                 End If
                 m_str_filtro += m_str_and & "(equ_equipo_id_tercero=" & m_int_cliente & " or doc_documento_solicitud_id_tercero_cliente=" & m_int_cliente & ")"
 
@@ -415,6 +424,7 @@ Partial Class forms_general_exportarDatos
             Dim m_int_proveedor As Integer = f_int_proveedorAutenticado()
 
             If m_str_filtro <> "" Then
+                m_str_filtro = "(" & m_str_filtro & ")"
                 m_str_and = " and "
             End If
 
@@ -431,15 +441,15 @@ Partial Class forms_general_exportarDatos
             End If
 
             If m_str_tabla = "doc_documento_ordencompra" Then
-                m_str_filtro = "doc_documento_ordencompra_id_tercero_proveedor=" & m_int_proveedor
+                m_str_filtro += m_str_and & "doc_documento_ordencompra_id_tercero_proveedor=" & m_int_proveedor
             End If
 
             If m_str_tabla = "doc_documento_requisicion" Then
-                m_str_filtro = "doc_documento_requisicion_id_tercero_proveedor=" & m_int_proveedor
+                m_str_filtro += m_str_and & "doc_documento_requisicion_id_tercero_proveedor=" & m_int_proveedor
             End If
 
             If m_str_tabla = "doc_documento_salida" Then
-                m_str_filtro = "doc_documento_salida_id_tercero_proveedor=" & m_int_proveedor
+                m_str_filtro += m_str_and & "doc_documento_salida_id_tercero_proveedor=" & m_int_proveedor
             End If
 
             If m_str_tabla = "doc_documento_solicitud" Then
