@@ -266,6 +266,9 @@ Public Class forms_general_frm_nuevo
                                 If dt_archivos.Rows.Count > 0 Then
                                     m_dat_doc = m_dat_documento.NewRow
                                     Dim m_str_archivos As String = ""
+                                    For Each m_dr_archivo As DataRow In dt_archivos.Rows
+                                        m_str_archivos &= m_dr_archivo("archivo").ToString & "<br/>"
+                                    Next
                                     m_dat_doc("documento") = m_dr_cxc("numero")
                                     m_dat_doc("tipo") = m_dr_cxc("contrato")
                                     m_dat_doc("archivo_doc") = m_str_archivos
