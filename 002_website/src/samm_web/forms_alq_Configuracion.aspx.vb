@@ -217,7 +217,7 @@ Partial Class forms_alq_Configuracion
             s_consultarEquipos()
         End If
         If e.CommandName = "renovar" Then
-            s_verPopup(p_str_parametro:=e.CommandArgument, p_str_control:="alq/pop_renovardetalle.ascx", p_str_titulo:=f_str_textoDesdeArchivoRecurso("res_etiquetas_alq", "retomares") & " " & New equ_equipo(CInt(e.CommandArgument)).a_str_equipo)
+            s_verPopup(p_str_parametro:=e.CommandArgument, p_str_control:="alq/pop_renovardetalle.ascx", p_str_titulo:=f_str_textoDesdeArchivoRecurso("res_etiquetas_alq", "retomares") & " " & a_dtt_Equipos.Select("id_detallealquiler=" & CInt(e.CommandArgument))(0)("equipo").ToString)
         End If
 
         If e.CommandName = "verliquidacion" Then
@@ -527,7 +527,7 @@ Partial Class forms_alq_Configuracion
     Protected Sub btn_aceptarRepuesto_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btn_aceptarRepuesto.Click
         lbl_mensajeRes.Text = ""
         If bus_repuesto.ValorSeleccionado IsNot Nothing Then
-            Dim t_str_repuestos As String() = bus_repuesto.ValorSeleccionado.Split(",")
+            Dim t_str_repuestos As String() = bus_repuesto.ValorSeleccionado.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
             For Each t_str_repuesto In t_str_repuestos
                 If f_bol_esnumero(drp_sucursalRepuesto.SelectedValue) AndAlso CInt(drp_sucursalRepuesto.SelectedValue) > 0 Then
                     lbl_mensajeRes.Text = t_obj_alquiler.f_str_reservarRepuestos(a_int_id_doc_alquiler, CInt(t_str_repuesto), fechadespachoR.FechaSeleccionada, fechadevolucionR.FechaSeleccionada, CInt(drp_sucursalRepuesto.SelectedValue), IIf(txt_cantidad.Text = "", 0, txt_cantidad.Text), web.f_int_usuarioActual, web.f_str_empresaActual)
@@ -721,12 +721,12 @@ Partial Class forms_alq_Configuracion
             t_imb_eliminar.Visible = t_imb_eliminar.Visible And t_bol_eliminar
             t_chk_habilitar.Visible = t_imb_eliminar.Visible And t_bol_eliminar
 
-            CType(e.Row.FindControl("txt_elemento"), TextBox).CssClass = IIf(CType(e.Row.DataItem, DataRowView).DataView.Table.Rows(e.Row.DataItemIndex)("estado") = enu_estadosAlquiler.cerrado.ToString, "lbl_textoInformacion", "lbl")
-            CType(e.Row.FindControl("txt_identificacion"), TextBox).CssClass = IIf(CType(e.Row.DataItem, DataRowView).DataView.Table.Rows(e.Row.DataItemIndex)("estado") = enu_estadosAlquiler.cerrado.ToString, "lbl_textoInformacion", "lbl")
+            CType(e.Row.FindControl("txt_elemento"), TextBox).CssClass = IIf(CType(e.Row.DataItem, DataRowView)("estado") = enu_estadosAlquiler.cerrado.ToString, "lbl_textoInformacion", "lbl")
+            CType(e.Row.FindControl("txt_identificacion"), TextBox).CssClass = IIf(CType(e.Row.DataItem, DataRowView)("estado") = enu_estadosAlquiler.cerrado.ToString, "lbl_textoInformacion", "lbl")
 
             Dim t_lbl_existencia As Label = CType(e.Row.FindControl("lbl_cantidadalq"), Label)
             t_lbl_existencia.Attributes("onblur") = "javascript:ocultar_bocadillo();"
-            t_lbl_existencia.Attributes("onclick") = fp_str_existenciasJavascript(CInt(CType(e.Row.DataItem, DataRowView).DataView.Table.Rows(e.Row.DataItemIndex)("id_catalogo")))
+            t_lbl_existencia.Attributes("onclick") = fp_str_existenciasJavascript(CInt(CType(e.Row.DataItem, DataRowView)("id_catalogo")))
 
         End If
     End Sub
@@ -826,7 +826,7 @@ Partial Class forms_alq_Configuracion
 
         For Each t_drw_dt As DataRow In t_dtt_catalogo_bodegas.Rows
             t_str_html = t_str_html & "<tr class=gri_item>"
-            t_str_html = t_str_html & "<td>" & t_drw_dt("bodega") & "</td>" _
+            t_str_html = t_str_html & "<td>" & System.Web.HttpUtility.JavaScriptStringEncode(System.Web.HttpUtility.HtmlEncode(t_drw_dt("bodega").ToString)) & "</td>" _
                 & "<td>" & t_drw_dt("existencia") & "</td>" _
                 & "<td>" & t_drw_dt("disponible") & "</td>" _
                 & "<td>" & t_drw_dt("reservado") & "</td>" _
