@@ -53,7 +53,7 @@ Partial Class forms_alq_devolverEquipos
 
             tb_devolver.a_str_tabActivo = "equ"
         End If
-        If str_activarDev <> "" Then
+        If Not IsPostBack AndAlso str_activarDev <> "" Then
             chb_ejecutarAlquiler.Checked = CBool(str_activarDev)
             chb_ejecutarMovimiento.Checked = CBool(str_activarDev)
 
@@ -407,7 +407,7 @@ Partial Class forms_alq_devolverEquipos
             For Each dtr_Dato As DataRow In p_dtt.Rows
                 dtt_equipo = doc_documento_ot.f_dttdoc_documento_otes(" doc_documento_ot_id_estadotipodocumento   in (select id from doc_estadotipodocumento where estadotipodocumento_codigo not in ('CAN','CER') and id_tipodocumento=" & enu_tipoDocumento.OT & ") and [doc_documento_ot_id_documento]=" & p_alquiler.a_int_id & " and " & _
                                                        " id not in ( select id_documento from equ_trazabilidad where active=1 and [id_documento.alquiler]=" & p_alquiler.a_int_id & "  and id_equipo=" & dtr_Dato.Item("id_equipo") & ") and id_equipo=" & dtr_Dato.Item("id_equipo"), " id desc ", "", p_str_eid)
-                If dtt_equipo.Rows.Count > 1 Then
+                If dtt_equipo.Rows.Count > 0 Then
                     dtr_Dato.Item("ot") = dtt_equipo.Rows(0).Item("id")
                 Else
 
@@ -597,12 +597,12 @@ Partial Class forms_alq_devolverEquipos
                     str_error = str_error & .f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
                 End With
                 detalleAlquiler.a_dat_fechaDevolucion_ff = CDate(dtr_Datos.Item("fechaDev"))
-                detalleAlquiler.f_strActualizar(Nothing)
+                str_error = str_error & detalleAlquiler.f_strActualizar(Nothing)
             Next
         End If
 
         Dim doc_entrada As doc_documento
-        If chb_ejecutarMovimiento.Checked AndAlso dtt_etdconcerrado.Rows.Count > 0 Then
+        If str_error = "" AndAlso chb_ejecutarMovimiento.Checked AndAlso dtt_etdconcerrado.Rows.Count > 0 Then
             doc_entrada = New doc_documento(entr.a_int_id, f_int_usuarioActual)
             str_error = New Documento().f_str_cambiarEstadoDocumento(doc_entrada, Documento.f_int_estadoDocumento(enu_estadoEmov.Cerrado, enu_tipoDocumento.InventarioEntrada, f_str_empresaActual), f_str_empresaActual("doc_documento"), f_str_licencia(True), f_int_usuarioActual, f_str_empresaActual("gen_config"), f_str_empresaActual("doc_estadoTipoDocumento"), False, "", CDate(p_dtt.Rows(0).Item("fechaDev")), True, Nothing, Nothing, Nothing, True, "", True)
         End If
