@@ -40,7 +40,7 @@ Partial Class forms_doc_firmarReportes
         lnk_Actual.CommandArgument = p_str_comando
         lnk_Actual.OnClientClick = "return false;"
         If Not IsPostBack Then
-            lnk_Actual.Enabled = p_str_comando <> "buscarDocumentos"
+            lnk_Actual.Enabled = p_str_comando <> "confirmarCambios"
         Else
             lnk_Actual.Enabled = True
         End If
@@ -60,7 +60,7 @@ Partial Class forms_doc_firmarReportes
 
             Case "fir"
 
-                tabs.a_str_tabActivo = "busFirmarReportes"
+                tabs.a_str_tabActivo = "confirmarCambios"
                 mvw_modulos.ActiveViewIndex = 1
 
         End Select
