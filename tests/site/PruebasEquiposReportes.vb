@@ -860,6 +860,37 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' Pestaña de overhauls del equipo: sin elegir reiniciar ni reparación mayor aceptar pide diligenciar y no guarda; con
+        ''' solo reiniciar elegido (reparación y proyección sin elegir) guarda el overhaul y el ciclo nuevo.
+        ''' </summary>
+        <Fact>
+        Public Sub Equipo_OverhaulSoloConReiniciar_GuardaElCiclo()
+            s_normalizarPadres()
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloOvh"), "id_tipoCatalogo", 1, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo overhaul", "manejaHorometro", 1)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoOvh"), "horometroActual", 100, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Dim l_str_ruta As String = "/forms/equ/equ_equipo.aspx?id=" & l_int_equipo
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_overhallsEquipo)&#39;")
+                Assert.True(l_obj_m.Success, "sin la pestaña de overhauls")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", l_obj_m.Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                Dim l_str_aceptar As String = f_str_nombreControl(l_str_html, "$btiAceptar")
+                Dim l_dic As New Dictionary(Of String, String) From {{f_str_nombreControl(l_str_html, "$txtNuevoHorometro"), "500"}, {f_str_nombreControl(l_str_html, "$txtHorometroInicial"), "0"},
+                    {f_str_nombreControl(l_str_html, "fecFecha$txt_fecha"), Today.AddDays(-1).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)}, {l_str_aceptar & ".x", "2"}, {l_str_aceptar & ".y", "2"}}
+                Dim l_str_reiniciar As String = l_str_aceptar.Replace("btiAceptar", "rbl_reiniciar")
+                Dim l_str_respuesta As String = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_respuesta, ClienteSitio.f_str_textoRecurso("res_mensajes", "debeDiligenciar")), l_obj.a_str_urlFinal)
+                Assert.Equal(0, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_cicloHorometro WHERE id_equipo = @p0", l_int_equipo)))
+                l_dic(l_str_reiniciar) = "1"
+                l_str_respuesta = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_respuesta, ClienteSitio.f_str_textoRecurso("res_mensajes", "actualizacionSatisfactoria")), l_obj.a_str_urlFinal)
+            End Using
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_cicloHorometro WHERE id_equipo = @p0 AND reiniciarHorometro = 1 AND reparacionMayor = 0", l_int_equipo)))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM equ_overhall WHERE id_equipo = @p0", l_int_equipo)))
+        End Sub
+
+        ''' <summary>
         ''' H4: en equipos, con el equipo elegido, el enlace del estado (lkb_estadoEquipo, que se arma en la información del
         ''' equipo) abre la ventana de cambio de estado; al elegir otro estado y aceptar, el equipo queda en ese estado y su
         ''' traza registra el cambio.
