@@ -357,6 +357,11 @@ Namespace sitio_pruebas.maestros
                     New Dictionary(Of String, String) From {{l_str_popup & "txt_clave", "clave-equivocada"}})
 
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "contraseñaIncorrecta")))
+                ' otra clave equivocada muestra el aviso una sola vez, no repetido tras el anterior
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_popup & "bti_aceptar",
+                    New Dictionary(Of String, String) From {{l_str_popup & "txt_clave", "otra-equivocada"}})
+                Dim l_str_aviso As String = ClienteSitio.f_str_textoRecurso("res_mensajes", "contraseñaIncorrecta")
+                Assert.Equal(1, Regex.Matches(l_str_html, Regex.Escape(l_str_aviso) & "|" & Regex.Escape(WebUtility.HtmlEncode(l_str_aviso))).Count)
                 Assert.Equal(l_str_antes, CStr(f_obj_sql(l_str_sql)))
             End Using
         End Sub
