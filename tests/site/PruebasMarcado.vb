@@ -43,6 +43,9 @@ Namespace sitio_pruebas.marcado
             Dim l_int_subtipoHijo As Integer = f_int_subtipo(REQUISICION, 0, l_int_estado)
             f_obj_consultar("insert into doc_flujodocumento (id, eid, active, flujoDocumento, id_subtipoDocumento_origen, id_estadoTipoDocumento_origen, id_subtipoDocumento_destino)" &
                             " select coalesce(max(id), 0) + 1, '01', 1, 'prueba asociar', @o, @e, @d from doc_flujodocumento", "@o", l_int_subtipoPadre, "@e", l_int_estado, "@d", l_int_subtipoHijo)
+            ' el flujo también admite el subtipo del hijo como padre del otro
+            f_obj_consultar("insert into doc_flujodocumento (id, eid, active, flujoDocumento, id_subtipoDocumento_origen, id_estadoTipoDocumento_origen, id_subtipoDocumento_destino)" &
+                            " select coalesce(max(id), 0) + 1, '01', 1, 'prueba asociar', @o, @e, @d from doc_flujodocumento", "@o", l_int_subtipoHijo, "@e", l_int_estado, "@d", l_int_subtipoPadre)
             Using l_obj As New ClienteSitio()
                 l_obj.f_str_crearTicket()
                 f_str_crearDocumento(l_obj, "doc_documento_requisicion", l_int_subtipoPadre, New Dictionary(Of String, String))
@@ -65,6 +68,17 @@ Namespace sitio_pruebas.marcado
                 f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_boton(l_obj_padre.Groups(1).Value.Replace("$bus_padre$", "$bti_aceptar")))
 
                 Assert.Equal(l_int_padre, f_int_consultar("select id_documento from doc_documento where id = @d", "@d", l_int_hijo))
+
+                ' Asociar(+) del padre ya no ofrece a su hijo como padre (el vínculo sería circular)
+                l_str_ruta = "/forms/doc/doc_documento_requisicion.aspx?id=" & l_int_padre
+                l_str_html = l_obj.f_str_get(l_str_ruta)
+                l_obj_enlace = Regex.Match(WebUtility.HtmlDecode(l_str_html), "__doPostBack\('([^']*lkb_asociar)','" & l_int_padre & "\|0'\)")
+                Assert.True(l_obj_enlace.Success, "sin el enlace Asociar(+) del padre")
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", l_obj_enlace.Groups(1).Value}, {"__EVENTARGUMENT", l_int_padre & "|0"}})
+                Dim l_obj_lista As Match = Regex.Match(l_str_html, "name=""[^""]*\$bus_padre\$drpListado""[^>]*>(.*?)</select>", RegexOptions.Singleline)
+                Assert.True(l_obj_lista.Success, "sin la lista del documento padre")
+                Assert.DoesNotMatch("<option[^>]*value=""" & l_int_hijo & """", l_obj_lista.Groups(1).Value)
             End Using
         End Sub
 
