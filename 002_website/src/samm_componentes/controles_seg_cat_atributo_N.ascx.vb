@@ -170,14 +170,14 @@ Public Class controles_seg_cat_atributo_N
             rbl_esVariable.ClientID + "_0').checked, document.getElementById('" +
             txt_ValorMaximo.ClientID + "'));"
         Else
-            rbl_esVariable.Attributes("onclick") = "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" +
+            rbl_esVariable.Attributes("onclick") = "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" +
             lbl_valorMinimo.ClientID + "'));"
-            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" +
+            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" +
              txt_valorMinimo.ClientID + "'));"
 
-            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" +
+            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" +
             lbl_ValorMaximo.ClientID + "'));"
-            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" +
+            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" +
             txt_ValorMaximo.ClientID + "'));"
         End If
 

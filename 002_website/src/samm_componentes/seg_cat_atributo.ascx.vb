@@ -66,10 +66,10 @@ Partial Class controles_seg_cat_atributo
         lbl_resaltado.Text = Resources.res_metadata.cat_atributo_resaltado
         lbl_valorMinimo.Text = Resources.res_metadata.cat_atributo_valorminimo
         ftb_valorMinimo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator + "-"
-        If ftb_valorMinimo.ValidChars = "," Then txt_valorMinimo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id, true);"
+        If ftb_valorMinimo.ValidChars = ",-" Then txt_valorMinimo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id, true);"
         lbl_ValorMaximo.Text = Resources.res_metadata.cat_atributo_valormaximo
         ftb_ValorMaximo.ValidChars = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator + "-"
-        If ftb_ValorMaximo.ValidChars = "," Then txt_ValorMaximo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id, true);"
+        If ftb_ValorMaximo.ValidChars = ",-" Then txt_ValorMaximo.Attributes("onkeypress") = "javascript:pulsaNumero(event,this.id, true);"
         lbl_id_seccionAtributo.Text = Resources.res_metadata.cat_atributo_id_seccionatributo
         lbl_id_tipoAtributo.Text = Resources.res_metadata.cat_atributo_id_tipoatributo
         lbl_id_unidad.Text = Resources.res_metadata.cat_atributo_id_unidad
@@ -185,10 +185,10 @@ Partial Class controles_seg_cat_atributo
             rbl_esVariable.Attributes("onclick") += "javascript:esconderSegunEsVariableAtributo(document.getElementById('" + rbl_esVariable.ClientID + "_0').checked, " + "document.getElementById('" + lbl_ValorMaximo.ClientID + "'));"
             rbl_esVariable.Attributes("onclick") += "javascript:esconderSegunEsVariableAtributo(document.getElementById('" + rbl_esVariable.ClientID + "_0').checked, " + "document.getElementById('" + txt_ValorMaximo.ClientID + "'));"
         Else
-            rbl_esVariable.Attributes("onclick") = "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" + lbl_valorMinimo.ClientID + "'));"
-            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" + txt_valorMinimo.ClientID + "'));"
-            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" + lbl_ValorMaximo.ClientID + "'));"
-            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('document.getElementById('" + txt_ValorMaximo.ClientID + "'));"
+            rbl_esVariable.Attributes("onclick") = "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" + lbl_valorMinimo.ClientID + "'));"
+            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" + txt_valorMinimo.ClientID + "'));"
+            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" + lbl_ValorMaximo.ClientID + "'));"
+            rbl_esVariable.Attributes("onclick") += "javascript:noEsconderBuscarEsVariableAtributo(document.getElementById('" + txt_ValorMaximo.ClientID + "'));"
         End If
     End Sub
 
@@ -377,10 +377,10 @@ Partial Class controles_seg_cat_atributo
                 ' Options are copied from the source record only for attribute type ids 4, 9 and
                 ' 10. Intermediate-table rows are copied for every type.
                 If dat_metadata.a_int_id_tipoAtributo = 4 Or dat_metadata.a_int_id_tipoAtributo = 9 Or dat_metadata.a_int_id_tipoAtributo = 10 Then
-                    equ_opcionAtributo.f_str_duplicarOpcionesAtributoXAtributo(a_int_idRegistroDuplicar, dat_metadata.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("equ_opcionAtributo"))
+                    str_error += equ_opcionAtributo.f_str_duplicarOpcionesAtributoXAtributo(a_int_idRegistroDuplicar, dat_metadata.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("equ_opcionAtributo"))
                 End If
 
-                Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_atributo", a_int_idRegistroDuplicar, dat_metadata.a_int_id,
+                str_error += Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_atributo", a_int_idRegistroDuplicar, dat_metadata.a_int_id,
                                                                web.f_int_usuarioActual(), web.f_str_empresaActual("cat_atributo"), web.f_str_licencia(True))
             End If
 

@@ -41,5 +41,10 @@ function esconderSegunEsVariableAtributo(esVariable, elemento) {
     if (elemento) elemento.style.display = esVariable ? '' : 'none';
 }
 
+// En búsqueda o consulta el atributo no esconde nada: el elemento (etiqueta o caja del valor mínimo o máximo) queda a la vista.
+function noEsconderBuscarEsVariableAtributo(elemento) {
+    if (elemento) elemento.style.display = '';
+}
+
 // Aviso de carga que pide ASP.NET AJAX a los scripts que trae un postback parcial.
 if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }
