@@ -150,7 +150,7 @@ Partial Class controles_seg_cat_dimension
         If a_int_idRegistroSeleccionado = 0 Then
             vl_strMsgError = objCat_dimension.f_strInsertar(f_str_licencia(True), f_str_empresaActual(), Nothing)
             If vl_strMsgError = "" AndAlso (a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicarNuevo) Then
-                samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_dimension", a_int_idRegistroDuplicar, objCat_dimension.a_int_id, f_int_usuarioActual, f_str_empresaActual("cat_dimension"), f_str_licencia(True))
+                vl_strMsgError = samm_logica.Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_dimension", a_int_idRegistroDuplicar, objCat_dimension.a_int_id, f_int_usuarioActual, f_str_empresaActual("cat_dimension"), f_str_licencia(True))
             End If
         Else
             vl_strMsgError = objCat_dimension.f_strActualizar(Nothing)

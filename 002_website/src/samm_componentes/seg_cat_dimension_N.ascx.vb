@@ -190,7 +190,7 @@ Partial Public Class controles_seg_cat_dimension_N
         If a_int_idRegistroSeleccionado = 0 Then
             l_str_resultado = l_obj_seg_cat_dimension.f_strInsertar(web.f_str_licencia(True), web.f_str_empresaActual(), Nothing)
             If l_str_resultado = "" AndAlso Me.a_enu_estadoFormulario = enu_estadoFormulario.Duplicando Then
-                Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_dimension",
+                l_str_resultado = Aplicacion.f_str_duplicarRegistroEnIntermedias("cat_dimension",
                                                                a_int_idRegistroDuplicar,
                                                                l_obj_seg_cat_dimension.a_int_id,
                                                                web.f_int_usuarioActual,
