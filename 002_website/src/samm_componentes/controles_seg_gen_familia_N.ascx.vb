@@ -244,9 +244,10 @@ Partial Class controles_seg_gen_familia_N
     Private Sub s_controlesEdicion()
         If a_int_idRegistroSeleccionado > 0 Then
 
-            ' Excludes the record itself from the parent list, so a family cannot be chosen as its
-            ' own parent.
-            Me.bus_familia.a_str_filtroTemporal = "id<>" & a_int_idRegistroSeleccionado
+            ' Excludes the record itself and its descendants from the parent list, so a family cannot choose
+            ' itself or one of its descendants as its parent.
+            Dim str_idDescendientes As String = controles_seg_gen_familia.hijas(a_int_idRegistroSeleccionado.ToString())
+            Me.bus_familia.a_str_filtroTemporal = "id<>" & a_int_idRegistroSeleccionado & If(str_idDescendientes <> "", " and id not in (" & str_idDescendientes & ")", "")
             Me.bus_familia.s_enlazar()
         End If
     End Sub

@@ -72,7 +72,7 @@ Partial Class controles_seg_gen_familia
     ''' Returns the comma-separated ids of every descendant of the given family, depth first, or ""
     ''' when it has no children. The recursion ends only at families with no children.
     ''' </summary>
-    Function hijas(filtro As String) As String
+    Shared Function hijas(filtro As String) As String
         Dim tbl_lsHijas As New List(Of String)
         Dim dt = capadatos.samm_datos.gen_familia.f_dttgen_familias("id_familia = " & filtro, "", "id, familia, familia_codigo, id_familia, gen_familia_padre_familia_codigo", IIf(samm_logica.Aplicacion.f_bol_tablaMultiempresa("gen_familia"), web.f_str_empresaActual, ""))
         For Each dr As DataRow In dt.Rows
@@ -345,9 +345,10 @@ Partial Class controles_seg_gen_familia
         txt_familia_codigo.ValidationGroup = "form"
         rfv_familia_codigo.Enabled = False
         If a_int_idRegistroSeleccionado > 0 Then
-            ' Leaving the record's own id out of the picker stops a family from choosing itself as
-            ' its parent.
-            bus_familia.a_str_filtroTemporal = "id<>" & a_int_idRegistroSeleccionado
+            ' Leaving the record's own id and its descendants' ids out of the picker stops a family
+            ' from choosing itself or one of its descendants as its parent.
+            Dim str_idDescendientes As String = hijas(a_int_idRegistroSeleccionado.ToString())
+            bus_familia.a_str_filtroTemporal = "id<>" & a_int_idRegistroSeleccionado & If(str_idDescendientes <> "", " and id not in (" & str_idDescendientes & ")", "")
             bus_familia.s_enlazar()
         End If
     End Sub
