@@ -668,6 +668,51 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 60: en una lista de precios nueva, la ayuda de campos marcada y desmarcada deja el filtro de teclas numéricas del
+        ' descuento (lo cambiaba por el que solo oculta la ayuda, y un descuento con letras rompía el guardar).
+        <Fact>
+        Public Sub ListaPrecio_AyudaDeCampos_ConservaElFiltroNumericoDelDescuento()
+            Const RUTA As String = "/forms/cat/cat_listaPrecio.aspx"
+            Const FORM As String = "ctl00$cph_general$cat_listaPrecio$"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                For Each l_str_marca As String In {"on", ""}
+                    Dim l_dic As New Dictionary(Of String, String) From {{"__EVENTTARGET", FORM & "chb_ayudaCampo"}, {"__EVENTARGUMENT", ""}}
+                    If l_str_marca <> "" Then l_dic(FORM & "chb_ayudaCampo") = l_str_marca
+                    l_str_html = l_obj.f_str_post(RUTA, l_str_html, l_dic)
+                    Assert.Matches("<input[^>]*name=""" & Regex.Escape(FORM & "txt_porcentajeDescuento") & """[^>]*onkeypress=""[^""]*return pulsaNumero\(", l_str_html)
+                Next
+            End Using
+        End Sub
+
+        ' Issue 60: la familia abierta para editar ofrece como padre otras familias raíz pero no a sus descendientes (hija y nieta),
+        ' tampoco en la grilla de la lupa: elegir una cerraba un ciclo y la recursión de hijas no terminaba.
+        <Fact>
+        Public Sub Familia_Editar_NoOfreceSusDescendientesComoPadre()
+            Const RUTA As String = "/forms/gen/gen_familia.aspx?id="
+            Dim l_str_padre As String = FormularioSitio.f_str_unico("FD")
+            For Each l_str_raiz As String In {l_str_padre, "O" & l_str_padre.Substring(1), "Q" & l_str_padre.Substring(1)}
+                ClienteSitio.f_obj_escalar("insert into gen_familia (eid, uid, active, familia, familia_codigo, id_familia) values ('01', '', 1, @v, @v, 0)", "@v", l_str_raiz)
+            Next
+            For Each l_str_familia As String In {l_str_padre, l_str_padre & "H"}
+                ClienteSitio.f_obj_escalar("insert into gen_familia (eid, uid, active, familia, familia_codigo, id_familia) select '01', '', 1, concat(familia, 'H'), concat(familia_codigo, '-H'), id from gen_familia where familia = @v", "@v", l_str_familia)
+            Next
+            Dim l_str_id As String = CStr(ClienteSitio.f_obj_escalar("select id from gen_familia where familia = @v", "@v", l_str_padre))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                ' la lista del padre y la grilla de su búsqueda (lupa)
+                Dim l_str_html As String = l_obj.f_str_get(RUTA & l_str_id)
+                Dim l_strV_listas As String() = {Regex.Match(l_str_html, "<select[^>]*bus_familia\$drpListado""[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value, ""}
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA & l_str_id, l_str_html, "ctl00$cph_general$gen_familia$bus_familia$imb_buscar")
+                l_strV_listas(1) = Regex.Match(l_str_html, "id=""[^""]*bus_familia_grilla_grvLista""(.*?)</table>", RegexOptions.Singleline).Groups(1).Value
+                For Each l_str_lista As String In l_strV_listas
+                    Assert.Contains(">O" & l_str_padre.Substring(1) & "<", l_str_lista)
+                    Assert.DoesNotContain(l_str_padre, l_str_lista)
+                Next
+            End Using
+        End Sub
+
         Private Const TERCERO As String = "/forms/ter/ter_tercero.aspx"
         Private Const FORM_TERCERO As String = "ctl00$cph_general$ter_tercero$"
 
