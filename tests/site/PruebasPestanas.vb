@@ -101,6 +101,25 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 60: la pestaña Categorías de un reporte con todas sus categorías desmarcadas y Aceptar inactiva las asignaciones del
+        ' reporte (quedaban todas activas).
+        <Fact>
+        Public Sub PestanaCategorias_NingunaMarcada_InactivaLasDelReporte()
+            Dim l_str As String = FormularioSitio.f_str_unico("Cat ")
+            Dim l_int_reporte As Integer = f_int_crearFila("rep_reporte", "reporte", l_str)
+            f_obj_sql("insert into rep_categoria (eid, uid, active, categoria, id_categoria) values ('01', '', 1, @c, 0);" &
+                      " insert into rep_reporte_categoria (eid, uid, active, id_categoria, id_reporte, reporte_categoria) values ('01', '', 1, last_insert_id(), @r, '')", "@c", l_str, "@r", CStr(l_int_reporte))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/rep/rep_reporte.aspx?id=" & l_int_reporte
+                Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_categorias")
+                Assert.Matches("<input[^>]*trv_categorias[^>]*checked=""checked""", l_str_html)
+                l_str_html = Regex.Replace(l_str_html, "(<input[^>]*trv_categorias[^>]*) checked=""checked""", "$1")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_categorias$btn_aceptar")
+            End Using
+            Assert.Equal("0", CStr(f_obj_sql("select count(*) from rep_reporte_categoria where active = 1 and id_reporte = @r", "@r", CStr(l_int_reporte))))
+        End Sub
+
         ' La imagen del cargo: cada imagen de images/personajes con su casilla, que actualizarRadio (Seguridad/cargo.js) deja sola.
         <Fact>
         Public Sub PestanaImagenCargo_MuestraLasImagenesYSuScript()
