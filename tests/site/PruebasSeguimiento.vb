@@ -249,6 +249,38 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
+        ''' <summary>Issue 60: en la ventana Responder, Pendiente No (tras Sí) sobre un hilo con el recordatorio sin finalizar de otro
+        ''' usuario muestra la casilla Finalizar; guardar la respuesta pone al día la fecha de orden del hilo y no la de una respuesta
+        ''' borrada.</summary>
+        <Fact>
+        Public Sub VentanaResponder_MuestraFinalizarYOrdenaElHiloSinLasBorradas()
+            Dim l_intV As Integer() = f_intV_hilo("aceite del motor", "¿cuántos litros?")
+            Dim l_dat_antes As New Date(2000, 1, 1)
+            Dim l_int_borrada As Integer = f_int_insertar("insert into doc_documentoComentario(eid, uid, active, fechaCreacion, id_usuario_creo, id_usuario, id_documento, id_documentoComentario, cerrada, recordar, fechaOrden, comentario)" &
+                                                          " values ('01', '', 0, now(), 1, 1, @doc, @padre, 1, 0, @fecha, 'borrada')", "@doc", l_intV(1), "@padre", l_intV(2), "@fecha", l_dat_antes)
+            f_obj_sql("update doc_documentoComentario set fechaOrden = @fecha where id = @id", "@fecha", l_dat_antes, "@id", l_intV(2))
+            Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=doc_responderConversacion&d=" & l_intV(3)
+            Const FRM As String = "ctl00$cph_general$doc_responderConversacion$"
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    For Each l_str_valor As String In {"0", "1", "0"}
+                        l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {{"__EVENTTARGET", FRM & "rbl_recordar$" & (1 - CInt(l_str_valor))}, {FRM & "rbl_recordar", l_str_valor}})
+                    Next
+                    Assert.Contains("name=""" & FRM & "chb_finalizar""", l_str_html)
+                    l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                        {FRM & "rbl_recordar", "0"}, {FRM & "chb_relevante", "on"}, {FRM & "txt_comentarioRespuesta$txt_texto", "cuatro litros"},
+                        {FRM & "fec_fecha_recordatorio$txt_fecha", Format(Today.AddDays(1), "dd/MM/yyyy")}, {FRM & "fec_fecha_recordatorio$txt_hora", "08:00"},
+                        {FRM & "imbGuardar.x", "1"}, {FRM & "imbGuardar.y", "1"}})
+                End Using
+                Assert.Equal(1L, CLng(f_obj_sql("select count(*) from doc_documentoComentario where active = 1 and id_documentoComentario = @r and comentario = 'cuatro litros'", "@r", l_intV(2))))
+                Assert.True(CDate(f_obj_sql("select fechaOrden from doc_documentoComentario where id = @id", "@id", l_intV(2))) > l_dat_antes)
+                Assert.Equal(l_dat_antes, CDate(f_obj_sql("select fechaOrden from doc_documentoComentario where id = @id", "@id", l_int_borrada)))
+            Finally
+                f_obj_sql("update doc_documentoComentario set active = 0 where id_documento = @d; update seg_usuario set active = 0 where id = @u", "@d", l_intV(1), "@u", l_intV(0))
+            End Try
+        End Sub
+
         ''' <summary>En la bandeja de comentarios, la respuesta rápida a la pregunta de otro usuario (Más en su hilo, texto, Responder)
         ''' escribe una fila, dirigida a ese usuario; vacía no escribe nada.</summary>
         <Fact>
