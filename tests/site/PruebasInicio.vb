@@ -82,6 +82,34 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' Issue 60: con recordatorios en uso, un bloque Recordatorios que la empresa actual no tiene (guardado con otra empresa)
+        ' se muestra vacío; leía la fila 0 de una consulta sin filas y el inicio no abría.
+        <Fact>
+        Public Sub Inicio_BloqueRecordatoriosDeOtraEmpresa_SeMuestraSinError()
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pr"), {c_int_inicio})
+            Dim l_str_bloque As String = f_str_nombre("Recordatorios ")
+            Dim l_int_bloque As Integer = f_int_crearBloque(l_int_perfil, l_str_bloque, "recordatorios", False, 1)
+            s_ejecutar("update gui_bloqueHome set eid = '02' where id = @id", "@id", l_int_bloque)
+            Assert.Equal("", New capadatos.samm_datos.seg_perfil_bloqueHome(1).f_str_actualizarXperfil({l_int_bloque}, l_int_perfil, "01", ""))
+            Dim l_str_usuario As String = f_str_nombre("ir")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Const CONFIG As String = "config = 'doc_usar_recordatorios' and modulo = 'documentos' and eid = '01'"
+            Dim l_str_valor As String = CStr(f_obj_valor("select valor from gen_config where " & CONFIG))
+            s_ejecutar("update gen_config set valor = '1' where " & CONFIG)
+            Try
+                Using l_obj As New ClienteSitio()
+                    s_entrar(l_obj, l_str_usuario, "Clave.17")
+
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+
+                    Assert.Equal("/forms/general/inicio.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Equal(New String() {l_str_bloque}, f_lst_titulosBloques(l_str_html).ToArray())
+                End Using
+            Finally
+                s_ejecutar("update gen_config set valor = @v where " & CONFIG, "@v", l_str_valor)
+            End Try
+        End Sub
+
         ' B1: el bloque Sugeridos abre, por tipo de documento, la ventana con los elementos pendientes de ese tipo; las casillas
         ' del título marcan su columna con funciones que los scripts de la página definen.
         <Fact>
