@@ -187,6 +187,7 @@ Namespace samm_componentes
             txt_campana.Text = ""
             txt_campana_codigo.Text = ""
             bus_tercero.s_limpiar()
+            bus_catalogo_tempario.s_limpiar()
             txt_detalleCampana.Texto = ""
             fec_fechaInicio_ff.FechaSeleccionada = Nothing
             fec_fechafin_ff.FechaSeleccionada = Nothing
@@ -369,6 +370,9 @@ Namespace samm_componentes
 
             Else
                 'modificar registros existentes
+                If bus_catalogo_tempario.ValorSeleccionado <> -1 Then
+                    l_equ_campana.a_int_id_catalogo_tempario = bus_catalogo_tempario.ValorSeleccionado
+                End If
                 l_str_resultadoGuardar = l_equ_campana.f_strActualizar(Nothing)
 
             End If
