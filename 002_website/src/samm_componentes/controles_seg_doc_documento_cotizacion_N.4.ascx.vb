@@ -322,7 +322,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion_N
         ' Builds a client-side array of "id|strategy" strings for quote priorities. For example,
         ' rows (3, "A") and (5, "B") give ['3|A','5|B'].
         For Each row As DataRow In doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_doc_tiposDocumento.cotizacion, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual).Rows
-            estrategias &= ",'" & row("id") & "|" & row("estrategiaPrioridad") & "'"
+            estrategias &= ",'" & row("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(row("estrategiaPrioridad"))) & "'"
         Next
         If estrategias <> "" Then
             ' Remove(0, 1) drops the leading comma added by the first row. With no priorities, no

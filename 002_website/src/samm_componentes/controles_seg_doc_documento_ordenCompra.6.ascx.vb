@@ -707,7 +707,7 @@ Partial Public Class controles_seg_doc_documento_ordenCompra
     Private Sub s_estrategiaDocumento()
         Dim str_vector As String = ""
         For Each drw As DataRow In doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & CInt(enu_tipoDocumento.ordenCompra), "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual()).Rows
-            str_vector = str_vector & ",'" & drw.Item("id") & "|" & drw.Item("estrategiaPrioridad") & "'"
+            str_vector = str_vector & ",'" & drw.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(drw.Item("estrategiaPrioridad"))) & "'"
         Next
         If str_vector <> "" Then
             str_vector = "[" & str_vector.Remove(0, 1) & "]"

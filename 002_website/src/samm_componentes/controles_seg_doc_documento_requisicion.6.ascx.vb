@@ -317,7 +317,7 @@ Partial Class controles_seg_doc_documento_requisicion
                                                                                                   "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ",
                                                                                                   f_str_empresaActual())
         For Each drw As DataRow In dtt_estrategia.Rows
-            str_vector = str_vector & ",'" & drw.Item("id") & "|" & drw.Item("estrategiaPrioridad") & "'"
+            str_vector = str_vector & ",'" & drw.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(drw.Item("estrategiaPrioridad"))) & "'"
         Next
         If str_vector <> "" Then
             str_vector = "[" & str_vector.Remove(0, 1) & "]"

@@ -418,7 +418,7 @@ Partial Public Class controles_seg_doc_documento_solicitud
         Dim dtt_doc_PrioridadDocumento As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_tipoDocumento.solicitud, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", samm_web.web.f_str_empresaActual)
         Dim str_estrategia As String = ""
         For Each dtr_filaPrioridad As DataRow In dtt_doc_PrioridadDocumento.Rows
-            str_estrategia &= ",'" & dtr_filaPrioridad("id") & "|" & dtr_filaPrioridad("estrategiaPrioridad") & "'"
+            str_estrategia &= ",'" & dtr_filaPrioridad("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(dtr_filaPrioridad("estrategiaPrioridad"))) & "'"
         Next
 
         If str_estrategia <> "" Then

@@ -1772,7 +1772,7 @@ Partial Class controles_seg_doc_documento_solicitud_N
         Dim dtt_Documentos As DataTable = samm_datos.doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & TipoDocumento.Solicitud, , "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", website.samm_web.web.f_str_empresaActual)
         'recorrer las filas
         For Each row As DataRow In dtt_Documentos.Rows
-            str_arrayEstrategiaPrioridad = str_arrayEstrategiaPrioridad & ",'" & row.Item("id") & "|" & row.Item("estrategiaPrioridad") & "'"
+            str_arrayEstrategiaPrioridad = str_arrayEstrategiaPrioridad & ",'" & row.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(row.Item("estrategiaPrioridad"))) & "'"
         Next
 
         ' crear vector de estrategia

@@ -1151,7 +1151,7 @@ Partial Class controles_doc_documento_alquiler
         Dim DRow As DataRow
         Dim dtt_estrategiaPrioridad As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_tipoDocumento.Ot, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual)
         For Each DRow In dtt_estrategiaPrioridad.Rows
-            str_estrategiaPrioridad = str_estrategiaPrioridad & ",'" & DRow.Item("id") & "|" & DRow.Item("estrategiaPrioridad") & "'"
+            str_estrategiaPrioridad = str_estrategiaPrioridad & ",'" & DRow.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(DRow.Item("estrategiaPrioridad"))) & "'"
         Next
 
         If Not str_estrategiaPrioridad = "" Then

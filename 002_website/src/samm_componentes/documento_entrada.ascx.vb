@@ -282,7 +282,7 @@ Partial Public Class controles_seg_doc_documento_entrada
         Dim str_estrategia As String = ""
         Dim lc_prioridad As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_tipoDocumento.DOCUMENTO_ENTRADA,, "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual())
         For Each ln_prioridad As DataRow In lc_prioridad.Rows
-            str_estrategia &= ",'" & ln_prioridad("id") & "|" & ln_prioridad("estrategiaPrioridad") & "'"
+            str_estrategia &= ",'" & ln_prioridad("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(ln_prioridad("estrategiaPrioridad"))) & "'"
         Next
         If str_estrategia <> "" Then
             str_estrategia = "[" & str_estrategia.Remove(0, 1) & "]"

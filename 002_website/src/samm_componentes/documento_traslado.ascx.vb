@@ -1571,7 +1571,7 @@ Partial Class controles_seg_doc_documento_traslado
         Dim str_vector As String = ""
         Dim dttData As DataTable = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & enu_tipoDocumento.TRASLADO, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual)
         For Each dr As DataRow In dttData.Rows
-            str_vector &= ",'" & dr.Item("id") & "|" & dr.Item("estrategiaPrioridad") & "'"
+            str_vector &= ",'" & dr.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(dr.Item("estrategiaPrioridad"))) & "'"
 
         Next
         If str_vector <> "" Then

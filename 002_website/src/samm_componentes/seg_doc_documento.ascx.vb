@@ -246,7 +246,7 @@ Partial Public Class controles_seg_doc_documento_ot
             If f_bln_ocultarCampo(dttParam.Rows(0)("valor"), 10) Then
                 lbl_id_tercero_proveedor.Visible = False
                 bus_tercero_proveedor.Visible = False
-                If bus_tercero_proveedor.ValorSeleccionado = -1 And bus_tercero_proveedor.a_bln_obligatorio And bus_tercero_proveedor.Visible = True Then
+                If bus_tercero_proveedor.ValorSeleccionado = -1 And bus_tercero_proveedor.a_bln_obligatorio = True Then
                     bus_tercero_proveedor.ValorSeleccionado = 0
                 End If
             Else
@@ -342,7 +342,7 @@ Partial Public Class controles_seg_doc_documento_ot
     Private Sub s_estrategiaDocumento()
         Dim txtEstrategia As String = ""
         For Each objRow As DataRow In doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & CType(enu_tipoDocumento_prefijo.Ordentrabajo, Integer), "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", f_str_empresaActual).Rows
-            txtEstrategia = txtEstrategia & (",'" & objRow("id") & "|" & objRow("estrategiaPrioridad") & "'")
+            txtEstrategia = txtEstrategia & (",'" & objRow("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(objRow("estrategiaPrioridad"))) & "'")
         Next
         If txtEstrategia <> "" Then
             ' Drops the leading comma that the loop puts before the first item.

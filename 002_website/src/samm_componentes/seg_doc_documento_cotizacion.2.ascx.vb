@@ -202,7 +202,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion
         ' for the client-side deadline calculation.
         dtt_estrategiaDocumento = doc_prioridadDocumento.f_dttdoc_prioridadDocumentos("id_tipoDocumento =" & 4, "", "( select estrategiaPrioridad from  doc_estrategiaPrioridad where id= id_estrategiaPrioridad)as estrategiaPrioridad,id,id_estrategiaPrioridad ", web.f_str_empresaActual())
         For Each row As DataRow In dtt_estrategiaDocumento.Rows()
-            str_estrategiaDocumentoArray += ",'" & row("id") & "|" & row("estrategiaPrioridad") & "'"
+            str_estrategiaDocumentoArray += ",'" & row("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(row("estrategiaPrioridad"))) & "'"
         Next
         ' With no priorities for type 4, no script is registered and the page gets no estrategia
         ' assignment.

@@ -664,7 +664,7 @@ Partial Class controles_seg_doc_documento_gasto
 
 
         For Each t_dtr_valoresPrioridad As DataRow In t_dtt_valoresPrioridad.Rows
-            t_str_arregloPrioridades &= ",'" & t_dtr_valoresPrioridad.Item("id") & "|" & t_dtr_valoresPrioridad.Item("estrategiaPrioridad") & "'"
+            t_str_arregloPrioridades &= ",'" & t_dtr_valoresPrioridad.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(t_dtr_valoresPrioridad.Item("estrategiaPrioridad"))) & "'"
         Next
 
         If t_str_arregloPrioridades <> "" Then

@@ -328,7 +328,7 @@ Partial Class controles_seg_doc_documento_salida
 
             ' Each entry becomes a quoted script string "id|strategy". Ids 4 and 9 with strategies
             ' A and B give ,'4|A','9|B'.
-            l_str_estrategiasPrioridad &= "," & "'" & l_dtr.Item("id") & "|" & l_dtr.Item("estrategiaPrioridad") & "'"
+            l_str_estrategiasPrioridad &= "," & "'" & l_dtr.Item("id") & "|" & System.Web.HttpUtility.JavaScriptStringEncode(Convert.ToString(l_dtr.Item("estrategiaPrioridad"))) & "'"
         Next
 
         If l_str_estrategiasPrioridad <> "" Then
