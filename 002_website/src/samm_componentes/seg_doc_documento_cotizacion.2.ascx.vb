@@ -263,7 +263,7 @@ Partial Public Class controles_seg_doc_documento_cotizacion
 
         If New System.Data.DataView(dt_requeridos, "columna = 'version'", "", System.Data.DataViewRowState.CurrentRows).ToTable.Rows(0).Item("requerido") = True Then
             lbl_version.CssClass = "lblobligatorio"
-            rfv_version.Enabled = False
+            rfv_version.Enabled = True
         Else
             lbl_version.CssClass = "lbl"
             rfv_version.Enabled = False
