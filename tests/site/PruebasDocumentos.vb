@@ -402,6 +402,27 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ''' <summary>
+        ''' Issue 60: el nombre de una estrategia de prioridad con apóstrofo va escapado en el arreglo estrategia del script de la
+        ''' OT (sin escapar corta la cadena y el bloque de scripts de arranque no corre).
+        ''' </summary>
+        <Fact>
+        Public Sub OT_EstrategiaConApostrofo_VaEscapadaEnElScript()
+            Dim l_str_estrategia As String = "Cliente d'Oro " & f_str_unico()
+            f_obj_consultar("insert into doc_estrategiaPrioridad (eid, uid, active, estrategiaprioridad, estrategiaprioridad_codigo) values ('01', '', 1, @e, @e)", "@e", l_str_estrategia)
+            f_obj_consultar("insert into doc_prioridadDocumento (eid, uid, active, prioridadDocumento_codigo, prioridadDocumento, tiempoRespuesta, id_tipoDocumento, id_estrategiaPrioridad, orden)" &
+                            " select '01', '', 1, @e, @e, 1, 2, id, 99 from doc_estrategiaPrioridad where estrategiaprioridad = @e", "@e", l_str_estrategia)
+            Try
+                Using l_obj As New ClienteSitio()
+                    l_obj.f_str_crearTicket()
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/doc/doc_documento_ot.aspx")
+                    Assert.Contains("|" & l_str_estrategia.Replace("'", "\u0027") & "'", l_str_html)
+                End Using
+            Finally
+                f_obj_consultar("update doc_prioridadDocumento set active = 0 where prioridadDocumento = @e", "@e", l_str_estrategia)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub Cotizacion_NuevoYGuardar_CreaLaCotizacionNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(COTIZACION, 1, True)
@@ -643,6 +664,31 @@ Namespace sitio_pruebas.documentos
                                                 "@d", l_int_doc, "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1)))
                 Assert.Matches("validarExistencia\((&#39;|')10(&#39;|')", l_str_html)
                 Assert.Matches("validarExistencia\((&#39;|')20(&#39;|')", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>Una salida nueva desde otra salida (src) toma la sucursal de esa salida (issue 60).</summary>
+        <Fact>
+        Public Sub Salida_NuevaDesdeOtraSalida_TomaLaSucursalDeLaSalida()
+            Dim l_int_estado As Integer = f_int_estado(SALIDA, 1, True)
+            Dim l_int_subtipo As Integer = f_int_subtipo(SALIDA, 0, l_int_estado)
+            ' el flujo que deja crear una salida desde una salida de ese subtipo y estado
+            f_obj_consultar("insert into doc_flujoDocumento (eid, uid, active, flujoDocumento, id_subtipoDocumento_origen, id_estadoTipoDocumento_origen, id_subtipoDocumento_destino, id_estadoTipoDocumento_resultado, replicarItems) values ('01', '', 1, 'flujo prueba', @s, @e, @s, 0, 0)",
+                            "@s", l_int_subtipo, "@e", l_int_estado)
+            Dim l_str_cliente As String = "Cliente " & f_str_unico()
+            f_obj_consultar("insert into ter_tercero (eid, active, tercero, esCliente) values ('01', 1, @t, 1)", "@t", l_str_cliente)
+            Dim l_int_cliente As Integer = f_int_consultar("select id from ter_tercero where tercero = @t", "@t", l_str_cliente)
+            f_obj_consultar("insert into ter_sucursal (eid, active, sucursal, id_tercero, id_sucursal) values ('01', 1, @s, @t, 0)", "@s", l_str_cliente, "@t", l_int_cliente)
+            Dim l_int_sucursal As Integer = f_int_consultar("select id from ter_sucursal where sucursal = @s", "@s", l_str_cliente)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                f_str_crearDocumento(l_obj, "doc_documento_salida", l_int_subtipo, New Dictionary(Of String, String) From {{"txt_documento_salida", "Salida " & f_str_unico()}})
+                Dim l_int_doc As Integer = f_int_documento(l_int_subtipo)
+                f_obj_consultar("update `doc_documento.salida` set id_sucursal = @s where id = @d", "@s", l_int_sucursal, "@d", l_int_doc)
+
+                Dim l_str_ruta As String = "/forms/doc/doc_documento_salida.aspx?src=" & l_int_doc
+                Dim l_str_html As String = f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), f_dic_boton(BARRA & "imbNuevo"))
+                Assert.Contains("selected=""selected"" value=""" & l_int_sucursal & """", Regex.Match(l_str_html, "bus_sucursal\$drpListado""[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value)
             End Using
         End Sub
 

@@ -827,6 +827,30 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Issue 60: una dirección con "|" llega entera al contacto, y el teléfono es el del tercero (no un trozo de la dirección).
+        <Fact>
+        Public Sub Tercero_ActualizarContactos_DireccionConBarraYTelefono_LlevaAmbos()
+            Dim l_str_nombre As String = FormularioSitio.f_str_unico("Tercero ")
+            ClienteSitio.f_obj_escalar("insert into ter_tercero (eid, uid, active, tercero, direccion, telefono, id_zona) values ('01', '', 1, @t, 'Calle 5 | Local 2', '5551234', 0)", "@t", l_str_nombre)
+            Dim l_str_id As String = CStr(ClienteSitio.f_obj_escalar("select id from ter_tercero where tercero = @t", "@t", l_str_nombre))
+            ClienteSitio.f_obj_escalar("insert into ter_contacto (eid, uid, active, contacto, id_tercero, id_usuario, direccion, telefono) values ('01', '', 1, 'Contacto', @t, 0, 'Otra calle', '1')", "@t", l_str_id)
+            Dim l_str_ruta As String = TERCERO & "?id=" & l_str_id
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_contactosTercero)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "ctl00$cph_general$inc_contactosTercero$btn_actuaCont",
+                    New Dictionary(Of String, String) From {{"ctl00$cph_general$inc_contactosTercero$grv_contacto$ctl02$chk_actualizar", "on"}})
+                Dim l_str_popup As String = Regex.Match(l_str_html, "name=""(ctl00\$cph_barraHerramientas\$popupInterno\$[^""]*\$)chk_dir""").Groups(1).Value
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_popup & "btn_aceptar",
+                    New Dictionary(Of String, String) From {{l_str_popup & "chk_dir", "on"}, {l_str_popup & "chk_tel", "on"}})
+
+                Assert.Equal("Calle 5 | Local 2", CStr(ClienteSitio.f_obj_escalar("select direccion from ter_contacto where id_tercero = @t", "@t", l_str_id)))
+                Assert.Equal("5551234", CStr(ClienteSitio.f_obj_escalar("select telefono from ter_contacto where id_tercero = @t", "@t", l_str_id)))
+            End Using
+        End Sub
+
         ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
         ' Fuera: equ_campana, equ_falla, gas_gasto, gen_bodega y ter_sucursal abren en una base nueva pero no con las filas incompletas que
         ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); dis_evento, dis_obra,
