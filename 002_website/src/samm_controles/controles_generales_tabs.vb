@@ -342,7 +342,7 @@ Public Class controles_generales_tabs
                 End If
             End If
             If l_htc_celda.Controls.Count > 0 AndAlso l_htc_celda.Controls(0).GetType() Is GetType(System.Web.UI.WebControls.HyperLink) Then
-                DirectCast(l_htc_celda.Controls(0), HyperLink).Enabled = True
+                DirectCast(l_htc_celda.Controls(0), HyperLink).Enabled = DirectCast(l_htc_celda.Controls(0), HyperLink).Attributes("activo")
             End If
 
         Next
@@ -368,9 +368,9 @@ Public Class controles_generales_tabs
             l_htc_celda = tblTabs.Rows(0).Cells(i)
             If l_htc_celda.Controls.Count > 0 AndAlso l_htc_celda.Controls(0).GetType() Is GetType(System.Web.UI.WebControls.LinkButton) Then
                 l_lng_link = l_htc_celda.Controls(0)
-                ' Membership is a substring test on the whole list, unlike the exact comma-split
-                ' test in f_bol_ocultarTab. Only LinkButton cells are handled here.
-                If a_str_tabsOcultos.Contains(l_lng_link.CommandArgument) Then
+                ' Membership uses the exact comma-split test in f_bol_ocultarTab. Only LinkButton
+                ' cells are handled here.
+                If f_bol_ocultarTab(l_lng_link.CommandArgument) Then
                     ' Hiding the active tab clears the active selection so a hidden tab never
                     ' stays selected.
                     If l_lng_link.CommandArgument = a_str_tabActivo Then
@@ -404,7 +404,7 @@ Public Class controles_generales_tabs
     End Sub
     Private Sub s_crearControlTab(ByVal p_str_texto As String, ByVal p_str_commando As String, ByVal p_bol_enable As Boolean, ByVal p_str_url As String)
         ' A non-empty url produces a navigating HyperLink instead of a postback LinkButton.
-        ' HyperLink tabs get no "activo" attribute.
+        ' HyperLink tabs also get an "activo" attribute.
         If p_str_url <> "" Then
             s_crearControlTabLink(p_str_texto, p_str_commando, p_bol_enable, p_str_url)
             Exit Sub
@@ -447,6 +447,7 @@ Public Class controles_generales_tabs
     Sub s_crearControlTabLink(ByVal p_str_texto As String, ByVal p_str_commando As String, ByVal p_bol_enable As Boolean, ByVal p_str_url As String)
         Dim l_hlk_link As New HyperLink
         l_hlk_link.Enabled = p_bol_enable
+        l_hlk_link.Attributes("activo") = CInt(-p_bol_enable)
         l_hlk_link.ID = "lnk_" & p_str_commando
         l_hlk_link.Text = p_str_texto
         ' Example: url "/x/y.aspx" with parameters "cmd,id=5" for command "cmd" gives
