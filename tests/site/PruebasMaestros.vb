@@ -360,6 +360,20 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Enviar correo (formNuevo nc=enviarmail): una dirección mal escrita en Para se indica en la ventana, sin página de error.
+        <Fact>
+        Public Sub FormNuevo_EnviarCorreo_DireccionMalEscritaSeIndica()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?nc=enviarmail&s=Aviso"
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*\$btiAceptar)""").Groups(1).Value,
+                                          New Dictionary(Of String, String) From {{Regex.Match(l_str_html, "name=""([^""]*\$txtPara)""").Groups(1).Value, "tecnico sin arroba"}})
+                Assert.Equal("/forms/general/formNuevo.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches("id=""[^""]*lbl_mensaje""[^>]*>[^<]+<", l_str_html)
+            End Using
+        End Sub
+
         ''' <summary>Preferencias guardadas del administrador (seg_usuario.preferencias) como texto.</summary>
         Private Shared Function f_str_preferenciasAdmin() As String
             Dim l_obj As Object = ClienteSitio.f_obj_escalar("select preferencias from seg_usuario where usuario = @u", "@u", "admin")

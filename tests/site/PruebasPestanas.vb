@@ -463,6 +463,28 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("acta firmada", CStr(f_obj_sql("select descripcion from gen_archivo where archivo = @a", "@a", l_str_archivo)))
         End Sub
 
+        ' C6: marcar como principal una imagen guardada en la base la deja principal y guarda la imagen tal como queda en la carpeta
+        ' temporal (sin bytes de más).
+        <Fact>
+        Public Sub ArchivosAdjuntos_MarcarImagenPrincipal_GuardaSusBytesSinCambio()
+            Dim l_int_tercero As Integer = f_int_crearFila("ter_tercero", "tercero", FormularioSitio.f_str_unico("Tercero "))
+            f_obj_sql("update ter_tercero set esCliente = 1, esProveedor = 0 where id = @t", "@t", CStr(l_int_tercero))
+            Dim l_str_archivo As String = FormularioSitio.f_str_unico("foto") & ".png"
+            f_obj_sql("insert into gen_archivo (eid, uid, active, fechaCreacion, id_usuario_creo, archivo, archivoBinario, tabla, idObjeto, esPrincipal, archivo_codigo, descripcion, id_tipoArchivo)" &
+                      " values ('01', '', 1, now(), 1, @a, from_base64(@b), 'ter_tercero', @t, 0, '', @a, 0)", "@a", l_str_archivo,
+                      "@b", "iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==", "@t", CStr(l_int_tercero))
+            Dim l_int_id As Integer = CInt(f_obj_sql("select id from gen_archivo where archivo = @a", "@a", l_str_archivo))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_ruta As String = "/forms/general/formNuevo.aspx?t=arc&tab=ter_tercero&id=" & l_int_tercero
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, Regex.Match(l_str_html, "name=""([^""]*\$imb_principal)""").Groups(1).Value)
+            End Using
+            Assert.True(CInt(f_obj_sql("select esPrincipal from gen_archivo where id = @i", "@i", CStr(l_int_id))) <> 0, "no quedó principal")
+            Dim l_str_temporal As String = IO.Path.Combine(acceso.AyudaAcceso.f_str_carpetaSitio(), "archivos", "temp", l_int_id & "_" & l_str_archivo)
+            Assert.Equal(New IO.FileInfo(l_str_temporal).Length, CLng(f_obj_sql("select length(archivoBinario) from gen_archivo where id = @i", "@i", CStr(l_int_id))))
+        End Sub
+
         ' C5: la pestaña de rangos de la tarifa lista cada rango con su inicio, fin y precio y guarda el precio escrito.
         <Fact>
         Public Sub Tarifa_Rangos_GuardaElPrecioDelRango()
@@ -798,6 +820,9 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_asignarElemCatalogo")
                 Dim f_str_buscar = Function(p_str_texto As String) FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, BUS & "bti_busqueda",
                                        New Dictionary(Of String, String) From {{BUS & "txt_busqueda", p_str_texto}})
+                ' solo el carácter de búsquedas múltiples, sin nada elegido aún, abre la ventana (sin página de error)
+                l_str_html = f_str_buscar(";")
+                Assert.NotNull(FormularioSitio.f_str_valorCampo(l_str_html, "bus_bumElmCata$grd_buscar$ctl02$txt_buscar"))
                 l_str_html = f_str_buscar(l_str & "a")
                 Assert.Equal(l_str & "a", FormularioSitio.f_str_valorCampo(l_str_html, "bus_bumElmCata$grd_buscar$ctl02$txt_buscar"))
                 Assert.True(l_str_html.Contains(l_str & "a1<") AndAlso l_str_html.Contains(l_str & "a2<") AndAlso Not l_str_html.Contains(l_str & "b<"), "la ventana no lista solo las coincidencias")
