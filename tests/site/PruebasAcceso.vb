@@ -273,6 +273,24 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' A3: sin el parámetro aut la página responde sin error; la clave que lleva un numeral llega entera a la
+        ' validación: no cuenta un intento fallido.
+        <Fact>
+        Public Sub IngresoConToken_ClaveConNumeral_NoCuentaIntentoFallido()
+            Dim l_str_usuario As String = f_str_nombre("an")
+            Dim l_int_id As Integer = f_int_crearUsuario(l_str_usuario, "Cla#ve.17")
+            Dim l_obj_cripto As samcore.ICriptografia = samcore.FabricaCriptografia.f_obj_obtenerCriptografia()
+            Dim l_str_llave As String = samcore.FabricaLicencia.f_obj_obtenerLicencia().f_str_obtenerLicencia(False)
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_get("/forms/publica/LoginToken.aspx")
+                Assert.Equal(200, l_obj.a_int_estado)
+
+                l_obj.f_str_get("/forms/publica/LoginToken.aspx?aut=" & l_obj_cripto.f_str_encriptarAutenticacion(l_str_usuario, "Cla#ve.17", "tk", l_str_llave))
+
+                Assert.True(IsDBNull(f_obj_valor("select intentosfallidos from seg_usuario where id = @id", "@id", l_int_id)))
+            End Using
+        End Sub
+
         ' A4: la entrada por la cabecera SCGID busca el código del usuario: sin usuario o con el código repetido lo dice;
         ' con un código único valida el usuario, que sigue sin sesión mientras la licencia no sea válida.
         <Fact>
