@@ -131,6 +131,23 @@ Namespace sitio_pruebas
             End Using
         End Sub
 
+        ' El enlace "reingresar" del control de error sale y vuelve a la dirección entera de la página, con toda su consulta.
+        <Fact>
+        Public Sub Reingresar_PaginaConVariosParametros_VuelveALaDireccionEntera()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx?a=1&b=2")
+                Dim l_obj_m As Match = Regex.Match(l_str_html, "id=""ctl00_error1_hprReingresar""[^>]*href=""\.\./publica/([^""]*)""")
+                Assert.True(l_obj_m.Success, "sin el enlace reingresar")
+
+                l_obj.f_str_get("/forms/publica/" & WebUtility.HtmlDecode(l_obj_m.Groups(1).Value))
+
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Dim l_obj_vuelta As Match = Regex.Match(l_obj.a_str_urlFinal, "[?&]ReturnUrl=([^&]*)", RegexOptions.IgnoreCase)
+                Assert.Equal("/forms/general/inicio.aspx?a=1&b=2", WebUtility.UrlDecode(l_obj_vuelta.Groups(1).Value))
+            End Using
+        End Sub
+
         ' Paleta de colores (estado de tipo de documento): el enlace rel="colorpicker&objcode=..." abre la paleta de
         ' paletaColor/color_picker.js, que usa el jQuery que el sitio sirve en paletaColor/jquery.js.
         <Fact>
