@@ -275,6 +275,8 @@ Namespace sitio_pruebas.documentos
                 s_verificarDocumento(l_int_doc, l_int_subtipo, 1, l_int_estado)
                 Assert.Equal("1", f_str_valorCampo(l_str_html, "doc_documento_solicitud", "txt_documento_numero"))
                 Assert.Equal(l_str_solicitante, CStr(f_obj_consultar("select solicitante from `doc_documento.solicitud` where id = @d", "@d", l_int_doc)))
+                ' la barra del color del estado lleva dentro la imagen que le da su alto
+                Assert.Matches("background-color:#[0-9A-Fa-f]+'><img ", l_str_html)
                 Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioEdicion"), f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
             End Using
         End Sub
