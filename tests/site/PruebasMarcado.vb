@@ -251,6 +251,20 @@ Namespace sitio_pruebas.marcado
             End Using
         End Sub
 
+        ' El campo de fecha avanzado sigue sirviendo sus funciones (validarFecha al salir del campo) tras un envío completo
+        ' (ir a la fecha elegida).
+        <Fact>
+        Public Sub FechaAvanzada_TrasUnEnvioCompleto_SirveValidarFecha()
+            Const RUTA As String = "/forms/dis/evento.aspx"
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), f_dic_boton("ctl00$cph_general$bti_fecha"))
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Equal("", l_obj.f_str_funcionesSinDefinir(l_str_html, "validarFecha"))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
