@@ -157,6 +157,36 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G6, quitar: con dos tarifas nuevas en la línea que aún no son ítems del alquiler, quitar la segunda deja la primera.
+        ''' </summary>
+        <Fact>
+        Public Sub Tarifas_QuitarLaSegundaTarifaNueva_DejaLaPrimera()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_strV_tarifas(1) As String
+            Dim l_intV_tarifas(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                l_strV_tarifas(l_int_i) = f_str_unico("TarifaAlq")
+                l_intV_tarifas(l_int_i) = f_int_insertar("cat_catalogo", "catalogo", l_strV_tarifas(l_int_i), "precioVenta", 800, "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+                s_insertarConId("cat_catalogo.otro", l_intV_tarifas(l_int_i), "periodoAlquiler", 2, "catalogo.otro", l_strV_tarifas(l_int_i))
+            Next
+            Dim l_str_ruta As String = "/forms/alq/alq_tarifas.aspx?id=" & l_obj_alq.a_int_alquiler
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_tipotarifa", "2", "Producción")
+                For l_int_i As Integer = 0 To 1
+                    l_str_html = f_str_elegir(l_obj, l_str_ruta, l_str_html, "bus_tarifas", CStr(l_intV_tarifas(l_int_i)), l_strV_tarifas(l_int_i))
+                Next
+                Assert.Contains("grv_tarifas_ctl03_lbl_tarifa"">" & l_strV_tarifas(1) & "<", l_str_html)
+
+                l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*grv_tarifas\$ctl03\$lnk_eliminar)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}})
+
+                Assert.Contains("grv_tarifas_ctl02_lbl_tarifa"">" & l_strV_tarifas(0) & "<", l_str_html)
+                Assert.DoesNotContain("_lbl_tarifa"">" & l_strV_tarifas(1) & "<", l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G6: las tarifas del alquiler nombran cada línea de equipo por su equipo aunque la reserva guarde en ella el modelo, y
         ''' la línea sigue ofreciendo la tarifa ligada al modelo.
         ''' </summary>

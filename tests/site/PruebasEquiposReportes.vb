@@ -619,6 +619,44 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' H6, quitar marcados: la fila de soporte (cargo) de una actividad del tempario, marcada y quitada, queda inactiva; la
+        ''' actividad y el detalle de otro tempario cuyo id es el del soporte siguen activos.
+        ''' </summary>
+        <Fact>
+        Public Sub DetalleTempario_QuitarSoporteMarcado_InactivaElSoporte()
+            Dim l_int_tempario As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Tempario"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.tempario", l_int_tempario, "catalogo.tempario", "Tempario")
+            Dim l_int_subtipo As Integer = f_int_insertar("cat_subTipoCatalogo", "subtipoCatalogo", f_str_unico("SubAct"), "id_tipoCatalogo", 3)
+            Dim l_str_item As String = f_str_unico("ActividadTmp")
+            Dim l_int_item As Integer = f_int_insertar("cat_catalogo", "catalogo", l_str_item, "id_tipoCatalogo", 3, "id_familia", 0, "id_subTipoCatalogo", l_int_subtipo)
+            Dim l_int_detalle As Integer = f_int_insertar("cat_detalleTempario", "id_catalogo.tempario", l_int_tempario, "id_catalogo", l_int_item, "detalleTempario", l_str_item,
+                                                          "cantidadEstandar", 1, "cantidadTropicalizada", 0, "orden", 1, "id_Sistema", 0, "id_pruebaCheckList", 0, "id_detalleTempario_padre", 0)
+            Dim l_str_cargo As String = f_str_unico("Cargo")
+            Dim l_int_soporte As Integer = f_int_insertar("cat_soporteActividad", "id_detalleTempario", l_int_detalle, "id_cargo", f_int_insertar("seg_cargo", "cargo", l_str_cargo), "duracion", 2)
+            ' un detalle de otro tempario con el id del soporte
+            Dim l_int_otro As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("Tempario"), "id_tipoCatalogo", 0, "id_familia", 0, "id_subTipoCatalogo", 0)
+            If CInt(f_obj_escalar("SELECT COUNT(*) FROM cat_detalleTempario WHERE id = @p0", l_int_soporte)) = 0 Then
+                s_insertarConId("cat_detalleTempario", l_int_soporte, "id_catalogo.tempario", l_int_otro, "id_catalogo", l_int_item, "detalleTempario", "otro", "orden", 1, "id_Sistema", 0, "id_detalleTempario_padre", 0)
+            End If
+            Dim l_bol_otroActivo As Boolean = CBool(f_obj_escalar("SELECT active FROM cat_detalleTempario WHERE id = @p0", l_int_soporte))
+            Dim l_str_ruta As String = "/forms/cat/detalleTempario.aspx?ct=" & l_int_tempario
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Dim l_str_fila As String = Regex.Match(l_str_html, "name=""([^""]*grvLista\$ctl\d+\$)chb_habilitar""(?:(?!</tr>).)*" & Regex.Escape(l_str_cargo), RegexOptions.Singleline).Groups(1).Value
+                Assert.NotEqual("", l_str_fila)
+                Dim l_str_quitar As String = f_str_nombreControl(l_str_html, "$btnEliminar")
+                f_str_enviar(l_obj, l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {l_str_fila & "chb_habilitar", "on"}, {l_str_quitar & ".x", "2"}, {l_str_quitar & ".y", "2"}})
+                Assert.Equal("/forms/cat/detalleTempario.aspx", l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.False(CBool(f_obj_escalar("SELECT active FROM cat_soporteActividad WHERE id = @p0", l_int_soporte)))
+            Assert.True(CBool(f_obj_escalar("SELECT active FROM cat_detalleTempario WHERE id = @p0", l_int_detalle)))
+            Assert.Equal(l_bol_otroActivo, CBool(f_obj_escalar("SELECT active FROM cat_detalleTempario WHERE id = @p0", l_int_soporte)))
+        End Sub
+
+        ''' <summary>
         ''' H7: en contratos, con el contrato elegido, el botón de la barra que abre la ventana de renovar (fila de gui_funcionalidad
         ''' del formulario cnt_contrato, 91_pestanas.sql) pide la fecha fin nueva; al aceptar queda en el contrato.
         ''' </summary>

@@ -339,6 +339,23 @@ Namespace sitio_pruebas.seguimiento
         End Sub
 
         <Fact>
+        Public Sub CronogramaMantenimiento_SinHoraPorDefectoDeOT_AbreElDiaConSusVisitas()
+            Const CONFIG As String = "config = 'defaultHoraOT' and modulo = 'ots' and active = 1"
+            Dim l_int_visita As Integer = f_int_contratoConVisita("contrato " & Guid.NewGuid().ToString("N").Substring(0, 8), Today)
+            Dim l_str_hora As String = CStr(f_obj_sql("select valor from gen_config where " & CONFIG & " order by id limit 1"))
+            f_obj_sql("update gen_config set valor = '' where " & CONFIG)
+            Try
+                Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/cnt/cronogramaMantenimientoLight.aspx")
+                    Assert.Equal("/forms/cnt/cronogramaMantenimientoLight.aspx", l_obj.f_str_rutaFinal())
+                    Assert.Matches("grd_visitas_dia_ctl\d+_lbl_id"">" & l_int_visita & "<", l_str_html)
+                End Using
+            Finally
+                f_obj_sql("update gen_config set valor = @v where " & CONFIG, "@v", l_str_hora)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub PlanDeVisitasDelContrato_GuardaLaEstrategiaAfiliaLosEquiposYGeneraLasVisitas()
             s_configSiFalta("con", "Contratos", "True")
             Dim l_str_sufijo As String = Guid.NewGuid().ToString("N").Substring(0, 8)
