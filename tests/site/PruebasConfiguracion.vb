@@ -290,6 +290,34 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' D4: importar los festivos de una plantilla (nombre con punto, fecha día/mes, línea en blanco) los crea una vez,
+        ' aunque se importe dos veces.
+        <Fact>
+        Public Sub Festivos_ImportarPlantilla_CreaCadaFestivoUnaVez()
+            Dim l_str_plantilla As String = FormularioSitio.f_str_unico("Festivos.")
+            Dim l_str_motivo As String = FormularioSitio.f_str_unico("Festivo ")
+            Dim l_dtt_dia As New Date(Date.Today.Year + 7, 3, 24)
+            Dim l_str_archivo As String = IO.Path.Combine(acceso.AyudaAcceso.f_str_carpetaSitio(), "plantillas", "festivos", l_str_plantilla & ".hol")
+            IO.File.WriteAllText(l_str_archivo, l_str_motivo & ", " & l_dtt_dia.ToString("dd/MM/yyyy") & vbCrLf & vbCrLf)
+            Try
+                Using l_obj As New ClienteSitio()
+                    Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                    Dim l_str_ruta As String = "/forms/gen/diaFestivo.aspx"
+                    Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                    Assert.Contains(">" & l_str_plantilla & "<", l_str_html)
+                    For l_int_i As Integer = 1 To 2
+                        l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, GENERAL & "btn_guardar",
+                            New Dictionary(Of String, String) From {{GENERAL & "drp_paises", l_str_plantilla}})
+                        Assert.Equal(l_str_ruta, l_obj.f_str_rutaFinal())
+                    Next
+                End Using
+                Assert.Equal(1, CInt(f_obj_sql("select count(*) from gen_diaFestivo where active = 1 and diaFestivo = @m", "@m", l_str_motivo)))
+                Assert.Equal(l_dtt_dia, CDate(f_obj_sql("select fecha_ff from gen_diaFestivo where diaFestivo = @m", "@m", l_str_motivo)).Date)
+            Finally
+                IO.File.Delete(l_str_archivo)
+            End Try
+        End Sub
+
         ''' <summary>Nombre del campo txt_consecutivo de la fila de consecutivos.aspx del subtipo dado.</summary>
         Private Shared Function f_str_campoConsecutivo(ByVal p_str_html As String, ByVal p_str_subtipo As String) As String
             Dim l_obj_m As Match = Regex.Match(p_str_html, "name=""([^""]*\$txt_consecutivo)""(?:(?!\$txt_consecutivo).)*?>" & Regex.Escape(p_str_subtipo) & "<", RegexOptions.Singleline)
