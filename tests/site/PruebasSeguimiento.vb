@@ -760,6 +760,34 @@ Namespace sitio_pruebas.seguimiento
         End Sub
 
         <Fact>
+        Public Sub QuienPaga_TotalEnValor_GuardaElRepartoDeLaOTComoPorcentajeConElUsuario()
+            Dim l_int_subtipo As Integer = f_int_subtipo(2)
+            f_int_flujo(l_int_subtipo)
+            Dim l_int_ot As Integer = f_int_ot(l_int_subtipo)
+            f_int_item(l_int_ot, 1, 1000)
+            Dim l_str_ruta As String = "/forms/doc/quienPaga.aspx?d=" & l_int_ot
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                ' se elige el total de la orden y valor
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$rbl_totales$1"}, {"ctl00$cph_general$rbl_totales", "0"}, {"ctl00$cph_general$rbl_porcentajeOrValor", "1"}})
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_general$rbl_porcentajeOrValor$1"}, {"ctl00$cph_general$rbl_totales", "0"}, {"ctl00$cph_general$rbl_porcentajeOrValor", "0"}})
+                Dim l_str_fila As String = f_str_nombreControl(l_str_html, "$txt_clienteValor").Replace("$txt_clienteValor", "$")
+                l_str_html = l_obj.f_str_post(l_str_ruta, l_str_html, New Dictionary(Of String, String) From {
+                    {"ctl00$cph_general$rbl_totales", "0"}, {"ctl00$cph_general$rbl_porcentajeOrValor", "0"},
+                    {l_str_fila & "txt_clienteValor", "600"}, {l_str_fila & "txt_proveedorValor", "300"}, {l_str_fila & "txt_otroValor", "100"}, {l_str_fila & "txt_total", "1000"},
+                    {"ctl00$cph_general$bti_guardarPorcentaje.x", "1"}, {"ctl00$cph_general$bti_guardarPorcentaje.y", "1"}})
+                Assert.Equal("/forms/doc/quienPaga.aspx", l_obj.f_str_rutaFinal())
+            End Using
+            Assert.Equal(60.0, CDbl(f_obj_sql("select porcentajeCliente from `doc_documento.ot` where id = @id", "@id", l_int_ot)))
+            Assert.Equal(30.0, CDbl(f_obj_sql("select porcentajeDistribuidor from `doc_documento.ot` where id = @id", "@id", l_int_ot)))
+            Assert.Equal(10.0, CDbl(f_obj_sql("select porcentajeFabricante from `doc_documento.ot` where id = @id", "@id", l_int_ot)))
+            ' lo guarda el usuario de la sesión (admin), no el usuario 0
+            Assert.Equal(1, CInt(f_obj_sql("select id_usuario_modifico from `doc_documento.ot` where id = @id", "@id", l_int_ot)))
+        End Sub
+
+        <Fact>
         Public Sub QuienPaga_EstadoFueraDelFlujoDeDocumentos_NoDejaGuardar()
             Dim l_int_ot As Integer = f_int_ot(f_int_subtipo(2))
             Dim l_int_item As Integer = f_int_item(l_int_ot, 1, 1000)
