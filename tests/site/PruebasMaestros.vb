@@ -961,6 +961,20 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: una consulta (qry) con una barra no cambia la tabla de la página.
+        <Fact>
+        Public Sub PaginaTabla_ConsultaConBarra_AbreConLaFormaDeSuTabla()
+            Const RUTA As String = "/forms/dis/dis_motivoEvento.aspx"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(RUTA & "?qry=" & Uri.EscapeDataString("motivoEvento <> 'a/b'").Replace("%2F", "/"))
+
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Contains("id=""ctl00_cph_general_dis_motivoEvento_", l_str_html)
+                Assert.NotEqual("", FormularioSitio.f_str_estadoFormulario(l_str_html))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
