@@ -656,6 +656,22 @@ Namespace sitio_pruebas.alquiler
             s_ejecutar("UPDATE gen_bodega_usuario SET active = 0 WHERE id = @p0", l_int_bodegaUsuario)
         End Sub
 
+        ''' <summary>
+        ''' G4: con una orden de trabajo abierta del alquiler para el equipo (sin traza aún), la devolución la usa y no crea otra.
+        ''' </summary>
+        <Fact>
+        Public Sub DevolverEquipos_ConUnaOTAbiertaDelEquipo_NoCreaOtra()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
+            Dim l_int_patio As Integer = f_int_prepararDevolucion(l_obj_alq, Now.Date.AddDays(-1))
+            Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "id_tipoDocumento", 2, "estadoTipoDocumento", f_str_unico("Abierta"), "estadoTipoDocumento_codigo", "ABI", "editaDocumento", 1, "orden", 1)
+            Dim l_int_ot As Integer = f_int_insertar("doc_documento", "id_tipoDocumento", 2, "id_estadoTipoDocumento", l_int_estado, "id_documento", l_obj_alq.a_int_alquiler, "prefijo", "OT", "documento_numero", 1, "fecha_fh", Now)
+            s_insertarConId("doc_documento.ot", l_int_ot, "id_equipo", l_obj_alq.a_int_equipo)
+
+            Assert.Equal("", f_str_devolver(l_obj_alq, l_int_patio))
+            Assert.Equal(1, CInt(f_obj_escalar("SELECT COUNT(*) FROM `doc_documento.ot` o INNER JOIN doc_documento d ON d.id = o.id WHERE d.id_documento = @p0 AND o.id_equipo = @p1",
+                                               l_obj_alq.a_int_alquiler, l_obj_alq.a_int_equipo)))
+        End Sub
+
         ''' <summary>Deja la línea alquilada (estado 2), la fecha fin del alquiler dada y crea la sucursal de alquiler que recibe.</summary>
         Private Shared Function f_int_prepararDevolucion(ByVal p_obj_alq As AlquilerPrueba, ByVal p_dat_fin As Date) As Integer
             s_ejecutar("UPDATE equ_detalleAlquiler SET estadoalquiler = 2 WHERE id = @p0", p_obj_alq.a_int_detalle)
@@ -826,6 +842,27 @@ Namespace sitio_pruebas.alquiler
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
                 Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_str_otro))
                 Assert.Contains("rep_indicador.aspx?r=" & CInt(f_obj_escalar("SELECT id FROM rep_reporte WHERE reporte_codigo = 'equ/HojaVidaEquipo'")) & "&", l_str_html.Replace("&amp;", "&"))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' G11: el detalle del alquiler abierto desde un pago (pa=alquiler-pago, sin zona elegida) lista el equipo del pago aún
+        ''' sin facturar.
+        ''' </summary>
+        <Fact>
+        Public Sub DetalleAlquiler_DesdeUnPago_ListaElEquipoDelPago()
+            Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear(2)
+            f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
+            s_ejecutar("UPDATE equ_detalleAlquiler SET valorPeriodo = 1000, valorHoraStandBy = 0 WHERE id = @p0", l_obj_alq.a_int_detalle)
+            Dim l_int_pago As Integer = f_int_insertar("equ_pagoAlquiler", "pagoAlquiler", f_str_unico("Pago"), "valorPorCobrar", 500, "valorFacturado", 0, "id_documento.alquiler", l_obj_alq.a_int_alquiler,
+                                                       "fechaEsperadaPago_ff", Today, "fecha_factura_ff", New Date(1900, 1, 1))
+            f_int_insertar("equ_detallePagoAlquiler", "id_pagoAlquiler", l_int_pago, "id_equipo", l_obj_alq.a_int_equipo, "facturado", 0, "valor", 0, "valorMulta", 0)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/equ/detalleAlquiler.aspx?pa=" & l_obj_alq.a_int_alquiler & "-" & l_int_pago)
+
+                Assert.Equal("/forms/equ/detalleAlquiler.aspx", l_obj.f_str_rutaFinal())
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, l_obj_alq.a_str_equipo))
             End Using
         End Sub
 
