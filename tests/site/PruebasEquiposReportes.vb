@@ -406,6 +406,41 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' H2: con dos equipos de la familia, uno con la lectura de hoy mal escrita (dos separadores decimales) y otro bien, al
+        ''' guardar queda la lectura buena en su equipo; la otra no se guarda.
+        ''' </summary>
+        <Fact>
+        Public Sub Horometros_UnaLecturaMalEscrita_GuardaLaOtra()
+            s_ejecutar("UPDATE gen_familia SET active = 0 WHERE uid = 'prueba' AND familia LIKE 'FamiliaHor-%'")
+            s_normalizarPadres()
+            Dim l_str_familia As String = f_str_unico("FamiliaHor")
+            Dim l_int_familia As Integer = f_int_insertar("gen_familia", "familia", l_str_familia, "familia_codigo", l_str_familia, "id_familia", 0)
+            Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", f_str_unico("ModeloHor"), "id_familia", l_int_familia, "id_tipoCatalogo", 0, "id_subTipoCatalogo", 0)
+            s_insertarConId("cat_catalogo.equipo", l_int_modelo, "catalogo.equipo", "Modelo horómetro", "manejaHorometro", 1)
+            Dim l_intV_equipos(1) As Integer
+            For l_int_i As Integer = 0 To 1
+                l_intV_equipos(l_int_i) = f_int_insertar("equ_equipo", "id_catalogo.equipo", l_int_modelo, "equipo", f_str_unico("EquipoHor"), "horometroActual", 100, "id_equipo", 0, "id_estadoEquipo", 0, "id_zona", 0)
+            Next
+            Const RUTA As String = "/forms/equ/horometros.aspx"
+            Dim l_str_dia As String = {"domingo", "lunes", "martes", "miercoles", "jueves", "viernes", "sabado"}(Now.DayOfWeek)
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_elegir(l_obj, RUTA, l_str_html, "bus_familia", CStr(l_int_familia), l_str_familia, f_dic_campos(l_str_html, New Dictionary(Of String, String)))
+                Dim l_str_filtro As String = f_str_nombreControl(l_str_html, "$bti_filtro")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_filtro & ".x", "2"}, {l_str_filtro & ".y", "2"}}))
+
+                Dim l_str_guardar As String = f_str_nombreControl(l_str_html, "$bti_guardar")
+                f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {f_str_nombreControl(l_str_html, "$ctl02$txt_" & l_str_dia), "1,,5"}, {f_str_nombreControl(l_str_html, "$ctl03$txt_" & l_str_dia), "150"},
+                    {l_str_guardar & ".x", "2"}, {l_str_guardar & ".y", "2"}}))
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+            End Using
+
+            Assert.Equal(250.0, CDbl(f_obj_escalar("SELECT SUM(horometroActual) FROM equ_equipo WHERE id IN (@p0, @p1)", l_intV_equipos(0), l_intV_equipos(1))))
+        End Sub
+
+        ''' <summary>
         ''' I6: la ruta de informe por código (SOAP, info_sammWeb.asmx): un código existente responde "link|" y la ruta; uno que
         ''' no existe responde el error con el código.
         ''' </summary>
