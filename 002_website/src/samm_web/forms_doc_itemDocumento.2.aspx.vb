@@ -162,6 +162,13 @@ Partial Public Class forms_doc_itemDocumento
             l_txt_numero = DirectCast(e.Row.FindControl("txt_porcdto"), TextBox)
             l_txt_numero.Attributes("onkeypress") = "javascript:return pulsaNumero(event,this.id,true,false,'" & l_str_separadorDecimal & "');"
 
+            If a_obj_subtipoDocumento.a_bol_cantidadAuxiliar Then
+                l_txt_numero = DirectCast(e.Row.FindControl("txt_cantidadAuxiliar"), TextBox)
+                l_txt_numero.Visible = True
+            Else
+                l_txt_numero = DirectCast(e.Row.FindControl("txt_cantidadAuxiliar"), TextBox)
+                l_txt_numero.Visible = False
+            End If
             If chb_editarTempario.Checked Then
                 If DirectCast(e.Row.DataItem(), System.Data.DataRowView).Row.Item("id_catalogo").ToString = "0" Then
                     l_txt_numero = DirectCast(e.Row.FindControl("txt_cantidadAuxiliar"), TextBox)
@@ -176,13 +183,6 @@ Partial Public Class forms_doc_itemDocumento
                         l_txt_numero.Visible = False
                     End If
                 End If
-            End If
-            If a_obj_subtipoDocumento.a_bol_cantidadAuxiliar Then
-                l_txt_numero = DirectCast(e.Row.FindControl("txt_cantidadAuxiliar"), TextBox)
-                l_txt_numero.Visible = True
-            Else
-                l_txt_numero = DirectCast(e.Row.FindControl("txt_cantidadAuxiliar"), TextBox)
-                l_txt_numero.Visible = False
             End If
             e.Row.FindControl("bti_duplicar").Visible = a_bol_permiteDuplicarItem
             e.Row.FindControl("bti_historico").Visible = bol_perfilHistorico
