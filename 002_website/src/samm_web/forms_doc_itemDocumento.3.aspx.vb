@@ -93,7 +93,7 @@ Partial Class forms_doc_itemDocumento
             End If
 
         Else
-            p_str_filtro = IIf(p_str_filtro <> "" And l_str_filtroPortipo <> "", p_str_filtro + " and ", "") & IIf(l_int_tipoAlqui > 0, l_str_filtroPortipo, "")
+            p_str_filtro = IIf(p_str_filtro <> "" And l_str_filtroPortipo <> "", p_str_filtro + " and ", p_str_filtro) & IIf(l_int_tipoAlqui > 0, l_str_filtroPortipo, "")
         End If
 
         l_dtt_tipoCatalogos = capadatos.samm_datos.cat_tipoCatalogo.f_dttcat_tipoCatalogos(p_str_filtro, "", "id,tipoCatalogo", web.f_str_empresaActual("cat_tipoCatalogo"))
@@ -158,13 +158,16 @@ Partial Class forms_doc_itemDocumento
         ' Only tokens that parse as Long are kept, after trimming, so " 12, x ,7" becomes "12,7".
         ' This list is what gets concatenated into the SQL filters below.
         Dim l_str_ids As String = String.Join(",", If(t_str_ids, "").Split(","c).Select(Function(x) x.Trim()).Where(Function(x) Long.TryParse(x, l_lng_id)))
+        If l_str_ids = "" Then
+            Return False
+        End If
         Dim l_str_documento As String = Str(a_int_idDocumento)
 
 
         Dim l_dtt_tmp As DataTable
 
 
-        l_dtt_tmp = capadatos.samm_datos.doc_documento.f_dttdoc_documentos("id=" & a_int_idDocumento & " ", "", "id_subtipoDocumento as subtipoDocActual", "01")
+        l_dtt_tmp = capadatos.samm_datos.doc_documento.f_dttdoc_documentos("id=" & a_int_idDocumento & " ", "", "id_subtipoDocumento as subtipoDocActual", web.f_str_empresaActual)
         ' The subtype comes from the last row returned. The document id is expected to exist, or
         ' the row index is -1 and the lookup throws.
         Dim subtipodocactual As Integer = CStr(l_dtt_tmp.Rows(l_dtt_tmp.Rows.Count - 1)("subtipodocactual"))
