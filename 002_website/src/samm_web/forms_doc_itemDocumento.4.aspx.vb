@@ -357,6 +357,7 @@ Partial Public Class forms_doc_itemDocumento
             ' catalogue type is in the configured list. A child without a catalogue is never
             ' enabled this way.
             If m_bol_editaTempario And Not chb_editarTempario.Visible Then
+                bol_mostrarTempario = False
                 Dim array_id_tipoCatalogo As String() = id_tipoCatalogo_doc.Split(","c)
                 For Each id_tipoCatalogo_cat As String In array_id_tipoCatalogo
 
