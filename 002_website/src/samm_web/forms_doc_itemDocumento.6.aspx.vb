@@ -358,7 +358,8 @@ Partial Class forms_doc_itemDocumento
         Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(numero, p)
 
         If m.Success Then
-            numero = m.Value
+            ' A negative amount shown in parentheses keeps its sign.
+            numero = If(numero.Contains("(") AndAlso Not m.Value.StartsWith("-"), "-" & m.Value, m.Value)
         Else
             ' Text with no number formats as zero instead of failing in FormatCurrency.
             numero = "0"
@@ -425,8 +426,8 @@ Partial Class forms_doc_itemDocumento
             Dim byteBodySamm As Byte() = System.Text.Encoding.UTF8.GetBytes(bodySamm)
             ' UploadData throws WebException on an error status, which the Catch below handles.
             Dim responseByte As Byte() = client.UploadData(baseUrl, "POST", byteBodySamm)
-            ' The response is decoded with Encoding.Default, not UTF-8.
-            Dim responseBody As String = System.Text.Encoding.Default.GetString(responseByte)
+            ' The response is decoded as UTF-8.
+            Dim responseBody As String = System.Text.Encoding.UTF8.GetString(responseByte)
             p_str_rta = responseBody
             client.Dispose()
             Return True
@@ -440,6 +441,8 @@ Partial Class forms_doc_itemDocumento
                 Dim rawResponse As IO.StreamReader = New IO.StreamReader(httResponse.GetResponseStream)
                 Dim bodyResponse As String = rawResponse.ReadToEnd()
                 Dim rta = "mensaje: " & ex.Message & "; statusCode: " & httResponse.StatusCode & "; bodyResponse: " & bodyResponse & "; bodyRequest: " & bodySamm
+                rawResponse.Close()
+                httResponse.Close()
                 p_str_rta = "Fallo al consumir " + baseUrl + "|" + rta
             Else
                 p_str_rta = "Fallo al consumir " + baseUrl + "|" + ex.Message + "; bodyRequest: " + bodySamm
@@ -447,6 +450,8 @@ Partial Class forms_doc_itemDocumento
 
         Catch ex2 As Exception
             p_str_rta = "Fallo al armar consumo " + baseUrl + "|" + ex2.Message + "; bodyRequest: " + bodySamm
+        Finally
+            client.Dispose()
         End Try
 
         ' False is returned only after an exception; p_str_rta then holds the URL, the error and
