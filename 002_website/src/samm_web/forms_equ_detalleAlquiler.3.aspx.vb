@@ -62,7 +62,7 @@ Partial Public Class forms_equ_detalleAlquiler
         Dim l_dtt_itemDocumentoTemp As DataTable = doc_itemDocumento.f_dttdoc_itemDocumentos("active=1 and doc_documento_id_documento=" & a_int_registro & _
                          " AND doc_documento_id_subtipoDocumento in (select id from doc_subtipoDocumento where id_tipodocumento in " & _
                           "(" & enu_tipoDocumento.Actas_de_cartera & "," & enu_tipoDocumento.Acta_de_reemplazos & ")) " & _
-                    " AND doc_documento_fechaCierre_ff<=" & Quavavan.f_str_fechaBD_hora(p_dat_fechaInicial.AddDays(1)) & " AND doc_documento_fechaCierre_ff>" & Quavavan.f_str_fechaBD_hora(New Date(1900, 1, 1)) & _
+                    " AND doc_documento_fechaCierre_ff<" & Quavavan.f_str_fechaBD_hora(p_dat_fechaInicial.AddDays(1)) & " AND doc_documento_fechaCierre_ff>" & Quavavan.f_str_fechaBD_hora(New Date(1900, 1, 1)) & _
                     "  AND id_catalogo=" & p_idCatalogo & " AND doc_documento_id_estadoTipoDocumento not in (SELECT id FROM doc_estadoTipoDocumento where estadoTipoDocumento_codigo='CAN')",
                     " doc_documento_fechaCierre_ff ", "id,id_catalogo,cantidadEjecutado,doc_documento_id_SubtipoDocumento as id_subtipo,id_documento", f_str_empresaActual)
         For Each l_rowItemDoc As DataRow In l_dtt_itemDocumentoTemp.Rows
@@ -141,7 +141,7 @@ Partial Public Class forms_equ_detalleAlquiler
             ' Dates in DataView filters go between # signs in MM/dd/yyyy form, whatever the
             ' culture. Because the loop date has no time part, this keeps the movements closed
             ' during that one calendar day.
-            l_dtv_itemDocEntrada.RowFilter = "doc_documento_fechaCierre_ff>=#" & l_dat_fechaInicialTemp.ToString("MM/dd/yyyy HH:mm:ss") & "# AND doc_documento_fechaCierre_ff<#" & l_dat_fechaInicialTemp.AddDays(1).ToString("MM/dd/yyyy HH:mm:ss") & "#"
+            l_dtv_itemDocEntrada.RowFilter = "doc_documento_fechaCierre_ff>=#" & l_dat_fechaInicialTemp.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# AND doc_documento_fechaCierre_ff<#" & l_dat_fechaInicialTemp.AddDays(1).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
             ' se trae el valor por los actas de reemplazo
             For Each l_itemDocEntra As DataRow In l_dtv_itemDocEntrada.ToTable.Rows
 
@@ -184,7 +184,7 @@ Partial Public Class forms_equ_detalleAlquiler
             l_dbl_valorTotal += l_int_cantidad * p_dbl_valor
 
 
-            l_dtv_itemDocRetiro.RowFilter = "doc_documento_fechaCierre_ff>=#" & l_dat_fechaInicialTemp.ToString("MM/dd/yyyy HH:mm:ss") & "# AND doc_documento_fechaCierre_ff<#" & l_dat_fechaInicialTemp.AddDays(1).ToString("MM/dd/yyyy HH:mm:ss") & "#"
+            l_dtv_itemDocRetiro.RowFilter = "doc_documento_fechaCierre_ff>=#" & l_dat_fechaInicialTemp.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# AND doc_documento_fechaCierre_ff<#" & l_dat_fechaInicialTemp.AddDays(1).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
             'se aplica si se incluye el itemDocumento de la liquidacion
             For Each l_itemDocRetiro As DataRow In l_dtv_itemDocRetiro.ToTable.Rows
