@@ -185,9 +185,8 @@ Partial Public Class forms_equ_detalleAlquiler
             If itemGrid.FindControl("chb_seleccionar").Visible = True AndAlso CType(itemGrid.FindControl("chb_seleccionar"), CheckBox).Checked = True Then
 
                 If actualizarFechas Then
-                    ' Keeps only the first ten characters of the date text to drop the time. It
-                    ' throws if that text is shorter than ten characters.
-                    fechasInicioPorEquipo.Add(CType(itemGrid.FindControl("fec_fechaUltimaFactura"), samm_controles.fechaAvanzada).FechaSeleccionada.ToString.Substring(0, 10))
+                    ' Keeps only the short date text to drop the time.
+                    fechasInicioPorEquipo.Add(CType(itemGrid.FindControl("fec_fechaUltimaFactura"), samm_controles.fechaAvanzada).FechaSeleccionada.ToShortDateString)
                     fechasFinPorEquipo.Add(CType(itemGrid.FindControl("fec_fechaFacturar"), samm_controles.fechaAvanzada).FechaSeleccionada)
                 End If
 
@@ -312,7 +311,7 @@ Partial Public Class forms_equ_detalleAlquiler
                     .a_dbl_cantidadPlaneado = filaEvento.Item("cantidad")
                     .a_int_id_documento = p_int_idPRE 'id del documcumento de la preliquidación
                     .a_int_id_itemDocumento_superior = itemPreLiquidacionEquipo.a_int_id
-                    mensajeError = .f_strInsertar(p_str_uid, p_str_eid)
+                    mensajeError = mensajeError & .f_strInsertar(p_str_uid, p_str_eid)
 
                     'totalizar item de preliquidacion
                     mensajeError = mensajeError & samm_logica.Documento.f_str_guardarItemDocumento(itemPreLiquidacionEvento, True, p_str_uid, p_str_eid, p_int_idUsuario, False, 0, "")
