@@ -451,6 +451,7 @@ Partial Public Class forms_equ_hojavida
     Public Sub s_organizarGrilla(ByRef p_gri_resultados_documentos As GridView)
         Select Case a_int_id_tipoDocumento
             Case 1
+                gri_resultados_documentos.Columns(7).Visible = CBool(False) 'DOC
                 gri_resultados_documentos.Columns(8).Visible = CBool(True) 'SOL
                 gri_resultados_documentos.Columns(9).Visible = CBool(False) 'OT
                 gri_resultados_documentos.Columns(10).Visible = CBool(False) 'REV
