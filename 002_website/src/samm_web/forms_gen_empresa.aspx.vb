@@ -45,7 +45,7 @@ Public Class forms_gen_empresa
                 'borrar 
                 If CType(e, CommandEventArgs).CommandArgument = "eliminar" Then
                     Dim l_str_result As String = ""
-                    l_str_result = (New capadatos.samm_datos.gen_familia(web.f_int_usuarioActual()) With {
+                    l_str_result = (New capadatos.samm_datos.gen_empresa(web.f_int_usuarioActual()) With {
                         .a_int_id = a_int_idRegistroSeleccionado,
                         .a_bol_active = False
                     }).f_strActivar(Nothing)
@@ -73,6 +73,7 @@ Public Class forms_gen_empresa
 
     Protected Sub inc_empresa_seleccionar(sender As Object, e As EventArgs) Handles inc_empresa.seleccionar
         Dim id = CType(sender, samm_componentes.controles_gen_inc_empresa).a_int_idRegistro
+        a_int_idRegistroSeleccionado = id
         gen_presupuestoEmpresa.s_enlazar(id)
         ' An id of 0 or less means no company is chosen, so the form goes back to insertion mode.
         If id > 0 Then
