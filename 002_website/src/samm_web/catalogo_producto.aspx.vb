@@ -55,6 +55,7 @@ Partial Public Class frm_cat_catalogo_producto
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
             'Se realiza la búsqueda en la grilla, generando el filtro con los datos del FORM
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -62,8 +63,8 @@ Partial Public Class frm_cat_catalogo_producto
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     'Manejo de la creación de un nuevo registro de la tabla que se está manejando, en este caso Productos

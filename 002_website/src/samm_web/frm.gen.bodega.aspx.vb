@@ -58,14 +58,15 @@ Partial Public Class frm_gen_bodega
     End Sub
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Consulta Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Consulta
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbNuevo.Click
         s_estadoInicial()

@@ -55,6 +55,7 @@ Partial Class frm_cat_atributo
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.BUSQUEDA Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -62,9 +63,9 @@ Partial Class frm_cat_atributo
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_removerSeleccionGrilla(griPrincipal)
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

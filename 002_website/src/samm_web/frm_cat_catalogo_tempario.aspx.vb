@@ -68,6 +68,7 @@ Partial Class frm_cat_catalogo_tempario
         'Actualizar la grilla en el primer número de página
 
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -76,10 +77,10 @@ Partial Class frm_cat_catalogo_tempario
 
             'Llenar informacion inferior
             s_llenarInformacion()
+            'Inicializar Variables para que parezca un reinicio
+            s_estadoInicial()
         End If
 
-        'Inicializar Variables para que parezca un reinicio
-        s_estadoInicial()
 
     End Sub
 

@@ -67,14 +67,15 @@ Partial Class frm_cnt_contrato
 
 	Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbBuscar.Click
 		If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
+			s_estadoInicial()
 			s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
 			m_obj_formulario.Focus()
 		Else
 			m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
 			a_int_idRegistroSeleccionado = 0
 			s_llenarInformacion()
+			s_estadoInicial()
 		End If
-		s_estadoInicial()
 	End Sub
 
 	Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbNuevo.Click

@@ -48,15 +48,16 @@ Partial Public Class frm_cnt_tipoContrato
                              ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
         If (m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.e_buscar) Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.e_buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, _

@@ -74,6 +74,7 @@ Partial Public Class frm_dis_estadoEvento
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
         If Me.m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscar Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -81,9 +82,9 @@ Partial Public Class frm_dis_estadoEvento
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscar
             Me.a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
 
     End Sub
 

@@ -58,6 +58,7 @@ Partial Public Class frm_dis_evento
     ''' </summary>
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
+            Call s_estadoInicial()
             Call s_enlazarGrilla(sender, New WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
 
             m_obj_formulario.Focus()
@@ -67,9 +68,9 @@ Partial Public Class frm_dis_evento
             a_int_idRegistroSeleccionado = 0
 
             Call s_llenarInformacion()
+            Call s_estadoInicial()
         End If
 
-        Call s_estadoInicial()
     End Sub
 
     ''' <summary>

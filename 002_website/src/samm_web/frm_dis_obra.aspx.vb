@@ -64,6 +64,7 @@ Partial Class frm_dis_obra
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         'Si estado es Buscar, llama la pagina
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Browse Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -71,9 +72,9 @@ Partial Class frm_dis_obra
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Browse
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

@@ -71,6 +71,7 @@ Partial Class frm_doc_condicion
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.frm_estado_busqueda Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
 
             'Hace foco en el formulario
@@ -82,10 +83,10 @@ Partial Class frm_doc_condicion
             'Limpia el control
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            'Pone los links y la barra en estado inicial
+            s_estadoInicial()
         End If
 
-        'Pone los links y la barra en estado inicial
-        s_estadoInicial()
     End Sub
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
         'Primero inicializamos el formulario

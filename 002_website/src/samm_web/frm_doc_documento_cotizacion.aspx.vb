@@ -93,14 +93,15 @@ Partial Class frm_doc_documento_cotizacion
     Protected Sub imbBuscar_Click(sender As Object, e As ImageClickEventArgs) Handles imbBuscar.Click
         'valida si la clase esta en estado de búsqueda
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     ''' <summary>

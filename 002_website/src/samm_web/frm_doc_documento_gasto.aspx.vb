@@ -701,14 +701,15 @@ Partial Public Class frm_doc_doc_documento_gasto
     'Evento para el click en el botón de filtrar. Se debe enviar la información de filtrado a la grilla
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Inicial Then ' si el formulario se encuentra en estado inicial 
+            s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro)) ' se intenta enlazar la grilla con el parámetro de filtro del formulario 
             m_obj_formulario.Focus() ' se da foco ala control formulario 
         Else
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Inicial ' se establece el valor inicial en el formulario 
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
 
     End Sub
 

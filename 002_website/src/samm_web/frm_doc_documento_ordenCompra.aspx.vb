@@ -56,14 +56,15 @@ Namespace samm_web
 
         Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
             If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.actualizacion Then
+                s_estadoInicial()
                 s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", CStr(m_obj_formulario.f_str_obtenerFiltro)))
                 m_obj_formulario.Focus()
             Else
                 m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.actualizacion
                 a_int_idRegistroSeleccionado = 0
                 s_llenarInformacion()
+                s_estadoInicial()
             End If
-            s_estadoInicial()
         End Sub
 
         Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

@@ -74,15 +74,16 @@ Public Class frm_doc_documento_salida
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
 
     End Sub
 

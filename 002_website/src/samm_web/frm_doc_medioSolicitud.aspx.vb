@@ -53,14 +53,15 @@ Namespace samm_web
 
         Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
             If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Inicial Then
+                Call s_estadoInicial()
                 s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
                 m_obj_formulario.Focus()
             Else
                 m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Inicial
                 a_int_idRegistroSeleccionado = Nothing
                 s_llenarInformacion()
+                Call s_estadoInicial()
             End If
-            Call s_estadoInicial()
         End Sub
 
         Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

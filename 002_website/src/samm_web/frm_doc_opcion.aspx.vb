@@ -109,6 +109,7 @@ Partial Public Class frm_doc_opcion
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         'Si está consultando, ejecuta la consulta sobre la grilla
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar Then
+            Me.s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
             'De lo contrario, inicializa el botón y prepara el formulario para una consulta
@@ -116,8 +117,8 @@ Partial Public Class frm_doc_opcion
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
             Me.a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            Me.s_estadoInicial()
         End If
-        Me.s_estadoInicial()
     End Sub
 
     ''' <summary>

@@ -52,6 +52,7 @@ Partial Public Class frm_doc_opcionCondicion
     Protected Sub imbBuscar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.BUSCAR Then
             'Se llama al método de enlazar la grilla con el parámetro de ActualizaGrilla para que haga el mismo proceso de cuando se hace un filtro.
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
 
             'Se establece el foco de tal manera que el usuario pueda continuar escribiendo en el formulario
@@ -64,9 +65,9 @@ Partial Public Class frm_doc_opcionCondicion
 
             'Se limpia la información del formulario
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

@@ -74,6 +74,7 @@ Public Class frm_equ_alquiler
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -82,9 +83,9 @@ Public Class frm_equ_alquiler
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
 
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
     End Sub
 
 

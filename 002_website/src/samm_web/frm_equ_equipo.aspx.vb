@@ -82,15 +82,16 @@ Partial Public Class frm_equ_equipo
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.g Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.g
             Me.a_int_idRegistroSeleccionado = 0
             s_llenarInformacion(Nothing)
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
 
     End Sub
 

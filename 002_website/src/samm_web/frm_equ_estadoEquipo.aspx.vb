@@ -54,14 +54,15 @@ Partial Public Class frm_equ_estadoEquipo
 
     Protected Sub imbBuscar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar Then
+            Call s_estadoInicial()
             Call s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar
             Me.a_int_idRegistroSeleccionado = 0
             Call s_llenarInformacion()
+            Call s_estadoInicial()
         End If
-        Call s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

@@ -75,6 +75,7 @@ Partial Public Class frm_gui_textoDefecto
         'Almacena el estado del formulario
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta Then
 
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
 
             'El formulario gana el foco
@@ -91,9 +92,9 @@ Partial Public Class frm_gui_textoDefecto
             'Refresca el formulario
             s_llenarInformacion()
 
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
 
     End Sub
 

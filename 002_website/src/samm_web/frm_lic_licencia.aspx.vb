@@ -81,14 +81,15 @@ Public Class frm_lic_licencia
     ''' <remarks></remarks>
     Protected Sub imbBuscar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscando Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscando
             Me.a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     ''' <summary>

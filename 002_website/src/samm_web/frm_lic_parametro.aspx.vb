@@ -85,6 +85,7 @@ Partial Public Class frm_lic_parametro
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
             'si se hace una segunda búsqueda en base a la primera
+            s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", CType(m_obj_formulario, formularioASCX).f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -92,8 +93,8 @@ Partial Public Class frm_lic_parametro
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     ''' <summary>

@@ -63,6 +63,7 @@ Partial Public Class frm_ort_motivoCancelacion
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.bus Then
 
+            Call s_estadoInicial()
             Call s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -70,9 +71,9 @@ Partial Public Class frm_ort_motivoCancelacion
             a_int_idRegistroSeleccionado = 0
 
             Call s_llenarInformacion()
+            Call s_estadoInicial()
         End If
 
-        Call s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click

@@ -142,6 +142,7 @@ Partial Public Class frm_rep_opcionReporte
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda Then
 
             '++buscar registros para llenar grilla
+            Call s_estadoInicial()
             Call s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
 
@@ -153,10 +154,10 @@ Partial Public Class frm_rep_opcionReporte
             a_int_idRegistroSeleccionado = 0
             Call s_llenarInformacion()
 
+            '++estado inicial
+            Call s_estadoInicial()
         End If
 
-        '++estado inicial
-        Call s_estadoInicial()
 
     End Sub
 

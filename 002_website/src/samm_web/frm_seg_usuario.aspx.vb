@@ -560,6 +560,7 @@ Partial Class frm_seg_usuario
 
         If Me.m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar Then
             '*** ACTUALIZACIÓN DE LA GRILLA ***
+            Me.s_estadoInicial()
             Me.s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", Me.m_obj_formulario.f_str_obtenerFiltro))
             Me.m_obj_formulario.Focus()
 
@@ -572,10 +573,10 @@ Partial Class frm_seg_usuario
             '*** INFORMACION ***
             Me.s_llenarInformacion()
 
+            '*** ESTADO INICIAL ***
+            Me.s_estadoInicial()
         End If
 
-        '*** ESTADO INICIAL ***
-        Me.s_estadoInicial()
 
     End Sub
 

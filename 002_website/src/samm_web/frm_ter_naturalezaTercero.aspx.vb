@@ -67,6 +67,7 @@ Public Class frm_ter_naturalezaTercero
 
         'si esta en estado de BUSQUEDA, la tecla "Buscar" hace las veces de "actualizar" 
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.BUSQUEDA Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
@@ -74,9 +75,9 @@ Public Class frm_ter_naturalezaTercero
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.BUSQUEDA
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
 
     End Sub
 

@@ -76,14 +76,15 @@ Public Class frm_gui_campoTexto
     ''' <param name="e"></param>
     Protected Sub imbBuscar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.inicial Then
+            Call s_estadoInicial()
             Call s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.inicial
             Me.a_int_idRegistroSeleccionado = 0
             Call s_llenarInformacion()
+            Call s_estadoInicial()
         End If
-        Call s_estadoInicial()
     End Sub
 
 

@@ -123,6 +123,7 @@ Partial Public Class frm_ort_reporteTecnico
 
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar Then
 
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
 
@@ -132,9 +133,9 @@ Partial Public Class frm_ort_reporteTecnico
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
 
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
 
     End Sub
 
