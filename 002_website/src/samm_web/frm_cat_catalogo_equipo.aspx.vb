@@ -33,7 +33,7 @@ Partial Class frm_cat_catalogo_equipo
             ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "local", "../../js/Bodega/Localizacion.js?" & Aplicacion.f_str_version())
         End If
         Dim arr_dirListaSegmentos() As String
-        arr_dirListaSegmentos = Request.RawUrl.Split("/")
+        arr_dirListaSegmentos = Request.Path.Split("/")
         'Usado para crear los tabs dinámicamente.
         m_str_tabla = Split(arr_dirListaSegmentos(arr_dirListaSegmentos.Length - 1), ".aspx")(0)
         s_inicializarControles()
@@ -58,14 +58,15 @@ Partial Class frm_cat_catalogo_equipo
 
     Protected Sub imbBuscar_Click(sender As Object, e As ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
@@ -153,11 +154,11 @@ Partial Class frm_cat_catalogo_equipo
     Public Sub s_inicializarBotones()
         Dim perm As New Seguridad
         perm.s_setPermisos(web.f_str_rolActual())
-        m_bln_puedeEliminar = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        CType(imbImprimir, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        m_bln_puedeEliminar = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        CType(imbImprimir, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(imbExportar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
         CType(imbDuplicar, System.Web.UI.WebControls.WebControl).ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbBuscar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        CType(imbBuscar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         'Si el usuario puede Buscar, crear o editar en una página, los controles <ormulario> 
         'deben tener la posibilidad de buscar, crear o editar
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, System.Web.UI.WebControls.ImageButton).Enabled
@@ -166,24 +167,24 @@ Partial Class frm_cat_catalogo_equipo
         End If
         If web.f_bln_empresaActualEsHoja() Then
             'Si la empresa se puede editar y el usuario tiene permiso 
-            CType(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            CType(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            CType(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         ElseIf Aplicacion.f_bol_tablaMultiempresa("cat_catalogo.equipo") Then
             'Si es multiempresa, no se puede crear en otra empresa diferente a la cual se está trabajando.
             CType(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = False
             CType(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = False
         Else
             'Si es parametrizable, se puede crear en cualquier empresa.        
-            CType(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            CType(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            CType(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         End If
         'Si puede crear, entonces el formulario de la página puede crear
         m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled
         CType(imbCompartir, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
         'Si puede editar, entonces el formulario puede editar
-        m_obj_formulario.a_bln_puedeEditar = perm.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = perm.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
         'Cambia la imagen del botón para que muestre el otro formato.
         If web.f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
@@ -191,7 +192,7 @@ Partial Class frm_cat_catalogo_equipo
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
         ' asigna la página de ayuda al botón 
-        CType(imbAyuda, System.Web.UI.WebControls.ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        CType(imbAyuda, System.Web.UI.WebControls.ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         CType(imbColumnas, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
