@@ -37,7 +37,7 @@ Partial Class frm_cat_catalogo_otro
 	'''		Evento que se desencadena antes del evento Init.
 	''' </summary>
 	Protected Sub Page_Init(sender As Object, e As System.EventArgs) Handles Me.Init
-		Me.m_str_tabla = Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+		Me.m_str_tabla = Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         Me.s_inicializarControles()
         MyBase.popup = Me.popupInterno
@@ -68,14 +68,15 @@ Partial Class frm_cat_catalogo_otro
 	''' </summary>
 	Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 		If Me.m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscando Then
+            Me.s_estadoInicial()
             Me.s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", Me.m_obj_formulario.f_str_obtenerFiltro()))
             Me.m_obj_formulario.Focus()
         Else
             Me.m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscando
             Me.a_int_idRegistroSeleccionado = 0
             Me.s_llenarInformacion()
+            Me.s_estadoInicial()
         End If
-        Me.s_estadoInicial()
 	End Sub
 
 	''' <summary>
@@ -166,30 +167,32 @@ Partial Class frm_cat_catalogo_otro
 
         obj_seguridad.s_setPermisos(f_str_rolActual)
 
-        m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        CType(Me.imbImprimir, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(Me.imbExportar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        CType(Me.imbImprimir, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(Me.imbExportar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
         CType(Me.imbDuplicar, BotonImagen).ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-        CType(Me.imbBuscar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        CType(Me.imbBuscar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
 
         Me.m_obj_formulario.a_bln_puedeBuscar = CType(Me.imbBuscar, BotonImagen).Enabled
-        IIf(Not IsPostBack, CType(Me.imbImprimir, BotonImagen).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','imp');return false;", CType(Me.imbImprimir, BotonImagen).OnClientClick = CType(Me.imbImprimir, BotonImagen).OnClientClick)
+        If Not IsPostBack Then
+            CType(Me.imbImprimir, BotonImagen).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','imp');return false;"
+        End If
 
         If f_bln_empresaActualEsHoja() Then
-            CType(Me.imbNuevo, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(Me.imbCompartir, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            CType(Me.imbDuplicar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            CType(Me.imbNuevo, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(Me.imbCompartir, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(Me.imbDuplicar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
         Else
             If f_bol_tablaMultiempresa("cat_catalogo.otro") Then
                 CType(Me.imbNuevo, BotonImagen).Enabled = False
                 CType(Me.imbDuplicar, BotonImagen).Enabled = False
             Else
-                CType(Me.imbNuevo, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                CType(Me.imbCompartir, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                CType(Me.imbDuplicar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                CType(Me.imbNuevo, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                CType(Me.imbCompartir, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                CType(Me.imbDuplicar, BotonImagen).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
             End If
         End If
@@ -197,14 +200,14 @@ Partial Class frm_cat_catalogo_otro
 
         CType(Me.imbCompartir, BotonImagen).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','com');return false;"
 
-        Me.m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        Me.m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             CType(Me.imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             CType(Me.imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        CType(Me.imbAyuda, BotonImagen).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        CType(Me.imbAyuda, BotonImagen).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         CType(Me.imbColumnas, BotonImagen).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','col');return false;"
     End Sub
