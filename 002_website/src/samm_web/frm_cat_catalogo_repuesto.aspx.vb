@@ -45,7 +45,7 @@ Partial Public Class frm_cat_catalogo_repuesto
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
 
         'Capturamos el nombre de la Tabla
-        m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0)
 
         'Registramos los helpers en el manejo de datos generales
         If Not Page.IsPostBack Then
@@ -90,6 +90,7 @@ Partial Public Class frm_cat_catalogo_repuesto
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.t_buscar Then
+            s_estadoInicial()
             Me.s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
@@ -97,10 +98,10 @@ Partial Public Class frm_cat_catalogo_repuesto
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.t_buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
-        End If
 
-        'Enviamos a estado inicial
-        s_estadoInicial()
+            'Enviamos a estado inicial
+            s_estadoInicial()
+        End If
 
     End Sub
 
@@ -214,24 +215,24 @@ Partial Public Class frm_cat_catalogo_repuesto
         oSeguridad.s_setPermisos(f_str_rolActual)
 
         'Personalizamos los botones preestablecidos del formulario
-        m_bln_puedeEliminar = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
 
-        CType(imbImprimir, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        CType(imbImprimir, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+        CType(imbExportar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "exportar")
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
         'Buscar
-        CType(imbBuscar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        CType(imbBuscar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
 
         'Imprimir
-        IIf(Not Page.IsPostBack, CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", CType(imbImprimir, ImageButton).OnClientClick = CType(imbImprimir, ImageButton).OnClientClick)
+        If Not Page.IsPostBack Then CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         If f_bln_empresaActualEsHoja() Then
 
             'Insertar
-            CType(imbNuevo, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
-            CType(imbDuplicar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+            CType(imbNuevo, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            CType(imbDuplicar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
 
         Else
 
@@ -243,9 +244,9 @@ Partial Public Class frm_cat_catalogo_repuesto
             Else
 
                 'Insertar
-                CType(imbNuevo, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
-                CType(imbDuplicar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+                CType(imbNuevo, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                CType(imbCompartir, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                CType(imbDuplicar, ImageButton).Enabled = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
 
             End If
 
@@ -257,7 +258,7 @@ Partial Public Class frm_cat_catalogo_repuesto
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
         'Girar / Restaurar
-        m_obj_formulario.a_bln_puedeEditar = oSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = oSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "editar")
         If f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
@@ -265,7 +266,7 @@ Partial Public Class frm_cat_catalogo_repuesto
         End If
 
         'Ayuda
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(CInt(Request.RawUrl.Split("/"c).Length - 1)).Split("?"c)(0) & " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/"c)(CInt(Request.Path.Split("/"c).Length - 1)).Split("?"c)(0) & " ','_blank','');return false;"
 
         'Ayuda columnas
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
