@@ -25,7 +25,7 @@ Partial Public Class frm_cat_dimension
     End Property
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         s_inicializarControles()
         MyBase.popup = popupInterno
@@ -49,14 +49,15 @@ Partial Public Class frm_cat_dimension
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.CONSULTA Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.CONSULTA
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
@@ -136,35 +137,35 @@ Partial Public Class frm_cat_dimension
     Public Sub s_inicializarBotones()
         Dim l_obj_permisos = New samm_logica.Seguridad
         l_obj_permisos.s_setPermisos(web.f_str_rolActual)
-        m_bln_puedeEliminar = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        imbImprimir.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbImprimir.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-        imbBuscar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If IsPostBack = False Then
             imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         End If
 
         If web.f_bln_empresaActualEsHoja Then
-            imbNuevo.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         Else
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("cat_dimension") Then
                 imbNuevo.Enabled = False
                 imbDuplicar.Enabled = False
             Else
-                imbNuevo.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                imbDuplicar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                imbNuevo.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbDuplicar.Enabled = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
             End If
         End If
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = l_obj_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = l_obj_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -172,7 +173,7 @@ Partial Public Class frm_cat_dimension
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
@@ -222,7 +223,7 @@ Partial Public Class frm_cat_dimension
         l_lbl_valor.CssClass = "lbl_textoInformacion"
         l_lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
         l_lbl_etiqueta.Text = web.f_str_textoDesdeArchivoRecurso("res_metadata", "cat_dimension_dimension_codigo")
-        l_lbl_valor.Text = l_obj_tablaDatos.a_str_dimension
+        l_lbl_valor.Text = l_obj_tablaDatos.a_str_dimension_codigo
         l_tbc_celda.Controls.Add(l_lbl_etiqueta)
         l_tbc_celda.Controls.Add(New LiteralControl("<br/>"))
         l_tbc_celda.Controls.Add(l_lbl_valor)
