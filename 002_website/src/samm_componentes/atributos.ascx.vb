@@ -108,7 +108,7 @@ Partial Class controles_general_atributos
         End If
 
         If Me.btiAceptar.Enabled = True Then
-            Me.btiAceptar.Enabled = f_bln_validarPermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editarinfoadicional", False)
+            Me.btiAceptar.Enabled = f_bln_validarPermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editarinfoadicional", False)
         End If
     End Sub
 

@@ -72,9 +72,9 @@ Public Class controles_generales_tabs
 
     Private Sub s_cargarTabsDesdeBD()
 
-        ' Takes the last path segment; splitting on ".aspx" below also drops any query string.
-        ' Example: "/a/ot.aspx?id=5" gives "ot.aspx?id=5", which becomes "ot".
-        Dim l_str_rawUrl As String = Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1)
+        ' Takes the last segment of the page's path (no query string); splitting on ".aspx" below gives
+        ' the page name. Example: "/a/ot.aspx" gives "ot.aspx", which becomes "ot".
+        Dim l_str_rawUrl As String = Request.Path.Split("/")(Request.Path.Split("/").Length - 1)
         Dim l_dtt_datos As DataTable
         ' Quotes are doubled so the control name cannot break the string literal in the filter.
         l_dtt_datos = samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & Split(l_str_rawUrl, ".aspx", -1, CompareMethod.Text)(0).Replace("'", "''") & "'", "", "", "")

@@ -750,8 +750,8 @@ Public Class controles_grilla
             m_seg.s_setPermisos(f_str_rolActual)
             CType(imbOrdenColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_dtt_tabla.TableName() & "','col');return false;"
             CType(imbImportar, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_dtt_tabla.TableName().Replace(".", "_") & "','com');return false;"
-            CType(imbImportar, ImageButton).Enabled = m_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            CType(imbExportar, ImageButton).Enabled = m_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+            CType(imbImportar, ImageButton).Enabled = m_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbExportar, ImageButton).Enabled = m_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
             CType(imbExportar, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_dtt_tabla.TableName() & "','com');return false;"
 
             If a_str_filtro Is Nothing Then

@@ -19,7 +19,7 @@ Namespace samm_controles
                     ' An empty value falls back to the current page name. It takes the last URL
                     ' segment up to ".aspx", matched case-insensitively, so
                     ' "/admin/usuarios.aspx?x=1" gives "usuarios".
-                    value = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx", -1, CompareMethod.Text)(0)
+                    value = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx", -1, CompareMethod.Text)(0)
                 End If
                 ' Must run before ViewState is updated. s_establecerTabSeleccionado reads
                 ' a_str_tabActivo as the previous tab so it can restore it.

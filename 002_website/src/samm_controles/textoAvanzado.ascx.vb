@@ -280,7 +280,7 @@ Namespace samm_controles
 
             ' The page file name is the last path segment before ".aspx". For example,
             ' "/docs/lista.aspx?id=3" gives "lista".
-            Dim t_str_nombreControl As String = Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+            Dim t_str_nombreControl As String = Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0)
 
 
             ' The shared new-item form takes the name from the query string: the text after the

@@ -597,7 +597,7 @@ Public Class FormularioASPX
         Dim objUsuario As seg_usuario = New seg_usuario(web.f_int_usuarioActual, web.f_str_empresaActual)
         Dim str_urlPagina As String
 
-        str_urlPagina = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        str_urlPagina = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         'VALIDACION DE PERMISOS SOBRE LOS ASPX DE 
         'samm_web\_presentacion\forms que pueden ser accedidos por cualquier usurio 
@@ -608,7 +608,7 @@ Public Class FormularioASPX
         End If
 
         'validacion del restablecimiento de clave
-        If Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0).ToString <> "cambiarclave" Then
+        If Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0).ToString <> "cambiarclave" Then
 
 
             If Aplicacion.f_str_parametroGeneral(enu_config.restaurarClaveSesion.ToString, "seguridad", web.f_str_empresaActual) = "1" And objUsuario.a_bol_cambiarClave Then

@@ -222,7 +222,7 @@ Public MustInherit Class FormularioDocumento
             lkb_pop.CssClass = "lnk"
             ' The permission key is the page name from the URL, e.g.
             ' "/app/doc/doc_documento_Visita.aspx?id=5" gives "doc_documento_Visita".
-            If obj_seg.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "asociar") Then
+            If obj_seg.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "asociar") Then
                 lkb_pop.Visible = True
                 ' The postback argument is "id|linked id", e.g. "15|0" when nothing is linked yet.
                 lkb_pop.OnClientClick = "javascript:__doPostBack('" + lkb_pop.UniqueID + "','" & m_obj_documento.a_int_id & "|" & m_obj_documento.a_int_id_documento() & "')"
@@ -290,7 +290,7 @@ Public MustInherit Class FormularioDocumento
                     lkb_pop.CommandArgument = m_obj_documento.a_int_id
                     lkb_pop.CommandName = "pop_asociar"
 
-                    If obj_seg.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "asociar") Then
+                    If obj_seg.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "asociar") Then
                         lkb_pop.Visible = True
                         lkb_pop.OnClientClick = "javascript:__doPostBack('" + lkb_pop.UniqueID + "','" & m_obj_documento.a_int_id & "|" & m_obj_documento.a_int_id_documento() & "')"
                     Else
@@ -369,7 +369,7 @@ Public MustInherit Class FormularioDocumento
             lkb_pop = New LinkButton
             lkb_pop.ID = "lkb_asociar"
             lkb_pop.CssClass = "lnk"
-            If obj_seg.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "asociar") Then
+            If obj_seg.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "asociar") Then
                 lkb_pop.Visible = True
                 lkb_pop.OnClientClick = "javascript:__doPostBack('" + lkb_pop.UniqueID + "','" & m_obj_documento.a_int_id & "|" & m_obj_documento.a_int_id_documento() & "')"
             Else
@@ -464,7 +464,7 @@ Public MustInherit Class FormularioDocumento
                     lkb_pop.CommandArgument = m_obj_documento.a_int_id
                     lkb_pop.CommandName = "pop_asociar"
 
-                    If obj_seg.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "asociar") Then
+                    If obj_seg.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "asociar") Then
                         lkb_pop.Visible = True
                         lkb_pop.OnClientClick = "javascript:__doPostBack('" + lkb_pop.UniqueID + "','" & m_obj_documento.a_int_id & "|" & m_obj_documento.a_int_id_documento() & "')"
                     Else

@@ -30,7 +30,7 @@ Partial Public Class frm_cat_catalogo_producto
 
     'Creación de los controles dinámicos: TABS, etc…
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         If Not Page.IsPostBack Then ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(System.Web.UI.Page), "local", "../../js/Bodega/Localizacion.js?" & f_str_version())
         s_inicializarControles()
         popup = popupInterno
@@ -142,28 +142,28 @@ Partial Public Class frm_cat_catalogo_producto
         Dim objSeguridadModulo As New Seguridad
         objSeguridadModulo.s_setPermisos(f_str_rolActual())
 
-        m_bln_puedeEliminar = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        m_bln_puedeEliminar = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-        imbBuscar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         Else
             If f_bol_tablaMultiempresa("cat_catalogo.producto") Then
                 imbNuevo.Enabled = False
                 imbDuplicar.Enabled = False
             Else
-                imbNuevo.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                imbDuplicar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                imbNuevo.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbDuplicar.Enabled = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
             End If
         End If
 
@@ -171,14 +171,14 @@ Partial Public Class frm_cat_catalogo_producto
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = objSeguridadModulo.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = objSeguridadModulo.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & HttpUtility.UrlEncode(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0)).Replace("'", "%27") & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & HttpUtility.UrlEncode(Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0)).Replace("'", "%27") & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 

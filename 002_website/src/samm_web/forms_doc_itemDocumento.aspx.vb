@@ -168,7 +168,7 @@ Partial Public Class forms_doc_itemDocumento
 
                 ' Validar permisos sobre la página especial
                 Dim l_str_pagina As String =
-                    Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+                    Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
 
                 If Not a_obj_seguridad.f_bol_permisoPaginaEspecial(
                     l_obj_subtipoDocumento.a_int_id_tipoDocumento,

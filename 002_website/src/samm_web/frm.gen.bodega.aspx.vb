@@ -36,7 +36,7 @@ Partial Public Class frm_gen_bodega
     ''' Ocurre al iniciar la pagina
     ''' </summary>
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -140,38 +140,38 @@ Partial Public Class frm_gen_bodega
     Public Sub s_inicializarBotones()
         Dim v_obj_seguridad As New samm_logica.Seguridad
         v_obj_seguridad.s_setPermisos(CInt(f_str_rolActual()))
-        m_bln_puedeEliminar = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
         Else
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("gen_bodega") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
             End If
         End If
         With imbDuplicar
             .ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-            .Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+            .Enabled = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
             m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         End With
         With imbCompartir
             .OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-            m_obj_formulario.a_bln_puedeEditar = v_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+            m_obj_formulario.a_bln_puedeEditar = v_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "editar")
         End With
         If f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
     Public Sub s_inicializarControles()

@@ -30,7 +30,7 @@ Partial Class frm_cat_atributo
 #Region "Eventos"
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -158,36 +158,36 @@ Partial Class frm_cat_atributo
         seg.s_setPermisos(CInt(web.f_str_rolActual()))
 
         'Se determina si el rol activo tiene permiso de eliminación para este formulario antes de modificarlo
-        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
 
-        imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "exportar")
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
 
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Page.IsPostBack = False Then Me.imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If web.f_bln_empresaActualEsHoja Then
-            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
         Else
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("cat_atributo") Then
                 imbNuevo.Enabled = False
                 imbDuplicar.Enabled = False
             Else
-                imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
-                imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+                imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
             End If
         End If
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         Me.imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal Then
             Me.imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -195,7 +195,7 @@ Partial Class frm_cat_atributo
             Me.imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 

@@ -27,7 +27,7 @@ Public Class frm_cat_marca
     End Property
 #Region "Eventos Page"
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
-        Me.m_str_tabla = Split(Me.Request.RawUrl.Split("/"c)(Me.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        Me.m_str_tabla = Split(Me.Request.Path.Split("/"c)(Me.Request.Path.Split("/"c).Length - 1), ".aspx")(0)
         s_inicializarControles()
         Me.popup = Me.popupInterno
     End Sub
@@ -48,14 +48,15 @@ Public Class frm_cat_marca
     End Sub
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbBuscar.Click
         If Me.m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
+            Me.s_estadoInicial()
             Me.s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             Me.m_obj_formulario.Focus()
         Else
             Me.m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
             Me.a_int_idRegistroSeleccionado = 0
             Me.s_llenarInformacion()
+            Me.s_estadoInicial()
         End If
-        Me.s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbNuevo.Click
@@ -134,37 +135,37 @@ Public Class frm_cat_marca
         Dim l_obj_seguridad As New samm_logica.Seguridad
 
         l_obj_seguridad.s_setPermisos(f_str_rolActual)
-        Me.m_bln_puedeEliminar = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
-        Me.imbImprimir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        Me.imbExportar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        Me.m_bln_puedeEliminar = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "eliminar")
+        Me.imbImprimir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "imprimir")
+        Me.imbExportar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "exportar")
         Me.imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        Me.imbBuscar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        Me.imbBuscar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "buscar")
 
         Me.m_obj_formulario.a_bln_puedeBuscar = Me.imbBuscar.Enabled
 
-        IIf(Not Me.IsPostBack, Me.imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", Me.imbImprimir.OnClientClick = Me.imbImprimir.OnClientClick)
+        If Not Me.IsPostBack Then Me.imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         If f_bln_empresaActualEsHoja() Then
-            Me.imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            Me.imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
-            Me.imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+            Me.imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "crear")
+            Me.imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "compartir")
+            Me.imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "duplicar")
         ElseIf f_bol_tablaMultiempresa("cat_marca") Then
             Me.imbNuevo.Enabled = False
             Me.imbDuplicar.Enabled = False
         Else
-            Me.imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            Me.imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
-            Me.imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+            Me.imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "crear")
+            Me.imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "compartir")
+            Me.imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "duplicar")
         End If
         Me.m_obj_formulario.a_bln_puedeCrear = Me.imbNuevo.Enabled
         Me.imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        Me.m_obj_formulario.a_bln_puedeEditar = l_obj_seguridad.f_bln_tienePermiso(Split(MyClass.Request.RawUrl.Split("/"c)(MyClass.Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        Me.m_obj_formulario.a_bln_puedeEditar = l_obj_seguridad.f_bln_tienePermiso(Me.m_str_tabla, "editar")
         If f_bol_formularioHorizontal() Then
             Me.imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
             Me.imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        Me.imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.RawUrl.Split("/"c)(Me.Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        Me.imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.Path.Split("/"c)(Me.Request.Path.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
         Me.imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
     Public Sub s_inicializarControles()

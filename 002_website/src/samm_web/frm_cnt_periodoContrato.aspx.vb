@@ -39,7 +39,7 @@ Public Class frm_cnt_periodoContrato
 #Region "Página"
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        Me.m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        Me.m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         MyBase.popup = popupInterno
     End Sub
@@ -156,40 +156,40 @@ Public Class frm_cnt_periodoContrato
 
         Dim ls_obj_seguridad As New Seguridad
         ls_obj_seguridad.s_setPermisos(web.f_str_rolActual)
-        m_bln_puedeEliminar = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        CType(Me.imbImprimir, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(Me.imbExportar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        m_bln_puedeEliminar = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        CType(Me.imbImprimir, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(Me.imbExportar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
         CType(imbDuplicar, WebControls.WebControl).ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(Me.imbBuscar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        CType(Me.imbBuscar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(Me.imbBuscar, ImageButton).Enabled
         If IsPostBack = False Then
             CType(Me.imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','imp');return false;"
         End If
         If (web.f_bln_empresaActualEsHoja()) Then
-            CType(Me.imbNuevo, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(Me.imbCompartir, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            CType(Me.imbDuplicar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            CType(Me.imbNuevo, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(Me.imbCompartir, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(Me.imbDuplicar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("cnt_periodoContrato") Then
                 CType(Me.imbNuevo, ImageButton).Enabled = False
                 CType(Me.imbDuplicar, ImageButton).Enabled = False
             Else
-                CType(Me.imbNuevo, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                CType(Me.imbCompartir, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                CType(Me.imbDuplicar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                CType(Me.imbNuevo, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                CType(Me.imbCompartir, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                CType(Me.imbDuplicar, ImageButton).Enabled = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
             End If
 
         End If
         m_obj_formulario.a_bln_puedeCrear = CType(Me.imbNuevo, ImageButton).Enabled
         CType(Me.imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = ls_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
         If (web.f_bol_formularioHorizontal()) Then
             CType(Me.imbGirar, WebControls.Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             CType(Me.imbGirar, WebControls.Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        CType(Me.imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        CType(Me.imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         CType(Me.imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','col');return false;"
 
     End Sub

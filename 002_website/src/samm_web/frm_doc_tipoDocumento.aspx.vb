@@ -32,7 +32,7 @@ Partial Public Class frm_doc_tipoDocumento
     End Sub
 
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         s_inicializarControles()
 
@@ -160,7 +160,7 @@ Partial Public Class frm_doc_tipoDocumento
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','com');return false;"
         m_obj_formulario.a_bln_puedeEditar = m_obj_seguridad.f_bln_tienePermiso(m_str_tabla, "editar")
         imbGirar.ImageUrl = IIf(web.f_bol_formularioHorizontal, "~/images/botones/girarV.gif", "~/images/botones/girarH.gif")
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','col');return false;"
     End Sub
 

@@ -13,7 +13,7 @@ Partial Class frm_seg_usuario
     Protected Sub Page_Init(sender As Object, e As System.EventArgs) Handles Me.Init
 
         '*** TABLA Y ESTADO DEL FORMULARIO ***
-        Me.m_str_tabla = Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        Me.m_str_tabla = Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         '*** INICIALIZACION DE CONTROLES ***
         s_inicializarControles()
@@ -147,10 +147,10 @@ Partial Class frm_seg_usuario
         '*** PERMISOS ***
         tmp_objSeguridad = New Seguridad
         tmp_objSeguridad.s_setPermisos(Web.f_str_rolActual)
-        Me.m_bln_puedeEliminar = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        Me.imbImprimir.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        Me.imbExportar.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        Me.imbBuscar.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        Me.m_bln_puedeEliminar = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        Me.imbImprimir.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        Me.imbExportar.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        Me.imbBuscar.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         Me.m_obj_formulario.a_bln_puedeBuscar = Me.imbBuscar.Enabled
 
         '***************************************************************************************************
@@ -161,18 +161,18 @@ Partial Class frm_seg_usuario
             Me.imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','imp');return false;"
         End If
 
-        Me.imbNuevo.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-        Me.imbCompartir.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+        Me.imbNuevo.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+        Me.imbCompartir.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
 
         Me.imbDuplicar.ToolTip = Web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        Me.imbDuplicar.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        Me.imbDuplicar.Enabled = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         Me.m_obj_formulario.a_bln_puedeCrear = Me.imbNuevo.Enabled
 
         '*** EXPORTAR ***
         Me.imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','com');return false;"
 
         '*** NUEVO/EDITAR ***
-        Me.m_obj_formulario.a_bln_puedeEditar = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        Me.m_obj_formulario.a_bln_puedeEditar = tmp_objSeguridad.f_bln_tienePermiso(Split(Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         '*** GIRAR ***
         If Web.f_bol_formularioHorizontal Then
@@ -182,7 +182,7 @@ Partial Class frm_seg_usuario
         End If
 
         '*** AYUDA ***
-        Me.imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.RawUrl.Split("/")(Me.Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        Me.imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Me.Request.Path.Split("/")(Me.Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         '*** COLUMNAS ***
         Me.imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"

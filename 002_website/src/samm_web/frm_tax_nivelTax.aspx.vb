@@ -26,7 +26,7 @@ Partial Public Class frm_tax_nivelTax
     End Property
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0)
         s_inicializarControles()
         MyBase.popup = popupInterno
     End Sub
@@ -132,11 +132,11 @@ Partial Public Class frm_tax_nivelTax
         Dim l_obj_seguridad As New Seguridad
         l_obj_seguridad.s_setPermisos((f_str_rolActual()))
 
-        m_bln_puedeEliminar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "imprimir")         
-        imbExportar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "exportar")                  
+        m_bln_puedeEliminar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "imprimir")         
+        imbExportar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "exportar")                  
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbBuscar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         'este shit fue creado pq el boton imprimir en ff lanza la ventana emergente y redirecciona la pagina padre a la misma pq no reconoce el return false de js
         '16-01-2014
@@ -145,27 +145,27 @@ Partial Public Class frm_tax_nivelTax
         End If
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "crear")
-            imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "crear")
+            imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "duplicar")
         ElseIf f_bol_tablaMultiempresa("tax_nivelTax") Then
             imbNuevo.Enabled = False
             imbDuplicar.Enabled = False
         Else
-            imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "crear")
-            imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "crear")
+            imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "duplicar")
 
         End If
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "editar")
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/").Last().Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/").Last().Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
