@@ -35,7 +35,7 @@ Partial Public Class frm_cat_pruebaCheckList
         End Set
     End Property
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -59,14 +59,15 @@ Partial Public Class frm_cat_pruebaCheckList
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
@@ -155,34 +156,34 @@ Partial Public Class frm_cat_pruebaCheckList
         seg.s_setPermisos(web.f_str_rolActual())
 
         'aqui va validacion por tabla
-        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "exportar")
+        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "exportar")
 
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-        imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then
             imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         End If
         If web.f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "duplicar")
         ElseIf Aplicacion.f_bol_tablaMultiempresa("cat_pruebaCheckList") Then
             imbNuevo.Enabled = False
             imbDuplicar.Enabled = False
         Else
-            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "duplicar")
         End If
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length() - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -190,7 +191,7 @@ Partial Public Class frm_cat_pruebaCheckList
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length() - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length() - 1).Split("?")(0) & " ','_blank','');return false;"
 
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
