@@ -43,7 +43,7 @@ Partial Public Class frm_cat_reemplazo
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
         'Referenciar la tabla actual
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         't=r es reemplazo t=s es supercedido
         s_parametrosURLreemplazo()
         s_ocultarTab()
@@ -55,9 +55,9 @@ Partial Public Class frm_cat_reemplazo
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         s_inicializarBotones()
-        s_parametrosURL()
 
         If Not IsPostBack Then
+            s_parametrosURL()
 
             s_enlazarGrilla(sender, Nothing)
 
@@ -78,14 +78,15 @@ Partial Public Class frm_cat_reemplazo
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
         If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.visualizacion Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.visualizacion
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
@@ -166,33 +167,33 @@ Partial Public Class frm_cat_reemplazo
         Dim objSeguridad As New samm_logica.Seguridad
 
         objSeguridad.s_setPermisos(web.f_str_rolActual)
-        m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(m_str_tabla, "eliminar")
+        imbImprimir.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "imprimir")
+        imbExportar.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "exportar")
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbBuscar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If IsPostBack = False Then
             imbImprimir.OnClientClick = ("javascript: popup_ventanaNuevo('" + m_str_tabla) & "','imp');return false;"
         End If
         If web.f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+            imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
+            imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
         Else
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("cat_reemplazo") Then
                 imbNuevo.Enabled = False
                 imbDuplicar.Enabled = False
             Else
-                imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
+                imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
             End If
         End If
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = ("javascript: popup_ventanaNuevo('" + m_str_tabla) & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(m_str_tabla, "editar")
 
         If web.f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -200,7 +201,7 @@ Partial Public Class frm_cat_reemplazo
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         imbColumnas.OnClientClick = ("javascript: popup_ventanaNuevo('" + m_str_tabla) & "','col');return false;"
 
