@@ -36,7 +36,7 @@ Partial Class frm_cat_sistema
 #Region "Init, Load y PreInit"
 
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.RawUrl.Split("?")(0).Split("/")(Request.RawUrl.Split("?")(0).Split("/").Length - 1), ".aspx")(0)
 
         s_inicializarControles()
         popup = popupInterno
@@ -118,6 +118,7 @@ Partial Class frm_cat_sistema
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
 
@@ -126,10 +127,10 @@ Partial Class frm_cat_sistema
 
             Me.a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
 
         End If
 
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbNuevo.Click
@@ -188,22 +189,22 @@ Partial Class frm_cat_sistema
         sgr_seguridad.s_setPermisos(web.f_str_rolActual)
 
         'Seteo de permisos a botones barra superior
-        m_bln_puedeEliminar = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        CType(Me.imbImprimir, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(Me.imbExportar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        CType(Me.imbImprimir, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(Me.imbExportar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
 
         CType(Me.imbDuplicar, WebControl).ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-        CType(Me.imbBuscar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        CType(Me.imbBuscar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         Me.m_obj_formulario.a_bln_puedeBuscar = CType(Me.imbBuscar, ImageButton).Enabled
 
-        IIf(Not IsPostBack, CType(Me.imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;", CType(Me.imbImprimir, ImageButton).OnClientClick = CType(Me.imbImprimir, ImageButton).OnClientClick)
+        If Not IsPostBack Then CType(Me.imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
 
         If web.f_bln_empresaActualEsHoja() Then
-            CType(Me.imbNuevo, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(Me.imbCompartir, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-            CType(Me.imbDuplicar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            CType(Me.imbNuevo, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(Me.imbCompartir, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(Me.imbDuplicar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
         Else
             If Aplicacion.f_bol_tablaMultiempresa("cat_sistema") Then
@@ -211,9 +212,9 @@ Partial Class frm_cat_sistema
                 CType(Me.imbDuplicar, ImageButton).Enabled = False
 
             Else
-                CType(Me.imbNuevo, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                CType(Me.imbCompartir, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                CType(Me.imbDuplicar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                CType(Me.imbNuevo, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                CType(Me.imbCompartir, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                CType(Me.imbDuplicar, ImageButton).Enabled = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
             End If
         End If
 
@@ -221,7 +222,7 @@ Partial Class frm_cat_sistema
 
         CType(Me.imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
 
-        Me.m_obj_formulario.a_bln_puedeEditar = sgr_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        Me.m_obj_formulario.a_bln_puedeEditar = sgr_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         'girar formulario
         If web.f_bol_formularioHorizontal() Then
@@ -231,7 +232,7 @@ Partial Class frm_cat_sistema
         End If
 
         'ayuda
-        CType(Me.imbAyuda, ImageButton).OnClientClick = "window.open('" + web.f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
+        CType(Me.imbAyuda, ImageButton).OnClientClick = "window.open('" + web.f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + HttpUtility.JavaScriptStringEncode(Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0)) + " ','_blank','');return false;"
 
         'Columnas
         CType(Me.imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
@@ -329,7 +330,7 @@ Partial Class frm_cat_sistema
     Public Sub s_crearViews()
         Dim svw_view As View
         Dim int_idFuncionalidad As Integer
-        Dim dtt_metadataFuncionalidad As DataTable = samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & enu_tipoFuncionalidad.Forma & " and nombreControl='" + m_str_tabla + "'", "", "", "")
+        Dim dtt_metadataFuncionalidad As DataTable = samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & enu_tipoFuncionalidad.Forma & " and nombreControl='" + m_str_tabla.Replace("'", "''") + "'", "", "", "")
         Dim str_nombreControl As String
         Dim ctl_control As Control
         Dim tbl_tabla As Table
