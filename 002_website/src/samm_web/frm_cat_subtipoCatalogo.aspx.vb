@@ -27,7 +27,7 @@ Partial Public Class frm_cat_subtipoCatalogo
 #Region "Metodos Asp.net"
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Split(Split(Request.RawUrl, "?")(0), "/")(Split(Split(Request.RawUrl, "?")(0), "/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -50,15 +50,16 @@ Partial Public Class frm_cat_subtipoCatalogo
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.seleccion Then
+            s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.seleccion
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            s_estadoInicial()
         End If
 
-        s_estadoInicial()
     End Sub
 
     Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
@@ -137,36 +138,36 @@ Partial Public Class frm_cat_subtipoCatalogo
     Public Sub s_inicializarBotones()
         Dim m_sgr_seguridad As New Seguridad
         m_sgr_seguridad.s_setPermisos(CInt(web.f_str_rolActual))
-        m_bln_puedeEliminar = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "exportar")
+        m_bln_puedeEliminar = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "exportar")
 
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-        imbBuscar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If Not IsPostBack Then
             imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         End If
         If web.f_bln_empresaActualEsHoja Then
-            imbNuevo.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "compartir")
-            imbDuplicar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "duplicar")
+            imbNuevo.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "compartir")
+            imbDuplicar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "duplicar")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("cat_subtipoCatalogo") Then
                 imbNuevo.Enabled = False
                 imbDuplicar.Enabled = False
             Else
-                imbNuevo.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "compartir")
-                imbDuplicar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "duplicar")
+                imbNuevo.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "compartir")
+                imbDuplicar.Enabled = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "duplicar")
             End If
         End If
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = m_sgr_seguridad.f_bln_tienePermiso(Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0), "editar")
 
 
         If web.f_bol_formularioHorizontal Then
@@ -175,7 +176,7 @@ Partial Public Class frm_cat_subtipoCatalogo
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
     End Sub
