@@ -39,7 +39,7 @@ Partial Class frm_cat_tipoCatalogo
 
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
         'Obtiene el nombre de la tabla dependiendo de su archivo físico
-        m_str_tabla = Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split(New Char() {"/"c})(Request.FilePath.Split(New Char() {"/"c}).Length - 1), ".aspx")(0)
         s_inicializarControles()
 
         popup = popupInterno
@@ -66,6 +66,8 @@ Partial Class frm_cat_tipoCatalogo
     End Sub
     Protected Sub imbBuscar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
         If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA Then
+            'SET estado inicial
+            s_estadoInicial()
             '--- LLAMADO A GRILLA
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
 
@@ -75,9 +77,9 @@ Partial Class frm_cat_tipoCatalogo
             m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
+            'SET estado inicial
+            s_estadoInicial()
         End If
-        'SET estado inicial
-        s_estadoInicial()
     End Sub
     Protected Sub imbNuevo_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbNuevo.Click
         'SET ESTADO INICIAL
@@ -164,16 +166,16 @@ Partial Class frm_cat_tipoCatalogo
         ' '''''''''''''''''''''''''''' SET ID, enable  ToolTip, OnClientClick  '''''''
         ' '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'Eliminar
-        m_bln_puedeEliminar = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "eliminar")
 
         'imprimir
-        imbImprimir.Enabled = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "imprimir")
+        imbImprimir.Enabled = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "imprimir")
         'exportar
-        imbExportar.Enabled = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "exportar")
+        imbExportar.Enabled = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "exportar")
         'duplicar
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
         'buscar
-        imbBuscar.Enabled = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not Page.IsPostBack Then
@@ -185,15 +187,15 @@ Partial Class frm_cat_tipoCatalogo
         imbDuplicar.Enabled = imbNuevo.Enabled
         'compartir 
         If web.f_bln_empresaActualEsHoja Then
-            imbCompartir.Enabled = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "compartir")
+            imbCompartir.Enabled = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "compartir")
         ElseIf Not Aplicacion.f_bol_tablaMultiempresa("cat_tipoCatalogo") Then
-            imbCompartir.Enabled = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "compartir")
+            imbCompartir.Enabled = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "compartir")
         End If
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
         'Editar
-        m_obj_formulario.a_bln_puedeEditar = objSeguridadUsuario.f_bln_tienePermiso(Split(Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = objSeguridadUsuario.f_bln_tienePermiso(m_str_tabla, "editar")
 
         'Girar
         If web.f_bol_formularioHorizontal Then
@@ -203,7 +205,7 @@ Partial Class frm_cat_tipoCatalogo
         End If
 
         'ayuda
-        imbAyuda.OnClientClick = "window.open('" + web.f_str_sitioWeb + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split(New Char() {"/"c})(Request.RawUrl.Split(New Char() {"/"c}).Length - 1).Split(New Char() {"?"c})(0) + " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" + web.f_str_sitioWeb + "/ayuda/indice/ayuda.aspx?frm=" + Request.FilePath.Split(New Char() {"/"c})(Request.FilePath.Split(New Char() {"/"c}).Length - 1).Split(New Char() {"?"c})(0) + " ','_blank','');return false;"
 
         ' '''''''''''''''''''''''''''''''''''''''''''''''''''' SET OBJS VALORES '''''''''''''''''''''''''''''''''''''''''''''''''''
 
