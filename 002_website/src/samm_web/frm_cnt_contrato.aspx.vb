@@ -31,7 +31,7 @@ Partial Class frm_cnt_contrato
 
 	Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
 
-		m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+		m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
 
 		s_inicializarControles()
 
@@ -164,34 +164,34 @@ Partial Class frm_cnt_contrato
 		objPermisos.s_setPermisos(f_str_rolActual)
 
 		''Eliminar
-		m_bln_puedeEliminar = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+		m_bln_puedeEliminar = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
 		''Imprimir y Columnas
-		imbImprimir.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
+		imbImprimir.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "imprimir")
 
 		''Exportar
-		imbExportar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+		imbExportar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "exportar")
 
 		''BuscarNuevoEditarDuplicarCompartirGirarAyuda
 		imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-		imbBuscar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+		imbBuscar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
 		m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
 		If f_bln_empresaActualEsHoja() Then
-			imbNuevo.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-			imbCompartir.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-			imbDuplicar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+			imbNuevo.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+			imbCompartir.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
+			imbDuplicar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
 		ElseIf Aplicacion.f_bol_tablaMultiempresa("cnt_contrato") Then
 			imbNuevo.Enabled = False
 			imbDuplicar.Enabled = False
 		Else
-			imbNuevo.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-			imbCompartir.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-			imbDuplicar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+			imbNuevo.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+			imbCompartir.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
+			imbDuplicar.Enabled = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
 		End If
 		m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 		imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-		m_obj_formulario.a_bln_puedeEditar = objPermisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+		m_obj_formulario.a_bln_puedeEditar = objPermisos.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "editar")
 
 		If f_bol_formularioHorizontal() Then
 			imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -201,7 +201,7 @@ Partial Class frm_cnt_contrato
 
 		''Ayuda
 
-		imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+		imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
 		imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -371,10 +371,6 @@ Partial Class frm_cnt_contrato
 		imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
 		DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
-		dtt_tabla = cnt_contrato.f_dttcnt_contratos(strFiltro, "1", "count(*) as cuenta", f_str_empresaActual("cnt_contrato"))
-
-		griPrincipal.s_establecerCantidadTotalRegistros(dtt_tabla.Rows(0).Item("cuenta"))
-
 		If Perfil.f_bool_esCliente(usuario.a_int_id_perfil, f_str_empresaActual) Then
 			If strFiltro = "" Then
 				strFiltro = "id_tercero=" & f_int_clienteAutenticado()
@@ -382,6 +378,10 @@ Partial Class frm_cnt_contrato
 				strFiltro = strFiltro & " and id_tercero=" & f_int_clienteAutenticado()
 			End If
 		End If
+
+		dtt_tabla = cnt_contrato.f_dttcnt_contratos(strFiltro, "1", "count(*) as cuenta", f_str_empresaActual("cnt_contrato"))
+
+		griPrincipal.s_establecerCantidadTotalRegistros(dtt_tabla.Rows(0).Item("cuenta"))
 
 		dtt_tabla = cnt_contrato.f_dttcnt_contratos(strFiltro, " fechaModificacion DESC ", Aplicacion.f_str_topBusquedas(strFiltro, griPrincipal.s_obtenerNumeroRegistros) & f_str_columnasGrilla("cnt_contrato", False, True, False), IIf(Aplicacion.f_bol_tablaMultiempresa("cnt_contrato"), f_str_empresaActual, ""))
 
