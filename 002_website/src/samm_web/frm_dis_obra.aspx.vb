@@ -32,7 +32,7 @@ Partial Class frm_dis_obra
 #Region "Metodos Generales de la pagina"
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1), ".aspx")(0)
 
         'Se inicializan los controles
         s_inicializarControles()
@@ -160,36 +160,36 @@ Partial Class frm_dis_obra
         Dim seg As New Seguridad
         seg.s_setPermisos(f_str_rolActual)
 
-        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = seg.f_bln_tienePermiso(m_str_tabla, "eliminar")
 
-        imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "buscar")
+        imbImprimir.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "imprimir")
+        imbExportar.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "exportar")
+        imbBuscar.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "buscar")
 
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Page.IsPostBack = False Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "crear")
+            imbCompartir.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("dis_obra") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "duplicar")
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(m_str_tabla, "editar")
 
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -198,7 +198,7 @@ Partial Class frm_dis_obra
         End If
 
 
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Split(Request.RawUrl, "/")(Split(Request.RawUrl, "/").Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Split(Request.Path, "/")(Split(Request.Path, "/").Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
