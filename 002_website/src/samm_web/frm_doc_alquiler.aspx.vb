@@ -32,7 +32,7 @@ Public Class frm_doc_alquiler
 
 #Region "Eventos Pagina"
     Protected Sub Page_Init(sender As Object, e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         MyBase.popup = popupInterno
     End Sub
@@ -308,32 +308,32 @@ Public Class frm_doc_alquiler
     Public Sub s_inicializarBotones()
         Dim obj_seguridad As New Seguridad()
         obj_seguridad.s_setPermisos(CInt(f_str_rolActual()))
-        m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        CType(imbImprimir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        CType(imbBuscar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        CType(imbImprimir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(imbExportar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "exportar")
+        CType(imbBuscar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
-        IIf(Not IsPostBack, CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;", CType(imbImprimir, ImageButton).OnClientClick = CType(imbImprimir, ImageButton).OnClientClick)
+        If Not IsPostBack Then CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
-            CType(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
         ElseIf samm_logica.Aplicacion.f_bol_tablaMultiempresa("[doc_documento.alquiler]") Then
             CType(imbNuevo, ImageButton).Enabled = False
         Else
-            CType(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
         End If
 
         CType(imbDuplicar, ImageButton).ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
@@ -341,7 +341,7 @@ Public Class frm_doc_alquiler
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
         CType(imbEliminar, ImageButton).Enabled = False
     End Sub
@@ -495,7 +495,7 @@ Public Class frm_doc_alquiler
         Try
             metodo.Invoke(ctr, {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
