@@ -30,7 +30,7 @@ Public Class frm_doc_centroCosto
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
 
         'Recupera el nombre de la tabla corresponde con la página
-        m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0)
 
         'Inicializa los controles
         s_inicializarControles()
@@ -188,41 +188,41 @@ Public Class frm_doc_centroCosto
         l_seg_seguridad = New Seguridad
         l_seg_seguridad.s_setPermisos(web.f_str_rolActual())
 
-        m_bln_puedeEliminar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
 
         'Si tiene permisos de imprimir, agrega el manejo javascript para imprimir de forma nativa
-        CType(imbImprimir, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+        CType(imbImprimir, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
 
-        CType(imbExportar, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        CType(imbExportar, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "exportar")
 
-        CType(imbBuscar, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        CType(imbBuscar, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
 
-        IIf(IsPostBack = False, CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", CType(imbImprimir, ImageButton).OnClientClick = CType(imbImprimir, ImageButton).OnClientClick)
+        If IsPostBack = False Then CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If web.f_bln_empresaActualEsHoja() Then
 
-            CType(imbNuevo, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
 
         Else
 
             If f_bol_tablaMultiempresa("doc_centroCosto") Then
                 CType(imbNuevo, ImageButton).Enabled = False
             Else
-                CType(imbNuevo, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                CType(imbNuevo, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                CType(imbCompartir, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
             End If
 
         End If
 
         CType(imbDuplicar, WebControl).ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, ImageButton).Enabled
 
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
@@ -230,7 +230,7 @@ Public Class frm_doc_centroCosto
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
 
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -279,7 +279,7 @@ Public Class frm_doc_centroCosto
         l_lbl_control.CssClass = "lbl_textoInformacion"
         l_lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
         l_lbl_etiqueta.Text = res_metadata.doc_centrocosto_centrocosto & ": "
-        l_lbl_control.Text = l_doc_centroCosto.a_str_centroCosto
+        l_lbl_control.Text = HttpUtility.HtmlEncode(l_doc_centroCosto.a_str_centroCosto)
         l_tbc_columna.Controls.Add(l_lbl_etiqueta)
         l_tbc_columna.Controls.Add(New LiteralControl("<br/>"))
         l_tbc_columna.Controls.Add(l_lbl_control)
@@ -289,7 +289,7 @@ Public Class frm_doc_centroCosto
         l_lbl_control.CssClass = "lbl_textoInformacion"
         l_lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
         l_lbl_etiqueta.Text = res_metadata.doc_centrocosto_centrocosto_codigo & ": "
-        l_lbl_control.Text = l_doc_centroCosto.a_str_centroCosto_codigo
+        l_lbl_control.Text = HttpUtility.HtmlEncode(l_doc_centroCosto.a_str_centroCosto_codigo)
         l_tbc_columna.Controls.Add(l_lbl_etiqueta)
         l_tbc_columna.Controls.Add(New LiteralControl("<br/>"))
         l_tbc_columna.Controls.Add(l_lbl_control)
@@ -315,7 +315,7 @@ Public Class frm_doc_centroCosto
         Try
             l_nfo_method.Invoke(l_obj_loadedControl, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
