@@ -33,7 +33,7 @@ Partial Class frm_doc_condicion
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
         Dim lis_temp() As String
-        Dim lis_temp2() As String = Request.RawUrl.Split("/")
+        Dim lis_temp2() As String = Request.Path.Split("/")
 
         'Averigua cual es el nombre de la tabla (Primero lista la url y enseguida quita las variables QueryString)
         lis_temp = Split(lis_temp2(lis_temp2.Length - 1), ".aspx")
@@ -191,41 +191,41 @@ Partial Class frm_doc_condicion
 
         objSeguridad.s_setPermisos(web.f_str_rolActual)
 
-        m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
         'GENERICOS PARA TODAS LAS TABLAS
-        Me.imbImprimir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        Me.imbExportar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        Me.imbBuscar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        Me.imbImprimir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        Me.imbExportar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        Me.imbBuscar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = Me.imbBuscar.Enabled
 
-        IIf(IsPostBack = False, Me.imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;", Me.imbImprimir.OnClientClick = Me.imbImprimir.OnClientClick)
+        If IsPostBack = False Then Me.imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
 
 
         'PERMISOS DE ACUERDO AL TIPO DE EMPRESA
         If web.f_bln_empresaActualEsHoja() Then
-            Me.imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            Me.imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            Me.imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            Me.imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         ElseIf samm_logica.Aplicacion.f_bol_tablaMultiempresa("doc_condicion") Then
             Me.imbNuevo.Enabled = False
         Else
-            Me.imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            Me.imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            Me.imbNuevo.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            Me.imbCompartir.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         End If
 
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = Me.imbNuevo.Enabled
         Me.imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        Me.imbAyuda.OnClientClick = "window.open('" + web.f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
+        Me.imbAyuda.OnClientClick = "window.open('" + web.f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
 
         Me.imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
     End Sub
@@ -276,7 +276,7 @@ Partial Class frm_doc_condicion
         lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
 
         lbl_etiqueta.Text = Resources.res_metadata.doc_condicion_condicion & ": "
-        lbl_valor.Text = obj_datos.a_str_condicion
+        lbl_valor.Text = HttpUtility.HtmlEncode(obj_datos.a_str_condicion)
 
         td_1.Controls.Add(lbl_etiqueta)
         td_1.Controls.Add(New LiteralControl("<br/>"))
@@ -291,7 +291,7 @@ Partial Class frm_doc_condicion
         lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
 
         lbl_etiqueta.Text = Resources.res_metadata.doc_condicion_condicion_codigo & ": "
-        lbl_valor.Text = obj_datos.a_str_condicion_codigo
+        lbl_valor.Text = HttpUtility.HtmlEncode(obj_datos.a_str_condicion_codigo)
 
         td_1.Controls.Add(lbl_etiqueta)
         td_1.Controls.Add(New LiteralControl("<br/>"))
@@ -312,7 +312,7 @@ Partial Class frm_doc_condicion
         Try
             obj_metodo.Invoke(obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 
