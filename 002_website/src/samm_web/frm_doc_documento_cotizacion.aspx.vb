@@ -301,20 +301,20 @@ Partial Class frm_doc_documento_cotizacion
         objSeguridad.s_setPermisos(f_str_rolActual)
         m_bln_puedeEliminar = False
         'aplicemos seguridad a la pagina'
-        CType(imbImprimir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "exportar")
-        CType(imbBuscar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "buscar")
+        CType(imbImprimir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "imprimir")
+        CType(imbExportar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "exportar")
+        CType(imbBuscar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
-        IIf(Not IsPostBack, CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;", CType(imbImprimir, ImageButton).OnClientClick = CType(imbImprimir, ImageButton).OnClientClick)
+        If Not IsPostBack Then CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
         If f_bln_empresaActualEsHoja() Then
-            CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("doc_documento.cotizacion") Then
                 CType(imbNuevo, ImageButton).Enabled = False
             Else
-                CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "compartir")
+                CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "crear")
+                CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "compartir")
             End If
         End If
         'si el botón del nuevo está habilitado ehhh validamos si viene de otro documento tipo duplicado o generado
@@ -322,13 +322,13 @@ Partial Class frm_doc_documento_cotizacion
             CType(imbNuevo, ImageButton).Enabled = Documento.f_bln_puedeCrear(New doc_documento, m_enu_tipoDocumento, f_str_empresaActual("doc_flujoDocumento"))
         End If
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "duplicar")
 
         m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, ImageButton).Enabled
 
 
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(UBound(Request.Path.Split("/"))), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
@@ -336,7 +336,7 @@ Partial Class frm_doc_documento_cotizacion
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(UBound(Request.RawUrl.Split("/"))).Split("?")(0) + " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.Path.Split("/")(UBound(Request.Path.Split("/"))).Split("?")(0) + " ','_blank','');return false;"
 
         'Dispara la visualización de las columnas
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
@@ -643,7 +643,7 @@ Partial Class frm_doc_documento_cotizacion
             oControl.GetType.GetMethod("s_enlazar").Invoke(oControl, {a_int_idRegistroSeleccionado})
             If IsPostBack And a_int_idRegistroSeleccionado > 0 Then s_bloquearPorEstado(m_obj_formulario, a_int_idRegistroSeleccionado)
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 
@@ -872,7 +872,7 @@ Partial Class frm_doc_documento_cotizacion
             If esCliente Then
                 If cliente > 0 Then
                     If sucursal <> "" Then
-                        Search = "equ_equipo_id_tercero=" + cliente.ToString + " and " + sucursal + " or doc_documento_cotizacion_id_tercero_cliente=" + cliente.ToString + " and " + sucursal
+                        Search = Search + " and (equ_equipo_id_tercero=" + cliente.ToString + " and " + sucursal + " or doc_documento_cotizacion_id_tercero_cliente=" + cliente.ToString + " and " + sucursal + ")"
                     Else
                         Search = Search + " and (equ_equipo_id_tercero=" + cliente.ToString + " or doc_documento_cotizacion_id_tercero_cliente=" + cliente.ToString + ")"
                     End If
