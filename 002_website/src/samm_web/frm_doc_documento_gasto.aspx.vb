@@ -46,6 +46,7 @@ Partial Public Class frm_doc_doc_documento_gasto
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' llamado a todos los controles y funciones que traen información a la pagina
+        If IsPostBack Then Session("a_int_idRegistroSeleccionado") = a_int_idRegistroSeleccionado
         s_inicializarBotones()
         If Not IsPostBack Then ' Si la carga de la pagina es por primera vez 
             s_parametrosURL() ' 1. procedimiento que evalua parametros por URL 
@@ -60,23 +61,23 @@ Partial Public Class frm_doc_doc_documento_gasto
         Dim obj_seguridad As New samm_logica.Seguridad
         obj_seguridad.s_setPermisos(web.f_str_rolActual)
         m_bln_puedeEliminar = False
-        imbImprimir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbImprimir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
 
         If web.f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("doc_documento.compra") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
 
@@ -85,11 +86,11 @@ Partial Public Class frm_doc_doc_documento_gasto
             imbNuevo.Enabled = samm_logica.Documento.f_bln_puedeCrear(New capadatos.samm_datos.doc_documento(-1), m_enu_tipoDocumento, web.f_str_empresaActual("doc_flujoDocumento"))
         End If
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -97,7 +98,7 @@ Partial Public Class frm_doc_doc_documento_gasto
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
         s_scriptPostBackNuevoDoc()
@@ -109,7 +110,7 @@ Partial Public Class frm_doc_doc_documento_gasto
     End Sub
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        Session("a_int_idRegistroSeleccionado") = a_int_idRegistroSeleccionado
+        If Not IsPostBack Then Session("a_int_idRegistroSeleccionado") = a_int_idRegistroSeleccionado
         If Not IsPostBack Then
             ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(Page), "barraHerramientas", "../../js/Interfaz/barraHerramientas.js?" & samm_logica.Aplicacion.f_str_version)
             ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(Page), "arbol", "../../js/interfaz/arbol.js?" & samm_logica.Aplicacion.f_str_version)
@@ -680,7 +681,7 @@ Partial Public Class frm_doc_doc_documento_gasto
 
             If IsPostBack And a_int_idRegistroSeleccionado > 0 Then s_bloquearPorEstado(m_obj_formulario, a_int_idRegistroSeleccionado)
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 
