@@ -47,7 +47,7 @@ Partial Public Class frm_doc_documento_requisicion
             ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "arbol", "../../js/interfaz/arbol.js?" & f_str_version())
         End If
 
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0)
 
         Me.s_inicializarControles()
 
@@ -218,23 +218,23 @@ Partial Public Class frm_doc_documento_requisicion
         Dim ls_seg As New samm_logica.Seguridad
         ls_seg.s_setPermisos(f_str_rolActual())
 
-        imbBuscar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_bln_puedeEliminar = False
-        imbImprimir.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbImprimir.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If Not Page.IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
 
             If Aplicacion.f_bol_tablaMultiempresa("doc_documento.requisicion") Then
                 imbNuevo.Enabled = False    'No pueden crear en empresas diferentes a hojas
             Else
-                imbNuevo.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
 
         End If
@@ -244,13 +244,13 @@ Partial Public Class frm_doc_documento_requisicion
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = ls_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = ls_seg.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -258,7 +258,7 @@ Partial Public Class frm_doc_documento_requisicion
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -433,7 +433,7 @@ Partial Public Class frm_doc_documento_requisicion
             lobj_control.GetType().GetMethod("s_enlazar").Invoke(lobj_control, New Object() {Me.a_int_idRegistroSeleccionado})
             If IsPostBack And Me.a_int_idRegistroSeleccionado > 0 Then Me.s_bloquearPorEstado(m_obj_formulario, Me.a_int_idRegistroSeleccionado)
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
