@@ -271,7 +271,7 @@ Partial Public Class frm_cat_catalogo_producto
         Try
             act_metodo.Invoke(obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub

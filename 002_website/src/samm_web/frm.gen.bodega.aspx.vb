@@ -236,7 +236,7 @@ Partial Public Class frm_gen_bodega
         Try
             v_met_metodo.Invoke(v_obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     ''' <summary>

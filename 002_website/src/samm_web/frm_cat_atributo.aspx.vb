@@ -273,7 +273,7 @@ Partial Class frm_cat_atributo
         Try
             k_met.Invoke(k_obj, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

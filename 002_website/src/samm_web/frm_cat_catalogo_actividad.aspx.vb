@@ -250,7 +250,7 @@ Public Class frm_cat_catalogo_actividad
         Try
             method.Invoke(obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     Public Sub s_crearViews()

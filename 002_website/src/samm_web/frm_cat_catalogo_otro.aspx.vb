@@ -292,7 +292,7 @@ Partial Class frm_cat_catalogo_otro
 			dlg_metodoInicializar.Invoke(obj_control, New Object() {Me.a_int_idRegistroSeleccionado})
 
 		Catch ex As Exception
-			Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+			Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
 
 		End Try
 

@@ -381,7 +381,7 @@ Partial Class frm_cat_catalogo_tempario
             'Enlazar el formulario
             info.Invoke(tempUserControl, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub

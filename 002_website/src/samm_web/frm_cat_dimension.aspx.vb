@@ -244,7 +244,7 @@ Partial Public Class frm_cat_dimension
         Try
             l_obj_metodo.Invoke(l_obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

@@ -248,7 +248,7 @@ Namespace samm_web
             Try
                 l_obj_metodoInicial.Invoke(l_obj_control, New Object() {a_int_idRegistroSeleccionado})
             Catch ex As Exception
-                Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+                Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
             End Try
 
 

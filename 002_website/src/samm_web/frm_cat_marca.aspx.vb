@@ -227,7 +227,7 @@ Public Class frm_cat_marca
         Try
             l_met_metodo.Invoke(l_obj_control, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     Public Sub s_crearViews()

@@ -279,7 +279,7 @@ Partial Public Class frm_cat_tarifa
         Try
             metodo.Invoke(ctr, New System.Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + CStr(ex.InnerException.Message), ex.InnerException)
+            Throw New Exception("Error no controlado: " + CStr(If(ex.InnerException, ex).Message), If(ex.InnerException, ex))
         End Try
     End Sub
 

@@ -284,7 +284,7 @@ Partial Class frm_cat_tipoCatalogo
             'Realizar la llamada al método s_enlazar 
             m.Invoke(vControl, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     Public Sub s_crearViews()

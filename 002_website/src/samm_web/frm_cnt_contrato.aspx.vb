@@ -249,7 +249,7 @@ Partial Class frm_cnt_contrato
 		Try
 			metodo.Invoke(obj_form, New Object() {a_int_idRegistroSeleccionado})
 		Catch ex As Exception
-			Throw New Exception("Error no controlado: " & ex.InnerException.Message(), ex.InnerException)
+			Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message(), ex.InnerException)
 		End Try
 
 	End Sub

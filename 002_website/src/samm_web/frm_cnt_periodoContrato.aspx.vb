@@ -254,7 +254,7 @@ Public Class frm_cnt_periodoContrato
         Try
             metodo.Invoke(lcntr_control, New Object() {a_int_idRegistroSeleccionado})
         Catch exc As Exception
-            Throw New Exception("Error no controlado: " & exc.InnerException.Message, exc.InnerException)
+            Throw New Exception("Error no controlado: " & If(exc.InnerException, exc).Message, If(exc.InnerException, exc))
         End Try
     End Sub
 #End Region

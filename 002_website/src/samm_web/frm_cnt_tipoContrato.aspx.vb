@@ -239,7 +239,7 @@ Partial Public Class frm_cnt_tipoContrato
             m_met_metodo.Invoke(l_obj_control, New Object() {a_int_idRegistroSeleccionado})
 
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

@@ -226,7 +226,7 @@ Public Class frm_com_comision
         Try
             obj_metodo.Invoke(obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch e As Exception
-            Throw New Exception("Error no controlado: " & e.InnerException.Message, e.InnerException)
+            Throw New Exception("Error no controlado: " & If(e.InnerException, e).Message, If(e.InnerException, e))
         End Try
     End Sub
 

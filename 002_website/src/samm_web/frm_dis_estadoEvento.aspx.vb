@@ -312,7 +312,7 @@ Partial Public Class frm_dis_estadoEvento
         Try
             v_mth_metodoActualizar.Invoke(v_obj_control, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
 

@@ -275,7 +275,7 @@ Partial Public Class frm_dis_evento
             l_mtd_methodBar.Invoke(l_obj_instance, New Object() {a_int_idRegistroSeleccionado})
 
         Catch ex As Exception
-            Throw New System.Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New System.Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

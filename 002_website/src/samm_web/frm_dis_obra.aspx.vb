@@ -289,7 +289,7 @@ Partial Class frm_dis_obra
         Try
             l_met_metodoEnlazar.Invoke(l_obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch objError As Exception
-            Throw New Exception("Error no controlado: " & objError.InnerException.Message, objError.InnerException)
+            Throw New Exception("Error no controlado: " & If(objError.InnerException, objError).Message, If(objError.InnerException, objError))
         End Try
 
     End Sub

@@ -367,7 +367,7 @@ Public Class frm_doc_documento_salida
             End If
 
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub

@@ -44,7 +44,7 @@ Public Class frm_doc_documento_traslado
             ScriptManager.RegisterClientScriptInclude(Me.Page, GetType(Page), "arbol", "../../js/interfaz/arbol.js?" & samm_logica.Aplicacion.f_str_version())
         End If
 
-        Dim m_arr_rutaPagina() As String = Split(Request.RawUrl, "/")
+        Dim m_arr_rutaPagina() As String = Split(Request.Path, "/")
 
         Dim words() As String = Split(m_arr_rutaPagina(m_arr_rutaPagina.Length - 1), ".aspx")
         m_str_tabla = words(0)
@@ -233,23 +233,23 @@ Public Class frm_doc_documento_traslado
         m_obj_seguridad.s_setPermisos(web.f_str_rolActual())
 
         m_bln_puedeEliminar = False
-        CType(imbImprimir, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
-        CType(imbBuscar, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        CType(imbImprimir, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+        CType(imbExportar, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        CType(imbBuscar, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
         If IsPostBack = False Then
             CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         End If
 
         If web.f_bln_empresaActualEsHoja Then
-            CType(imbNuevo, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("doc_documento.traslado") Then
                 CType(imbNuevo, ImageButton).Enabled = False
             Else
-                CType(imbNuevo, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                CType(imbNuevo, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                CType(imbCompartir, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
             End If
         End If
 
@@ -258,12 +258,12 @@ Public Class frm_doc_documento_traslado
         End If
 
         CType(imbDuplicar, WebControl).ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, ImageButton).Enabled
 
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = m_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = m_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "editar")
 
         If web.f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
@@ -271,7 +271,7 @@ Public Class frm_doc_documento_traslado
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
         s_scriptPostBackNuevoDoc()
@@ -407,7 +407,7 @@ Public Class frm_doc_documento_traslado
             End If
 
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub

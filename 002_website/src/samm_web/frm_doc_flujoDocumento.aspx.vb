@@ -266,7 +266,7 @@ Partial Public Class frm_doc_flujoDocumento
         Try
             mtd_invocado.Invoke(obj_componente, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

@@ -212,7 +212,7 @@ Partial Public Class frm_doc_tipoDocumento
         Try
             m_mtd_metodo.Invoke(m_ctt_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub

@@ -273,7 +273,7 @@ Partial Class frm_equ_campana
         Try
             m_mtd_metodo.Invoke(obj_controlABuscar, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As System.Exception
-            Throw New System.Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New System.Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub

@@ -632,7 +632,7 @@ Partial Public Class frm_equ_equipo
 
         Catch ex As Exception
 
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
 
         End Try
 

@@ -256,7 +256,7 @@ Partial Public Class frm_equ_estadoEquipo
         Try
             mi.Invoke(oControl, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch e As Exception
-            Throw New Exception("Error no controlado: " & e.InnerException.Message, e.InnerException)
+            Throw New Exception("Error no controlado: " & If(e.InnerException, e).Message, If(e.InnerException, e))
         End Try
 
     End Sub

@@ -229,7 +229,7 @@ Partial Public Class frm_equ_falla
         Try
             l_met_metodo.Invoke(l_ctr_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

@@ -331,7 +331,7 @@ Namespace samm_web
             Try
                 l_mth_ordernarGrilla.Invoke(l_obj_asx, New Object() {a_int_idRegistroSeleccionado})
             Catch ex As Exception
-                Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+                Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
             End Try
         End Sub
 

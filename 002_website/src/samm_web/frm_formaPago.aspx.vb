@@ -306,7 +306,7 @@ Partial Class frm_doc_formaPago
         Try
             lmi_metodo.Invoke(lbj_objeto, New Object() {a_int_idRegistroSeleccionado})
         Catch m_excepcion As Exception
-            Throw New Exception("Error no controlado: " & m_excepcion.InnerException.Message, m_excepcion.InnerException)
+            Throw New Exception("Error no controlado: " & If(m_excepcion.InnerException, m_excepcion).Message, If(m_excepcion.InnerException, m_excepcion))
         End Try
     End Sub
 

@@ -255,7 +255,7 @@ Partial Class frm_gas_gasto
         Try
             m_met_metodo.Invoke(m_obj_control, {a_int_idRegistroSeleccionado})
         Catch m_exc_excepcion As Exception
-            Throw New Exception("Error no controlado: " & m_exc_excepcion.InnerException.Message, m_exc_excepcion.InnerException)
+            Throw New Exception("Error no controlado: " & If(m_exc_excepcion.InnerException, m_exc_excepcion).Message, If(m_exc_excepcion.InnerException, m_exc_excepcion))
         End Try
     End Sub
     Public Sub s_crearViews()

@@ -237,7 +237,7 @@ Partial Class frm_gen_accesosSamm
         Try
             l_met_metodo.Invoke(l_obj_formulario, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

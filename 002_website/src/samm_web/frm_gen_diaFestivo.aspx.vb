@@ -223,7 +223,7 @@ Partial Class frm_gen_diaFestivo
         Try
             metMetodo.Invoke(objControl, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     Public Sub s_crearViews()

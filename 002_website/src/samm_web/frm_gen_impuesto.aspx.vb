@@ -240,7 +240,7 @@ Partial Public Class frm_gen_impuesto : Inherits FormularioASPX
         Try
             met_metodo.Invoke(ctl_formulario, New [Object]() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

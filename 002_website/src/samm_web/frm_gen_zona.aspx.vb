@@ -77,7 +77,7 @@ Partial Public Class frm_gen_zona
         Try
             l_met_marcarFamiliaPadre.Invoke(m_obj_formulario, New Object() {a_int_idZonaSeleccionada})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     Protected Sub imbEliminar_Click(sender As Object, e As ImageClickEventArgs) Handles imbEliminar.Click
@@ -228,7 +228,7 @@ Partial Public Class frm_gen_zona
 
             l_met_enlazarchildrel.Invoke(l_obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     Public Sub s_crearViews()

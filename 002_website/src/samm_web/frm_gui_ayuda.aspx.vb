@@ -304,7 +304,7 @@ Public Class frm_gui_ayuda
 		Try
 			inf.Invoke(ctl_control, {Me.a_int_idRegistroSeleccionado})
 		Catch ex As Exception
-			Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+			Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
 		End Try
 
 	End Sub

@@ -283,7 +283,7 @@ Partial Class frm_gui_detalleBloqueHome
         Try
             l_obj_method.Invoke(l_obj_formulario, {CType(a_int_idRegistroSeleccionado, Integer)})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

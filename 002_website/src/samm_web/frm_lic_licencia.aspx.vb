@@ -340,7 +340,7 @@ Public Class frm_lic_licencia
         Try
             t_objMetodo.Invoke(t_obj_control, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

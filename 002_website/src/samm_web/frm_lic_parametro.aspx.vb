@@ -345,7 +345,7 @@ Partial Public Class frm_lic_parametro
         Try
             Method.Invoke(control, New Object() {a_int_idRegistroSeleccionado})
         Catch exc As Exception
-            Throw New Exception("Error no controlado: " & exc.InnerException.Message, exc.InnerException)
+            Throw New Exception("Error no controlado: " & If(exc.InnerException, exc).Message, If(exc.InnerException, exc))
         End Try
     End Sub
 

@@ -295,7 +295,7 @@ Partial Class frm_seg_usuario
         Try
             tmp_met_llamada.Invoke(tmp_obj_valor, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch e As Exception
-            Throw New Exception("Error no controlado: " & e.InnerException.Message, e.InnerException)
+            Throw New Exception("Error no controlado: " & If(e.InnerException, e).Message, If(e.InnerException, e))
         End Try
     End Sub
 

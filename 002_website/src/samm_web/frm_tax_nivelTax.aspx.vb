@@ -242,7 +242,7 @@ Partial Public Class frm_tax_nivelTax
         Try
             l_obj_metodo.Invoke(l_obj_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

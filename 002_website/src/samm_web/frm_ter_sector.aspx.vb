@@ -225,7 +225,7 @@ Partial Class frm_ter_sector
         Try
             p_mtd_metodo.Invoke(p_obj_putilo, New Object() {CType(a_int_idRegistroSeleccionado, Integer)})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 

@@ -143,7 +143,7 @@ Partial Public Class frm_gen_familia
             met_metodo.Invoke(m_obj_formulario, New Object() {a_int_idFamiliaSeleccionada})
         Catch excepcion As Exception
             '----Se presento una excepcion en el metodo
-            Throw New Exception("Error no controlado: " & excepcion.InnerException.Message, excepcion.InnerException)
+            Throw New Exception("Error no controlado: " & If(excepcion.InnerException, excepcion).Message, If(excepcion.InnerException, excepcion))
         End Try
 
     End Sub
@@ -342,7 +342,7 @@ Partial Public Class frm_gen_familia
             met_metodo.Invoke(o_control, New Object() {a_int_idRegistroSeleccionado})
         Catch excepcion As Exception
             '----Se presento una excepcion en el metodo
-            Throw New Exception("Error no controlado: " & excepcion.InnerException.Message, excepcion.InnerException)
+            Throw New Exception("Error no controlado: " & If(excepcion.InnerException, excepcion).Message, If(excepcion.InnerException, excepcion))
         End Try
 
     End Sub
