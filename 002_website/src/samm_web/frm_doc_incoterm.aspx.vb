@@ -45,7 +45,7 @@ Partial Public Class frm_doc_incoterm
     Private m_bln_puedeEliminar As Boolean
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.RawUrl.Split("?")(0).Split("/")(Request.RawUrl.Split("?")(0).Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         Me.popup = Me.popupInterno
     End Sub
@@ -152,34 +152,34 @@ Partial Public Class frm_doc_incoterm
     Public Sub s_inicializarBotones()
         Dim t_seg_seguridad As New Seguridad
         t_seg_seguridad.s_setPermisos(f_str_rolActual())
-        m_bln_puedeEliminar = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        imbImprimir.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbImprimir.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If Not IsPostBack Then
             imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         End If
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("doc_incoterm") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = t_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = t_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -187,7 +187,7 @@ Partial Public Class frm_doc_incoterm
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & HttpUtility.UrlEncode(Request.RawUrl.Split("?")(0).Split("/")(Request.RawUrl.Split("?")(0).Split("/").Length - 1)) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
@@ -227,7 +227,7 @@ Partial Public Class frm_doc_incoterm
         t_lbl_texto.CssClass = "lbl_textoInformacion"
         t_lbl_titulo.CssClass = "lbl_etiquetaInformacion"
         t_lbl_titulo.Text = res_metadata.doc_incoterm_incoterm & ": "
-        t_lbl_texto.Text = t_doc_incoterm.a_str_incoterm
+        t_lbl_texto.Text = HttpUtility.HtmlEncode(t_doc_incoterm.a_str_incoterm)
         t_tbc_celda.Controls.Add(t_lbl_titulo)
         t_tbc_celda.Controls.Add(New LiteralControl("<br/>"))
         t_tbc_celda.Controls.Add(t_lbl_texto)
@@ -238,7 +238,7 @@ Partial Public Class frm_doc_incoterm
         t_lbl_texto.CssClass = "lbl_textoInformacion"
         t_lbl_titulo.CssClass = "lbl_etiquetaInformacion"
         t_lbl_titulo.Text = res_metadata.doc_incoterm_incoterm_codigo & ": "
-        t_lbl_texto.Text = t_doc_incoterm.a_str_incoterm_codigo
+        t_lbl_texto.Text = HttpUtility.HtmlEncode(t_doc_incoterm.a_str_incoterm_codigo)
         t_tbc_celda.Controls.Add(t_lbl_titulo)
         t_tbc_celda.Controls.Add(New LiteralControl("<br/>"))
         t_tbc_celda.Controls.Add(t_lbl_texto)
@@ -259,7 +259,7 @@ Partial Public Class frm_doc_incoterm
         Try
             t_obj_function.Invoke(t_ctr_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As System.Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 
