@@ -32,7 +32,7 @@ Partial Public Class frm_doc_tipoPendiente
     End Sub
 
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0)
 
         s_inicializarControles()
 
@@ -160,7 +160,7 @@ Partial Public Class frm_doc_tipoPendiente
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','com');return false;"
         m_obj_formulario.a_bln_puedeEditar = m_obj_seguridad.f_bln_tienePermiso(m_str_tabla, "editar")
         imbGirar.ImageUrl = IIf(web.f_bol_formularioHorizontal, "~/images/botones/girarV.gif", "~/images/botones/girarH.gif")
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & Me.m_str_tabla & "','col');return false;"
     End Sub
 
@@ -192,9 +192,9 @@ Partial Public Class frm_doc_tipoPendiente
 
         m_tcl_columna.Controls.Add(New LiteralControl("<br/>"))
         m_tcl_columna.Controls.Add(New LiteralControl("<span class='lbl_etiquetaInformacion'>" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_tipopendiente_tipopendiente") & ": </span><br/>"))
-        m_tcl_columna.Controls.Add(New LiteralControl("<span class='lbl_textoInformacion'>" & m_obj_tabla.a_str_tipoPendiente & "</span><br/>"))
+        m_tcl_columna.Controls.Add(New LiteralControl("<span class='lbl_textoInformacion'>" & HttpUtility.HtmlEncode(m_obj_tabla.a_str_tipoPendiente) & "</span><br/>"))
         m_tcl_columna.Controls.Add(New LiteralControl("<span class='lbl_etiquetaInformacion'>" & web.f_str_textoDesdeArchivoRecurso("res_metadata", "doc_tipopendiente_tipopendiente_codigo") & ": </span><br/>"))
-        m_tcl_columna.Controls.Add(New LiteralControl("<span class='lbl_textoInformacion'>" & m_obj_tabla.a_str_tipoPendiente_codigo & "</span>"))
+        m_tcl_columna.Controls.Add(New LiteralControl("<span class='lbl_textoInformacion'>" & HttpUtility.HtmlEncode(m_obj_tabla.a_str_tipoPendiente_codigo) & "</span>"))
 
 
         m_trw_fila.Controls.Add(m_tcl_columna)
@@ -212,7 +212,7 @@ Partial Public Class frm_doc_tipoPendiente
         Try
             m_mtd_metodo.Invoke(m_ctt_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
