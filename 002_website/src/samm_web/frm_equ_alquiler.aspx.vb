@@ -31,7 +31,7 @@ Public Class frm_equ_alquiler
 #Region " Manejadores de eventos "
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split(CChar("/"))(Request.FilePath.Split(CChar("/")).Length() - 1), ".aspx")(0)
 
         s_inicializarControles()
 
@@ -191,44 +191,44 @@ Public Class frm_equ_alquiler
 
         seg_seguridad.s_setPermisos(CInt(f_str_rolActual()))
 
-        m_bln_puedeEliminar = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "eliminar")
 
-        imbImprimir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "buscar")
+        imbImprimir.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "imprimir")
+        imbExportar.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "exportar")
+        imbBuscar.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+            imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
         Else
 
             If Aplicacion.f_bol_tablaMultiempresa("equ_alquiler") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
 
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
 
-        m_obj_formulario.a_bln_puedeEditar = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg_seguridad.f_bln_tienePermiso(m_str_tabla, "editar")
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split(CChar("/"))(Request.RawUrl.Split(CChar("/")).Length() - 1).Split(CChar("?"))(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.FilePath.Split(CChar("/"))(Request.FilePath.Split(CChar("/")).Length() - 1).Split(CChar("?"))(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
         imbEliminar.Enabled = False
 
