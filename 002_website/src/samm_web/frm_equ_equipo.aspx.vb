@@ -39,7 +39,7 @@ Partial Public Class frm_equ_equipo
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
 
         'Obtiene el nombre de la tabla asociada al formulario a partir del URL del ASPX
-        m_str_tabla = Split(Request.RawUrl.Split("?")(0).Split("/")(Request.RawUrl.Split("?")(0).Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
 
         'Crea las secciones de formulario (tabs)
         s_inicializarControles()
@@ -304,12 +304,12 @@ Partial Public Class frm_equ_equipo
         l_sec_permisos.s_setPermisos(web.f_str_rolActual)
 
         'Carga la información de permisos de grabación y borrado por ser utilizado repeditamente
-        m_bln_puedeEliminar = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "eliminar")
 
         'Establece la restricción de botones del formulario de acuerdo con la tabla, permisos generales y de las CRUDs
-        imbImprimir.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbImprimir.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "imprimir")
+        imbExportar.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "exportar")
+        imbBuscar.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then
@@ -318,25 +318,25 @@ Partial Public Class frm_equ_equipo
 
         'Solo las empresas hoja pueden crear nuevos registros
         If web.f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "crear")
+            imbCompartir.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "compartir")
 
         Else
             'Solo pueden crear si la tabla NO ES MULTIEMPRESA, en tablas multiempresa solo se crean registros que compartan con las empresas padres
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("equ_equipo") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = l_sec_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = l_sec_permisos.f_bln_tienePermiso(m_str_tabla, "editar")
 
         If web.f_bol_formularioHorizontal Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -344,7 +344,7 @@ Partial Public Class frm_equ_equipo
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb & "/ayuda/indice/ayuda.aspx?frm=" & Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -831,7 +831,7 @@ Partial Public Class frm_equ_equipo
 
                     'Agrega el filtro si viene de según activador de filtro en el servicio.aspx
                     If Not Request.QueryString("t") = "" Then
-                        l_str_filtroGrilla = l_str_filtroGrilla & " and [cat_catalogo_equipo_id_subtipoCatalogo]=" & CInt(Request.QueryString("t"))
+                        strFiltroAvanzado = strFiltroAvanzado & " and [cat_catalogo_equipo_id_subtipoCatalogo]=" & CInt(Request.QueryString("t"))
 
                         griPrincipal.a_str_mensajeFiltro &= "," & website.Resources.res_metadata.cat_subtipocatalogo_subtipocatalogo & " = " & New samm_datos.cat_subtipoCatalogo(Request.QueryString("t"), web.f_int_usuarioActual).a_str_subtipoCatalogo
 
@@ -876,7 +876,7 @@ Partial Public Class frm_equ_equipo
                 End If
             ElseIf bol_verPendientes Then
                 If l_int_idProveedor > 0 Then
-                    l_str_filtroGrilla = " id_tercero_servicio=" & l_int_idProveedor & ")"
+                    l_str_filtroGrilla = "(id_tercero_servicio=" & l_int_idProveedor & ")"
                 Else
                     l_str_filtroGrilla = Nothing
                 End If
@@ -1293,25 +1293,27 @@ Partial Public Class frm_equ_equipo
 
         If str_preg_string.Match(s_URL.ToLower).Captures.Count > 0 Then
             If s_URL.Length > 24 Then
-                If s_URL.ToLower.StartsWith("http://") Then
-                    s_URL = "<a href='" & s_URL & "' target='_blank'>" & s_URL.Substring(0, 25) & "</a>"
+                If s_URL.ToLower.StartsWith("http://") OrElse s_URL.ToLower.StartsWith("https://") Then
+                    s_URL = "<a href='" & HttpUtility.HtmlEncode(s_URL) & "' target='_blank'>" & HttpUtility.HtmlEncode(s_URL.Substring(0, 25)) & "</a>"
                 Else
-                    s_URL = "<a href='http://" & s_URL & "' target='_blank'>" & s_URL.Substring(0, 25) & "</a>"
+                    s_URL = "<a href='http://" & HttpUtility.HtmlEncode(s_URL) & "' target='_blank'>" & HttpUtility.HtmlEncode(s_URL.Substring(0, 25)) & "</a>"
                 End If
 
             Else
-                If s_URL.ToLower.StartsWith("http://") Then
-                    s_URL = "<a href='" & s_URL & "' target='_blank'>" & s_URL & "</a>"
+                If s_URL.ToLower.StartsWith("http://") OrElse s_URL.ToLower.StartsWith("https://") Then
+                    s_URL = "<a href='" & HttpUtility.HtmlEncode(s_URL) & "' target='_blank'>" & HttpUtility.HtmlEncode(s_URL) & "</a>"
 
                 ElseIf s_URL.StartsWith("ftp://") Then
-                    s_URL = "<a href='" & s_URL & "' target='_blank'>" & s_URL & "</a>"
+                    s_URL = "<a href='" & HttpUtility.HtmlEncode(s_URL) & "' target='_blank'>" & HttpUtility.HtmlEncode(s_URL) & "</a>"
                 Else
-                    s_URL = "<a href='http://" & s_URL & "' target='_blank'>" & s_URL & "</a>"
+                    s_URL = "<a href='http://" & HttpUtility.HtmlEncode(s_URL) & "' target='_blank'>" & HttpUtility.HtmlEncode(s_URL) & "</a>"
 
                 End If
 
             End If
 
+        Else
+            s_URL = HttpUtility.HtmlEncode(s_URL)
         End If
 
         Return s_URL
