@@ -26,7 +26,7 @@ Partial Class frm_doc_formaPago
 #Region "Eventos pagina"
     'Inicializacion de los controles
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0)
 
         s_inicializarControles()
 
@@ -181,10 +181,10 @@ Partial Class frm_doc_formaPago
 
         l_seguridad.s_setPermisos(f_str_rolActual)
 
-        m_bln_puedeEliminar = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = l_seguridad.f_bln_tienePermiso(m_str_tabla, "eliminar")
+        imbImprimir.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "imprimir")
+        imbExportar.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "exportar")
+        imbBuscar.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then
@@ -192,22 +192,22 @@ Partial Class frm_doc_formaPago
         End If
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+            imbCompartir.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
         Else
             If samm_logica.Aplicacion.f_bol_tablaMultiempresa("doc_formaPago") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = l_seguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = l_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = l_seguridad.f_bln_tienePermiso(m_str_tabla, "editar")
 
         ' Renderiza imagen girar.
         If f_bol_formularioHorizontal() Then
@@ -216,7 +216,7 @@ Partial Class frm_doc_formaPago
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) + " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1).Split("?"c)(0) + " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
     End Sub
 
