@@ -15,7 +15,7 @@ Partial Class frm_gas_gasto
     Private m_str_tabla As String
     Private m_bln_puedeEliminar As Boolean
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
     End Sub
     Property a_int_idRegistroSeleccionado As Integer
@@ -162,36 +162,36 @@ Partial Class frm_gas_gasto
         miSeguridad.s_setPermisos(f_str_rolActual)
 
 
-        m_bln_puedeEliminar = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If IsPostBack = False Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("gas_gasto") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('gas_detalleGasto','gas');return false;"
-        m_obj_formulario.a_bln_puedeEditar = miSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = miSeguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() = True Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
