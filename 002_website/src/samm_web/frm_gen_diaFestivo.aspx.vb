@@ -28,7 +28,7 @@ Partial Class frm_gen_diaFestivo
 
 #Region "eventos"
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         MyBase.popup = popupInterno
     End Sub
@@ -124,37 +124,37 @@ Partial Class frm_gen_diaFestivo
 
         Dim objSeguridad As New samm_logica.Seguridad
         objSeguridad.s_setPermisos(f_str_rolActual)
-        m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        CType(imbImprimir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        CType(imbBuscar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = objSeguridad.f_bln_tienePermiso(m_str_tabla, "eliminar")
+        CType(imbImprimir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "imprimir")
+        CType(imbExportar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "exportar")
+        CType(imbBuscar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
         If Not IsPostBack Then
             CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
         End If
         If f_bln_empresaActualEsHoja() Then
-            CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+            CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
         Else
             If f_bol_tablaMultiempresa("gen_diaFestivo") Then
                 CType(imbNuevo, ImageButton).Enabled = False
             Else
-                CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                CType(imbNuevo, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                CType(imbCompartir, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
         End If
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = objSeguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
         m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, ImageButton).Enabled
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = objSeguridad.f_bln_tienePermiso(m_str_tabla, "editar")
 
         If f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + (Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1)).Split("?")(0) + " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + (Request.Path.Split("/")(Request.Path.Split("/").Length - 1)).Split("?")(0) + " ','_blank','');return false;"
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
     End Sub
 
