@@ -42,7 +42,7 @@ Partial Public Class frm_gen_moneda
 
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         MyBase.popup = popupInterno
     End Sub
@@ -161,11 +161,11 @@ Partial Public Class frm_gen_moneda
 
         Dim seg As New Seguridad
         seg.s_setPermisos(f_str_rolActual())
-        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        DirectCast(imbImprimir, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        DirectCast(imbExportar, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        DirectCast(imbBuscar, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        DirectCast(imbImprimir, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        DirectCast(imbExportar, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        DirectCast(imbBuscar, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = DirectCast(imbBuscar, ImageButton).Enabled
         If Not IsPostBack Then
             DirectCast(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
@@ -173,23 +173,23 @@ Partial Public Class frm_gen_moneda
 
 
         If f_bln_empresaActualEsHoja() Then
-            DirectCast(imbNuevo, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            DirectCast(imbCompartir, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            DirectCast(imbNuevo, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            DirectCast(imbCompartir, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
 
         ElseIf f_bol_tablaMultiempresa("gen_moneda") Then
             DirectCast(imbNuevo, ImageButton).Enabled = False
         Else
-            DirectCast(imbNuevo, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            DirectCast(imbCompartir, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            DirectCast(imbNuevo, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            DirectCast(imbCompartir, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         End If
 
         DirectCast(imbDuplicar, WebControl).ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        DirectCast(imbDuplicar, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        DirectCast(imbDuplicar, ImageButton).Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = DirectCast(imbNuevo, ImageButton).Enabled
 
         DirectCast(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             DirectCast(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
@@ -198,7 +198,7 @@ Partial Public Class frm_gen_moneda
         End If
 
         DirectCast(imbAyuda, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" &
-                                                           Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) &
+                                                           HttpUtility.JavaScriptStringEncode(Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0)) &
                                                            " ','_blank','');return false;"
 
         DirectCast(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
