@@ -51,7 +51,7 @@ Public Class frm_gui_ayuda
 	#Region "Controles de Página"
 	Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
 
-		m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+		m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
 
 		popup = popupInterno
@@ -81,6 +81,7 @@ Public Class frm_gui_ayuda
 	Protected Sub imbBuscar_Click(sender As Object, e As ImageClickEventArgs) Handles imbBuscar.click
 
 		If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda Then
+			s_estadoInicial()
 			s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
 			m_obj_formulario.Focus()
 		Else
@@ -89,9 +90,8 @@ Public Class frm_gui_ayuda
 			a_int_idRegistroSeleccionado = 0
 
 			s_llenarInformacion()
+			s_estadoInicial()
 		End If
-
-		s_estadoInicial()
 	End Sub
 	Protected Sub imbNuevo_Click(sender As Object, e As ImageClickEventArgs) Handles imbNuevo.Click
 
@@ -190,12 +190,12 @@ Public Class frm_gui_ayuda
 
 		seg.s_setPermisos(f_str_rolActual)
 
-		m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+		m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 		m_obj_formulario.a_bln_puedeCrear = imbNuevo.Visible
 
-		imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-		imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-		imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+		imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+		imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+		imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
 
 		m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 		If Not IsPostBack Then
@@ -203,25 +203,25 @@ Public Class frm_gui_ayuda
 		End If
 
 		If f_bln_empresaActualEsHoja() Then
-			imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-			imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+			imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+			imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
 		Else
 			If Aplicacion.f_bol_tablaMultiempresa("gui_ayuda") Then
 				imbNuevo.Enabled = False
 			Else
-				imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-				imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+				imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+				imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
 			End If
 		End If
 
 		imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-		imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
-		m_obj_formulario.a_bln_puedeCrear = imbNuevo.Visible
+		imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
+		m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
 		imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
 
-		m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+		m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
 		If f_bol_formularioHorizontal() Then
 			imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -229,7 +229,7 @@ Public Class frm_gui_ayuda
 			imbGirar.ImageUrl = "~/images/botones/girarH.gif"
 		End If
 
-		imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
+		imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
 
 		imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
 
