@@ -36,7 +36,7 @@ Partial Public Class frm_gui_textoDefecto
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
 
         'Obtiene el nombre de la tabla
-        m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0)
 
         'Inicializa los controles de la página
         s_inicializarControles()
@@ -210,10 +210,10 @@ Partial Public Class frm_gui_textoDefecto
         Dim m_seg_EstadoActual As New Seguridad
         m_seg_EstadoActual.s_setPermisos(CInt(f_str_rolActual()))
 
-        m_bln_puedeEliminar = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
@@ -221,23 +221,23 @@ Partial Public Class frm_gui_textoDefecto
         'El en nivel de empresas hojas se puede modificar su comportamiento, 
         'las empresas padres y nodos raiz no pueden cambiar su configuracion
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "compartir")
         ElseIf f_bol_tablaMultiempresa("gui_textoDefecto") Then
             'Para empresas padres o nodos raiz no se puede crear
             imbNuevo.Enabled = False
         Else
-            imbNuevo.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "compartir")
         End If
 
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = m_seg_EstadoActual.f_bln_tienePermiso(Split(Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -245,7 +245,7 @@ Partial Public Class frm_gui_textoDefecto
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.FilePath.Split("/"c)(Request.FilePath.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
 
     End Sub
