@@ -37,7 +37,7 @@ Public Class frm_lic_licencia
 
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
-        m_str_tabla = (Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0))
+        m_str_tabla = (Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0))
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -219,7 +219,7 @@ Public Class frm_lic_licencia
     ''' </summary>
 
     Public Sub s_inicializarBotones()
-        Dim moduloActual As String = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        Dim moduloActual As String = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         Dim obj_seguridad As New Seguridad()
         obj_seguridad.s_setPermisos(CType(web.f_str_rolActual(), Integer))
@@ -230,7 +230,7 @@ Public Class frm_lic_licencia
         imbExportar.Enabled = obj_seguridad.f_bln_tienePermiso(moduloActual, "exportar")
         imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(moduloActual, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
-        IIf(Not Page.IsPostBack, imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;", imbImprimir.OnClientClick = imbImprimir.OnClientClick)
+        If Not Page.IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         If web.f_bln_empresaActualEsHoja() Then
             imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(moduloActual, "crear")
             imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(moduloActual, "compartir")
@@ -256,7 +256,7 @@ Public Class frm_lic_licencia
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
     End Sub
