@@ -35,7 +35,7 @@ Partial Public Class frm_lic_parametro
     ''' <param name="e">Parametros del evento</param>
     ''' <remarks>Usado para la inicialización de controles del formulario</remarks>
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
 
         s_inicializarControles()
         popup = popupInterno
@@ -221,39 +221,40 @@ Partial Public Class frm_lic_parametro
     ''' </remarks>
     Public Sub s_inicializarBotones()
         Dim ObjSeguridad As New Seguridad()
+        Dim str_formulario As String = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
         ObjSeguridad.s_setPermisos(CType(f_str_rolActual(), Integer))
-        m_bln_puedeEliminar = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = ObjSeguridad.f_bln_tienePermiso(str_formulario, "eliminar")
+        imbImprimir.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "imprimir")
+        imbExportar.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "exportar")
+        imbBuscar.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "crear")
+            imbCompartir.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("lic_parametro") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "crear")
+                imbCompartir.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = ObjSeguridad.f_bln_tienePermiso(str_formulario, "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = ObjSeguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = ObjSeguridad.f_bln_tienePermiso(str_formulario, "editar")
 
         If f_bol_formularioHorizontal() Then
             imbGirar.ImageUrl = "~/images/botones/girarV.gif"
         Else
             imbGirar.ImageUrl = "~/images/botones/girarH.gif"
         End If
-        imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');" & "return false;"
+        imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" & Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1) & " ','_blank','');" & "return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
