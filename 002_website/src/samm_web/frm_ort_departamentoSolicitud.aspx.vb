@@ -25,7 +25,7 @@ Partial Class frm_ort_departamentoSolicitud
         End Set
     End Property
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
 
         s_inicializarControles()
         popup = popupInterno
@@ -148,12 +148,12 @@ Partial Class frm_ort_departamentoSolicitud
         obj_seguridad.s_setPermisos(f_str_rolActual())
 
 
-        m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        DirectCast(imbImprimir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        DirectCast(imbExportar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        DirectCast(imbImprimir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        DirectCast(imbExportar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "exportar")
 
-        DirectCast(imbBuscar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        DirectCast(imbBuscar, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = DirectCast(imbBuscar, ImageButton).Enabled
 
         If Not IsPostBack Then
@@ -161,32 +161,32 @@ Partial Class frm_ort_departamentoSolicitud
         End If
 
         If f_bln_empresaActualEsHoja() Then
-            DirectCast(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            DirectCast(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            DirectCast(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+            DirectCast(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("ort_departamentoSolicitud") Then
                 DirectCast(imbNuevo, ImageButton).Enabled = False
             Else
-                DirectCast(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                DirectCast(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                DirectCast(imbNuevo, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+                DirectCast(imbCompartir, ImageButton).Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         DirectCast(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "editar")
 
         If f_bol_formularioHorizontal() Then
             DirectCast(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             DirectCast(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        DirectCast(imbAyuda, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');" & "return false;"
+        DirectCast(imbAyuda, ImageButton).OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1).Split("?")(0) & " ','_blank','');" & "return false;"
 
         DirectCast(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -285,7 +285,7 @@ Partial Class frm_ort_departamentoSolicitud
         Try
             mti_metodo.Invoke(ctrl_control, {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
