@@ -77,7 +77,7 @@ Partial Public Class frm_rep_opcionReporte
     ' *-----------------------------------------------------------------------------------*/
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
 
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
 
         '++carga de controles
         Call s_inicializarControles()
@@ -337,16 +337,16 @@ Partial Public Class frm_rep_opcionReporte
         seg.s_setPermisos(web.f_str_rolActual())
 
         '++establecer permisos para el botón de eliminar
-        m_bln_puedeEliminar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = seg.f_bln_tienePermiso(m_str_tabla, "eliminar")
 
         '++establecer permisos para el botón de imprimir
-        imbImprimir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbImprimir.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "imprimir")
 
         '++establecer permisos para el botón de exportar
-        imbExportar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbExportar.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "exportar")
 
         '++establecer permisos para el botón de buscar
-        imbBuscar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "buscar")
         '++saber si el usuario tiene permisos para ver registros
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
@@ -357,10 +357,10 @@ Partial Public Class frm_rep_opcionReporte
         If web.f_bln_empresaActualEsHoja() = True Then
 
             '++habilitar permisos para el botón de nuevo
-            imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbNuevo.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "crear")
 
             '++establecer permisos para el botón de compartir
-            imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbCompartir.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "compartir")
 
         Else
 
@@ -368,9 +368,9 @@ Partial Public Class frm_rep_opcionReporte
             If Aplicacion.f_bol_tablaMultiempresa("rep_opcionReporte") = True Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbNuevo.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "crear")
                 '++establecer permisos para el botón de compartir
-                imbCompartir.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbCompartir.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
 
         End If
@@ -379,14 +379,14 @@ Partial Public Class frm_rep_opcionReporte
         imbDuplicar.ToolTip =
             web.f_str_textoDesdeArchivoRecurso("res_controles",
                                  "duplicar")
-        imbDuplicar.Enabled = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = seg.f_bln_tienePermiso(m_str_tabla, "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
         '++establecer como javascript el boton de compartir
         imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
         '++saber si puede editar 
-        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg.f_bln_tienePermiso(m_str_tabla, "editar")
 
         '++saber que boton de girar colocar
         If web.f_bol_formularioHorizontal() = True Then
@@ -396,7 +396,7 @@ Partial Public Class frm_rep_opcionReporte
         End If
 
         '++navegar a la ayuda del formulario via script
-        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         '++volcar columnas actuales
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
@@ -522,7 +522,7 @@ Partial Public Class frm_rep_opcionReporte
             metodoActualizar.Invoke(l_obj_controlUsuario, New Object() {a_int_idRegistroSeleccionado})
 
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
