@@ -26,7 +26,7 @@ Namespace samm_web
         End Property
 
         Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-            m_str_tabla = Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0)
+            m_str_tabla = Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0)
             s_inicializarControles()
             popup = popupInterno
         End Sub
@@ -130,11 +130,11 @@ Namespace samm_web
             Dim obj_seguridad = New Seguridad
             obj_seguridad.s_setPermisos(f_str_rolActual())
 
-            imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
-            m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
-            imbImprimir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
-            imbExportar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "exportar")
-            imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+            imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
+            m_bln_puedeEliminar = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "eliminar")
+            imbImprimir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "imprimir")
+            imbExportar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "exportar")
+            imbBuscar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "buscar")
             m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
             If Not IsPostBack Then
@@ -142,24 +142,24 @@ Namespace samm_web
             End If
 
             If f_bln_empresaActualEsHoja() Then
-                imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
             Else
                 If Aplicacion.f_bol_tablaMultiempresa("ter_cargoContacto") Then
                     imbNuevo.Enabled = False
                 Else
-                    imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "crear")
-                    imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "compartir")
+                    imbNuevo.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "crear")
+                    imbCompartir.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "compartir")
                 End If
             End If
 
             imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-            imbDuplicar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
+            imbDuplicar.Enabled = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "duplicar")
             m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
             imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-            m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx")(0), "editar")
+            m_obj_formulario.a_bln_puedeEditar = obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1), ".aspx")(0), "editar")
 
             If f_bol_formularioHorizontal() Then
                 imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -167,7 +167,7 @@ Namespace samm_web
                 imbGirar.ImageUrl = "~/images/botones/girarH.gif"
             End If
 
-            imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
+            imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/"c)(Request.Path.Split("/"c).Length - 1).Split("?"c)(0) & " ','_blank','');return false;"
             imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
         End Sub
 
@@ -236,7 +236,7 @@ Namespace samm_web
             Try
                 met_metodo.Invoke(obj_control, New Object() {a_int_idRegistroSeleccionado})
             Catch e As Exception
-                Throw New Exception("Error no controlado: " & e.InnerException.Message, e.InnerException)
+                Throw New Exception("Error no controlado: " & If(e.InnerException, e).Message, If(e.InnerException, e))
             End Try
         End Sub
 
@@ -367,7 +367,7 @@ Namespace samm_web
             s_mostrarTab(m_str_tabla)
             Tabs.s_inhabilitarLinks()
             imbEliminar.Enabled = False
-            barraHerramientas.a_bln_inhabilitarTodos = True
+            barraHerramientas.a_bln_inhabilitarTodos = p_bln_inhabilitar
             barraHerramientas.s_enlazar(False)
             s_removerSeleccionGrilla(griPrincipal)
         End Sub

@@ -338,7 +338,7 @@ Partial Class frm_ter_sector
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
         imbEliminar.Enabled = False
-        barraHerramientas.a_bln_inhabilitarTodos = True
+        barraHerramientas.a_bln_inhabilitarTodos = p_bln_inhabilitar
         Call barraHerramientas.s_enlazar(False)
         s_removerSeleccionGrilla(griPrincipal)
     End Sub
