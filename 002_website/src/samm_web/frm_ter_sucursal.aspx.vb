@@ -44,7 +44,7 @@ Public Class frm_ter_sucursal
     Protected WithEvents infPrincipal As samm_controles.controles_general_informacion
 
     Protected Sub Page_Init(sender As Object, e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
 
@@ -184,11 +184,11 @@ Public Class frm_ter_sucursal
         Dim v_seg As New samm_logica.Seguridad()
         v_seg.s_setPermisos(f_str_rolActual())
 
-        m_bln_puedeEliminar = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-        CType(imbImprimir, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        CType(imbBuscar, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        CType(imbImprimir, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(imbExportar, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        CType(imbBuscar, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
 
         If Not IsPostBack Then
@@ -198,24 +198,24 @@ Public Class frm_ter_sucursal
 
         ''SI ES LA HOJA DEL ÁRBOL, ES EL ÚNICO LUGAR DONDE PUEDO CREAR, COMPARTIR O DUPLICAR REGISTROS
         If f_bln_empresaActualEsHoja() Then
-            CType(imbNuevo, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If f_bol_tablaMultiempresa("ter_sucursal") Then
                 CType(imbNuevo, ImageButton).Enabled = False
 
             Else
-                CType(imbNuevo, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                CType(imbNuevo, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                CType(imbCompartir, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
 
         End If
 
         CType(imbDuplicar, controles.BotonImagen).ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, ImageButton).Enabled
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = v_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = v_seg.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
 
         If f_bol_formularioHorizontal() Then
@@ -225,7 +225,7 @@ Public Class frm_ter_sucursal
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
 
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
 
@@ -316,7 +316,7 @@ Public Class frm_ter_sucursal
         Try
             v_mti_metodo.Invoke(v_obj_formulario, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " + ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " + If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
 
         End Try
     End Sub
