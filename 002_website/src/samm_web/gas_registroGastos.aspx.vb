@@ -75,7 +75,8 @@ Partial Public Class forms_gas_gas_registroGastos
         Else
             popup.a_str_titulo = rm.GetString(p_str_comando.Split("|"c)(1))
             popup.a_str_control = str_objeto & "/" & p_str_comando.Split("|"c)(1) & ".ascx"
-            ' This is 0 until s_gastos has stored a report id in ViewState.
+            ' The selected report is used when there is one. Otherwise this is the id s_gastos stored.
+            If bus_gasto.ValorSeleccionado > 0 Then m_int_idGasto = bus_gasto.ValorSeleccionado
             popup.a_str_parametro = m_int_idGasto
             popup.a_bol_visible = True
         End If
