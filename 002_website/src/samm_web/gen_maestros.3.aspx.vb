@@ -101,7 +101,7 @@ Partial Public Class forms_gen_maestros
                             End If
                         Next
                     Next
-                    lbl_diasAlarmaContratos.ToolTip = str_descripcion
+                    lbl_actualizarVisitas.ToolTip = str_descripcion
                 Case "diasDisponibles"
                     'actualizar combo
                     For Each val As String In str_valor.Split(","c)
@@ -121,7 +121,7 @@ Partial Public Class forms_gen_maestros
                             End If
                         Next
                     Next
-                    lbl_diasDisponibles.ToolTip = str_descripcion
+                    lbl_vistaContrato.ToolTip = str_descripcion
                 Case enu_config.crearusuariocon.ToString()
                     ' CBool accepts the "True"/"False" written at save time, and numeric strings.
                     ' Any other text throws.
@@ -195,6 +195,7 @@ Partial Public Class forms_gen_maestros
         Else
             ' The names come from enu_config.ToString(). They must equal the string literals in
             ' the load and update cases, or the rows are never found again.
+            s_insertarConfig("con", "equipomascontrato", rbl_equipomascontrato.SelectedValue)
             s_insertarConfig("con", enu_config.diasAlarmaContratos.ToString(), txt_diasAlarmaContratos.Text)
             Dim str_valor As String = ""
             For Each itm As ListItem In chb_actualizarVisitas.Items
