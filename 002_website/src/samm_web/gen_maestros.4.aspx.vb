@@ -137,6 +137,7 @@ Partial Class forms_gen_maestros
             s_insertarConfig("otros", enu_config.correoCertificado.ToString, rbl_correoCertificado.SelectedValue)
             s_insertarConfig("otros", enu_config.correoPuerto.ToString, txt_correoPuerto.Text)
             s_insertarConfig("otros", enu_config.correoCredenciales.ToString, txt_correoCredenciales.Text)
+            s_insertarConfig("otros", enu_config.tiempoejecucion.ToString, txt_tiempoejecucion.Text)
             s_insertarConfig("otros", enu_config.caracterBusquedaMultiple.ToString, txt_caracterBusquedaMultiple.Text)
         End If
         ' The proxy is written only when all five boxes are filled or all five are empty. A partly
