@@ -11,11 +11,11 @@ Namespace samm_web
             Dim logica_seguridad As New samm_logica.Seguridad()
             ' Permissions are loaded for the current role before either check below uses them.
             logica_seguridad.s_setPermisos(CInt(web.f_str_rolActual()))
-            ' The page name is the last segment of the raw URL, cut at ".aspx". For example,
-            ' "/modulos/gen/forms/gen_maestros.aspx?t=1" yields "gen_maestros". Access needs two
+            ' The page name is the last segment of the executing file path, cut at ".aspx". For example,
+            ' "/modulos/gen/forms/gen_maestros.aspx" yields "gen_maestros". Access needs two
             ' grants: permission for that page name and permission for "gen_config". Failing
             ' either one sends the user to the public update page.
-            If logica_seguridad.f_bol_permisosASPX(Split(Request.RawUrl.Split("/"c)(Request.RawUrl.Split("/"c).Length - 1), ".aspx", , )(0), web.f_str_empresaActual("gui_funcionalidad")) = True Then
+            If logica_seguridad.f_bol_permisosASPX(Split(Request.CurrentExecutionFilePath.Split("/"c)(Request.CurrentExecutionFilePath.Split("/"c).Length - 1), ".aspx", , )(0), web.f_str_empresaActual("gui_funcionalidad")) = True Then
                 If logica_seguridad.f_bol_permisosASPX("gen_config", web.f_str_empresaActual("gui_funcionalidad")) = False Then
                     ' Response.Redirect with one argument ends the response, so the rest of
                     ' Page_Init does not run for a user who is turned away.
