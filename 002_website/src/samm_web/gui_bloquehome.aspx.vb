@@ -24,7 +24,7 @@ Partial Class frm_gui_bloqueHome
 #End Region
 #Region "Eventos"
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -148,33 +148,33 @@ Partial Class frm_gui_bloqueHome
     Public Sub s_inicializarBotones()
         Dim obj_Seguridad As New samm_logica.Seguridad
         obj_Seguridad.s_setPermisos(web.f_str_rolActual)
-        m_bln_puedeEliminar = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Visible
-        CType(imbImprimir, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        CType(imbExportar, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        CType(imbBuscar, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        CType(imbImprimir, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        CType(imbExportar, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        CType(imbBuscar, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = CType(imbBuscar, ImageButton).Enabled
         If Not IsPostBack Then
             CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','" & "imp" & "');return false;"
         End If
         If web.f_bln_empresaActualEsHoja() Then
-            CType(imbNuevo, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            CType(imbCompartir, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            CType(imbNuevo, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            CType(imbCompartir, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("gui_bloqueHome") Then
                 CType(imbNuevo, ImageButton).Enabled = False
             Else
-                CType(imbNuevo, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                CType(imbCompartir, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                CType(imbNuevo, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                CType(imbCompartir, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
         imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        CType(imbDuplicar, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        CType(imbDuplicar, ImageButton).Enabled = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
-        m_obj_formulario.a_bln_puedeCrear = imbNuevo.Visible
+        m_obj_formulario.a_bln_puedeCrear = CType(imbNuevo, ImageButton).Enabled
         CType(imbCompartir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','" & "com" & "');return false;"
 
-        m_obj_formulario.a_bln_puedeEditar = obj_Seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = obj_Seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
 
         If web.f_bol_formularioHorizontal() Then
@@ -182,7 +182,7 @@ Partial Class frm_gui_bloqueHome
         Else
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        CType(imbAyuda, ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
         CType(imbColumnas, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','" & "col" & "');return false;"
     End Sub
@@ -266,7 +266,7 @@ Partial Class frm_gui_bloqueHome
         Try
             dlg_metodoEnlazar.Invoke(obj_control, New Object() {(Me.a_int_idRegistroSeleccionado)})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
     ''' <summary>
