@@ -35,7 +35,7 @@ Public Class frm_gui_campoTexto
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
         Call s_inicializarControles()
         popup = popupInterno
     End Sub
@@ -212,38 +212,38 @@ Public Class frm_gui_campoTexto
         Dim lseg_permisos As New Seguridad
         lseg_permisos.s_setPermisos(web.f_str_rolActual)
 
-        m_bln_puedeEliminar = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        DirectCast(imbImprimir, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        DirectCast(imbExportar, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        DirectCast(imbBuscar, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        DirectCast(imbImprimir, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        DirectCast(imbExportar, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+        DirectCast(imbBuscar, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = DirectCast(imbBuscar, System.Web.UI.WebControls.ImageButton).Enabled
 
         If IsPostBack = False Then
             DirectCast(imbImprimir, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
         End If
         If web.f_bln_empresaActualEsHoja() Then
-            DirectCast(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            DirectCast(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            DirectCast(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+            DirectCast(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("gui_campoTexto") Then
                 DirectCast(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = False
             Else
-                DirectCast(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                DirectCast(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                DirectCast(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                DirectCast(imbCompartir, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
         DirectCast(imbDuplicar, WebControl).ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        DirectCast(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        DirectCast(imbDuplicar, System.Web.UI.WebControls.ImageButton).Enabled = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = DirectCast(imbNuevo, System.Web.UI.WebControls.ImageButton).Enabled
         DirectCast(imbCompartir, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-        m_obj_formulario.a_bln_puedeEditar = lseg_permisos.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = lseg_permisos.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
         If web.f_bol_formularioHorizontal Then
             DirectCast(imbGirar, System.Web.UI.WebControls.Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             DirectCast(imbGirar, System.Web.UI.WebControls.Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
 
-        DirectCast(imbAyuda, System.Web.UI.WebControls.ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+        DirectCast(imbAyuda, System.Web.UI.WebControls.ImageButton).OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & System.Web.HttpUtility.JavaScriptStringEncode(Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0)) & " ','_blank','');return false;"
         DirectCast(imbColumnas, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
     End Sub
 
@@ -328,7 +328,7 @@ Public Class frm_gui_campoTexto
             'Ejecuta metodo enlazar del usercontrol hijo
             lmet_usercontrol.Invoke(lobj_control, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
     End Sub
 
