@@ -212,8 +212,8 @@ Partial Public Class frm_gui_recursoMantenimiento
         ' the message and selecting a resource clears it.
         l_str_archivoSeleccionado = a_str_archivoSeleccionado
         l_str_claveSeleccionada = a_str_claveSeleccionada
-        l_dtt_recursosActualizados = f_dtt_cargarTodosLosRecursos()
         l_str_mensajeActual = uc_recurso.Mensaje
+        l_dtt_recursosActualizados = f_dtt_cargarTodosLosRecursos()
 
         If String.IsNullOrEmpty(l_str_archivoSeleccionado) OrElse
            String.IsNullOrEmpty(l_str_claveSeleccionada) Then
@@ -346,6 +346,7 @@ Partial Public Class frm_gui_recursoMantenimiento
         ' With edit permission, selecting a row opens it directly for editing. Otherwise it stays
         ' in detail.
         If m_bln_puedeEditar Then
+            uc_recurso.a_int_idRegistroSeleccionado = 1
             uc_recurso.a_enu_estadoFormulario = enu_estadoFormulario.edicion
             uc_recurso.Focus()
         End If
