@@ -153,7 +153,7 @@ Namespace samm_web
             indice = 0
             For Each row As DataRow In p_dtt_trazabilidad.Rows
                 If dtt_final.Rows.Count > 0 Then
-                    If row(p_str_campocomparacion) = dtt_final.Rows(indice).Item(p_str_campocomparacion) Then
+                    If row(p_str_campocomparacion).ToString() = dtt_final.Rows(indice).Item(p_str_campocomparacion).ToString() Then
                     Else
                         dtt_final.Rows.Add(row.ItemArray)
                         indice = indice + 1
@@ -247,7 +247,13 @@ Namespace samm_web
                 Case "e"
                     dtt_resultado = cnt_contratoEquipo.f_dttcnt_contratoEquipos("id_equipo=" & Me.f_str_idParametro(), , "id")
                 Case "t"
-                    dtt_resultado = cnt_contrato.f_dttcnt_contratos("id_tercero= " & Me.f_str_idParametro(), , "id")
+                    Dim lista_contratos_tercero As String = samm_logica.Miscelanea.f_str_campoToComas(cnt_contrato.f_dttcnt_contratos("id_tercero= " & Me.f_str_idParametro(), , "id"), "id", ",")
+                    If lista_contratos_tercero <> "" Then
+                        dtt_resultado = cnt_contratoEquipo.f_dttcnt_contratoEquipos("id_contrato in ( " & lista_contratos_tercero & " )", , "id")
+                    Else
+                        dtt_resultado = New DataTable
+                        dtt_resultado.Columns.Add("id")
+                    End If
                 Case "s"
                     equ_equipo.f_dttequ_equipos("id_sucursal=" & Me.m_obj_sucursal.a_int_id, "", "id")
                     Dim lista_equipos_sucursal As String = samm_logica.Miscelanea.f_str_campoToComas(equ_equipo.f_dttequ_equipos("id_sucursal=" & Me.f_str_idParametro(), , "id"), "id", ",")
@@ -281,11 +287,11 @@ Namespace samm_web
         End Function
 
         Protected Sub dtl_contr_ItemCreated(sender As Object, e As System.Web.UI.WebControls.DataListItemEventArgs) Handles dtl_contr.ItemDataBound
-            If e.Item.ItemIndex <> -1 Then
+            If e.Item.ItemIndex <> -1 AndAlso e.Item.DataItem IsNot Nothing Then
 
                 Dim dtt_detalle As DataTable
                 Dim lista_contratos As String
-                dtt_detalle = cnt_contratoEquipo.f_dttcnt_contratoEquipos("id_equipo=" & Me.f_str_idParametro(), , "id_contrato")
+                dtt_detalle = cnt_contrato.f_dttcnt_contratos("id=" & Convert.ToString(DataBinder.Eval(e.Item.DataItem, "id")), , "id as id_contrato")
                 lista_contratos = samm_logica.Miscelanea.f_str_campoToComas(dtt_detalle, "id_contrato", ",")
                 If lista_contratos <> "" Then
                     Dim gri_resultados_pdf As samm_controles.Grilla
@@ -296,9 +302,9 @@ Namespace samm_web
 
                     Dim dtt_resultarchi As DataTable = Me.f_dtt_filtrarVisitas
 
-                    If e.Item.ItemIndex < arr_doc_ot_doc_ot.Length Then
+                    If arr_doc_ot_doc_ot.Length > 0 Then
                         Dim Dataview As New DataView
-                        Dataview = New DataView(dtt_resultarchi, "cnt_contrato_contrato = '" & arr_doc_ot_doc_ot(e.Item.ItemIndex).Replace("'", "''") & "'", "", DataViewRowState.CurrentRows)
+                        Dataview = New DataView(dtt_resultarchi, "cnt_contrato_contrato = '" & Convert.ToString(DataBinder.Eval(e.Item.DataItem, "cnt_contrato_contrato")).Replace("'", "''") & "'", "", DataViewRowState.CurrentRows)
                         gri_resultados_pdf.s_enlazar(Dataview.ToTable, False)
                     End If
 
@@ -383,7 +389,7 @@ Namespace samm_web
             End If
 
             If busm_catalogo.ValorSeleccionado <> Nothing Then
-                str_filtro_evento = " and [id_catalogo.equipo] in ( " & busm_catalogo.ValorSeleccionado & " )"
+                str_filtro = str_filtro & " and [id_catalogo.equipo] in ( " & busm_catalogo.ValorSeleccionado & " )"
                 str_filtro = str_filtro & " and cat_catalogo_equipo_id_subtipocatalogo in (select id from cat_subtipocatalogo where id_tipocatalogo=2)" 'Cambio realizado para resolver caso 1909 (Se debe filtrar por de acuerdo al tipo de catalogo)
             End If
 
