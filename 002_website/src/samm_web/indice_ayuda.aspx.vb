@@ -29,7 +29,7 @@ Partial Class ayuda_indice_ayuda
         'AGREGA REFERENCIA DEL ARCHIVO .JS AL HEADER DE LA PAGINA
         ScriptManager.RegisterClientScriptInclude(Me, Me.GetType(), "redimensionarar", "../../js/ayuda/ayuda.js")
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "redimensionar", "redimensionarIframe('" + ifrContenido.ClientID + "');", True)
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "redimensionar", "redimensionarIframe('" + divPagina.ClientID + "');", True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "redimensionar3", "redimensionarIframe('" + divPagina.ClientID + "');", True)
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "redimensionar1", "redimensionarIframe('" + divbuscar.ClientID + "');", True)
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "redimensionar2", "redimensionarIframe('" + divarbol.ClientID + "');", True)
 
@@ -81,6 +81,9 @@ Partial Class ayuda_indice_ayuda
         Dim arrayfiles() As String = System.IO.Directory.GetFiles(lstr_directorio)
         Dim enummer As IEnumerator
         enummer = arrayfiles.GetEnumerator
+        If String.IsNullOrEmpty(p_str) Then
+            Exit Sub
+        End If
         'VERIFICAR SI ES UNA CADENA O VARIAS PALABRAS
         If p_str.Chars(0) = """" And p_str.Chars(p_str.Length - 1) = """" Then
 
@@ -165,7 +168,7 @@ Partial Class ayuda_indice_ayuda
         dtv_Arbol.RowFilter = "ayuda_codigo='" + p_str_tabla.Replace("'", "''") + "'"
         If dtv_Arbol.Count > 0 Then
             l_int_idpadre = dtv_Arbol.Item(0)("id_ayuda")
-            dtv_Arbol.RowFilter = ""
+            If l_int_idpadre > 0 Then dtv_Arbol.RowFilter = ""
             Dim lint_indice As Integer = dtv_Arbol.Count
             While l_int_idpadre > 0 And lint_indice > 0
                 dtv_Arbol.RowFilter = "id=" & l_int_idpadre
@@ -203,6 +206,9 @@ Partial Class ayuda_indice_ayuda
         Dim DATAVIEW As DataView
         'Se crean los nodos
         Dim res_textosayuda As New ResourceManager("Resources.res_ayuda", Assembly.Load("App_GlobalResources"))
+        If m_dtt_arbol Is Nothing Then
+            m_dtt_arbol = samm_datos.gui_ayuda.f_dttgui_ayudas("", "", "", f_str_empresaActual("gui_ayuda"))
+        End If
         DATAVIEW = New DataView(m_dtt_arbol, "id_ayuda=" & p_str_value.Split("|"c)(0), "", DataViewRowState.CurrentRows)
         For lin_i = 0 To DATAVIEW.Count - 1 Step 1
             Dim lnd_nodo As New TreeNode
