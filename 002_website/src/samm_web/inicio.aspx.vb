@@ -13,7 +13,7 @@ Partial Class forms_general_inicio
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         If web.f_bln_sesionVencida(Session.SessionID) Then
-            Response.Redirect("~/forms/publica/logout.aspx?m=1&url=" & Request.RawUrl)
+            Response.Redirect("~/forms/publica/logout.aspx?m=1&url=" & Server.UrlEncode(Request.RawUrl))
             Exit Sub
         End If
 
