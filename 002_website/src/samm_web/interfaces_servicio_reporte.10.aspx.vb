@@ -109,12 +109,12 @@ Partial Public Class interfaces_servicio_reporte
                         txt_valor.Visible = False
                         txtDescList.Visible = True
                         txtDescList.Text = CType(e.Row.DataItem, DataRowView).Row("valor")
-                        If (CType(e.Row.DataItem, DataRowView).Row("valorDefecto") <> "") Then
+                        If (CType(e.Row.DataItem, DataRowView).Row("valorDefecto") <> "") AndAlso (CType(e.Row.DataItem, DataRowView).Row("id").ToString = "0" Or String.IsNullOrEmpty(CType(e.Row.DataItem, DataRowView).Row("id").ToString)) Then
                             'asignar valor por defecto
                             If (IsNumeric(CType(e.Row.DataItem, DataRowView).Row("valorDefecto"))) Then
-                                ' This is set after s_bindControl, so a numeric valorDefecto
-                                ' becomes the selection even when s_bindControl chose one from
-                                ' valor. A non-numeric default is ignored.
+                                ' This is set after s_bindControl, only for rows not yet saved
+                                ' (id "0" or empty), so a numeric valorDefecto becomes their
+                                ' selection. A non-numeric default is ignored.
                                 drp_valor.SelectedValue = CType(CType(e.Row.DataItem, DataRowView).Row("valorDefecto"), Integer)
                             End If
                         End If
@@ -224,12 +224,13 @@ Partial Public Class interfaces_servicio_reporte
             End If
 
             ' This runs after the Select, so for every type that leaves txt_valor visible
-            ' (fecha_hora, moneda, texto, texto_largo) it replaces the text the case set. An id of
-            ' "0" or an empty id shows valordefecto; any other id shows the stored valor.
+            ' (fecha_hora, moneda, texto, texto_largo) it may replace the text the case set. An id of
+            ' "0" or an empty id shows valordefecto; any other id shows the stored valor, except
+            ' fecha_hora, which keeps the date part the case set.
             If txt_valor.Visible = True Then  'ESTO SE CONTROLA PORQUE CUANDO SE AÑADEN FILAS QUE NO SON LISTAS O CHECkBOXLIST. Se crean con el valor predeterminado del datarow
                 If CType(e.Row.DataItem, DataRowView).Row("id").ToString = "0" Or String.IsNullOrEmpty(CType(e.Row.DataItem, DataRowView).Row("id").ToString) Then
                     txt_valor.Text = CType(e.Row.DataItem, DataRowView).Row("valordefecto")
-                Else
+                ElseIf CType(CType(e.Row.DataItem, DataRowView).Row("cat_atributo_id_tipoAtributo"), enu_tipoAtributo) <> samm_logica.enu_tipoAtributo.fecha_hora Then
                     txt_valor.Text = CType(e.Row.DataItem, DataRowView).Row("valor")
                 End If
             End If
