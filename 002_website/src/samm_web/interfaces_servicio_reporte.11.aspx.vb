@@ -114,6 +114,7 @@ Partial Public Class interfaces_servicio_reporte
                 a_dtt_actividades.Columns.Add("id")
                 a_dtt_actividades.Columns.Add("duracion", GetType(Double))
                 a_dtt_actividades.Columns.Add("inicio", GetType(DateTime))
+                a_dtt_actividades.Columns.Add("tiempo")
             End If
             ' Duplicate ids are ignored, so picking the same activity twice keeps one row. The
             ' times are recalculated only when a row was actually added.

@@ -147,6 +147,7 @@ Partial Public Class interfaces_servicio_reporte
             a_dtt_actividades.Columns.Add("idactividad")
             a_dtt_actividades.Columns.Add("duracion", Type.GetType("System.Double"))
             a_dtt_actividades.Columns.Add("inicio", Type.GetType("System.DateTime"))
+            a_dtt_actividades.Columns.Add("tiempo")
         End If
 
         For Each list As ListItem In cbl_actividadesTodas.Items

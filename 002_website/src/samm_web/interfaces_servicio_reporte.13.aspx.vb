@@ -176,6 +176,7 @@ Partial Public Class interfaces_servicio_reporte
                             a_dtt_actividades.Columns.Add("id")
                             a_dtt_actividades.Columns.Add("duracion", GetType(Double))
                             a_dtt_actividades.Columns.Add("inicio", GetType(Date))
+                            a_dtt_actividades.Columns.Add("tiempo")
                         End If
                         Dim l_int_index As Integer = 0
                         For Each dr_fila_Act As DataRow In l_dtt_actividades.Rows
