@@ -431,16 +431,16 @@ Partial Public Class interfaces_servicio_reporte
             Dim l_dtt_tecnicos As DataTable
             Dim l_dat_fecha As Date
             Dim l_dat_inicio As String
-            ' This truncates to midnight of today under the current culture. A time of 14:35
+            ' This truncates to midnight of today. A time of 14:35
             ' becomes 00:00 of the same day. The query then covers [that midnight, next midnight).
-            l_dat_fecha = Now.ToString("dd/MM/yyyy 00:00")
+            l_dat_fecha = Now.Date
             l_dat_inicio = txt_inicio.Text & " " & txt_horaInicio.Text
             ' l_dat_inicio always holds at least the joining space, so the " " test is what
             ' catches two blank fields. The end date must also be filled before the start date is
             ' used.
             If (Not (String.IsNullOrEmpty(l_dat_inicio)) AndAlso l_dat_inicio <> " " AndAlso txt_inicio.Text <> "" AndAlso txt_fin.Text <> "") Then
 
-                l_dat_fecha = CType(txt_inicio.Text & " " & txt_horaInicio.Text, Date).ToString("dd/MM/yyyy 00:00")
+                l_dat_fecha = CType(txt_inicio.Text & " " & txt_horaInicio.Text, Date).Date
 
             End If
             l_dtt_tecnicos = Nothing
