@@ -39,11 +39,11 @@ Partial Class interfaces_servicio_reporte
         ' visibility is not reset here.
         Me.lbl_tiemposMsg.InnerHtml = ""
         'Calculamos el tiempo que se asUStara a las actividades
-        If (String.IsNullOrEmpty(txt_fin.Text & txt_horaFin.Text) = False) And (String.IsNullOrEmpty(txt_inicio.Text & txt_horaInicio.Text) = False) Then
+        If (String.IsNullOrEmpty(txt_fin.Text & txt_horaFin.Text) = False) And (String.IsNullOrEmpty(txt_inicio.Text & txt_horaInicio.Text) = False) And (String.IsNullOrEmpty(txt_horaInicio.Text) = False) Then
             t_dbl_tiempoTotal = f_dbl_duracionDigitada()
         Else
-            ' Both the start and the end need date or time text; otherwise nothing is recalculated
-            ' and the grid is left as it was.
+            ' Both the start and the end need date or time text, and the start needs its time;
+            ' otherwise nothing is recalculated and the grid is left as it was.
             Me.lbl_tiemposMsg.Visible = True
             Me.lbl_tiemposMsg.InnerHtml = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "duracionNoCalculada")
             Exit Sub
@@ -250,6 +250,14 @@ Partial Class interfaces_servicio_reporte
                         ' row.
                         If t_lbl_actividad.Text.Equals(t_dtr_actividades.Item("actividad")) Then
                             t_txb_controlAux = t_row_actividades.FindControl("txt_duracion")
+                            Dim t_dbl_duracionCelda As Double
+                            If Not Double.TryParse(t_txb_controlAux.Text, t_dbl_duracionCelda) Then
+                                Me.lbl_tiemposMsg.InnerHtml = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "tiempoMensaje")
+                                Me.lbl_tiemposMsg.Visible = True
+                                grd_tiempos.DataSource = a_dtt_actividades
+                                grd_tiempos.DataBind()
+                                Exit Sub
+                            End If
                             ' Rounding to 3 decimals ignores differences under 0.001 hours (3.6
                             ' seconds).
                             If Not (Math.Round(t_dtr_actividades.Item("duracion"), 3) = Math.Round(Double.Parse(t_txb_controlAux.Text), 3)) Then 'Controla los cambios producidos en las columnas de duracion
@@ -290,12 +298,12 @@ Partial Class interfaces_servicio_reporte
                             Else
                                 t_txb_controlAux = t_row_actividades.FindControl("txt_horaFinActividad")
                                 If Not (t_dtr_actividades.Item("hora_fin") = t_txb_controlAux.Text) Then
-                                    ' This comparison is on text, and it orders "HH:mm" values
-                                    ' correctly only when both are zero-padded to two digits. A
+                                    ' This comparison is on the parsed times, so values without
+                                    ' zero-padding are ordered correctly too. A
                                     ' new end earlier than the previous row's end, or for the
                                     ' first row earlier than the report start, keeps the stored
                                     ' end and shows a message.
-                                    If (t_int_contador > 0) AndAlso a_dtt_actividades.Rows(t_int_contador - 1).Item("hora_fin") > t_txb_controlAux.Text Then 'Si la actividad que se esta editando es diferente a lo esperado se debe de proceder a revertir el cambio
+                                    If (t_int_contador > 0) AndAlso (Not IsDate(t_txb_controlAux.Text) OrElse CDate(a_dtt_actividades.Rows(t_int_contador - 1).Item("hora_fin")) > CDate(t_txb_controlAux.Text)) Then 'Si la actividad que se esta editando es diferente a lo esperado se debe de proceder a revertir el cambio
                                         t_dtr_actividades.Item("hora_fin") = t_dtr_actividades.Item("hora_fin")
                                         Me.lbl_tiemposMsg.Visible = True
                                         Me.lbl_tiemposMsg.InnerHtml = "Este cambio es ilogico"
@@ -334,9 +342,9 @@ Partial Class interfaces_servicio_reporte
                                     ' Start edits are honoured only from the second row on; a
                                     ' changed start on the first row falls to the unchanged path.
                                     ' A start earlier than the previous row's start is refused by
-                                    ' the same text comparison.
+                                    ' the same comparison on parsed times.
                                     If Not (t_dtr_actividades.Item("hora_inicio") = t_txb_controlAux.Text) And (t_int_contador > 0) Then
-                                        If (a_dtt_actividades.Rows(t_int_contador - 1).Item("hora_inicio") > t_txb_controlAux.Text) Then
+                                        If Not IsDate(t_txb_controlAux.Text) OrElse CDate(a_dtt_actividades.Rows(t_int_contador - 1).Item("hora_inicio")) > CDate(t_txb_controlAux.Text) Then
                                             t_dtr_actividades.Item("hora_inicio") = t_dtr_actividades.Item("hora_inicio")
                                             Me.lbl_tiemposMsg.Visible = True
                                             Me.lbl_tiemposMsg.InnerHtml = "Este cambio es ilogico"
