@@ -58,7 +58,7 @@ Partial Public Class interfaces_servicio_reporte
         If div_tiempos.Visible = True Then
 
 
-            If String.IsNullOrEmpty(txt_fin.Text & " " & txt_horaFin.Text) AndAlso String.IsNullOrEmpty(txt_inicio.Text & " " & txt_horaInicio.Text) Then
+            If String.IsNullOrEmpty(txt_fin.Text) OrElse String.IsNullOrEmpty(txt_inicio.Text) Then
                 l_str_salida = "Error"
 
                 Return l_str_salida
@@ -129,13 +129,13 @@ Partial Public Class interfaces_servicio_reporte
                 End If
 
                 l_row("esSeccion") = False
+                l_row("ultimo_valor") = "  " & l_row("ultimovalor").ToString
                 l_row("detalle") = "<table><tr><td class='text-primary'><label>" & f_str_textoDesdeArchivoRecurso("res_nombrecolumna", "maximo") & ":</label></td><td>" & l_row("valormaximo") & " </td></tr>" & _
                                     "<tr> <td class='text-primary'><label>" & f_str_textoDesdeArchivoRecurso("res_nombrecolumna", "minimo") & ":</label></td><td>" & l_row("valorminimo") & "</td></tr>" & _
 "<tr><td class='text-primary'><label>" & f_str_textoDesdeArchivoRecurso("res_nombrecolumna", "ultimo") & ":</label></td><td>" & l_row("ultimo_valor") & " </td></tr>" & _
 "<tr><td class='text-primary'><label>" & f_str_textoDesdeArchivoRecurso("res_nombrecolumna", "fecha") & ":</label></td><td>" & l_row("fecha_ff") & "</td></tr>" & _
 "</table>"
 
-                l_row("ultimo_valor") = "  " & l_row("ultimovalor").ToString
             End If
 
         Next
@@ -320,7 +320,7 @@ Partial Public Class interfaces_servicio_reporte
         ' Tasks added in the page get negative ids so they never clash with stored ids and are
         ' recognised as new when saving.
         If a_dtt_tareas.Select("id < 0").Length > 0 Then
-            l_int_id = CType(a_dtt_tareas.Select("id < 0").First()("id"), Integer) - 1
+            l_int_id = CType(a_dtt_tareas.Select("id < 0", "id ASC").First()("id"), Integer) - 1
         Else
             l_int_id = -1
         End If
@@ -396,9 +396,9 @@ Partial Public Class interfaces_servicio_reporte
         If drp_evaluacion.SelectedValue <> "0" Then
             Dim l_int_id = CType(drp_evaluacion.SelectedValue, Integer)
             filtro = "id_documento=" & l_ot.a_int_id & " and id_evaluacion=" & l_int_id
+            tbox_observaciones.Text = ""
             s_marcarGrilla(filtro)
             lbl_observaciones.Visible = True
-            tbox_observaciones.Text = ""
             tbox_observaciones.Visible = True
         Else
             lbl_observaciones.Visible = False
