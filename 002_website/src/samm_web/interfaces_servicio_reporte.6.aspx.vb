@@ -252,7 +252,7 @@ Partial Class interfaces_servicio_reporte
     ''' </summary>
     Private Function f_dbl_duracionactividadesDigitada(h_inicioActividad As String, h_finActividad As String) As Double
         Dim p_dbl_duracion As Double
-        If h_inicioActividad <> "" Or h_inicioActividad <> "" Then
+        If h_inicioActividad <> "" And h_finActividad <> "" Then
             Dim p_dte_inicio As DateTime = CDate(h_inicioActividad)
             ' TotalHours gives fractional hours, so 08:00 to 09:30 gives 1.5.
             p_dbl_duracion = (CDate(h_finActividad) - p_dte_inicio).TotalHours
