@@ -221,7 +221,7 @@ Partial Public Class interfaces_servicio_reporte
             Dim dtt_OTs As DataTable = doc_documento.f_dttdoc_documentos("active = 1 and id=" & l_int_idot, "", "", f_str_empresaActual)
             If dtt_OTs.Rows.Count > 0 Then
                 lbl_infoOT.InnerHtml = "<div><a style='text-decoration:none;' href='" & f_str_sitioWeb() & "/forms/doc/doc_documento_ot.aspx?id=" & CStr(l_int_idot) & "' target='_blank'>" & dtt_OTs.Rows(0)("prefijo") & "-" & dtt_OTs.Rows(0)("documento_numero") & "</a></div>"
-                txt_descripcionOT.InnerHtml = "<p style='text-align:justify; margin-left:5px;'>" & dtt_OTs.Rows(0)("documento") & "</p>"
+                txt_descripcionOT.InnerHtml = "<p style='text-align:justify; margin-left:5px;'>" & Server.HtmlEncode(Convert.ToString(dtt_OTs.Rows(0)("documento"))) & "</p>"
                 hyp_link.NavigateUrl = f_str_sitioWeb() & "/forms/doc/doc_documento_ot.aspx?id=" & CStr(l_int_idot)
                 lnk_guardar.Enabled = True
                 lnk_firmar.Enabled = True
