@@ -243,7 +243,7 @@ Partial Public Class interfaces_servicio_reporte
             ' Section rows are headings only, so they get no value box or range check.
             If Not CBool(CType(e.Row.DataItem, DataRowView).Row("esseccion")) Then
                 ltxt_valor.Attributes("data-content") = f_str_HTMLDetalleAtributo(CType(e.Row.DataItem, DataRowView).Row)
-                ltxt_valor.Attributes("data-placement=") = "right"
+                ltxt_valor.Attributes("data-placement") = "right"
                 ' The script receives the maximum first and then the minimum. CDbl throws if
                 ' either limit is null, and the numbers are written in the current culture's
                 ' format.
@@ -265,7 +265,7 @@ Partial Public Class interfaces_servicio_reporte
             ' An empty hdd_id marks a section heading row.
             If lhdd_id.Value <> "" Then
                 ltxt_valor.Attributes("data-content") = lhdd_detalle.Value
-                ltxt_valor.Attributes("data-placement=") = "right"
+                ltxt_valor.Attributes("data-placement") = "right"
                 ' The limits come from the hidden fields as text. CDbl throws if either is blank
                 ' or not numeric.
                 ltxt_valor.Attributes("onchange") = "javascript:validarIntervaloAtributo('" & ltxt_valor.ClientID & "','" & CDbl(lhdd_maximo.Value) & "','" & CDbl(lhdd_minimo.Value) & "');"
@@ -285,7 +285,7 @@ Partial Public Class interfaces_servicio_reporte
             Dim ldiv_atributo As HtmlGenericControl = e.Row.FindControl("lbl_atributosVariables")
             If Not CBool(CType(e.Row.DataItem, DataRowView).Row("esseccion")) Then
                 ltxt_valor.Attributes("data-content") = f_str_HTMLDetalleAtributo(CType(e.Row.DataItem, DataRowView).Row)
-                ltxt_valor.Attributes("data-placement=") = "right"
+                ltxt_valor.Attributes("data-placement") = "right"
                 ltxt_valor.Attributes("onchange") = "javascript:validarIntervaloAtributo('" & ltxt_valor.ClientID & "','" & CDbl(CType(e.Row.DataItem, DataRowView).Row("valormaximo")) & "','" & CDbl(CType(e.Row.DataItem, DataRowView).Row("valorminimo")) & "');"
                 ldiv_atributo.Attributes("class") = ""
             Else
@@ -410,7 +410,7 @@ Partial Public Class interfaces_servicio_reporte
         If Me.a_bol_mostrarLista Then
             ' When a_bol_mostrarLista is set and the checklist already holds values or chosen
             ' options, the selection returns to the first item instead of binding.
-            If l_dtt_variables_check.Select("valor <> '' or id_opcionatributo > 0").Length > 0 Then
+            If l_dtt_variables_check IsNot Nothing AndAlso l_dtt_variables_check.Select("valor <> '' or id_opcionatributo > 0").Length > 0 Then
                 drp_chequeo.SelectedIndex = 0
             Else
                 grd_chequeo.DataSource = l_dtt_variables_check
