@@ -422,7 +422,7 @@ Partial Class forms_alq_liquidacionAlquiler
 
         s_inicializarDRPTarifas(t_drp, hdd_iddetalle.Value, t_txt, enu_grupo.equipo)
         Me.a_dts_detalles.Tables(enu_grupo.equipo.ToString).DefaultView.RowFilter = "id_detalle=" & hdd_iddetalle.Value
-        CType(e.Row.FindControl("imb_detalle"), ImageButton).Attributes("onclick") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & f_str_crearHTMLDetalleEquipo(Me.a_dts_detalles.Tables(enu_grupos.equipo.ToString).DefaultView.ToTable) & "',80)}else {ocultar_bocadillo();};window.scrollTo(screen.height, screen.width); return false;"
+        CType(e.Row.FindControl("imb_detalle"), ImageButton).Attributes("onclick") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & HttpUtility.JavaScriptStringEncode(f_str_crearHTMLDetalleEquipo(Me.a_dts_detalles.Tables(enu_grupos.equipo.ToString).DefaultView.ToTable)) & "',80)}else {ocultar_bocadillo();};window.scrollTo(screen.height, screen.width); return false;"
         CType(e.Row.FindControl("imb_detalle"), ImageButton).Attributes("onblur") = "javascript:ocultar_bocadillo();"
 
 
@@ -465,7 +465,7 @@ Partial Class forms_alq_liquidacionAlquiler
         If IsNumeric(t_txt.Text) Then
             t_txt.Text = FormatCurrency(t_txt.Text, a_int_decimalesPrecio)
         Else
-            t_txt.Text = FormatCurrency(t_txt.Text, 2)
+            t_txt.Text = FormatCurrency(0.0, 2)
         End If
 
         If Not System.Globalization.CultureInfo.CurrentUICulture.IetfLanguageTag.Contains(".") Then
@@ -515,7 +515,7 @@ Partial Class forms_alq_liquidacionAlquiler
         t_valor = t_valor - (t_valor * (t_descuento / 100))
         Me.a_dts_detalles.Tables(enu_grupo.repuesto.ToString).DefaultView.RowFilter = "id_detalle=" & t_idCobro
 
-        CType(e.Row.FindControl("imb_detalle"), ImageButton).Attributes("onclick") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & f_str_crearHTMLDetalleRepuesto(Me.a_dts_detalles.Tables(enu_grupos.repuesto.ToString).DefaultView.ToTable) & "',80)}else {ocultar_bocadillo();};window.scrollTo(screen.height, screen.width); return false;"
+        CType(e.Row.FindControl("imb_detalle"), ImageButton).Attributes("onclick") = "javascript:if(document.getElementById('tbl_bocadillo').style.display=='none'){s_mostrarBocadilloRecordatorio(event,'" & HttpUtility.JavaScriptStringEncode(f_str_crearHTMLDetalleRepuesto(Me.a_dts_detalles.Tables(enu_grupos.repuesto.ToString).DefaultView.ToTable)) & "',80)}else {ocultar_bocadillo();};window.scrollTo(screen.height, screen.width); return false;"
         CType(e.Row.FindControl("imb_detalle"), ImageButton).Attributes("onblur") = "javascript:ocultar_bocadillo();"
 
         Me.a_dts_detalles.Tables(enu_grupo.repuesto.ToString).DefaultView.RowFilter = ""
@@ -680,7 +680,7 @@ Partial Class forms_alq_liquidacionAlquiler
                           "<b>" & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "equ_equipo_equipo") & "</b>" &
                           "</td> " &
                           "<td>" &
-                          t_row("detalle") &
+                          HttpUtility.HtmlEncode(Convert.ToString(t_row("detalle"))) &
                           "</td>" &
                           "</tr>"
             t_str_tabla &= "<tr>" &
@@ -688,7 +688,7 @@ Partial Class forms_alq_liquidacionAlquiler
             "<b>" & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "equ_equipo_equipo_serial") & "</b>" &
             "</td> " &
             "<td>" &
-            t_row("serial") &
+            HttpUtility.HtmlEncode(Convert.ToString(t_row("serial"))) &
             "</td>" &
             "</tr>"
             t_str_tabla &= "<tr>" &
@@ -704,7 +704,7 @@ Partial Class forms_alq_liquidacionAlquiler
             "<b>" & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "ter_tercero_direccion") & "</b>" &
             "</td> " &
             "<td>" &
-            t_row("ubicacion") &
+            HttpUtility.HtmlEncode(Convert.ToString(t_row("ubicacion"))) &
             "</td>" &
             "</tr>"
             t_str_tabla &= "<tr>" &
@@ -721,7 +721,7 @@ Partial Class forms_alq_liquidacionAlquiler
                 "<b>" & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "equ_detallealquiler_fechadevolucion_ff") & "</b>" &
                 "</td> " &
                 "<td>" &
-                t_row("horometrodevolucion") &
+                t_row("devolucion") &
                 "</td>" &
                 "</tr>"
 
@@ -741,7 +741,7 @@ Partial Class forms_alq_liquidacionAlquiler
                           "<b>" & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "cat_catalogo_catalogo") & "</b>" &
                           "</td> " &
                           "<td>" &
-                          t_row("catalogo") &
+                          HttpUtility.HtmlEncode(Convert.ToString(t_row("catalogo"))) &
                           "</td>" &
                           "</tr>"
             t_str_tabla &= "<tr>" &
@@ -749,7 +749,7 @@ Partial Class forms_alq_liquidacionAlquiler
             "<b>" & samcore.Aplicacion.f_str_textoRecurso("res_metadata", "cat_catalogo_codigoinventario") & "</b>" &
             "</td> " &
             "<td>" &
-            t_row("detalle") &
+            HttpUtility.HtmlEncode(Convert.ToString(t_row("detalle"))) &
             "</td>" &
             "</tr>"
             t_str_tabla &= "<tr>" &
@@ -834,7 +834,7 @@ Partial Class forms_alq_liquidacionAlquiler
                 dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("cortefinal") = t_fec_dato.FechaSeleccionada
 
                 t_txt_valor = CType(t_row.FindControl("txt_valor"), TextBox)
-                dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("valor") = CInt(f_dbl_ValidarNumero(t_txt_valor.Text))
+                dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("valor") = f_dbl_ValidarNumero(t_txt_valor.Text)
 
                 t_txt_valor = CType(t_row.FindControl("txt_descuento"), TextBox)
                 dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("descuento") = CInt(f_dbl_ValidarNumero(t_txt_valor.Text))
@@ -917,7 +917,7 @@ Partial Class forms_alq_liquidacionAlquiler
 
                 dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("cortefinal") = t_fec_dato.FechaSeleccionada
                 t_txt_valor = CType(t_row.FindControl("txt_valor"), TextBox)
-                dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("valor") = CInt(f_dbl_ValidarNumero(t_txt_valor.Text))
+                dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("valor") = f_dbl_ValidarNumero(t_txt_valor.Text)
                 t_txt_valor = CType(t_row.FindControl("txt_descuento"), TextBox)
                 dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("descuento") = CInt(f_dbl_ValidarNumero(t_txt_valor.Text))
                 t_txt_valor = CType(t_row.FindControl("txt_multa"), TextBox)
@@ -1043,7 +1043,7 @@ Partial Class forms_alq_liquidacionAlquiler
                 hdd_dato = CType(t_row.FindControl("hdd_iditem"), HiddenField)
                 dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("id_itemfactura") = CInt(f_dbl_ValidarNumero(hdd_dato.Value))
                 lbl_dato = CType(t_row.FindControl("lbl_total"), Label)
-                dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("precio") = CType(lbl_dato.Text, Integer)
+                dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("precio") = CType(lbl_dato.Text, Double)
                 t_txt_valor = CType(t_row.FindControl("txt_cantidad"), TextBox)
                 dtt_tabla.Rows(dtt_tabla.Rows.Count - 1)("cantidad") = CInt(f_dbl_ValidarNumero(t_txt_valor.Text))
                 lbl_dato = CType(t_row.FindControl("lbl_dto"), Label)
@@ -1137,12 +1137,12 @@ Partial Class forms_alq_liquidacionAlquiler
     Private Sub s_pagarAlquiler()
         Dim t_grv_datos As GridView = Nothing
         Dim t_dts_detalles As New DataSet
-        Dim t_int_FacturaPreliquidada As Integer = CType(drp_preliquidaciones.SelectedValue, Integer)
+        Dim t_int_FacturaPreliquidada As Integer = CInt(f_dbl_ValidarNumero(drp_preliquidaciones.SelectedValue))
         Dim t_int_idsucusal As Integer = 0
 
         lbl_mensaje.Text = ""
         If Me.bus_succliente.ValorSeleccionado <= 0 And
-         CType(drp_preliquidaciones.SelectedValue, Double) <= 0 Then
+         f_dbl_ValidarNumero(drp_preliquidaciones.SelectedValue) <= 0 Then
             lbl_mensaje.Text = samcore.Aplicacion.f_str_textoRecurso("res_mensajes", "noselsucursal")
             lbl_mensaje.CssClass = "lbl_mensaje"
             Exit Sub
@@ -1176,7 +1176,7 @@ Partial Class forms_alq_liquidacionAlquiler
 
         Next
 
-        If CType(drp_preliquidaciones.SelectedValue, Double) <= 0 Then
+        If f_dbl_ValidarNumero(drp_preliquidaciones.SelectedValue) <= 0 Then
             t_int_FacturaPreliquidada = 0
         End If
 
@@ -1387,7 +1387,7 @@ Partial Class forms_alq_liquidacionAlquiler
                 t_lbl.Text = FormatCurrency(0.0, 2)
                 If a_dts_detalles.Tables(enu_grupos.repuesto.ToString).Select(" checked='true'").Length > 0 Then
                     t_lbl.Text = FormatCurrency(a_dts_detalles.Tables(enu_grupos.repuesto.ToString).Compute("sum(total)", "1=1" & " and checked='true'"), 2)
-                    Me.a_dtt_grupos.Select("detalle=" & enu_grupos.repuesto)(0)("total") = a_dts_detalles.Tables(enu_grupos.repuesto.ToString).Compute("sum(total)", "1=1")
+                    Me.a_dtt_grupos.Select("detalle=" & enu_grupos.repuesto)(0)("total") = a_dts_detalles.Tables(enu_grupos.repuesto.ToString).Compute("sum(total)", "1=1" & " and checked='true'")
                 Else
                     Me.a_dtt_grupos.Select("detalle=" & enu_grupos.repuesto)(0)("total") = 0.0
                 End If
@@ -1497,6 +1497,7 @@ Partial Class forms_alq_liquidacionAlquiler
                         End If
                         'total facturado
                         t_lbl = CType(p_grr_row.FindControl("lbl_totalfac"), Label)
+                        t_dtw_adicional(0)("checked") = t_chk_dato.Checked
                         t_dtw_adicional(0)("total") = t_dbl_total
                         t_lbl.Text = FormatCurrency(t_dbl_total, 2)
                         'total
