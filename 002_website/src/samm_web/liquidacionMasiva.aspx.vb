@@ -273,6 +273,7 @@ Partial Class forms_alq_liquidacionMasiva
 
     Protected Sub btn_liquidar_Click(sender As Object, e As ImageClickEventArgs) Handles btn_liquidar.Click
         Dim t_str_error As String = ""
+        If a_dtt_alquileres Is Nothing Then Exit Sub
         s_actualizarLiquidaciones()
         ' ToTable below copies only the rows that pass this filter, so only ticked contracts are
         ' billed.
