@@ -177,6 +177,8 @@ Partial Public Class forms_gen_maestros
                 t_str_listaCampos = t_str_listaCampos.Substring(1)
             End If
             s_insertarConfig("param", "CamposALQ", t_str_listaCampos)
+
+            s_insertarConfig("param", "OcultarCamposSolicitud", f_str_CBL2String(chb_camposSolFormn))
         End If
 
     End Sub
@@ -295,6 +297,7 @@ Partial Public Class forms_gen_maestros
         Dim t_dt_archivos As DataTable = samm_datos.gen_archivo.f_dttgen_archivos("", "tabla,idObjeto,archivo", "id,archivo,archivobinario,tabla,idObjeto", web.f_str_empresaActual)
         Dim str_tabla As String = ""
         Dim str_idObjeto As String = ""
+        Dim str_errores As String = ""
 
 
         If t_dt_archivos.Rows.Count > 0 Then
@@ -327,19 +330,20 @@ Partial Public Class forms_gen_maestros
                     Dim strPath As String = HttpContext.Current.Server.MapPath("../../archivos/fromBD/" & dr("tabla") & "/" & dr("idObjeto") & "/")
                     ' The id prefix keeps files of the same name on one record apart.
                     ' FileMode.Create overwrites a file left from an earlier run.
-                    Dim FILE1 As New FileStream(strPath & t_objarchivo.a_int_id.ToString & "_" & t_objarchivo.a_str_archivo, FileMode.Create)
-                    FILE1.Write(t_objarchivo.a_str_archivoBinario, 0, Convert.ToInt32(t_objarchivo.a_str_archivoBinario.Length))
-                    FILE1.Close()
+                    Using FILE1 As New FileStream(strPath & t_objarchivo.a_int_id.ToString & "_" & t_objarchivo.a_str_archivo, FileMode.Create)
+                        FILE1.Write(t_objarchivo.a_str_archivoBinario, 0, Convert.ToInt32(t_objarchivo.a_str_archivoBinario.Length))
+                        FILE1.Close()
+                    End Using
                 Catch ex As Exception
-                    ' A failed file only writes its message to the label, and the loop moves on to
+                    ' A failed file only adds its message to the error list, and the loop moves on to
                     ' the next row.
-                    lbl_archivo_noencontrado.Text = ex.Message
+                    str_errores &= " " & t_objarchivo.a_str_archivo & ": " & ex.Message
                 End Try
             Next
         End If
-        ' The count is of rows read, including any whose write failed. This text replaces any
-        ' error message set in the loop.
-        lbl_archivo_noencontrado.Text = t_dt_archivos.Rows.Count & " registros procesados en /archivos/frombd"
+        ' The count is of rows read, including any whose write failed. Error messages collected in
+        ' the loop follow it.
+        lbl_archivo_noencontrado.Text = t_dt_archivos.Rows.Count & " registros procesados en /archivos/frombd" & str_errores
     End Sub
 End Class
 
