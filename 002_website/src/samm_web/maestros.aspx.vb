@@ -91,7 +91,7 @@ Partial Class forms_gen_maestros
                     s_enlazarCBL(cbl_cerrarOT, valor)
                 Case enu_config.usarTaxonomia.ToString
                     rbl_usarTaxonomia.SelectedValue = valor
-                    lbl_reportesNumerados.ToolTip = descripcion
+                    lbl_taxonomia.ToolTip = descripcion
                 Case enu_config.usarControlTiempo.ToString
                     rbl_usarControlTiempo.SelectedValue = valor
                 Case enu_config.textoEnriquecido.ToString
@@ -208,6 +208,7 @@ Partial Class forms_gen_maestros
                     Case enu_config.duracionProgramacion.ToString
                         oConfig.a_str_valor = txt_duracionProgramacion.Text
                     Case enu_config.cantidadLineas_CargueOt_Actionview.ToString
+                        bError = True
                     Case enu_config.cerrarOT.ToString
                         oConfig.a_str_valor = f_str_CBL2String(cbl_cerrarOT)
                     Case enu_config.usarTaxonomia.ToString
@@ -251,11 +252,14 @@ Partial Class forms_gen_maestros
                             Case Else
                                 oConfig.a_str_valor = strMotivos
                         End Select
+                    Case Else
+                        bError = True
 
                 End Select
 
-                ' Validation only skips the update of the row being handled; the other rows are
-                ' still saved, and the label keeps the last message set.
+                ' Validation, or a key with no value on this form, only skips the update of the row
+                ' being handled; the other rows are still saved, and the label keeps the last
+                ' message set.
                 If bError = False Then
                     oConfig.f_strActualizar()
                 End If
@@ -300,6 +304,10 @@ Partial Class forms_gen_maestros
             s_insertarConfig("ots", enu_config.nombreVariables.ToString, f_str_CBL2String(cbl_campoVariables))
             s_insertarConfig("ots", enu_config.documentosPreferencia.ToString, f_str_CBL2String(cbl_preferenciaDocumento))
             s_insertarConfig("ots", enu_config.registrosEnCheckList.ToString, txt_registrosEnCheckList.Text)
+            s_insertarConfig("ots", enu_config.costeoGastos.ToString, drp_costeogastos.SelectedValue)
+            s_insertarConfig("ots", enu_config.equiposPorTercerocomprador.ToString, rbl_EquiposPorTercerocomprador.SelectedValue)
+            s_insertarConfig("ots", enu_config.enlazarSugeridosOTOrigen.ToString, rbl_enlazarSugeridosOTOrigen.SelectedValue)
+            s_insertarConfig("ots", enu_config.motivosCancelacionOTobligatorio.ToString, f_str_CBL2String(cbl_motivoCancelacionObligatorio))
         End If
 
         ' The page is bound again so the controls show the state after saving.
