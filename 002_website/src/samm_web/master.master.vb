@@ -22,19 +22,18 @@ Public Class MasterPage
         s_inicializarCultura()
 
         f_str_sitioWeb = web.f_str_sitioWeb
-        ' The banner colour and script includes are set up only on the first request, not on
-        ' postbacks.
+        ' The banner colour is set up only on the first request, not on postbacks.
         If Not Me.IsPostBack Then
             s_colorModulo()
-
-            ' The version query string changes the URL whenever the version changes, so browsers
-            ' fetch the new file instead of a cached copy.
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "general", "../../js/interfaz/general.js?" + f_str_version())
-
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "tablaPop", "../../js/interfaz/movertabla.js?" + f_str_version())
-
-            ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "forms", "../../js/interfaz/formularios.js?" + f_str_version())
         End If
+
+        ' The version query string changes the URL whenever the version changes, so browsers
+        ' fetch the new file instead of a cached copy.
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "general", "../../js/interfaz/general.js?" + f_str_version())
+
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "tablaPop", "../../js/interfaz/movertabla.js?" + f_str_version())
+
+        ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "forms", "../../js/interfaz/formularios.js?" + f_str_version())
 
         ' Header literals are not kept across postbacks, so the style sheets are added on every
         ' request.
@@ -167,7 +166,7 @@ Public Class MasterPage
     Sub s_validarEstadoSesion()
         ' Redirect ends the request, so an expired session never reaches the renewal.
         If web.f_bln_sesionVencida(Me.Session.SessionID) = True Then
-            Me.Response.Redirect("~/forms/publica/logout.aspx?m=1&url=" + Me.Request.RawUrl)
+            Me.Response.Redirect("~/forms/publica/logout.aspx?m=1&url=" + HttpUtility.UrlEncode(Me.Request.RawUrl))
         Else
             s_mantenerSesion()
         End If
