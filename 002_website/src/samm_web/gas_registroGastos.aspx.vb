@@ -150,7 +150,7 @@ Partial Public Class forms_gas_gas_registroGastos
         bti_legalizar_registroGastos.ToolTip = "Legalizar Gastos"
         bti_imprimirReporteGasto.Visible = False
         bti_aceptar.Visible = False
-        IIf(IsPostBack = False, bti_imprimirReporteGasto.OnClientClick = "javascript: popup_ventanaNuevo('gas_detalleGasto','imp');return false;", bti_imprimirReporteGasto.OnClientClick = bti_imprimirReporteGasto.OnClientClick)
+        If IsPostBack = False Then bti_imprimirReporteGasto.OnClientClick = "javascript: popup_ventanaNuevo('gas_detalleGasto','imp');return false;"
         'Buscar id del estado'CER' para filtrar que no aparezcan
         Dim int_idEstadoTipoDocumento As Integer = 0
         ' If no 'CER' state is found, the filter becomes "id_estadoTipoDocumento <> 0".

@@ -62,7 +62,7 @@ Partial Public Class frm_ort_reporteTecnico
         ' Se le asigna el nombre de la página de datos base
         ' para que tome en cuenta los permisos
         ''''''''''''''''''''''''''''
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
 
         ''''''''''''''''''''''''''''
         ' Se inicializan los controles en la página
@@ -336,20 +336,20 @@ Partial Public Class frm_ort_reporteTecnico
         ' Si el usuario puede 
         ' eliminar la información, el botón se habilita
         '''''''''''''''''''''''''
-        m_bln_puedeEliminar = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        m_bln_puedeEliminar = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
         '''''''''''''''''
         ' activa/desactiva
         ' los botones segun el caso
         '''''''''''''''''
-        imbImprimir.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbImprimir.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "exportar")
 
         '''''''''''''''''
         ' Si el usuario puede 
         ' ver la grilla de información se aplica permiso
         '''''''''''''''''
-        imbBuscar.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        imbBuscar.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
 
         '''''''''''''''''
         ' Si el usuario puede 
@@ -357,21 +357,21 @@ Partial Public Class frm_ort_reporteTecnico
         '''''''''''''''''
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
-        IIf(Not Page.IsPostBack, CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','" & "imp" & "');return false;", CType(imbImprimir, ImageButton).OnClientClick = imbImprimir.OnClientClick)
+        If Not Page.IsPostBack Then CType(imbImprimir, ImageButton).OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','" & "imp" & "');return false;"
         If f_bln_empresaActualEsHoja() Then
-            imbNuevo.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             If Aplicacion.f_bol_tablaMultiempresa("ort_reporteTecnico") Then
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
 
         End If
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
@@ -382,14 +382,14 @@ Partial Public Class frm_ort_reporteTecnico
         ' indica si al formulario se le puede editar
         ' la información
         ''''''''''''''''''''''''
-        m_obj_formulario.a_bln_puedeEditar = l_seg.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = l_seg.f_bln_tienePermiso(Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0), "editar")
         'Cambia el botón para cambiar la orientación del formato según el caso
         If f_bol_formularioHorizontal() Then
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarV.gif"
         Else
             CType(imbGirar, Image).ImageUrl = "~/images/botones/girarH.gif"
         End If
-        Dim l_str_paginaActual As String = Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1)
+        Dim l_str_paginaActual As String = Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1)
         imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & l_str_paginaActual.Split("?")(0) & " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','" & "col" & "');return false;"
 
@@ -507,7 +507,7 @@ Partial Public Class frm_ort_reporteTecnico
             trw_fila.Controls.Add(tbe_celda)
 
             'Empresa
-            If CInt(tbl_desdehasta.Rows(0)("tercero")) > 0 Then
+            If Not IsDBNull(tbl_desdehasta.Rows(0)("tercero")) AndAlso CInt(tbl_desdehasta.Rows(0)("tercero")) > 0 Then
 
                 tbe_celda = New TableCell
                 lbl_etiqueta = New Label
@@ -535,7 +535,7 @@ Partial Public Class frm_ort_reporteTecnico
             lbl_texto = New Label
             lbl_texto.CssClass = "lbl_textoInformacion"
             lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
-            lbl_texto.Text = fecha.ToString("d") & " " & fecha.ToString("t") & "-" & fecha.AddHours(tbl_desdehasta.Rows(0)("duracion")).ToString("t")
+            lbl_texto.Text = fecha.ToString("d") & " " & fecha.ToString("t") & "-" & fecha.AddHours(If(IsDBNull(tbl_desdehasta.Rows(0)("duracion")), 0, tbl_desdehasta.Rows(0)("duracion"))).ToString("t")
             lbl_etiqueta.Text = f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_fecha_fh") & ":  "
             tbe_celda.Controls.Add(lbl_etiqueta)
             tbe_celda.Controls.Add(New LiteralControl("<br/>"))
@@ -690,7 +690,7 @@ Partial Public Class frm_ort_reporteTecnico
             tbl_info.Controls.Add(f_str_crearEtiqueta(f_str_textoDesdeArchivoRecurso("res_metadata", "ort_reportetecnico_numero") & ": ", ort_reporte.a_str_reporteTecnico_codigo))
 
             'Empresa
-            If CInt(tbl_desdehasta.Rows(0)("tercero")) > 0 Then
+            If Not IsDBNull(tbl_desdehasta.Rows(0)("tercero")) AndAlso CInt(tbl_desdehasta.Rows(0)("tercero")) > 0 Then
 
                 ter_tercero = New ter_tercero(CInt(tbl_desdehasta.Rows(0)("tercero")), -1)
                 tbl_info.Controls.Add(f_str_crearEtiqueta(f_str_textoDesdeArchivoRecurso("res_metadata", "ter_tercero_tercero") & ": ", ter_tercero.a_str_tercero))
@@ -700,7 +700,7 @@ Partial Public Class frm_ort_reporteTecnico
             'Fecha de la visita
             fecha = CDate(tbl_desdehasta.Rows(0)("fecha"))
             tbl_info.Controls.Add(f_str_crearEtiqueta(f_str_textoDesdeArchivoRecurso("res_metadata", "doc_documento_fecha_fh") & ":", fecha.ToString("d")))
-            tbl_info.Controls.Add(f_str_crearEtiqueta("", fecha.ToString("t") & "-" & fecha.AddHours(tbl_desdehasta.Rows(0)("duracion")).ToString("t")))
+            tbl_info.Controls.Add(f_str_crearEtiqueta("", fecha.ToString("t") & "-" & fecha.AddHours(If(IsDBNull(tbl_desdehasta.Rows(0)("duracion")), 0, tbl_desdehasta.Rows(0)("duracion"))).ToString("t")))
 
             'Llenar lbl_ot
             If tbl_infTablaproduccion.Rows.Count > 0 Then
@@ -873,7 +873,7 @@ Partial Public Class frm_ort_reporteTecnico
             mtd_metodoEnlazar.Invoke(ctl_control, New Object() {a_int_idRegistroSeleccionado})
         Catch ex As Exception
             ' pasa excepciones que se presentan en los metódos interno al los formularios
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
