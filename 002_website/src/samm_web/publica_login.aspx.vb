@@ -272,7 +272,7 @@ Partial Class publica_login
 
         Dim t_str_rutaReportePerfil As String = ConfigurationManager.AppSettings("reportePredeterminado")
 
-        If Not String.IsNullOrEmpty(t_str_rutaReportePerfil) Then
+        If Not String.IsNullOrEmpty(t_str_rutaReportePerfil) AndAlso Not t_est_datosAutenticacion.bln_cambiarClave Then
             Response.Redirect("../" & t_str_rutaReportePerfil)
             Exit Sub
         End If
