@@ -31,9 +31,10 @@ Partial Class srv_evaluacion
       m_str_textoEncriptadoOT = Request.QueryString("d")
       m_str_textoEncriptadoEval = Request.QueryString("e")
 
-      If s_validarEncriptado(m_str_textoEncriptadoOT) And s_validarEncriptado(m_str_textoEncriptadoEval) Then
+      Dim int_idOT, int_idEval As Integer
+      If s_validarEncriptado(m_str_textoEncriptadoOT) And s_validarEncriptado(m_str_textoEncriptadoEval) AndAlso Integer.TryParse(t_obj_criptografia.f_str_decriptar(m_str_textoEncriptadoOT, ""), int_idOT) AndAlso Integer.TryParse(t_obj_criptografia.f_str_decriptar(m_str_textoEncriptadoEval, ""), int_idEval) Then
          m_str_textoDesencriptadoOT = t_obj_criptografia.f_str_decriptar(m_str_textoEncriptadoOT, "")
-         a_int_idRegistroSeleccionado = CInt(m_str_textoDesencriptadoOT)
+         a_int_idRegistroSeleccionado = int_idOT
 
          m_str_textoDesencriptadoEval = t_obj_criptografia.f_str_decriptar(m_str_textoEncriptadoEval, "")
          dtt_registro = capadatos.samm_datos.doc_documento.f_dttdoc_documentos("active=1 and id=" & a_int_idRegistroSeleccionado, "", "id", f_str_empresaActual("doc_documento"))
