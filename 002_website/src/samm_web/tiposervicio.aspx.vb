@@ -27,7 +27,7 @@ Namespace samm_web
 #Region "Eventos iniciales"
         Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
             'inicializar propiedades y controles
-            m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+            m_str_tabla = Split(Request.RawUrl.Split("?")(0).Split("/")(Request.RawUrl.Split("?")(0).Split("/").Length - 1), ".aspx")(0)
 
             s_inicializarControles()
 
@@ -148,10 +148,10 @@ Namespace samm_web
 
             m_seg_seguridad.s_setPermisos(f_str_rolActual())
 
-            m_bln_puedeEliminar = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-            imbImprimir.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-            imbExportar.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-            imbBuscar.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+            m_bln_puedeEliminar = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "eliminar")
+            imbImprimir.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "imprimir")
+            imbExportar.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "exportar")
+            imbBuscar.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "buscar")
 
             m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
@@ -160,25 +160,25 @@ Namespace samm_web
             End If
 
             If f_bln_empresaActualEsHoja() Then
-                imbNuevo.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
             Else
                 If Aplicacion.f_bol_tablaMultiempresa("gen_tipoServicio") Then
                     imbNuevo.Enabled = False
                 Else
-                    imbNuevo.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                    imbCompartir.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                    imbNuevo.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                    imbCompartir.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
                 End If
             End If
 
             imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-            imbDuplicar.Enabled = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            imbDuplicar.Enabled = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
 
             m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
             imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
 
-            m_obj_formulario.a_bln_puedeEditar = m_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+            m_obj_formulario.a_bln_puedeEditar = m_seg_seguridad.f_bln_tienePermiso(m_str_tabla, "editar")
 
             If f_bol_formularioHorizontal() Then
                 imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -186,7 +186,7 @@ Namespace samm_web
                 imbGirar.ImageUrl = "~/images/botones/girarH.gif"
             End If
 
-            imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+            imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
             imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
         End Sub
 
@@ -277,7 +277,7 @@ Namespace samm_web
             Try
                 m_mtd_metodo.Invoke(m_ctr_control, New Object() {a_int_idRegistroSeleccionado})
             Catch ex As Exception
-                Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+                Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
             End Try
 
         End Sub
