@@ -3,8 +3,8 @@ Imports System.Web
 Namespace samm_web
 ''' <summary>
 ''' Keeps up to N view states per session in memory, where N comes from
-''' web.f_int_viewStateEnServidor. When the store is full, the slot with the earliest stored time of
-''' day is reused. N must be at least 1.
+''' web.f_int_viewStateEnServidor. When the store is full, the slot with the earliest stored time
+''' is reused. N must be at least 1.
 ''' </summary>
 Public Class viewStateSvrMgr
 
@@ -35,7 +35,7 @@ Public Class viewStateSvrMgr
         Dim dv As New DataView(Paginas, "pagina=" & pagina, "", DataViewRowState.CurrentRows)
         If dv.Count > 0 Then
 
-            Paginas.Rows(CInt(dv(0)("index")))("momento") = Now.TimeOfDay
+            Paginas.Rows(CInt(dv(0)("index")))("momento") = New TimeSpan(Now.Ticks)
         End If
 
     End Sub
@@ -46,16 +46,16 @@ Public Class viewStateSvrMgr
             ' While the store is filling, lPageCount equals the row count, so each row's index
             ' equals its position. Lookups through Paginas.Rows(index) rely on this.
             oRow("index") = lPageCount Mod VIEW_STATE_NUM_PAGES ' indice
-            oRow("momento") = Now.TimeOfDay
+            oRow("momento") = New TimeSpan(Now.Ticks)
             oRow("pagina") = lPageCount
             Paginas.Rows.Add(oRow)
             iPaginaIndex = lPageCount Mod VIEW_STATE_NUM_PAGES
         Else
             ' caso contrario se sobrepone al que mas tiempo tiene en el servidor
             Dim dv As New DataView(Paginas, "", "momento", DataViewRowState.CurrentRows)
-            ' Sorted by "momento", the first row has the earliest time of day.
+            ' Sorted by "momento", the first row has the earliest stored time.
             iPaginaIndex = dv(0)("index")
-            Paginas.Rows(iPaginaIndex)("momento") = Now.TimeOfDay
+            Paginas.Rows(iPaginaIndex)("momento") = New TimeSpan(Now.Ticks)
             Paginas.Rows(iPaginaIndex)("pagina") = lPageCount
         End If
 
