@@ -400,7 +400,7 @@ Namespace samm_web
                     File.WriteAllBytes(HttpContext.Current.Server.MapPath("../../plantillas/descargas/" & p_str_carpeta_nombre & "/" & p_str_nombreHoja.Replace(" ", "_") & ".xls"), outstr)
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
         Public Shared Sub s_exportarExcel(ByVal p_dtt As DataTable, ByVal p_str_nombreHoja As String, Optional ByVal p_str_guardar As String = Nothing)
@@ -540,7 +540,7 @@ Namespace samm_web
             dtt.Columns.Add("link")
             For Each archivo As String In VectorArchivos
                 arch = IO.Path.GetFileName(archivo)
-                If dtt_archivoXcarpeta Is Nothing OrElse dtt_archivoXcarpeta.Select("archivo = '" & arch & "'").Length Then
+                If dtt_archivoXcarpeta Is Nothing OrElse dtt_archivoXcarpeta.Select("archivo = '" & arch.Replace("'", "''") & "'").Length Then
                     fila = dtt.NewRow
                     fila("archivo") = arch
                     fila("link") = p_str_carpeta & "/" & fila("archivo")
@@ -564,7 +564,7 @@ Namespace samm_web
             dtt.Columns.Add("idObjeto")
 
             For Each ft1 As DataRow In m_dt_detalleCot.Rows
-                If Not (IO.Directory.Exists(HttpContext.Current.Server.MapPath(p_str_carpeta & ft1("id")))) Then Return Nothing
+                If Not (IO.Directory.Exists(HttpContext.Current.Server.MapPath(p_str_carpeta & ft1("id")))) Then Continue For
                 Dim fila As DataRow
                 Dim VectorArchivos() As String = IO.Directory.GetFiles(HttpContext.Current.Server.MapPath(p_str_carpeta & ft1("id")))
                 For Each archivo As String In VectorArchivos
@@ -615,7 +615,7 @@ Namespace samm_web
                 End If
             End If
 
-            p_str_urlimagen = f_str_imgenFILE(p_str_urlimagen)
+            If p_str_urlimagen <> "" Then p_str_urlimagen = f_str_imgenFILE(p_str_urlimagen)
             Return p_str_urlimagen
         End Function
         Public Shared Function f_dtt_menusRecientes() As DataTable
@@ -644,7 +644,7 @@ Namespace samm_web
                 Dim vw As New DataView(dtt_final, "", "numero DESC", DataViewRowState.CurrentRows)
                 If vw.Count > f_int_menuRecientes() Then
                     Dim i = f_int_menuRecientes()
-                    While i < vw.Count - 1
+                    While i < vw.Count
                         If vw(i) IsNot Nothing Then
                             vw.Delete(i)
                         Else
@@ -874,12 +874,12 @@ Namespace samm_web
             Dim archivo As New capadatos.samm_datos.gen_archivo(p_int_idArchivo, f_int_usuarioActual)
             Try
                 Dim carpeta As String = HttpContext.Current.Server.MapPath("../../archivos/temp/")
-                Dim stream As New FileStream(carpeta & archivo.a_int_id.ToString & "_" & archivo.a_str_archivo, FileMode.Create)
-                stream.Write(archivo.a_str_archivoBinario, 0, Convert.ToInt32(archivo.a_str_archivoBinario.Length))
-                stream.Close()
+                Using stream As New FileStream(carpeta & archivo.a_int_id.ToString & "_" & archivo.a_str_archivo, FileMode.Create)
+                    stream.Write(archivo.a_str_archivoBinario, 0, Convert.ToInt32(archivo.a_str_archivoBinario.Length))
+                End Using
                 Return archivo.a_int_id.ToString & "_" & archivo.a_str_archivo
             Catch ex As Exception
-                Return ex.Message
+                Throw
             End Try
         End Function
 
@@ -887,9 +887,9 @@ Namespace samm_web
             Dim archivo As New capadatos.samm_datos.gen_archivo(p_int_idArchivo, f_int_usuarioActual)
             Try
                 Dim carpeta As String = HttpContext.Current.Server.MapPath("../../archivos/temp/")
-                Dim stream As New FileStream(carpeta & archivo.a_int_id.ToString & "_" & archivo.a_str_archivo, FileMode.Create)
-                stream.Write(archivo.a_str_archivoBinario, 0, Convert.ToInt32(archivo.a_str_archivoBinario.Length))
-                stream.Close()
+                Using stream As New FileStream(carpeta & archivo.a_int_id.ToString & "_" & archivo.a_str_archivo, FileMode.Create)
+                    stream.Write(archivo.a_str_archivoBinario, 0, Convert.ToInt32(archivo.a_str_archivoBinario.Length))
+                End Using
                 Return archivo.a_int_id.ToString & "_" & archivo.a_str_archivo
             Catch ex As Exception
                 Return ex.Message
@@ -933,7 +933,9 @@ Namespace samm_web
                     parameters.Param(0) = parameter
                     Dim bitmap As New System.Drawing.Bitmap(original, CInt(original.Width * (p_tamanio / 100)), CInt(original.Height * (p_tamanio / 100)))
                     bitmap.Save(p_dest, jpegCodec, parameters)
+                    bitmap.Dispose()
                 End If
+                original.Dispose()
             Else
                 Try
                     Dim carpeta As String = HttpContext.Current.Server.MapPath("../../archivos/temp/")
@@ -999,7 +1001,7 @@ Namespace samm_web
             'Buscar la que sea
             Dim p_bol_existe As Boolean = False
             For Each m_str_pref As String In m_str_preferencias.Split(VectorPrefs, StringSplitOptions.RemoveEmptyEntries)
-                If m_str_pref.Contains(p_str_preferencia) Then
+                If m_str_pref.StartsWith(p_str_preferencia & "=valor=") Then
                     If m_str_pref.Split(VectorValores, StringSplitOptions.RemoveEmptyEntries).Length > 1 Then
                         m_str_preferencias = m_str_preferencias.Replace(m_str_pref, m_str_pref.Replace(m_str_pref.Split(VectorValores, StringSplitOptions.RemoveEmptyEntries)(1), p_str_valor))
                     Else
@@ -1018,13 +1020,13 @@ Namespace samm_web
             Return f_str_leerPreferencia(p_str_preferencia, f_int_usuarioActual)
         End Function
         Shared Function f_str_leerPreferencia(ByVal p_str_preferencia As String, ByVal p_int_idUsuarioActual As Integer) As String
-            If HttpContext.Current.Session("preferencias") Is Nothing And p_int_idUsuarioActual > 0 Then HttpContext.Current.Session("preferencias") = System.Text.Encoding.Default.GetString(New capadatos.samm_datos.seg_usuario(p_int_idUsuarioActual, -1).a_str_preferencias)
+            If HttpContext.Current.Session("preferencias") Is Nothing And p_int_idUsuarioActual > 0 Then HttpContext.Current.Session("preferencias") = System.Text.Encoding.Default.GetString(If(New capadatos.samm_datos.seg_usuario(p_int_idUsuarioActual, -1).a_str_preferencias, New Byte() {}))
             If HttpContext.Current.Session("preferencias") Is Nothing Then Return "" 'Si no hay datos no dira nada
 
             Dim VectorPrefs() As String = New String() {":preferencia:"}
             Dim VectorValores() As String = New String() {"=valor="}
             For Each m_str_pref As String In HttpContext.Current.Session("preferencias").Split(VectorPrefs, StringSplitOptions.RemoveEmptyEntries)
-                If m_str_pref.Contains(p_str_preferencia) Then
+                If m_str_pref.StartsWith(p_str_preferencia & "=valor=") Then
                     If m_str_pref.Split(VectorValores, StringSplitOptions.RemoveEmptyEntries).Length > 1 Then Return m_str_pref.Split(VectorValores, StringSplitOptions.RemoveEmptyEntries)(1)
                     Return ""
                 End If
@@ -1085,7 +1087,7 @@ Namespace samm_web
                     File.WriteAllBytes(HttpContext.Current.Server.MapPath("../../plantillas/descargas" & t_str_carpeta_nombre & "/" & p_obj_reporte.DisplayName & ".xls"), bytes)
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
         Shared Sub s_exportarReporteExcel(ByVal p_obj_reporte As Object, Optional ByVal p_str_guardar As String = Nothing)
