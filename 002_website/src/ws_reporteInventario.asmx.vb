@@ -26,7 +26,7 @@ Public Class ws_reporteInventario
             Dim _int_idSucursal As Integer = _dts_xml.Tables("sucursal").Rows(0)("id")
             _str_resultado = samm_logica.PlantillaCheckList.f_str_cargarReporteInventario(_dts_xml, f_dts_ordenarTablas(_dts_xml), _int_idSucursal, samm_web.web.f_str_licencia(True), samm_web.web.f_str_empresaActual, samm_web.web.f_int_usuarioWebService)
         End If
-        samm_web.web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/logs/res_ws_xml_subirReporteInventario_" & Now.ToString("yyyyMMddHHmmss") & ".txt"), p_str_xmlReporteInventario)
+        samm_web.web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/logs/res_ws_xml_subirReporteInventario_" & Now.ToString("yyyyMMddHHmmss") & ".txt"), _str_resultado)
         Return _str_resultado
     End Function
     <WebMethod(True)>
@@ -41,7 +41,7 @@ Public Class ws_reporteInventario
         Else
             _str_resultado = "XML inconsistente"
         End If
-        samm_web.web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/logs/res_ws_xml_subirArchivo_" & Now.ToString("yyyyMMddHHmmss") & System.DateTime.Now.Millisecond & ".txt"), p_str_xmlArchivo)
+        samm_web.web.f_str_guardarArchivoPlano(Server.MapPath("../../plantillas/logs/res_ws_xml_subirArchivo_" & Now.ToString("yyyyMMddHHmmss") & System.DateTime.Now.Millisecond & ".txt"), _str_resultado)
         Return _str_resultado
     End Function
 
@@ -101,8 +101,8 @@ Public Class ws_reporteInventario
         Dim _dtt_taula As New DataTable
         _dtt_taula.TableName = "tablas"
         _dtt_taula.Columns.Add("id")
-        _dtt_taula.Columns.Add("seccion")
-        _dtt_taula.Columns.Add("consecutivo")
+        _dtt_taula.Columns.Add("seccion", GetType(Integer))
+        _dtt_taula.Columns.Add("consecutivo", GetType(Integer))
         For _int_i2 As Integer = 0 To p_dts_xml.Tables.Count - 1
             Dim _dtr_fila As DataRow = _dtt_taula.NewRow
             _dtr_fila("id") = p_dts_xml.Tables(_int_i2).ToString
