@@ -34,17 +34,21 @@ Public Class ws_mantenimiento
         If ds.Tables.Count > 1 Then
             Dim variables As DataTable = ds.Tables(0)
             Dim estructura As DataTable = ds.Tables(1)
-            Dim validarV As String = p_str_validarObligatorio(variables, "equipo,documento_ot")
+            Dim validarV As String = p_str_validarObligatorio(variables, "equipo,documento_ot,fecha_ff,horometro")
             Dim validarEstructura As String = p_str_validarObligatorio(estructura, "atributo,equipoAtributo")
 
             If validarV = "" And validarEstructura = "" Then
 
                 For Each dr As DataRow In variables.Rows
-                    faltantes &= p_str_registrarVariable(estructura, dr.Item("fecha_ff"), _
+                    If dr.Item("horometro").ToString() = "" Then
+                        faltantes &= "faltaDatos: horometro"
+                    Else
+                        faltantes &= p_str_registrarVariable(estructura, dr.Item("fecha_ff").ToString(), _
                                                    dr.Item("equipo"), dr.Item("documento_ot"), dr.Item("reporteTecnico"), dr.Item("horometro"))
+                    End If
                 Next
             Else
-                Return "faltaDatos|" & validarV
+                Return "faltaDatos|" & If(validarV <> "", validarV, validarEstructura)
             End If
         Else
             Return "estructuraInvalida|"
@@ -80,12 +84,16 @@ Public Class ws_mantenimiento
                 If fallas.Rows.Count > 0 Then
                     With fallas.Rows(0)
                         '               equipo, falla,     diarioTecnico,   fecha,   horometro
-                        faltantes &= p_str_registrarFalla(.Item("equipo"), _
+                        If .Item("horometro").ToString() = "" Then
+                            faltantes &= "faltaDatos: horometro"
+                        Else
+                            faltantes &= p_str_registrarFalla(.Item("equipo"), _
                                detalle, .Item("reporteTecnico"), .Item("fechaHoraInicio_ff"), .Item("horometro"))
+                        End If
                     End With
                 End If
             Else
-                Return "faltaDatos|" & validarF
+                Return "faltaDatos|" & If(validarF <> "", validarF, validardet)
             End If
 
         Else
@@ -123,7 +131,7 @@ Public Class ws_mantenimiento
 
         For Each _str As String In _str_obli
             For Each _dc As DataColumn In t_dtt.Columns
-                If Not _dc.ColumnName.Contains(_str) Then
+                If _dc.ColumnName <> _str Then
                     encontrado = False
                 Else
                     encontrado = True
