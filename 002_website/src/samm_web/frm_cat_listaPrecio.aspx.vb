@@ -32,7 +32,7 @@ Namespace samm_web
 #Region "Page_Init, Page_Load y PreInit"
 
         Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
-            m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+            m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
             s_inicializarControles()
             popup = popupInterno
         End Sub
@@ -54,14 +54,15 @@ Namespace samm_web
 
         Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbBuscar.Click
             If (m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda) Then
+                s_estadoInicial()
                 s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
                 m_obj_formulario.Focus()
             Else
                 m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
                 a_int_idRegistroSeleccionado = 0
                 s_llenarInformacion()
+                s_estadoInicial()
             End If
-            s_estadoInicial()
         End Sub
 
         Protected Sub imbNuevo_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbNuevo.Click
@@ -140,41 +141,41 @@ Namespace samm_web
         Sub s_inicializarBotones()
             Dim l_seg_seguridad As New Seguridad
             l_seg_seguridad.s_setPermisos(web.f_str_rolActual)
-            m_bln_puedeEliminar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+            m_bln_puedeEliminar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-            imbImprimir.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-            imbExportar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
+            imbImprimir.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+            imbExportar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
             imbDuplicar.ToolTip = web.f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
 
-            imbBuscar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+            imbBuscar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
             m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
             If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
             If (web.f_bln_empresaActualEsHoja()) Then
-                imbNuevo.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                imbDuplicar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                imbNuevo.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbDuplicar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
             Else
                 If (Aplicacion.f_bol_tablaMultiempresa("cat_listaPrecio")) Then
                     imbNuevo.Enabled = False
                     imbDuplicar.Enabled = False
                 Else 'Permisos normales
-                    imbNuevo.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                    imbCompartir.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
-                    imbDuplicar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+                    imbNuevo.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                    imbCompartir.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
+                    imbDuplicar.Enabled = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
                 End If
             End If
 
             m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
             imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-            m_obj_formulario.a_bln_puedeEditar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+            m_obj_formulario.a_bln_puedeEditar = l_seg_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
             If (web.f_bol_formularioHorizontal) Then
                 imbGirar.ImageUrl = "~/images/botones/girarV.gif"
             Else
                 imbGirar.ImageUrl = "~/images/botones/girarH.gif"
             End If
-            imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+            imbAyuda.OnClientClick = "window.open('" & web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" & Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
             imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
         End Sub
 
@@ -257,7 +258,7 @@ Namespace samm_web
         Sub s_crearViews()
             Dim l_mvw_control As View
             Dim l_int_id_funcionalidad As Integer
-            Dim l_dtt_gui_tipoFuncionalidad As DataTable = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & m_str_tabla & "'", "", "", "")
+            Dim l_dtt_gui_tipoFuncionalidad As DataTable = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
             Dim l_str_nombreControl As String
             Dim l_obj_controlPlantilla As Control
             Dim l_tbl_controlPlantilla As Table
