@@ -435,6 +435,9 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(MARCA, l_obj.f_str_rutaFinal())
                 Assert.Equal(l_str_marca, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_marca"))
                 Assert.Equal("B1", FormularioSitio.f_str_valorCampo(l_str_html, "$txt_marca_codigo"))
+                ' el registro elegido queda elegido: guardar lo edita y no crea otro
+                FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, FORM_MARCA & "imbGuardar", New Dictionary(Of String, String) From {{FORM_MARCA & "txt_marca_codigo", "B2"}})
+                Assert.Equal("B2", CStr(ClienteSitio.f_obj_escalar("select group_concat(marca_codigo) from cat_marca where marca = @m", "@m", l_str_marca)))
             End Using
         End Sub
 
@@ -972,6 +975,18 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
                 Assert.Contains("id=""ctl00_cph_general_dis_motivoEvento_", l_str_html)
                 Assert.NotEqual("", FormularioSitio.f_str_estadoFormulario(l_str_html))
+            End Using
+        End Sub
+
+        ' C1: con una consulta (qry) con una barra, la barra de la página sigue los permisos de su tabla.
+        <Fact>
+        Public Sub TablaMarca_ConsultaConBarra_LaBarraSigueLosPermisosDeSuTabla()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(MARCA & "?qry=" & Uri.EscapeDataString("marca <> 'a/b'").Replace("%2F", "/"))
+
+                Assert.Equal(MARCA, l_obj.f_str_rutaFinal())
+                Assert.DoesNotMatch("<input[^>]*name=""" & Regex.Escape(BARRA & "imbNuevo") & """[^>]*aspNetDisabled", l_str_html)
             End Using
         End Sub
 
