@@ -34,7 +34,7 @@ Namespace samm_web
                 ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "barraHerramientas", "../../js/Interfaz/barraHerramientas.js?" + samm_logica.Aplicacion.f_str_version)
                 ScriptManager.RegisterClientScriptInclude(Page, GetType(Page), "arbol", "../../js/interfaz/arbol.js?" + samm_logica.Aplicacion.f_str_version)
             End If
-            m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+            m_str_tabla = Split(Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1), ".aspx")(0)
             s_inicializarControles()
             popup = popupInterno
         End Sub
@@ -44,8 +44,13 @@ Namespace samm_web
             If Not IsPostBack Then
                 s_parametrosURL()
                 s_enlazarGrilla(sender, Nothing)
-                If Request.QueryString("id") <> "" Then
+                If Request.QueryString("id") <> "" AndAlso CInt(capadatos.samm_datos.doc_documento_ordenCompra.f_dttdoc_documento_ordenCompras(griPrincipal.a_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("doc_documento.ordenCompra")).Rows(0)("cuenta")) > 0 Then
                     s_seleccionarItemGrilla(Me, New CommandEventArgs("", Request.QueryString("id")))
+                ElseIf Request.QueryString("id") <> "" Then
+                    a_int_idRegistroSeleccionado = 0
+                    m_obj_documento = Nothing
+                    s_estadoInicial()
+                    s_llenarInformacion()
                 End If
             End If
         End Sub
@@ -193,21 +198,21 @@ Namespace samm_web
             m_bln_puedeEliminar = False
 
             'Se asignan los permisos de acciones relacionadas con la grilla
-            imbImprimir.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-            imbExportar.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-            imbBuscar.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+            imbImprimir.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "imprimir")
+            imbExportar.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "exportar")
+            imbBuscar.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "buscar")
             m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
             If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','imp');return false;"
 
             'Se verifica si la empresa actual es HOJA
             If f_bln_empresaActualEsHoja() Then
-                imbNuevo.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
             ElseIf samm_logica.Aplicacion.f_bol_tablaMultiempresa("doc_documento.ordenCompra") Then
                 imbNuevo.Enabled = CBool(False)
             Else
-                imbNuevo.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "crear")
+                imbCompartir.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "compartir")
             End If
 
             If imbNuevo.Enabled And Request.QueryString("src") = "" Then
@@ -217,15 +222,15 @@ Namespace samm_web
             m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
             imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','com');return false;"
 
-            m_obj_formulario.a_bln_puedeEditar = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+            m_obj_formulario.a_bln_puedeEditar = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "editar")
             If f_bol_formularioHorizontal() Then
                 imbGirar.ImageUrl = "~/images/botones/girarV.gif"
             Else
                 imbGirar.ImageUrl = "~/images/botones/girarH.gif"
             End If
             imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-            imbDuplicar.Enabled = lc_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
-            imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
+            imbDuplicar.Enabled = lc_seguridad.f_bln_tienePermiso(m_str_tabla, "duplicar")
+            imbAyuda.OnClientClick = "window.open('" + f_str_sitioWeb() + "/ayuda/indice/ayuda.aspx?frm=" + Request.FilePath.Split("/")(Request.FilePath.Split("/").Length - 1).Split("?")(0) + " ','_blank','');return false;"
             imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" + m_str_tabla + "','col');return false;"
 
             s_scriptPostBackNuevoDoc()
@@ -371,7 +376,7 @@ Namespace samm_web
                 End If
             Catch ex As Exception
 
-                Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+                Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
 
             End Try
         End Sub
