@@ -29,7 +29,7 @@ Namespace samm_web
         Private m_bln_puedeEliminar As Boolean
 
         Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-            m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+            m_str_tabla = Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0)
             Call s_inicializarControles()
             popup = popupInterno
         End Sub
@@ -136,33 +136,33 @@ Namespace samm_web
             Dim l_obj_seguridad As New Seguridad
             l_obj_seguridad.s_setPermisos(f_str_rolActual())
 
-            m_bln_puedeEliminar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
+            m_bln_puedeEliminar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "eliminar")
 
-            imbImprimir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-            imbExportar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-            imbBuscar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+            imbImprimir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "imprimir")
+            imbExportar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "exportar")
+            imbBuscar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "buscar")
             m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
             If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
             If f_bln_empresaActualEsHoja() Then
-                imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
             Else
                 If f_bol_tablaMultiempresa("doc_medioSolicitud") Then
                     imbNuevo.Enabled = False
                 Else
-                    imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                    imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                    imbNuevo.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "crear")
+                    imbCompartir.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "compartir")
                 End If
             End If
             imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-            imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+            imbDuplicar.Enabled = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "duplicar")
 
             m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
             imbCompartir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','com');return false;"
-            m_obj_formulario.a_bln_puedeEditar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+            m_obj_formulario.a_bln_puedeEditar = l_obj_seguridad.f_bln_tienePermiso(Split(Request.Path.Split("/")(Request.Path.Split("/").Length - 1), ".aspx")(0), "editar")
 
             If f_bol_formularioHorizontal() Then
                 imbGirar.ImageUrl = "~/images/botones/girarV.gif"
@@ -170,7 +170,7 @@ Namespace samm_web
                 imbGirar.ImageUrl = "~/images/botones/girarH.gif"
             End If
 
-            imbAyuda.OnClientClick = "window.open('" & samm_web.web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" + Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
+            imbAyuda.OnClientClick = "window.open('" & samm_web.web.f_str_sitioWeb() & "/ayuda/indice/ayuda.aspx?frm=" + Request.Path.Split("/")(Request.Path.Split("/").Length - 1).Split("?")(0) & " ','_blank','');return false;"
 
             imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -206,7 +206,7 @@ Namespace samm_web
             lbl_dato.CssClass = "lbl_textoInformacion"
             lbl_titulo.CssClass = "lbl_etiquetaInformacion"
             lbl_titulo.Text = Resources.res_metadata.doc_mediosolicitud_mediosolicitud + ": "
-            lbl_dato.Text = doc_medioSolicitud.a_str_medioSolicitud
+            lbl_dato.Text = HttpUtility.HtmlEncode(doc_medioSolicitud.a_str_medioSolicitud)
 
             td_detallesInformacion.Controls.Add(lbl_titulo)
             td_detallesInformacion.Controls.Add(New LiteralControl("<br/>"))
@@ -218,7 +218,7 @@ Namespace samm_web
             lbl_dato.CssClass = "lbl_textoInformacion"
             lbl_titulo.CssClass = "lbl_etiquetaInformacion"
             lbl_titulo.Text = Resources.res_metadata.doc_mediosolicitud_mediosolicitud_codigo + ": "
-            lbl_dato.Text = doc_medioSolicitud.a_str_medioSolicitud_codigo
+            lbl_dato.Text = HttpUtility.HtmlEncode(doc_medioSolicitud.a_str_medioSolicitud_codigo)
 
             td_detallesInformacion.Controls.Add(lbl_titulo)
             td_detallesInformacion.Controls.Add(New LiteralControl("<br/>"))
@@ -236,7 +236,7 @@ Namespace samm_web
             Try
                 l_MetodoEnlazar.Invoke(l_ctl_control, New Object() {a_int_idRegistroSeleccionado})
             Catch ex As Exception
-                Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+                Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
             End Try
         End Sub
 
