@@ -62,7 +62,7 @@ Partial Public Class frm_doc_opcion
 #Region "Eventos del formulario"
 
     Protected Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Init
-        m_str_tabla = Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0)
+        m_str_tabla = Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0)
 
 
         s_inicializarControles()
@@ -253,18 +253,18 @@ Partial Public Class frm_doc_opcion
         seg_seguridad.s_setPermisos(CInt(f_str_rolActual()))
         'Inicializar los botones con base en los permisos del usuario actual para la tabla
 
-        m_bln_puedeEliminar = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "eliminar")
-        imbImprimir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "imprimir")
-        imbExportar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "exportar")
-        imbBuscar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "buscar")
+        m_bln_puedeEliminar = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "eliminar")
+        imbImprimir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "imprimir")
+        imbExportar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "exportar")
+        imbBuscar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "buscar")
         m_obj_formulario.a_bln_puedeBuscar = imbBuscar.Enabled
 
         If Not IsPostBack Then imbImprimir.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','imp');return false;"
 
         If f_bln_empresaActualEsHoja() Then
             'Si se trata de la hoja (sin empresa seleccionada), solo se puede duplicar cuando se está creando un registro
-            imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-            imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+            imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+            imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
         Else
             'Caso contrario, seleccionan empresa y le dan mantenimiento
             If Aplicacion.f_bol_tablaMultiempresa("doc_opcion") Then
@@ -272,13 +272,13 @@ Partial Public Class frm_doc_opcion
                 'el usuario no podrá crear nuevos registros
                 imbNuevo.Enabled = False
             Else
-                imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "crear")
-                imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "compartir")
+                imbNuevo.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "crear")
+                imbCompartir.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "compartir")
             End If
         End If
 
         imbDuplicar.ToolTip = f_str_textoDesdeArchivoRecurso("res_controles", "duplicar")
-        imbDuplicar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "duplicar")
+        imbDuplicar.Enabled = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "duplicar")
         m_obj_formulario.a_bln_puedeCrear = imbNuevo.Enabled
 
 
@@ -287,7 +287,7 @@ Partial Public Class frm_doc_opcion
 
         'Los botones guardar, desechar, siguiente y anterior se activan solo cuando haya un registro en la grilla_registro_limpiar_visuales seleccionado
         'o cuando se va a ingresar un registro
-        m_obj_formulario.a_bln_puedeEditar = seg_seguridad.f_bln_tienePermiso(Split(Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1), ".aspx")(0), "editar")
+        m_obj_formulario.a_bln_puedeEditar = seg_seguridad.f_bln_tienePermiso(Split(Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1), ".aspx")(0), "editar")
 
 
         If f_bol_formularioHorizontal() Then
@@ -302,7 +302,7 @@ Partial Public Class frm_doc_opcion
         'Inicializa los links de ayuda y columnas
         imbAyuda.OnClientClick = "window.open('" & f_str_sitioWeb() & _
                                  "/ayuda/indice/ayuda.aspx?frm=" & _
-                                 Request.RawUrl.Split("/")(Request.RawUrl.Split("/").Length - 1).Split("?"c)(0) & _
+                                 Request.CurrentExecutionFilePath.Split("/")(Request.CurrentExecutionFilePath.Split("/").Length - 1).Split("?"c)(0) & _
                                  " ','_blank','');return false;"
         imbColumnas.OnClientClick = "javascript: popup_ventanaNuevo('" & m_str_tabla & "','col');return false;"
 
@@ -361,7 +361,7 @@ Partial Public Class frm_doc_opcion
         p_lbl_etiquetas.CssClass = "lbl_etiquetaInformacion"
 
         p_lbl_etiquetas.Text = res_metadata.doc_opcion_opcion & ": "
-        p_lbl_informacion.Text = obj_doc_opcion.a_str_opcion
+        p_lbl_informacion.Text = HttpUtility.HtmlEncode(obj_doc_opcion.a_str_opcion)
         p_tbd_informacion.Controls.Add(p_lbl_etiquetas)
         p_tbd_informacion.Controls.Add(New LiteralControl("<br/>"))
         p_tbd_informacion.Controls.Add(p_lbl_informacion)
@@ -376,7 +376,7 @@ Partial Public Class frm_doc_opcion
         p_lbl_etiquetas.CssClass = "lbl_etiquetaInformacion"
 
         p_lbl_etiquetas.Text = res_metadata.doc_opcion_opcion_codigo & ": "
-        p_lbl_informacion.Text = obj_doc_opcion.a_str_opcion_codigo
+        p_lbl_informacion.Text = HttpUtility.HtmlEncode(obj_doc_opcion.a_str_opcion_codigo)
         p_tbd_informacion.Controls.Add(p_lbl_etiquetas)
         p_tbd_informacion.Controls.Add(New LiteralControl("<br/>"))
         p_tbd_informacion.Controls.Add(p_lbl_informacion)
@@ -405,7 +405,7 @@ Partial Public Class frm_doc_opcion
         Try
             Call mtdLlenar.Invoke(p_ctl_hijo, New Object() {Me.a_int_idRegistroSeleccionado})
         Catch ex As Exception
-            Throw New Exception("Error no controlado: " & ex.InnerException.Message, ex.InnerException)
+            Throw New Exception("Error no controlado: " & If(ex.InnerException, ex).Message, If(ex.InnerException, ex))
         End Try
 
     End Sub
