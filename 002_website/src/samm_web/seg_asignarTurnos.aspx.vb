@@ -816,7 +816,7 @@ Partial Class forms_seg_asignarTurnos
     End Property
     Public Sub s_diaLaboralNormal()
         Dim t_dtt_config As DataTable = samm_datos.gen_config.f_dttgen_configes("config='" & samm_logica.enu_config.horaInicioLaboro.ToString & "' or config='" & samm_logica.enu_config.horaFinLaboro.ToString & "'", "", "valor", web.f_str_empresaActual("gen_config"))
-        If t_dtt_config.Rows.Count > 0 Then
+        If t_dtt_config.Rows.Count > 1 Then
             Dim t_dat_horaInicial As Date = t_dtt_config.Rows(0)(0)
             Dim t_dat_horaFinal As Date = t_dtt_config.Rows(1)(0)
 
@@ -1939,7 +1939,7 @@ Partial Class forms_seg_asignarTurnos
     Function f_str_obtenerFechaInicial() As String
         Dim t_dat_fechaVisibleCalendario As DateTime = CType(Calendario4meses1.FindControl("cld_1"), System.Web.UI.WebControls.Calendar).VisibleDate
 
-        t_dat_fechaVisibleCalendario.AddDays(-(t_dat_fechaVisibleCalendario.Day - 1))
+        t_dat_fechaVisibleCalendario = t_dat_fechaVisibleCalendario.AddDays(-(t_dat_fechaVisibleCalendario.Day - 1))
         Return capadatos.samm_datos.Idae.f_str_fechaBD_hora(t_dat_fechaVisibleCalendario)
     End Function
     Function f_str_obtenerFechafinal() As String
