@@ -1053,6 +1053,12 @@ Namespace sitio_pruebas.seguimiento
                 Dim l_str_html As String = l_obj.f_str_get("/servicios/srv/evaluacion.aspx?d=1&e=1")
                 Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "errorUrl"), l_str_html)
                 Assert.DoesNotContain("btiAceptar", l_str_html)
+                ' d o e cifrados como los arma la aplicación, con un texto que no es un número
+                Dim l_obj_cripto As samcore.ICriptografia = samcore.FabricaCriptografia.f_obj_obtenerCriptografia()
+                For Each l_strV As String() In {New String() {"x", "1"}, New String() {"1", "x"}}
+                    l_str_html = l_obj.f_str_get("/servicios/srv/evaluacion.aspx?d=" & l_obj_cripto.f_str_encriptar(l_strV(0), "") & "&e=" & l_obj_cripto.f_str_encriptar(l_strV(1), ""))
+                    Assert.Contains(ClienteSitio.f_str_textoRecurso("res_mensajes", "errorUrl"), l_str_html)
+                Next
             End Using
         End Sub
 
