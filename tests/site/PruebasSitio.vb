@@ -148,6 +148,39 @@ Namespace sitio_pruebas
             End Using
         End Sub
 
+        ' Con la sesión vencida, inicio y las páginas del maestro salen y vuelven a su dirección entera, con toda su consulta.
+        <Theory>
+        <InlineData("/forms/general/inicio.aspx?a=1&b=2")>
+        <InlineData("/forms/gen/maestros.aspx?a=1&b=2")>
+        Public Sub SesionVencida_PaginaConVariosParametros_VuelveALaDireccionEntera(ByVal p_str_pagina As String)
+            Using l_obj As New ClienteSitio()
+                Dim l_str_ticket As String = l_obj.f_str_crearTicket()
+                Assert.StartsWith("ok|1|", l_str_ticket)
+                ClienteSitio.f_obj_escalar("update seg_sesion set sesion = 'Fallido' where id = @id", "@id", l_str_ticket.Split("|"c)(2))
+
+                l_obj.f_str_get(p_str_pagina)
+
+                Assert.Equal("/forms/publica/login.aspx", l_obj.f_str_rutaFinal())
+                Dim l_obj_vuelta As Match = Regex.Match(l_obj.a_str_urlFinal, "[?&]ReturnUrl=([^&]*)", RegexOptions.IgnoreCase)
+                Assert.Equal(p_str_pagina, WebUtility.UrlDecode(l_obj_vuelta.Groups(1).Value))
+            End Using
+        End Sub
+
+        ' Una página del maestro enviada entera (sin UpdatePanel) vuelve con los scripts del maestro.
+        <Fact>
+        Public Sub PaginaDelMaestro_EnvioCompleto_TraeLosScriptsDelMaestro()
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|1|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get("/forms/gen/maestros.aspx")
+                l_str_html = l_obj.f_str_post("/forms/gen/maestros.aspx", l_str_html, New Dictionary(Of String, String))
+
+                Assert.Equal("/forms/gen/maestros.aspx", l_obj.f_str_rutaFinal())
+                For Each l_str_script As String In {"general.js", "movertabla.js", "formularios.js"}
+                    Assert.Contains("js/interfaz/" & l_str_script & "?", l_str_html)
+                Next
+            End Using
+        End Sub
+
         ' Paleta de colores (estado de tipo de documento): el enlace rel="colorpicker&objcode=..." abre la paleta de
         ' paletaColor/color_picker.js, que usa el jQuery que el sitio sirve en paletaColor/jquery.js.
         <Fact>
