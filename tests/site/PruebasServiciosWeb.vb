@@ -472,6 +472,18 @@ Namespace sitio_pruebas.servicios
                                           "<horometro>0</horometro></variables><estructura><atributo>AT-" & l_str_u & "</atributo><equipoAtributo>7</equipoAtributo></estructura></NewDataSet>"))
         End Sub
 
+        <Fact>
+        Public Sub WsMantenimiento_SinHorometroOSinColumnaDeEstructura_NombraElDatoQueFalta()
+            Dim l_str_ruta As String = "/servicios/ws/mnt/wsmantenimiento.asmx"
+
+            Assert.Equal("fallo|faltaDatos: horometro", f_str_soap(l_str_ruta, "http://mantenimiento.example/", "f_str_registrarFallas", "xml",
+                                          "<NewDataSet><fallas><equipo>EQ-1</equipo><reporteTecnico>RT-1</reporteTecnico><fechaHoraInicio_ff>2026-12-01 08:00</fechaHoraInicio_ff>" &
+                                          "<horometro></horometro></fallas><detalle><falla>FA-1</falla></detalle></NewDataSet>"))
+            Assert.Equal("faltaDatos|faltaDatos: equipoAtributo", f_str_soap(l_str_ruta, "http://mantenimiento.example/", "f_str_registrarVariable", "xml",
+                                          "<NewDataSet><variables><equipo>SER-1</equipo><documento_ot>OT-1</documento_ot><fecha_ff>2026-12-01</fecha_ff><reporteTecnico>0</reporteTecnico>" &
+                                          "<horometro>0</horometro></variables><estructura><atributo>AT-1</atributo></estructura></NewDataSet>"))
+        End Sub
+
         ' ---- L19 / K2 wsfirma ----
 
         <Fact>
@@ -568,6 +580,20 @@ Namespace sitio_pruebas.servicios
 
             Assert.StartsWith("OK|", f_str_soap("/servicios/ws_reporteInventario/ws_reporteInventario.asmx", "http://samm.com/", "f_str_subirArchivo", "p_str_xmlArchivo", l_str_xml))
             Assert.Equal(1, f_int_contar("select count(*) from gen_archivo where tabla = 'equ_equipo' and idObjeto = @e and archivo = 'andamio.png' and esPrincipal = 1 and length(archivoBinario) = 11", "@e", l_int_equipo))
+        End Sub
+
+        <Fact>
+        Public Sub ReporteInventario_Subir_ProcesaLasTablasEnOrdenNumerico()
+            Dim l_str_u As String = f_str_unico()
+            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, eid, active) values (@c, 'Bodega sur', '01', 1)", "@c", "SUC-" & l_str_u)
+            Dim l_int_seccion As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Sucursal', '01', 1)", "@c", "SUC-" & l_str_u)
+            Dim l_int_telefono As Integer = f_int_insertar("cat_atributo", "atributo", "insert into cat_atributo (atributo_codigo, atributo, id_seccionAtributo, eid, active) values ('dfl-telefono', @a, @s, '01', 1)", "@a", "Teléfono " & l_str_u, "@s", l_int_seccion)
+            Dim l_str_xml As String = "<NewDataSet><sucursal><id>" & l_int_sucursal & "</id></sucursal>" &
+                                      "<SUC-2><id_seccion>" & l_int_seccion & "</id_seccion><id_atributo>" & l_int_telefono & "</id_atributo><valor>555 0102</valor></SUC-2>" &
+                                      "<SUC-10><id_seccion>" & l_int_seccion & "</id_seccion><id_atributo>" & l_int_telefono & "</id_atributo><valor>555 0110</valor></SUC-10></NewDataSet>"
+
+            Assert.Equal("ok|2", f_str_soap("/servicios/ws_reporteInventario/ws_reporteInventario.asmx", "http://samm.com/", "f_str_subirReporteInventario", "p_str_xmlReporteInventario", l_str_xml))
+            Assert.Equal("555 0110", CStr(f_obj_escalar("select telefono from ter_sucursal where id = @s", "@s", l_int_sucursal)))
         End Sub
 
         ' ---- L17 registroEnvio (ScriptService: JSON desde la grilla) ----
