@@ -243,6 +243,27 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' B5: el menú muestra tantos recientes como dice la preferencia samm_menuRecientes, los de número mayor, aunque esa
+        ' preferencia (de nombre más largo) esté guardada antes que samm_menuReciente.
+        <Fact>
+        Public Sub MenuRecientes_MuestraLosDelLimiteGuardado()
+            Dim l_str_usuario As String = f_str_nombre("im")
+            Dim l_int_id As Integer = f_int_crearUsuario(l_str_usuario, "Clave.17")
+            Dim l_str_recientes As String = ""
+            For l_int_i As Integer = 1 To 4
+                l_str_recientes &= "RecMnu" & l_int_i & "," & l_int_i & ",#123456,../../forms/general/cambiarclave.aspx," & l_int_id & "|"
+            Next
+            s_ejecutar("update seg_usuario set preferencias = @p where id = @id", "@p", ":preferencia:samm_menuRecientes=valor=2:preferencia:samm_menuReciente=valor=" & l_str_recientes, "@id", l_int_id)
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+                Assert.Contains(">RecMnu4</a>", l_str_html)
+                Assert.Contains(">RecMnu3</a>", l_str_html)
+                Assert.DoesNotContain(">RecMnu2</a>", l_str_html)
+                Assert.DoesNotContain(">RecMnu1</a>", l_str_html)
+            End Using
+        End Sub
+
         ' B9: la ubicación de técnicos lista la última posición de cada usuario.
         <Fact>
         Public Sub UbicacionDeTecnicos_MuestraLaUltimaPosicion()
