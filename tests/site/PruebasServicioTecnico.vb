@@ -65,6 +65,17 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
+        ' Issue 62: el botón Imprimir del reporte técnico abre la impresión de su tabla, y una fecha con barras en la consulta
+        ' no cambia el nombre de la tabla (impresión y ayuda siguen con ort_reporteTecnico).
+        <Fact>
+        Public Sub ReporteTecnico_ConFechaEnLaConsulta_ImprimeYAyudaConSuTabla()
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get("/forms/ort/ort_reporteTecnico.aspx?fecha=22/12/2026")
+                Assert.Contains("onclick=""javascript: popup_ventanaNuevo(&#39;ort_reporteTecnico&#39;,&#39;imp&#39;);return false;""", l_str_html)
+                Assert.Contains("ayuda.aspx?frm=ort_reporteTecnico.aspx ", l_str_html)
+            End Using
+        End Sub
+
         ' F3: la grilla de la semana en curso pinta al usuario de cargo técnico con su programación no disponible (2) del lunes
         ' de 9 a 11 en la celda del lunes, ocupando dos horas.
         <Fact>
