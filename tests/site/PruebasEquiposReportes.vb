@@ -801,6 +801,8 @@ Namespace sitio_pruebas.alquiler
                                "horometro", 10 * l_int_i, "trazabilidad", "Traslado", "id_tipoTrazabilidad", 1)
                 l_lst_clientes.Add(l_str_cliente)
             Next
+            ' un movimiento sin lectura de horómetro (horometro NULL) no rompe la comparación de las lecturas
+            f_int_insertar("equ_trazabilidad", "id_equipo", l_int_equipo, "id_tercero", 0, "id_sucursal", 0, "fecha_ff", Today.AddDays(-1), "trazabilidad", "Sin lectura", "id_tipoTrazabilidad", 1)
             Dim l_str_ruta As String = "/forms/equ/hojavida.aspx?id=" & l_int_equipo & "&t=e&n=4"
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
