@@ -411,6 +411,26 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
+        ''' G9: en la liquidación masiva, Liquidar en la pestaña de confirmación (habilitada desde el inicio) antes de buscar
+        ''' deja la página en pie.
+        ''' </summary>
+        <Fact>
+        Public Sub LiquidacionMasiva_LiquidarSinBuscar_NoFalla()
+            Const RUTA As String = "/forms/alq/liquidacionMasiva.aspx"
+
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_liquidar)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}}))
+                Dim l_str_liquidar As String = f_str_nombreControl(l_str_html, "$btn_liquidar")
+                l_str_html = f_str_enviar(l_obj, RUTA, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {{l_str_liquidar & ".x", "2"}, {l_str_liquidar & ".y", "2"}}))
+
+                Assert.Equal(200, l_obj.a_int_estado)
+                Assert.Contains(l_str_liquidar, l_str_html)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' G5: la configuración del alquiler lista la línea del equipo con lo ya liquidado de ella (total del ítem de su
         ''' liquidación), que suma por equipo.
         ''' </summary>
@@ -901,6 +921,7 @@ Namespace sitio_pruebas.alquiler
             s_ejecutar("UPDATE cat_catalogo SET id_tipoCatalogo = @p0 WHERE id = @p1", CInt(samm_logica.enu_tipoCatalogo.Otro), l_obj_alq.a_int_tarifa)
             s_ejecutar("UPDATE equ_detalleAlquiler SET fechaDespacho_ff = @p0, fechaInicioFactura_fh = @p0 WHERE id = @p1", Today.AddDays(-9), l_obj_alq.a_int_detalle)
             f_int_insertar("alq_tarifa", "id_detallealquiler", l_obj_alq.a_int_detalle, "id_itemdocumento", l_obj_alq.a_int_itemTarifa, "id_tipotarifa", CInt(samm_logica.enu_tipoTarifa.Produccion))
+            s_ejecutar("UPDATE doc_itemDocumento SET valorunitarioplaneado = 1000.5 WHERE id = @p0", l_obj_alq.a_int_itemTarifa) ' precio con decimales (decimalesPrecios = 2)
             Dim l_strV_repuestos() As String = {f_str_unico("AndamioLiq"), f_str_unico("PuntalLiq")}
             Dim l_lst_lineas As New List(Of Integer)
             For l_int_i As Integer = 0 To 1
@@ -944,6 +965,8 @@ Namespace sitio_pruebas.alquiler
             For l_int_i As Integer = 0 To 1
                 Assert.Equal(Today.AddDays(-9 + 5 * l_int_i), CDate(f_obj_escalar("SELECT fechaInicio_fh FROM alq_detalleLiquidacion WHERE active = 1 AND id_detalleAlquiler = @p0", l_lst_lineas(l_int_i))))
             Next
+            ' la primera línea, 3 unidades por 10 días, se liquida al precio con sus decimales
+            Assert.Equal(30015.0, CDbl(f_obj_escalar("SELECT i.totalPlaneado FROM alq_detalleLiquidacion l INNER JOIN doc_itemDocumento i ON i.id = l.id_itemDocumento WHERE l.active = 1 AND l.id_detalleAlquiler = @p0", l_lst_lineas(0))))
         End Sub
 
         ''' <summary>
