@@ -1019,6 +1019,39 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: con una barra en la consulta (qry), la página toma su tabla, sus permisos y su ayuda de su propio nombre, y
+        ' el botón de imprimir abre la ventana de su tabla.
+        <Theory>
+        <InlineData("/forms/gen/gen_tipoServicio.aspx")>
+        <InlineData("/forms/gui/gui_bloqueHome.aspx")>
+        <InlineData("/forms/gui/gui_campoTexto.aspx")>
+        <InlineData("/forms/ort/ort_departamentoSolicitud.aspx")>
+        <InlineData("/forms/ort/ort_motivoCancelacion.aspx")>
+        <InlineData("/forms/rep/rep_campoReporte.aspx")>
+        <InlineData("/forms/rep/rep_categoria.aspx")>
+        <InlineData("/forms/rep/rep_opcionReporte.aspx")>
+        <InlineData("/forms/rep/rep_reporte.aspx")>
+        <InlineData("/forms/seg/seg_cargo.aspx")>
+        <InlineData("/forms/seg/seg_grupo.aspx")>
+        <InlineData("/forms/seg/seg_perfil.aspx")>
+        <InlineData("/forms/ter/ter_cargoContacto.aspx")>
+        <InlineData("/forms/ter/ter_estadoTercero.aspx")>
+        <InlineData("/forms/ter/ter_naturalezaTercero.aspx")>
+        <InlineData("/forms/ter/ter_sucursal.aspx")>
+        Public Sub PaginaTabla_ConsultaConBarra_AbreConSuTablaYSuAyuda(ByVal p_str_ruta As String)
+            Dim l_str_pagina As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1)
+            Dim l_str_tabla As String = l_str_pagina.Replace(".aspx", "")
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = WebUtility.HtmlDecode(l_obj.f_str_get(p_str_ruta & "?qry=" & Uri.EscapeDataString("id <> 'a/b'").Replace("%2F", "/")))
+
+                Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
+                Assert.Contains("id=""ctl00_cph_general_" & l_str_tabla & "_", l_str_html)
+                Assert.Contains("/ayuda/indice/ayuda.aspx?frm=" & l_str_pagina & " '", l_str_html)
+                Assert.Contains("popup_ventanaNuevo('" & l_str_tabla & "','imp')", l_str_html)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
