@@ -1052,6 +1052,22 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' C1: un perfil con la pantalla de categorías pero sin su comando crear no ve guardar al abrirla para crear (nuevo=1).
+        <Fact>
+        Public Sub Categoria_SinPermisoDeCrear_NoPuedeGuardarUnaNueva()
+            Dim l_int_perfil As Integer = acceso.f_int_crearPerfil(acceso.f_str_nombre("pc"), {1, 21, 219, 1083})
+            Dim l_str_usuario As String = acceso.f_str_nombre("uc")
+            acceso.f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                acceso.s_entrar(l_obj, l_str_usuario, "Clave.17")
+                Dim l_str_html As String = l_obj.f_str_get("/forms/rep/rep_categoria.aspx?nuevo=1")
+
+                Assert.Equal("/forms/rep/rep_categoria.aspx", l_obj.f_str_rutaFinal())
+                Assert.Contains("id=""ctl00_cph_general_rep_categoria_", l_str_html)
+                Assert.DoesNotContain("ctl00_cph_general_rep_categoria_imbGuardar", l_str_html)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
