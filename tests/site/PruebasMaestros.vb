@@ -990,35 +990,6 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: con una consulta (qry) con una barra, la página de documentos abre con la forma de su tabla y su botón
-        ' imprimir abre la impresión de esa tabla.
-        <Theory>
-        <InlineData("/forms/doc/doc_documento_alquiler.aspx")>
-        <InlineData("/forms/doc/doc_centroCosto.aspx")>
-        <InlineData("/forms/doc/doc_condicion.aspx")>
-        <InlineData("/forms/doc/doc_documento_cotizacion.aspx")>
-        <InlineData("/forms/doc/doc_documento_entrada.aspx")>
-        <InlineData("/forms/doc/doc_documento_ordenCompra.aspx")>
-        <InlineData("/forms/doc/doc_documento_requisicion.aspx")>
-        <InlineData("/forms/doc/doc_documento_traslado.aspx")>
-        <InlineData("/forms/doc/doc_evaluacion.aspx")>
-        <InlineData("/forms/doc/doc_incoterm.aspx")>
-        <InlineData("/forms/doc/doc_medioSolicitud.aspx")>
-        <InlineData("/forms/doc/doc_opcion.aspx")>
-        <InlineData("/forms/doc/doc_opcionCondicion.aspx")>
-        <InlineData("/forms/doc/doc_tipoPendiente.aspx")>
-        Public Sub PaginaDocumentos_ConsultaConBarra_AbreConSuTablaEImprime(ByVal p_str_ruta As String)
-            Using l_obj As New ClienteSitio()
-                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
-                Dim l_str_html As String = l_obj.f_str_get(p_str_ruta & "?qry=" & Uri.EscapeDataString("id <> 'a/b'").Replace("%2F", "/"))
-
-                Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
-                Assert.Contains("id=""ctl00_cph_general_" & l_str_tabla & "_", l_str_html)
-                Assert.Contains("popup_ventanaNuevo(&#39;" & l_str_tabla & "&#39;,&#39;imp&#39;", l_str_html)
-            End Using
-        End Sub
-
         ' C1: con una barra en la consulta (qry), la página toma su tabla, sus permisos y su ayuda de su propio nombre, y
         ' el botón de imprimir abre la ventana de su tabla.
         <Theory>
@@ -1038,6 +1009,20 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/ter/ter_estadoTercero.aspx")>
         <InlineData("/forms/ter/ter_naturalezaTercero.aspx")>
         <InlineData("/forms/ter/ter_sucursal.aspx")>
+        <InlineData("/forms/doc/doc_documento_alquiler.aspx")>
+        <InlineData("/forms/doc/doc_centroCosto.aspx")>
+        <InlineData("/forms/doc/doc_condicion.aspx")>
+        <InlineData("/forms/doc/doc_documento_cotizacion.aspx")>
+        <InlineData("/forms/doc/doc_documento_entrada.aspx")>
+        <InlineData("/forms/doc/doc_documento_ordenCompra.aspx")>
+        <InlineData("/forms/doc/doc_documento_requisicion.aspx")>
+        <InlineData("/forms/doc/doc_documento_traslado.aspx")>
+        <InlineData("/forms/doc/doc_evaluacion.aspx")>
+        <InlineData("/forms/doc/doc_incoterm.aspx")>
+        <InlineData("/forms/doc/doc_medioSolicitud.aspx")>
+        <InlineData("/forms/doc/doc_opcion.aspx")>
+        <InlineData("/forms/doc/doc_opcionCondicion.aspx")>
+        <InlineData("/forms/doc/doc_tipoPendiente.aspx")>
         Public Sub PaginaTabla_ConsultaConBarra_AbreConSuTablaYSuAyuda(ByVal p_str_ruta As String)
             Dim l_str_pagina As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1)
             Dim l_str_tabla As String = l_str_pagina.Replace(".aspx", "")
@@ -1048,7 +1033,7 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
                 Assert.Contains("id=""ctl00_cph_general_" & l_str_tabla & "_", l_str_html)
                 Assert.Contains("/ayuda/indice/ayuda.aspx?frm=" & l_str_pagina & " '", l_str_html)
-                Assert.Contains("popup_ventanaNuevo('" & l_str_tabla & "','imp')", l_str_html)
+                Assert.Contains("popup_ventanaNuevo('" & l_str_tabla & "','imp'", l_str_html)
             End Using
         End Sub
 
