@@ -1023,6 +1023,24 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/doc/doc_opcion.aspx")>
         <InlineData("/forms/doc/doc_opcionCondicion.aspx")>
         <InlineData("/forms/doc/doc_tipoPendiente.aspx")>
+        <InlineData("/forms/cnt/cnt_contrato.aspx")>
+        <InlineData("/forms/dis/dis_estadoEvento.aspx")>
+        <InlineData("/forms/dis/dis_evento.aspx")>
+        <InlineData("/forms/dis/dis_obra.aspx")>
+        <InlineData("/forms/doc/doc_formaPago.aspx")>
+        <InlineData("/forms/equ/equ_equipo.aspx")>
+        <InlineData("/forms/equ/equ_estadoEquipo.aspx")>
+        <InlineData("/forms/equ/equ_prestamo.aspx")>
+        <InlineData("/forms/gen/gen_accesosSamm.aspx")>
+        <InlineData("/forms/gen/gen_envioCorreo.aspx")>
+        <InlineData("/forms/gen/gen_impuesto.aspx")>
+        <InlineData("/forms/gen/gen_moneda.aspx")>
+        <InlineData("/forms/gen/gen_unidad.aspx")>
+        <InlineData("/forms/gen/gen_zona.aspx")>
+        <InlineData("/forms/gui/gui_ayuda.aspx")>
+        <InlineData("/forms/gui/gui_textoDefecto.aspx")>
+        <InlineData("/forms/lic/lic_licencia.aspx")>
+        <InlineData("/forms/lic/lic_parametro.aspx")>
         Public Sub PaginaTabla_ConsultaConBarra_AbreConSuTablaYSuAyuda(ByVal p_str_ruta As String)
             Dim l_str_pagina As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1)
             Dim l_str_tabla As String = l_str_pagina.Replace(".aspx", "")
