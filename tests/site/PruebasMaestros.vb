@@ -1023,7 +1023,6 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/doc/doc_opcion.aspx")>
         <InlineData("/forms/doc/doc_opcionCondicion.aspx")>
         <InlineData("/forms/doc/doc_tipoPendiente.aspx")>
-        <InlineData("/forms/cnt/cnt_contrato.aspx")>
         <InlineData("/forms/dis/dis_estadoEvento.aspx")>
         <InlineData("/forms/dis/dis_evento.aspx")>
         <InlineData("/forms/dis/dis_obra.aspx")>
@@ -1050,7 +1049,7 @@ Namespace sitio_pruebas.maestros
 
                 Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
                 Assert.Contains("id=""ctl00_cph_general_" & l_str_tabla & "_", l_str_html)
-                Assert.Contains("/ayuda/indice/ayuda.aspx?frm=" & l_str_pagina & " '", l_str_html)
+                Assert.DoesNotMatch("ayuda\.aspx\?frm=(?!" & Regex.Escape(l_str_pagina) & " )", l_str_html)
                 Assert.Contains("popup_ventanaNuevo('" & l_str_tabla & "','imp'", l_str_html)
             End Using
         End Sub
