@@ -964,20 +964,6 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: una consulta (qry) con una barra no cambia la tabla de la página.
-        <Fact>
-        Public Sub PaginaTabla_ConsultaConBarra_AbreConLaFormaDeSuTabla()
-            Const RUTA As String = "/forms/dis/dis_motivoEvento.aspx"
-            Using l_obj As New ClienteSitio()
-                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_html As String = l_obj.f_str_get(RUTA & "?qry=" & Uri.EscapeDataString("motivoEvento <> 'a/b'").Replace("%2F", "/"))
-
-                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
-                Assert.Contains("id=""ctl00_cph_general_dis_motivoEvento_", l_str_html)
-                Assert.NotEqual("", FormularioSitio.f_str_estadoFormulario(l_str_html))
-            End Using
-        End Sub
-
         ' C1: con una consulta (qry) con una barra, la barra de la página sigue los permisos de su tabla.
         <Fact>
         Public Sub TablaMarca_ConsultaConBarra_LaBarraSigueLosPermisosDeSuTabla()
@@ -1040,6 +1026,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/gui/gui_textoDefecto.aspx")>
         <InlineData("/forms/lic/lic_licencia.aspx")>
         <InlineData("/forms/lic/lic_parametro.aspx")>
+        <InlineData("/forms/dis/dis_motivoEvento.aspx")>
         Public Sub PaginaTabla_ConsultaConBarra_AbreConSuTablaYSuAyuda(ByVal p_str_ruta As String)
             Dim l_str_pagina As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1)
             Dim l_str_tabla As String = l_str_pagina.Replace(".aspx", "")
