@@ -3,8 +3,8 @@
 #   bash start.sh                 instala lo que falte (apt), compila samm.slnx, arranca MariaDB (esquema + datos
 #                                 semilla), fastcgi-mono-server4 detrás de nginx en http://127.0.0.1:8080 y
 #                                 muestra la dirección de ingreso.
-#   bash start.sh --site DIR      igual, pero sirve la carpeta DIR (una copia del sitio) en lugar de 002_website/src.
-#   bash start.sh --test          copia 002_website/src en .run/site, le agrega la página de pruebas
+#   bash start.sh --site DIR      igual, pero sirve la carpeta DIR (una copia del sitio) en lugar de website.
+#   bash start.sh --test          copia website en .run/site, le agrega la página de pruebas
 #                                 tests/site/ticket.aspx (solo pruebas: el producto no la tiene) y sirve esa copia.
 #   bash start.sh stop            detiene lo que este script arrancó (nginx, fastcgi, MariaDB).
 # Variables: SAMM_SITE=DIR (como --site), SAMM_NO_BUILD=1 (no compila), SAMM_PORT (8080), SAMM_FCGI_PORT (9000),
@@ -15,7 +15,7 @@ RAIZ="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 RUN="$RAIZ/.run"
 PUERTO="${SAMM_PORT:-8080}"
 PUERTO_FCGI="${SAMM_FCGI_PORT:-9000}"
-SITIO="${SAMM_SITE:-$RAIZ/002_website/src}"
+SITIO="${SAMM_SITE:-$RAIZ/website}"
 ACCION=start
 PRUEBA=0
 
@@ -76,7 +76,7 @@ if [ -n "$FALTAN" ]; then
 fi
 NGINX="$(command -v nginx || echo /usr/sbin/nginx)"
 
-# (b) compilación (el sitio queda en 002_website/src/bin)
+# (b) compilación (el sitio queda en website/bin)
 if [ "${SAMM_NO_BUILD:-0}" != 1 ]; then
   echo "compilando samm.slnx..."
   (cd "$RAIZ" && dotnet build samm.slnx -nologo -v q) || { echo "la compilación falló" >&2; exit 1; }
@@ -90,7 +90,7 @@ s_detenerPid "$RUN/fastcgi.pid"
 if [ "$PRUEBA" = 1 ]; then
   rm -rf "$SITIO"
   mkdir -p "$(dirname "$SITIO")"
-  cp -a "$RAIZ/002_website/src" "$SITIO"
+  cp -a "$RAIZ/website" "$SITIO"
   rm -rf "$SITIO/obj" "$SITIO/plantillas/logs"
   find "$SITIO" \( -iname '*.vb' -o -name '*.vbproj' \) -type f -delete
   mkdir -p "$SITIO/forms/publica"

@@ -4,8 +4,8 @@
 #   start: inicializa el directorio de datos la primera vez (.run/mariadb en la raíz del repositorio), arranca
 #          mariadbd en 127.0.0.1:3307 (sql_mode MSSQL, nombres de tabla en minúsculas, utf8mb4_general_ci) si no
 #          está arrancado, crea el usuario samm/samm, vuelve a crear la base samm y la base réplica samm_replica
-#          (DBReplica de web.config; sus tablas las crea 003_capadatos/db) y carga functions.sql y luego
-#          003_capadatos/db/*.sql en orden de nombre.
+#          (DBReplica de web.config; sus tablas las crea capadatos/db) y carga functions.sql y luego
+#          capadatos/db/*.sql en orden de nombre.
 #   stop:  detiene el servidor.
 # No instala nada (los paquetes los pone apt).
 set -euo pipefail
@@ -71,7 +71,7 @@ DROP DATABASE IF EXISTS samm_replica;
 CREATE DATABASE samm_replica CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci;
 SQL
     local l_archivo
-    for l_archivo in "$l_dir_script/functions.sql" "$l_dir_raiz"/003_capadatos/db/*.sql; do
+    for l_archivo in "$l_dir_script/functions.sql" "$l_dir_raiz"/capadatos/db/*.sql; do
         [ -f "$l_archivo" ] || continue
         f_cliente samm <"$l_archivo" || f_fallo "error al cargar $l_archivo"
     done

@@ -147,7 +147,7 @@ Namespace sitio_pruebas
 
         ''' <summary>Texto de un recurso del sitio (App_GlobalResources/&lt;archivo&gt;.resx); la llave si no está.</summary>
         Friend Shared Function f_str_textoRecurso(ByVal p_str_archivo As String, ByVal p_str_llave As String) As String
-            Dim l_str_resx As String = Path.Combine(f_str_raizRepositorio(), "002_website", "src", "App_GlobalResources", p_str_archivo & ".resx")
+            Dim l_str_resx As String = Path.Combine(f_str_raizRepositorio(), "website", "App_GlobalResources", p_str_archivo & ".resx")
             If File.Exists(l_str_resx) Then
                 For Each l_obj_dato As XElement In XDocument.Load(l_str_resx).Root.Elements("data")
                     If CStr(l_obj_dato.Attribute("name")) = p_str_llave AndAlso l_obj_dato.Element("value") IsNot Nothing Then
