@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/edicionRequisicion.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_requisicion" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_doc_documento_requisicion.estadoControles.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_requisicion" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
