@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/seg_doc_documento_salida.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_salida" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_doc_documento_salida.controles.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_salida" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
