@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/documento_solicitud.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_solicitud" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_doc_documento_solicitud.camposRequeridos.ascx.vb" Inherits="website.samm_componentes.controles_seg_doc_documento_solicitud" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/general/fechaAvanzada.ascx" TagPrefix="uc" TagName="controles_general_fechaAvanzada" %>
