@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/seg_cat_catalogo_tempario.ascx.vb" Inherits="website.samm_componentes.controles_seg_cat_catalogo_tempario_N" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="~/samm_componentes/controles_seg_cat_catalogo_tempario_N.ascx.vb" Inherits="website.samm_componentes.controles_seg_cat_catalogo_tempario_N" %>
 <%@ Register Assembly="controles" Namespace="controles" TagPrefix="samm" %>
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="ajaxToolkit" %>
 <%@ Register Src="~/controles/busquedaAvanzada.ascx" TagPrefix="uc" TagName="controles_busquedaAvanzada" %>
