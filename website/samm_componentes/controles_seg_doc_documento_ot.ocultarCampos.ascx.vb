@@ -38,14 +38,12 @@ Partial Public Class controles_seg_doc_documento_ot
         bus_sucursal.a_bln_obligatorio = False
         bus_tipoServicio.a_bln_obligatorio = False
         bus_zona.a_bln_obligatorio = False
-        'Requerimiento 288
         bus_tipoServicio.a_bol_postBack = False
-        'requerimiento408:Si se edita una O.T no se hace el calculo
+        'Si se edita una O.T no se hace el calculo
         bus_subtipoDocumento.a_str_clientIDTxtPrefijo = ""
-        'requerimiento 408 si se edita una O.T se le quita la propiedad			
+        'Si se edita una O.T se le quita la propiedad
         bus_prioridadDocumento.a_str_clientIDTxtHoraLimite = ""
 
-        'Requerimiento286 
         tax_taxonomia.a_bln_obligatorio = False
     End Sub
 

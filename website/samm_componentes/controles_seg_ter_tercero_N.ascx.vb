@@ -116,7 +116,6 @@ Public Partial Class controles_seg_ter_tercero_N
         rbl_esFabricante.Attributes("onChange") = s_funcionJavascriptRBL()
         rbl_esProspecto.Attributes("onChange") = s_funcionJavascriptRBL()
 
-        '#1326
         Dim str_patronNitTercero As String = Aplicacion.f_str_parametroGeneral(enu_config.validacionNIT.ToString(), "general", web.f_str_empresaActual("gen_config"))
         ' The NIT pattern is read from a general parameter of the company. When the parameter is
         ' empty, the regex validator is switched off here.
@@ -140,7 +139,7 @@ Public Partial Class controles_seg_ter_tercero_N
         ' obligatoriosTipoTercero to toggle, so display:none hides it instead.
         tr_crearDocumento.Visible = True 'hay que hacerlo visible porque primero deben aparacer los controles y luego ocultarlos desde codigo
         tr_crearDocumento.Attributes("style") = "display:none"
-        'CAMBIO 2164 Lista de precios en Terceros
+        'Lista de precios en Terceros
         lbl_listaprecios.Text = Resources.res_metadata.ter_tercero_id_listaprecio
         bus_listaprecios.s_enlazar()
         '-----------------------------------------------
@@ -181,7 +180,7 @@ Public Partial Class controles_seg_ter_tercero_N
             rbl_esEmpresaPropia.CssClass = "rbl_blo"
             txt_clasificacion.CssClass = "txt_formulario_blo"
             rbl_esProspecto.CssClass = "rbl_blo"
-            '#2164 Lista de precios
+            'Lista de precios
             bus_listaprecios.CssClass = "_blo"
         End If
 
@@ -313,7 +312,7 @@ Public Partial Class controles_seg_ter_tercero_N
                 bus_zona.a_str_texto = l_obj_tercero.a_str_zona_aux
             End If
 
-            '#1261: Terceros con sectores
+            'Terceros con sectores
             bus_sector.ValorSeleccionado = Miscelanea.f_str_campoToComas(ter_tercero_sector.f_dttter_tercero_sectores("active=1 and id_tercero=" & l_obj_tercero.a_int_id, "", "id_sector", web.f_str_empresaActual("ter_tercero")), "id_sector", ",")
 
             If m_bol_registroEditable Then
@@ -379,7 +378,7 @@ Public Partial Class controles_seg_ter_tercero_N
             End If
 
             txt_clasificacion.Text = l_obj_tercero.a_str_clasificacion
-            'CAMBIO 2164------------------------------------------------------------
+            'Lista de precios------------------------------------------------------------
 
             bus_listaprecios.ValorSeleccionado = Miscelanea.f_str_campoToComas(ter_tercero_listaprecio.f_dttter_tercero_listaprecios("active=1 and id_tercero in (" & l_obj_tercero.a_int_id & ")", "", "", ""), "id_listaprecio", ",")
             '----------------------------------------------------
@@ -504,7 +503,7 @@ Public Partial Class controles_seg_ter_tercero_N
                     End If
                 End If 'crea el contacto y la sucursal
             End If
-            'CAMBIO 2164 ------------------------------------------------------------------
+            'Lista de precios ------------------------------------------------------------------
             If l_obj_tercero.a_int_id > 0 Then
                 ' Price lists are assigned whenever the insert produced an id. The response
                 ' replaces str_respuesta, and the quotation and exception checks below see this
@@ -513,7 +512,7 @@ Public Partial Class controles_seg_ter_tercero_N
             End If
             '------------------------------------------------------------------------------
         Else    'Registro Editar
-            'CAMBIO 2164 -------------------------------------------
+            'Lista de precios -------------------------------------------
             If l_obj_tercero.a_int_id > 0 Then
                 ' Price lists are assigned before the update. The update's response then replaces
                 ' this result in str_respuesta, so only the update result reaches the checks
@@ -556,7 +555,7 @@ Public Partial Class controles_seg_ter_tercero_N
 
                 ' Sectors are written only in this branch, which means only right after an insert.
                 If str_respuesta = "" And bus_sector.ValorSeleccionado <> "" Then
-                    '#1261: Terceros con sectores
+                    'Terceros con sectores
                     str_respuesta = New ter_tercero_sector(web.f_int_usuarioActual).f_str_actualizarXtercero(Miscelanea.f_intV_crearLista(bus_sector.ValorSeleccionado), l_obj_tercero.a_int_id, web.f_str_empresaActual("ter_tercero"), web.f_str_licencia(True))
                 End If
 

@@ -22,7 +22,6 @@ Partial Public Class forms_equ_detalleAlquiler
     ''' <param name="p_dat_fechaInicial">fecha inicial del alquiler</param>
     ''' <param name="p_dat_fechaFinal">fecha final de alquiler</param>
     ''' <returns>valor del equipo calculado entre fechas</returns>
-    ''' <remarks>registro del tickets 23703</remarks>
     Private Function f_dbl_calcularValorPorItemNoSerializado(ByVal p_dbl_valor As Double, ByRef p_itemDocumento As doc_itemDocumento,
                                                       ByVal p_idCatalogo As Integer, ByVal p_iddetalleAlquiler As Integer,
                                                       ByVal p_dat_fechaInicial As Date, ByVal p_dat_fechaFinal As Date,
@@ -309,7 +308,6 @@ Partial Public Class forms_equ_detalleAlquiler
     ''' <param name="p_dat_fechaIni">fecha inicial</param>
     ''' <param name="p_dat_fechaFin">fecha final</param>
     ''' <returns></returns>
-    ''' <remarks>tickets 23703</remarks>
     Private Function f_dbl_totalXPeriodoNoserializado(ByVal p_dbl_valor As Double, ByVal p_periodo As enu_periodoAlquiler, ByVal p_dat_fechaIni As Date,
                                             ByVal p_dat_fechaFin As Date, ByVal p_dbl_standBy As Double, ByVal p_idDetalleAlquiler As Integer) As Double
 

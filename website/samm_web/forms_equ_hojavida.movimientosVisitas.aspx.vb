@@ -167,7 +167,7 @@ Namespace samm_web
 
 
         Public Function f_bol_tieneHorometro() As Boolean
-            'md 26114 Tenga o no registre horometro de igual formar en el libro de vida presentar la información, 
+            'Tenga o no registre horometro de igual formar en el libro de vida presentar la información, 
             'en caso de tener horometro se debe filtrar los parametros como en el libro de vida.
             Dim dtt_equipo As DataTable = equ_equipo.f_dttequ_equipos("id = " & Me.f_str_idParametro(), , "id,[cat_catalogo.equipo_manejaHorometro]")
             If dtt_equipo.Rows.Count <> 0 AndAlso dtt_equipo.Rows(0).Item("cat_catalogo.equipo_manejaHorometro").ToString <> Nothing Then
