@@ -108,7 +108,7 @@ UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Tiempos', 'inc_tiempos'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Pendientes', 'inc_pendientes', 0, 0, p.`id`, 1, 4, 'inc_pendientes', 'inc_pendientes', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 1 AND p.`nombreControl` = 'inc_equipo'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Observaciones', 'inc_observaciones', 0, 0, p.`id`, 1, 5, 'inc_observaciones', 'inc_observaciones', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 1 AND p.`nombreControl` = 'inc_equipo';
 
--- Catálogo, listas de precios y parámetros de licencia (issue 38): inventario y reemplazos del repuesto, archivos y posiciones
+-- Catálogo, listas de precios y parámetros de licencia: inventario y reemplazos del repuesto, archivos y posiciones
 -- (cat_posicion) del modelo, modelos del atributo, terceros de la lista, listas del tercero, elementos del parámetro.
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Inventario', 'inc_inventario', 0, 0, p.`id`, 1, 6, 'inc_inventario', 'inc_inventario', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'cat_catalogo_repuesto'
@@ -162,7 +162,7 @@ UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Motivos', 'inc_motivoCa
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Prioridades', 'inc_prioridadTipoDocumento', 0, 0, p.`id`, 1, 5, 'inc_prioridadTipoDocumento', 'inc_prioridadTipoDocumento', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'doc_tipoDocumento'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Preguntas', 'inc_preguntas', 0, 0, p.`id`, 1, 2, 'inc_preguntas', 'inc_preguntas', '', '', '', '', '', '' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'doc_evaluacion';
 
--- Unificar registros duplicados (C4): botón de la barra de las tablas que tienen su ventana pop_unificar*.
+-- Unificar registros duplicados: botón de la barra de las tablas que tienen su ventana pop_unificar*.
 INSERT INTO `gui_funcionalidad` (`eid`, `uid`, `active`, `fechaCreacion`, `id_usuario_creo`, `funcionalidad`, `funcionalidad_codigo`, `esMenu`, `esMvc`, `id_funcionalidad`, `id_tipoFuncionalidad`, `orden`, `nombreComando`, `nombreControl`, `colorModulo`, `url`, `targetUrl`, `toolTip`, `urlFormulario`, `urlImagen`)
 SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Unificar', '', 0, 0, p.`id`, 2, 1, 'unificar', 'pop_unificarContacto', '', '', '', 'Unificar', '', 'duplicar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'ter_contacto'
 UNION ALL SELECT '01', '', 1, '2026-01-01 00:00:00', 1, 'Unificar', '', 0, 0, p.`id`, 2, 1, 'unificar', 'pop_unificarActividades', '', '', '', 'Unificar', '', 'duplicar.png' FROM `gui_funcionalidad` p WHERE p.`id_tipoFuncionalidad` = 3 AND p.`nombreControl` = 'cat_catalogo_actividad'
