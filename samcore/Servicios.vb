@@ -60,10 +60,10 @@ Public Interface IComentario
 End Interface
 
 Public Interface Isucursal
-    Function f_str_sucursal(ByVal p_int_id As Integer, ByVal p_obj_2 As Object, ByVal p_int_3 As Integer, ByVal p_obj_4 As Object, ByVal p_int_5 As Integer, ByVal p_int_6 As Integer,
-                            ByVal p_str_7 As String, ByVal p_str_8 As String, ByVal p_str_9 As String, ByVal p_str_10 As String, ByVal p_str_11 As String, ByVal p_str_12 As String, ByVal p_str_13 As String,
-                            Optional ByVal p_bol_14 As Boolean = False, Optional ByVal p_bol_15 As Boolean = False, Optional ByVal p_bol_16 As Boolean = False,
-                            Optional ByVal p_int_17 As Integer = 0, Optional ByVal p_int_18 As Integer = 0) As String
+    Function f_str_sucursal(ByVal p_int_id As Integer, ByVal p_obj_idSucursalPadre As Object, ByVal p_int_idTercero As Integer, ByVal p_obj_idZona As Object, ByVal p_int_sinUso As Integer, ByVal p_int_idEstadoTercero As Integer,
+                            ByVal p_str_sucursal As String, ByVal p_str_codigo As String, ByVal p_str_contacto As String, ByVal p_str_telefono As String, ByVal p_str_fax As String, ByVal p_str_email As String, ByVal p_str_direccion As String,
+                            Optional ByVal p_bol_paraVenta As Boolean = False, Optional ByVal p_bol_paraSoporte As Boolean = False, Optional ByVal p_bol_paraAlquiler As Boolean = False,
+                            Optional ByVal p_int_idAsesor As Integer = 0, Optional ByVal p_int_idTecnico As Integer = 0) As String
     Function f_str_crearCodigo(ByVal p_int_idSucursalPadre As Integer, ByVal p_int_idTercero As Integer) As String
     Function f_str_actualizarHijos(ByVal p_int_idSucursal As Integer) As String
 End Interface
@@ -795,14 +795,14 @@ Public Class Sucursal
     ''' Crea (p_int_id = 0) o actualiza la sucursal. Respuesta: "exitoso|id|OK|ok_insert" al crear, "exitoso|id|OK" al
     ''' actualizar, "fallido|no|motivo" si no se guardó.
     ''' </summary>
-    Public Function f_str_sucursal(ByVal p_int_id As Integer, ByVal p_obj_2 As Object, ByVal p_int_3 As Integer, ByVal p_obj_4 As Object, ByVal p_int_5 As Integer, ByVal p_int_6 As Integer,
-                                   ByVal p_str_7 As String, ByVal p_str_8 As String, ByVal p_str_9 As String, ByVal p_str_10 As String, ByVal p_str_11 As String, ByVal p_str_12 As String, ByVal p_str_13 As String,
-                                   Optional ByVal p_bol_14 As Boolean = False, Optional ByVal p_bol_15 As Boolean = False, Optional ByVal p_bol_16 As Boolean = False,
-                                   Optional ByVal p_int_17 As Integer = 0, Optional ByVal p_int_18 As Integer = 0) As String Implements Isucursal.f_str_sucursal
-        Dim l_int_padre As Integer = Math.Max(f_int_valor(p_obj_2), 0)
-        Dim l_int_tercero As Integer = p_int_3
-        Dim l_str_codigo As String = If(p_str_8, "").Trim()
-        If String.IsNullOrWhiteSpace(p_str_7) OrElse l_str_codigo = "" OrElse l_int_tercero <= 0 Then
+    Public Function f_str_sucursal(ByVal p_int_id As Integer, ByVal p_obj_idSucursalPadre As Object, ByVal p_int_idTercero As Integer, ByVal p_obj_idZona As Object, ByVal p_int_sinUso As Integer, ByVal p_int_idEstadoTercero As Integer,
+                                   ByVal p_str_sucursal As String, ByVal p_str_codigo As String, ByVal p_str_contacto As String, ByVal p_str_telefono As String, ByVal p_str_fax As String, ByVal p_str_email As String, ByVal p_str_direccion As String,
+                                   Optional ByVal p_bol_paraVenta As Boolean = False, Optional ByVal p_bol_paraSoporte As Boolean = False, Optional ByVal p_bol_paraAlquiler As Boolean = False,
+                                   Optional ByVal p_int_idAsesor As Integer = 0, Optional ByVal p_int_idTecnico As Integer = 0) As String Implements Isucursal.f_str_sucursal
+        Dim l_int_padre As Integer = Math.Max(f_int_valor(p_obj_idSucursalPadre), 0)
+        Dim l_int_tercero As Integer = p_int_idTercero
+        Dim l_str_codigo As String = If(p_str_codigo, "").Trim()
+        If String.IsNullOrWhiteSpace(p_str_sucursal) OrElse l_str_codigo = "" OrElse l_int_tercero <= 0 Then
             Return respuesta.fallido.ToString() & "|" & respuesta.no.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "camposObligatorios")
         End If
         If l_int_padre > 0 AndAlso l_int_padre = p_int_id Then
@@ -813,9 +813,9 @@ Public Class Sucursal
             Return respuesta.fallido.ToString() & "|" & respuesta.no.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "codigoExiste") & ": " & l_str_codigo
         End If
         Try
-            Dim l_objV() As Object = {"@padre", l_int_padre, "@tercero", l_int_tercero, "@zona", f_int_valor(p_obj_4), "@estado", p_int_6, "@sucursal", p_str_7, "@codigo", l_str_codigo,
-                                      "@contacto", p_str_9, "@telefono", p_str_10, "@fax", p_str_11, "@email", p_str_12, "@direccion", p_str_13, "@venta", p_bol_14, "@soporte", p_bol_15,
-                                      "@alquiler", p_bol_16, "@asesor", p_int_17, "@tecnico", p_int_18, "@fecha", Now, "@usuario", m_int_usuario, "@eid", m_str_eid, "@id", p_int_id}
+            Dim l_objV() As Object = {"@padre", l_int_padre, "@tercero", l_int_tercero, "@zona", f_int_valor(p_obj_idZona), "@estado", p_int_idEstadoTercero, "@sucursal", p_str_sucursal, "@codigo", l_str_codigo,
+                                      "@contacto", p_str_contacto, "@telefono", p_str_telefono, "@fax", p_str_fax, "@email", p_str_email, "@direccion", p_str_direccion, "@venta", p_bol_paraVenta, "@soporte", p_bol_paraSoporte,
+                                      "@alquiler", p_bol_paraAlquiler, "@asesor", p_int_idAsesor, "@tecnico", p_int_idTecnico, "@fecha", Now, "@usuario", m_int_usuario, "@eid", m_str_eid, "@id", p_int_id}
             If p_int_id = 0 Then
                 Dim l_int_id As Integer = f_int_insertar("insert into ter_sucursal (id_sucursal, id_tercero, id_zona, id_estadoTercero, sucursal, sucursal_codigo, contacto, telefono, Fax, Email, Direccion, " &
                                                          "paraVenta, paraSoporte, paraAlquiler, id_usuario_asesor, id_usuario_tecnico, codigorecursiva, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
