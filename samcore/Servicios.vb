@@ -800,20 +800,19 @@ Public Class Sucursal
                                    Optional ByVal p_bol_paraVenta As Boolean = False, Optional ByVal p_bol_paraSoporte As Boolean = False, Optional ByVal p_bol_paraAlquiler As Boolean = False,
                                    Optional ByVal p_int_idAsesor As Integer = 0, Optional ByVal p_int_idTecnico As Integer = 0) As String Implements Isucursal.f_str_sucursal
         Dim l_int_padre As Integer = Math.Max(f_int_valor(p_obj_idSucursalPadre), 0)
-        Dim l_int_tercero As Integer = p_int_idTercero
         Dim l_str_codigo As String = If(p_str_codigo, "").Trim()
-        If String.IsNullOrWhiteSpace(p_str_sucursal) OrElse l_str_codigo = "" OrElse l_int_tercero <= 0 Then
+        If String.IsNullOrWhiteSpace(p_str_sucursal) OrElse l_str_codigo = "" OrElse p_int_idTercero <= 0 Then
             Return respuesta.fallido.ToString() & "|" & respuesta.no.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "camposObligatorios")
         End If
         If l_int_padre > 0 AndAlso l_int_padre = p_int_id Then
             Return respuesta.fallido.ToString() & "|" & respuesta.no.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "sucursalPadreInvalida")
         End If
         If f_int_valor(f_obj_escalar("select count(*) from ter_sucursal where active = 1 and id_tercero = @tercero and sucursal_codigo = @codigo and id <> @id",
-                                     "@tercero", l_int_tercero, "@codigo", l_str_codigo, "@id", p_int_id)) > 0 Then
+                                     "@tercero", p_int_idTercero, "@codigo", l_str_codigo, "@id", p_int_id)) > 0 Then
             Return respuesta.fallido.ToString() & "|" & respuesta.no.ToString() & "|" & Aplicacion.f_str_textoRecurso("res_mensajes", "codigoExiste") & ": " & l_str_codigo
         End If
         Try
-            Dim l_objV() As Object = {"@padre", l_int_padre, "@tercero", l_int_tercero, "@zona", f_int_valor(p_obj_idZona), "@estado", p_int_idEstadoTercero, "@sucursal", p_str_sucursal, "@codigo", l_str_codigo,
+            Dim l_objV() As Object = {"@padre", l_int_padre, "@tercero", p_int_idTercero, "@zona", f_int_valor(p_obj_idZona), "@estado", p_int_idEstadoTercero, "@sucursal", p_str_sucursal, "@codigo", l_str_codigo,
                                       "@contacto", p_str_contacto, "@telefono", p_str_telefono, "@fax", p_str_fax, "@email", p_str_email, "@direccion", p_str_direccion, "@venta", p_bol_paraVenta, "@soporte", p_bol_paraSoporte,
                                       "@alquiler", p_bol_paraAlquiler, "@asesor", p_int_idAsesor, "@tecnico", p_int_idTecnico, "@fecha", Now, "@usuario", m_int_usuario, "@eid", m_str_eid, "@id", p_int_id}
             If p_int_id = 0 Then
@@ -821,17 +820,17 @@ Public Class Sucursal
                                                          "paraVenta, paraSoporte, paraAlquiler, id_usuario_asesor, id_usuario_tecnico, codigorecursiva, eid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) " &
                                                          "values (@padre, @tercero, @zona, @estado, @sucursal, @codigo, @contacto, @telefono, @fax, @email, @direccion, @venta, @soporte, @alquiler, @asesor, @tecnico, " &
                                                          "@recursivo, @eid, 1, @fecha, @fecha, @usuario, @usuario)",
-                                                         l_objV.Concat({"@recursivo", f_str_crearCodigo(l_int_padre, l_int_tercero)}).ToArray())
+                                                         l_objV.Concat({"@recursivo", f_str_crearCodigo(l_int_padre, p_int_idTercero)}).ToArray())
                 Return respuesta.exitoso.ToString() & "|" & l_int_id & "|" & respuesta.OK.ToString() & "|" & respuesta.ok_insert.ToString()
             End If
             Dim l_dtt_actual As DataTable = f_dtt_consultar("select id_sucursal, id_tercero from ter_sucursal where id = @id", "@id", p_int_id)
             If l_dtt_actual.Rows.Count = 0 Then Return respuesta.fallido.ToString() & "|" & respuesta.no.ToString() & "|" & p_int_id
-            Dim l_bol_cambiaPadre As Boolean = f_int_valor(l_dtt_actual.Rows(0)("id_sucursal")) <> l_int_padre OrElse f_int_valor(l_dtt_actual.Rows(0)("id_tercero")) <> l_int_tercero
+            Dim l_bol_cambiaPadre As Boolean = f_int_valor(l_dtt_actual.Rows(0)("id_sucursal")) <> l_int_padre OrElse f_int_valor(l_dtt_actual.Rows(0)("id_tercero")) <> p_int_idTercero
             f_int_ejecutar("update ter_sucursal set id_sucursal = @padre, id_tercero = @tercero, id_zona = @zona, id_estadoTercero = @estado, sucursal = @sucursal, sucursal_codigo = @codigo, " &
                            "contacto = @contacto, telefono = @telefono, Fax = @fax, Email = @email, Direccion = @direccion, paraVenta = @venta, paraSoporte = @soporte, paraAlquiler = @alquiler, " &
                            "id_usuario_asesor = @asesor, id_usuario_tecnico = @tecnico, fechaModificacion = @fecha, id_usuario_modifico = @usuario where id = @id", l_objV)
             If l_bol_cambiaPadre Then
-                f_int_ejecutar("update ter_sucursal set codigorecursiva = @codigo where id = @id", "@codigo", f_str_crearCodigo(l_int_padre, l_int_tercero), "@id", p_int_id)
+                f_int_ejecutar("update ter_sucursal set codigorecursiva = @codigo where id = @id", "@codigo", f_str_crearCodigo(l_int_padre, p_int_idTercero), "@id", p_int_id)
                 f_str_actualizarHijos(p_int_id)
             End If
             Return respuesta.exitoso.ToString() & "|" & p_int_id & "|" & respuesta.OK.ToString()

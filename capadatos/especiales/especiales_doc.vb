@@ -179,10 +179,9 @@ Namespace samm_datos
         ''' <summary>Marca con la opción dada los ítems (lista de id separada por comas) del documento.</summary>
         Public Shared Function f_str_aplicarOpcion(p_int_idDocumento As Object, p_str_items As String, p_str_idOpcion As String, p_str_uid As String, p_str_eid As String, p_int_usuario As Integer) As String
             Try
-                Dim l_int_n As Integer = 0
                 For Each l_str As String In p_str_items.Split(","c)
                     If Not IsNumeric(l_str.Trim()) Then Continue For
-                    l_int_n += f_int_ejecutarParametros(Nothing, "UPDATE doc_itemDocumento SET id_opcion=@p_opcion, fechaModificacion=NOW(), id_usuario_modifico=@p_usuario WHERE id=@p_id AND id_documento=@p_doc",
+                    f_int_ejecutarParametros(Nothing, "UPDATE doc_itemDocumento SET id_opcion=@p_opcion, fechaModificacion=NOW(), id_usuario_modifico=@p_usuario WHERE id=@p_id AND id_documento=@p_doc",
                                                         "@p_opcion", CInt(Val(p_str_idOpcion)), "@p_usuario", p_int_usuario, "@p_id", CInt(l_str.Trim()), "@p_doc", CInt(p_int_idDocumento))
                 Next
                 Return ""
