@@ -167,12 +167,12 @@ Namespace samm_datos
             Dim l_dtt As New DataTable
             l_dtt.Columns.Add("Resumen", GetType(String))
             If l_dtt_gen.Rows.Count <= 1 Then Return l_dtt
-            Dim l_str As New System.Text.StringBuilder("<ul>")
+            Dim l_sb As New System.Text.StringBuilder("<ul>")
             For l_int_i As Integer = l_dtt_gen.Rows.Count - 1 To 1 Step -1
-                l_str.Append("<li>").Append(System.Net.WebUtility.HtmlEncode(CStr(l_dtt_gen.Rows(l_int_i)("documento")))).Append("</li>")
+                l_sb.Append("<li>").Append(System.Net.WebUtility.HtmlEncode(CStr(l_dtt_gen.Rows(l_int_i)("documento")))).Append("</li>")
             Next
-            l_str.Append("</ul>")
-            l_dtt.Rows.Add(l_str.ToString())
+            l_sb.Append("</ul>")
+            l_dtt.Rows.Add(l_sb.ToString())
             Return l_dtt
         End Function
 

@@ -178,7 +178,7 @@ Namespace samm_datos
         End Function
 
         '------------------------------------------------------------------ descripción de la jerarquía
-        ''' <summary>Niveles de tabla del objeto, del padre al subtipo: (tipo que declara, tabla).</summary>
+        ''' <summary>Niveles de tabla del objeto, del padre al subtipo: los tipos que declaran str_tabla.</summary>
         Private Function f_lst_niveles() As List(Of Type)
             Dim l_lst As New List(Of Type)
             Dim l_typ As Type = Me.GetType()
@@ -281,7 +281,7 @@ Namespace samm_datos
             End Using
         End Function
 
-        Private Function f_objV_valoresNivel(p_typ As Type, ByRef p_str_columnas As String, ByRef p_str_valores As String, ByRef p_str_asignaciones As String, Optional p_bol_soloCambios As Boolean = False) As List(Of Object)
+        Private Function f_lst_valoresNivel(p_typ As Type, ByRef p_str_columnas As String, ByRef p_str_valores As String, ByRef p_str_asignaciones As String, Optional p_bol_soloCambios As Boolean = False) As List(Of Object)
             Dim l_lst As New List(Of Object)
             Dim l_int_i As Integer = 0
             For Each l_par As KeyValuePair(Of PropertyInfo, String) In f_lst_columnas(p_typ)
@@ -343,7 +343,7 @@ Namespace samm_datos
                     s_antesDeInsertar(l_trx)
                     For Each l_typ As Type In f_lst_niveles()
                         Dim l_str_cols As String = "", l_str_vals As String = "", l_str_asig As String = ""
-                        Dim l_lst As List(Of Object) = f_objV_valoresNivel(l_typ, l_str_cols, l_str_vals, l_str_asig)
+                        Dim l_lst As List(Of Object) = f_lst_valoresNivel(l_typ, l_str_cols, l_str_vals, l_str_asig)
                         l_lst.AddRange(New Object() {"@p_eid", If(p_str_eid, ""), "@p_uid", If(p_str_uid, ""), "@p_active", a_bol_active, "@p_usuario", m_int_usuario})
                         Dim l_str_sql As String = "INSERT INTO [" & f_str_tablaDe(l_typ) & "] (" & If(l_int_id > 0, "id, ", "") & l_str_cols &
                             "eid, uid, active, fechaCreacion, fechaModificacion, id_usuario_creo, id_usuario_modifico) VALUES (" & If(l_int_id > 0, "@p_id, ", "") & l_str_vals &
@@ -386,7 +386,7 @@ Namespace samm_datos
                 Function(l_trx As DbTransaction) As String
                     For Each l_typ As Type In f_lst_niveles()
                         Dim l_str_cols As String = "", l_str_vals As String = "", l_str_asig As String = ""
-                        Dim l_lst As List(Of Object) = f_objV_valoresNivel(l_typ, l_str_cols, l_str_vals, l_str_asig, True)
+                        Dim l_lst As List(Of Object) = f_lst_valoresNivel(l_typ, l_str_cols, l_str_vals, l_str_asig, True)
                         If f_bol_cambio("a_bol_active", a_bol_active, GetType(Boolean)) Then l_str_asig &= "active=@p_active, "
                         l_lst.AddRange(New Object() {"@p_active", a_bol_active, "@p_usuario", m_int_usuario, "@p_id", a_int_id})
                         f_int_ejecutarParametros(l_trx, "UPDATE [" & f_str_tablaDe(l_typ) & "] SET " & l_str_asig &

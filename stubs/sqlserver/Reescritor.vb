@@ -380,10 +380,10 @@ Public Module Reescritor
 
     ' La llamada reescrita, o Nothing si la función no cambia.
     Private Function f_nod_funcion(ByVal p_nod_nombre As Nodo, ByVal p_grp As Nodo) As Nodo
-        Dim p_str_nombre As String = p_nod_nombre.a_str_minuscula
+        Dim l_str_nombre As String = p_nod_nombre.a_str_minuscula
         ' Solo cambia el nombre (vale también en un fragmento sin cerrar).
         Dim l_str_nuevo As String = Nothing
-        Select Case p_str_nombre
+        Select Case l_str_nombre
             Case "isnull" : l_str_nuevo = "ifnull"
             Case "datalength" : l_str_nuevo = "octet_length"
             Case "charindex" : l_str_nuevo = "locate"
@@ -393,7 +393,7 @@ Public Module Reescritor
             Return Nothing
         End If
         If p_grp.a_bol_abierto Then Return Nothing
-        Select Case p_str_nombre
+        Select Case l_str_nombre
             Case "getdate"
                 Return f_nod_crudo("now()")
             Case "sysdatetime"
