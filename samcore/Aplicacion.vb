@@ -139,7 +139,7 @@ Namespace Aplicacion
         ''' Copia al registro nuevo las filas de las tablas intermedias del registro original
         ''' (tablas que llevan el nombre sin prefijo y la columna id_&lt;nombre sin prefijo&gt;). Devuelve "" o el error.
         ''' </summary>
-        Public Function f_str_duplicarRegistroEnIntermedias(ByVal p_str_tabla As String, ByVal p_int_idOrigen As Integer, ByVal p_int_idNuevo As Object,
+        Public Function f_str_duplicarRegistroEnIntermedias(ByVal p_str_tabla As String, ByVal p_int_idOrigen As Integer, ByVal p_int_idNuevo As Integer,
                                                             ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
             Try
                 Dim l_str_columna As String = "id_" & p_str_tabla.Substring(p_str_tabla.IndexOf("_"c) + 1)
@@ -174,7 +174,7 @@ Namespace Aplicacion
                     Next
                     f_int_ejecutar("insert into `" & l_str_intermedia & "` (" & String.Join(",", l_lst_destino) & ") select " & String.Join(",", l_lst_origen) &
                                    " from `" & l_str_intermedia & "` where `" & l_str_columna & "` = @origen and active = 1",
-                                   "@nuevo", CInt(p_int_idNuevo), "@uid", p_str_uid, "@eid", p_str_eid, "@usuario", p_int_usuario, "@fecha", Now, "@origen", p_int_idOrigen)
+                                   "@nuevo", p_int_idNuevo, "@uid", p_str_uid, "@eid", p_str_eid, "@usuario", p_int_usuario, "@fecha", Now, "@origen", p_int_idOrigen)
                 Next
                 Return ""
             Catch ex As Exception
