@@ -1677,8 +1677,7 @@
         Friend Shared Function f_str_crearDocumentoNuevo(ByVal p_obj_nuevo As capadatos.samm_datos.doc_documento, ByVal p_int_subtipo As Integer, ByVal p_int_estado As Integer,
                                                          ByVal p_int_usuario As Integer, ByVal p_str_eid As String, ByVal p_str_uid As String) As String
             If p_int_estado > 0 Then
-                Dim l_str_error As String = f_str_crearDocumentoHijo(p_obj_nuevo, Nothing, p_int_subtipo, p_int_usuario, p_str_eid, p_str_uid, p_int_estado)
-                Return l_str_error
+                Return f_str_crearDocumentoHijo(p_obj_nuevo, Nothing, p_int_subtipo, p_int_usuario, p_str_eid, p_str_uid, p_int_estado)
             End If
             Return f_str_crearDocumentoHijo(p_obj_nuevo, Nothing, p_int_subtipo, p_int_usuario, p_str_eid, p_str_uid)
         End Function
