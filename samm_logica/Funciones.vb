@@ -35,7 +35,7 @@
         ''' </summary>
         Public ReadOnly Property FuncionalidadCodigo As String
             Get
-                Return f_int_valor(f_obj_escalar("select id from gui_funcionalidad where id_tipoFuncionalidad = 3 and nombreControl = 'ort_reporteTecnico' and active = 1 order by id")).ToString()
+                Return f_int_valor(f_obj_escalar("select id from gui_funcionalidad where id_tipoFuncionalidad = @tipo and nombreControl = 'ort_reporteTecnico' and active = 1 order by id", "@tipo", CInt(enu_tipoFuncionalidad.Formulario))).ToString()
             End Get
         End Property
         Public Property idioma As Object

@@ -24,7 +24,7 @@
         ''' <summary>Funcionalidades hijas (pestañas) de la funcionalidad dada que el perfil tiene asignadas.</summary>
         Public Function f_dtt_permisosTAB(ByVal p_obj_idPerfil As Object, ByVal p_int_idFuncionalidad As Integer) As DataTable
             ' solo las pestañas (tipo 1): los comandos de la barra (tipo 2 y 5) cuelgan de la misma funcionalidad
-            Return New DataView(f_dtt_permisosPerfil(f_int_valor(p_obj_idPerfil), p_int_idFuncionalidad), "id_tipoFuncionalidad = 1", "", DataViewRowState.CurrentRows).ToTable()
+            Return New DataView(f_dtt_permisosPerfil(f_int_valor(p_obj_idPerfil), p_int_idFuncionalidad), "id_tipoFuncionalidad = " & CInt(enu_tipoFuncionalidad.SECCION), "", DataViewRowState.CurrentRows).ToTable()
         End Function
         ''' <summary>Permiso de un perfil dado sobre un comando de la barra de herramientas de un control.</summary>
         Public Function f_bol_tienePermisoEnBarraHerramientas(ByVal p_obj_idPerfil As Object, ByVal p_str_control As String, ByVal p_str_comando As String) As Boolean
