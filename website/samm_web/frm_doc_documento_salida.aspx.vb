@@ -374,10 +374,10 @@ Public Class frm_doc_documento_salida
 
     Public Sub s_crearViews()
         Dim m_viw_vista As View
-        Dim m_dtb_secciones As DataTable = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
+        Dim m_dtb_secciones As DataTable = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & enu_tipoFuncionalidad.Formulario & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
         If m_dtb_secciones.Rows.Count > 0 Then
             Dim m_int_idFuncionalidad As Integer = m_dtb_secciones.Rows(0)("id")
-            m_dtb_secciones = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 1 & " and id_funcionalidad=" & m_int_idFuncionalidad, "orden", "", "")
+            m_dtb_secciones = gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & enu_tipoFuncionalidad.SECCION & " and id_funcionalidad=" & m_int_idFuncionalidad, "orden", "", "")
 
             Dim m_int_indice As Integer = 0
             Dim m_str_ruta As String

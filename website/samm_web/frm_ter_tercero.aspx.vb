@@ -258,10 +258,10 @@ Partial Public Class frm_ter_tercero
     Sub s_crearViews()
         Dim m_vew As View
         Dim int_idFuncionalida As Integer
-        Dim dtt_tablas = capadatos.samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 3 & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
+        Dim dtt_tablas = capadatos.samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & enu_tipoFuncionalidad.Formulario & " and nombreControl='" & m_str_tabla.Replace("'", "''") & "'", "", "", "")
         If dtt_tablas.Rows.Count > 0 Then
             int_idFuncionalida = dtt_tablas.Rows(0).Item("id")
-            dtt_tablas = capadatos.samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & 1 & " and id_funcionalidad=" & int_idFuncionalida, "orden", "", "")
+            dtt_tablas = capadatos.samm_datos.gui_funcionalidad.f_dttgui_funcionalidades("id_tipofuncionalidad=" & enu_tipoFuncionalidad.SECCION & " and id_funcionalidad=" & int_idFuncionalida, "orden", "", "")
 
             Dim str_nombrecontrol As String
             Dim ctl_control As System.Web.UI.Control
