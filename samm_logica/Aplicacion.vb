@@ -77,15 +77,15 @@
         ''' Datos de la vista de una tabla (view_&lt;tabla&gt;): campos, filtro y empresa como en las clases de capadatos.
         ''' El filtro se encierra entre paréntesis; la empresa se filtra antes del filtro.
         ''' </summary>
-        Public Shared Function f_dtt_datosXtabla(ByVal p_str_tabla As Object, ByVal p_str_filtro As Object, ByVal p_str_campos As Object, ByVal p_str_eid As String) As DataTable
-            Return f_dtt_datosXtabla(p_str_tabla, p_str_filtro, p_str_campos, Nothing, p_str_eid)
+        Public Shared Function f_dtt_datosXtabla(ByVal p_obj_tabla As Object, ByVal p_obj_filtro As Object, ByVal p_obj_campos As Object, ByVal p_str_eid As String) As DataTable
+            Return f_dtt_datosXtabla(p_obj_tabla, p_obj_filtro, p_obj_campos, Nothing, p_str_eid)
         End Function
         ''' <summary>Igual, ordenado por p_str_orden (FormularioASPX.f_bol_actualizarHome: tabla, filtro, campos, campo agrupado, empresa).</summary>
-        Public Shared Function f_dtt_datosXtabla(ByVal p_str_tabla As Object, ByVal p_str_filtro As Object, ByVal p_str_campos As Object, ByVal p_str_orden As String, ByVal p_str_eid As String) As DataTable
-            Dim l_str_vista As String = "view_" & f_str_identificador(CStr(p_str_tabla).Replace(".", "_"))
-            Dim l_str_campos As String = f_str_valor(p_str_campos)
+        Public Shared Function f_dtt_datosXtabla(ByVal p_obj_tabla As Object, ByVal p_obj_filtro As Object, ByVal p_obj_campos As Object, ByVal p_str_orden As String, ByVal p_str_eid As String) As DataTable
+            Dim l_str_vista As String = "view_" & f_str_identificador(CStr(p_obj_tabla).Replace(".", "_"))
+            Dim l_str_campos As String = f_str_valor(p_obj_campos)
             If l_str_campos.Trim() = "" Then l_str_campos = "*"
-            Dim l_str_filtro As String = f_str_valor(p_str_filtro)
+            Dim l_str_filtro As String = f_str_valor(p_obj_filtro)
             If l_str_filtro.Trim() = "" Then l_str_filtro = "1=1"
             Dim l_str_sql As String = "select " & l_str_campos & " from " & l_str_vista & " where "
             If Not String.IsNullOrEmpty(p_str_eid) Then l_str_sql &= "eid = @eid and "
@@ -93,7 +93,7 @@
             If Not String.IsNullOrEmpty(p_str_orden) Then l_str_sql &= " order by " & p_str_orden
             Dim l_dtt As DataTable = f_dtt_consultar(l_str_sql, "@eid", p_str_eid)
             ' la tabla lleva el nombre de la tabla consultada (cat_catalogo.otro): las búsquedas sacan de él los títulos de sus columnas
-            l_dtt.TableName = CStr(p_str_tabla)
+            l_dtt.TableName = CStr(p_obj_tabla)
             Return l_dtt
         End Function
         ''' <summary>Nombre de tabla de una referencia: id de _tablas, nombre de columna de vista (gen_zona_zona) o tabla.</summary>

@@ -11,15 +11,15 @@
         ''' <summary>
         ''' Id del estado (doc_estadoTipoDocumento) con el código dado (NUE, APR, CER...) en el tipo de documento; 0 si no existe.
         ''' </summary>
-        Public Shared Function f_int_estadoDocumento(ByVal p_obj_codigo As Object, ByVal p_int_tipoDocumento As Object, Optional ByVal p_str_eid As String = Nothing) As Integer
+        Public Shared Function f_int_estadoDocumento(ByVal p_obj_codigo As Object, ByVal p_obj_tipoDocumento As Object, Optional ByVal p_str_eid As String = Nothing) As Integer
             Dim l_str_codigo As String = f_str_codigoEstado(p_obj_codigo)
             Dim l_int_tipo As Integer
-            If IsNumeric(p_int_tipoDocumento) OrElse TypeOf p_int_tipoDocumento Is [Enum] Then
-                l_int_tipo = CInt(p_int_tipoDocumento)
+            If IsNumeric(p_obj_tipoDocumento) OrElse TypeOf p_obj_tipoDocumento Is [Enum] Then
+                l_int_tipo = CInt(p_obj_tipoDocumento)
             Else
                 ' llamado con (tipo, código): se intercambian
                 l_int_tipo = f_int_valor(p_obj_codigo)
-                l_str_codigo = f_str_codigoEstado(p_int_tipoDocumento)
+                l_str_codigo = f_str_codigoEstado(p_obj_tipoDocumento)
             End If
             Dim l_obj_id As Object = f_obj_escalar("select id from doc_estadoTipoDocumento where estadoTipoDocumento_codigo = @codigo and id_tipoDocumento = @tipo and active = 1" &
                 f_str_filtroEmpresa("", p_str_eid) & " order by orden, id", "@codigo", l_str_codigo, "@tipo", l_int_tipo, "@eid", p_str_eid)

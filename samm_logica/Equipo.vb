@@ -91,8 +91,8 @@
         ''' Guarda un movimiento del equipo: guarda el equipo (lo inserta si es nuevo, id 0), completa la traza con sus datos
         ''' (sucursal, tercero, estado, horómetro, fecha), la inserta y deja en el equipo la sucursal, el tercero y el estado de la traza.
         ''' </summary>
-        Public Shared Function f_str_regMovimiento(ByVal p_obj_traza As capadatos.samm_datos.equ_trazabilidad, ByVal p_obj_equipo As capadatos.samm_datos.equ_equipo, ByVal p_str_uid As Object, ByVal p_str_eid As String) As String
-            Dim l_str_resultado As String = If(p_obj_equipo.a_int_id = 0, p_obj_equipo.f_strInsertar(f_str_valor(p_str_uid), p_str_eid), p_obj_equipo.f_strActualizar())
+        Public Shared Function f_str_regMovimiento(ByVal p_obj_traza As capadatos.samm_datos.equ_trazabilidad, ByVal p_obj_equipo As capadatos.samm_datos.equ_equipo, ByVal p_obj_uid As Object, ByVal p_str_eid As String) As String
+            Dim l_str_resultado As String = If(p_obj_equipo.a_int_id = 0, p_obj_equipo.f_strInsertar(f_str_valor(p_obj_uid), p_str_eid), p_obj_equipo.f_strActualizar())
             If l_str_resultado <> "" Then Return l_str_resultado
             With p_obj_traza
                 .a_int_id_equipo = p_obj_equipo.a_int_id
@@ -102,7 +102,7 @@
                 If .a_dbl_horometro = 0 Then .a_dbl_horometro = p_obj_equipo.a_dbl_horometroActual
                 If .a_dat_fecha_ff.Year <= 1900 Then .a_dat_fecha_ff = Now
             End With
-            l_str_resultado = p_obj_traza.f_strInsertar(f_str_valor(p_str_uid), p_str_eid, Nothing)
+            l_str_resultado = p_obj_traza.f_strInsertar(f_str_valor(p_obj_uid), p_str_eid, Nothing)
             If l_str_resultado <> "" Then Return l_str_resultado
             Try
                 f_int_ejecutar("update equ_equipo set id_sucursal = @suc, id_tercero = @ter, id_estadoEquipo = @est, fechaModificacion = @ahora where id = @id",
