@@ -282,7 +282,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' Issue 46: las transiciones de estado de un subtipo (ventana Estados de la pestaña Subtipos) vuelven marcadas al
+        ''' Las transiciones de estado de un subtipo (ventana Estados de la pestaña Subtipos) vuelven marcadas al
         ''' reabrirla, y Actualizar otra vez las conserva (origen id_estadotipodocumento, destino id_estadotipodocumento_destino).
         ''' </summary>
         <Fact>

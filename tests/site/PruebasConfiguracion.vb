@@ -117,7 +117,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' Issue 46: la pestaña Sucursales, con un tercero agregado como empresa propia, lista sus dos sucursales con las casillas
+        ' La pestaña Sucursales, con un tercero agregado como empresa propia, lista sus dos sucursales con las casillas
         ' de alquiler, venta y soporte, y guarda las marcadas de cada una.
         <Fact>
         Public Sub Parametros_PestanaSucursales_GuardaLasMarcasDeDosSucursales()
@@ -157,7 +157,7 @@ Namespace sitio_pruebas.maestros
             Return l_obj_m.Success AndAlso Not l_obj_m.Groups(1).Value.Contains("display:none")
         End Function
 
-        ' Issue 35: cada validador de las pestañas de parámetros admite el valor que su campo significa (y se guarda) y marca uno
+        ' Cada validador de las pestañas de parámetros admite el valor que su campo significa (y se guarda) y marca uno
         ' errado; la pestaña Mobile guarda sin pedir sus formatos.
         <Fact>
         Public Sub Parametros_ValidadoresDeLasPestanas_AdmitenElValorDelCampoYMarcanElErrado()
@@ -202,7 +202,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' Issue 39: las listas de cada pestaña de los parámetros (Sí/No, decimales, vistas del contrato, formatos del móvil) guardan
+        ' Las listas de cada pestaña de los parámetros (Sí/No, decimales, vistas del contrato, formatos del móvil) guardan
         ' lo elegido, "1"/"0" en las de Sí/No, y la pestaña lo vuelve a mostrar. La de "otros" pide además sus campos obligatorios.
         <Fact>
         Public Sub Parametros_ListasDeLasPestanas_GuardanYVuelvenAMostrarLoElegido()

@@ -405,7 +405,7 @@ Namespace sitio_pruebas.documentos
         End Sub
 
         ''' <summary>
-        ''' Issue 60: el nombre de una estrategia de prioridad con apóstrofo va escapado en el arreglo estrategia del script de la
+        ''' El nombre de una estrategia de prioridad con apóstrofo va escapado en el arreglo estrategia del script de la
         ''' OT (sin escapar corta la cadena y el bloque de scripts de arranque no corre).
         ''' </summary>
         <Fact>
@@ -669,7 +669,7 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
-        ''' <summary>Una salida nueva desde otra salida (src) toma la sucursal de esa salida (issue 60).</summary>
+        ''' <summary>Una salida nueva desde otra salida (src) toma la sucursal de esa salida.</summary>
         <Fact>
         Public Sub Salida_NuevaDesdeOtraSalida_TomaLaSucursalDeLaSalida()
             Dim l_int_estado As Integer = f_int_estado(SALIDA, 1, True)
@@ -787,7 +787,7 @@ Namespace sitio_pruebas.documentos
                                             "@d", f_int_documento(l_int_subtipo), "@a", l_lst_catalogos(0), "@b", l_lst_catalogos(1)))
         End Sub
 
-        ' Issue 50: la actividad creada y renombrada en su página lleva su nombre y su tipo a cat_catalogo, que leen los ítems:
+        ' La actividad creada y renombrada en su página lleva su nombre y su tipo a cat_catalogo, que leen los ítems:
         ' la línea que agrega la búsqueda de actividades tiene el nombre nuevo y, de cantidad, la duración estimada.
         <Fact>
         Public Sub Items_ActividadCreadaEnSuPagina_LaLineaLlevaSuNombreYSuDuracion()

@@ -245,7 +245,7 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
-        ''' <summary>H5: un token que no es de ninguna sesión no abre sesión ni lleva al informe: responde equipo, OT y técnico (0).</summary>
+        ''' <summary>Un token que no es de ninguna sesión no abre sesión ni lleva al informe: responde equipo, OT y técnico (0).</summary>
         <Fact>
         Public Sub InformeHojaVida_TokenDesconocido_NoAbreSesion()
             Using l_obj As New ClienteSitio()
@@ -258,7 +258,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H3: en el calendario de disponibilidad, al elegir el equipo se listan sus eventos del día, y al eliminar uno
+        ''' En el calendario de disponibilidad, al elegir el equipo se listan sus eventos del día, y al eliminar uno
         ''' queda inactivo.
         ''' </summary>
         <Fact>
@@ -287,7 +287,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H3, issue 32: con el evento elegido, el historial de estados lista sus dos filas y el botón de una la quita (inactiva)
+        ''' Con el evento elegido, el historial de estados lista sus dos filas y el botón de una la quita (inactiva)
         ''' y la saca de la lista.
         ''' </summary>
         <Fact>
@@ -323,7 +323,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H3, regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
+        ''' Regla del cruce: un evento nuevo del equipo se cruza con otro que no es falla si empieza antes de que el otro
         ''' termine (o el otro no tiene fin); uno que empieza justo cuando el otro termina no se cruza.
         ''' </summary>
         <Fact>
@@ -343,7 +343,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H3 y H4: Guardar queda fuera de las filas que la pantalla oculta: la de taxonomía del evento (sin taxonomía, como en la
+        ''' Guardar queda fuera de las filas que la pantalla oculta: la de taxonomía del evento (sin taxonomía, como en la
         ''' semilla), donde Nuevo y Guardar crean el evento del equipo, y la del equipo padre de un equipo abierto cuyo modelo no es
         ''' del subtipo 11.
         ''' </summary>
@@ -372,7 +372,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H2: el registro de horómetros filtrado por familia lista el equipo de un modelo con horómetro, y al guardar la
+        ''' El registro de horómetros filtrado por familia lista el equipo de un modelo con horómetro, y al guardar la
         ''' lectura del día de hoy queda su traza y la lectura actual del equipo.
         ''' </summary>
         <Fact>
@@ -406,7 +406,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H2: con dos equipos de la familia, uno con la lectura de hoy mal escrita (dos separadores decimales) y otro bien, al
+        ''' Con dos equipos de la familia, uno con la lectura de hoy mal escrita (dos separadores decimales) y otro bien, al
         ''' guardar queda la lectura buena en su equipo; la otra no se guarda.
         ''' </summary>
         <Fact>
@@ -551,7 +551,7 @@ Namespace sitio_pruebas.alquiler
                 {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*\$lnk_inc_atributosModelo)&#39;").Groups(1).Value}, {"__EVENTARGUMENT", ""}}))
         End Function
 
-        ''' <summary>H: la pestaña Plan de mantenimiento del modelo abre con su buscador de tareas; las dos tareas marcadas quedan en el plan.</summary>
+        ''' <summary>La pestaña Plan de mantenimiento del modelo abre con su buscador de tareas; las dos tareas marcadas quedan en el plan.</summary>
         <Fact>
         Public Sub ModeloEquipo_PlanMantenimiento_AgregaLasTareasMarcadas()
             Dim l_int_modelo As Integer = f_int_insertar("cat_catalogo", "catalogo", "", "catalogo_codigo", f_str_unico("MOD"), "id_tipoCatalogo", 0, "precioVenta", 0, "id_impuesto", 0,
@@ -593,7 +593,7 @@ Namespace sitio_pruebas.alquiler
         End Function
 
         ''' <summary>
-        ''' H: en la pestaña de atributos del modelo, Configurar (que guarda antes el árbol marcado sin perder lo configurado) lista
+        ''' En la pestaña de atributos del modelo, Configurar (que guarda antes el árbol marcado sin perder lo configurado) lista
         ''' las variables con su mínimo y máximo; los escritos y el bloqueo del cierre de la OT quedan guardados al aceptar.
         ''' </summary>
         <Fact>
@@ -611,7 +611,7 @@ Namespace sitio_pruebas.alquiler
                                                        l_intV_ids(0), l_intV_ids(1))))
         End Sub
 
-        ''' <summary>H: los valores por defecto del modelo listan sus características; la opción elegida en la lista queda como su valor.</summary>
+        ''' <summary>Los valores por defecto del modelo listan sus características; la opción elegida en la lista queda como su valor.</summary>
         <Fact>
         Public Sub ModeloEquipo_ValoresPorDefecto_GuardaLaOpcionElegida()
             Dim l_intV_ids() As Integer = Nothing
@@ -626,7 +626,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H6: el editor del detalle de un tempario lista el ítem del tempario en su grilla; al escribir en su fila la cantidad
+        ''' El editor del detalle de un tempario lista el ítem del tempario en su grilla; al escribir en su fila la cantidad
         ''' estándar y el orden y aceptar, quedan guardados en cat_detalleTempario.
         ''' </summary>
         <Fact>
@@ -654,7 +654,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H6, quitar marcados: la fila de soporte (cargo) de una actividad del tempario, marcada y quitada, queda inactiva; la
+        ''' Quitar marcados: la fila de soporte (cargo) de una actividad del tempario, marcada y quitada, queda inactiva; la
         ''' actividad y el detalle de otro tempario cuyo id es el del soporte siguen activos.
         ''' </summary>
         <Fact>
@@ -692,7 +692,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H7: en contratos, con el contrato elegido, el botón de la barra que abre la ventana de renovar (fila de gui_funcionalidad
+        ''' En contratos, con el contrato elegido, el botón de la barra que abre la ventana de renovar (fila de gui_funcionalidad
         ''' del formulario cnt_contrato, 91_pestanas.sql) pide la fecha fin nueva; al aceptar queda en el contrato.
         ''' </summary>
         <Fact>
@@ -705,7 +705,7 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today.AddDays(40), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE id = @p0", l_int_contrato)).Date)
         End Sub
 
-        ''' <summary>H7, regla: la fecha fin nueva debe ser futura (y posterior al inicio); con una fecha pasada se avisa y el contrato no cambia.</summary>
+        ''' <summary>Regla: la fecha fin nueva debe ser futura (y posterior al inicio); con una fecha pasada se avisa y el contrato no cambia.</summary>
         <Fact>
         Public Sub Contrato_RenovarConFechaPasada_AvisaYNoCambia()
             Dim l_int_contrato As Integer = f_int_crearContrato()
@@ -716,7 +716,7 @@ Namespace sitio_pruebas.alquiler
             Assert.Equal(Today.AddDays(10), CDate(f_obj_escalar("SELECT fechaFin_ff FROM cnt_contrato WHERE id = @p0", l_int_contrato)).Date)
         End Sub
 
-        ''' <summary>H7: el botón Tiempo de respuesta de la barra del contrato abre su ventana, que guarda el tiempo límite del contrato.</summary>
+        ''' <summary>El botón Tiempo de respuesta de la barra del contrato abre su ventana, que guarda el tiempo límite del contrato.</summary>
         <Fact>
         Public Sub Contrato_TiempoDeRespuesta_GuardaElTiempoDelContrato()
             Dim l_int_contrato As Integer = f_int_crearContrato()
@@ -733,7 +733,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H7 (issue 45): el contrato se crea en su página, como lo hace el usuario: Nuevo, nombre, código, el cliente elegido en
+        ''' El contrato se crea en su página, como lo hace el usuario: Nuevo, nombre, código, el cliente elegido en
         ''' su búsqueda y las fechas; Guardar deja el contrato con esos datos.
         ''' </summary>
         <Fact>
@@ -783,7 +783,7 @@ Namespace sitio_pruebas.alquiler
         End Function
 
         ''' <summary>
-        ''' H1: en la hoja de vida del equipo (por id), la pestaña de movimientos con un rango de fechas lista los clientes y
+        ''' En la hoja de vida del equipo (por id), la pestaña de movimientos con un rango de fechas lista los clientes y
         ''' sucursales por los que pasó el equipo según su trazabilidad.
         ''' </summary>
         <Fact>
@@ -820,7 +820,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H2: en la hoja de vida del tercero (t=t), la pestaña de documentos con el tipo Salida y sin fechas lista las salidas
+        ''' En la hoja de vida del tercero (t=t), la pestaña de documentos con el tipo Salida y sin fechas lista las salidas
         ''' del cliente abiertas, con el enlace a su página.
         ''' </summary>
         <Fact>
@@ -966,7 +966,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H4: en equipos, con el equipo elegido, el enlace del estado (lkb_estadoEquipo, que se arma en la información del
+        ''' En equipos, con el equipo elegido, el enlace del estado (lkb_estadoEquipo, que se arma en la información del
         ''' equipo) abre la ventana de cambio de estado; al elegir otro estado y aceptar, el equipo queda en ese estado y su
         ''' traza registra el cambio.
         ''' </summary>
@@ -1000,7 +1000,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' H4: el botón Prestar de la barra del préstamo solicitado abre la ventana con cada herramienta y su horómetro; al
+        ''' El botón Prestar de la barra del préstamo solicitado abre la ventana con cada herramienta y su horómetro; al
         ''' elegir la sucursal del cliente, escribir la lectura y aceptar, el préstamo queda prestado y las herramientas en la
         ''' sucursal. En la pestaña Herramientas, la primera se elige y se devuelve a otra sucursal con su lectura y la fecha de
         ''' hoy (sin lectura avisa y no la devuelve): vuelve allí con esa lectura y el préstamo sigue prestado mientras la otra
@@ -1274,7 +1274,7 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
-        ''' <summary>Issue 58: quien no tiene el permiso de eliminar las líneas del gasto elige una en la pestaña Detalle y pulsa
+        ''' <summary>Quien no tiene el permiso de eliminar las líneas del gasto elige una en la pestaña Detalle y pulsa
         ''' Eliminar: la línea sigue activa.</summary>
         <Fact>
         Public Sub Gasto_PestanaDetalle_SinPermisoDeEliminar_NoEliminaLaLinea()

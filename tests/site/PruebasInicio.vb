@@ -82,7 +82,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' Issue 60: con recordatorios en uso, un bloque Recordatorios que la empresa actual no tiene (guardado con otra empresa)
+        ' Con recordatorios en uso, un bloque Recordatorios que la empresa actual no tiene (guardado con otra empresa)
         ' se muestra vacío; leía la fila 0 de una consulta sin filas y el inicio no abría.
         <Fact>
         Public Sub Inicio_BloqueRecordatoriosDeOtraEmpresa_SeMuestraSinError()

@@ -176,7 +176,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 50: en la ventana del equipo nuevo, con más terceros que el tope de la lista (20), el tercero se elige en la ventana
+        ' En la ventana del equipo nuevo, con más terceros que el tope de la lista (20), el tercero se elige en la ventana
         ' de búsqueda, que se oculta y deja su nombre en el cuadro, y el equipo se guarda con él. Mono junta los scripts de inicio en
         ' un bloque: s_maximizar() va con su punto y coma, o el script que le sigue lo llama como función y nada después corre
         ' (ValidatorOnSubmit: el clic en la fila no envía).
@@ -206,7 +206,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(l_str_costa & " 22", CStr(ClienteSitio.f_obj_escalar("select t.tercero from equ_equipo e inner join ter_tercero t on t.id = e.id_tercero where e.equipo_serial = @s", "@s", l_str_serial)))
         End Sub
 
-        ' Issue 35: la tasa del impuesto (rgvImpuesto, sobre el valor y no sobre el nombre) admite un porcentaje, que se guarda,
+        ' La tasa del impuesto (rgvImpuesto, sobre el valor y no sobre el nombre) admite un porcentaje, que se guarda,
         ' y marca uno mayor que 100.
         <Fact>
         Public Sub Impuesto_Tasa_AdmiteElPorcentajeYMarcaUnoMayorQue100()
@@ -225,7 +225,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 58: buscar impuestos por un rango de valor escrito con coma decimal (es-CO) encuentra el de 19,5.
+        ' Buscar impuestos por un rango de valor escrito con coma decimal (es-CO) encuentra el de 19,5.
         <Fact>
         Public Sub Impuesto_BuscarPorValorConComa_EncuentraElImpuesto()
             Const RUTA As String = "/forms/gen/gen_impuesto.aspx"
@@ -242,7 +242,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 58: la moneda abierta muestra su tasa de cambio con todos sus decimales y guardarla no la redondea.
+        ' La moneda abierta muestra su tasa de cambio con todos sus decimales y guardarla no la redondea.
         <Fact>
         Public Sub Moneda_GuardarAbierta_ConservaLosDecimalesDeLaTasa()
             Const RUTA As String = "/forms/gen/gen_moneda.aspx"
@@ -258,7 +258,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(3912.4567, CDbl(ClienteSitio.f_obj_escalar("select cambio from gen_moneda where moneda = @m", "@m", l_str_moneda)))
         End Sub
 
-        ' Issue 35: el correo del usuario (rev_email) admite una dirección, y el usuario (sin acceso: el activo pide la licencia)
+        ' El correo del usuario (rev_email) admite una dirección, y el usuario (sin acceso: el activo pide la licencia)
         ' se guarda; marca un correo sin dominio.
         <Fact>
         Public Sub Usuario_Correo_AdmiteLaDireccionYMarcaUnaSinDominio()
@@ -277,7 +277,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 53: un tempario con Proyectar No se guarda sin periodos y sin "Campos obligatorios.": rfv_periodoDias y
+        ' Un tempario con Proyectar No se guarda sin periodos y sin "Campos obligatorios.": rfv_periodoDias y
         ' rfv_periodoHoras piden solo con Sí, también cuando se cambia en el navegador.
         <Fact>
         Public Sub Tempario_ProyectarNo_SeGuardaSinPeriodos()
@@ -527,7 +527,7 @@ Namespace sitio_pruebas.maestros
         ' C1: en las páginas de tabla cuyos formularios leen el estado con otros nombres (o números) que los que pone la página,
         ' "nuevo" y "duplicar" de la barra, con guardar, crean cada uno su registro. gas_gasto pide un tipo de gasto;
         ' gen_envioCorreo, el caso de la regla (4: cambio de estado del documento), que guarda al frente del código.
-        ' Issue 39: la tarifa, el flujo de documentos y el campo de reporte guardan las opciones de las listas que lee su código
+        ' La tarifa, el flujo de documentos y el campo de reporte guardan las opciones de las listas que lee su código
         ' (estrategia, réplica de ítems, Sí/No; p_str_condicion), y el duplicado las vuelve a cargar y guardar.
         <Theory>
         <InlineData("/forms/gas/gas_gasto.aspx", "gasto", "")>
@@ -610,7 +610,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 58: buscar zonas por nombre y nivel resalta en el árbol la zona de ese nivel y no la de otro nivel.
+        ' Buscar zonas por nombre y nivel resalta en el árbol la zona de ese nivel y no la de otro nivel.
         <Fact>
         Public Sub Zona_BuscarPorNombreYNivel_ResaltaLaZonaEnElArbol()
             Const RUTA As String = "/forms/gen/gen_zona.aspx", FORM As String = "ctl00$cph_general$gen_zona$"
@@ -685,7 +685,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 60: en una lista de precios nueva, la ayuda de campos marcada y desmarcada deja el filtro de teclas numéricas del
+        ' En una lista de precios nueva, la ayuda de campos marcada y desmarcada deja el filtro de teclas numéricas del
         ' descuento (lo cambiaba por el que solo oculta la ayuda, y un descuento con letras rompía el guardar).
         <Fact>
         Public Sub ListaPrecio_AyudaDeCampos_ConservaElFiltroNumericoDelDescuento()
@@ -703,7 +703,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 60: la familia abierta para editar ofrece como padre otras familias raíz pero no a sus descendientes (hija y nieta),
+        ' La familia abierta para editar ofrece como padre otras familias raíz pero no a sus descendientes (hija y nieta),
         ' tampoco en la grilla de la lupa: elegir una cerraba un ciclo y la recursión de hijas no terminaba.
         <Fact>
         Public Sub Familia_Editar_NoOfreceSusDescendientesComoPadre()
@@ -778,7 +778,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 39: la ventana nueva del tercero (formsN) guarda si es empresa propia con el valor Sí/No que lee su código.
+        ' La ventana nueva del tercero (formsN) guarda si es empresa propia con el valor Sí/No que lee su código.
         <Fact>
         Public Sub VentanaTercero_EmpresaPropia_GuardaLaEleccion()
             Const RUTA As String = "/forms/general/formNuevo.aspx?nc=ter_tercero"
@@ -794,7 +794,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from ter_tercero where esEmpresaPropia = 1 and tercero = @t", "@t", l_str_nombre)))
         End Sub
 
-        ' Issue 53: el "+" de la ventana de búsqueda del cliente de la OT abre el tercero nuevo con nx; al guardarlo la ventana da el
+        ' El "+" de la ventana de búsqueda del cliente de la OT abre el tercero nuevo con nx; al guardarlo la ventana da el
         ' id a capturarNuevoID de la OT (la define un script que la OT carga) y cierra; la llamada que nombra envía lnk_nuevoDrp
         ' con el id en hdd_id y la búsqueda lo elige. Mono junta los bloques de script: cada uno termina en ';'.
         <Fact>
@@ -844,7 +844,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 60: una dirección con "|" llega entera al contacto, y el teléfono es el del tercero (no un trozo de la dirección).
+        ' Una dirección con "|" llega entera al contacto, y el teléfono es el del tercero (no un trozo de la dirección).
         <Fact>
         Public Sub Tercero_ActualizarContactos_DireccionConBarraYTelefono_LlevaAmbos()
             Dim l_str_nombre As String = FormularioSitio.f_str_unico("Tercero ")

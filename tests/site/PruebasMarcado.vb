@@ -8,7 +8,7 @@ Imports tests.sitio_pruebas.documentos
 Namespace sitio_pruebas.marcado
 
     ''' <summary>
-    ''' Atributos e ítems del marcado que el código de las pantallas lee (issue 16): asociar un documento a su padre,
+    ''' Atributos e ítems del marcado que el código de las pantallas lee: asociar un documento a su padre,
     ''' enviar correo a usuarios elegidos; los scripts que las páginas registran.
     ''' </summary>
     Public Class PruebasMarcado
@@ -226,7 +226,7 @@ Namespace sitio_pruebas.marcado
         End Sub
 
         ''' <summary>
-        ''' Scripts que las páginas registran (issue 16): cada página sirve, en los scripts que incluye, las funciones que su
+        ''' Scripts que las páginas registran: cada página sirve, en los scripts que incluye, las funciones que su
         ''' código y su marcado llaman (sin ellas el bloque de scripts de inicio de Mono se corta y los botones no envían).
         ''' </summary>
         <Theory>

@@ -101,7 +101,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 60: la pestaña Categorías de un reporte con todas sus categorías desmarcadas y Aceptar inactiva las asignaciones del
+        ' La pestaña Categorías de un reporte con todas sus categorías desmarcadas y Aceptar inactiva las asignaciones del
         ' reporte (quedaban todas activas).
         <Fact>
         Public Sub PestanaCategorias_NingunaMarcada_InactivaLasDelReporte()
@@ -148,7 +148,7 @@ Namespace sitio_pruebas.maestros
             Next
         End Sub
 
-        ' Issue 38: las pestañas Equipos, Resumen y Contactos internos del tercero listan sus dos equipos (columnas de la grilla de
+        ' Las pestañas Equipos, Resumen y Contactos internos del tercero listan sus dos equipos (columnas de la grilla de
         ' equipos), cuentan sus dos sucursales y listan sus dos contactos usuarios; elegido uno, su árbol marca ya su sucursal.
         <Fact>
         Public Sub Tercero_EquiposResumenYContactosInternos_MuestranSusDosFilas()
@@ -198,7 +198,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(CStr(l_int_suc), CStr(f_obj_sql("select group_concat(id_sucursal) from ter_contacto_sucursal where id_contacto = @c and active = 1", "@c", CStr(l_int_con))))
         End Sub
 
-        ' Issue 38: las pestañas Contactos internos y Sucursales de la sucursal listan sus dos contactos usuarios y sus dos
+        ' Las pestañas Contactos internos y Sucursales de la sucursal listan sus dos contactos usuarios y sus dos
         ' sucursales hijas; eliminar una hija (confirmado) desactiva solo esa.
         <Fact>
         Public Sub Sucursal_ContactosInternosYSucursales_MuestranSusDosFilasYEliminanSoloLaElegida()
@@ -229,7 +229,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(l_int_hija, CInt(f_obj_sql("select id from ter_sucursal where id_sucursal = @s and active = 0", "@s", CStr(l_int_suc))))
         End Sub
 
-        ' Issue 38: la pestaña Categorías del reporte marca las dos categorías asignadas y da su ruta.
+        ' La pestaña Categorías del reporte marca las dos categorías asignadas y da su ruta.
         <Fact>
         Public Sub Reporte_Categorias_MarcaLasDosCategoriasDelReporte()
             Dim l_int_rep As Integer = f_int_crearFila("rep_reporte", "reporte", FormularioSitio.f_str_unico("Reporte "))
@@ -248,7 +248,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 38: la pestaña Descuentos del cargo lista cada subtipo de catálogo con los descuentos mínimo y máximo del cargo.
+        ' La pestaña Descuentos del cargo lista cada subtipo de catálogo con los descuentos mínimo y máximo del cargo.
         <Fact>
         Public Sub Cargo_Descuentos_MuestraLosSubtiposConSusDescuentos()
             Dim l_int_cargo As Integer = f_int_crearFila("seg_cargo", "cargo", FormularioSitio.f_str_unico("Cargo "))
@@ -267,7 +267,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 38: en la pestaña Actividades del tipo de servicio, elegido el tercero, la grilla marca las dos actividades que
+        ' En la pestaña Actividades del tipo de servicio, elegido el tercero, la grilla marca las dos actividades que
         ' tiene configuradas.
         <Fact>
         Public Sub TipoServicio_Actividades_MarcaLasDosActividadesDelTercero()
@@ -291,7 +291,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 47: con más terceros que los que caben en la lista, el texto digitado en la búsqueda del tercero abre la ventana
+        ' Con más terceros que los que caben en la lista, el texto digitado en la búsqueda del tercero abre la ventana
         ' con ese texto en su primer filtro y solo los terceros que lo contienen.
         <Fact>
         Public Sub TipoServicio_Actividades_BuscarTerceroConTextoFiltraLaVentana()
@@ -317,7 +317,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 38: en el árbol de familias, elegida una familia, la pestaña Fallas lista sus dos fallas y la pestaña Resumen
+        ' En el árbol de familias, elegida una familia, la pestaña Fallas lista sus dos fallas y la pestaña Resumen
         ' cuenta sus dos actividades.
         <Fact>
         Public Sub Familia_FallasYResumen_MuestranLosDeLaFamiliaElegida()
@@ -605,7 +605,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 32: en un repuesto, el botón de la fila de Tarifas quita esa tarifa (queda inactiva y sale de la lista), y el de
+        ' En un repuesto, el botón de la fila de Tarifas quita esa tarifa (queda inactiva y sale de la lista), y el de
         ' Inventario, solo en la bodega que usa localizaciones, abre sus localizaciones ("bodega|id"), que se guardan cuando
         ' suman la existencia de la bodega.
         <Fact>
@@ -655,7 +655,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 38: la pestaña Reemplazos del repuesto lista sus dos reemplazos (el más reciente primero); elegida esa fila,
+        ' La pestaña Reemplazos del repuesto lista sus dos reemplazos (el más reciente primero); elegida esa fila,
         ' Eliminar la quita de la lista.
         <Fact>
         Public Sub Repuesto_Reemplazos_ListaLosDosYEliminarQuitaElElegido()
@@ -708,7 +708,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 38: en un modelo de equipo, la pestaña Archivos lista los dos archivos de su carpeta (Eliminar quita uno) y la pestaña Posiciones sus dos
+        ' En un modelo de equipo, la pestaña Archivos lista los dos archivos de su carpeta (Eliminar quita uno) y la pestaña Posiciones sus dos
         ' componentes (cat_posicion), y Actualizar guarda el nombre escrito en la posición de la fila.
         <Fact>
         Public Sub Modelo_ArchivosYPosiciones_ListanLosDosYGuardanLaPosicion()
@@ -748,7 +748,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("Lado izquierdo", CStr(f_obj_sql("select posicion from cat_posicion where `id_catalogo.equipo_componente` = @c", "@c", CStr(l_intV(1)))))
         End Sub
 
-        ' Issue 38: la pestaña Modelos del atributo, elegida la familia, marca sus dos modelos con su orden; Guardar deja el orden escrito.
+        ' La pestaña Modelos del atributo, elegida la familia, marca sus dos modelos con su orden; Guardar deja el orden escrito.
         <Fact>
         Public Sub Atributo_Modelos_MarcaLosDosDeLaFamiliaYGuardaElOrden()
             Dim l_str As String = FormularioSitio.f_str_unico("A")
@@ -782,8 +782,8 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("1,7", CStr(f_obj_sql("select group_concat(orden order by `id_catalogo.equipo`) from `cat_catalogo.equipo_atributo` where active = 1 and id_atributo = @a", "@a", CStr(l_int_atributo))))
         End Sub
 
-        ' Issue 38: la pestaña Elementos del catálogo del parámetro de licencia lista sus dos elementos (lic_catalogo_parametro).
-        ' Issue 47: un tercero elegido en su búsqueda se suma a los dos (no los reemplaza), en columnas de catálogo legibles.
+        ' La pestaña Elementos del catálogo del parámetro de licencia lista sus dos elementos (lic_catalogo_parametro).
+        ' Un tercero elegido en su búsqueda se suma a los dos (no los reemplaza), en columnas de catálogo legibles.
         <Fact>
         Public Sub ParametroLicencia_ElementosDelCatalogo_ListaLosDosYSumaElTercero()
             Dim l_str As String = FormularioSitio.f_str_unico("P")
@@ -803,7 +803,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 50: en Elementos del catálogo, un texto escrito y el botón buscar abren la ventana con el texto en su filtro y solo
+        ' En Elementos del catálogo, un texto escrito y el botón buscar abren la ventana con el texto en su filtro y solo
         ' lo que coincide; un texto con el carácter de búsquedas múltiples (';' de la semilla, el que guarda la pantalla de
         ' parámetros) elige sus dos valores.
         <Fact>
@@ -831,7 +831,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' Issue 32: en los contactos de una sucursal, Editar de una fila deja el botón editar abriendo ese contacto, y la
+        ' En los contactos de una sucursal, Editar de una fila deja el botón editar abriendo ese contacto, y la
         ' actualización masiva lleva a los contactos marcados (no a sus vínculos) el teléfono de la sucursal.
         <Fact>
         Public Sub Sucursal_Contactos_EditarYActualizarLlevanAlContactoDeLaFila()
@@ -864,7 +864,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("111", CStr(f_obj_sql("select telefono from ter_contacto where id = @id", "@id", CStr(l_intV.First(Function(i) i <> l_int_fila2)))))
         End Sub
 
-        ' Issue 32: Editar de una variable del equipo abre la ventana de edición con los registros de esa variable.
+        ' Editar de una variable del equipo abre la ventana de edición con los registros de esa variable.
         <Fact>
         Public Sub Equipo_Variables_EditarAbreLosValoresDeLaVariable()
             Dim l_str As String = FormularioSitio.f_str_unico("V")
@@ -911,7 +911,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(1, CInt(f_obj_sql("select count(*) from equ_equipoAtributo where id_atributo = @a and fecha_ff = date(now() - interval 1 day)", "@a", l_str_a)))
         End Sub
 
-        ' Issue 32: el botón de la fila quita el vínculo tercero-lista de precios, desde la lista (pestaña Terceros) y desde
+        ' El botón de la fila quita el vínculo tercero-lista de precios, desde la lista (pestaña Terceros) y desde
         ' el tercero (pestaña Listas); los demás vínculos siguen activos.
         <Fact>
         Public Sub TerceroListaPrecio_EliminarDeLaFila_DesactivaSoloEseVinculo()

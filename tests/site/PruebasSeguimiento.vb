@@ -249,7 +249,7 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>Issue 60: en la ventana Responder, Pendiente No (tras Sí) sobre un hilo con el recordatorio sin finalizar de otro
+        ''' <summary>En la ventana Responder, Pendiente No (tras Sí) sobre un hilo con el recordatorio sin finalizar de otro
         ''' usuario muestra la casilla Finalizar; guardar la respuesta pone al día la fecha de orden del hilo y no la de una respuesta
         ''' borrada.</summary>
         <Fact>
@@ -358,7 +358,7 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>Issue 38: cada página de documentos muestra sus pestañas con las dos filas del documento: dos comentarios, dos documentos
+        ''' <summary>Cada página de documentos muestra sus pestañas con las dos filas del documento: dos comentarios, dos documentos
         ''' hijos, los dos en el resumen, dos tareas y (salvo el alquiler, que no la abre) los dos atributos de su subtipo con su valor.</summary>
         <Fact>
         Public Sub PestanasDeLosDocumentos_MuestranLasDosFilasDeCadaUna()
@@ -402,7 +402,7 @@ Namespace sitio_pruebas.seguimiento
             Next
         End Sub
 
-        ''' <summary>Issue 46: la pestaña Subdocumentos de una solicitud lista sus dos OT con su número, código y fecha, no el número del
+        ''' <summary>La pestaña Subdocumentos de una solicitud lista sus dos OT con su número, código y fecha, no el número del
         ''' contrato de la OT ni el código y la fecha de la solicitud.</summary>
         <Fact>
         Public Sub PestanaSubdocumentos_SolicitudConDosOTs_ListaSuNumeroCodigoYFecha()
@@ -420,7 +420,7 @@ Namespace sitio_pruebas.seguimiento
                 Next
             End Using
         End Sub
-        ''' <summary>Issue 38: la pestaña Trabajos de una OT y la de su solicitud listan los dos reportes técnicos de la OT.</summary>
+        ''' <summary>La pestaña Trabajos de una OT y la de su solicitud listan los dos reportes técnicos de la OT.</summary>
         <Fact>
         Public Sub PestanasTrabajos_OTYSuSolicitud_ListanLosDosReportes()
             Dim l_int_solicitud As Integer = f_int_documento(1)
@@ -444,7 +444,7 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ''' <summary>Issue 38: la pestaña Condiciones de una cotización muestra sus dos condiciones guardadas: la opción elegida y el texto libre.</summary>
+        ''' <summary>La pestaña Condiciones de una cotización muestra sus dos condiciones guardadas: la opción elegida y el texto libre.</summary>
         <Fact>
         Public Sub PestanaCondiciones_MuestraLasDosCondicionesDeLaCotizacion()
             Dim l_int_cotizacion As Integer = f_int_documento(4)
@@ -462,7 +462,7 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ''' <summary>Issue 38: la pestaña Detalle del documento de gasto lista sus dos líneas de gasto.</summary>
+        ''' <summary>La pestaña Detalle del documento de gasto lista sus dos líneas de gasto.</summary>
         <Fact>
         Public Sub PestanaDetalleGasto_ListaLasDosLineasDelDocumento()
             Dim l_int_gasto As Integer = f_int_documento(11)
@@ -479,7 +479,7 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ''' <summary>Issue 38: la página de tipos de documento muestra en sus pestañas Estados, Motivos y Prioridades los dos de cada uno del tipo
+        ''' <summary>La página de tipos de documento muestra en sus pestañas Estados, Motivos y Prioridades los dos de cada uno del tipo
         ''' (no el motivo ni la prioridad eliminados); la de encuestas, en Preguntas, las dos preguntas de la encuesta.</summary>
         <Fact>
         Public Sub PestanasTipoDocumentoYEncuesta_MuestranSusDosFilas()
@@ -541,7 +541,7 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>Issue 32: en la pestaña Comentarios de la OT, el historial de un comentario lista sus dos respuestas no relevantes
+        ''' <summary>En la pestaña Comentarios de la OT, el historial de un comentario lista sus dos respuestas no relevantes
         ''' (una cerrada sin recordatorio, otra abierta); el botón relevante de una la saca del hilo (queda sin padre) y del historial.</summary>
         <Fact>
         Public Sub PestanaComentarios_HistorialRelevante_SacaLaRespuestaDelHilo()
@@ -574,7 +574,7 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>Issue 32: con recordatorios (documentos/doc_usar_recordatorios 1), en la ventana Nuevo de la pestaña de comentarios
+        ''' <summary>Con recordatorios (documentos/doc_usar_recordatorios 1), en la ventana Nuevo de la pestaña de comentarios
         ''' se eligen dos usuarios a recordar y se quita uno con el botón de su fila: el comentario se guarda para el que queda.</summary>
         <Fact>
         Public Sub VentanaNuevoComentario_ConRecordatorios_QuitarUnUsuarioNoLoRecuerda()
@@ -641,7 +641,7 @@ Namespace sitio_pruebas.seguimiento
             End Try
         End Sub
 
-        ''' <summary>Issue 46: la ventana de tarea nueva filtra el porcentaje de avance (un entero que el guardar convierte) a
+        ''' <summary>La ventana de tarea nueva filtra el porcentaje de avance (un entero que el guardar convierte) a
         ''' cifras, y guarda la tarea con el avance escrito.</summary>
         <Fact>
         Public Sub VentanaTarea_PorcentajeAvanceSoloAdmiteCifrasYGuarda()

@@ -65,7 +65,7 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ' Issue 62: el botón Imprimir del reporte técnico abre la impresión de su tabla, y una fecha con barras en la consulta
+        ' El botón Imprimir del reporte técnico abre la impresión de su tabla, y una fecha con barras en la consulta
         ' no cambia el nombre de la tabla (impresión y ayuda siguen con ort_reporteTecnico).
         <Fact>
         Public Sub ReporteTecnico_ConFechaEnLaConsulta_ImprimeYAyudaConSuTabla()
@@ -406,7 +406,7 @@ Namespace sitio_pruebas.seguimiento
                                        "@c", l_int_contrato, "@e", l_int_equipo, "@t", l_int_tempario)) > 0)
         End Sub
 
-        ' Issue 46: la búsqueda de equipos del plan de visitas pagina de a 10 (el tamaño de su lista): 12 equipos dejan 2 en la página 2.
+        ' La búsqueda de equipos del plan de visitas pagina de a 10 (el tamaño de su lista): 12 equipos dejan 2 en la página 2.
         <Fact>
         Public Sub PlanDeVisitasDelContrato_BusquedaDeEquiposPaginaDeADiez()
             s_configSiFalta("con", "Contratos", "True")
