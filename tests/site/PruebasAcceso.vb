@@ -153,12 +153,12 @@ Namespace sitio_pruebas.acceso
     End Module
 
     ''' <summary>
-    ''' Acceso y sesión (trabajos A1–A14) contra el sitio en marcha: recordar la clave, ingresos desde otras aplicaciones
+    ''' Acceso y sesión contra el sitio en marcha: recordar la clave, ingresos desde otras aplicaciones
     ''' (que siguen bajo la verificación de licencia), cambio de clave, preferencias y registro de errores del cliente.
     ''' </summary>
     Public Class PruebasAcceso
 
-        ' A1: la instalación de una sola empresa la nombra en el ingreso; un usuario deshabilitado no entra.
+        ' La instalación de una sola empresa la nombra en el ingreso; un usuario deshabilitado no entra.
         <Fact>
         Public Sub Ingreso_UsuarioDeshabilitado_MuestraElMensajeYLaEmpresa()
             Dim l_str_usuario As String = f_str_nombre("ai")
@@ -174,7 +174,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A2: el método de página de crossLogin manda una clave nueva de 7 letras al correo del usuario, guarda su hash y
+        ' El método de página de crossLogin manda una clave nueva de 7 letras al correo del usuario, guarda su hash y
         ' obliga a cambiarla.
         <Fact>
         Public Sub RecordarClave_EnviaLaClaveNuevaYObligaACambiarla()
@@ -206,7 +206,7 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
-        ' A2 (login.aspx): el mismo envío desde el ingreso, con el asunto y el remitente de la instalación.
+        ' En login.aspx, el mismo envío desde el ingreso, con el asunto y el remitente de la instalación.
         <Fact>
         Public Sub RecordarClaveDesdeElIngreso_EnviaElCorreoConSuAsunto()
             Dim l_str_usuario As String = f_str_nombre("al")
@@ -237,7 +237,7 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
-        ' A2 (login.aspx): usuario y correo que no corresponden: no se envía nada y la clave sigue igual.
+        ' En login.aspx, usuario y correo que no corresponden: no se envía nada y la clave sigue igual.
         <Fact>
         Public Sub RecordarClave_CorreoQueNoEsDelUsuario_NoCambiaLaClave()
             Dim l_str_usuario As String = f_str_nombre("an")
@@ -253,7 +253,7 @@ Namespace sitio_pruebas.acceso
             Assert.False(CBool(f_obj_valor("select cambiarClave from seg_usuario where id = @id", "@id", l_int_id)))
         End Sub
 
-        ' A3: LoginToken descifra usuario y clave con la llave de la licencia y los valida; la clave equivocada cuenta un
+        ' LoginToken descifra usuario y clave con la llave de la licencia y los valida; la clave equivocada cuenta un
         ' intento fallido y la correcta tampoco abre sesión mientras la licencia no sea válida.
         <Fact>
         Public Sub IngresoConToken_ValidaElUsuarioYSigueBajoLaLicencia()
@@ -273,7 +273,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A3: sin el parámetro aut la página responde sin error; la clave que lleva un numeral llega entera a la
+        ' Sin el parámetro aut la página responde sin error; la clave que lleva un numeral llega entera a la
         ' validación: no cuenta un intento fallido.
         <Fact>
         Public Sub IngresoConToken_ClaveConNumeral_NoCuentaIntentoFallido()
@@ -291,7 +291,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A4: la entrada por la cabecera SCGID busca el código del usuario: sin usuario o con el código repetido lo dice;
+        ' La entrada por la cabecera SCGID busca el código del usuario: sin usuario o con el código repetido lo dice;
         ' con un código único valida el usuario, que sigue sin sesión mientras la licencia no sea válida.
         <Fact>
         Public Sub IngresoPorCabecera_BuscaElCodigoDelUsuario()
@@ -313,7 +313,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A5: la página de aterrizaje escribe la versión del programa y la de la base de datos en el pie.
+        ' La página de aterrizaje escribe la versión del programa y la de la base de datos en el pie.
         <Fact>
         Public Sub AterrizajeSIE_MuestraLasVersiones()
             Dim l_str_versionBD As String = CStr(f_obj_valor("select valor from gen_config where config = 'versionbd' and modulo = 'general' and eid = '01' and active = 1 order by id limit 1"))
@@ -325,7 +325,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A6: el ingreso dentro del marco valida al usuario; con la licencia rechazada muestra el mensaje y no envía al
+        ' El ingreso dentro del marco valida al usuario; con la licencia rechazada muestra el mensaje y no envía al
         ' sitio que lo llamó (callback) ni da ticket.
         <Fact>
         Public Sub IngresoEnMarco_ConLicenciaRechazada_NoVuelveAlLlamador()
@@ -349,7 +349,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A7: sin sesión, la sonda manda a la página padre a la dirección dada.
+        ' Sin sesión, la sonda manda a la página padre a la dirección dada.
         <Fact>
         Public Sub SondaDeSesion_SinSesion_MandaALaDireccionDada()
             Using l_obj As New ClienteSitio()
@@ -360,7 +360,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A8: la verificación JSON del sitio satélite pide aut y s; con un aut que no se puede descifrar no autentica.
+        ' La verificación JSON del sitio satélite pide aut y s; con un aut que no se puede descifrar no autentica.
         <Fact>
         Public Sub IngresoJSON_ContestaSiEstaAutenticado()
             Using l_obj As New ClienteSitio()
@@ -375,7 +375,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A9: el sitio de reportes no recibe token mientras la licencia no sea válida, ni para el usuario 1.
+        ' El sitio de reportes no recibe token mientras la licencia no sea válida, ni para el usuario 1.
         <Fact>
         Public Sub TokenDeReportes_ConLicenciaRechazada_NoDaToken()
             Using l_obj As New ClienteSitio()
@@ -390,7 +390,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A11: mi cuenta: con la clave anterior correcta guarda el hash de la nueva y quita la obligación de cambiarla.
+        ' Mi cuenta: con la clave anterior correcta guarda el hash de la nueva y quita la obligación de cambiarla.
         <Fact>
         Public Sub CambiarClave_GuardaLaNueva()
             Dim l_str_usuario As String = f_str_nombre("ak")
@@ -411,7 +411,7 @@ Namespace sitio_pruebas.acceso
             Assert.False(CBool(f_obj_valor("select cambiarClave from seg_usuario where id = @id", "@id", l_int_id)))
         End Sub
 
-        ' A11: la página avisa las reglas de la clave que la pestaña de seguridad de los parámetros guarda (exigeMayusculas).
+        ' La página avisa las reglas de la clave que la pestaña de seguridad de los parámetros guarda (exigeMayusculas).
         <Fact>
         Public Sub CambiarClave_AvisaLasReglasDeLosParametros()
             s_ejecutar("update gen_config set valor = '1' where eid = '01' and modulo = 'seguridad' and config = 'exigeMayusculas'")
@@ -426,7 +426,7 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
-        ' A11: con la clave anterior equivocada no cambia nada.
+        ' Con la clave anterior equivocada no cambia nada.
         <Fact>
         Public Sub CambiarClave_ConLaAnteriorEquivocada_NoLaCambia()
             Dim l_str_usuario As String = f_str_nombre("ak")
@@ -444,7 +444,7 @@ Namespace sitio_pruebas.acceso
             Assert.Equal(f_str_hash("Clave.17"), CStr(f_obj_valor("select clave from seg_usuario where id = @id", "@id", l_int_id)))
         End Sub
 
-        ' A12: con una empresa hija, la cabecera ofrece las empresas del usuario y elegir otra la vuelve la empresa de la
+        ' Con una empresa hija, la cabecera ofrece las empresas del usuario y elegir otra la vuelve la empresa de la
         ' sesión (la lista queda en la elegida al recargar); las páginas que leen parámetros abren con los de la empresa padre.
         <Fact>
         Public Sub CambiarEmpresa_DesdeLaCabecera()
@@ -480,7 +480,7 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
-        ' A13: la disposición de pantalla alterna entre 0 y 1 en las preferencias del usuario.
+        ' La disposición de pantalla alterna entre 0 y 1 en las preferencias del usuario.
         <Fact>
         Public Sub Preferencia_DisposicionDePantalla_Alterna()
             Dim l_str_usuario As String = f_str_nombre("ap")
@@ -497,7 +497,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A13: el filtro y el orden de una grilla se guardan en la preferencia de la página; la segunda vez cuenta el uso.
+        ' El filtro y el orden de una grilla se guardan en la preferencia de la página; la segunda vez cuenta el uso.
         <Fact>
         Public Sub Preferencia_FiltroDeGrilla_SeGuardaYCuentaLosUsos()
             Dim l_str_usuario As String = f_str_nombre("ap")
@@ -516,7 +516,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' A13: "eliminar preferencias" de mi cuenta pide confirmación y, al aceptar, vacía las preferencias del usuario (recientes del menú).
+        ' "eliminar preferencias" de mi cuenta pide confirmación y, al aceptar, vacía las preferencias del usuario (recientes del menú).
         <Fact>
         Public Sub EliminarPreferencias_ConConfirmacion_LasVacia()
             Dim l_str_usuario As String = f_str_nombre("ae")
@@ -542,7 +542,7 @@ Namespace sitio_pruebas.acceso
             ' (las de enu_preferencias no se vacían aquí: la enumeración de samm_logica empieza en 1 y el recorrido en 0; ver el informe)
         End Sub
 
-        ' A14: el error que informa el navegador queda en el registro del día (plantillas/logs/<aaaaMMdd>.txt).
+        ' El error que informa el navegador queda en el registro del día (plantillas/logs/<aaaaMMdd>.txt).
         <Fact>
         Public Sub ErrorDelCliente_QuedaEnElRegistro()
             Dim l_str_mensaje As String = f_str_nombre("errorCliente")

@@ -75,7 +75,7 @@ Namespace sitio_pruebas.alquiler
     Public Class PruebasAlquiler
 
         ''' <summary>
-        ''' G6: en las tarifas del alquiler se elige para la línea del equipo el tipo Hora y la tarifa del documento con 5 horas
+        ''' En las tarifas del alquiler se elige para la línea del equipo el tipo Hora y la tarifa del documento con 5 horas
         ''' incluidas, y al aceptar queda la fila de alq_tarifa ligada a la línea y al ítem del documento.
         ''' </summary>
         <Fact>
@@ -90,7 +90,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G6, regla: las horas incluidas solo se guardan para tarifa por hora de periodo 1 sobre equipo con horómetro; con una
+        ''' Regla: las horas incluidas solo se guardan para tarifa por hora de periodo 1 sobre equipo con horómetro; con una
         ''' tarifa de otro periodo quedan en 0 aunque se escriban.
         ''' </summary>
         <Fact>
@@ -103,7 +103,7 @@ Namespace sitio_pruebas.alquiler
                                                   l_obj_alq.a_int_detalle, l_obj_alq.a_int_itemTarifa)))
         End Sub
 
-        ''' <summary>G6, error: una tarifa elegida sin tipo de tarifa no se agrega: la página lo avisa y nada se guarda.</summary>
+        ''' <summary>Error: una tarifa elegida sin tipo de tarifa no se agrega: la página lo avisa y nada se guarda.</summary>
         <Fact>
         Public Sub Tarifas_SinTipoDeTarifa_AvisaYNoGuarda()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
@@ -115,7 +115,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G6, a todas las líneas: la ventana de bti_agregartodos aceptada sin tarifa avisa y no agrega nada; con una tarifa
+        ''' A todas las líneas: la ventana de bti_agregartodos aceptada sin tarifa avisa y no agrega nada; con una tarifa
         ''' general que aún no es ítem del alquiler y el tipo Produccion la agrega a las dos líneas y, al aceptar la página,
         ''' queda como un ítem nuevo del alquiler, con una alq_tarifa de cada línea ligada a él.
         ''' </summary>
@@ -157,7 +157,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G6, quitar: con dos tarifas nuevas en la línea que aún no son ítems del alquiler, quitar la segunda deja la primera.
+        ''' Quitar: con dos tarifas nuevas en la línea que aún no son ítems del alquiler, quitar la segunda deja la primera.
         ''' </summary>
         <Fact>
         Public Sub Tarifas_QuitarLaSegundaTarifaNueva_DejaLaPrimera()
@@ -187,7 +187,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G6: las tarifas del alquiler nombran cada línea de equipo por su equipo aunque la reserva guarde en ella el modelo, y
+        ''' Las tarifas del alquiler nombran cada línea de equipo por su equipo aunque la reserva guarde en ella el modelo, y
         ''' la línea sigue ofreciendo la tarifa ligada al modelo.
         ''' </summary>
         <Fact>
@@ -316,7 +316,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G10: en afiliar se elige la sucursal donde está el equipo (opción de afiliación COT), se marca el equipo y se
+        ''' En afiliar se elige la sucursal donde está el equipo (opción de afiliación COT), se marca el equipo y se
         ''' guarda: queda su línea en equ_detalleAlquiler del alquiler, despachada, con la traza de subida al alquiler.
         ''' </summary>
         <Fact>
@@ -388,7 +388,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G9: la búsqueda de la liquidación masiva (corte hoy, mes anticipado) lista el alquiler con equipo despachado y sin
+        ''' La búsqueda de la liquidación masiva (corte hoy, mes anticipado) lista el alquiler con equipo despachado y sin
         ''' facturar, con su enlace a la liquidación; uno sin líneas no sale.
         ''' </summary>
         <Fact>
@@ -411,7 +411,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G9: en la liquidación masiva, Liquidar en la pestaña de confirmación (habilitada desde el inicio) antes de buscar
+        ''' En la liquidación masiva, Liquidar en la pestaña de confirmación (habilitada desde el inicio) antes de buscar
         ''' deja la página en pie.
         ''' </summary>
         <Fact>
@@ -431,7 +431,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G5: la configuración del alquiler lista la línea del equipo con lo ya liquidado de ella (total del ítem de su
+        ''' La configuración del alquiler lista la línea del equipo con lo ya liquidado de ella (total del ítem de su
         ''' liquidación), que suma por equipo.
         ''' </summary>
         <Fact>
@@ -450,7 +450,7 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
-        ''' <summary>G5: la configuración carga el alquiler aunque su id sea el del usuario: su estado deja editar y ofrece reservar equipos.</summary>
+        ''' <summary>La configuración carga el alquiler aunque su id sea el del usuario: su estado deja editar y ofrece reservar equipos.</summary>
         <Fact>
         Public Sub Configuracion_AlquilerConElIdDelUsuario_OfreceReservarEquipos()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
@@ -463,7 +463,7 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
-        ''' <summary>G5: la configuración del alquiler lista los ítems adicionales del documento (la tarifa aún sin línea) con su enlace para editarlos.</summary>
+        ''' <summary>La configuración del alquiler lista los ítems adicionales del documento (la tarifa aún sin línea) con su enlace para editarlos.</summary>
         <Fact>
         Public Sub Configuracion_ListaLosAdicionalesDelAlquiler()
             Dim l_obj_alq As AlquilerPrueba = AlquilerPrueba.f_obj_crear()
@@ -477,7 +477,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G5: en la configuración, el enlace de tarifa de la línea del equipo abre sus tarifas; se busca la tarifa (ítem
+        ''' En la configuración, el enlace de tarifa de la línea del equipo abre sus tarifas; se busca la tarifa (ítem
         ''' "otro" de periodo diario; con otra tarifa la búsqueda lista los nombres junto a los ids y se elige por el nombre),
         ''' se escriben las horas incluidas y se guarda: queda en alq_tarifa, la grilla la muestra al abrirla de nuevo y su
         ''' botón eliminar la inactiva.
@@ -515,7 +515,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G5: en la configuración, los botones y enlaces de cada fila abren su ventana con los datos de la fila: del equipo,
+        ''' En la configuración, los botones y enlaces de cada fila abren su ventana con los datos de la fila: del equipo,
         ''' movimientos, servicios (título con el equipo) y lo liquidado (3700); del repuesto, movimientos, tarifa y lo
         ''' liquidado (1200). La tarifa del equipo busca con el modelo: trae sola la tarifa ligada a él y se guarda con el
         ''' tipo del vínculo (Produccion).
@@ -582,7 +582,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G5: en la configuración, elegida la bodega, la búsqueda de repuestos lista solo el que tiene existencia en ella (no
+        ''' En la configuración, elegida la bodega, la búsqueda de repuestos lista solo el que tiene existencia en ella (no
         ''' otro repuesto sin existencia), y el elegido queda reservado con su cantidad.
         ''' </summary>
         <Fact>
@@ -602,7 +602,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G4: en devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
+        ''' En devolver equipos se marca el equipo alquilado (alquiler con fecha fin ya cumplida), se elige la sucursal
         ''' de alquiler que lo recibe, se ejecuta la devolución y se acepta: la línea queda devuelta con la fecha de hoy y el
         ''' equipo pasa a la sucursal.
         ''' </summary>
@@ -620,7 +620,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G4, regla: la devolución no puede ser anterior a la fecha fin (compromiso) del alquiler: se avisa con el serial y
+        ''' Regla: la devolución no puede ser anterior a la fecha fin (compromiso) del alquiler: se avisa con el serial y
         ''' la línea sigue alquilada.
         ''' </summary>
         <Fact>
@@ -636,7 +636,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G4, no serializados: en la pestaña de no serializados se marca el repuesto alquilado, se elige la bodega (de una
+        ''' No serializados: en la pestaña de no serializados se marca el repuesto alquilado, se elige la bodega (de una
         ''' sucursal de alquiler de la empresa propia, asignada al usuario) y la cantidad, y al aceptar queda la entrada del
         ''' alquiler con esas unidades en la bodega y la línea con la fecha de devolución de hoy.
         ''' </summary>
@@ -677,7 +677,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G4: con una orden de trabajo abierta del alquiler para el equipo (sin traza aún), la devolución la usa y no crea otra.
+        ''' Con una orden de trabajo abierta del alquiler para el equipo (sin traza aún), la devolución la usa y no crea otra.
         ''' </summary>
         <Fact>
         Public Sub DevolverEquipos_ConUnaOTAbiertaDelEquipo_NoCreaOtra()
@@ -722,7 +722,7 @@ Namespace sitio_pruebas.alquiler
         End Function
 
         ''' <summary>
-        ''' G7: en producción se elige el equipo alquilado con tarifa por eventos, se escriben código, fechas, horómetros y la
+        ''' En producción se elige el equipo alquilado con tarifa por eventos, se escriben código, fechas, horómetros y la
         ''' cantidad del elemento, y al aceptar queda el evento con su elemento y la traza del alquiler, y el horómetro del
         ''' equipo sube a la lectura final.
         ''' </summary>
@@ -754,7 +754,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G12: el cargue de elementos del alquiler (formNuevo con nc=equ_detalleAlquiler) descarga la plantilla Excel de
+        ''' El cargue de elementos del alquiler (formNuevo con nc=equ_detalleAlquiler) descarga la plantilla Excel de
         ''' elementos serializados: sus columnas son las del equipo, sin las de cantidad y bodega de los no serializados.
         ''' (Leer el archivo subido usa el proveedor OleDb ACE, que no corre aquí.)
         ''' </summary>
@@ -821,7 +821,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G8, regla del periodo a liquidar (la que carga liquidacionAlquiler.aspx): con una factura anterior, el periodo empieza
+        ''' Regla del periodo a liquidar (la que carga liquidacionAlquiler.aspx): con una factura anterior, el periodo empieza
         ''' el día siguiente a ella (no en el inicio de facturación) y en mes vencido llega a hoy, ambos días incluidos, a la
         ''' tarifa diaria del ítem del documento (tarifa Producción).
         ''' </summary>
@@ -842,7 +842,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G8: el detalle del alquiler (detalleAlquiler.aspx) lista el equipo despachado por facturar, con su multa y el enlace al
+        ''' El detalle del alquiler (detalleAlquiler.aspx) lista el equipo despachado por facturar, con su multa y el enlace al
         ''' reporte de su hoja de vida (rep_reporte equ/HojaVidaEquipo), y los otros ítems del alquiler por facturar.
         ''' </summary>
         <Fact>
@@ -866,7 +866,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G11: el detalle del alquiler abierto desde un pago (pa=alquiler-pago, sin zona elegida) lista el equipo del pago aún
+        ''' El detalle del alquiler abierto desde un pago (pa=alquiler-pago, sin zona elegida) lista el equipo del pago aún
         ''' sin facturar.
         ''' </summary>
         <Fact>
@@ -887,7 +887,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G8: la liquidación del alquiler ofrece para continuar las preliquidaciones abiertas del alquiler, las de los subtipos
+        ''' La liquidación del alquiler ofrece para continuar las preliquidaciones abiertas del alquiler, las de los subtipos
         ''' que dice ots/IdSubtipoDocumentoAlquiler (en la instalación: los de cotización).
         ''' </summary>
         <Fact>
@@ -908,7 +908,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G8: la liquidación del alquiler muestra en el grupo de equipos la línea despachada con los días del periodo por
+        ''' La liquidación del alquiler muestra en el grupo de equipos la línea despachada con los días del periodo por
         ''' liquidar (mes vencido: del inicio de facturación a hoy) y su total a la tarifa diaria (ítem "otro" del documento,
         ''' que las dos líneas de repuestos también tienen). Los botones Detalle de los grupos abren el historial de
         ''' movimientos: el de repuestos lista cada línea con su periodo cobrado. Marcadas las dos líneas de repuestos, con
@@ -970,7 +970,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G8: las tarifas se liquidan con el tipo que escriben las pantallas: un equipo con tarifa Hora y otro con tarifa
+        ''' Las tarifas se liquidan con el tipo que escriben las pantallas: un equipo con tarifa Hora y otro con tarifa
         ''' Producción quedan ambos en el grupo de equipos con sus diez días por liquidar.
         ''' </summary>
         <Fact>
@@ -994,7 +994,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G2: en el despacho ágil se eligen cliente, sucursal de la obra, "-Nuevo-" alquiler con su subtipo (que fluye a un
+        ''' En el despacho ágil se eligen cliente, sucursal de la obra, "-Nuevo-" alquiler con su subtipo (que fluye a un
         ''' subtipo de remisión de salida) y el equipo disponible en un patio de alquiler; al guardar quedan el alquiler nuevo
         ''' del cliente, la línea del equipo despachada, la remisión de salida y el equipo en la sucursal de la obra.
         ''' </summary>
@@ -1144,7 +1144,7 @@ Namespace sitio_pruebas.alquiler
         End Function
 
         ''' <summary>
-        ''' G1: en el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
+        ''' En el despacho del alquiler se elige la sucursal de la obra (lista la línea del equipo por despachar), la bodega
         ''' y el subtipo de remisión de salida al que fluye el subtipo del alquiler; al marcar el equipo y despachar quedan la
         ''' remisión de salida del alquiler, la línea despachada con la fecha de hoy y, del repuesto reservado, las unidades escritas.
         ''' Antes, el botón Eliminar de la segunda fila de cada grilla la saca del despacho: esas líneas quedan como estaban.
@@ -1222,7 +1222,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G1, desde la configuración: el repuesto reservado allí (5 unidades, despacho esperado hace tres días) se lista con el
+        ''' Desde la configuración: el repuesto reservado allí (5 unidades, despacho esperado hace tres días) se lista con el
         ''' equipo reservado al elegir la sucursal del cliente, y la tarifa del alquiler no está entre los adicionales. Despachados,
         ''' la ventana de movimientos del equipo en la configuración lista la remisión y la liquidación (mes vencido) cobra el
         ''' repuesto desde el despacho de hoy: un día.
@@ -1266,7 +1266,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' G3: en la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
+        ''' En la devolución del alquiler se elige la sucursal del cliente (lista el equipo alquilado), la bodega y el
         ''' subtipo de entrada al que fluye el subtipo del alquiler; al marcar el equipo y devolver quedan la entrada del
         ''' alquiler, la línea devuelta con la fecha de hoy y, del repuesto, las unidades escritas (la línea sigue alquilada).
         ''' </summary>

@@ -25,7 +25,7 @@ Namespace sitio_pruebas.maestros
             Return l_obj_bd.ExecuteScalar(l_obj_comando)
         End Function
 
-        ' D1: la pestaña "otros" de los parámetros generales guarda su valor en gen_config.
+        ' La pestaña "otros" de los parámetros generales guarda su valor en gen_config.
         <Fact>
         Public Sub Parametros_PestanaOtros_GuardaElValorEnGenConfig()
             ' La página lee la descripción de cada parámetro de la empresa como texto: las filas que otras pruebas
@@ -62,7 +62,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Function
 
-        ' D1: la pestaña de documentos abre y guarda los hilos de conversación bajo el nombre que leen las páginas de documentos.
+        ' La pestaña de documentos abre y guarda los hilos de conversación bajo el nombre que leen las páginas de documentos.
         <Fact>
         Public Sub Parametros_PestanaDocumentos_GuardaLosHilosQueLeenLosDocumentos()
             Try
@@ -73,7 +73,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D1: la pestaña de seguridad abre y guarda cada regla de la clave en su fila, también la que repite el valor de la
+        ' La pestaña de seguridad abre y guarda cada regla de la clave en su fila, también la que repite el valor de la
         ' anterior (exigeNumeros 1 tras exigeMayusculas 1). La pestaña lee los minutos de la licencia de _idae, que solo el
         ' servicio de licencias guarda (su sustituto rechaza): la prueba pone los dos, minutosConsumidos 0 y minutosDisponibles
         ' -1 (sin paquete de minutos), cifrados con la licencia del web.config de pruebas (vacía), y los quita al terminar.
@@ -95,7 +95,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D1: la pestaña de órdenes de trabajo abre (sus listas tienen opciones) y guarda el costeo de gastos.
+        ' La pestaña de órdenes de trabajo abre (sus listas tienen opciones) y guarda el costeo de gastos.
         <Fact>
         Public Sub Parametros_PestanaOTs_AbreYGuardaElCosteoDeGastos()
             Try
@@ -106,7 +106,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D1: la pestaña de contratos guarda el bloqueo de los campos de la OT con contrato que lee la OT.
+        ' La pestaña de contratos guarda el bloqueo de los campos de la OT con contrato que lee la OT.
         <Fact>
         Public Sub Parametros_PestanaContratos_GuardaElBloqueoQueLeeLaOT()
             Try
@@ -242,7 +242,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D1: los campos de la OT que la pestaña de parámetros deja sin marcar no se ofrecen en el editor de columnas de la OT.
+        ' Los campos de la OT que la pestaña de parámetros deja sin marcar no se ofrecen en el editor de columnas de la OT.
         <Fact>
         Public Sub Parametros_CamposOT_ElEditorDeColumnasDeLaOTQuitaLosNoMarcados()
             f_obj_sql("delete from gen_config where eid = '01' and modulo = 'param'")
@@ -261,7 +261,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D4: elegir un día del calendario y aceptar el motivo crea el festivo.
+        ' Elegir un día del calendario y aceptar el motivo crea el festivo.
         <Fact>
         Public Sub Festivos_ElegirDiaYAceptarMotivo_CreaElFestivo()
             Using l_obj As New ClienteSitio()
@@ -290,7 +290,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' D4: importar los festivos de una plantilla (nombre con punto, fecha día/mes, línea en blanco) los crea una vez,
+        ' Importar los festivos de una plantilla (nombre con punto, fecha día/mes, línea en blanco) los crea una vez,
         ' aunque se importe dos veces.
         <Fact>
         Public Sub Festivos_ImportarPlantilla_CreaCadaFestivoUnaVez()
@@ -324,7 +324,7 @@ Namespace sitio_pruebas.maestros
             Return If(l_obj_m.Success, l_obj_m.Groups(1).Value, Nothing)
         End Function
 
-        ' D6: el consecutivo de un subtipo se guarda; uno menor que el de otro subtipo del mismo tipo y prefijo se rechaza.
+        ' El consecutivo de un subtipo se guarda; uno menor que el de otro subtipo del mismo tipo y prefijo se rechaza.
         <Fact>
         Public Sub Consecutivos_CambiarConsecutivo_GuardaYRechazaUnoMenor()
             Dim l_str_marca As String = FormularioSitio.f_str_unico("")
@@ -364,7 +364,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' D8: el editor de llaves de licencia pide la segunda clave; una clave equivocada no guarda nada.
+        ' El editor de llaves de licencia pide la segunda clave; una clave equivocada no guarda nada.
         <Fact>
         Public Sub LlavesLicencia_SegundaClaveEquivocada_NoGuarda()
             Using l_obj As New ClienteSitio()
@@ -394,7 +394,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' D9: la consola de consultas muestra el botón de ejecutar al perfil 1 (ejecutar usa SqlClient: ver informe).
+        ' La consola de consultas muestra el botón de ejecutar al perfil 1 (ejecutar usa SqlClient: ver informe).
         <Fact>
         Public Sub ConsolaConsultas_Perfil1_MuestraEjecutar()
             Using l_obj As New ClienteSitio()
@@ -409,7 +409,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' D10: la auditoría en modo sesiones activas lista la sesión abierta; cerrar la de otro la deja fallida.
+        ' La auditoría en modo sesiones activas lista la sesión abierta; cerrar la de otro la deja fallida.
         <Fact>
         Public Sub Auditoria_SesionesActivas_ListaLaSesionPropia()
             Dim l_str_otra As String
@@ -440,7 +440,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("Fallido", CStr(f_obj_sql("select sesion from seg_sesion where id = @id", "@id", l_str_otra)))
         End Sub
 
-        ' D12: el registro de envíos (interfaz nueva) toma sus filas del servicio registroEnvio.asmx.
+        ' El registro de envíos (interfaz nueva) toma sus filas del servicio registroEnvio.asmx.
         <Fact>
         Public Sub RegistroEnvios_ServicioDevuelveLaFilaDelRegistro()
             Dim l_str_correo As String = FormularioSitio.f_str_unico("falta") & "@prueba.local"
@@ -459,7 +459,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' K1: el contacto dibuja su firma y da su clave de acceso: queda la firma y el código del contacto.
+        ' El contacto dibuja su firma y da su clave de acceso: queda la firma y el código del contacto.
         <Fact>
         Public Sub Firma_ContactoGuardaFirmaYClave()
             Dim l_str_contacto As String = FormularioSitio.f_str_unico("Contacto ")
@@ -485,7 +485,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' K1: firmar un reporte técnico con "enviar por correo" marcado guarda la firma, abre la ventana del correo del reporte
+        ' Firmar un reporte técnico con "enviar por correo" marcado guarda la firma, abre la ventana del correo del reporte
         ' (ort/pop_correoReporte) y el correo llega a los dos correos que se escriben en ella.
         <Fact>
         Public Sub Firma_ReporteConEnvioPorCorreo_LlegaALosCorreosEscritos()
@@ -529,7 +529,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' K1: una cotización cuyo subtipo no tiene regla de correo (ningún estado al que pasar) se firma: guardar queda
+        ' Una cotización cuyo subtipo no tiene regla de correo (ningún estado al que pasar) se firma: guardar queda
         ' habilitado, sin el aviso de estado no permitido, y la firma dibujada se guarda.
         <Fact>
         Public Sub Firma_CotizacionSinReglaDeCorreo_SeFirma()
@@ -551,7 +551,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(1, CInt(f_obj_sql("select count(*) from gen_firma where tabla = 'doc_documento_cotizacion' and idobjeto = @id", "@id", l_str_id)))
         End Sub
 
-        ' B6: el cargue de una página de ayuda (formNuevo t=ayu, desde la pantalla de ayudas) abre con la carpeta ayuda/es-CO.
+        ' El cargue de una página de ayuda (formNuevo t=ayu, desde la pantalla de ayudas) abre con la carpeta ayuda/es-CO.
         <Fact>
         Public Sub CargarAyuda_AbreElCargueDeLaPagina()
             Dim l_str_codigo As String = FormularioSitio.f_str_unico("ayuda")
@@ -601,7 +601,7 @@ Namespace sitio_pruebas.maestros
             Return l_obj_recibido.ToString()
         End Function
 
-        ' J1: redactar y enviar un correo llega al servidor SMTP de la empresa (gen_config de la empresa 01).
+        ' Redactar y enviar un correo llega al servidor SMTP de la empresa (gen_config de la empresa 01).
         <Fact>
         Public Sub EnviarCorreo_LlegaAlServidorConfigurado()
             Dim l_obj_escucha As New TcpListener(IPAddress.Loopback, 0)
@@ -637,7 +637,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' J3: con una regla de correo automático de visitas activa (código 6..., estrategia > 0) cada página abre con el
+        ' Con una regla de correo automático de visitas activa (código 6..., estrategia > 0) cada página abre con el
         ' guion que lanza el envío de los correos pendientes (iniciarVisitas, que llama al método s_enviaCorreoVisitas).
         <Fact>
         Public Sub CorreosAutomaticos_ReglaDeVisitasActiva_LaPaginaLanzaElEnvio()
@@ -657,7 +657,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' J4: el envío de los correos de alquiler (regla 7, plantilla guardada en el código de la regla como la deja su
+        ' El envío de los correos de alquiler (regla 7, plantilla guardada en el código de la regla como la deja su
         ' pantalla) manda a cada fila de la tabla de la regla el correo con la plantilla llena con los datos de la fila.
         <Fact>
         Public Sub CorreosAlquiler_Enviar_ElCuerpoEsLaPlantillaConLosDatos()
@@ -694,7 +694,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' J4: el servicio de correos de alquiler cuenta los correos que faltan de un registro de envío (pendientes/total).
+        ' El servicio de correos de alquiler cuenta los correos que faltan de un registro de envío (pendientes/total).
         <Fact>
         Public Sub CorreosAlquiler_CalcularFaltantes_CuentaPendientesSobreTotal()
             Dim l_str_marca As String = FormularioSitio.f_str_unico("Envio ")
@@ -720,7 +720,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' D3: el árbol de familias muestra las familias de primer nivel de la empresa.
+        ' El árbol de familias muestra las familias de primer nivel de la empresa.
         <Fact>
         Public Sub Familias_ArbolMuestraLaFamiliaRaiz()
             Dim l_str_familia As String = FormularioSitio.f_str_unico("Familia ")

@@ -282,7 +282,7 @@ Namespace sitio_pruebas.documentos
         End Sub
 
         ''' <summary>
-        ''' E2: la OT nueva con elementos pendientes abre la ventana de pendientes, que lista los recordatorios de los documentos del
+        ''' La OT nueva con elementos pendientes abre la ventana de pendientes, que lista los recordatorios de los documentos del
         ''' cliente (la casilla del título los marca todos: s_checkTodoEquipo); marcar uno y descartarlos al guardar lo deja sin recordar. (El pendiente se crea por SQL con el id que tendrá la OT.)
         ''' </summary>
         <Fact>

@@ -198,7 +198,7 @@ Namespace sitio_pruebas.alquiler
     ''' </summary>
     Public Class PruebasEquiposReportes
 
-        ''' <summary>I1: la exportación de una tabla filtrada devuelve un libro xlsx con la fila pedida y sin las demás.</summary>
+        ''' <summary>La exportación de una tabla filtrada devuelve un libro xlsx con la fila pedida y sin las demás.</summary>
         <Fact>
         Public Sub ExportarDatos_DevuelveXlsxConLasFilasDelFiltro()
             Dim l_str_nombre As String = f_str_unico("TerceroExp")
@@ -218,7 +218,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' I2: exportarReporte redirige al sitio de informes de urlSAMMReportes con la misma ruta y consulta,
+        ''' exportarReporte redirige al sitio de informes de urlSAMMReportes con la misma ruta y consulta,
         ''' más ssn (la sesión cifrada). El sitio de informes no está en esta máquina: solo se mira a dónde va.
         ''' </summary>
         <Fact>
@@ -234,7 +234,7 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
-        ''' <summary>I3: el visor de indicadores manda al navegador (location.href) al mismo sitio de informes.</summary>
+        ''' <summary>El visor de indicadores manda al navegador (location.href) al mismo sitio de informes.</summary>
         <Fact>
         Public Sub VisorIndicadores_LlevaAlSitioDeInformes()
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
@@ -441,7 +441,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' I6: la ruta de informe por código (SOAP, info_sammWeb.asmx): un código existente responde "link|" y la ruta; uno que
+        ''' La ruta de informe por código (SOAP, info_sammWeb.asmx): un código existente responde "link|" y la ruta; uno que
         ''' no existe responde el error con el código.
         ''' </summary>
         <Fact>
@@ -454,7 +454,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' I6, regla: un campo del informe de tipo 4 (registro de una tabla) busca el valor por el código de la tabla; si no lo
+        ''' Regla: un campo del informe de tipo 4 (registro de una tabla) busca el valor por el código de la tabla; si no lo
         ''' encuentra responde el error que nombra valor y campo.
         ''' </summary>
         <Fact>
@@ -471,7 +471,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' I4: en la definición de informes se busca por nombre (botón buscar, que pasa el formulario a búsqueda, y buscar con
+        ''' En la definición de informes se busca por nombre (botón buscar, que pasa el formulario a búsqueda, y buscar con
         ''' el nombre escrito): la grilla lista el informe con ese nombre y no otro. Los informes van sin funcionalidad como los
         ''' guarda la pantalla (id_funcionalidad 0).
         ''' </summary>
@@ -499,7 +499,7 @@ Namespace sitio_pruebas.alquiler
         End Sub
 
         ''' <summary>
-        ''' I4: las pestañas de la definición de un informe (campos, indicadores, opciones, orígenes de datos) listan sus filas; elegir
+        ''' Las pestañas de la definición de un informe (campos, indicadores, opciones, orígenes de datos) listan sus filas; elegir
         ''' la segunda y Editar abre su ventana con ese registro (cada fila lleva su id en lbl_id).
         ''' </summary>
         <Theory>

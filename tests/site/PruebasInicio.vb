@@ -5,7 +5,7 @@ Imports Xunit
 Namespace sitio_pruebas.acceso
 
     ''' <summary>
-    ''' Inicio y navegación (trabajos B1–B11) contra el sitio en marcha: bloques del perfil, contadores del inicio, menú
+    ''' Inicio y navegación contra el sitio en marcha: bloques del perfil, contadores del inicio, menú
     ''' según los permisos del perfil, redirección del menú con los recientes, cabecera y ubicación de técnicos.
     ''' </summary>
     Public Class PruebasInicio
@@ -38,7 +38,7 @@ Namespace sitio_pruebas.acceso
             Return l_lst
         End Function
 
-        ' B1: el inicio muestra los bloques del perfil del usuario (seg_perfil_bloqueHome), genéricos o con su control.
+        ' El inicio muestra los bloques del perfil del usuario (seg_perfil_bloqueHome), genéricos o con su control.
         <Fact>
         Public Sub Inicio_MuestraLosBloquesDelPerfil()
             Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pb"), {c_int_inicio})
@@ -62,7 +62,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B1: un bloque sin enlace de nuevo (urlNuevo vacío) se muestra como los demás.
+        ' Un bloque sin enlace de nuevo (urlNuevo vacío) se muestra como los demás.
         <Fact>
         Public Sub Inicio_MuestraElBloqueSinEnlaceDeNuevo()
             Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pn"), {c_int_inicio})
@@ -110,7 +110,7 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
-        ' B1: el bloque Sugeridos abre, por tipo de documento, la ventana con los elementos pendientes de ese tipo; las casillas
+        ' El bloque Sugeridos abre, por tipo de documento, la ventana con los elementos pendientes de ese tipo; las casillas
         ' del título marcan su columna con funciones que los scripts de la página definen.
         <Fact>
         Public Sub Sugeridos_AbreLosPendientesDelTipoDeDocumento()
@@ -142,7 +142,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B2: el contador del inicio cuenta las filas de la tabla con el filtro.
+        ' El contador del inicio cuenta las filas de la tabla con el filtro.
         <Fact>
         Public Sub ContadorDelInicio_CuentaLasFilasDelFiltro()
             Dim l_str_prefijo As String = f_str_nombre("ic")
@@ -158,7 +158,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B3: la apariencia del inicio (pestaña de preferencias de mi cuenta) guarda las opciones del usuario.
+        ' La apariencia del inicio (pestaña de preferencias de mi cuenta) guarda las opciones del usuario.
         <Fact>
         Public Sub Apariencia_GuardaLasOpcionesDelUsuario()
             Dim l_str_usuario As String = f_str_nombre("ia")
@@ -197,7 +197,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B4: fuera del administrador, el menú solo trae las pantallas que el perfil tiene en seg_perfil_funcionalidad.
+        ' Fuera del administrador, el menú solo trae las pantallas que el perfil tiene en seg_perfil_funcionalidad.
         <Fact>
         Public Sub Menu_SoloMuestraLasPantallasDelPerfil()
             Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pm"), {c_int_inicio, c_int_seguridad, c_int_usuarios})
@@ -215,7 +215,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B5: el clic del menú guarda la pantalla entre los recientes del usuario y lleva a ella; una dirección de otro
+        ' El clic del menú guarda la pantalla entre los recientes del usuario y lleva a ella; una dirección de otro
         ' servidor lleva al inicio.
         <Fact>
         Public Sub RedireccionDelMenu_GuardaElRecienteYSoloVaARutasLocales()
@@ -243,7 +243,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B5: el menú muestra tantos recientes como dice la preferencia samm_menuRecientes, los de número mayor, aunque esa
+        ' El menú muestra tantos recientes como dice la preferencia samm_menuRecientes, los de número mayor, aunque esa
         ' preferencia (de nombre más largo) esté guardada antes que samm_menuReciente.
         <Fact>
         Public Sub MenuRecientes_MuestraLosDelLimiteGuardado()
@@ -264,7 +264,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B9: la ubicación de técnicos lista la última posición de cada usuario.
+        ' La ubicación de técnicos lista la última posición de cada usuario.
         <Fact>
         Public Sub UbicacionDeTecnicos_MuestraLaUltimaPosicion()
             Dim l_str_usuario As String = f_str_nombre("iu")
@@ -285,7 +285,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B10: la cabecera muestra el nombre, el perfil y la empresa del usuario en sesión.
+        ' La cabecera muestra el nombre, el perfil y la empresa del usuario en sesión.
         <Fact>
         Public Sub Cabecera_MuestraUsuarioPerfilYEmpresa()
             Dim l_str_perfil As String = f_str_nombre("Perfil ")
@@ -303,7 +303,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B6: la ayuda del menú abre la ventana emergente de ayuda de la página (paginaInicio/pop_ayuda.ascx) con el texto escrito.
+        ' La ayuda del menú abre la ventana emergente de ayuda de la página (paginaInicio/pop_ayuda.ascx) con el texto escrito.
         <Fact>
         Public Sub AyudaDelMenu_AbreLaVentanaDeAyudaConElTexto()
             Using l_obj As New ClienteSitio()
@@ -319,7 +319,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' B2: un bloque que se actualiza solo lleva en cada resultado los datos con que js/Home/ActualizacionDinamica.js pregunta
+        ' Un bloque que se actualiza solo lleva en cada resultado los datos con que js/Home/ActualizacionDinamica.js pregunta
         ' a f_bol_actualizarHome (¿cambiaron los grupos?) y a f_str_obtenerCantidadHome (¿cambió la cantidad?).
         <Fact>
         Public Sub BloqueQueSeActualiza_LlevaLosDatosDeSusPreguntas()
@@ -355,7 +355,7 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' J3: con un envío de correo de visitas configurado, las páginas llaman iniciarVisitas(), que sus scripts definen.
+        ' Con un envío de correo de visitas configurado, las páginas llaman iniciarVisitas(), que sus scripts definen.
         <Fact>
         Public Sub CorreoDeVisitas_LaPaginaDefineLaFuncionQueLlama()
             Dim l_str_codigo As String = f_str_nombre("6_")
@@ -375,7 +375,7 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
-        ' B11: las imágenes del ingreso y del inicio se sirven desde los recursos en /images/login/samm.aspx?k=.
+        ' Las imágenes del ingreso y del inicio se sirven desde los recursos en /images/login/samm.aspx?k=.
         <Fact>
         Public Sub ImagenesDeRecursos_SeSirvenComoImagen()
             Using l_obj As New ClienteSitio()

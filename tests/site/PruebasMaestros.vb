@@ -115,7 +115,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C2: la ventana nueva de la tabla guarda el registro.
+        ' La ventana nueva de la tabla guarda el registro.
         <Fact>
         Public Sub FormNuevo_MarcaNueva_GuardaElRegistro()
             Using l_obj As New ClienteSitio()
@@ -146,7 +146,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("2", Convert.ToString(l_obj_adjuntos))
         End Sub
 
-        ' C2: las ventanas nuevas que ocultan una fila al cargar (el nombre de control del atributo, el subtipo de cotización del
+        ' Las ventanas nuevas que ocultan una fila al cargar (el nombre de control del atributo, el subtipo de cotización del
         ' tercero, los permisos del estado que se edita, el equipo padre de un modelo que no es del subtipo 11) muestran Guardar fuera de
         ' ella; y tras un envío (elegir el modelo del equipo: la ventana se recarga entera) siguen cargados los scripts que llaman sus
         ' campos (filtro de números, fecha, fechas del equipo). El equipo nuevo con serial, sucursal y lectura se guarda con su traza inicial.
@@ -330,7 +330,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C3: la ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
+        ' La ventana de columnas (formNuevo t=col) lista las columnas de grilla de la tabla y guarda en las preferencias
         ' del usuario el orden elegido (cada fila lleva el nombre de su columna en lbl_n_col).
         <Fact>
         Public Sub FormNuevo_Columnas_ListaLasColumnasYGuardaElOrdenElegido()
@@ -380,7 +380,7 @@ Namespace sitio_pruebas.maestros
             Return If(TypeOf l_obj Is Byte(), System.Text.Encoding.Default.GetString(CType(l_obj, Byte())), "")
         End Function
 
-        ' C1: el registro elegido (?id=) queda en edición y guarda el cambio.
+        ' El registro elegido (?id=) queda en edición y guarda el cambio.
         <Fact>
         Public Sub TablaMarca_EditarRegistro_GuardaElCambio()
             Using l_obj As New ClienteSitio()
@@ -401,7 +401,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: "nuevo" de la barra deja la forma en edición sin registro y guardar crea la fila.
+        ' "nuevo" de la barra deja la forma en edición sin registro y guardar crea la fila.
         <Fact>
         Public Sub TablaMarca_NuevoYGuardar_CreaElRegistro()
             Using l_obj As New ClienteSitio()
@@ -419,7 +419,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: buscar con parte del nombre filtra la tabla; con un único resultado la página lo elige.
+        ' Buscar con parte del nombre filtra la tabla; con un único resultado la página lo elige.
         <Fact>
         Public Sub TablaMarca_Buscar_EncuentraElRegistro()
             Using l_obj As New ClienteSitio()
@@ -441,7 +441,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' F8: el formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
+        ' El formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
         ' 9 opción de la lista de chequeo; con opciones 4, 5, 9 y 10) y guarda un atributo nuevo del tipo elegido. "Es variable"
         ' muestra y esconde el mínimo y el máximo con esconderSegunEsVariableAtributo, de los scripts de la página.
         <Fact>
@@ -464,7 +464,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: la grilla de la búsqueda muestra las columnas de datos de la tabla con sus títulos, no solo el id, y sus filas se eligen.
+        ' La grilla de la búsqueda muestra las columnas de datos de la tabla con sus títulos, no solo el id, y sus filas se eligen.
         <Fact>
         Public Sub TablaMarca_Buscar_LaGrillaMuestraLasColumnasDeDatos()
             Using l_obj As New ClienteSitio()
@@ -488,7 +488,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: nuevo y buscar de la barra no validan el formulario en el navegador (con sus campos requeridos vacíos el clic
+        ' Nuevo y buscar de la barra no validan el formulario en el navegador (con sus campos requeridos vacíos el clic
         ' no enviaba nada).
         <Fact>
         Public Sub TablaMarca_NuevoYBuscar_NoValidanElFormulario()
@@ -503,7 +503,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: eliminar pide confirmación y, aceptada, desactiva el registro.
+        ' Eliminar pide confirmación y, aceptada, desactiva el registro.
         <Fact>
         Public Sub TablaMarca_EliminarConfirmado_DesactivaElRegistro()
             Using l_obj As New ClienteSitio()
@@ -524,7 +524,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: en las páginas de tabla cuyos formularios leen el estado con otros nombres (o números) que los que pone la página,
+        ' En las páginas de tabla cuyos formularios leen el estado con otros nombres (o números) que los que pone la página,
         ' "nuevo" y "duplicar" de la barra, con guardar, crean cada uno su registro. gas_gasto pide un tipo de gasto;
         ' gen_envioCorreo, el caso de la regla (4: cambio de estado del documento), que guarda al frente del código.
         ' La tarifa, el flujo de documentos y el campo de reporte guardan las opciones de las listas que lee su código
@@ -566,7 +566,7 @@ Namespace sitio_pruebas.maestros
             If l_str_tabla = "gen_envioCorreo" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
         End Sub
 
-        ' C1: "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
+        ' "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
         ' tasa de cambio de la orden de compra al elegir moneda) ni el documento de la entrada, la salida y la requisición, que
         ' la semilla no pide (_columnas.requerido 0): sus validadores llegan apagados, o el navegador no envía. Tampoco "es salida"
         ' del tipo de documento, que el código deshabilita al crear y editar.
@@ -589,7 +589,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: el árbol de zonas abre una zona (llamada del cliente) y muestra sus zonas hijas; el tiempo de desplazamiento
+        ' El árbol de zonas abre una zona (llamada del cliente) y muestra sus zonas hijas; el tiempo de desplazamiento
         ' admite cifras además del separador decimal que le pone el código (filtro Numbers, Custom).
         <Fact>
         Public Sub Zona_AbrirNodoDelArbol_MuestraSusZonasHijas()
@@ -627,7 +627,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: una zona abierta por su enlace (?id=) guarda su código cambiado y vuelve con su árbol; elegida en el árbol, "nuevo"
+        ' Una zona abierta por su enlace (?id=) guarda su código cambiado y vuelve con su árbol; elegida en el árbol, "nuevo"
         ' y guardar crean su hija. En Mono el árbol lanzaba SelectedNodeChanged al armarse con la zona ya elegida y
         ' dejaba elegido el nodo quitado al vaciarse: las dos terminaban en la página de error.
         <Fact>
@@ -663,7 +663,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: la familia elegida en el árbol muestra su familia hija, y la hija elegida se abre para editar. El nodo que se
+        ' La familia elegida en el árbol muestra su familia hija, y la hija elegida se abre para editar. El nodo que se
         ' abre después de la página llegaba sin las familias de s_enlazar: 'DataTable must be set prior to using DataView'.
         <Fact>
         Public Sub Familia_ElegirNodoDelArbol_MuestraYAbreSuHija()
@@ -945,7 +945,7 @@ Namespace sitio_pruebas.maestros
             End Get
         End Property
 
-        ' C1: cada página de tabla abre con su barra (nuevo), la forma de su tabla y el estado del formulario.
+        ' Cada página de tabla abre con su barra (nuevo), la forma de su tabla y el estado del formulario.
         <Theory>
         <MemberData(NameOf(PaginasTabla))>
         Public Sub PaginaTabla_Abre_ConBarraYFormularioDeSuTabla(ByVal p_str_ruta As String)
@@ -964,7 +964,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: con una consulta (qry) con una barra, la barra de la página sigue los permisos de su tabla.
+        ' Con una consulta (qry) con una barra, la barra de la página sigue los permisos de su tabla.
         <Fact>
         Public Sub TablaMarca_ConsultaConBarra_LaBarraSigueLosPermisosDeSuTabla()
             Using l_obj As New ClienteSitio()
@@ -976,7 +976,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: con una barra en la consulta (qry), la página toma su tabla, sus permisos y su ayuda de su propio nombre, y
+        ' Con una barra en la consulta (qry), la página toma su tabla, sus permisos y su ayuda de su propio nombre, y
         ' el botón de imprimir abre la ventana de su tabla.
         <Theory>
         <InlineData("/forms/gen/gen_tipoServicio.aspx")>
@@ -1041,7 +1041,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C1: un perfil con la pantalla de categorías pero sin su comando crear no ve guardar al abrirla para crear (nuevo=1).
+        ' Un perfil con la pantalla de categorías pero sin su comando crear no ve guardar al abrirla para crear (nuevo=1).
         <Fact>
         Public Sub Categoria_SinPermisoDeCrear_NoPuedeGuardarUnaNueva()
             Dim l_int_perfil As Integer = acceso.f_int_crearPerfil(acceso.f_str_nombre("pc"), {1, 21, 219, 1083})

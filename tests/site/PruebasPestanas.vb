@@ -7,8 +7,8 @@ Imports Xunit
 Namespace sitio_pruebas.maestros
 
     ''' <summary>
-    ''' Pestañas de las páginas de tablas (C5: gui_funcionalidad tipo 1 bajo la fila tipo 3 de la tabla, 91_pestanas.sql),
-    ''' permisos del perfil (D7: pestaña inc_menu de seg_perfil) y unificación de duplicados (C4: botón unificar de la barra).
+    ''' Pestañas de las páginas de tablas (gui_funcionalidad tipo 1 bajo la fila tipo 3 de la tabla, 91_pestanas.sql),
+    ''' permisos del perfil (pestaña inc_menu de seg_perfil) y unificación de duplicados (botón unificar de la barra).
     ''' </summary>
     Public Class PruebasPestanas
 
@@ -82,7 +82,7 @@ Namespace sitio_pruebas.maestros
             End Get
         End Property
 
-        ' C5: cada pestaña de una página de tabla abre su control con el registro elegido, sin la página de error.
+        ' Cada pestaña de una página de tabla abre su control con el registro elegido, sin la página de error.
         <Theory>
         <MemberData(NameOf(Pestanas))>
         Public Sub Pestana_Abre_SuControlEnLaPaginaDeLaTabla(ByVal p_str_modulo As String, ByVal p_str_tabla As String, ByVal p_str_columna As String, ByVal p_str_control As String)
@@ -367,7 +367,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C5: la pestaña de descuentos de la lista de precios lista los tipos de catálogo y guarda el porcentaje escrito para cada uno.
+        ' La pestaña de descuentos de la lista de precios lista los tipos de catálogo y guarda el porcentaje escrito para cada uno.
         <Fact>
         Public Sub ListaPrecio_Descuentos_GuardaElPorcentajeDelTipoDeCatalogo()
             Dim l_int_lista As Integer = f_int_crearFila("cat_listaPrecio", "listaPrecio", FormularioSitio.f_str_unico("Lista "))
@@ -399,7 +399,7 @@ Namespace sitio_pruebas.maestros
                                             "@l", CStr(l_int_lista), "@t", CStr(l_int_tipo))))
         End Sub
 
-        ' C5: la pestaña de atributos de la lista de chequeo lista cada sección con sus atributos (la casilla del título los marca:
+        ' La pestaña de atributos de la lista de chequeo lista cada sección con sus atributos (la casilla del título los marca:
         ' s_checkTodo) y guarda el orden escrito.
         <Fact>
         Public Sub ListaChequeo_Atributos_GuardaElOrdenDelAtributo()
@@ -422,7 +422,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(5, CInt(f_obj_sql("select orden from cat_pruebaCheckList_atributo where id_pruebaCheckList = @l", "@l", CStr(l_int_lista))))
         End Sub
 
-        ' C3: el botón "Valor en las listas de precios" de un artículo abre sus precios por lista y guarda el precio escrito.
+        ' El botón "Valor en las listas de precios" de un artículo abre sus precios por lista y guarda el precio escrito.
         <Fact>
         Public Sub Articulo_ValorEnListasDePrecios_GuardaElPrecio()
             Dim l_int_otro As Integer = f_int_crearFila("cat_catalogo_otro", "catalogo", FormularioSitio.f_str_unico("Otro "))
@@ -442,7 +442,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(1750, CInt(f_obj_sql("select PrecioVenta from cat_catalogo_listaPrecio where id_catalogo = @c", "@c", CStr(l_int_otro))))
         End Sub
 
-        ' C6: los archivos adjuntos de un registro (formNuevo t=arc, botón Archivos de la barra) listan el archivo con su enlace y guardan
+        ' Los archivos adjuntos de un registro (formNuevo t=arc, botón Archivos de la barra) listan el archivo con su enlace y guardan
         ' la descripción escrita.
         <Fact>
         Public Sub ArchivosAdjuntos_ListaElArchivoYGuardaSuDescripcion()
@@ -463,7 +463,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal("acta firmada", CStr(f_obj_sql("select descripcion from gen_archivo where archivo = @a", "@a", l_str_archivo)))
         End Sub
 
-        ' C6: marcar como principal una imagen guardada en la base la deja principal y guarda la imagen tal como queda en la carpeta
+        ' Marcar como principal una imagen guardada en la base la deja principal y guarda la imagen tal como queda en la carpeta
         ' temporal (sin bytes de más).
         <Fact>
         Public Sub ArchivosAdjuntos_MarcarImagenPrincipal_GuardaSusBytesSinCambio()
@@ -485,7 +485,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(New IO.FileInfo(l_str_temporal).Length, CLng(f_obj_sql("select length(archivoBinario) from gen_archivo where id = @i", "@i", CStr(l_int_id))))
         End Sub
 
-        ' C5: la pestaña de rangos de la tarifa lista cada rango con su inicio, fin y precio y guarda el precio escrito.
+        ' La pestaña de rangos de la tarifa lista cada rango con su inicio, fin y precio y guarda el precio escrito.
         <Fact>
         Public Sub Tarifa_Rangos_GuardaElPrecioDelRango()
             Dim l_int_tarifa As Integer = f_int_crearFila("cat_tarifa", "tarifa", FormularioSitio.f_str_unico("Tarifa "))
@@ -509,7 +509,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(0, CInt(f_obj_sql("select rangoInicio from cat_tarifaRango where id_tarifa = @t", "@t", CStr(l_int_tarifa))))
         End Sub
 
-        ' C5: la pestaña Detalle de un repuesto (kit) lista sus repuestos hijos y guarda la cantidad escrita.
+        ' La pestaña Detalle de un repuesto (kit) lista sus repuestos hijos y guarda la cantidad escrita.
         <Fact>
         Public Sub Repuesto_Detalle_GuardaLaCantidadDelHijo()
             Dim l_intV As New List(Of Integer)
@@ -531,7 +531,7 @@ Namespace sitio_pruebas.maestros
             Assert.Equal(3, CInt(f_obj_sql("select cantidad from cat_detalleRepuesto where `id_catalogo.repuesto` = @p", "@p", CStr(l_intV(0)))))
         End Sub
 
-        ' C6: con tipoCargueArchivos = 0 los archivos del registro se leen de su carpeta (archivos.ascx): la grilla lista el archivo
+        ' Con tipoCargueArchivos = 0 los archivos del registro se leen de su carpeta (archivos.ascx): la grilla lista el archivo
         ' con su enlace y guarda la descripción escrita sin cambiar su nombre.
         <Fact>
         Public Sub ArchivosEnCarpeta_ListaElArchivoYGuardaSuDescripcion()
@@ -557,7 +557,7 @@ Namespace sitio_pruebas.maestros
             End Try
         End Sub
 
-        ' D7: en la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
+        ' En la pestaña de permisos del perfil, marcar un módulo y aceptar lo asigna al perfil (seg_perfil_funcionalidad).
         <Fact>
         Public Sub PermisosPerfil_MarcarModuloYAceptar_AsignaLaFuncionalidad()
             Dim l_int_perfil As Integer = f_int_crearFila("seg_perfil", "perfil", FormularioSitio.f_str_unico("Perfil "))
@@ -578,7 +578,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' C4: el botón unificar de la barra (91_pestanas.sql) abre pop_unificarContacto; elegido el destino y aceptado, las
+        ' El botón unificar de la barra (91_pestanas.sql) abre pop_unificarContacto; elegido el destino y aceptado, las
         ' referencias al contacto duplicado pasan al destino y el duplicado queda inactivo.
         <Fact>
         Public Sub Unificar_ContactoDuplicado_PasaSusReferenciasYLoDesactiva()

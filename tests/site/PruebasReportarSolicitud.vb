@@ -10,7 +10,7 @@ Imports Xunit
 Namespace sitio_pruebas
 
     ''' <summary>
-    ''' E1: reportar la atención de una solicitud con la ventana pop_reportarSol que abre el botón de la barra de
+    ''' Reportar la atención de una solicitud con la ventana pop_reportarSol que abre el botón de la barra de
     ''' /forms/doc/doc_documento_solicitud.aspx (OT nueva desde la solicitud por su flujo u OT existente, reporte técnico
     ''' con su programación, estado de la OT con las reglas de cierre, comentario en la solicitud).
     ''' </summary>
@@ -36,7 +36,7 @@ Namespace sitio_pruebas
             Friend a_int_estadoOTNueva As Integer
         End Class
 
-        ' E1: con "crear OT" la OT nace de la solicitud por su flujo (la solicitud pasa al estado resultado), con el
+        ' Con "crear OT" la OT nace de la solicitud por su flujo (la solicitud pasa al estado resultado), con el
         ' reporte técnico y su programación, y la solicitud guarda el comentario con el detalle del reporte.
         <Fact>
         Public Sub ReportarAtencion_CrearOT_CreaLaOTDesdeLaSolicitudConSuReporte()

@@ -29,7 +29,7 @@ Namespace sitio_pruebas.seguimiento
             Return "{""p_int_idProgramacion"":" & p_int_programacion & ",""p_str_Fecha"":""" & p_str_fecha & """,""p_int_tecnico"":" & p_int_tecnico & "}"
         End Function
 
-        ' F9: el reporte técnico valida el horario propuesto con su método de página f_str_validarHorario, que llama el control de
+        ' El reporte técnico valida el horario propuesto con su método de página f_str_validarHorario, que llama el control de
         ' duración al cambiarla (f_str_calculaCruceDisp, con el campo de los técnicos): avisa el cruce con otra programación.
         <Fact>
         Public Sub ValidarHorarioDelReporte_AvisaElCruceConOtraProgramacion()
@@ -49,7 +49,7 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ' F9: el horario que termina justo al cerrar la disponibilidad del técnico (8:00 a 12:00) cabe en ella, y una OT con
+        ' El horario que termina justo al cerrar la disponibilidad del técnico (8:00 a 12:00) cabe en ella, y una OT con
         ' fecha posterior a la del reporte se avisa aunque el texto de su fecha sea menor (15/01/2027 frente a 23/12/2026).
         <Fact>
         Public Sub ValidarHorarioDelReporte_FinDeLaDisponibilidadYOTPosterior()
@@ -76,7 +76,7 @@ Namespace sitio_pruebas.seguimiento
             End Using
         End Sub
 
-        ' F3: la grilla de la semana en curso pinta al usuario de cargo técnico con su programación no disponible (2) del lunes
+        ' La grilla de la semana en curso pinta al usuario de cargo técnico con su programación no disponible (2) del lunes
         ' de 9 a 11 en la celda del lunes, ocupando dos horas.
         <Fact>
         Public Sub GrillaDeTurnos_PintaLaProgramacionDelTecnicoEnSuDiaYHoras()

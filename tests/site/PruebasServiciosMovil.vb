@@ -26,7 +26,7 @@ Namespace sitio_pruebas.servicios
             Return "<configuracion><sesion>" & p_str_sesion & "</sesion><contrasena>" & p_str_clave & "</contrasena></configuracion>"
         End Function
 
-        ' ---- N1 ingreso desde el teléfono ----
+        ' ---- ingreso desde el teléfono ----
 
         <Fact>
         Public Sub Movil_ValidarUsuario_LaLicenciaRechazaYNoAbreSesion()
@@ -42,7 +42,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Sub
 
-        ' ---- N2 datos generales cambiados desde una fecha ----
+        ' ---- datos generales cambiados desde una fecha ----
 
         <Fact>
         Public Sub Movil_DatosGenerales_DevuelveLoCambiadoDesdeLaFecha()
@@ -59,7 +59,7 @@ Namespace sitio_pruebas.servicios
             Assert.DoesNotContain(l_str_codigo, f_str_soap(RUTA_MOVIL, NS_MOVIL, "f_str_datosGenerales", "p_str_tabla", "gas_tipogastos", "p_str_fecha", Now.AddDays(1).ToString("yyyy-MM-dd"), "p_int_usuario", "1"))
         End Sub
 
-        ' ---- N3 / N6 / N7 subidas que exigen la sesión del teléfono ----
+        ' ---- subidas que exigen la sesión del teléfono ----
 
         <Fact>
         Public Sub Movil_SubidasConSesionDesconocida_SeRechazanSinEscribir()
@@ -74,7 +74,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("nosesion", f_str_soap(RUTA_MOVIL, NS_MOVIL, "f_str_crearReportefallas", "p_str_dsReportefallas", "<NewDataSet>" & f_str_configuracion("no-" & f_str_unico(), "admin") & "</NewDataSet>"))
         End Sub
 
-        ' ---- N4 foto de un reporte ----
+        ' ---- foto de un reporte ----
 
         <Fact>
         Public Sub Movil_Imagen_GuardaLaFotoDelReporte()
@@ -94,7 +94,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Sub
 
-        ' ---- N5 adjuntos de un reporte ----
+        ' ---- adjuntos de un reporte ----
 
         <Fact>
         Public Sub Movil_ArchivosAdjuntos_GuardaLaFotoEnLaCarpetaDelReporte()
@@ -114,7 +114,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Sub
 
-        ' ---- K3 / N7 archivo o firma guardada ----
+        ' ---- archivo o firma guardada ----
 
         <Fact>
         Public Sub Movil_Firma_DevuelveLosBytesDelArchivoYNadaFueraDeArchivos()
@@ -131,7 +131,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("", f_str_soapXml(RUTA_MOVIL, NS_MOVIL, "f_byte_firma", "<Ruta><string>../web.config</string></Ruta>"))
         End Sub
 
-        ' ---- L12 wsreporte: la licencia rechaza al usuario del lote ----
+        ' ---- wsreporte: la licencia rechaza al usuario del lote ----
 
         <Fact>
         Public Sub WsReporte_RegistrarReportes_SinLicenciaRespondeFallo()
@@ -146,7 +146,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal(0, f_int_contar("select count(*) from ort_reporteTecnico where trabajos = @t", "@t", l_str_trabajos))
         End Sub
 
-        ' ---- M1 ingreso JSON ----
+        ' ---- ingreso JSON ----
 
         <Fact>
         Public Sub JsonLogin_SinParametros_NoAutentica()
@@ -159,7 +159,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Sub
 
-        ' ---- M2 datos base de inventario ----
+        ' ---- datos base de inventario ----
 
         <Fact>
         Public Sub JsonBase_CentrosDeCostoConTokenYNadaSinToken()
@@ -176,7 +176,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Sub
 
-        ' ---- M3 bandeja del técnico ----
+        ' ---- bandeja del técnico ----
 
         <Fact>
         Public Sub JsonMisServicios_BandejaConLaProgramacionDelTecnico()
@@ -200,7 +200,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Sub
 
-        ' ---- M4 plantillas de listas de chequeo ----
+        ' ---- plantillas de listas de chequeo ----
 
         <Fact>
         Public Sub JsonServiciosPlantillas_BuscaLaPlantillaPorTexto()

@@ -116,7 +116,7 @@ Namespace sitio_pruebas.servicios
 
         Private Const NS_TEMPURI As String = "http://tempuri.org/"
 
-        ' ---- L1 agregarInfo ----
+        ' ---- agregarInfo ----
 
         <Fact>
         Public Sub AgregarInfo_CreaElTerceroDelDataSet()
@@ -138,7 +138,7 @@ Namespace sitio_pruebas.servicios
             Assert.StartsWith("estructuraNoValida: ", f_str_soap(l_str_ruta, "http://proveedor.example/intgr", "agregarInformacion", "p_str_dsInfoSamm", "<NewDataSet><ter_tercero>"))
         End Sub
 
-        ' ---- L2 infoSamm ----
+        ' ---- infoSamm ----
 
         <Fact>
         Public Sub InfoSamm_CreaElCatalogoConSuTipo()
@@ -156,7 +156,7 @@ Namespace sitio_pruebas.servicios
                                                      "p_str_tabla", "cat_catalogo", "p_str_fecha", Now.AddDays(-1).ToString("yyyy-MM-dd"), "p_int_usuario", "1"))
         End Sub
 
-        ' ---- L3 agregarInfoItems ----
+        ' ---- agregarInfoItems ----
 
         <Fact>
         Public Sub AgregarInfoItems_CreaElRepuesto()
@@ -199,7 +199,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal(0, f_int_contar("select count(*) from cat_catalogo where codigoInventario = @c", "@c", l_str_codigo))
         End Sub
 
-        ' ---- L4 / L5 docsSamm: documentos y estados ----
+        ' ---- docsSamm: documentos y estados ----
 
         ''' <summary>
         ''' Tipo de documento cuyo código es el nombre de la tabla de solicitudes (así lo busca el servicio; id 1 si está
@@ -312,7 +312,7 @@ Namespace sitio_pruebas.servicios
                                                          "<NewDataSet><documento_estado><documento>" & l_str_prefijo & "-6</documento><estado>" & l_str_estado & "</estado><notas>x</notas></documento_estado></NewDataSet>"))
         End Sub
 
-        ' ---- L7 confirmaDocSap ----
+        ' ---- confirmaDocSap ----
 
         <Fact>
         Public Sub ConfirmaDocSap_DocumentoInexistenteOTipoNoSoportado_FallaConElMotivo()
@@ -327,7 +327,7 @@ Namespace sitio_pruebas.servicios
                             f_str_soapXml(l_str_ruta, "http://lanrilio.com/intgr", "confirma", "<p_xml_dsDocSap><NewDataSet xmlns=""""><doc><tipoDocumento>99</tipoDocumento></doc></NewDataSet></p_xml_dsDocSap>"))
         End Sub
 
-        ' ---- L6 docsSamm: comentarios ----
+        ' ---- docsSamm: comentarios ----
 
         <Fact>
         Public Sub DocsSamm_ComentarioDocumentos_AgregaElComentarioAlDocumento()
@@ -349,7 +349,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("ERROR|faltaDatos: documentoComentario", f_str_soap("/servicios/docsSamm/docsSamm.asmx", "http://integracion.example/intgr", "f_str_comentarioDocumentos", "p_str_xml", l_str_xml))
         End Sub
 
-        ' ---- L8 consultarInfo ----
+        ' ---- consultarInfo ----
 
         <Fact>
         Public Sub ConsultarInfo_DevuelveLasFilasDelFiltroYElIdPorValor()
@@ -372,7 +372,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("-1", f_str_soap(l_str_ruta, NS_TEMPURI, "f_int_buscarValores", "p_str_campoBusqueda", "x", "p_str_valorCampoBusqueda", "y", "p_str_tabla", "tabla_que_no_existe"))
         End Sub
 
-        ' ---- L9 procesosEspecialesIntegracion ----
+        ' ---- procesosEspecialesIntegracion ----
 
         <Fact>
         Public Sub ProcesosEspeciales_PingYListaDeProcesos()
@@ -393,7 +393,7 @@ Namespace sitio_pruebas.servicios
                                                                        "proceso", "2", "xml", l_str_xml))
         End Sub
 
-        ' ---- L14 ws_reporteInventario ----
+        ' ---- ws_reporteInventario ----
 
         <Fact>
         Public Sub ReporteInventario_SubirArchivoSinLasTresTablas_RespondeXmlInconsistente()
@@ -401,7 +401,7 @@ Namespace sitio_pruebas.servicios
                                                          "p_str_xmlArchivo", "<NewDataSet><archivo><x>1</x></archivo></NewDataSet>"))
         End Sub
 
-        ' ---- L15 plantillaCheckList ----
+        ' ---- plantillaCheckList ----
 
         <Fact>
         Public Sub PlantillaCheckList_CreaLaListaDeChequeo()
@@ -437,7 +437,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal(0, f_int_contar("select count(*) from samm_replica.doc_itemdocumento where Enviar = @si", "@si", "True"))
         End Sub
 
-        ' ---- L13 wsmantenimiento ----
+        ' ---- wsmantenimiento ----
 
         <Fact>
         Public Sub WsMantenimiento_PingYEstructuraInvalida()
@@ -484,7 +484,7 @@ Namespace sitio_pruebas.servicios
                                           "<horometro>0</horometro></variables><estructura><atributo>AT-1</atributo></estructura></NewDataSet>"))
         End Sub
 
-        ' ---- L19 / K2 wsfirma ----
+        ' ---- wsfirma ----
 
         <Fact>
         Public Sub WsFirma_FirmaElObjetoUnaSolaVez()
@@ -505,7 +505,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal(1, f_int_contar("select count(*) from gen_firma where tabla = 'ort_reporteTecnico' and idobjeto = @id", "@id", l_int_id))
         End Sub
 
-        ' ---- L20–L23 ws_samm (registro del proveedor) ----
+        ' ---- ws_samm (registro del proveedor) ----
 
         <Fact>
         Public Sub WsSamm_RegistrarError_EscribeLaFila()
@@ -550,7 +550,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("false", f_str_soapXml("/servicios/ws_samm/ws_samm.asmx", NS_TEMPURI, "f_bol_evaluarLicencia", "<p_strV>" & l_str_valores & "</p_strV>").ToLower())
         End Sub
 
-        ' ---- L14 ws_reporteInventario (reporte de inventario y fotos desde el móvil) ----
+        ' ---- ws_reporteInventario (reporte de inventario y fotos desde el móvil) ----
 
         <Fact>
         Public Sub ReporteInventario_Subir_ActualizaLaSucursalYLosAtributosDelEquipo()
@@ -596,7 +596,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal("555 0110", CStr(f_obj_escalar("select telefono from ter_sucursal where id = @s", "@s", l_int_sucursal)))
         End Sub
 
-        ' ---- L17 registroEnvio (ScriptService: JSON desde la grilla) ----
+        ' ---- registroEnvio (ScriptService: JSON desde la grilla) ----
 
         <Fact>
         Public Sub RegistroEnvio_ConsultaLaPaginaYLosRecursos()
@@ -623,7 +623,7 @@ Namespace sitio_pruebas.servicios
             End Using
         End Function
 
-        ' ---- L18 info_sammWeb ----
+        ' ---- info_sammWeb ----
 
         <Fact>
         Public Sub InfoSammWeb_ReporteInexistente_RespondeElError()
@@ -642,7 +642,7 @@ Namespace sitio_pruebas.servicios
             Assert.StartsWith("link|", l_str_respuesta)
         End Sub
 
-        ' ---- L16 envioCorreo ----
+        ' ---- envioCorreo ----
 
         <Fact>
         Public Sub EnvioCorreo_CalculaLosCorreosFaltantesDelRegistro()
