@@ -50,7 +50,7 @@ Namespace capadatos_pruebas
                 l_obj.a_str_valor = "v" & l_par(0)
                 Assert.Equal("", l_obj.f_strInsertar(c_str_uid, l_par(1), Nothing))
             Next
-            Dim l_dtt As DataTable = gen_config.f_dttgen_configes("modulo = '" & l_str_modulo & "'", "config desc", "config, valor", "01")
+            Dim l_dtt As DataTable = gen_config.f_dttgen_configes("modulo = '" & l_str_modulo & "'", "config desc", "config, valor", c_str_eid)
             Assert.Equal(2, l_dtt.Rows.Count)
             Assert.Equal("b", l_dtt.Rows(0)("config"))
             Assert.Equal(2, l_dtt.Columns.Count)
@@ -60,7 +60,7 @@ Namespace capadatos_pruebas
             ' Los campos van tal cual tras SELECT: "top 1" limita las filas.
             Assert.Equal(1, gen_config.f_dttgen_configes("modulo = '" & l_str_modulo & "'", "config", "top 1 config", "").Rows.Count)
             ' El where queda entre paréntesis tras el filtro de empresa: se puede cerrar y agrupar.
-            Dim l_dtt_grupo As DataTable = gen_config.f_dttgen_configes("modulo = '" & l_str_modulo & "') group by (modulo", "modulo", "modulo, count(*) as n", "01")
+            Dim l_dtt_grupo As DataTable = gen_config.f_dttgen_configes("modulo = '" & l_str_modulo & "') group by (modulo", "modulo", "modulo, count(*) as n", c_str_eid)
             Assert.Equal(1, l_dtt_grupo.Rows.Count)
             Assert.Equal(2, CInt(l_dtt_grupo.Rows(0)("n")))
             ' Un where que cierra el paréntesis y termina en "--" anula el resto de la línea (también el orden).
@@ -122,7 +122,7 @@ Namespace capadatos_pruebas
             Assert.Equal("", l_obj_leida.f_str_enlazarAuxiliares())
             Assert.Equal(l_obj_tercero.a_str_tercero, l_obj_leida.a_str_tercero_cliente_aux)
             ' La vista del subtipo muestra las columnas del padre con el prefijo del subtipo.
-            Dim l_dtt As DataTable = doc_documento_ot.f_dttdoc_documento_otes("id=" & l_obj_ot.a_int_id, "", "doc_documento_ot_documento_numero, doc_documento_ot_ter_tercero_cliente_tercero", "01")
+            Dim l_dtt As DataTable = doc_documento_ot.f_dttdoc_documento_otes("id=" & l_obj_ot.a_int_id, "", "doc_documento_ot_documento_numero, doc_documento_ot_ter_tercero_cliente_tercero", c_str_eid)
             Assert.Equal(15, CInt(l_dtt.Rows(0)(0)))
             Assert.Equal(l_obj_tercero.a_str_tercero, l_dtt.Rows(0)(1))
         End Sub
