@@ -916,17 +916,17 @@ Namespace sitio_pruebas.maestros
         <Fact>
         Public Sub TerceroListaPrecio_EliminarDeLaFila_DesactivaSoloEseVinculo()
             Dim l_str As String = FormularioSitio.f_str_unico("L")
-            Dim l_intL As New List(Of Integer), l_intT As New List(Of Integer)
+            Dim l_lst_listas As New List(Of Integer), l_lst_terceros As New List(Of Integer)
             For l_int_i As Integer = 1 To 2
-                l_intL.Add(CInt(f_obj_sql("insert into cat_listaPrecio (eid, uid, active, listaPrecio, listaPrecio_codigo, id_moneda, paraCompra, porcentajeDescuento, esPrivado) values ('01', '', 1, @n, @n, 0, 0, 0, 0); select last_insert_id()", "@n", l_int_i & l_str)))
-                l_intT.Add(CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_int_i & l_str)))
+                l_lst_listas.Add(CInt(f_obj_sql("insert into cat_listaPrecio (eid, uid, active, listaPrecio, listaPrecio_codigo, id_moneda, paraCompra, porcentajeDescuento, esPrivado) values ('01', '', 1, @n, @n, 0, 0, 0, 0); select last_insert_id()", "@n", l_int_i & l_str)))
+                l_lst_terceros.Add(CInt(f_obj_sql("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0); select last_insert_id()", "@n", l_int_i & l_str)))
             Next
             ' Vínculos (lista 1, tercero 1), (lista 1, tercero 2) y (lista 2, tercero 1).
             Dim l_str_vinculos As String = CStr(f_obj_sql("insert into ter_tercero_listaprecio (eid, uid, active, id_listaprecio, id_tercero) values ('01', '', 1, @l1, @t1), ('01', '', 1, @l1, @t2), ('01', '', 1, @l2, @t1);" &
-                " select concat(min(id), ',', max(id)) from ter_tercero_listaprecio where id_listaprecio in (@l1, @l2)", "@l1", CStr(l_intL(0)), "@l2", CStr(l_intL(1)), "@t1", CStr(l_intT(0)), "@t2", CStr(l_intT(1))))
+                " select concat(min(id), ',', max(id)) from ter_tercero_listaprecio where id_listaprecio in (@l1, @l2)", "@l1", CStr(l_lst_listas(0)), "@l2", CStr(l_lst_listas(1)), "@t1", CStr(l_lst_terceros(0)), "@t2", CStr(l_lst_terceros(1))))
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
-                Dim l_str_ruta As String = "/forms/cat/cat_listaPrecio.aspx?id=" & l_intL(0)
+                Dim l_str_ruta As String = "/forms/cat/cat_listaPrecio.aspx?id=" & l_lst_listas(0)
                 Dim l_str_html As String = f_str_abrirPestana(l_obj, l_str_ruta, "inc_terceros")
                 ' Las columnas del tercero (no las de la vista del vínculo): nombre de cada uno.
                 Assert.Contains("<td>1" & l_str & "</td>", l_str_html)
@@ -934,7 +934,7 @@ Namespace sitio_pruebas.maestros
                 Assert.DoesNotContain(">id_tercero</th>", l_str_html)
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, f_lst_botones(l_str_html, "grd_tercero\$ctl03\$imb_eliminar")(0))
 
-                l_str_ruta = "/forms/ter/ter_tercero.aspx?id=" & l_intT(0)
+                l_str_ruta = "/forms/ter/ter_tercero.aspx?id=" & l_lst_terceros(0)
                 l_str_html = f_str_abrirPestana(l_obj, l_str_ruta, "inc_listaprecio")
                 Assert.Contains("<td>1" & l_str & "</td>", l_str_html)
                 Assert.Contains("<td>2" & l_str & "</td>", l_str_html)

@@ -173,19 +173,19 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub AgregarInfoItems_CreaElEquipoDeUnClienteSinSucursal()
-            Dim l_str_u As String = f_str_unico()
-            Dim l_int_zona As Integer = f_int_insertar("gen_zona", "zona_codigo", "insert into gen_zona (zona_codigo, zona, eid, active) values (@c, 'Zona item', '01', 1)", "@c", "Z-" & l_str_u)
+            Dim l_str_unico As String = f_str_unico()
+            Dim l_int_zona As Integer = f_int_insertar("gen_zona", "zona_codigo", "insert into gen_zona (zona_codigo, zona, eid, active) values (@c, 'Zona item', '01', 1)", "@c", "Z-" & l_str_unico)
             Dim l_int_tercero As Integer = f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, id_zona, eid, active) values (@c, 'Cliente item', @z, '01', 1)",
-                                                          "@c", "T-" & l_str_u, "@z", l_int_zona)
+                                                          "@c", "T-" & l_str_unico, "@z", l_int_zona)
             ' sin id_sucursal ni id_zona: el servicio toma la zona del cliente
-            Dim l_str_xml As String = "<NewDataSet><item><codigo>E-" & l_str_u & "</codigo><descripcion>Equipo item</descripcion><esActivoFijo>true</esActivoFijo>" &
-                                      "<id_tercero>T-" & l_str_u & "</id_tercero></item></NewDataSet>"
+            Dim l_str_xml As String = "<NewDataSet><item><codigo>E-" & l_str_unico & "</codigo><descripcion>Equipo item</descripcion><esActivoFijo>true</esActivoFijo>" &
+                                      "<id_tercero>T-" & l_str_unico & "</id_tercero></item></NewDataSet>"
 
             Dim l_str_respuesta As String = f_str_soap("/servicios/agregarInfoItems/agregarInfoItems.asmx", "http://integracion.example/intgr", "agregarInformacionItems", "xml", l_str_xml)
 
             Assert.Equal("OK", l_str_respuesta.Trim())
             Assert.Equal(1, f_int_contar("select count(*) from equ_equipo where equipo_serial = @s and equipo = 'Equipo item' and id_tercero = @t and id_zona = @z and active = 1",
-                                         "@s", "E-" & l_str_u, "@t", l_int_tercero, "@z", l_int_zona))
+                                         "@s", "E-" & l_str_unico, "@t", l_int_tercero, "@z", l_int_zona))
         End Sub
 
         <Fact>
@@ -225,23 +225,23 @@ Namespace sitio_pruebas.servicios
         Public Sub DocsSamm_Documentos_CreaLaSolicitud()
             Dim l_int_tipo As Integer
             Dim l_int_estadoNuevo As Integer = f_int_prepararTipoSolicitud(l_int_tipo)
-            Dim l_str_u As String = f_str_unico()
-            Dim l_str_prefijo As String = "S" & l_str_u.Substring(0, 5)
+            Dim l_str_unico As String = f_str_unico()
+            Dim l_str_prefijo As String = "S" & l_str_unico.Substring(0, 5)
             Dim l_int_subtipo As Integer = f_int_insertar("doc_subtipoDocumento", "subtipoDocumento_codigo",
                                                           "insert into doc_subtipoDocumento (subtipoDocumento_codigo, subtipoDocumento, prefijo, id_tipoDocumento, eid, active) values (@c, 'Solicitud integración', @p, @t, '01', 1)",
-                                                          "@c", "SUB-" & l_str_u, "@p", l_str_prefijo, "@t", l_int_tipo)
+                                                          "@c", "SUB-" & l_str_unico, "@p", l_str_prefijo, "@t", l_int_tipo)
             f_int_insertar("doc_prioridadDocumento", "prioridadDocumento_codigo",
-                           "insert into doc_prioridadDocumento (prioridadDocumento_codigo, prioridadDocumento, tiempoRespuesta, id_tipoDocumento, eid, active) values (@c, 'Alta', 24, 1, '01', 1)", "@c", "PR-" & l_str_u)
+                           "insert into doc_prioridadDocumento (prioridadDocumento_codigo, prioridadDocumento, tiempoRespuesta, id_tipoDocumento, eid, active) values (@c, 'Alta', 24, 1, '01', 1)", "@c", "PR-" & l_str_unico)
             f_int_insertar("ort_departamentoSolicitud", "departamentoSolicitud_codigo",
-                           "insert into ort_departamentoSolicitud (departamentoSolicitud_codigo, departamentoSolicitud, eid, active) values (@c, 'Mantenimiento', '01', 1)", "@c", "DEP-" & l_str_u)
+                           "insert into ort_departamentoSolicitud (departamentoSolicitud_codigo, departamentoSolicitud, eid, active) values (@c, 'Mantenimiento', '01', 1)", "@c", "DEP-" & l_str_unico)
             f_int_insertar("doc_medioSolicitud", "medioSolicitud_codigo",
-                           "insert into doc_medioSolicitud (medioSolicitud_codigo, medioSolicitud, eid, active) values (@c, 'Correo', '01', 1)", "@c", "MED-" & l_str_u)
-            Dim l_int_tercero As Integer = f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, eid, active) values (@c, 'Cliente solicitud', '01', 1)", "@c", "TER-" & l_str_u)
+                           "insert into doc_medioSolicitud (medioSolicitud_codigo, medioSolicitud, eid, active) values (@c, 'Correo', '01', 1)", "@c", "MED-" & l_str_unico)
+            Dim l_int_tercero As Integer = f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, eid, active) values (@c, 'Cliente solicitud', '01', 1)", "@c", "TER-" & l_str_unico)
             Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, id_tercero, eid, active) values (@c, 'Planta', @t, '01', 1)",
-                                                           "@c", "SUC-" & l_str_u, "@t", l_int_tercero)
-            Dim l_str_xml As String = "<NewDataSet><doc_documento_solicitud><motivoServicio>Falla del motor</motivoServicio><prioridadDocumento>PR-" & l_str_u & "</prioridadDocumento>" &
-                                      "<tercero_cliente>TER-" & l_str_u & "</tercero_cliente><sucursal>SUC-" & l_str_u & "</sucursal><departamentoSolicitud>DEP-" & l_str_u & "</departamentoSolicitud>" &
-                                      "<solicitante>Ana</solicitante><medioSolicitud>MED-" & l_str_u & "</medioSolicitud><subtipoSolicitud>SUB-" & l_str_u & "</subtipoSolicitud></doc_documento_solicitud></NewDataSet>"
+                                                           "@c", "SUC-" & l_str_unico, "@t", l_int_tercero)
+            Dim l_str_xml As String = "<NewDataSet><doc_documento_solicitud><motivoServicio>Falla del motor</motivoServicio><prioridadDocumento>PR-" & l_str_unico & "</prioridadDocumento>" &
+                                      "<tercero_cliente>TER-" & l_str_unico & "</tercero_cliente><sucursal>SUC-" & l_str_unico & "</sucursal><departamentoSolicitud>DEP-" & l_str_unico & "</departamentoSolicitud>" &
+                                      "<solicitante>Ana</solicitante><medioSolicitud>MED-" & l_str_unico & "</medioSolicitud><subtipoSolicitud>SUB-" & l_str_unico & "</subtipoSolicitud></doc_documento_solicitud></NewDataSet>"
 
             Dim l_strV_respuesta() As String = f_str_soap("/servicios/docsSamm/docsSamm.asmx", "http://integracion.example/intgr", "f_str_documentos", "p_str_dsDocSam", l_str_xml).Split("|"c)
 
@@ -272,13 +272,13 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub DocsSamm_Documento_CreaLaCotizacionConLaPrioridadDeCotizaciones()
-            Dim l_str_u As String = f_str_unico()
-            f_int_insertar("doc_subtipoDocumento", "subtipoDocumento_codigo", "insert into doc_subtipoDocumento (subtipoDocumento_codigo, subtipoDocumento, prefijo, id_tipoDocumento, eid, active) values (@c, 'Cotización integración', 'CW', 4, '01', 1)", "@c", "COT-" & l_str_u)
+            Dim l_str_unico As String = f_str_unico()
+            f_int_insertar("doc_subtipoDocumento", "subtipoDocumento_codigo", "insert into doc_subtipoDocumento (subtipoDocumento_codigo, subtipoDocumento, prefijo, id_tipoDocumento, eid, active) values (@c, 'Cotización integración', 'CW', 4, '01', 1)", "@c", "COT-" & l_str_unico)
             ' la prioridad como la guarda la pantalla de cotizaciones: del tipo cotización (4)
-            Dim l_int_prioridad As Integer = f_int_insertar("doc_prioridadDocumento", "prioridadDocumento_codigo", "insert into doc_prioridadDocumento (prioridadDocumento_codigo, prioridadDocumento, tiempoRespuesta, id_tipoDocumento, eid, active) values (@c, 'Alta', 24, 4, '01', 1)", "@c", "PR-" & l_str_u)
-            f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, eid, active) values (@c, 'Cliente cotización', '01', 1)", "@c", "TER-" & l_str_u)
-            Dim l_str_xml As String = "<NewDataSet><doc_documento_cotizacion><prioridadDocumento>PR-" & l_str_u & "</prioridadDocumento><tercero_cliente>TER-" & l_str_u & "</tercero_cliente>" &
-                                      "<documento>Cotización web</documento><moneda>COP</moneda><subtipoDocumento>COT-" & l_str_u & "</subtipoDocumento></doc_documento_cotizacion></NewDataSet>"
+            Dim l_int_prioridad As Integer = f_int_insertar("doc_prioridadDocumento", "prioridadDocumento_codigo", "insert into doc_prioridadDocumento (prioridadDocumento_codigo, prioridadDocumento, tiempoRespuesta, id_tipoDocumento, eid, active) values (@c, 'Alta', 24, 4, '01', 1)", "@c", "PR-" & l_str_unico)
+            f_int_insertar("ter_tercero", "tercero_codigo", "insert into ter_tercero (tercero_codigo, tercero, eid, active) values (@c, 'Cliente cotización', '01', 1)", "@c", "TER-" & l_str_unico)
+            Dim l_str_xml As String = "<NewDataSet><doc_documento_cotizacion><prioridadDocumento>PR-" & l_str_unico & "</prioridadDocumento><tercero_cliente>TER-" & l_str_unico & "</tercero_cliente>" &
+                                      "<documento>Cotización web</documento><moneda>COP</moneda><subtipoDocumento>COT-" & l_str_unico & "</subtipoDocumento></doc_documento_cotizacion></NewDataSet>"
 
             Dim l_strV_respuesta() As String = f_str_soapXml("/servicios/docsSamm/docsSamm.asmx", "http://integracion.example/intgr", "f_str_documento", "<p_xml_dsDocSam>" & l_str_xml & "</p_xml_dsDocSam>").Split("|"c)
 
@@ -290,11 +290,11 @@ Namespace sitio_pruebas.servicios
         Public Sub DocsSamm_CambiarEstadoDocumentos_CambiaElEstado()
             Dim l_int_tipo As Integer
             Dim l_int_estadoNuevo As Integer = f_int_prepararTipoSolicitud(l_int_tipo)
-            Dim l_str_u As String = f_str_unico()
-            Dim l_str_estado As String = "E" & l_str_u.Substring(0, 6)
+            Dim l_str_unico As String = f_str_unico()
+            Dim l_str_estado As String = "E" & l_str_unico.Substring(0, 6)
             Dim l_int_estado As Integer = f_int_insertar("doc_estadoTipoDocumento", "estadoTipoDocumento_codigo",
                                                          "insert into doc_estadoTipoDocumento (estadoTipoDocumento_codigo, estadoTipoDocumento, id_tipoDocumento, orden, eid, active) values (@c, 'En proceso', 1, 50, '01', 1)", "@c", l_str_estado)
-            Dim l_str_prefijo As String = "S" & l_str_u.Substring(0, 5)
+            Dim l_str_prefijo As String = "S" & l_str_unico.Substring(0, 5)
             Dim l_int_documento As Integer = f_int_insertar("doc_documento", "prefijo",
                                                             "insert into doc_documento (prefijo, documento_numero, id_tipoDocumento, id_estadoTipoDocumento, eid, active) values (@p, 5, 1, @e, '01', 1)",
                                                             "@p", l_str_prefijo, "@e", l_int_estadoNuevo)
@@ -307,7 +307,7 @@ Namespace sitio_pruebas.servicios
             Assert.Equal(l_int_estado, CInt(f_obj_escalar("select id_estadoTipoDocumento from doc_documento where id = @id", "@id", l_int_documento)))
             ' un estado que el tipo no tiene y un documento que no existe
             Assert.Equal("noExisteEstado", f_str_soap(l_str_ruta, "http://integracion.example/intgr", "f_str_cambiarEstadoDocumentos", "p_str_dsDocSam",
-                                                      "<NewDataSet><documento_estado><documento>" & l_str_prefijo & "-5</documento><estado>NO-" & l_str_u & "</estado><notas>x</notas></documento_estado></NewDataSet>"))
+                                                      "<NewDataSet><documento_estado><documento>" & l_str_prefijo & "-5</documento><estado>NO-" & l_str_unico & "</estado><notas>x</notas></documento_estado></NewDataSet>"))
             Assert.Equal("noExisteDocumento", f_str_soap(l_str_ruta, "http://integracion.example/intgr", "f_str_cambiarEstadoDocumentos", "p_str_dsDocSam",
                                                          "<NewDataSet><documento_estado><documento>" & l_str_prefijo & "-6</documento><estado>" & l_str_estado & "</estado><notas>x</notas></documento_estado></NewDataSet>"))
         End Sub
@@ -449,27 +449,27 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub WsMantenimiento_RegistraLaVariableYLaFallaDelEquipo()
-            Dim l_str_u As String = f_str_unico()
+            Dim l_str_unico As String = f_str_unico()
             Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo_codigo, equipo, eid, active) values (@s, @c, 'Compresor', '01', 1)",
-                                                         "@s", "SER-" & l_str_u, "@c", "EQ-" & l_str_u)
-            Dim l_int_atributo As Integer = f_int_insertar("cat_atributo", "atributo_codigo", "insert into cat_atributo (atributo_codigo, atributo, eid, active) values (@c, 'Presión', '01', 1)", "@c", "AT-" & l_str_u)
-            Dim l_int_reporte As Integer = f_int_insertar("ort_reporteTecnico", "reporteTecnico_codigo", "insert into ort_reporteTecnico (reporteTecnico_codigo, eid, active) values (@c, '01', 1)", "@c", "RT-" & l_str_u)
-            Dim l_int_falla As Integer = f_int_insertar("equ_falla", "falla_codigo", "insert into equ_falla (falla_codigo, falla, eid, active) values (@c, 'Fuga', '01', 1)", "@c", "FA-" & l_str_u)
+                                                         "@s", "SER-" & l_str_unico, "@c", "EQ-" & l_str_unico)
+            Dim l_int_atributo As Integer = f_int_insertar("cat_atributo", "atributo_codigo", "insert into cat_atributo (atributo_codigo, atributo, eid, active) values (@c, 'Presión', '01', 1)", "@c", "AT-" & l_str_unico)
+            Dim l_int_reporte As Integer = f_int_insertar("ort_reporteTecnico", "reporteTecnico_codigo", "insert into ort_reporteTecnico (reporteTecnico_codigo, eid, active) values (@c, '01', 1)", "@c", "RT-" & l_str_unico)
+            Dim l_int_falla As Integer = f_int_insertar("equ_falla", "falla_codigo", "insert into equ_falla (falla_codigo, falla, eid, active) values (@c, 'Fuga', '01', 1)", "@c", "FA-" & l_str_unico)
             Dim l_str_ruta As String = "/servicios/ws/mnt/wsmantenimiento.asmx"
 
             Assert.Equal("OK", f_str_soap(l_str_ruta, "http://mantenimiento.example/", "f_str_registrarVariable", "xml",
-                                          "<NewDataSet><variables><equipo>SER-" & l_str_u & "</equipo><documento_ot>OT-1</documento_ot><fecha_ff>2026-12-01</fecha_ff><reporteTecnico>0</reporteTecnico>" &
-                                          "<horometro>0</horometro></variables><estructura><atributo>AT-" & l_str_u & "</atributo><equipoAtributo>42</equipoAtributo></estructura></NewDataSet>"))
+                                          "<NewDataSet><variables><equipo>SER-" & l_str_unico & "</equipo><documento_ot>OT-1</documento_ot><fecha_ff>2026-12-01</fecha_ff><reporteTecnico>0</reporteTecnico>" &
+                                          "<horometro>0</horometro></variables><estructura><atributo>AT-" & l_str_unico & "</atributo><equipoAtributo>42</equipoAtributo></estructura></NewDataSet>"))
             Assert.Equal("42", f_obj_escalar("select equipoAtributo from equ_equipoAtributo where id_equipo = @e and id_atributo = @a and active = 1", "@e", l_int_equipo, "@a", l_int_atributo))
 
             Assert.Equal("OK", f_str_soap(l_str_ruta, "http://mantenimiento.example/", "f_str_registrarFallas", "xml",
-                                          "<NewDataSet><fallas><equipo>EQ-" & l_str_u & "</equipo><reporteTecnico>RT-" & l_str_u & "</reporteTecnico><fechaHoraInicio_ff>2026-12-01 08:00</fechaHoraInicio_ff>" &
-                                          "<horometro>0</horometro></fallas><detalle><falla>FA-" & l_str_u & "</falla></detalle></NewDataSet>"))
+                                          "<NewDataSet><fallas><equipo>EQ-" & l_str_unico & "</equipo><reporteTecnico>RT-" & l_str_unico & "</reporteTecnico><fechaHoraInicio_ff>2026-12-01 08:00</fechaHoraInicio_ff>" &
+                                          "<horometro>0</horometro></fallas><detalle><falla>FA-" & l_str_unico & "</falla></detalle></NewDataSet>"))
             Assert.Equal(1, f_int_contar("select count(*) from ort_reporteTecnico_falla where id_reportetecnico = @r and id_falla = @f and active = 1", "@r", l_int_reporte, "@f", l_int_falla))
             ' equipo que no existe
-            Assert.Equal("fallo|equipo NO-" & l_str_u & ",", f_str_soap(l_str_ruta, "http://mantenimiento.example/", "f_str_registrarVariable", "xml",
-                                          "<NewDataSet><variables><equipo>NO-" & l_str_u & "</equipo><documento_ot>OT-1</documento_ot><fecha_ff>2026-12-01</fecha_ff><reporteTecnico>0</reporteTecnico>" &
-                                          "<horometro>0</horometro></variables><estructura><atributo>AT-" & l_str_u & "</atributo><equipoAtributo>7</equipoAtributo></estructura></NewDataSet>"))
+            Assert.Equal("fallo|equipo NO-" & l_str_unico & ",", f_str_soap(l_str_ruta, "http://mantenimiento.example/", "f_str_registrarVariable", "xml",
+                                          "<NewDataSet><variables><equipo>NO-" & l_str_unico & "</equipo><documento_ot>OT-1</documento_ot><fecha_ff>2026-12-01</fecha_ff><reporteTecnico>0</reporteTecnico>" &
+                                          "<horometro>0</horometro></variables><estructura><atributo>AT-" & l_str_unico & "</atributo><equipoAtributo>7</equipoAtributo></estructura></NewDataSet>"))
         End Sub
 
         <Fact>
@@ -554,13 +554,13 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub ReporteInventario_Subir_ActualizaLaSucursalYLosAtributosDelEquipo()
-            Dim l_str_u As String = f_str_unico()
-            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, eid, active) values (@c, 'Bodega norte', '01', 1)", "@c", "SUC-" & l_str_u)
-            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo, id_sucursal, eid, active) values (@c, 'Andamio', @s, '01', 1)", "@c", "EQ-" & l_str_u, "@s", l_int_sucursal)
-            Dim l_int_secSucursal As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Sucursal', '01', 1)", "@c", "SUC-" & l_str_u)
-            Dim l_int_secEquipo As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Equipos', '01', 1)", "@c", "EQU-" & l_str_u)
+            Dim l_str_unico As String = f_str_unico()
+            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, eid, active) values (@c, 'Bodega norte', '01', 1)", "@c", "SUC-" & l_str_unico)
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo, id_sucursal, eid, active) values (@c, 'Andamio', @s, '01', 1)", "@c", "EQ-" & l_str_unico, "@s", l_int_sucursal)
+            Dim l_int_secSucursal As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Sucursal', '01', 1)", "@c", "SUC-" & l_str_unico)
+            Dim l_int_secEquipo As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Equipos', '01', 1)", "@c", "EQU-" & l_str_unico)
             Dim l_int_telefono As Integer = f_int_insertar("cat_atributo", "atributo_codigo", "insert into cat_atributo (atributo_codigo, atributo, id_seccionAtributo, eid, active) values (@c, 'telefono', @s, '01', 1)", "@c", "dfl-telefono", "@s", l_int_secSucursal)
-            Dim l_int_pintura As Integer = f_int_insertar("cat_atributo", "atributo", "insert into cat_atributo (atributo, id_seccionAtributo, eid, active) values (@a, @s, '01', 1)", "@a", "Pintura " & l_str_u, "@s", l_int_secEquipo)
+            Dim l_int_pintura As Integer = f_int_insertar("cat_atributo", "atributo", "insert into cat_atributo (atributo, id_seccionAtributo, eid, active) values (@a, @s, '01', 1)", "@a", "Pintura " & l_str_unico, "@s", l_int_secEquipo)
             Dim l_str_xml As String = "<NewDataSet><sucursal><id>" & l_int_sucursal & "</id></sucursal>" &
                                       "<SUC-1><id_seccion>" & l_int_secSucursal & "</id_seccion><id_atributo>" & l_int_telefono & "</id_atributo><valor>555 0101</valor></SUC-1>" &
                                       "<EQU-1><id_seccion>" & l_int_secEquipo & "</id_seccion><id_atributo>" & l_int_pintura & "</id_atributo><valor>Buena</valor><id_equipo>" & l_int_equipo & "</id_equipo></EQU-1></NewDataSet>"
@@ -572,8 +572,8 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub ReporteInventario_SubirFoto_QuedaComoImagenDelEquipo()
-            Dim l_str_u As String = f_str_unico()
-            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo, eid, active) values (@c, 'Andamio', '01', 1)", "@c", "EQ-" & l_str_u)
+            Dim l_str_unico As String = f_str_unico()
+            Dim l_int_equipo As Integer = f_int_insertar("equ_equipo", "equipo_serial", "insert into equ_equipo (equipo_serial, equipo, eid, active) values (@c, 'Andamio', '01', 1)", "@c", "EQ-" & l_str_unico)
             Dim l_bytV_foto As Byte() = {137, 80, 78, 71, 13, 10, 26, 10, 1, 2, 3}
             Dim l_str_xml As String = "<NewDataSet><configuracion><sesion>movil</sesion></configuracion><equipo><id>" & l_int_equipo & "</id><consecutivo>/fotos/andamio.png</consecutivo></equipo>" &
                                       "<archivo><contenido>" & Convert.ToBase64String(l_bytV_foto) & "</contenido></archivo></NewDataSet>"
@@ -584,10 +584,10 @@ Namespace sitio_pruebas.servicios
 
         <Fact>
         Public Sub ReporteInventario_Subir_ProcesaLasTablasEnOrdenNumerico()
-            Dim l_str_u As String = f_str_unico()
-            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, eid, active) values (@c, 'Bodega sur', '01', 1)", "@c", "SUC-" & l_str_u)
-            Dim l_int_seccion As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Sucursal', '01', 1)", "@c", "SUC-" & l_str_u)
-            Dim l_int_telefono As Integer = f_int_insertar("cat_atributo", "atributo", "insert into cat_atributo (atributo_codigo, atributo, id_seccionAtributo, eid, active) values ('dfl-telefono', @a, @s, '01', 1)", "@a", "Teléfono " & l_str_u, "@s", l_int_seccion)
+            Dim l_str_unico As String = f_str_unico()
+            Dim l_int_sucursal As Integer = f_int_insertar("ter_sucursal", "sucursal_codigo", "insert into ter_sucursal (sucursal_codigo, sucursal, eid, active) values (@c, 'Bodega sur', '01', 1)", "@c", "SUC-" & l_str_unico)
+            Dim l_int_seccion As Integer = f_int_insertar("cat_seccionAtributo", "seccionAtributo_codigo", "insert into cat_seccionAtributo (seccionAtributo_codigo, seccionAtributo, eid, active) values (@c, 'Sucursal', '01', 1)", "@c", "SUC-" & l_str_unico)
+            Dim l_int_telefono As Integer = f_int_insertar("cat_atributo", "atributo", "insert into cat_atributo (atributo_codigo, atributo, id_seccionAtributo, eid, active) values ('dfl-telefono', @a, @s, '01', 1)", "@a", "Teléfono " & l_str_unico, "@s", l_int_seccion)
             Dim l_str_xml As String = "<NewDataSet><sucursal><id>" & l_int_sucursal & "</id></sucursal>" &
                                       "<SUC-2><id_seccion>" & l_int_seccion & "</id_seccion><id_atributo>" & l_int_telefono & "</id_atributo><valor>555 0102</valor></SUC-2>" &
                                       "<SUC-10><id_seccion>" & l_int_seccion & "</id_seccion><id_atributo>" & l_int_telefono & "</id_atributo><valor>555 0110</valor></SUC-10></NewDataSet>"
