@@ -787,17 +787,17 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>Texto de las partes xml de un libro xlsx (falla si la respuesta no es un xlsx).</summary>
         Private Shared Function f_str_textoLibro(ByVal p_byt() As Byte) As String
-            Dim l_str As New System.Text.StringBuilder()
+            Dim l_sbd_texto As New System.Text.StringBuilder()
             Using l_obj_zip As New IO.Compression.ZipArchive(New IO.MemoryStream(p_byt), IO.Compression.ZipArchiveMode.Read)
                 For Each l_obj_entrada As IO.Compression.ZipArchiveEntry In l_obj_zip.Entries
                     If l_obj_entrada.FullName.StartsWith("xl/") Then
                         Using l_obj_lector As New IO.StreamReader(l_obj_entrada.Open())
-                            l_str.Append(l_obj_lector.ReadToEnd())
+                            l_sbd_texto.Append(l_obj_lector.ReadToEnd())
                         End Using
                     End If
                 Next
             End Using
-            Return l_str.ToString()
+            Return l_sbd_texto.ToString()
         End Function
 
         ''' <summary>

@@ -270,7 +270,7 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_motivo As String = FormularioSitio.f_str_unico("Festivo ")
                 ' Un año lejano (el calendario avanza de a un año) para no tocar los días hábiles de otras pruebas.
                 Dim l_int_anios As Integer = 6
-                Dim l_dtt_dia As Date = New Date(Date.Today.Year + l_int_anios, 3, 1).AddDays(New Random().Next(0, 28))
+                Dim l_dat_dia As Date = New Date(Date.Today.Year + l_int_anios, 3, 1).AddDays(New Random().Next(0, 28))
 
                 Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
                 For l_int_i As Integer = 1 To l_int_anios
@@ -278,7 +278,7 @@ Namespace sitio_pruebas.maestros
                 Next
                 ' Día del calendario de marzo: su argumento es el número de días desde el 1/1/2000.
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
-                    {"__EVENTTARGET", GENERAL & "cld_marzo"}, {"__EVENTARGUMENT", CStr((l_dtt_dia - New Date(2000, 1, 1)).Days)}})
+                    {"__EVENTTARGET", GENERAL & "cld_marzo"}, {"__EVENTARGUMENT", CStr((l_dat_dia - New Date(2000, 1, 1)).Days)}})
                 Dim l_str_popup As String = GENERAL & "pop_motivoFestivo$gen/pop_motivoFestivo.ascx$"
                 Assert.NotNull(FormularioSitio.f_str_valorCampo(l_str_html, "pop_motivoFestivo.ascx$txt_motivoFestivo"))
                 FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, l_str_popup & "bti_aceptar",
@@ -286,7 +286,7 @@ Namespace sitio_pruebas.maestros
 
                 Dim l_obj_fecha As Object = f_obj_sql("select fecha_ff from gen_diaFestivo where active = 1 and diaFestivo = @m", "@m", l_str_motivo)
                 Assert.NotNull(l_obj_fecha)
-                Assert.Equal(l_dtt_dia, CDate(l_obj_fecha).Date)
+                Assert.Equal(l_dat_dia, CDate(l_obj_fecha).Date)
             End Using
         End Sub
 
@@ -296,9 +296,9 @@ Namespace sitio_pruebas.maestros
         Public Sub Festivos_ImportarPlantilla_CreaCadaFestivoUnaVez()
             Dim l_str_plantilla As String = FormularioSitio.f_str_unico("Festivos.")
             Dim l_str_motivo As String = FormularioSitio.f_str_unico("Festivo ")
-            Dim l_dtt_dia As New Date(Date.Today.Year + 7, 3, 24)
+            Dim l_dat_dia As New Date(Date.Today.Year + 7, 3, 24)
             Dim l_str_archivo As String = IO.Path.Combine(acceso.AyudaAcceso.f_str_carpetaSitio(), "plantillas", "festivos", l_str_plantilla & ".hol")
-            IO.File.WriteAllText(l_str_archivo, l_str_motivo & ", " & l_dtt_dia.ToString("dd/MM/yyyy") & vbCrLf & vbCrLf)
+            IO.File.WriteAllText(l_str_archivo, l_str_motivo & ", " & l_dat_dia.ToString("dd/MM/yyyy") & vbCrLf & vbCrLf)
             Try
                 Using l_obj As New ClienteSitio()
                     Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
@@ -312,7 +312,7 @@ Namespace sitio_pruebas.maestros
                     Next
                 End Using
                 Assert.Equal(1, CInt(f_obj_sql("select count(*) from gen_diaFestivo where active = 1 and diaFestivo = @m", "@m", l_str_motivo)))
-                Assert.Equal(l_dtt_dia, CDate(f_obj_sql("select fecha_ff from gen_diaFestivo where diaFestivo = @m", "@m", l_str_motivo)).Date)
+                Assert.Equal(l_dat_dia, CDate(f_obj_sql("select fecha_ff from gen_diaFestivo where diaFestivo = @m", "@m", l_str_motivo)).Date)
             Finally
                 IO.File.Delete(l_str_archivo)
             End Try

@@ -81,17 +81,17 @@ Namespace sitio_pruebas.documentos
             For Each l_par In p_dic_campos
                 l_dic(l_par.Key) = l_par.Value
             Next
-            Dim l_str_cuerpo As New System.Text.StringBuilder()
+            Dim l_sbd_cuerpo As New System.Text.StringBuilder()
             For Each l_par In l_dic
-                If l_str_cuerpo.Length > 0 Then l_str_cuerpo.Append("&")
-                l_str_cuerpo.Append(WebUtility.UrlEncode(l_par.Key)).Append("=").Append(WebUtility.UrlEncode(l_par.Value))
+                If l_sbd_cuerpo.Length > 0 Then l_sbd_cuerpo.Append("&")
+                l_sbd_cuerpo.Append(WebUtility.UrlEncode(l_par.Key)).Append("=").Append(WebUtility.UrlEncode(l_par.Value))
             Next
             Dim l_obj_manejador As New HttpClientHandler()
             l_obj_manejador.CookieContainer = p_obj_cliente.a_obj_cookies
             Using l_obj_http As New HttpClient(l_obj_manejador)
                 l_obj_http.Timeout = TimeSpan.FromMinutes(3)
                 l_obj_http.DefaultRequestHeaders.TryAddWithoutValidation("User-Agent", "Mozilla/5.0 (X11; Linux x86_64) pruebas-sitio")
-                Dim l_obj_respuesta As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, New StringContent(l_str_cuerpo.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result
+                Dim l_obj_respuesta As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & p_str_ruta, New StringContent(l_sbd_cuerpo.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result
                 p_obj_cliente.a_int_estado = CInt(l_obj_respuesta.StatusCode)
                 p_obj_cliente.a_str_urlFinal = l_obj_respuesta.RequestMessage.RequestUri.AbsoluteUri
                 Return l_obj_respuesta.Content.ReadAsStringAsync().Result

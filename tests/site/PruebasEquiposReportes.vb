@@ -1372,18 +1372,18 @@ Namespace sitio_pruebas.alquiler
 
         ''' <summary>Texto de las cadenas compartidas y las hojas de un libro xlsx (falla si no es un zip xlsx).</summary>
         Private Shared Function f_str_textoXlsx(ByVal p_byt() As Byte) As String
-            Dim l_str As New System.Text.StringBuilder()
+            Dim l_sbd_texto As New System.Text.StringBuilder()
             Using l_obj_zip As New ZipArchive(New MemoryStream(p_byt), ZipArchiveMode.Read)
                 Assert.NotNull(l_obj_zip.GetEntry("[Content_Types].xml"))
                 For Each l_obj_entrada As ZipArchiveEntry In l_obj_zip.Entries
                     If l_obj_entrada.FullName.StartsWith("xl/") AndAlso l_obj_entrada.FullName.EndsWith(".xml") Then
                         Using l_obj_lector As New StreamReader(l_obj_entrada.Open())
-                            l_str.Append(l_obj_lector.ReadToEnd())
+                            l_sbd_texto.Append(l_obj_lector.ReadToEnd())
                         End Using
                     End If
                 Next
             End Using
-            Return l_str.ToString()
+            Return l_sbd_texto.ToString()
         End Function
 
     End Class

@@ -198,15 +198,15 @@ Namespace sitio_pruebas
             For Each l_par In p_dic_campos
                 l_dic(l_par.Key) = l_par.Value
             Next
-            Dim l_str_cuerpo As New StringBuilder()
+            Dim l_sbd_cuerpo As New StringBuilder()
             For Each l_par In l_dic
-                If l_str_cuerpo.Length > 0 Then l_str_cuerpo.Append("&")
-                l_str_cuerpo.Append(WebUtility.UrlEncode(l_par.Key)).Append("=").Append(WebUtility.UrlEncode(l_par.Value))
+                If l_sbd_cuerpo.Length > 0 Then l_sbd_cuerpo.Append("&")
+                l_sbd_cuerpo.Append(WebUtility.UrlEncode(l_par.Key)).Append("=").Append(WebUtility.UrlEncode(l_par.Value))
             Next
             Using l_obj_manejador As New HttpClientHandler() With {.CookieContainer = p_obj.a_obj_cookies}
                 Using l_obj_http As New HttpClient(l_obj_manejador)
                     l_obj_http.Timeout = TimeSpan.FromMinutes(3)
-                    Dim l_obj_respuesta As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & PAGINA & p_int_solicitud, New StringContent(l_str_cuerpo.ToString(), Encoding.UTF8, "application/x-www-form-urlencoded")).Result
+                    Dim l_obj_respuesta As HttpResponseMessage = l_obj_http.PostAsync(ClienteSitio.SITIO & PAGINA & p_int_solicitud, New StringContent(l_sbd_cuerpo.ToString(), Encoding.UTF8, "application/x-www-form-urlencoded")).Result
                     Assert.Equal(HttpStatusCode.OK, l_obj_respuesta.StatusCode)
                     Assert.DoesNotContain("actualizacion.htm", l_obj_respuesta.RequestMessage.RequestUri.AbsoluteUri)
                     Return l_obj_respuesta.Content.ReadAsStringAsync().Result
