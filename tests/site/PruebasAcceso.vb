@@ -55,7 +55,7 @@ Namespace sitio_pruebas.acceso
             l_obj.a_str_clave = f_str_hash(p_str_clave)
             l_obj.a_str_usuario_codigo = If(p_str_codigo, p_str_usuario)
             Assert.Equal("", l_obj.f_strInsertar("", "01"))
-            ' Preferencias vacías como las del usuario semilla: web.f_str_leerPreferencia no admite NULL (ver el informe).
+            ' Preferencias vacías como las del usuario semilla: web.f_str_leerPreferencia no admite NULL.
             s_ejecutar("update seg_usuario set preferencias = '' where id = @id", "@id", l_obj.a_int_id)
             Return l_obj.a_int_id
         End Function
@@ -539,7 +539,7 @@ Namespace sitio_pruebas.acceso
             Dim l_str_preferencias As String = f_str_preferencias(l_int_id)
             Assert.Contains(":preferencia:samm_menuReciente=valor=", l_str_preferencias)
             Assert.DoesNotContain("Reciente,1", l_str_preferencias)
-            ' (las de enu_preferencias no se vacían aquí: la enumeración de samm_logica empieza en 1 y el recorrido en 0; ver el informe)
+            ' (las de enu_preferencias no se vacían aquí: la enumeración de samm_logica empieza en 1 y el recorrido en 0)
         End Sub
 
         ' El error que informa el navegador queda en el registro del día (plantillas/logs/<aaaaMMdd>.txt).

@@ -29,7 +29,7 @@ Namespace sitio_pruebas.maestros
         <Fact>
         Public Sub Parametros_PestanaOtros_GuardaElValorEnGenConfig()
             ' La página lee la descripción de cada parámetro de la empresa como texto: las filas que otras pruebas
-            ' insertan sin descripción (NULL) la harían fallar al abrir (ver informe: gen_config.descripcion).
+            ' insertan sin descripción (NULL) la harían fallar al abrir (gen_config.descripcion).
             f_obj_sql("update gen_config set descripcion = '' where eid = '01' and descripcion is null")
             Using l_obj As New ClienteSitio()
                 Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
@@ -336,7 +336,7 @@ Namespace sitio_pruebas.maestros
             Next
             Dim l_str_sql As String = "select consecutivo from doc_subtipoDocumento where subtipoDocumento = @s"
             ' La página agrupa los subtipos por el nombre de su tipo y falla con un subtipo cuyo tipo no existe (otras pruebas
-            ' crean subtipos con ids de tipo fijos; la semilla no trae doc_tipoDocumento: ver informe): esos tipos se crean.
+            ' crean subtipos con ids de tipo fijos; la semilla no trae doc_tipoDocumento): esos tipos se crean.
             f_obj_sql("insert into doc_tipoDocumento (id, eid, uid, active, tipoDocumento) select distinct s.id_tipoDocumento, '01', '', 1, concat('Tipo ', s.id_tipoDocumento)" &
                       " from doc_subtipoDocumento s where s.id_tipoDocumento > 0 and not exists (select 1 from doc_tipoDocumento t where t.id = s.id_tipoDocumento)")
             f_obj_sql("update doc_tipoDocumento set tipoDocumento = concat('Tipo ', id) where tipoDocumento is null")
@@ -394,7 +394,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ' La consola de consultas muestra el botón de ejecutar al perfil 1 (ejecutar usa SqlClient: ver informe).
+        ' La consola de consultas muestra el botón de ejecutar al perfil 1 (ejecutar usa SqlClient).
         <Fact>
         Public Sub ConsolaConsultas_Perfil1_MuestraEjecutar()
             Using l_obj As New ClienteSitio()

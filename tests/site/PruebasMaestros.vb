@@ -77,7 +77,7 @@ Namespace sitio_pruebas.maestros
 
     ''' <summary>
     ''' Datos maestros (C): ventana "nuevo" de la interfaz nueva (formNuevo.aspx?nc=), la página genérica de una tabla
-    ''' (cat_marca.aspx: edición, búsqueda, eliminación) y la apertura de las páginas de tablas del apéndice A.
+    ''' (cat_marca.aspx: edición, búsqueda, eliminación) y la apertura de las páginas de tablas.
     ''' </summary>
     Public Class PruebasMaestros
 
@@ -868,7 +868,7 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
-        ''' <summary>Páginas genéricas de tablas (apéndice A) que abren aquí con cualquier dato; las que no, en el informe.</summary>
+        ''' <summary>Páginas genéricas de tablas que abren aquí con cualquier dato.</summary>
         ' Fuera: equ_campana, equ_falla, gas_gasto, gen_bodega y ter_sucursal abren en una base nueva pero no con las filas incompletas que
         ' crean otras pruebas (DBNull a String/Integer o referencia nula al llenar la grilla o la forma); dis_evento, dis_obra,
         ' equ_alquiler, equ_equipo y gen_diaFestivo (no hay controles/formsV/gen_diaFestivo.ascx) no abren.

@@ -51,7 +51,7 @@ Namespace sitio_pruebas.maestros
         ''' <summary>Pestañas de 91_pestanas.sql (módulo, tabla, columna de texto de la tabla, control) que abren aquí.</summary>
         Public Shared ReadOnly Property Pestanas As IEnumerable(Of Object())
             Get
-                ' Fuera (filas de 91_pestanas.sql que aquí no abren con una fila mínima de la tabla; ver informe):
+                ' Fuera (filas de 91_pestanas.sql que aquí no abren con una fila mínima de la tabla):
                 ' seg_usuario inc_usuarioGenerarClave (DBNull a String en s_mostrarTab); cat_catalogo_equipo y
                 ' cat_catalogo_repuesto (la página falla en informacionMovil.s_eligeTabla: "Input string"); cat_catalogo_tempario (abre, pero tras
                 ' las demás pruebas su estado de vista pasa de 64 KB y ClienteSitio no puede enviarlo: FormUrlEncodedContent);
