@@ -1342,6 +1342,25 @@ Namespace samm_web
             Return p_str_texto
         End Function
 
+        ''' <summary>Anota en la sesión un texto de consulta (filtro, orden, columnas) que el programa pone en un enlace o en la
+        ''' página para que vuelva en la petición (qry, f, data-filtro...), y lo devuelve tal cual.</summary>
+        Shared Function f_str_registrarFiltro(ByVal p_str_filtro As String) As String
+            Dim l_hst_filtros As HashSet(Of String) = HttpContext.Current.Session("samm_filtrosEmitidos")
+            If l_hst_filtros Is Nothing Then
+                l_hst_filtros = New HashSet(Of String)
+                HttpContext.Current.Session("samm_filtrosEmitidos") = l_hst_filtros
+            End If
+            l_hst_filtros.Add(p_str_filtro)
+            Return p_str_filtro
+        End Function
+
+        ''' <summary>El texto de consulta que llega en la petición, si el programa lo emitió en esta sesión (f_str_registrarFiltro);
+        ''' si no, "": un texto escrito por otro no llega a la consulta.</summary>
+        Shared Function f_str_filtroRegistrado(ByVal p_str_filtro As String) As String
+            Dim l_hst_filtros As HashSet(Of String) = If(HttpContext.Current.Session Is Nothing, Nothing, HttpContext.Current.Session("samm_filtrosEmitidos"))
+            Return If(l_hst_filtros IsNot Nothing AndAlso p_str_filtro IsNot Nothing AndAlso l_hst_filtros.Contains(p_str_filtro), p_str_filtro, "")
+        End Function
+
 
         Shared Function f_str_limpiarUrl(ByVal p_str_link As String) As String
             Dim m_str_url As String = p_str_link
