@@ -142,22 +142,6 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
-        ' El contador del inicio cuenta las filas de la tabla con el filtro.
-        <Fact>
-        Public Sub ContadorDelInicio_CuentaLasFilasDelFiltro()
-            Dim l_str_prefijo As String = f_str_nombre("ic")
-            f_int_crearUsuario(l_str_prefijo & "a", "Clave.17")
-            Using l_obj As New ClienteSitio()
-                l_obj.f_str_crearTicket()
-                Dim l_str_json As String = "{""p_str_tabla"":""seg_usuario"",""p_str_filtro"":""usuario like '" & l_str_prefijo & "%'""}"
-
-                Assert.Equal("{""d"":""1""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
-
-                f_int_crearUsuario(l_str_prefijo & "b", "Clave.17")
-                Assert.Equal("{""d"":""2""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome", l_str_json))
-            End Using
-        End Sub
-
         ' La apariencia del inicio (pestaña de preferencias de mi cuenta) guarda las opciones del usuario.
         <Fact>
         Public Sub Apariencia_GuardaLasOpcionesDelUsuario()
@@ -320,7 +304,8 @@ Namespace sitio_pruebas.acceso
         End Sub
 
         ' Un bloque que se actualiza solo lleva en cada resultado los datos con que js/Home/ActualizacionDinamica.js pregunta
-        ' a f_bol_actualizarHome (¿cambiaron los grupos?) y a f_str_obtenerCantidadHome (¿cambió la cantidad?).
+        ' a f_bol_actualizarHome (¿cambiaron los grupos?) y a f_str_obtenerCantidadHome (¿cambió la cantidad?); un filtro
+        ' que la página no emitió no se cuenta.
         <Fact>
         Public Sub BloqueQueSeActualiza_LlevaLosDatosDeSusPreguntas()
             Dim l_str_lugar As String = f_str_nombre("lugar")
@@ -344,13 +329,17 @@ Namespace sitio_pruebas.acceso
                 Dim l_fnc_dato = Function(p_str_span As String, p_str_dato As String) WebUtility.HtmlDecode(Regex.Match(p_str_span, "data-" & p_str_dato & "=""([^""]*)""").Groups(1).Value)
                 Dim l_str_a As String = l_col.Cast(Of Match)().First(Function(m) m.Value.Contains(l_str_lugar & "A")).Value
                 Assert.Equal("2", l_fnc_dato(l_str_a, "cantidad"))
-                Assert.Equal("{""d"":""2""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome",
-                    "{""p_str_tabla"":""" & l_fnc_dato(l_str_a, "tabla") & """,""p_str_filtro"":""" & l_fnc_dato(l_str_a, "filtro").Replace("""", "\""") & """}"))
+                Dim l_fnc_contar = Function(p_str_filtro As String) l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_str_obtenerCantidadHome",
+                    "{""p_str_tabla"":""" & l_fnc_dato(l_str_a, "tabla") & """,""p_str_filtro"":""" & p_str_filtro.Replace("""", "\""") & """}")
+                Assert.Equal("{""d"":""2""}", l_fnc_contar(l_fnc_dato(l_str_a, "filtro")))
+                Assert.Equal("{""d"":""0""}", l_fnc_contar("1=1"))
                 Dim l_str_grupos As String = "{""p_str_tabla"":""" & l_fnc_dato(l_str_a, "tabla") & """,""p_str_filtro"":""" & l_fnc_dato(l_str_a, "grupo").Replace("""", "\""") &
                     """,""p_str_campoAgrupar"":""" & l_fnc_dato(l_str_a, "agrupado") & """,""p_str_detalle"":""" & l_fnc_dato(l_str_a, "detalle") & """}"
                 Assert.Equal("{""d"":""False""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_bol_actualizarHome", l_str_grupos))
                 s_ejecutar("insert into equ_equipo (eid, uid, active, equipo, ubicacion) values ('01', '', 1, 'equipo', @u)", "@u", l_str_lugar & "C")
                 Assert.Equal("{""d"":""True""}", l_obj.f_str_metodoPagina("/forms/general/inicio.aspx/f_bol_actualizarHome", l_str_grupos))
+                s_ejecutar("insert into equ_equipo (eid, uid, active, equipo, ubicacion) values ('01', '', 1, 'equipo', @u)", "@u", l_str_lugar & "A")
+                Assert.Equal("{""d"":""3""}", l_fnc_contar(l_fnc_dato(l_str_a, "filtro")))
                 Assert.Equal(l_fnc_dato(l_str_a, "btn"), Regex.Match(l_str_html, "id=""([^""]*_lnb_filtro)""").Groups(1).Value)
             End Using
         End Sub

@@ -722,10 +722,10 @@ Partial Class controles_home
                     End If
 
                 End If
-                dtr_datos("tabla") = a_str_tabla.Replace(".", "_")
-                dtr_datos("filtro") = str_filtroHome
-                dtr_datos("agrupado") = strCampoAgrupado
-                dtr_datos("filtroGrupo") = str_filtro
+                dtr_datos("tabla") = web.f_str_registrarFiltro(a_str_tabla.Replace(".", "_"))
+                dtr_datos("filtro") = web.f_str_registrarFiltro(str_filtroHome)
+                dtr_datos("agrupado") = web.f_str_registrarFiltro(strCampoAgrupado)
+                dtr_datos("filtroGrupo") = web.f_str_registrarFiltro(str_filtro)
                 dtr_datos("btnhome") = lnb_filtro.ClientID
                 dtr_datos("tdetalleRegistro") = str_ids
                 dtr_datos("thomeAutomatico") = String.Empty

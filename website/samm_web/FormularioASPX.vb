@@ -928,9 +928,11 @@ Public Class FormularioASPX
         Next
     End Sub
 
-    <WebMethod(EnableSession:=False, CacheDuration:=0, BufferResponse:=False)>
+    <WebMethod(EnableSession:=True, CacheDuration:=0, BufferResponse:=False)>
     Public Shared Function f_str_obtenerCantidadHome(ByVal p_str_tabla As String, ByVal p_str_filtro As String) As String
         Dim str_cantidad As String = "0"
+        ' solo la tabla y el filtro que el inicio de esta sesión puso en el bloque (home.ascx.vb los registra)
+        If web.f_str_filtroRegistrado(p_str_tabla) = "" OrElse web.f_str_filtroRegistrado(p_str_filtro) = "" Then Return str_cantidad
 
         Dim dtt_datos As DataTable = Aplicacion.f_dtt_datosXtabla(p_str_tabla, p_str_filtro, "", "01")
 
@@ -942,9 +944,11 @@ Public Class FormularioASPX
 
     End Function
 
-    <WebMethod(EnableSession:=False, CacheDuration:=0, BufferResponse:=False)>
+    <WebMethod(EnableSession:=True, CacheDuration:=0, BufferResponse:=False)>
     Public Shared Function f_bol_actualizarHome(ByVal p_str_tabla As String, ByVal p_str_filtro As String, ByVal p_str_campoAgrupar As String, ByVal p_str_detalle As String) As String
         Dim bln_actualizar As Boolean = False
+        ' solo la tabla, el filtro y el campo agrupado que el inicio de esta sesión puso en el bloque (home.ascx.vb los registra)
+        If web.f_str_filtroRegistrado(p_str_tabla) = "" OrElse web.f_str_filtroRegistrado(p_str_filtro) = "" OrElse web.f_str_filtroRegistrado(p_str_campoAgrupar) = "" Then Return bln_actualizar
         Dim dtt_datos As DataTable = Aplicacion.f_dtt_datosXtabla(p_str_tabla, p_str_filtro & ") group by (" & IIf(p_str_campoAgrupar.Contains(","), p_str_campoAgrupar.Replace(",", "),("), p_str_campoAgrupar), p_str_campoAgrupar & ",count(" & IIf(p_str_campoAgrupar.Contains(","), p_str_campoAgrupar.Split(",")(0), p_str_campoAgrupar) & ") as cantidad", p_str_campoAgrupar, "01")
 
         If Not dtt_datos Is Nothing Then
