@@ -649,7 +649,7 @@ Partial Class controles_home
                 If dr_detalleBloqueHome.a_int_tipoCampo = enu_tipoCampo.Atributo Then
                     Dim str_filtroLink As String = "id in(select id_documento from doc_documentoAtributo inner join equ_opcionAtributo on equ_opcionAtributo.id=doc_documentoAtributo.id_opcionAtributo inner join cat_atributo on cat_atributo.id = equ_opcionAtributo.id_atributo where doc_documentoAtributo.active=1 and equ_opcionAtributo.opcionAtributo='" & dtr_fila("opcionAtributo") & "'  and cat_atributo.atributo='" & dr_detalleBloqueHome.a_str_detalleBloqueHome & "')"
                     dtr_datos("texto") = dtr_fila("opcionAtributo")
-                    dtr_datos("link") = "~/forms/" + Left(dr_bloquehome.a_str_nombreControl, 3) + "/" + dr_bloquehome.a_str_nombreControl.Replace(".", "_") + ".aspx?qry=" + str_filtroHome + str_filtroLink
+                    dtr_datos("link") = "~/forms/" + Left(dr_bloquehome.a_str_nombreControl, 3) + "/" + dr_bloquehome.a_str_nombreControl.Replace(".", "_") + ".aspx?qry=" + web.f_str_registrarFiltro(str_filtroHome + str_filtroLink)
 
                 ElseIf dr_detalleBloqueHome.a_int_tipoCampo = enu_tipoCampo.Fecha Then
                     'cargar texto y link
@@ -680,7 +680,7 @@ Partial Class controles_home
                 Else
 
                     dtr_datos("texto") = dtr_fila(str_campo)
-                    dtr_datos("link") = "~/forms/" + Left(a_str_tabla, 3) + "/" + a_str_tabla.Replace(".", "_") + ".aspx?qry=" + str_filtroHome
+                    dtr_datos("link") = "~/forms/" + Left(a_str_tabla, 3) + "/" + a_str_tabla.Replace(".", "_") + ".aspx?qry=" + web.f_str_registrarFiltro(str_filtroHome)
                 End If
                 If Not (dtr_datos("link") = "") Then
                     dtr_datos("link") = web.f_str_limpiarUrl(dtr_datos("link"))
@@ -1156,7 +1156,7 @@ Partial Class controles_home
                     dtr_data.Item("tooltip") = dtr_data.Item("fechaInicio") & "-" & dtr_data.Item("fechaFin")
                 End If
 
-                dtr_data.Item("link") = web.f_str_limpiarUrl(dtr_data.Item("link") & Quavavan.f_str_fechaBD_hora(CDate(dtr_data.Item("tooltip").ToString.Split("-")(0))) & " <= " & p_detalle.a_str_detalleBloqueHome & "  and  " & Quavavan.f_str_fechaBD_hora(CDate(dtr_data.Item("tooltip").ToString.Split("-")(1)).AddMinutes(1439)) & " >= " & p_detalle.a_str_detalleBloqueHome & IIf(dr_bloquehome.a_str_filtro <> "", " and " + dr_bloquehome.a_str_filtro, ""))
+                dtr_data.Item("link") = web.f_str_limpiarUrl(dtr_data.Item("link") & web.f_str_registrarFiltro(Quavavan.f_str_fechaBD_hora(CDate(dtr_data.Item("tooltip").ToString.Split("-")(0))) & " <= " & p_detalle.a_str_detalleBloqueHome & "  and  " & Quavavan.f_str_fechaBD_hora(CDate(dtr_data.Item("tooltip").ToString.Split("-")(1)).AddMinutes(1439)) & " >= " & p_detalle.a_str_detalleBloqueHome & IIf(dr_bloquehome.a_str_filtro <> "", " and " + dr_bloquehome.a_str_filtro, "")))
 
             Else
                 dtr_data.Item("tooltip") = dtr_data.Item("texto")
