@@ -74,10 +74,10 @@ Public Class controles_ter_inc_resumenTercero
             rst.Rows(5)("separador") = "/"
 
             If dtv_sol.ToTable.Rows.Count > 0 Then
-                rst.Rows(5)("link") = "~/forms/doc/doc_documento_solicitud.aspx?qry=doc_documento_solicitud_doc_estadotipodocumento_estadotipodocumento_codigo <>'CER' and doc_documento_solicitud_doc_estadotipodocumento_estadotipodocumento_codigo <>'CAN' and doc_documento_solicitud_id_tercero_cliente=" & a_int_idRegistro
+                rst.Rows(5)("link") = "~/forms/doc/doc_documento_solicitud.aspx?qry=" & web.f_str_registrarFiltro("doc_documento_solicitud_doc_estadotipodocumento_estadotipodocumento_codigo <>'CER' and doc_documento_solicitud_doc_estadotipodocumento_estadotipodocumento_codigo <>'CAN' and doc_documento_solicitud_id_tercero_cliente=" & a_int_idRegistro)
             End If
             dtv_sol.RowFilter = ""
-            rst.Rows(5)("link2") = "~/forms/doc/doc_documento_solicitud.aspx?qry=doc_documento_solicitud_id_tercero_cliente=" & a_int_idRegistro
+            rst.Rows(5)("link2") = "~/forms/doc/doc_documento_solicitud.aspx?qry=" & web.f_str_registrarFiltro("doc_documento_solicitud_id_tercero_cliente=" & a_int_idRegistro)
 
         Else
 
@@ -102,10 +102,10 @@ Public Class controles_ter_inc_resumenTercero
             rst.Rows(6)("separador") = "/"
 
             If dtv_ot.ToTable.Rows.Count > 0 Then
-                rst.Rows(6)("link") = "~/forms/doc/doc_documento_ot.aspx?qry=doc_documento_ot_doc_estadotipodocumento_estadotipodocumento_codigo <>'CER' and doc_documento_ot_doc_estadotipodocumento_estadotipodocumento_codigo <>'CAN' and doc_documento_ot_id_tercero_cliente=" & a_int_idRegistro
+                rst.Rows(6)("link") = "~/forms/doc/doc_documento_ot.aspx?qry=" & web.f_str_registrarFiltro("doc_documento_ot_doc_estadotipodocumento_estadotipodocumento_codigo <>'CER' and doc_documento_ot_doc_estadotipodocumento_estadotipodocumento_codigo <>'CAN' and doc_documento_ot_id_tercero_cliente=" & a_int_idRegistro)
             End If
             dtv_ot.RowFilter = ""
-            rst.Rows(6)("link2") = "~/forms/doc/doc_documento_ot.aspx?qry=doc_documento_ot_id_tercero_cliente=" & a_int_idRegistro
+            rst.Rows(6)("link2") = "~/forms/doc/doc_documento_ot.aspx?qry=" & web.f_str_registrarFiltro("doc_documento_ot_id_tercero_cliente=" & a_int_idRegistro)
 
         Else
 
@@ -121,12 +121,12 @@ Public Class controles_ter_inc_resumenTercero
 
         If dtt_cot.Rows.Count > 0 Then
 
-            rst.Rows(7)("link") = "~/forms/doc/doc_documento_cotizacion.aspx?qry=doc_documento_cotizacion_id_tercero_cliente=" & a_int_idRegistro
+            rst.Rows(7)("link") = "~/forms/doc/doc_documento_cotizacion.aspx?qry=" & web.f_str_registrarFiltro("doc_documento_cotizacion_id_tercero_cliente=" & a_int_idRegistro)
         End If
 
         Dim dtt_cnt As DataTable = capadatos.samm_datos.cnt_contrato.f_dttcnt_contratos("id_tercero = " & a_int_idRegistro & "and active = 1", "", "id", "")
         If dtt_cnt.Rows.Count > 0 Then
-            rst.Rows(3)("link") = "~/forms/cnt/cnt_contrato.aspx?qry=id_tercero=" & a_int_idRegistro
+            rst.Rows(3)("link") = "~/forms/cnt/cnt_contrato.aspx?qry=" & web.f_str_registrarFiltro("id_tercero=" & a_int_idRegistro)
         End If
 
         Dim grd As WebControls.GridView = dtl.Items(0).FindControl("grd")
@@ -185,7 +185,7 @@ Public Class controles_ter_inc_resumenTercero
 
         For Each l_dtr As DataRow In rst.Rows
             If IsNumeric(l_dtr("dato")) Then
-                l_dtr("link") = "~/forms/doc/doc_documento_cotizacion.aspx?qry=doc_documento_cotizacion_id_tercero_cliente=" & a_int_idRegistro
+                l_dtr("link") = "~/forms/doc/doc_documento_cotizacion.aspx?qry=" & web.f_str_registrarFiltro("doc_documento_cotizacion_id_tercero_cliente=" & a_int_idRegistro)
                 l_dtr("dato1") = l_dtr("dato")
             Else
                 l_dtr("dato1") = l_dtr("dato")
