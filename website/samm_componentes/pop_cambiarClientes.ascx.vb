@@ -23,7 +23,7 @@ Public Class controles_seg_pop_cambiarClientes
             ' user.
             bus_usuario.a_str_filtros = "habilitado = 1 and id !=" & a_int_idRegistro
             bus_usuario.s_enlazar()
-            hy_usuario.NavigateUrl = "./../../forms/ter/ter_tercero.aspx?qry= id in (select id_tercero from ter_contacto where id_usuario=" & a_int_idRegistro & " and active=1)"
+            hy_usuario.NavigateUrl = "./../../forms/ter/ter_tercero.aspx?qry=" & web.f_str_registrarFiltro(" id in (select id_tercero from ter_contacto where id_usuario=" & a_int_idRegistro & " and active=1)")
             hy_usuario.Text = web.f_str_textoDesdeArchivoRecurso("res_etiquetas_seg", "gen_link_usuario")
         Else
             tr_bus_usuario.Visible = False
