@@ -588,6 +588,7 @@ Partial Class forms_doc_itemDocumento
                 If l_dvw_subtipos.ToTable.Rows.Count > 0 And row("suma") > 0 Then
 
                     l_str_textoDocumentos = l_str_textoDocumentos & "<br><b>" & l_dvw_subtipos.ToTable.Rows(0)("subtipoDocumento") & "</b>"
+                    web.f_str_registrarFiltro("(id in(" & l_str_textoDocumentosXsubtipo & "))")
                     ' The page name is taken from the enum member name, e.g.
                     ' doc_documento_cotizacion.aspx. %28 and %29 encode the parentheses of "(id
                     ' in(...))".
