@@ -474,9 +474,9 @@ Partial Public Class frm_cat_catalogo_producto
             griPrincipal.a_int_indiceSeleccionado = 0
             s_mostrarTab(m_str_tabla)
         End If
-        If Request.QueryString.Get("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString.Get("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= Request.QueryString.Get("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString.Get("qry"))
         End If
     End Sub
 

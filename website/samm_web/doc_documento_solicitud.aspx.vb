@@ -922,9 +922,9 @@ Partial Class frm_doc_documento_solicitud
             End If
         End If
 
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
     Public Overrides Sub s_estableceTipoDoc()

@@ -531,11 +531,11 @@ Partial Class frm_cat_catalogo_otro
             Me.s_mostrarTab(Me.m_str_tabla)
         End If
 
-        If Me.Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Me.Request.QueryString("qry")) <> "" Then
             If Me.griPrincipal.a_str_filtro <> "" Then
                 Me.griPrincipal.a_str_filtro = Me.griPrincipal.a_str_filtro & " and "
             End If
-            Me.griPrincipal.a_str_filtro = Me.griPrincipal.a_str_filtro & Me.Request.QueryString("qry")
+            Me.griPrincipal.a_str_filtro = Me.griPrincipal.a_str_filtro & web.f_str_filtroRegistrado(Me.Request.QueryString("qry"))
         End If
 
     End Sub

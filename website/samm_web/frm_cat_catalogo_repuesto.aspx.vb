@@ -839,11 +839,11 @@ Partial Public Class frm_cat_catalogo_repuesto
         End If
 
         'Si viene un querystring con query como filtro adicional lo agregamos a la grilla
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             'agregamos el and
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
             'agregamos el query a la grilla
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
 
     End Sub

@@ -662,11 +662,11 @@ Partial Class frm_cat_catalogo_tempario
 
         End If
 
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then
                 griPrincipal.a_str_filtro += " and "
             End If
-            griPrincipal.a_str_filtro += Request.QueryString("qry")
+            griPrincipal.a_str_filtro += web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
 
     End Sub

@@ -399,9 +399,9 @@ Public Class frm_cat_marca
             griPrincipal.a_int_indiceSeleccionado = 0
             Me.s_mostrarTab(Me.m_str_tabla)
         End If
-        If MyClass.Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(MyClass.Request.QueryString("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= MyClass.Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(MyClass.Request.QueryString("qry"))
         End If
     End Sub
     Protected Sub imbDuplicar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbDuplicar.Click

@@ -482,12 +482,12 @@ Partial Public Class frm_cat_pruebaCheckList
             s_mostrarTab(m_str_tabla)
         End If
         '####Parámetro para enviar un filtro a la grilla
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             '----Agregando texto al filtro de la grilla existente
             If griPrincipal.a_str_filtro <> "" Then
                 griPrincipal.a_str_filtro &= " and "
             End If
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
 

@@ -439,9 +439,9 @@ Public Class frm_cnt_periodoContrato
             griPrincipal.a_int_indiceSeleccionado = 0
             Call s_mostrarTab(Me.m_str_tabla)
         End If
-        If Not Request.QueryString("qry") = "" Then
+        If Not web.f_str_filtroRegistrado(Request.QueryString("qry")) = "" Then
             If Not griPrincipal.a_str_filtro = "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
 
     End Sub

@@ -439,9 +439,9 @@ Partial Public Class frm_cnt_tipoContrato
             s_mostrarTab(m_str_tabla)
         End If
 
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
 

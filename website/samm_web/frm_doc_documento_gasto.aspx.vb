@@ -385,11 +385,11 @@ Partial Public Class frm_doc_doc_documento_gasto
                 griPrincipal.a_str_filtro &= "doc_documento_gasto_id_documento=" & CLng(Val(Request.QueryString("src")))
             End If
 
-            If Request.QueryString("qry") <> "" Then 'Filtro avanzado en un query string
+            If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then 'Filtro avanzado en un query string
                 If griPrincipal.a_str_filtro <> "" Then
                     griPrincipal.a_str_filtro &= " and "
                 End If
-                griPrincipal.a_str_filtro &= Request.QueryString("qry")
+                griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
             End If
 
             If Request.QueryString("dalq") <> "" Then 'Crear documento derivado de alquiler

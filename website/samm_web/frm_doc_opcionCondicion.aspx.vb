@@ -549,10 +549,10 @@ Partial Public Class frm_doc_opcionCondicion
             s_mostrarTab(m_str_tabla)
         End If
 
-        If Not Request.QueryString("qry") = "" Then
+        If Not web.f_str_filtroRegistrado(Request.QueryString("qry")) = "" Then
             'Si la grilla tiene un filtro previo se concatena
             If Not griPrincipal.a_str_filtro = "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
 

@@ -343,9 +343,9 @@ Partial Public Class frm_doc_tipoPendiente
         End If
 
         'para cuando viene de forms/sistema/tabs, por query
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= CStr(Request.QueryString("qry"))
+            griPrincipal.a_str_filtro &= CStr(web.f_str_filtroRegistrado(Request.QueryString("qry")))
         End If
     End Sub
 

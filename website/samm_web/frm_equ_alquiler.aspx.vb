@@ -593,9 +593,9 @@ Public Class frm_equ_alquiler
             s_mostrarTab(m_str_tabla)
         End If
 
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If Me.griPrincipal.a_str_filtro <> "" Then Me.griPrincipal.a_str_filtro = Me.griPrincipal.a_str_filtro & " and "
-            Me.griPrincipal.a_str_filtro = Me.griPrincipal.a_str_filtro & Request.QueryString("qry")
+            Me.griPrincipal.a_str_filtro = Me.griPrincipal.a_str_filtro & web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
 
         If Request.QueryString("doc") <> "" Then

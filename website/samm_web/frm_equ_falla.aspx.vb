@@ -394,11 +394,11 @@ Partial Public Class frm_equ_falla
             griPrincipal.a_str_filtro = "id_tipoFalla=" & 2
             lbl_tituloPagina.Text = f_str_textoDesdeArchivoRecurso("res_tituloPagina", "forms_equ_falla_causa")
         End If
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then
                 griPrincipal.a_str_filtro += " and "
             End If
-            griPrincipal.a_str_filtro += Request.QueryString("qry")
+            griPrincipal.a_str_filtro += web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
 

@@ -533,13 +533,13 @@ Partial Class frm_doc_formaPago
             s_mostrarTab(m_str_tabla)
         End If
 
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
 
             If griPrincipal.a_str_filtro <> "" Then
                 griPrincipal.a_str_filtro += " and "
             End If
 
-            griPrincipal.a_str_filtro += Request.QueryString("qry")
+            griPrincipal.a_str_filtro += web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
 

@@ -386,11 +386,11 @@ Partial Public Class frm_gen_zona
             Inc_zona1.a_str_filtro = "id=" + Request.QueryString("id")
             s_mostrarTab(m_str_tabla)
         End If
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If Inc_zona1.a_str_filtro <> "" Then
                 Inc_zona1.a_str_filtro += " and "
             End If
-            Inc_zona1.a_str_filtro += Request.QueryString("qry")
+            Inc_zona1.a_str_filtro += web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
     Protected Sub imbDuplicar_Click(sender As Object, e As ImageClickEventArgs) Handles imbDuplicar.Click

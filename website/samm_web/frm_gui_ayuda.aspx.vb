@@ -538,11 +538,11 @@ Public Class frm_gui_ayuda
 			s_mostrarTab(m_str_tabla)
 		End If
 
-		If Not Request.QueryString("qry") = "" Then
+		If Not web.f_str_filtroRegistrado(Request.QueryString("qry")) = "" Then
 			If Not griPrincipal.a_str_filtro = "" Then
 				griPrincipal.a_str_filtro += " and "
 			End If
-			griPrincipal.a_str_filtro += Request.QueryString("qry")
+			griPrincipal.a_str_filtro += web.f_str_filtroRegistrado(Request.QueryString("qry"))
 		End If
 
 	End Sub

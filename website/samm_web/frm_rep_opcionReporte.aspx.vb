@@ -841,13 +841,13 @@ Partial Public Class frm_rep_opcionReporte
         End If
 
         '++si llega un filtro por parametro
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
 
             If griPrincipal.a_str_filtro <> "" Then
                 griPrincipal.a_str_filtro &= " and "
             End If
 
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
 
         End If
 

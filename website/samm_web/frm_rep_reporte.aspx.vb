@@ -552,9 +552,9 @@ Partial Public Class frm_rep_reporte
             s_mostrarTab(m_str_tabla)
         End If
 
-        If Request.QueryString.Item("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString.Item("qry")) <> "" Then
             If griPrincipal.a_str_filtro <> "" Then griPrincipal.a_str_filtro &= " and "
-            griPrincipal.a_str_filtro &= Request.QueryString.Item("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString.Item("qry"))
         End If
     End Sub
 

@@ -387,11 +387,11 @@ Partial Class frm_ter_sector
                 griPrincipal.a_int_indiceSeleccionado = 0
                 s_mostrarTab(m_str_tabla)
             End If
-            If Request.QueryString("qry") <> "" Then
+            If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
                 If griPrincipal.a_str_filtro <> "" Then
                     griPrincipal.a_str_filtro += " and "
                 End If
-                griPrincipal.a_str_filtro += Request.QueryString("qry")
+                griPrincipal.a_str_filtro += web.f_str_filtroRegistrado(Request.QueryString("qry"))
             End If
         End Sub
 

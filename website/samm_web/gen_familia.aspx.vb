@@ -574,7 +574,7 @@ Partial Public Class frm_gen_familia
         End If
 
         '----Carga parámetro del filtro
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             Dim str_filtro As String
             Dim str_filtroDeCodificado As String
 
@@ -584,7 +584,7 @@ Partial Public Class frm_gen_familia
             End If
 
             '--Decodifica los valores que vienen por URL
-            str_filtro = Request.QueryString("qry")
+            str_filtro = web.f_str_filtroRegistrado(Request.QueryString("qry"))
             str_filtroDeCodificado = Server.UrlDecode(str_filtro)
 
             fam_familia.a_str_filtro &= str_filtroDeCodificado

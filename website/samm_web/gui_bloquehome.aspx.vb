@@ -454,11 +454,11 @@ Partial Class frm_gui_bloqueHome
             Me.griPrincipal.a_int_indiceSeleccionado = 0
             s_mostrarTab(m_str_tabla)
         End If
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
             If Not Me.griPrincipal.a_str_filtro = "" Then
                 griPrincipal.a_str_filtro &= " and "
             End If
-            Me.griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            Me.griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
         End If
     End Sub
 

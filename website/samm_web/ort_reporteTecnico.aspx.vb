@@ -1384,12 +1384,12 @@ Partial Public Class frm_ort_reporteTecnico
         ' Obtiene un filtro que 
         ' pueda obtener
         ''''''''''''''''''''''''''
-        If Request.QueryString("qry") <> "" Then
+        If web.f_str_filtroRegistrado(Request.QueryString("qry")) <> "" Then
 
             If griPrincipal.a_str_filtro <> "" Then
                 griPrincipal.a_str_filtro &= " and "
             End If
-            griPrincipal.a_str_filtro &= Request.QueryString("qry")
+            griPrincipal.a_str_filtro &= web.f_str_filtroRegistrado(Request.QueryString("qry"))
 
         End If
         If Request.QueryString("ot") <> "" Then
