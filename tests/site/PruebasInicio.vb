@@ -344,6 +344,35 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' El enlace de un resultado del inicio abre la lista con el filtro que el programa puso en él (qry); la lista
+        ' abierta con una consulta que el programa no dio no la aplica.
+        <Fact>
+        Public Sub EnlaceDelBloque_FiltraLaLista_YUnaConsultaQueElProgramaNoDioNo()
+            Dim l_str_lugar As String = f_str_nombre("lugar")
+            Dim l_int_perfil As Integer = f_int_crearPerfil(f_str_nombre("pq"), {c_int_inicio, 11, 173, 1052})
+            Dim l_int_bloque As Integer = f_int_crearBloque(l_int_perfil, f_str_nombre("Equipos "), "equ_equipo", True, 1)
+            s_ejecutar("insert into gui_detalleBloqueHome (eid, uid, active, id_bloqueHome, detalleBloqueHome, tipoCampo, tipoBloqueHome, orden, itemsTab, estrategiaFecha) values ('01', '', 1, @b, 'ubicacion', 5, 2, 1, 5, 0)", "@b", l_int_bloque)
+            Assert.Equal("", New capadatos.samm_datos.seg_perfil_bloqueHome(1).f_str_actualizarXperfil({l_int_bloque}, l_int_perfil, "01", ""))
+            For Each l_str_sufijo As String In {"A", "A", "B"}
+                s_ejecutar("insert into equ_equipo (eid, uid, active, equipo, ubicacion) values ('01', '', 1, 'equipo', @u)", "@u", l_str_lugar & l_str_sufijo)
+            Next
+            Dim l_str_usuario As String = f_str_nombre("iq")
+            f_int_crearUsuario(l_str_usuario, "Clave.17", Nothing, l_int_perfil)
+            Dim l_fnc_registros = Function(p_str_html As String) Regex.Match(p_str_html, "griPrincipal_lbl_NumeroRegistros_vistaVertical"">(\d*)<").Groups(1).Value
+            Using l_obj As New ClienteSitio()
+                s_entrar(l_obj, l_str_usuario, "Clave.17")
+                Dim l_str_html As String = l_obj.f_str_get("/forms/general/inicio.aspx")
+                Dim l_str_enlace As String = WebUtility.HtmlDecode(Regex.Match(l_str_html, "href=""[^""]*?(/forms/equ/equ_equipo\.aspx\?qry=[^""]*)""[^>]*>" & l_str_lugar & "A<").Groups(1).Value)
+
+                l_str_html = l_obj.f_str_get(l_str_enlace)
+
+                Assert.Equal("2", l_fnc_registros(l_str_html))
+                Assert.Contains(l_str_lugar & "A", l_str_html)
+                Assert.DoesNotContain(l_str_lugar & "B", l_str_html)
+                Assert.Equal(l_fnc_registros(l_obj.f_str_get("/forms/equ/equ_equipo.aspx")), l_fnc_registros(l_obj.f_str_get("/forms/equ/equ_equipo.aspx?qry=1%3D0")))
+            End Using
+        End Sub
+
         ' Con un envío de correo de visitas configurado, las páginas llaman iniciarVisitas(), que sus scripts definen.
         <Fact>
         Public Sub CorreoDeVisitas_LaPaginaDefineLaFuncionQueLlama()
