@@ -23,6 +23,15 @@ Imports samcore.Serializar
             p_str_campos = "*"
         End If
 
+        ' la tabla es una vista de la base (f_dtt_datosXtabla rechaza un nombre no válido), y los campos y el orden, columnas suyas
+        Dim _dtt_vista As DataTable = samm_logica.Aplicacion.f_dtt_datosXtabla(p_str_tabla, "1=0", "", "")
+        For Each _str_columna As String In (p_str_campos & "," & p_str_orden).Split(","c)
+            _str_columna = System.Text.RegularExpressions.Regex.Replace(_str_columna, "\s+(asc|desc)\s*$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Trim().Trim("["c, "]"c)
+            If _str_columna <> "" AndAlso _str_columna <> "*" AndAlso Not _dtt_vista.Columns.Contains(_str_columna) Then Throw New ArgumentException("Columna no válida: " & _str_columna)
+        Next
+        ' el SQL que se antepone a la consulta solo si una página de esta sesión lo emitió (web.f_str_registrarFiltro)
+        p_str_tablaCompleja = samm_web.web.f_str_filtroRegistrado(p_str_tablaCompleja)
+
         Dim _str_ordenen_1 As String = "id"
         If p_str_orden <> "" Then
             _str_ordenen_1 = p_str_orden

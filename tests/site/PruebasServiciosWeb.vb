@@ -610,6 +610,11 @@ Namespace sitio_pruebas.servicios
             Dim l_str_cantidad As String = f_str_json("/servicios/registroEnvio/registroEnvio.asmx/consultarBaseDatos",
                                                       "{""p_str_filtro"":""tercero_codigo = '" & l_str_codigo & "'"",""p_str_orden"":"""",""p_str_campos"":"""",""p_str_tabla"":""ter_tercero"",""p_int_pagina"":-1,""p_str_tablaCompleja"":""""}")
             Assert.Equal("1-20", l_str_cantidad)
+            ' un campo que no es columna de la vista no llega a la consulta, ni el SQL antepuesto que ninguna página emitió
+            Assert.Null(f_str_json("/servicios/registroEnvio/registroEnvio.asmx/consultarBaseDatos",
+                                   "{""p_str_filtro"":""tercero_codigo = '" & l_str_codigo & "'"",""p_str_orden"":"""",""p_str_campos"":""1"",""p_str_tabla"":""ter_tercero"",""p_int_pagina"":0,""p_str_tablaCompleja"":""""}"))
+            Assert.Equal("1-20", f_str_json("/servicios/registroEnvio/registroEnvio.asmx/consultarBaseDatos",
+                                            "{""p_str_filtro"":""tercero_codigo = '" & l_str_codigo & "'"",""p_str_orden"":"""",""p_str_campos"":"""",""p_str_tabla"":""ter_tercero"",""p_int_pagina"":-1,""p_str_tablaCompleja"":""select 1;""}"))
 
             Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "noLogin"),
                          f_str_json("/servicios/registroEnvio/registroEnvio.asmx/capturarRecursos", "{""p_str_archivoRecurso"":""res_mensajes"",""p_str_recurso"":""noLogin""}"))
