@@ -624,6 +624,11 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
                 Assert.Contains("<b>" & l_str_zona & "</b>", WebUtility.HtmlDecode(l_str_html))
                 Assert.DoesNotContain("<b>" & l_str_zona & "N2</b>", WebUtility.HtmlDecode(l_str_html))
+                ' el botón del formulario lleva la búsqueda a ?f=, cuyo árbol marca la zona; un ?f= que el programa no emitió no la marca
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbBuscar"), FORM & "imbGuardar",
+                    New Dictionary(Of String, String) From {{FORM & "txt_zona", l_str_zona}, {FORM & "txt_nivel", "1"}, {FORM & "txt_nivel_bus", "1"}})
+                Assert.Contains("trv_zona'>" & l_str_zona & "<", l_str_html)
+                Assert.DoesNotContain("trv_zona'>" & l_str_zona & "<", l_obj.f_str_get(RUTA & "?f=nivel=1"))
             End Using
         End Sub
 

@@ -30,7 +30,7 @@ Namespace samm_componentes
                 CType(Page.Master.FindControl("upp_barra"), UpdatePanel).Update()
             ElseIf a_enu_estadoFormulario = 1 Then
                 OnActualizaGrilla(New CommandEventArgs("ActualizaGrilla", Me.f_str_obtenerFiltro))
-                Response.Redirect(web.f_str_limpiarUrl("gen_zona.aspx?f=" & f_str_idsLink()))
+                Response.Redirect(web.f_str_limpiarUrl("gen_zona.aspx?f=" & web.f_str_registrarFiltro(f_str_idsLink())))
             End If
         End Sub
 

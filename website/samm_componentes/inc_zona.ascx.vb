@@ -69,9 +69,9 @@ Partial Class controles_gen_inc_zona
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            If Not Request.QueryString("f") = "" Then
+            If Not f_str_filtroRegistrado(Request.QueryString("f")) = "" Then
                 m_dtt_zona = gen_zona.f_dttgen_zonas("", "", "id, zona, id_zona", IIf(Aplicacion.f_bol_tablaMultiempresa("gen_zona"), f_str_empresaActual, ""))
-                m_dtt_zonasEncontradas = gen_zona.f_dttgen_zonas(Request.QueryString("f"), "", "id, zona, id_zona", IIf(Aplicacion.f_bol_tablaMultiempresa("gen_zona"), f_str_empresaActual, ""))
+                m_dtt_zonasEncontradas = gen_zona.f_dttgen_zonas(f_str_filtroRegistrado(Request.QueryString("f")), "", "id, zona, id_zona", IIf(Aplicacion.f_bol_tablaMultiempresa("gen_zona"), f_str_empresaActual, ""))
                 m_bol_arbolBusqueda = True
                 Call s_crearArbol()
                 If m_dtt_zonasEncontradas.Rows.Count = 1 Then

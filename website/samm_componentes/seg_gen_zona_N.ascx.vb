@@ -27,7 +27,7 @@ Partial Class controles_seg_gen_zona_N
             CType(Me.Page.Master, MasterPage).s_aplicarScript(Me, "window.close();", False)
         ElseIf a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscar Then
             OnActualizaGrilla(New CommandEventArgs("ActualizaGrilla", Me.f_str_obtenerFiltro()))
-            Response.Redirect(web.f_str_limpiarUrl("gen_zona.aspx?f=" & f_str_idsLink))
+            Response.Redirect(web.f_str_limpiarUrl("gen_zona.aspx?f=" & web.f_str_registrarFiltro(f_str_idsLink)))
         End If
     End Sub
     ' CheckBox de AyudaCampo
