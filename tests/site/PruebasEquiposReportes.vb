@@ -198,22 +198,27 @@ Namespace sitio_pruebas.alquiler
     ''' </summary>
     Public Class PruebasEquiposReportes
 
-        ''' <summary>La exportación de una tabla filtrada devuelve un libro xlsx con la fila pedida y sin las demás.</summary>
+        ''' <summary>La exportación que abre el botón de la página tras buscar un tercero devuelve un libro xlsx con esa fila y sin
+        ''' las demás; la misma con un filtro y unas columnas que el programa no emitió no los aplica (todas las filas).</summary>
         <Fact>
         Public Sub ExportarDatos_DevuelveXlsxConLasFilasDelFiltro()
+            Const RUTA As String = "/forms/ter/ter_tercero.aspx", BUSCAR As String = "ctl00$cph_barraHerramientas$imbBuscar"
             Dim l_str_nombre As String = f_str_unico("TerceroExp")
             Dim l_str_otro As String = f_str_unico("TerceroOtro")
             Dim l_int_id As Integer = f_int_insertar("ter_tercero", "tercero", l_str_nombre, "esCliente", 1)
             f_int_insertar("ter_tercero", "tercero", l_str_otro, "esCliente", 1)
 
             Using l_obj As ClienteSitio = f_obj_clienteAdmin()
-                Dim l_obj_resp As HttpResponseMessage = f_obj_respuesta(l_obj, "/forms/general/exportarDatos.aspx?tbl=ter_tercero&f=id=" & l_int_id, False)
-
-                Assert.Equal(HttpStatusCode.OK, l_obj_resp.StatusCode)
-                Dim l_byt() As Byte = l_obj_resp.Content.ReadAsByteArrayAsync().Result
-                Dim l_str_hojas As String = f_str_textoXlsx(l_byt)
-                Assert.Contains(l_str_nombre, l_str_hojas)
-                Assert.DoesNotContain(l_str_otro, l_str_hojas)
+                Dim l_str_html As String = maestros.FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BUSCAR)
+                l_str_html = maestros.FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, BUSCAR, New Dictionary(Of String, String) From {{"ctl00$cph_general$ter_tercero$txt_tercero", l_str_nombre}})
+                Dim l_str_exportar As String = Regex.Match(WebUtility.HtmlDecode(l_str_html), "exportarDatos\.aspx\?tbl=ter_tercero&f=[^']+").Value
+                For Each l_str_ruta As String In {l_str_exportar, "exportarDatos.aspx?tbl=ter_tercero&c=id&f=id=" & l_int_id}
+                    Dim l_obj_resp As HttpResponseMessage = f_obj_respuesta(l_obj, "/forms/general/" & l_str_ruta, False)
+                    Assert.Equal(HttpStatusCode.OK, l_obj_resp.StatusCode)
+                    Dim l_str_hojas As String = f_str_textoXlsx(l_obj_resp.Content.ReadAsByteArrayAsync().Result)
+                    Assert.Contains(l_str_nombre, l_str_hojas)
+                    Assert.Equal(l_str_ruta <> l_str_exportar, l_str_hojas.Contains(l_str_otro))
+                Next
             End Using
         End Sub
 

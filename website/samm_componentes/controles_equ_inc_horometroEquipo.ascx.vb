@@ -52,7 +52,7 @@ Public Class controles_equ_inc_horometroEquipo
         s_deseleccionarRegistro()
         s_bindGrilla()
 
-        lnk_exportar.NavigateUrl = "../../forms/general/exportarDatos.aspx?tbl=equ_trazabilidad&o=fecha_ff desc&c=equ_equipo_equipo,fecha_ff,horometro&f=id_equipo=" & a_int_idRegistro
+        lnk_exportar.NavigateUrl = "../../forms/general/exportarDatos.aspx?tbl=equ_trazabilidad&o=" & f_str_registrarFiltro("fecha_ff desc") & "&c=" & f_str_registrarFiltro("equ_equipo_equipo,fecha_ff,horometro") & "&f=" & f_str_registrarFiltro("id_equipo=" & a_int_idRegistro)
 
 
     End Sub

@@ -759,7 +759,7 @@ Public Class controles_grilla
             ElseIf a_str_filtro = "" Then
                 CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_dtt_tabla.TableName() & "&f=','_blank');return false;"
             Else
-                CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_dtt_tabla.TableName() & "&f=" & a_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") & "' ,'_blank');return false;"
+                CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_dtt_tabla.TableName() & "&f=" & samm_web.web.f_str_registrarFiltro(a_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") & "' ,'_blank');return false;"
             End If
         End If
 

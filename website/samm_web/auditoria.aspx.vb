@@ -344,7 +344,7 @@ Public Class forms_general_auditoria
             If v_dvt_resultado.ToTable.Rows.Count > 0 Then
                 lbk_exportar.Visible = True
 
-                lbk_exportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & IIf(txt_descripcion.Text <> "", "desc=" & Uri.EscapeDataString(txt_descripcion.Text) & "&", "") & "au=" & rdb_tipoBusqueda.SelectedValue & "&op=" & rdb_tipoOperacion.SelectedIndex & "&tbl=" & IIf(drd_tablas.SelectedIndex = drd_tablas.Items.Count - 1, "T", drd_tablas.SelectedValue) & "&f=" & f_str_filltro().Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+                lbk_exportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & IIf(txt_descripcion.Text <> "", "desc=" & Uri.EscapeDataString(txt_descripcion.Text) & "&", "") & "au=" & rdb_tipoBusqueda.SelectedValue & "&op=" & rdb_tipoOperacion.SelectedIndex & "&tbl=" & IIf(drd_tablas.SelectedIndex = drd_tablas.Items.Count - 1, "T", drd_tablas.SelectedValue) & "&f=" & web.f_str_registrarFiltro(f_str_filltro().Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
             Else
                 lbk_exportar.Visible = False
             End If
@@ -368,7 +368,7 @@ Public Class forms_general_auditoria
             If v_dtt_sesion.Rows.Count > 0 Then
                 lbk_exportar.Visible = True
 
-                lbk_exportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "au=" & rdb_tipoBusqueda.SelectedValue & "&op=" & rdb_tipoOperacion.SelectedIndex & "&tbl=" & IIf(drd_tablas.SelectedIndex = drd_tablas.Items.Count - 1, "T", drd_tablas.SelectedValue) & "&f=" & f_str_filltro().Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+                lbk_exportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "au=" & rdb_tipoBusqueda.SelectedValue & "&op=" & rdb_tipoOperacion.SelectedIndex & "&tbl=" & IIf(drd_tablas.SelectedIndex = drd_tablas.Items.Count - 1, "T", drd_tablas.SelectedValue) & "&f=" & web.f_str_registrarFiltro(f_str_filltro().Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
             Else
                 lbk_exportar.Visible = False
             End If

@@ -386,7 +386,7 @@ Partial Public Class frm_cat_catalogo_producto
         '*************************************************************************************************************************************
         'Asignación de los parámetros que se van a enviar a la exportación cuando se preione el botón Exportar de la barra de herramientas
         '*************************************************************************************************************************************
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         objDatos = cat_catalogo_producto.f_dttcat_catalogo_productos(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("cat_catalogo.producto"))

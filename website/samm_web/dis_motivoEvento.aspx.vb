@@ -406,7 +406,7 @@ Partial Public Class frm_dis_motivoEvento
         End If
 
         'exportar
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & p_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(p_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         p_dtt_Datos = capadatos.samm_datos.dis_motivoEvento.f_dttdis_motivoEventos(p_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("dis_motivoEvento"))

@@ -751,7 +751,7 @@ Partial Class frm_doc_documento_solicitud
             If l_str_filtro Is Nothing Then
                 DirectCast(imbExportar, BotonImagen).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "tbl=" & m_str_tabla & "&f=','_blank');return false;"
             Else
-                DirectCast(imbExportar, BotonImagen).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") & "' ,'_blank');return false;"
+                DirectCast(imbExportar, BotonImagen).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") & "' ,'_blank');return false;"
             End If
         End If
 

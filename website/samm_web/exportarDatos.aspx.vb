@@ -23,7 +23,7 @@ Partial Class forms_general_exportarDatos
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
 
-        m_str_filtro = Request.QueryString("f").Replace("alt_39", "'").Replace("alt_491", "'%").Replace("alt_492", "%'")
+        m_str_filtro = f_str_filtroRegistrado(Request.QueryString("f")).Replace("alt_39", "'").Replace("alt_491", "'%").Replace("alt_492", "%'")
         m_str_tabla = Request.QueryString("tbl")
 
 
@@ -33,11 +33,11 @@ Partial Class forms_general_exportarDatos
 
         'Revisar si envió listado de columnas a exportar
         If Request.QueryString("c") <> "" Then
-            m_str_campos = Request.QueryString("c")
+            m_str_campos = f_str_filtroRegistrado(Request.QueryString("c"))
         End If
 
         If Request.QueryString("o") <> "" Then
-            m_str_orden = Request.QueryString("o")
+            m_str_orden = f_str_filtroRegistrado(Request.QueryString("o"))
         End If
 
         'Si es para auditorias

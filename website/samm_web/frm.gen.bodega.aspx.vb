@@ -332,7 +332,7 @@ Partial Public Class frm_gen_bodega
         If v_str_filtroCompleto Is Nothing Then
             v_str_filtroCompleto = ""
         End If
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & v_str_filtroCompleto.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(v_str_filtroCompleto.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         v_dtt_camposGrilla = capadatos.samm_datos.gen_bodega.f_dttgen_bodegas(v_str_filtroCompleto, "1", "count(*) as cuenta", f_str_empresaActual("gen_bodega"))
         griPrincipal.s_establecerCantidadTotalRegistros(v_dtt_camposGrilla.Rows(0).Item("cuenta"))

@@ -600,7 +600,7 @@ Partial Class frm_cat_catalogo_equipo
         If m_str_filtro Is Nothing Then
             m_str_filtro = ""
         End If
-        CType(imbExportar, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         Dim dt_tbl_In As DataTable

@@ -429,7 +429,7 @@ Partial Class frm_cat_catalogo_otro
         If str_filtro Is Nothing Then
             str_filtro = ""
         End If
-        CType(Me.imbExportar, BotonImagen).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(Me.imbExportar, BotonImagen).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 
 		CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 

@@ -358,7 +358,7 @@ Partial Public Class frm_cat_dimension
             l_str_filtro = griPrincipal.a_str_filtro
         End If
         If l_str_filtro Is Nothing Then l_str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & (l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & (web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39"))) & "','_blank');return false;"
         DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         l_dtt_datos = capadatos.samm_datos.cat_dimension.f_dttcat_dimensiones(l_str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("cat_dimension"))
         griPrincipal.s_establecerCantidadTotalRegistros(CInt(l_dtt_datos.Rows(0).Item("cuenta")))

@@ -357,7 +357,7 @@ Namespace samm_web
             If (l_str_filtro Is Nothing) Then
                 l_str_filtro = ""
             End If
-            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
             CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
             ldtt_grid = cat_listaPrecio.f_dttcat_listaPrecios(l_str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("cat_listaPrecio"))

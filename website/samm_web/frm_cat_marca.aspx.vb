@@ -330,7 +330,7 @@ Public Class frm_cat_marca
             l_str_filtro = Me.griPrincipal.a_str_filtro
         End If
         If l_str_filtro Is Nothing Then l_str_filtro = ""
-        Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         l_dtt_informacion = capadatos.samm_datos.cat_marca.f_dttcat_marcas(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("cat_marca"))

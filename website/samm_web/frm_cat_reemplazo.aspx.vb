@@ -383,7 +383,7 @@ Partial Public Class frm_cat_reemplazo
 
         If str_filtro Is Nothing Then str_filtro = ""
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dttTablaRegistros = capadatos.samm_datos.cat_reemplazo.f_dttcat_reemplazos(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("cat_reemplazo"))

@@ -458,7 +458,7 @@ Partial Class frm_cat_sistema
         End If
         ' Validación nula dato filtro telerik concatenar
         If str_filtro Is Nothing Then str_filtro = ""
-        CType(Me.imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(Me.imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_registros = samm_datos.cat_sistema.f_dttcat_sistemas(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("cat_sistema"))

@@ -375,7 +375,7 @@ Partial Public Class frm_cat_subtipoCatalogo
             loc_str_filtro = ""
         End If
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & loc_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(loc_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         loc_dtt_datos = capadatos.samm_datos.cat_subtipoCatalogo.f_dttcat_subtipoCatalogos(loc_str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("cat_subtipoCatalogo"))

@@ -399,7 +399,7 @@ Partial Public Class frm_cat_tarifa
 
 
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_parametroFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_parametroFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_datosGrilla = samm_datos.cat_tarifa.f_dttcat_tarifas(str_parametroFiltro, "1", "count(*) as cuenta", web.f_str_empresaActual("cat_tarifa"))

@@ -402,7 +402,7 @@ Partial Class frm_cat_tipoCatalogo
         If (str_filter Is Nothing) Then
             str_filter = ""
         End If
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + str_filter.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") + "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + web.f_str_registrarFiltro(str_filter.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) + "','_blank');return false;"
         DirectCast(Me.Page.Master.FindControl("upp_botones"), System.Web.UI.UpdatePanel).Update()
 
         '---OBTIENE Y MUESTRA LA CANTIDAD TOTAL DE REGISTROS

@@ -368,7 +368,7 @@ Partial Class frm_cnt_contrato
 			strFiltro = ""
 		End If
 
-		imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+		imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 		DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
 		If Perfil.f_bool_esCliente(usuario.a_int_id_perfil, f_str_empresaActual) Then

@@ -352,7 +352,7 @@ Public Class frm_cnt_periodoContrato
             lstr_filtro = griPrincipal.a_str_filtro
         End If
         If lstr_filtro Is Nothing Then lstr_filtro = ""
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & lstr_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & web.f_str_registrarFiltro(lstr_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         ldt_tabla = capadatos.samm_datos.cnt_periodoContrato.f_dttcnt_periodoContratos(lstr_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("cnt_periodoContrato"))
         griPrincipal.s_establecerCantidadTotalRegistros(ldt_tabla.Rows(0)("cuenta"))

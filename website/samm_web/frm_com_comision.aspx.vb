@@ -328,7 +328,7 @@ Public Class frm_com_comision
         End If
 
         If str_filtroActual Is Nothing Then str_filtroActual = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtroActual.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtroActual.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_datos = capadatos.samm_datos.com_comision.f_dttcom_comisiones(str_filtroActual, "1", "count(*) as cuenta", f_str_empresaActual("com_comision"))

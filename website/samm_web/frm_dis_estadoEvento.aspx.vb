@@ -457,8 +457,8 @@ Partial Public Class frm_dis_estadoEvento
         End If
 
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & v_str_filtro _
-                                    .Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & web.f_str_registrarFiltro(v_str_filtro _
+                                    .Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         v_dtt_registros = capadatos.samm_datos.dis_estadoEvento.f_dttdis_estadoEventos(v_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("dis_estadoEvento"))

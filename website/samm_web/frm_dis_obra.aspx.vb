@@ -433,7 +433,7 @@ Partial Class frm_dis_obra
 
 
         ' Se arma el enlace al DataSet que genera el archivo XML
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         l_dtt_informacion = dis_obra.f_dttdis_obras(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("dis_obra"))

@@ -616,7 +616,7 @@ Public Class frm_doc_alquiler
         If str_filtro Is Nothing Then
             str_filtro = ""
         End If
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") + "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) + "','_blank');return false;"
         CType(Me.Master.FindControl("upp_botones"), UpdatePanel).Update()
         Dim dtt_documentos As DataTable = doc_documento_alquiler.f_dttdoc_documento_alquileres(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("[doc_documento.alquiler]"))
         griPrincipal.s_establecerCantidadTotalRegistros(CInt(dtt_documentos.Rows(0).Item("cuenta")))

@@ -427,7 +427,7 @@ Public Class frm_doc_centroCosto
             l_str_filtro = Me.griPrincipal.a_str_filtro
         End If
         If l_str_filtro Is Nothing Then l_str_filtro = ""
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         'Obtiene total para la paginación
         dtt_grilla = doc_centroCosto.f_dttdoc_centroCostos(l_str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("doc_centroCosto"))

@@ -442,7 +442,7 @@ Partial Class frm_doc_condicion
             strFiltro = ""
         End If
 
-        Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + CType(strFiltro, String).Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") + "','_blank');return false;"
+        Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + web.f_str_registrarFiltro(CType(strFiltro, String).Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) + "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), System.Web.UI.UpdatePanel).Update()
 
 

@@ -850,7 +850,7 @@ Partial Class frm_doc_documento_cotizacion
             If Search Is Nothing Then ' deshabilita al boton de exportar porque no llego a guardar el filtro
                 CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=','_blank');return false;"
             Else 'habilita el boton de exportar con el filtro como parametro
-                CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + Search.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") + "' ,'_blank');return false;"
+                CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + web.f_str_registrarFiltro(Search.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") + "' ,'_blank');return false;"
             End If
         End If
 

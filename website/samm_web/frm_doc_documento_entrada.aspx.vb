@@ -720,7 +720,7 @@ Public Class frm_doc_documento_entrada
             If strFiltro Is Nothing Then
                 Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=','_blank');return false;"
             Else
-                Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") & "' ,'_blank');return false;"
+                Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") & "' ,'_blank');return false;"
             End If
         End If
 

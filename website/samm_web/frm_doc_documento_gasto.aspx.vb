@@ -266,7 +266,7 @@ Partial Public Class frm_doc_doc_documento_gasto
             If str_filtro Is Nothing Then
                 imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=','_blank');return false;"
             Else
-                imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") & "' ,'_blank');return false;"
+                imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") & "' ,'_blank');return false;"
 
             End If
         End If
@@ -304,7 +304,7 @@ Partial Public Class frm_doc_doc_documento_gasto
         End If
         If str_filtro Is Nothing Then str_filtro = ""
         If TypeOf (e) IsNot System.Web.UI.WebControls.CommandEventArgs OrElse Not CType(e, WebControls.CommandEventArgs).CommandArgument.ToString.Contains("inc_datosEquipo") Then
-            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") & "' ,'_blank');return false;" 'variable filtro hace referencia a la grilla principal del módulo
+            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") & "' ,'_blank');return false;" 'variable filtro hace referencia a la grilla principal del módulo
             CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update() 'se debe llamar a esta ubicación dado que sino da error de acceso, parece ser error que viene de .net 3.5
 
             'Reporta el total de registros

@@ -346,7 +346,7 @@ Namespace samm_web
                 l_str_filtro = griPrincipal.a_str_filtro
             End If
             If l_str_filtro Is Nothing Then l_str_filtro = ""
-            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
             DirectCast(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
             l_dtt_Funds = doc_medioSolicitud.f_dttdoc_medioSolicitudes(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("doc_medioSolicitud"))
             griPrincipal.s_establecerCantidadTotalRegistros(l_dtt_Funds.Rows(0).Item("cuenta"))

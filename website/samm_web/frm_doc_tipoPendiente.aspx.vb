@@ -265,7 +265,7 @@ Partial Public Class frm_doc_tipoPendiente
         End If
 
         If m_str_filtro Is Nothing Then m_str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & Me.m_str_tabla & "&f=" & web.f_str_registrarFiltro(m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 
         Dim m_dtt_registros As DataTable = doc_tipoPendiente.f_dttdoc_tipoPendientes(m_str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("doc_tipoPendiente"))
         griPrincipal.s_establecerCantidadTotalRegistros(CInt(m_dtt_registros.Rows(0)("cuenta")))

@@ -471,7 +471,7 @@ Public Class frm_equ_alquiler
         If p_str_filtro Is Nothing Then p_str_filtro = ""
 
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & p_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(p_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), System.Web.UI.UpdatePanel).Update()
 
         itemp_dtt_documentos = capadatos.samm_datos.equ_alquiler.f_dttequ_alquileres(p_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("equ_alquiler"))

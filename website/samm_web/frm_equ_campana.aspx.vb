@@ -381,7 +381,7 @@ Partial Class frm_equ_campana
 
         If str_filtro Is Nothing Then str_filtro = ""
         imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & _
-        str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_datos = capadatos.samm_datos.equ_campana.f_dttequ_campanas(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("equ_campana"))

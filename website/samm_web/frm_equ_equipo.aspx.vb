@@ -918,7 +918,7 @@ Partial Public Class frm_equ_equipo
         End If
 
         'Asigna la ruta de exportar datos
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtroGrilla.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39").Replace("+", "%2B") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtroGrilla.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")).Replace("+", "%2B") & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         'Obtiene el número total de registros que satisfacen el filtro de grilla

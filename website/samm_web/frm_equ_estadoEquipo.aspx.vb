@@ -361,7 +361,7 @@ Partial Public Class frm_equ_estadoEquipo
             str_filtro = griPrincipal.a_str_filtro
         End If
         If str_filtro Is Nothing Then str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         dtt_datos = equ_estadoEquipo.f_dttequ_estadoEquipos(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("equ_estadoEquipo"))
         griPrincipal.s_establecerCantidadTotalRegistros(dtt_datos.Rows(0)("cuenta"))

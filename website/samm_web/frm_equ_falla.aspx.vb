@@ -318,7 +318,7 @@ Partial Public Class frm_equ_falla
             l_str_filtro = griPrincipal.a_str_filtro
         End If
         l_str_filtro = IIf(l_str_filtro Is Nothing, "", l_str_filtro)
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" + l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") + "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" + web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) + "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         l_tbl_datos = equ_falla.f_dttequ_fallas(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("equ_falla"))
         griPrincipal.s_establecerCantidadTotalRegistros(l_tbl_datos.Rows(0).Item("cuenta"))

@@ -449,7 +449,7 @@ Namespace samm_web
                 l_str_filtro = ""
             End If
 
-            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" + l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" + web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
             DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
             l_dta_datos = equ_prestamo.f_dttequ_prestamos(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("equ_prestamo"))

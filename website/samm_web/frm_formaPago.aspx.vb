@@ -435,7 +435,7 @@ Partial Class frm_doc_formaPago
             l_str_filtro = ""
         End If
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         m_dtt_datos = capadatos.samm_datos.doc_formaPago.f_dttdoc_formaPagos(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("doc_formaPago"))

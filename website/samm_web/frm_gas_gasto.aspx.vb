@@ -355,7 +355,7 @@ Partial Class frm_gas_gasto
         End If
         If m_str_filtro Is Nothing Then m_str_filtro = ""
         'actualizar página de exportación
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         m_dtt_tabla = gas_gasto.f_dttgas_gastos(m_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("gas_gasto"))

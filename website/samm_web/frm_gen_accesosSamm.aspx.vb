@@ -349,7 +349,7 @@ Partial Class frm_gen_accesosSamm
         If l_str_filtro Is Nothing Then
             l_str_filtro = ""
         End If
-        Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        Me.imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         l_dtt_gen_accesosSammes = gen_accesosSamm.f_dttgen_accesosSammes(l_str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("gen_accesosSamm"))

@@ -320,7 +320,7 @@ Partial Class frm_gen_diaFestivo
         If strFiltro Is Nothing Then
             strFiltro = ""
         End If
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(strFiltro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         dttBusqueda = capadatos.samm_datos.gen_diaFestivo.f_dttgen_diaFestivos(strFiltro, "1", "count(*) as cuenta", f_str_empresaActual("gen_diaFestivo"))
         griPrincipal.s_establecerCantidadTotalRegistros(dttBusqueda.Rows(0).Item("cuenta"))

@@ -357,7 +357,7 @@ Partial Public Class frm_gen_impuesto : Inherits FormularioASPX
         End If
 
         CType(Me.imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & _
-                                                                str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+                                                                web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_datos = gen_impuesto.f_dttgen_impuestos(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("gen_impuesto"))

@@ -410,7 +410,7 @@ Partial Public Class frm_gen_moneda
         If str_filtro Is Nothing Then : str_filtro = "" : End If
 
         DirectCast(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" &
-            str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+            web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_dtGrilla = capadatos.samm_datos.gen_moneda.f_dttgen_monedas(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("gen_moneda"))

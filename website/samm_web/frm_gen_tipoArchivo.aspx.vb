@@ -329,7 +329,7 @@ Partial Public Class frm_gen_tipoArchivo
         If l_str_filtro Is Nothing Then
             l_str_filtro = ""
         End If
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         l_dtt_datos = gen_tipoArchivo.f_dttgen_tipoArchivos(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("gen_tipoArchivo"))
         griPrincipal.s_establecerCantidadTotalRegistros(l_dtt_datos.Rows(0).Item("cuenta"))

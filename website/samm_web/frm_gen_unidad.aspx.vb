@@ -331,7 +331,7 @@ Public Class frm_gen_unidad
         End If
         If str_filtro Is Nothing Then str_filtro = ""
 
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         dttGrilla = capadatos.samm_datos.gen_unidad.f_dttgen_unidades(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("gen_unidad"))
         griPrincipal.s_establecerCantidadTotalRegistros(dttGrilla.Rows(0).Item("cuenta"))

@@ -316,7 +316,7 @@ Partial Public Class frm_gen_zona
             l_str_comando = Inc_zona1.a_str_filtro
         End If
         If l_str_comando Is Nothing Then l_str_comando = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_comando.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_comando.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 
         Inc_zona1.a_str_filtro = l_str_comando                    'Enlaza el arbol filtrando por el texto de filtro obtenido.
         Inc_zona1.s_enlazar(a_int_idRegistroSeleccionado)         'Enlaza el arbol para marcar el id de registro seleccionado.

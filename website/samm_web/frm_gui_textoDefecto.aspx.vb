@@ -480,7 +480,7 @@ Partial Public Class frm_gui_textoDefecto
         End If
 
         If m_str_filtro Is Nothing Then m_str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         m_dtt_datos = samm_datos.gui_textoDefecto.f_dttgui_textoDefectos(m_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("gui_textoDefecto"))

@@ -464,7 +464,7 @@ Public Class frm_lic_licencia
             str_filtro = griPrincipal.a_str_filtro
         End If
         If str_filtro Is Nothing Then str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_registros = samm_datos.lic_licencia.f_dttlic_licencias(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("lic_licencia"))

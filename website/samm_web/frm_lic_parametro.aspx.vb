@@ -461,7 +461,7 @@ Partial Public Class frm_lic_parametro
         End If
 
         If str_filtro Is Nothing Then str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         tbl_datos = lic_parametro.f_dttlic_parametros(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("lic_parametro"))
         griPrincipal.s_establecerCantidadTotalRegistros(tbl_datos.Rows(0).Item("cuenta"))

@@ -424,7 +424,7 @@ Partial Class frm_ort_departamentoSolicitud
             str_filtro = ""
         End If
 
-        DirectCast(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        DirectCast(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         'Se prepara la grilla

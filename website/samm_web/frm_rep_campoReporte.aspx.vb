@@ -308,7 +308,7 @@ Public Class frm_rep_campoReporte
 		If str_filtro Is Nothing Then
 			str_filtro = ""
 		End If
-		imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+		imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 		ldt_lista = capadatos.samm_datos.rep_campoReporte.f_dttrep_campoReportes(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("rep_campoReporte"))
 		griPrincipal.s_establecerCantidadTotalRegistros(ldt_lista.Rows(0)("cuenta"))

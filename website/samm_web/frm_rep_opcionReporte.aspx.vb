@@ -692,7 +692,7 @@ Partial Public Class frm_rep_opcionReporte
         If str_filtro Is Nothing Then str_filtro = ""
 
         '++script del boton de exportar a excel
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 
         '++actualizar el panel de botones para aplicar estado
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()

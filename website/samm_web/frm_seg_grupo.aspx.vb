@@ -417,7 +417,7 @@ Public Class frm_seg_grupo
 
 
         imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & _
-        m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         DirectCast(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_tabla = capadatos.samm_datos.seg_grupo.f_dttseg_grupos(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("seg_grupo"))

@@ -343,7 +343,7 @@ Partial Public Class frm_tax_nivelTax
             l_str_filtro = ""
         End If
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(l_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         l_dtr_datos = capadatos.samm_datos.tax_nivelTax.f_dtttax_nivelTaxes(l_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("tax_nivelTax"))

@@ -341,7 +341,7 @@ Namespace samm_web
                 str_filtro = ""
             End If
 
-            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'", "alt_39") & "','_blank');return false;"
+            imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'", "alt_39")) & "','_blank');return false;"
             dtt_origen = ter_cargoContacto.f_dttter_cargoContactos(str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("ter_cargoContacto"))
 
             dtt_origen = ter_cargoContacto.f_dttter_cargoContactos(str_filtro, " fechaModificacion DESC ", Aplicacion.f_str_topBusquedas(str_filtro, griPrincipal.s_obtenerNumeroRegistros) & f_str_columnasGrilla("ter_cargoContacto", False, True, False), IIf(Aplicacion.f_bol_tablaMultiempresa("ter_cargoContacto"), f_str_empresaActual(), ""))

@@ -390,7 +390,7 @@ Partial Public Class frm_ter_estadoTercero
         End If
 
         imbExportar.OnClientClick = "javascript: window.open('" & "../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & _
-                    lstr_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+                    web.f_str_registrarFiltro(lstr_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         ldtt_origen = capadatos.samm_datos.ter_estadoTercero.f_dttter_estadoTerceros(lstr_filtro, "1", "count(*) as cuenta", f_str_empresaActual("ter_estadoTercero"))

@@ -317,7 +317,7 @@ Partial Class frm_ter_sector
             p_str_filtro = griPrincipal.a_str_filtro
         End If
         If p_str_filtro Is Nothing Then p_str_filtro = ""
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & p_str_filtro.Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(p_str_filtro.Replace("'", "alt_39")) & "','_blank');return false;"
         p_dtt_sectores = capadatos.samm_datos.ter_sector.f_dttter_sectores(p_str_filtro, "1", "count(*) as cuenta", f_str_empresaActual("ter_sector"))
         griPrincipal.s_establecerCantidadTotalRegistros(p_dtt_sectores.Rows(0)("cuenta"))
         'filtro, orden, campos

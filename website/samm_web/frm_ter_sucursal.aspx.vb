@@ -473,7 +473,7 @@ Public Class frm_ter_sucursal
         If v_str_filtro Is Nothing Then
             v_str_filtro = ""
         End If
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + v_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") + "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" + m_str_tabla + "&f=" + web.f_str_registrarFiltro(v_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) + "','_blank');return false;"
 
 
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()

@@ -349,7 +349,7 @@ Partial Public Class frm_ter_tercero
         End If
         If str_filtro Is Nothing Then str_filtro = ""
 
-        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        imbExportar.OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_datos = capadatos.samm_datos.ter_tercero.f_dttter_terceros(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("ter_tercero"))

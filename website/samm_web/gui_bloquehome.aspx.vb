@@ -374,7 +374,7 @@ Partial Class frm_gui_bloqueHome
         If str_filtro Is Nothing Then
             str_filtro = ""
         End If
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
         dtt_registros = gui_bloqueHome.f_dttgui_bloqueHomes(str_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("gui_bloqueHome"))

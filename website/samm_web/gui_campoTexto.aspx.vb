@@ -450,7 +450,7 @@ Public Class frm_gui_campoTexto
             lstr_filtro = ""
         End If
         ' Exportar
-        DirectCast(imbExportar, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & lstr_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+        DirectCast(imbExportar, System.Web.UI.WebControls.ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(lstr_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
         CType(Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
         ' cuenta totald e registros
         ldtt_datos = samm_datos.gui_campoTexto.f_dttgui_campoTextos(lstr_filtro, "1", "count(*) as cuenta", web.f_str_empresaActual("gui_campoTexto"))

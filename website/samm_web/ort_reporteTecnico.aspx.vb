@@ -1163,7 +1163,7 @@ Partial Public Class frm_ort_reporteTecnico
         '''''''''''''''''''''''''''
         ' se carga el filtro para la exportación de información
         '''''''''''''''''''''''''''
-        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "tbl=" & m_str_tabla & "&f=" & str_filtro.Replace("'", "alt_39") & "','_blank');return false;"
+        CType(imbExportar, ImageButton).OnClientClick = "javascript: window.open('../../forms/general/exportarDatos.aspx?" & "tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(str_filtro.Replace("'", "alt_39")) & "','_blank');return false;"
 
         ''''''''''''''''''''''''''''
         ' Se consultan los datos que se van a presentar

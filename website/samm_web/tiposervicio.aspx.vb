@@ -396,7 +396,7 @@ Namespace samm_web
 
             If m_str_filtro Is Nothing Then m_str_filtro = ""
 
-            imbExportar.OnClientClick = "javascript: window.open('" & "../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39") & "','_blank');return false;"
+            imbExportar.OnClientClick = "javascript: window.open('" & "../../forms/general/exportarDatos.aspx?tbl=" & m_str_tabla & "&f=" & web.f_str_registrarFiltro(m_str_filtro.Replace("'%", "alt_491").Replace("%'", "alt_492").Replace("'", "alt_39")) & "','_blank');return false;"
 
             CType(Me.Page.Master.FindControl("upp_botones"), UpdatePanel).Update()
 
