@@ -472,6 +472,7 @@ Namespace sitio_pruebas.maestros
                 Dim l_str_marca As String = FormularioSitio.f_str_unico("Marca ")
                 Assert.True(f_int_crearMarca(l_obj, l_str_marca & "A", "G1") > 0)
                 Assert.True(f_int_crearMarca(l_obj, l_str_marca & "B", "G2") > 0)
+                Assert.True(f_int_crearMarca(l_obj, l_str_marca & "<b>C</b> & co", "G3") > 0)
 
                 Dim l_str_html As String = l_obj.f_str_get(MARCA)
                 l_str_html = FormularioSitio.f_str_enviar(l_obj, MARCA, l_str_html, BARRA & "imbBuscar")
@@ -482,6 +483,8 @@ Namespace sitio_pruebas.maestros
                 Assert.Contains(">" & ClienteSitio.f_str_textoRecurso("res_campoGrilla", "cat_marca_marca") & "<", l_str_grilla)
                 Assert.Contains(">" & l_str_marca & "B<", l_str_grilla)
                 Assert.Contains(">G1<", l_str_grilla)
+                ' el nombre guardado se muestra como texto
+                Assert.Contains(">" & l_str_marca & "&lt;b&gt;C&lt;/b&gt; &amp; co<", l_str_grilla)
                 ' el clic en una fila llama a s_postbackGrilla antes de elegirla: los scripts de la página la definen
                 Assert.Contains("s_postbackGrilla(", l_str_grilla)
                 Assert.Contains("function s_postbackGrilla(", l_obj.f_str_scriptsPagina(l_str_html))

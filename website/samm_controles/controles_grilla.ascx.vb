@@ -349,25 +349,27 @@ Public Class controles_grilla
                         p_gvr.Cells(i).Text = p_gvr.Cells(i).Text.Substring(2)
                     End If
                 Else
-                    If p_gvr.Cells(i).Text.Length > m_int_maximoRegistros Then
-                        If p_gvr.Cells(i).Text.Contains("<br/>") Then
-                            p_gvr.Cells(i).Text = p_gvr.Cells(i).Text.Replace("<br/>", "")
+                    'La celda trae el texto codificado (HtmlEncode de la columna): se recorta y se pone en el tooltip el texto tal cual y se vuelve a codificar.
+                    Dim m_str_texto As String = Server.HtmlDecode(p_gvr.Cells(i).Text)
+                    If m_str_texto.Length > m_int_maximoRegistros Then
+                        If m_str_texto.Contains("<br/>") Then
+                            m_str_texto = m_str_texto.Replace("<br/>", "")
                         End If
-                        If p_gvr.Cells(i).Text.Contains("|") Then
-                            p_gvr.Cells(i).ToolTip = p_gvr.Cells(i).Text.Split("|")(0)
+                        If m_str_texto.Contains("|") Then
+                            p_gvr.Cells(i).ToolTip = m_str_texto.Split("|")(0)
                         Else
-                            p_gvr.Cells(i).ToolTip = p_gvr.Cells(i).Text
+                            p_gvr.Cells(i).ToolTip = m_str_texto
                         End If
 
                         If f_bol_estaEnColumnasTextoCompleto(grvLista.Columns(i).HeaderText) Then
-                            If p_gvr.Cells(i).Text.Contains("|") Then
-                                p_gvr.Cells(i).Text = f_str_textoLargoCompleto(p_gvr.Cells(i).Text.Split("|")(1), m_int_maximoRegistrosTextoCompleto)
+                            If m_str_texto.Contains("|") Then
+                                p_gvr.Cells(i).Text = Server.HtmlEncode(f_str_textoLargoCompleto(m_str_texto.Split("|")(1), m_int_maximoRegistrosTextoCompleto))
                             Else
-                                p_gvr.Cells(i).Text = f_str_textoLargoCompleto(p_gvr.Cells(i).Text, m_int_maximoRegistrosTextoCompleto)
+                                p_gvr.Cells(i).Text = Server.HtmlEncode(f_str_textoLargoCompleto(m_str_texto, m_int_maximoRegistrosTextoCompleto))
                             End If
                             p_gvr.Cells(i).ToolTip = ""
                         Else
-                            p_gvr.Cells(i).Text = Left(p_gvr.Cells(i).Text, m_int_maximoRegistros)
+                            p_gvr.Cells(i).Text = Server.HtmlEncode(Left(m_str_texto, m_int_maximoRegistros))
                         End If
                     End If
 
@@ -823,7 +825,7 @@ Public Class controles_grilla
                 If m_int_contador = 0 Then
                     Dim m_grillaColumna As New BoundField
                     m_grillaColumna.DataFormatString = p_str_formato
-                    m_grillaColumna.HtmlEncode = False
+                    m_grillaColumna.HtmlEncode = True
                     m_grillaColumna.DataField = p_nombre_columna
                     m_grillaColumna.HeaderText = m_str_nombreColumna
                     m_grillaColumna.SortExpression = p_nombre_columna
