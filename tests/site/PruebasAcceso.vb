@@ -349,6 +349,15 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' El marco manda a la página padre al llamador (callback) solo si es de este sitio.
+        <Fact>
+        Public Sub IngresoEnMarco_LlamadorDeOtroSitio_NoLoAbre()
+            Using l_obj As New ClienteSitio()
+                Assert.Contains("window.parent.location.href = 'http://127.0.0.1/llamador'", l_obj.f_str_get("/forms/publica/crossLogin.aspx?s=1&callback=" & Uri.EscapeDataString("http://127.0.0.1/llamador")))
+                Assert.DoesNotContain("'http://otro.example/llamador'", l_obj.f_str_get("/forms/publica/crossLogin.aspx?s=1&callback=" & Uri.EscapeDataString("http://otro.example/llamador")))
+            End Using
+        End Sub
+
         ' Sin sesión, la sonda manda a la página padre a la dirección dada.
         <Fact>
         Public Sub SondaDeSesion_SinSesion_MandaALaDireccionDada()
