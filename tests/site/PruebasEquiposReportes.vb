@@ -535,6 +535,27 @@ Namespace sitio_pruebas.alquiler
             End Using
         End Sub
 
+        ''' <summary>La ventana del procedimiento de un origen de datos no ejecuta un texto que no crea ni cambia ese procedimiento.</summary>
+        <Fact>
+        Public Sub DefinicionInformes_ProcedimientoDelOrigen_RechazaOtroTexto()
+            Dim l_int_informe As Integer = f_int_insertar("rep_reporte", "reporte", f_str_unico("InformeSP"), "reporte_codigo", f_str_unico("IS"), "id_funcionalidad", 0)
+            f_int_insertar("rep_origenDato", "id_reporte", l_int_informe, "origenDato", f_str_unico("origenSP").Replace("-", ""))
+            Dim l_str_ruta As String = "/forms/rep/rep_reporte.aspx?id=" & l_int_informe
+            Using l_obj As ClienteSitio = f_obj_clienteAdmin()
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                For Each l_str_evento As String() In {New String() {"\$lnk_inc_origenDato", ""}, New String() {"\$inc_origenDato\$gri_[a-z]+", "Select$0"}}
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, New Dictionary(Of String, String) From {
+                        {"__EVENTTARGET", Regex.Match(l_str_html, "__doPostBack\(&#39;([^&]*" & l_str_evento(0) & ")&#39;").Groups(1).Value}, {"__EVENTARGUMENT", l_str_evento(1)}}))
+                Next
+                For Each l_str_boton As String In {"inc_origenDato$bti_EditarSP", "$bti_guardar"}
+                    Dim l_dic As New Dictionary(Of String, String) From {{f_str_nombreControl(l_str_html, l_str_boton) & ".x", "2"}, {f_str_nombreControl(l_str_html, l_str_boton) & ".y", "2"}}
+                    If l_str_boton = "$bti_guardar" Then l_dic(f_str_nombreControl(l_str_html, "$txt_origenDato")) = "select 1"
+                    l_str_html = f_str_enviar(l_obj, l_str_ruta, l_str_html, f_dic_campos(l_str_html, l_dic))
+                Next
+                Assert.True(ClienteSitio.f_bol_contieneTexto(l_str_html, ClienteSitio.f_str_textoRecurso("res_mensajes", "SP_invalido")))
+            End Using
+        End Sub
+
         ''' <summary>Modelo de equipo con un atributo variable numérico (mínimo 1, máximo 2) y una característica de lista de dos opciones,
         ''' marcados en su pestaña de atributos; devuelve la página del modelo con esa pestaña abierta y los ids (modelo, variable,
         ''' característica, segunda opción).</summary>

@@ -68,23 +68,26 @@ Namespace samm_componentes
             Dim origenDAto As New capadatos.samm_datos.rep_origenDato(CInt(p_str), -1)
             Dim nombreOrigen As String = origenDAto.a_str_origenDato
             Dim cuerpoSP As String = f_cuerpoSP(nombreOrigen)
+            'Solo se ejecuta un texto que empieza con el encabezado del procedimiento de este origen: lo que sigue es su cuerpo, que SQL Server guarda sin ejecutarlo.
+            p_str_procedimiento = p_str_procedimiento.TrimStart()
             If cuerpoSP = f_str_textoDesdeArchivoRecurso("res_mensajes", "noSP") Then
                 If Not p_str_procedimiento.ToLower().Contains("update") And Not p_str_procedimiento.ToLower().Contains("delete") And Not p_str_procedimiento.ToLower().ToLower().Contains("drop") Then
-                    Return True
+                    s_reemplazar(p_str_procedimiento) 'el texto crea el procedimiento: su encabezado CREATE se revisa abajo como ALTER
+                Else
+                    Return False
                 End If
-            Else
-                If p_str_procedimiento.Contains("ALTER PROCEDURE [dbo].[" + nombreOrigen + "]") _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo.[" + nombreOrigen + "]") _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE [dbo]." + nombreOrigen + " ") _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo." + nombreOrigen + " ") _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo." + nombreOrigen + vbCrLf) _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE dbo." + nombreOrigen + vbLf) _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE [" + nombreOrigen + "]") _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE " + nombreOrigen + " ") _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE " + nombreOrigen + vbCrLf) _
-                    OrElse p_str_procedimiento.Contains("ALTER PROCEDURE " + nombreOrigen + vbLf) Then
-                    Return True
-                End If
+            End If
+            If p_str_procedimiento.StartsWith("ALTER PROCEDURE [dbo].[" + nombreOrigen + "]", StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE dbo.[" + nombreOrigen + "]", StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE [dbo]." + nombreOrigen + " ", StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE dbo." + nombreOrigen + " ", StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE dbo." + nombreOrigen + vbCrLf, StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE dbo." + nombreOrigen + vbLf, StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE [" + nombreOrigen + "]", StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE " + nombreOrigen + " ", StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE " + nombreOrigen + vbCrLf, StringComparison.Ordinal) _
+                OrElse p_str_procedimiento.StartsWith("ALTER PROCEDURE " + nombreOrigen + vbLf, StringComparison.Ordinal) Then
+                Return True
             End If
             Return False
         End Function
