@@ -27,7 +27,7 @@ Partial Class forms_publica_crossLogin
         t_est_VariablesAuth = FabricaUsuario.f_obtenerUsuario().f_est_validarUsuario(login, pass, "01", Session.SessionID)
         If t_est_VariablesAuth.bln_autenticado Then
             web.s_crearTicket(t_est_VariablesAuth, "01")
-            ScriptManager.RegisterStartupScript(Me, GetType(String), "script", "<script type=text/javascript>if(parent==top){window.parent.location.href = '" & System.Web.HttpUtility.JavaScriptStringEncode(f_url_destino(txt_urlCallback.Text)) & "' + '?s=" & System.Web.HttpUtility.JavaScriptStringEncode(Session.SessionID) & "&l=" & CStr(t_est_VariablesAuth.int_id_usuario) & "&auth=" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Cookies(".ASPXAUTH").Value) & "';}</script>", False)
+            ScriptManager.RegisterStartupScript(Me, GetType(String), "script", "<script type=text/javascript>if(parent==top){window.parent.location.href = '" & System.Web.HttpUtility.JavaScriptStringEncode(forms_publica_checkSession.f_url_destino(Request.Url, txt_urlCallback.Text)) & "' + '?s=" & System.Web.HttpUtility.JavaScriptStringEncode(Session.SessionID) & "&l=" & CStr(t_est_VariablesAuth.int_id_usuario) & "&auth=" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Cookies(".ASPXAUTH").Value) & "';}</script>", False)
         Else
             lbl_mensaje.Text = t_est_VariablesAuth.str_mensaje
         End If
@@ -40,7 +40,7 @@ Partial Class forms_publica_crossLogin
             If Request.QueryString("s") = "undefined" Then
                 txt_urlCallback.Text = Request.QueryString("callback")
             Else
-                ScriptManager.RegisterStartupScript(Me, GetType(String), "script", "<script type=text/javascript>if(parent==top) {window.parent.location.href = '" & System.Web.HttpUtility.JavaScriptStringEncode(f_url_destino(Request.QueryString("callback"))) & "';}</script>", False)
+                ScriptManager.RegisterStartupScript(Me, GetType(String), "script", "<script type=text/javascript>if(parent==top) {window.parent.location.href = '" & System.Web.HttpUtility.JavaScriptStringEncode(forms_publica_checkSession.f_url_destino(Request.Url, Request.QueryString("callback"))) & "';}</script>", False)
             End If
             If t_obj_usuario Is Nothing Then
                 t_obj_usuario = FabricaUsuario.f_obtenerUsuario()
@@ -54,17 +54,6 @@ Partial Class forms_publica_crossLogin
 
         End If
     End Sub
-
-    ''' <summary>El llamador (callback) si es de este sitio o del sitio de informes configurado (urlSAMMReportes, sitioSammReportes); si no, "", como sin llamador.</summary>
-    Private Function f_url_destino(ByVal url As String) As String
-        Dim destino As Uri = Nothing
-        If String.IsNullOrEmpty(url) OrElse Not Uri.TryCreate(Request.Url, url, destino) OrElse Not (destino.Scheme = Uri.UriSchemeHttp OrElse destino.Scheme = Uri.UriSchemeHttps) Then Return String.Empty
-        For Each sitio As String In {Request.Url.AbsoluteUri, System.Configuration.ConfigurationManager.AppSettings("urlSAMMReportes"), System.Configuration.ConfigurationManager.AppSettings("sitioSammReportes")}
-            Dim uriSitio As Uri = Nothing
-            If Uri.TryCreate(sitio, UriKind.Absolute, uriSitio) AndAlso String.Equals(destino.Host, uriSitio.Host, StringComparison.OrdinalIgnoreCase) Then Return destino.AbsoluteUri
-        Next
-        Return String.Empty
-    End Function
 
     <WebMethod()>
     Public Shared Function f_str_enviarRecordarContrasena(ByVal p_str_usuario As String, ByVal p_str_correo As String) As String
