@@ -47,12 +47,12 @@ Public Class frm_com_comision
     ''' Actualiza la grilla con el filtro de búsqueda especificado
     ''' </summary>
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.editar Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar Then
             Call s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.editar
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             Call s_estadoInicial()
@@ -350,7 +350,7 @@ Public Class frm_com_comision
         griPrincipal.a_int_indiceSeleccionado = -1
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
-        m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.editar
+        If Not IsPostBack Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
         imbEliminar.Enabled = False
@@ -380,7 +380,7 @@ Public Class frm_com_comision
                     If str_resultado <> "" Then
                         Throw New Exception(str_resultado)
                     End If
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.editar
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscar
                     s_enlazarGrilla(Nothing, Nothing)
                     s_estadoInicial()
                 End If
