@@ -242,6 +242,24 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' La página de comisiones abre buscando: Buscar con parte del nombre de una de dos comisiones la encuentra.
+        <Fact>
+        Public Sub Comision_BuscarPorParteDelNombre_EncuentraLaComision()
+            Const RUTA As String = "/forms/com/com_comision.aspx"
+            Const FORM As String = "ctl00$cph_general$com_comision$"
+            Dim l_str_comision As String = FormularioSitio.f_str_unico("Comision ")
+            For Each l_str_nombre In {l_str_comision, FormularioSitio.f_str_unico("Comision ")}
+                ClienteSitio.f_obj_escalar("insert into com_comision (eid, uid, active, comision, comision_codigo) values ('01', '', 1, @c, @c)", "@c", l_str_nombre)
+            Next
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbBuscar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_comision", l_str_comision.Substring(9)}})
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Equal(l_str_comision, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_comision"))
+            End Using
+        End Sub
+
         ' La moneda abierta muestra su tasa de cambio con todos sus decimales y guardarla no la redondea.
         <Fact>
         Public Sub Moneda_GuardarAbierta_ConservaLosDecimalesDeLaTasa()
