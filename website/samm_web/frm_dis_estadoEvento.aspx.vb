@@ -577,7 +577,7 @@ Partial Public Class frm_dis_estadoEvento
 
     Protected Sub imbDuplicar_Click(sender As Object, e As ImageClickEventArgs) Handles imbDuplicar.Click
 
-        Me.m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Editar
+        Me.m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Duplicar
         s_estadoInicial()
         m_obj_formulario.Focus()
 
