@@ -587,6 +587,24 @@ Namespace sitio_pruebas.maestros
             If l_str_tabla = "gen_envioCorreo" Then Assert.StartsWith("4_", CStr(ClienteSitio.f_obj_escalar("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @v", "@v", l_str_copia)))
         End Sub
 
+        ' Duplicar el estado de evento abierto lo muestra como dúplica; la copia guardada con otro nombre conserva el código
+        ' del original y sus filas en la tabla intermedia (dis_evento_estadoevento).
+        <Fact>
+        Public Sub EstadoEvento_Duplicar_CopiaCodigoYFilasIntermedias()
+            Const FORM As String = "ctl00$cph_general$dis_estadoEvento$"
+            Dim l_str_estado As String = FormularioSitio.f_str_unico("EE"), l_str_copia As String = FormularioSitio.f_str_unico("EC")
+            Dim l_str_ruta As String = "/forms/dis/dis_estadoEvento.aspx?id=" & CStr(ClienteSitio.f_obj_escalar("insert into dis_estadoEvento (eid, uid, active, estadoEvento, estadoEvento_codigo) values ('01', '', 1, @e, @e);" &
+                " insert into dis_evento_estadoevento (eid, active, id_estadoEvento) values ('01', 1, last_insert_id()); select id_estadoEvento from dis_evento_estadoevento where id = last_insert_id()", "@e", l_str_estado))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), BARRA & "imbDuplicar")
+                Assert.Equal(ClienteSitio.f_str_textoRecurso("res_mensajes", "formularioDuplica"), documentos.f_str_etiqueta(l_str_html, "lbl_estadoFormulario"))
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {{FORM & "txt_estadoEvento", l_str_copia}})
+            End Using
+            Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from dis_estadoEvento e join dis_evento_estadoevento r on r.id_estadoEvento = e.id and r.active = 1" &
+                " where e.estadoEvento = @c and e.estadoEvento_codigo = '" & l_str_estado & "'", "@c", l_str_copia)))
+        End Sub
+
         ' "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
         ' tasa de cambio de la orden de compra al elegir moneda) ni el documento de la entrada, la salida y la requisición, que
         ' la semilla no pide (_columnas.requerido 0): sus validadores llegan apagados, o el navegador no envía. Tampoco "es salida"
