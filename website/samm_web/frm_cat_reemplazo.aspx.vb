@@ -77,12 +77,12 @@ Partial Public Class frm_cat_reemplazo
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
-        If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.visualizacion Then
+        If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.eBusca Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.visualizacion
+            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.eBusca
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -408,7 +408,7 @@ Partial Public Class frm_cat_reemplazo
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.visualizacion
+            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.eBusca
         End If
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
@@ -453,7 +453,7 @@ Partial Public Class frm_cat_reemplazo
                     Throw New Exception(str_mensaje)
                 End If
 
-                m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.visualizacion
+                m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.eBusca
                 s_enlazarGrilla(Nothing, Nothing)
                 s_estadoInicial()
                 CType(Page.Master.FindControl("upp_detalle"), UpdatePanel).Update()

@@ -65,7 +65,7 @@ Partial Class frm_cat_tipoCatalogo
         s_accionBarra(cmdEvent.CommandArgument)
     End Sub
     Protected Sub imbBuscar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda Then
             'SET estado inicial
             s_estadoInicial()
             '--- LLAMADO A GRILLA
@@ -74,7 +74,7 @@ Partial Class frm_cat_tipoCatalogo
             '--- SET activeView
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             'SET estado inicial
@@ -433,7 +433,7 @@ Partial Class frm_cat_tipoCatalogo
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
         End If
 
         'Tabs 
@@ -469,7 +469,7 @@ Partial Class frm_cat_tipoCatalogo
                 If str_mensaje <> "" Then
                     Throw New Exception(str_mensaje)
                 Else
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTA
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
                     s_enlazarGrilla(Nothing, Nothing)
                 End If
                 s_estadoInicial()

@@ -67,12 +67,12 @@ Partial Public Class frm_doc_incoterm
     End Sub
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.consultando Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda Then
             Call s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.consultando
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
             a_int_idRegistroSeleccionado = 0
             Call s_llenarInformacion()
             Call s_estadoInicial()
@@ -397,7 +397,7 @@ Partial Public Class frm_doc_incoterm
 
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.consultando
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
         End If
         Call s_mostrarTab(m_str_tabla)
         Me.Tabs.s_inhabilitarLinks()
@@ -434,7 +434,7 @@ Partial Public Class frm_doc_incoterm
                         Throw New Exception(t_str_mensaje)
                     End If
 
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.consultando
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
                     s_enlazarGrilla(Nothing, Nothing)
                     s_estadoInicial()
                 End If
