@@ -459,6 +459,38 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Buscar de la barra, con una fila elegida en la grilla, deja el formulario en el estado que su control lee como búsqueda:
+        ' limpia los campos de esa fila, que no quedan como criterios, y buscar por la segunda fila la encuentra. p_str_insertar crea
+        ' una fila de nombre @n y devuelve con qué se la busca en p_str_campo (parte del nombre; en el reemplazo, su repuesto).
+        <Theory>
+        <InlineData("/forms/cat/cat_tipoCatalogo.aspx", "txt_tipoCatalogo", "insert into cat_tipoCatalogo (eid, uid, active, tipoCatalogo, tipoCatalogo_codigo, afectaInventario, afectaProduccion) values ('01', '', 1, @n, @n, 1, 0); select substring(@n, 9)")>
+        <InlineData("/forms/doc/doc_incoterm.aspx", "txt_incoterm", "insert into doc_incoterm (eid, uid, active, incoterm, incoterm_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/cat/cat_reemplazo.aspx", "bus_catalogo_repuesto$drpListado", "insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, 2, 0, 0);" &
+            " insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, vigente, id_marca) values (last_insert_id(), '01', '', 1, @n, 1, 0);" &
+            " insert into cat_reemplazo (eid, uid, active, `id_catalogo.repuesto`, `id_catalogo.repuesto_1`, id_tipoReemplazo, reemplazo) values ('01', '', 1, last_insert_id(), last_insert_id(), 1, @n); select `id_catalogo.repuesto` from cat_reemplazo where reemplazo = @n")>
+        Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
+            Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
+            Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
+            ClienteSitio.f_obj_escalar(p_str_insertar, "@n", l_str_primera)
+            Dim l_str_buscar As String = CStr(ClienteSitio.f_obj_escalar(p_str_insertar, "@n", l_str_segunda))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(p_str_ruta)
+                ' clic en la fila de la primera en la grilla
+                Dim l_str_fila As String = Regex.Match(l_str_html, "(Select\$\d+)&#39;\)""(?:(?!</tr>).)*>" & l_str_primera & "<", RegexOptions.Singleline).Groups(1).Value
+                Assert.NotEqual("", l_str_fila)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_grilla$griPrincipal$grvLista"}, {"__EVENTARGUMENT", l_str_fila}})
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, p_str_ruta, l_str_html, BARRA & "imbBuscar",
+                    New Dictionary(Of String, String) From {{l_str_form & p_str_campo, l_str_buscar}})
+
+                Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
+                Dim l_str_grilla As String = Regex.Match(l_str_html, "id=""[^""]*griPrincipal_grvLista"".*?</table>", RegexOptions.Singleline).Value
+                Assert.Contains(">" & l_str_segunda & "<", l_str_grilla)
+            End Using
+        End Sub
+
         ' El formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
         ' 9 opción de la lista de chequeo; con opciones 4, 5, 9 y 10) y guarda un atributo nuevo del tipo elegido. "Es variable"
         ' muestra y esconde el mínimo y el máximo con esconderSegunEsVariableAtributo, de los scripts de la página.
