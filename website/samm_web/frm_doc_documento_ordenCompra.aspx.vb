@@ -60,12 +60,12 @@ Namespace samm_web
         End Sub
 
         Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-            If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.actualizacion Then
+            If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.parcial Then
                 s_estadoInicial()
                 s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", CStr(m_obj_formulario.f_str_obtenerFiltro)))
                 m_obj_formulario.Focus()
             Else
-                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.actualizacion
+                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.parcial
                 a_int_idRegistroSeleccionado = 0
                 s_llenarInformacion()
                 s_estadoInicial()
@@ -605,7 +605,7 @@ Namespace samm_web
             griPrincipal.a_int_valorSeleccionado = 0
             m_obj_formulario.a_int_idRegistroSeleccionado = 0
             If Not IsPostBack Then
-                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.actualizacion
+                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.parcial
             End If
             s_mostrarTab(m_str_tabla)
             Tabs.s_inhabilitarLinks()

@@ -73,12 +73,12 @@ Public Class frm_doc_documento_traslado
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
 
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -652,10 +652,10 @@ Public Class frm_doc_documento_traslado
         griPrincipal.a_int_indiceSeleccionado = -1
         griPrincipal.a_int_valorSeleccionado = 0
 
-        'ESTABLECE EL ESTADO DEL FORMULARIO EN CONSULTA
+        'ESTABLECE EL ESTADO DEL FORMULARIO EN BUSQUEDA
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
         End If
 
         s_mostrarTab(m_str_tabla)
