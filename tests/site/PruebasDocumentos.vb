@@ -501,6 +501,24 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
+        ' Con un documento abierto, Buscar de la barra vacía el formulario: la búsqueda siguiente no filtra por los datos del abierto.
+        <Theory>
+        <InlineData("doc_documento_traslado", TRASLADO, "txt_documento_traslado")>
+        <InlineData("doc_documento_ordenCompra", ORDEN_COMPRA, "txt_asunto$txt_texto")>
+        Public Sub Buscar_ConUnDocumentoAbierto_VaciaElFormulario(ByVal p_str_pagina As String, ByVal p_int_tipo As Integer, ByVal p_str_campo As String)
+            Dim l_int_subtipo As Integer = f_int_subtipo(p_int_tipo, 0, f_int_estado(p_int_tipo, 1, True))
+            Dim l_str_texto As String = "Busca " & f_str_unico()
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+                Dim l_str_html As String = f_str_crearDocumento(l_obj, p_str_pagina, l_int_subtipo, New Dictionary(Of String, String) From {{p_str_campo, l_str_texto}})
+                Assert.Equal(l_str_texto, f_str_valorCampo(l_str_html, p_str_pagina, p_str_campo))
+
+                l_str_html = f_str_enviar(l_obj, "/forms/doc/" & p_str_pagina & ".aspx", l_str_html, f_dic_boton(BARRA & "imbBuscar"))
+
+                Assert.Equal("", f_str_valorCampo(l_str_html, p_str_pagina, p_str_campo))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub OrdenCompra_NuevoYGuardar_CreaLaOrdenNumeradaEnSuEstadoInicial()
             Dim l_int_estado As Integer = f_int_estado(ORDEN_COMPRA, 1, True)
