@@ -82,6 +82,8 @@
         End Function
         ''' <summary>Igual, ordenado por p_str_orden (FormularioASPX.f_bol_actualizarHome: tabla, filtro, campos, campo agrupado, empresa).</summary>
         Public Shared Function f_dtt_datosXtabla(ByVal p_obj_tabla As Object, ByVal p_obj_filtro As Object, ByVal p_obj_campos As Object, ByVal p_str_orden As String, ByVal p_str_eid As String) As DataTable
+            ' sin tabla no hay datos (la grilla, al traducir un filtro cuya columna no nombra tabla, mira si vuelve Nothing)
+            If f_str_valor(p_obj_tabla) = "" Then Return Nothing
             Dim l_str_vista As String = "view_" & f_str_identificador(CStr(p_obj_tabla).Replace(".", "_"))
             Dim l_str_campos As String = f_str_valor(p_obj_campos)
             If l_str_campos.Trim() = "" Then l_str_campos = "*"
