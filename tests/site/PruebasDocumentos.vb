@@ -501,7 +501,8 @@ Namespace sitio_pruebas.documentos
             End Using
         End Sub
 
-        ' Con un documento abierto, Buscar de la barra vacía el formulario: la búsqueda siguiente no filtra por los datos del abierto.
+        ' Con un documento abierto, Buscar de la barra vacía el formulario: la búsqueda siguiente no filtra por los datos del abierto
+        ' y encuentra el documento por su texto.
         <Theory>
         <InlineData("doc_documento_traslado", TRASLADO, "txt_documento_traslado")>
         <InlineData("doc_documento_ordenCompra", ORDEN_COMPRA, "txt_asunto$txt_texto")>
@@ -516,6 +517,10 @@ Namespace sitio_pruebas.documentos
                 l_str_html = f_str_enviar(l_obj, "/forms/doc/" & p_str_pagina & ".aspx", l_str_html, f_dic_boton(BARRA & "imbBuscar"))
 
                 Assert.Equal("", f_str_valorCampo(l_str_html, p_str_pagina, p_str_campo))
+                ' y buscar por su texto lo encuentra (uno solo: la página lo abre)
+                Dim l_dic As Dictionary(Of String, String) = f_dic_boton(BARRA & "imbBuscar")
+                l_dic("ctl00$cph_general$" & p_str_pagina & "$" & p_str_campo) = l_str_texto
+                Assert.Equal(l_str_texto, f_str_valorCampo(f_str_enviar(l_obj, "/forms/doc/" & p_str_pagina & ".aspx", l_str_html, l_dic), p_str_pagina, p_str_campo))
             End Using
         End Sub
 
