@@ -461,9 +461,10 @@ Namespace sitio_pruebas.maestros
 
         ' Buscar de la barra, con una fila elegida en la grilla, deja el formulario en el estado que su control lee como búsqueda:
         ' limpia los campos de esa fila, que no quedan como criterios, y buscar por la segunda fila la encuentra. p_str_insertar crea
-        ' una fila de nombre @n y devuelve con qué se la busca en p_str_campo (parte del nombre; en el reemplazo, su repuesto).
+        ' una fila de nombre @n y devuelve con qué se la busca en p_str_campo (parte del nombre; en el reemplazo, su repuesto). Los
+        ' dos tipos de catálogo difieren en una opción de radio, que también se limpia.
         <Theory>
-        <InlineData("/forms/cat/cat_tipoCatalogo.aspx", "txt_tipoCatalogo", "insert into cat_tipoCatalogo (eid, uid, active, tipoCatalogo, tipoCatalogo_codigo, afectaInventario, afectaProduccion) values ('01', '', 1, @n, @n, 1, 0); select substring(@n, 9)")>
+        <InlineData("/forms/cat/cat_tipoCatalogo.aspx", "txt_tipoCatalogo", "insert into cat_tipoCatalogo (eid, uid, active, tipoCatalogo, tipoCatalogo_codigo, afectaInventario, afectaProduccion) values ('01', '', 1, @n, @n, @n like 'Fila A%', 0); select substring(@n, 9)")>
         <InlineData("/forms/doc/doc_incoterm.aspx", "txt_incoterm", "insert into doc_incoterm (eid, uid, active, incoterm, incoterm_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/cat/cat_reemplazo.aspx", "bus_catalogo_repuesto$drpListado", "insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, 2, 0, 0);" &
             " insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, vigente, id_marca) values (last_insert_id(), '01', '', 1, @n, 1, 0);" &
