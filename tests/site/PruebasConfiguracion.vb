@@ -736,6 +736,23 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' La regla de correo guarda la plantilla tras el caso ("2_plantilla") y la plantilla lleva "_" en sus campos: abierta
+        ' con ?id= muestra su caso, y guardada de nuevo (con otro nombre) conserva la plantilla entera.
+        <Fact>
+        Public Sub ReglaCorreo_AbrirYGuardar_ConservaLaPlantillaConGuiones()
+            Const CODIGO As String = "2_Hola [nombre_cliente], visita [visita_codigo]", FORM As String = GENERAL & "gen_envioCorreo$"
+            Dim l_str_regla As String = FormularioSitio.f_str_unico("Regla "), l_str_nueva As String = FormularioSitio.f_str_unico("Regla ")
+            Dim l_str_ruta As String = "/forms/gen/gen_envioCorreo.aspx?id=" & CStr(f_obj_sql("insert into gen_envioCorreo (eid, uid, active, envioCorreo, envioCorreo_codigo, estrategia)" &
+                " values ('01', '', 1, @r, @c, 0); select last_insert_id()", "@r", l_str_regla, "@c", CODIGO))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(l_str_ruta)
+                Assert.Matches("<option selected=""selected"" value=""2-sinUso2"">", l_str_html)
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {{FORM & "txt_envioCorreo", l_str_nueva}})
+            End Using
+            Assert.Equal(CODIGO, CStr(f_obj_sql("select envioCorreo_codigo from gen_envioCorreo where envioCorreo = @r", "@r", l_str_nueva)))
+        End Sub
+
     End Class
 
 End Namespace

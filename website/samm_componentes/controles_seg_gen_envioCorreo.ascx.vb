@@ -20,8 +20,8 @@ Partial Class controles_seg_gen_envioCorreo
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Labels and dropdown items persist in view state. Running this on every postback would
-        ' add the case options again.
-        If Not IsPostBack Then
+        ' add the case options again; on the first load s_enlazar may have filled them already.
+        If Not IsPostBack AndAlso drp_envioCorreo_codigo.Items.Count = 0 Then
             s_inicializarControles()
         End If
     End Sub
@@ -285,6 +285,8 @@ Partial Class controles_seg_gen_envioCorreo
             m_bol_registroEditable = Aplicacion.f_bol_registroEditable(a_str_uid, "gen_envioCorreo")
             If Not m_bol_registroEditable Then objEnvioCorreo.f_str_enlazarAuxiliares()
             txt_envioCorreo.Text = objEnvioCorreo.a_str_envioCorreo
+            ' The page can open a record before this control's Page_Load fills the case list.
+            If drp_envioCorreo_codigo.Items.Count = 0 Then s_inicializarControles()
             Dim indice As Integer = 0
             If objEnvioCorreo.a_str_envioCorreo_codigo = "" Then
                 ' The blank option stands for a record without a case, and the template box is
@@ -301,9 +303,9 @@ Partial Class controles_seg_gen_envioCorreo
                         Exit For
                     End If
                 Next
-                ' Only the text between the first and second "_" comes back as the template. A
-                ' saved "7_a_b" shows "a".
-                txt_envioCorreo_plantilla.Text = objEnvioCorreo.a_str_envioCorreo_codigo.Split("_")(1)
+                ' Everything after the first "_" comes back as the template, as the sender reads it.
+                ' A saved "7_a_b" shows "a_b".
+                txt_envioCorreo_plantilla.Text = objEnvioCorreo.a_str_envioCorreo_codigo.Substring(objEnvioCorreo.a_str_envioCorreo_codigo.IndexOf("_") + 1)
             End If
 
             txt_tabla.Text = objEnvioCorreo.a_str_tabla
