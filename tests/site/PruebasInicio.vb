@@ -373,6 +373,26 @@ Namespace sitio_pruebas.acceso
             End Using
         End Sub
 
+        ' Un campo de bloque abierto por su id (?id=) muestra su nombre y su orden de resultados, no la página de error:
+        ' la lista de órdenes se llena antes de usarla, aunque la página enlace el registro antes de que el control cargue.
+        <Fact>
+        Public Sub CampoDelBloque_AbiertoPorSuId_MuestraElRegistro()
+            Dim l_obj_campo As New capadatos.samm_datos.gui_detalleBloqueHome(1)
+            l_obj_campo.a_str_detalleBloqueHome = f_str_nombre("campo")
+            l_obj_campo.a_str_detalleBloqueHome_codigo = l_obj_campo.a_str_detalleBloqueHome
+            l_obj_campo.a_int_ordenResultados = samm_logica.enu_ordenDetalle.AutomaticoDescendente
+            Assert.Equal("", l_obj_campo.f_strInsertar("", "01"))
+            Using l_obj As New ClienteSitio()
+                l_obj.f_str_crearTicket()
+
+                Dim l_str_html As String = l_obj.f_str_get("/forms/gui/gui_detalleBloqueHome.aspx?id=" & l_obj_campo.a_int_id)
+
+                Assert.Equal("/forms/gui/gui_detalleBloqueHome.aspx", l_obj.f_str_rutaFinal())
+                Assert.Matches("value=""" & l_obj_campo.a_str_detalleBloqueHome & """[^>]*_txt_detalleBloqueHome""", l_str_html)
+                Assert.Contains("<option selected=""selected"" value=""2"">", l_str_html)
+            End Using
+        End Sub
+
         ' Con un envío de correo de visitas configurado, las páginas llaman iniciarVisitas(), que sus scripts definen.
         <Fact>
         Public Sub CorreoDeVisitas_LaPaginaDefineLaFuncionQueLlama()

@@ -24,9 +24,10 @@ Partial Public Class controles_seg_gui_detalleBloqueHome
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Resource texts and dropdown items are loaded only on first load. ListItemCollection.Add
-        ' appends, so running this on a postback would add a second set of options.
-        If Not IsPostBack Then
+        ' Resource texts and dropdown items are loaded only on first load, unless the page's Load
+        ' already loaded them through s_enlazar or s_cambiarEstadoControles. ListItemCollection.Add
+        ' appends, so running this again would add a second set of options.
+        If Not IsPostBack AndAlso drp_resultados.Items.Count = 0 Then
             s_inicializarControles()
         End If
     End Sub
@@ -137,6 +138,7 @@ Partial Public Class controles_seg_gui_detalleBloqueHome
             txt_posicionTab.CssClass = "txt_entero"
             drp_resultados.CssClass = "drp"
 
+            If drp_resultados.Items.Count = 0 Then s_inicializarControles()
             If txt_detalleBloqueHome.Text.ToLower <> "id_estadotipodocumento" Then
                 If txt_detalleBloqueHome.Text.ToLower <> "id_prioridaddocumento" Then
                     ' Items(5) is NoAplicaOrden because of the order used in
@@ -189,6 +191,7 @@ Partial Public Class controles_seg_gui_detalleBloqueHome
     Public Sub s_enlazar(ByVal p_int_idRegistro As Integer)
         ' An id of 0 or less leaves the controls and the form state unchanged.
         If p_int_idRegistro > 0 Then
+            If drp_resultados.Items.Count = 0 Then s_inicializarControles()
 
             Dim obj_detalleBloqueHome As New gui_detalleBloqueHome(p_int_idRegistro, web.f_int_usuarioActual)
             a_int_idRegistroSeleccionado = p_int_idRegistro
