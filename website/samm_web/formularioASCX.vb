@@ -23,8 +23,9 @@ Public Class formularioASCX
         End Get
         Set(ByVal value As Integer)
             ' When duplicating, clearing the selection to 0 first saves the old id as the copy
-            ' source. It must be read before the assignment below overwrites it.
-            If a_enu_estadoFormulario = enu_estadoFormulario.DuplicarCreacion And value = 0 Then
+            ' source; clearing it again (already 0) keeps that source. It must be read before the
+            ' assignment below overwrites it.
+            If a_enu_estadoFormulario = enu_estadoFormulario.DuplicarCreacion And value = 0 And CInt(ViewState("a_int_idRegistroSeleccionado")) <> 0 Then
                 a_int_idRegistroDuplicar = CInt(ViewState("a_int_idRegistroSeleccionado"))
             End If
             ViewState("a_int_idRegistroSeleccionado") = value

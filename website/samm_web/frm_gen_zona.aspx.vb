@@ -396,8 +396,8 @@ Partial Public Class frm_gen_zona
     Protected Sub imbDuplicar_Click(sender As Object, e As ImageClickEventArgs) Handles imbDuplicar.Click
         Inc_zona1.a_int_idRegistro = -1
         a_int_idRegistroSeleccionado = 0
-        s_estadoInicial()
         m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.duplicando
+        s_estadoInicial()
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         m_obj_formulario.Focus()
         s_mostrarTab(m_str_tabla)

@@ -595,12 +595,11 @@ Partial Public Class frm_gen_familia
     Protected Sub imbDuplicar_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles imbDuplicar.Click
         '----Establecer modo formulario en nuevo registro					
         fam_familia.a_int_idRegistro = -1
+        m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Duplicado
         s_estadoInicial()
 
         '----Ubicamos el arbol en la familia en la que se encontraba	
         a_int_idRegistroSeleccionado = 0
-
-        m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Duplicado
 
         '----Ubicamos el combo del formulario en el primer elemento	
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
