@@ -638,6 +638,29 @@ Namespace sitio_pruebas.maestros
                 " where e.estadoEvento = @c and e.estadoEvento_codigo = '" & l_str_estado & "'", "@c", l_str_copia)))
         End Sub
 
+        ' Duplicar una zona, un equipo o una familia abiertos y guardar la copia con otro nombre copia también sus filas en la
+        ' tabla intermedia (contratos de la zona, atributos del equipo, fallas de la familia): vaciar otra vez el formulario
+        ' duplicado no borra el origen. La otra columna lleva 1: con la lectura del equipo la copia se guarda como movimiento,
+        ' que es donde el equipo copia sus intermedias.
+        <Theory>
+        <InlineData("/forms/gen/gen_zona.aspx", "zona", "nivel", "cnt_contrato_zona")>
+        <InlineData("/forms/equ/equ_equipo.aspx", "equipo_serial", "horometroActual", "equ_equipoAtributo")>
+        <InlineData("/forms/gen/gen_familia.aspx", "familia", "familia_codigo", "equ_familia_falla")>
+        Public Sub Duplicar_ZonaEquipoYFamilia_CopianSusFilasIntermedias(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_campoUno As String, ByVal p_str_intermedia As String)
+            Dim l_str_tabla As String = p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "")
+            Dim l_str_columna As String = "id_" & l_str_tabla.Substring(4), FORM As String = "ctl00$cph_general$" & l_str_tabla & "$"
+            Dim l_str_origen As String = FormularioSitio.f_str_unico("DO"), l_str_copia As String = FormularioSitio.f_str_unico("DC")
+            Dim l_str_ruta As String = p_str_ruta & "?id=" & CStr(ClienteSitio.f_obj_escalar("insert into " & l_str_tabla & " (eid, uid, active, " & p_str_campo & ", " & p_str_campoUno & ") values ('01', '', 1, @v, 1);" &
+                " insert into " & p_str_intermedia & " (eid, active, " & l_str_columna & ") values ('01', 1, last_insert_id()); select " & l_str_columna & " from " & p_str_intermedia & " where id = last_insert_id()", "@v", l_str_origen))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_obj.f_str_get(l_str_ruta), BARRA & "imbDuplicar")
+                FormularioSitio.f_str_enviar(l_obj, l_str_ruta, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {{FORM & "txt_" & p_str_campo, l_str_copia}})
+            End Using
+            Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from " & l_str_tabla & " t join " & p_str_intermedia & " r on r." & l_str_columna & " = t.id and r.active = 1" &
+                " where t." & p_str_campo & " = @c", "@c", l_str_copia)))
+        End Sub
+
         ' "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
         ' tasa de cambio de la orden de compra al elegir moneda) ni el documento de la entrada, la salida y la requisición, que
         ' la semilla no pide (_columnas.requerido 0): sus validadores llegan apagados, o el navegador no envía. Tampoco "es salida"
