@@ -471,7 +471,7 @@ Namespace samm_componentes
 
             'llaves foraneas
             If bus_catalogo_tempario.ValorSeleccionado <> -1 Then
-                l_str_filtro = l_str_filtro & " and [id_catalogo_tempario] =" & bus_catalogo_tempario.ValorSeleccionado
+                l_str_filtro = l_str_filtro & " and [id_catalogo.tempario] =" & bus_catalogo_tempario.ValorSeleccionado
             End If
 
 

@@ -107,14 +107,14 @@ Partial Public Class frm_doc_opcion
     ''' <param name="e">Argumentos del evento</param>
     ''' <remarks></remarks>
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        'Si está consultando, ejecuta la consulta sobre la grilla
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar Then
+        'Si está buscando, ejecuta la consulta sobre la grilla
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando Then
             Me.s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
             'De lo contrario, inicializa el botón y prepara el formulario para una consulta
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando
             Me.a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             Me.s_estadoInicial()
@@ -599,7 +599,7 @@ Partial Public Class frm_doc_opcion
 
         'inicia el estado del formulario
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando
         End If
 
         'Activa la primera pestaña
@@ -661,7 +661,7 @@ Partial Public Class frm_doc_opcion
                         Throw New Exception(p_str_error)
                     End If
 
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando
                     Call s_enlazarGrilla(Nothing, Nothing)
                     s_estadoInicial()
                 End If

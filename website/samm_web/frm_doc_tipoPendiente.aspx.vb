@@ -57,12 +57,12 @@ Partial Public Class frm_doc_tipoPendiente
     End Sub
 
     Protected Sub imbBuscar_Click(sender As Object, e As ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -288,7 +288,7 @@ Partial Public Class frm_doc_tipoPendiente
         griPrincipal.a_int_indiceSeleccionado = -1
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
-        If Not IsPostBack Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal
+        If Not IsPostBack Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
 
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
@@ -317,7 +317,7 @@ Partial Public Class frm_doc_tipoPendiente
                 Dim m_str_error As String = m_obj_tabla.f_strActivar(Nothing)
                 If m_str_error <> "" Then Throw New Exception(m_str_error)
 
-                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal
+                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Busqueda
                 s_enlazarGrilla(Nothing, Nothing)
                 s_estadoInicial()
             End If

@@ -49,12 +49,12 @@ Partial Class frm_equ_campana
     End Sub
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.consultando Then
+        If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscando Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.consultando
+            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscando
             a_int_idRegistroSeleccionado = Nothing
             s_llenarInformacion()
             s_estadoInicial()
@@ -65,7 +65,7 @@ Partial Class frm_equ_campana
         s_estadoInicial()
         m_obj_formulario.Focus()
 
-        m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.inicial
+        m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Creando
         s_llenarInformacion()
     End Sub
 
@@ -392,7 +392,7 @@ Partial Class frm_equ_campana
         griPrincipal.a_str_filtro = str_filtro
         griPrincipal.s_enlazar(dtt_datos, False)
 
-        If dtt_datos.Rows.Count = 1 And m_obj_formulario.a_enu_estadoFormulario <> samm_logica.enu_estadoFormulario.inicial Then
+        If dtt_datos.Rows.Count = 1 And m_obj_formulario.a_enu_estadoFormulario <> samm_logica.enu_estadoFormulario.Creando Then
             griPrincipal.a_int_indiceSeleccionado = 0
             s_seleccionarItemGrilla(griPrincipal, New CommandEventArgs("seleccion", dtt_datos.Rows(0)("id")))
         Else
@@ -410,7 +410,7 @@ Partial Class frm_equ_campana
         griPrincipal.a_int_valorSeleccionado = Nothing
         m_obj_formulario.a_int_idRegistroSeleccionado = Nothing
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.consultando
+            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscando
         End If
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
@@ -444,7 +444,7 @@ Partial Class frm_equ_campana
                     Throw New System.Exception(str_resultado)
                 Else
                     ''señala que se requiere realizar una nueva consulta
-                    m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.consultando
+                    m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Buscando
 
                     ''actualiza la grilla
                     s_enlazarGrilla(Nothing, Nothing)

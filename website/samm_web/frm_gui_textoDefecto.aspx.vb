@@ -73,7 +73,7 @@ Partial Public Class frm_gui_textoDefecto
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles imbBuscar.Click
 
         'Almacena el estado del formulario
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar Then
 
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
@@ -84,7 +84,7 @@ Partial Public Class frm_gui_textoDefecto
         Else
 
             'cambia el estado del formulario para consulta
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
 
             'Borra la seleccion
             a_int_idRegistroSeleccionado = 0
@@ -506,7 +506,7 @@ Partial Public Class frm_gui_textoDefecto
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
 
-        If Not IsPostBack Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+        If Not IsPostBack Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
 
         'Preselecciona el tab
         s_mostrarTab(m_str_tabla)
@@ -558,8 +558,8 @@ Partial Public Class frm_gui_textoDefecto
 
                     End If
 
-                    'Llevar el formulario a estado consulta
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+                    'Llevar el formulario a estado de búsqueda
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Buscar
 
                     'Refrescar la grilla
                     s_enlazarGrilla(Nothing, Nothing)
