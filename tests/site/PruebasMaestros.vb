@@ -469,6 +469,10 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/cat/cat_reemplazo.aspx", "bus_catalogo_repuesto$drpListado", "insert into cat_catalogo (eid, uid, active, catalogo, id_tipoCatalogo, id_familia, id_subTipoCatalogo) values ('01', '', 1, @n, 2, 0, 0);" &
             " insert into `cat_catalogo.repuesto` (id, eid, uid, active, `catalogo.repuesto`, vigente, id_marca) values (last_insert_id(), '01', '', 1, @n, 1, 0);" &
             " insert into cat_reemplazo (eid, uid, active, `id_catalogo.repuesto`, `id_catalogo.repuesto_1`, id_tipoReemplazo, reemplazo) values ('01', '', 1, last_insert_id(), last_insert_id(), 1, @n); select `id_catalogo.repuesto` from cat_reemplazo where reemplazo = @n")>
+        <InlineData("/forms/doc/doc_opcion.aspx", "txt_opcion", "insert into doc_opcion (eid, uid, active, opcion, opcion_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/doc/doc_tipoPendiente.aspx", "txt_tipoPendiente", "insert into doc_tipoPendiente (eid, uid, active, tipoPendiente, tipoPendiente_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/equ/equ_campana.aspx", "txt_campana", "insert into equ_campana (eid, uid, active, campana, campana_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/gui/gui_textoDefecto.aspx", "txt_textoDefecto", "insert into gui_textoDefecto (eid, uid, active, textoDefecto, textoDefecto_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
             Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
             Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
@@ -489,6 +493,28 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
                 Dim l_str_grilla As String = Regex.Match(l_str_html, "id=""[^""]*griPrincipal_grvLista"".*?</table>", RegexOptions.Singleline).Value
                 Assert.Contains(">" & l_str_segunda & "<", l_str_grilla)
+            End Using
+        End Sub
+
+        ' Nuevo de campañas deja el formulario en creación: guardar crea la campaña con su tempario, y buscar por ese tempario la
+        ' encuentra.
+        <Fact>
+        Public Sub TablaCampana_Nuevo_GuardaYSeBuscaPorSuTempario()
+            Const RUTA As String = "/forms/equ/equ_campana.aspx", FORM As String = "ctl00$cph_general$equ_campana$"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_campana As String = FormularioSitio.f_str_unico("Campana ")
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_campana", l_str_campana}, {FORM & "rbl_activo", "1"}})
+                Dim l_int_tempario As Integer = CInt(ClienteSitio.f_obj_escalar("select `id_catalogo.tempario` from equ_campana where campana = @c", "@c", l_str_campana))
+                Assert.True(l_int_tempario > 0)
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbBuscar")
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, BARRA & "imbBuscar", New Dictionary(Of String, String) From {
+                    {FORM & "bus_catalogo_tempario$drpListado", CStr(l_int_tempario)}})
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Assert.Contains(">" & l_str_campana & "<", Regex.Match(l_str_html, "id=""[^""]*griPrincipal_grvLista"".*?</table>", RegexOptions.Singleline).Value)
             End Using
         End Sub
 
