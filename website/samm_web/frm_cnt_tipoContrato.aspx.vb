@@ -209,7 +209,7 @@ Partial Public Class frm_cnt_tipoContrato
         l_lbl_valor.CssClass = "lbl_textoInformacion"
         l_lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
         l_lbl_etiqueta.Text = Resources.res_metadata.cnt_tipocontrato_tipocontrato & ": "
-        l_lbl_valor.Text = l_obj_tipoContrato.a_str_tipoContrato
+        l_lbl_valor.Text = HttpUtility.HtmlEncode(l_obj_tipoContrato.a_str_tipoContrato)
         l_tbc_celda.Controls.Add(l_lbl_etiqueta)
         l_tbc_celda.Controls.Add(New LiteralControl("<br/>"))
         l_tbc_celda.Controls.Add(l_lbl_valor)
@@ -219,7 +219,7 @@ Partial Public Class frm_cnt_tipoContrato
         l_lbl_valor.CssClass = "lbl_textoInformacion"
         l_lbl_etiqueta.CssClass = "lbl_etiquetaInformacion"
         l_lbl_etiqueta.Text = Resources.res_metadata.cnt_tipocontrato_tipocontrato_codigo & ": "
-        l_lbl_valor.Text = l_obj_tipoContrato.a_str_tipoContrato_codigo
+        l_lbl_valor.Text = HttpUtility.HtmlEncode(l_obj_tipoContrato.a_str_tipoContrato_codigo)
         l_tbc_celda.Controls.Add(l_lbl_etiqueta)
         l_tbc_celda.Controls.Add(New LiteralControl("<br/>"))
         l_tbc_celda.Controls.Add(l_lbl_valor)

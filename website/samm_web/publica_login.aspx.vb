@@ -171,7 +171,7 @@ Partial Class publica_login
                                                                             "",
                                                                             "id,perfil_funcionalidad as URLreporte,id_perfil, seg_perfil_perfil, active", "")
                     If lk_dtt_perfilFuncionalidad.Rows.Count() > 0 Then
-                        Session.Add("authREP", "consumirWSRest('" & lk_dtt_perfilFuncionalidad.Rows(0).Item("URLreporte") & "/forms/publica//mirezo.aspx?u=" & t_str_usuario & "&p=" & t_str_contrasena & "', 'GET', '', false);")
+                        Session.Add("authREP", "consumirWSRest('" & System.Web.HttpUtility.JavaScriptStringEncode(lk_dtt_perfilFuncionalidad.Rows(0).Item("URLreporte") & "/forms/publica//mirezo.aspx?u=" & Uri.EscapeDataString(t_str_usuario) & "&p=" & Uri.EscapeDataString(t_str_contrasena)) & "', 'GET', '', false);")
                         Session.Add("urlREP", lk_dtt_perfilFuncionalidad.Rows(0).Item("URLreporte"))
                     ElseIf (Session("urlREP") IsNot Nothing AndAlso Not String.IsNullOrEmpty(Session("urlREP"))) Then
                         Session("urlREP") = Nothing
