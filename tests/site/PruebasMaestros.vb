@@ -568,6 +568,24 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' El panel de información del tipo de contrato elegido en la grilla muestra su nombre y código como texto.
+        <Fact>
+        Public Sub TablaTipoContrato_Elegir_ElPanelMuestraElNombreComoTexto()
+            Const RUTA As String = "/forms/cnt/cnt_tipoContrato.aspx"
+            Dim l_str_tipo As String = FormularioSitio.f_str_unico("Tipo <b>C</b> & co ")
+            ClienteSitio.f_obj_escalar("insert into cnt_tipoContrato (eid, uid, active, tipoContrato, tipoContrato_codigo) values ('01', '', 1, @n, 'T<i>1</i>')", "@n", l_str_tipo)
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_str_fila As String = Regex.Match(l_str_html, "(Select\$\d+)&#39;\)""(?:(?!</tr>).)*>" & Regex.Escape(System.Net.WebUtility.HtmlEncode(l_str_tipo)) & "<", RegexOptions.Singleline).Groups(1).Value
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_grilla$griPrincipal$grvLista"}, {"__EVENTARGUMENT", l_str_fila}})
+
+                Assert.Contains("class=""lbl_textoInformacion"">" & System.Net.WebUtility.HtmlEncode(l_str_tipo) & "<", l_str_html)
+                Assert.Contains("class=""lbl_textoInformacion"">T&lt;i&gt;1&lt;/i&gt;<", l_str_html)
+            End Using
+        End Sub
+
         ' Nuevo y buscar de la barra no validan el formulario en el navegador (con sus campos requeridos vacíos el clic
         ' no enviaba nada).
         <Fact>
