@@ -123,7 +123,7 @@ Partial Class forms_publica_crossLogin
         Else
 
             resultado = f_str_enviarRecordarContrasena(usuario, email)
-            If resultado.Contains("envioCorreo") Or resultado.Contains("Su contraseña fue enviada correctamente") Then
+            If resultado = samcore.Aplicacion.f_str_textoRecurso("res_mensajes", "envioCorreo") Or resultado.Contains("Su contraseña fue enviada correctamente") Then
                 lbl_mensaje_exitoso.Visible = True
                 lbl_mensaje_exitoso.Text = resultado
                 pnl_login.Attributes("style") = "display:block"
