@@ -206,6 +206,31 @@ Namespace sitio_pruebas.acceso
             End Try
         End Sub
 
+        ' El botón Recordar contraseña de crossLogin, con el correo enviado, muestra el aviso en el ingreso y no como error.
+        <Fact>
+        Public Sub RecordarClaveEnMarco_CorreoEnviado_MuestraElAvisoDeExito()
+            Dim l_str_usuario As String = f_str_nombre("am")
+            f_int_crearUsuario(l_str_usuario, "Clave.17")
+            Dim l_obj_escucha As New TcpListener(IPAddress.Loopback, 0)
+            l_obj_escucha.Start()
+            Dim l_str_marca As String = f_str_configurarCorreo(l_obj_escucha)
+            Try
+                Task.Run(Function() f_str_atenderSmtp(l_obj_escucha))
+                Using l_obj As New ClienteSitio()
+                    Dim l_str_html As String = l_obj.f_str_get("/forms/publica/crossLogin.aspx?s=undefined&callback=x")
+                    l_str_html = l_obj.f_str_post("/forms/publica/crossLogin.aspx", l_str_html, New Dictionary(Of String, String) From {
+                        {"txtUsuario_Recordar", l_str_usuario}, {"txtEmail", l_str_usuario & "@prueba.local"}, {"__EVENTTARGET", "bti_recordar"}, {"__EVENTARGUMENT", ""}})
+
+                    Dim l_str_texto As String = Regex.Escape(ClienteSitio.f_str_textoRecurso("res_mensajes", "envioCorreo"))
+                    Assert.Matches("id=""lbl_mensaje_exitoso""[^>]*>" & l_str_texto & "<", l_str_html)
+                    Assert.DoesNotMatch("id=""lbl_error_recordar""[^>]*>" & l_str_texto, l_str_html)
+                End Using
+            Finally
+                l_obj_escucha.Stop()
+                s_restaurarCorreo(l_str_marca)
+            End Try
+        End Sub
+
         ' En login.aspx, el mismo envío desde el ingreso, con el asunto y el remitente de la instalación.
         <Fact>
         Public Sub RecordarClaveDesdeElIngreso_EnviaElCorreoConSuAsunto()
