@@ -47,12 +47,12 @@ Partial Class frm_rep_categoria
     End Sub
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Modificar Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New System.Web.UI.WebControls.CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Modificar
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -410,7 +410,7 @@ Partial Class frm_rep_categoria
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not (IsPostBack) Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Modificar
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
         End If
 
         s_mostrarTab(m_str_tabla)
@@ -445,7 +445,7 @@ Partial Class frm_rep_categoria
                     If Not l_str_eliminacion = "" Then
                         Throw New Exception(l_str_eliminacion)
                     End If
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Modificar
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
                     s_enlazarGrilla(Nothing, Nothing)
                     s_estadoInicial()
                 End If

@@ -72,15 +72,15 @@ Partial Public Class frm_rep_reporte
 #Region "Primera instancia"
 
     ''' <summary>
-    ''' Comprueba si esta creando un nuevo registro
+    ''' Comprueba si esta buscando
     ''' </summary>
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -477,7 +477,7 @@ Partial Public Class frm_rep_reporte
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
 
         'Si no es Postback habilita la opción de consultar
-        If IsPostBack = False Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal
+        If IsPostBack = False Then m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
 
         'Muestra el mantenimiento principal
         s_mostrarTab(m_str_tabla)
@@ -524,7 +524,7 @@ Partial Public Class frm_rep_reporte
 
                     l_str_error = l_obj_rep_reportes.f_strActivar(Nothing)
                     If l_str_error <> "" Then Throw New Exception(l_str_error)
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Normal
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busqueda
                     s_enlazarGrilla(Nothing, Nothing)
                     s_estadoInicial()
                 End If
