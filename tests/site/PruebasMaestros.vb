@@ -473,6 +473,8 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/doc/doc_tipoPendiente.aspx", "txt_tipoPendiente", "insert into doc_tipoPendiente (eid, uid, active, tipoPendiente, tipoPendiente_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/equ/equ_campana.aspx", "txt_campana", "insert into equ_campana (eid, uid, active, campana, campana_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/gui/gui_textoDefecto.aspx", "txt_textoDefecto", "insert into gui_textoDefecto (eid, uid, active, textoDefecto, textoDefecto_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/rep/rep_categoria.aspx", "txt_categoria", "insert into rep_categoria (eid, uid, active, categoria, categoria_codigo, id_categoria) values ('01', '', 1, @n, @n, 0); select substring(@n, 9)")>
+        <InlineData("/forms/rep/rep_reporte.aspx", "txt_reporte", "insert into rep_reporte (eid, uid, active, reporte, reporte_codigo, esFormato, basica, tieneGraficos, id_funcionalidad, orden, esmvc) values ('01', '', 1, @n, @n, 0, 0, 0, 0, 0, 0); select substring(@n, 9)")>
         Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
             Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
             Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
