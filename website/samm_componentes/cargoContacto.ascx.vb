@@ -26,8 +26,8 @@ Public Class controles_seg_ter_cargoContacto
     End Sub
 
     Protected Sub imbGuardar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbGuardar.Click
-        ' Nuevo and Edicion save, Busqueda sends the filter, and Vista does nothing.
-        If (Me.a_enu_estadoFormulario = enu_estadoFormulario.Nuevo) Or (Me.a_enu_estadoFormulario = enu_estadoFormulario.Edicion) Then
+        ' Nuevo, Edicion and duplicar save, Busqueda sends the filter, and Vista does nothing.
+        If (Me.a_enu_estadoFormulario = enu_estadoFormulario.Nuevo) Or (Me.a_enu_estadoFormulario = enu_estadoFormulario.Edicion) Or (Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar) Then
             s_guardarFormulario()
             ' If saving throws, this refresh is skipped and the grid keeps its old rows.
             Me.OnActualizaGrilla(New System.Web.UI.WebControls.CommandEventArgs("guardarRegistro", ""))

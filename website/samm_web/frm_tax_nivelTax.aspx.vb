@@ -52,12 +52,12 @@ Partial Public Class frm_tax_nivelTax
     End Sub
 
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTANDO Then
+        If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busca Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTANDO
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busca
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -366,7 +366,7 @@ Partial Public Class frm_tax_nivelTax
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTANDO
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busca
         End If
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
@@ -403,7 +403,7 @@ Partial Public Class frm_tax_nivelTax
                 If l_str_resultado <> "" Then
                     Throw New Exception(l_str_resultado)
                 Else
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.CONSULTANDO
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busca
                     s_enlazarGrilla(Nothing, Nothing)
                     s_estadoInicial()
                 End If
