@@ -475,6 +475,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/gui/gui_textoDefecto.aspx", "txt_textoDefecto", "insert into gui_textoDefecto (eid, uid, active, textoDefecto, textoDefecto_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/rep/rep_categoria.aspx", "txt_categoria", "insert into rep_categoria (eid, uid, active, categoria, categoria_codigo, id_categoria) values ('01', '', 1, @n, @n, 0); select substring(@n, 9)")>
         <InlineData("/forms/rep/rep_reporte.aspx", "txt_reporte", "insert into rep_reporte (eid, uid, active, reporte, reporte_codigo, esFormato, basica, tieneGraficos, id_funcionalidad, orden, esmvc) values ('01', '', 1, @n, @n, 0, 0, 0, 0, 0, 0); select substring(@n, 9)")>
+        <InlineData("/forms/tax/tax_nivelTax.aspx", "txt_nivelTax", "insert into tax_nivelTax (eid, uid, active, nivelTax, nivelTax_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
             Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
             Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
@@ -634,6 +635,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/gen/gen_envioCorreo.aspx", "envioCorreo", "drp_envioCorreo_codigo=4-estadoDocumento")>
         <InlineData("/forms/ort/ort_motivoCancelacion.aspx", "motivoCancelacion", "")>
         <InlineData("/forms/ter/ter_sector.aspx", "sector", "")>
+        <InlineData("/forms/ter/ter_cargoContacto.aspx", "cargoContacto", "")>
         <InlineData("/forms/equ/equ_estadoEquipo.aspx", "estadoEquipo", "")>
         <InlineData("/forms/gen/gen_zona.aspx", "zona", "")>
         <InlineData("/forms/dis/dis_estadoEvento.aspx", "estadoEvento", "")>
