@@ -28,9 +28,9 @@ Partial Class controles_seg_seg_perfil
 #Region "Eventos"
 
     Protected Sub imbGuardar_Click(sender As Object, e As ImageClickEventArgs) Handles imbGuardar.Click
-        ' The same button saves in GUARDADO or DUPLICADO and searches in BUSQUEDA. In any other
+        ' The same button saves in EDICION or DUPLICADO and searches in BUSQUEDA. In any other
         ' state it does nothing.
-        If a_enu_estadoFormulario = GUARDADO Or a_enu_estadoFormulario = DUPLICADO Then
+        If a_enu_estadoFormulario = EDICION Or a_enu_estadoFormulario = DUPLICADO Then
             s_guardarFormulario()
             ' If the save throws, this never runs and the grid is not refreshed.
             OnActualizaGrilla(New CommandEventArgs("guardarRegistro", ""))
@@ -102,7 +102,7 @@ Partial Class controles_seg_seg_perfil
             rbl_paraProveedor.Enabled = True
         End If
 
-        If a_enu_estadoFormulario = GUARDADO Or a_enu_estadoFormulario = DUPLICADO Then
+        If a_enu_estadoFormulario = EDICION Or a_enu_estadoFormulario = DUPLICADO Then
             s_ocultarControlesBusqueda()
 
             txt_perfil.CssClass = "txt_formulario"
@@ -197,9 +197,9 @@ Partial Class controles_seg_seg_perfil
             ' matching create or edit right. Everything else opens read-only in CONSULTA.
             If Me.m_bol_registroEditable Then
                 If Me.a_int_idRegistroSeleccionado = 0 AndAlso a_bln_puedeCrear Then
-                    Me.a_enu_estadoFormulario = GUARDADO
+                    Me.a_enu_estadoFormulario = EDICION
                 ElseIf Me.a_int_idRegistroSeleccionado > 0 AndAlso Me.a_bln_puedeEditar Then
-                    Me.a_enu_estadoFormulario = GUARDADO
+                    Me.a_enu_estadoFormulario = EDICION
                 Else
                     Me.a_enu_estadoFormulario = CONSULTA
                 End If
