@@ -521,6 +521,28 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Nuevo de perfiles deja el formulario en el estado que su control guarda: guardar crea el perfil, y elegir su fila en la
+        ' grilla muestra su nombre en el formulario.
+        <Fact>
+        Public Sub TablaPerfil_Nuevo_GuardaYSuFilaLoMuestra()
+            Const RUTA As String = "/forms/seg/seg_perfil.aspx", FORM As String = "ctl00$cph_general$seg_perfil$"
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_perfil As String = FormularioSitio.f_str_unico("Perfil ")
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbNuevo")
+                FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_perfil", l_str_perfil}, {FORM & "rbl_mostrarBotones", "1"}, {FORM & "rbl_paraCliente", "0"}, {FORM & "rbl_paraProveedor", "0"}})
+                Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from seg_perfil where perfil = @p and active = 1", "@p", l_str_perfil)))
+
+                l_str_html = l_obj.f_str_get(RUTA)
+                Dim l_str_fila As String = Regex.Match(l_str_html, "(Select\$\d+)&#39;\)""(?:(?!</tr>).)*>" & l_str_perfil & "<", RegexOptions.Singleline).Groups(1).Value
+                Assert.NotEqual("", l_str_fila)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_grilla$griPrincipal$grvLista"}, {"__EVENTARGUMENT", l_str_fila}})
+                Assert.Equal(l_str_perfil, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_perfil"))
+            End Using
+        End Sub
+
         ' El formulario de atributos ofrece los tipos de atributo con los ids que leen las pantallas (2 número, 3 texto, 4 lista,
         ' 9 opción de la lista de chequeo; con opciones 4, 5, 9 y 10) y guarda un atributo nuevo del tipo elegido. "Es variable"
         ' muestra y esconde el mínimo y el máximo con esconderSegunEsVariableAtributo, de los scripts de la página.
