@@ -219,9 +219,9 @@ Public Class controles_seg_seg_usuario
     ''' </summary>
     Protected Overrides Sub s_cambiarEstadoControles()
         MyBase.s_cambiarEstadoControles()
-        ' INICIAL is read-only display. Styles switch to the _blo variants and the position flags
+        ' soloLectura is read-only display. Styles switch to the _blo variants and the position flags
         ' stay inactive.
-        If a_enu_estadoFormulario = enu_estadoFormulario.INICIAL Then
+        If a_enu_estadoFormulario = enu_estadoFormulario.soloLectura Then
             s_ocultarControlesBusqueda()
             s_quitarPropiedadesEdicion()
 
@@ -573,11 +573,11 @@ Public Class controles_seg_seg_usuario
                     End If
                     a_enu_estadoFormulario = enu_estadoFormulario.CREAR
                 Else
-                    a_enu_estadoFormulario = enu_estadoFormulario.INICIAL
+                    a_enu_estadoFormulario = enu_estadoFormulario.soloLectura
                 End If
             Else
                 ' A record that cannot be edited opens read-only.
-                a_enu_estadoFormulario = enu_estadoFormulario.INICIAL
+                a_enu_estadoFormulario = enu_estadoFormulario.soloLectura
             End If
         End If
     End Sub
