@@ -295,6 +295,29 @@ Namespace sitio_pruebas.maestros
             End Using
         End Sub
 
+        ' Un perfil que abre Usuarios sin el comando editar elige en la grilla la fila de otro usuario: el formulario la
+        ' muestra (solo lectura) en lugar de quedar vacío como una búsqueda.
+        <Fact>
+        Public Sub Usuario_SinPermisoDeEditar_ElegirFilaMuestraSusDatos()
+            Const RUTA As String = "/forms/seg/seg_usuario.aspx"
+            Dim l_int_perfil As Integer = acceso.f_int_crearPerfil(acceso.f_str_nombre("pl"), {1, 23, 231, 1092})
+            Dim l_str_lector As String = acceso.f_str_nombre("ul")
+            Dim l_str_otro As String = acceso.f_str_nombre("uo")
+            acceso.f_int_crearUsuario(l_str_lector, "Clave.17", Nothing, l_int_perfil)
+            acceso.f_int_crearUsuario(l_str_otro, "Clave.17", Nothing, l_int_perfil)
+            Using l_obj As New ClienteSitio()
+                acceso.s_entrar(l_obj, l_str_lector, "Clave.17")
+                Dim l_str_html As String = l_obj.f_str_get(RUTA)
+                Dim l_str_fila As String = Regex.Match(l_str_html, "(Select\$\d+)&#39;\)""(?:(?!</tr>).)*>Prueba " & l_str_otro & "<", RegexOptions.Singleline).Groups(1).Value
+                Assert.NotEqual("", l_str_fila)
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, "", New Dictionary(Of String, String) From {
+                    {"__EVENTTARGET", "ctl00$cph_grilla$griPrincipal$grvLista"}, {"__EVENTARGUMENT", l_str_fila}})
+
+                Assert.Equal("Prueba " & l_str_otro, FormularioSitio.f_str_valorCampo(l_str_html, "$txt_nombre"))
+            End Using
+        End Sub
+
         ' Un tempario con Proyectar No se guarda sin periodos y sin "Campos obligatorios.": rfv_periodoDias y
         ' rfv_periodoHoras piden solo con Sí, también cuando se cambia en el navegador.
         <Fact>
