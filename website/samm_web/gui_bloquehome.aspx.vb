@@ -48,7 +48,7 @@ Partial Class frm_gui_bloqueHome
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
             m_obj_formulario.Focus()
         Else
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busquedaEnFormulario
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -401,7 +401,7 @@ Partial Class frm_gui_bloqueHome
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busquedaEnFormulario
         End If
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
@@ -435,7 +435,7 @@ Partial Class frm_gui_bloqueHome
                     Throw New Exception(str_mensaje)
                 End If
 
-                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consulta
+                m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.busquedaEnFormulario
                 s_enlazarGrilla(Nothing, Nothing)
                 s_estadoInicial()
             End If
