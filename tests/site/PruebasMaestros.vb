@@ -483,7 +483,7 @@ Namespace sitio_pruebas.maestros
         End Sub
 
         ' Buscar de la barra, con una fila elegida en la grilla, deja el formulario en el estado que su control lee como búsqueda:
-        ' limpia los campos de esa fila, que no quedan como criterios, y buscar por la segunda fila la encuentra. p_str_insertar crea
+        ' limpia los campos de esa fila, que no quedan como criterios, y buscar por la segunda fila lista solo a ella. p_str_insertar crea
         ' una fila de nombre @n y devuelve con qué se la busca en p_str_campo (parte del nombre; en el reemplazo, su repuesto). Los
         ' dos tipos de catálogo difieren en una opción de radio, que también se limpia.
         <Theory>
@@ -499,6 +499,7 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/rep/rep_categoria.aspx", "txt_categoria", "insert into rep_categoria (eid, uid, active, categoria, categoria_codigo, id_categoria) values ('01', '', 1, @n, @n, 0); select substring(@n, 9)")>
         <InlineData("/forms/rep/rep_reporte.aspx", "txt_reporte", "insert into rep_reporte (eid, uid, active, reporte, reporte_codigo, esFormato, basica, tieneGraficos, id_funcionalidad, orden, esmvc) values ('01', '', 1, @n, @n, 0, 0, 0, 0, 0, 0); select substring(@n, 9)")>
         <InlineData("/forms/tax/tax_nivelTax.aspx", "txt_nivelTax", "insert into tax_nivelTax (eid, uid, active, nivelTax, nivelTax_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/gui/gui_bloqueHome.aspx", "txt_bloqueHome", "insert into gui_bloqueHome (eid, uid, active, bloqueHome, bloqueHome_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
             Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
             Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
@@ -519,6 +520,7 @@ Namespace sitio_pruebas.maestros
                 Assert.Equal(p_str_ruta, l_obj.f_str_rutaFinal())
                 Dim l_str_grilla As String = Regex.Match(l_str_html, "id=""[^""]*griPrincipal_grvLista"".*?</table>", RegexOptions.Singleline).Value
                 Assert.Contains(">" & l_str_segunda & "<", l_str_grilla)
+                Assert.DoesNotContain(">" & l_str_primera & "<", l_str_grilla)
             End Using
         End Sub
 
