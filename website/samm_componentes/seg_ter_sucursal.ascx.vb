@@ -325,7 +325,7 @@ Partial Class controles_seg_ter_sucursal
 
         '''llamado al código que guarda la sucursal con su id_ member
         If Me.a_int_idRegistroSeleccionado = 0 Then
-            ' New records send the three flags as False. The radio lists are not read when saving.
+            ' New records send the three flags chosen in the radio lists ("1" is True).
             ' Parent values of 0 or below are sent as 0.
             recurso = t_obj_sucursal.f_str_sucursal(0,
                                                         IIf(bus_sucursal.ValorSeleccionado > 0, bus_sucursal.ValorSeleccionado, 0),
@@ -340,24 +340,24 @@ Partial Class controles_seg_ter_sucursal
                                                         txt_Fax.Text,
                                                         txt_Email.Text,
                                                         txt_Direccion.Text,
-                                                        False, False, False,
+                                                        rbl_paraVenta.SelectedValue = "1", rbl_paraSoporte.SelectedValue = "1", rbl_paraAlquiler.SelectedValue = "1",
                                                         bus_usuario_asesor.ValorSeleccionado,
                                                         bus_usuario_tecnico.ValorSeleccionado)
 
-            ' In duplicar mode the related rows of a_int_idRegistroDuplicar are copied.
-            If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
-                Aplicacion.f_str_duplicarRegistroEnIntermedias("ter_sucursal", Me.a_int_idRegistroDuplicar, dtt_ter_sucursal.a_int_id, web.f_int_usuarioActual, web.f_str_empresaActual("ter_sucursal"), web.f_str_licencia(True))
-            End If
             ' The reply is split on '|' and its second field becomes the new id. For example,
             ' "ok|42" selects record 42.
             If recurso.Contains(samcore.respuesta.ok.ToString) Then
                 'Nueva identidad
                 Me.a_int_idRegistroSeleccionado = CInt(recurso.Split("|"c)(1))
+                ' In duplicar mode the related rows of a_int_idRegistroDuplicar are copied.
+                If Me.a_enu_estadoFormulario = enu_estadoFormulario.duplicar Then
+                    Aplicacion.f_str_duplicarRegistroEnIntermedias("ter_sucursal", Me.a_int_idRegistroDuplicar, Me.a_int_idRegistroSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual("ter_sucursal"), web.f_str_licencia(True))
+                End If
             End If
             '''guardar sublistas/Relacionadas de la sucursal
-            If dtt_ter_sucursal.a_int_id > 0 Then
+            If Me.a_int_idRegistroSeleccionado > 0 Then
 
-                recurso = New samm_logica.Sucursal().f_str_asignarListasSucursal(dtt_ter_sucursal.a_int_id, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
+                recurso = New samm_logica.Sucursal().f_str_asignarListasSucursal(Me.a_int_idRegistroSeleccionado, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
             End If
         Else
             ' When editing, price lists are assigned before the branch is saved. The branch save
@@ -365,7 +365,7 @@ Partial Class controles_seg_ter_sucursal
             If dtt_ter_sucursal.a_int_id > 0 Then
                 recurso = New samm_logica.Sucursal().f_str_asignarListasSucursal(dtt_ter_sucursal.a_int_id, bus_listaprecios.ValorSeleccionado, web.f_int_usuarioActual, web.f_str_empresaActual, web.f_str_licencia(True))
             End If
-            ' Editing sends False for paraVenta and paraSoporte and keeps the stored paraAlquiler.
+            ' Editing sends the three flags chosen in the radio lists, as a new record does.
             recurso = t_obj_sucursal.f_str_sucursal(Me.a_int_idRegistroSeleccionado,
                                                         IIf(bus_sucursal.ValorSeleccionado > 0, bus_sucursal.ValorSeleccionado, 0),
                                                         bus_tercero.ValorSeleccionado,
@@ -379,7 +379,7 @@ Partial Class controles_seg_ter_sucursal
                                                         txt_Fax.Text,
                                                         txt_Email.Text,
                                                         txt_Direccion.Text,
-                                                        False, False, dtt_ter_sucursal.a_bol_paraAlquiler,
+                                                        rbl_paraVenta.SelectedValue = "1", rbl_paraSoporte.SelectedValue = "1", rbl_paraAlquiler.SelectedValue = "1",
                                                         bus_usuario_asesor.ValorSeleccionado,
                                                         bus_usuario_tecnico.ValorSeleccionado)
         End If
@@ -427,7 +427,7 @@ Partial Class controles_seg_ter_sucursal
             ' If the chosen parent has a hierarchy code, matching by prefix returns its whole
             ' subtree. If the code is empty, only direct children match on id_sucursal.
             If New capadatos.samm_datos.ter_sucursal(bus_sucursal.ValorSeleccionado, -1).a_str_codigorecursiva <> "" Then
-                str_filtros &= " and ter_sucursal_padre_codigorecursiva like '" & New capadatos.samm_datos.ter_sucursal(bus_sucursal.ValorSeleccionado, -1).a_str_codigorecursiva & "%'"
+                str_filtros &= " and ter_sucursal_codigorecursiva like '" & New capadatos.samm_datos.ter_sucursal(bus_sucursal.ValorSeleccionado, -1).a_str_codigorecursiva & "%'"
             Else
                 str_filtros &= " and [id_sucursal] =" & bus_sucursal.ValorSeleccionado
             End If

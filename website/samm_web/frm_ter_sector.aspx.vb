@@ -55,12 +55,12 @@ Partial Class frm_ter_sector
             End Sub
 
             Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-                If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar Then
+                If m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando Then
                     s_estadoInicial()
                     Call s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro))
                     m_obj_formulario.Focus()
                 Else
-                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+                    m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando
                     a_int_idRegistroSeleccionado = 0
                     Call s_llenarInformacion()
                     s_estadoInicial()
@@ -333,7 +333,7 @@ Partial Class frm_ter_sector
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+            m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando
         End If
         s_mostrarTab(m_str_tabla)
         Tabs.s_inhabilitarLinks()
@@ -368,7 +368,7 @@ Partial Class frm_ter_sector
                     If p_str_retorno <> "" Then
                         Throw New Exception(p_str_retorno)
                     Else
-                        m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.Consultar
+                        m_obj_formulario.a_enu_estadoFormulario = enu_estadoFormulario.buscando
                         s_enlazarGrilla(Nothing, Nothing)
                         s_estadoInicial()
                     End If

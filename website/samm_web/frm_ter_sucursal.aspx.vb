@@ -76,13 +76,13 @@ Public Class frm_ter_sucursal
     ''' <param name="sender">Objeto que causó el evento</param>
     ''' <param name="e">Parámetro del evento</param>
     Protected Sub imbBuscar_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles imbBuscar.Click
-        If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Vista Then
+        If m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscar Then
             s_estadoInicial()
             s_enlazarGrilla(sender, New CommandEventArgs("ActualizaGrilla", m_obj_formulario.f_str_obtenerFiltro()))
             m_obj_formulario.Focus()
 
         Else
-            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Vista
+            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscar
             a_int_idRegistroSeleccionado = 0
             s_llenarInformacion()
             s_estadoInicial()
@@ -504,7 +504,7 @@ Public Class frm_ter_sucursal
         griPrincipal.a_int_valorSeleccionado = 0
         m_obj_formulario.a_int_idRegistroSeleccionado = 0
         If Not IsPostBack Then
-            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Vista
+            m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscar
         End If
 
         s_mostrarTab(m_str_tabla)
@@ -542,7 +542,7 @@ Public Class frm_ter_sucursal
                 If v_str_resultado <> "" Then
                     Throw New Exception(v_str_resultado)
                 End If
-                m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.Vista
+                m_obj_formulario.a_enu_estadoFormulario = samm_logica.enu_estadoFormulario.buscar
                 s_enlazarGrilla(Nothing, Nothing)
                 s_estadoInicial()
 
