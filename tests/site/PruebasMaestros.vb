@@ -500,6 +500,9 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/rep/rep_reporte.aspx", "txt_reporte", "insert into rep_reporte (eid, uid, active, reporte, reporte_codigo, esFormato, basica, tieneGraficos, id_funcionalidad, orden, esmvc) values ('01', '', 1, @n, @n, 0, 0, 0, 0, 0, 0); select substring(@n, 9)")>
         <InlineData("/forms/tax/tax_nivelTax.aspx", "txt_nivelTax", "insert into tax_nivelTax (eid, uid, active, nivelTax, nivelTax_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/gui/gui_bloqueHome.aspx", "txt_bloqueHome", "insert into gui_bloqueHome (eid, uid, active, bloqueHome, bloqueHome_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/ter/ter_sector.aspx", "txt_sector", "insert into ter_sector (eid, uid, active, sector, sector_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
+        <InlineData("/forms/ter/ter_sucursal.aspx", "txt_sucursal", "insert into ter_sucursal (eid, uid, active, sucursal, sucursal_codigo, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva, paraVenta, paraSoporte, paraAlquiler," &
+            " contacto, telefono, Fax, Email, Direccion, id_usuario_asesor, id_usuario_tecnico, id_listaprecio) values ('01', '', 1, @n, @n, 0, 1, 0, 0, '', 1, 1, 1, '', '1', '', '', 'Calle', 0, 0, 0); select substring(@n, 9)")>
         Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
             Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
             Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
@@ -754,6 +757,50 @@ Namespace sitio_pruebas.maestros
             End Using
             Assert.Equal(1, CInt(ClienteSitio.f_obj_escalar("select count(*) from " & l_str_tabla & " t join " & p_str_intermedia & " r on r." & l_str_columna & " = t.id and r.active = 1" &
                 " where t." & p_str_campo & " = @c", "@c", l_str_copia)))
+        End Sub
+
+        ' Una sucursal con una hija, sus tres opciones en Sí, un usuario y una lista de precios: guardarla abierta conserva sus
+        ' opciones; duplicarla guarda la copia con esas opciones, su usuario (ter_sucursal_usuario) y su lista, sin filas de la
+        ' sucursal 0; y buscar por ella como padre lista a la hija (cuyo padre tiene el código recursivo buscado) y no a ella.
+        <Fact>
+        Public Sub Sucursal_GuardarDuplicarYBuscarPorPadre_ConservanOpcionesFilasYHija()
+            Const RUTA As String = "/forms/ter/ter_sucursal.aspx", FORM As String = "ctl00$cph_general$ter_sucursal$"
+            Dim l_str As String = FormularioSitio.f_str_unico("SP"), l_str_copia As String = FormularioSitio.f_str_unico("SC")
+            Const SUCURSAL As String = "insert into ter_sucursal (eid, uid, active, sucursal, sucursal_codigo, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva, paraVenta," &
+                " paraSoporte, paraAlquiler, contacto, telefono, Fax, Email, Direccion, id_usuario_asesor, id_usuario_tecnico, id_listaprecio) "
+            Dim l_str_id As String = CStr(ClienteSitio.f_obj_escalar("insert into ter_tercero (eid, uid, active, tercero, esCliente, esProveedor, id_estadoTercero, id_zona) values ('01', '', 1, @n, 1, 0, 1, 0);" &
+                " insert into cat_listaPrecio (eid, uid, active, listaPrecio, listaPrecio_codigo) values ('01', '', 1, @n, @n);" &
+                SUCURSAL & "select '01', '', 1, @n, 'P', id, 1, 0, 0, concat(@n, '.'), 1, 1, 1, '', '1', '', '', 'Calle', 0, 0, 0 from ter_tercero where tercero = @n;" &
+                SUCURSAL & "select '01', '', 1, concat('SH', substring(@n, 3)), 'H', id_tercero, 1, 0, id, concat(@n, '.001.'), 0, 0, 0, '', '1', '', '', 'Calle', 0, 0, 0 from ter_sucursal where sucursal = @n;" &
+                " insert into ter_sucursal_usuario (eid, uid, active, id_sucursal, id_usuario) select '01', '', 1, id, 1 from ter_sucursal where sucursal = @n;" &
+                " insert into ter_sucursal_listaprecio (eid, uid, active, id_sucursal, id_listaprecio) select '01', '', 1, s.id, l.id from ter_sucursal s, cat_listaPrecio l where s.sucursal = @n and l.listaPrecio = @n;" &
+                " select id from ter_sucursal where sucursal = @n", "@n", l_str))
+            Dim l_int_ceros As Integer = CInt(ClienteSitio.f_obj_escalar("select count(*) from ter_sucursal_usuario where id_sucursal = 0 and @x = @x", "@x", ""))
+            Using l_obj As New ClienteSitio()
+                Assert.StartsWith("ok|", l_obj.f_str_crearTicket())
+                Dim l_str_html As String = FormularioSitio.f_str_enviar(l_obj, RUTA & "?id=" & l_str_id, l_obj.f_str_get(RUTA & "?id=" & l_str_id), FORM & "imbGuardar")
+                Assert.Equal("1,1,1", CStr(ClienteSitio.f_obj_escalar("select concat_ws(',', paraVenta, paraSoporte, paraAlquiler) from ter_sucursal where id = @id", "@id", l_str_id)))
+
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA & "?id=" & l_str_id, l_str_html, BARRA & "imbDuplicar")
+                FormularioSitio.f_str_enviar(l_obj, RUTA & "?id=" & l_str_id, l_str_html, FORM & "imbGuardar", New Dictionary(Of String, String) From {
+                    {FORM & "txt_sucursal", l_str_copia}, {FORM & "txt_sucursal_codigo", "C"}})
+                Assert.Equal("1,1,1,1,1", CStr(ClienteSitio.f_obj_escalar("select concat_ws(',', s.paraVenta, s.paraSoporte, s.paraAlquiler, count(u.id), s.id_listaprecio = l.id) from ter_sucursal s" &
+                    " join cat_listaPrecio l on l.listaPrecio = @n left join ter_sucursal_usuario u on u.id_sucursal = s.id and u.id_usuario = 1 and u.active = 1 where s.sucursal = '" & l_str_copia & "' group by s.id", "@n", l_str)))
+                Assert.Equal(l_int_ceros, CInt(ClienteSitio.f_obj_escalar("select count(*) from ter_sucursal_usuario where id_sucursal = 0 and @x = @x", "@x", "")))
+
+                ' el padre en su lista o, con muchas sucursales, en la ventana de búsqueda por su nombre (un resultado queda elegido)
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_obj.f_str_get(RUTA), BARRA & "imbBuscar")
+                Dim l_dic_padre As New Dictionary(Of String, String) From {{FORM & "bus_sucursal$drpListado", l_str_id}}
+                If Not l_str_html.Contains(FORM & "bus_sucursal$drpListado") Then
+                    l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, FORM & "bus_sucursal$imb_buscar", New Dictionary(Of String, String) From {{FORM & "bus_sucursal$grd_buscar$ctl02$txt_buscar", l_str}})
+                    l_dic_padre.Clear()
+                End If
+                l_str_html = FormularioSitio.f_str_enviar(l_obj, RUTA, l_str_html, BARRA & "imbBuscar", l_dic_padre)
+                Assert.Equal(RUTA, l_obj.f_str_rutaFinal())
+                Dim l_str_grilla As String = Regex.Match(l_str_html, "id=""[^""]*griPrincipal_grvLista"".*?</table>", RegexOptions.Singleline).Value
+                Assert.Contains(">SH" & l_str.Substring(2) & "<", l_str_grilla)
+                Assert.DoesNotContain(">" & l_str & "<", l_str_grilla)
+            End Using
         End Sub
 
         ' "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
