@@ -497,13 +497,13 @@ Namespace sitio_pruebas.maestros
         <InlineData("/forms/equ/equ_campana.aspx", "txt_campana", "insert into equ_campana (eid, uid, active, campana, campana_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/gui/gui_textoDefecto.aspx", "txt_textoDefecto", "insert into gui_textoDefecto (eid, uid, active, textoDefecto, textoDefecto_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/rep/rep_categoria.aspx", "txt_categoria", "insert into rep_categoria (eid, uid, active, categoria, categoria_codigo, id_categoria) values ('01', '', 1, @n, @n, 0); select substring(@n, 9)")>
-        <InlineData("/forms/rep/rep_reporte.aspx", "txt_reporte", "insert into rep_reporte (eid, uid, active, reporte, reporte_codigo, esFormato, basica, tieneGraficos, id_funcionalidad, orden, esmvc) values ('01', '', 1, @n, @n, 0, 0, 0, 0, 0, 0); select substring(@n, 9)")>
+        <InlineData("/forms/rep/rep_reporte.aspx", "txt_reporte", "insert into rep_reporte (eid, uid, active, reporte, reporte_codigo, esFormato, basica, tieneGraficos, id_funcionalidad, orden, esmvc) values ('01', '', 1, @n, @n, 0, 0, 0, 0, 0, 0); select substring(@n, 9)", "delete from rep_reporte where reporte = @n")>
         <InlineData("/forms/tax/tax_nivelTax.aspx", "txt_nivelTax", "insert into tax_nivelTax (eid, uid, active, nivelTax, nivelTax_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/gui/gui_bloqueHome.aspx", "txt_bloqueHome", "insert into gui_bloqueHome (eid, uid, active, bloqueHome, bloqueHome_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/ter/ter_sector.aspx", "txt_sector", "insert into ter_sector (eid, uid, active, sector, sector_codigo) values ('01', '', 1, @n, @n); select substring(@n, 9)")>
         <InlineData("/forms/ter/ter_sucursal.aspx", "txt_sucursal", "insert into ter_sucursal (eid, uid, active, sucursal, sucursal_codigo, id_tercero, id_estadoTercero, id_zona, id_sucursal, codigorecursiva, paraVenta, paraSoporte, paraAlquiler," &
-            " contacto, telefono, Fax, Email, Direccion, id_usuario_asesor, id_usuario_tecnico, id_listaprecio) values ('01', '', 1, @n, @n, 0, 1, 0, 0, '', 1, 1, 1, '', '1', '', '', 'Calle', 0, 0, 0); select substring(@n, 9)")>
-        Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String)
+            " contacto, telefono, Fax, Email, Direccion, id_usuario_asesor, id_usuario_tecnico, id_listaprecio) values ('01', '', 1, @n, @n, 0, 1, 0, 0, '', 1, 1, 1, '', '1', '', '', 'Calle', 0, 0, 0); select substring(@n, 9)", "delete from ter_sucursal where sucursal = @n")>
+        Public Sub PaginaTabla_BuscarConFilaElegida_NoArrastraSusCampos(ByVal p_str_ruta As String, ByVal p_str_campo As String, ByVal p_str_insertar As String, Optional ByVal p_str_quitar As String = "")
             Dim l_str_form As String = "ctl00$cph_general$" & p_str_ruta.Substring(p_str_ruta.LastIndexOf("/"c) + 1).Replace(".aspx", "") & "$"
             Dim l_str_primera As String = FormularioSitio.f_str_unico("Fila A "), l_str_segunda As String = FormularioSitio.f_str_unico("Fila B ")
             ClienteSitio.f_obj_escalar(p_str_insertar, "@n", l_str_primera)
@@ -525,6 +525,8 @@ Namespace sitio_pruebas.maestros
                 Assert.Contains(">" & l_str_segunda & "<", l_str_grilla)
                 Assert.DoesNotContain(">" & l_str_primera & "<", l_str_grilla)
             End Using
+            ' p_str_quitar borra las filas de las tablas que otras pruebas eligen en su lista (hasta cfg_maxRegistrosAutocomplete filas)
+            If p_str_quitar <> "" Then ClienteSitio.f_obj_escalar(p_str_quitar, "@n", l_str_primera) : ClienteSitio.f_obj_escalar(p_str_quitar, "@n", l_str_segunda)
         End Sub
 
         ' Nuevo de campañas deja el formulario en creación: guardar crea la campaña con su tempario, y buscar por ese tempario la
@@ -801,6 +803,10 @@ Namespace sitio_pruebas.maestros
                 Assert.Contains(">SH" & l_str.Substring(2) & "<", l_str_grilla)
                 Assert.DoesNotContain(">" & l_str & "<", l_str_grilla)
             End Using
+            ' sin sus filas: otras pruebas eligen la sucursal y la lista en su lista (hasta cfg_maxRegistrosAutocomplete filas)
+            ClienteSitio.f_obj_escalar("delete u from ter_sucursal_usuario u join ter_sucursal s on s.id = u.id_sucursal join ter_tercero t on t.id = s.id_tercero where t.tercero = @n;" &
+                " delete sl from ter_sucursal_listaprecio sl join cat_listaPrecio l on l.id = sl.id_listaprecio where l.listaPrecio = @n; delete from cat_listaPrecio where listaPrecio = @n;" &
+                " delete s from ter_sucursal s join ter_tercero t on t.id = s.id_tercero where t.tercero = @n; delete from ter_tercero where tercero = @n", "@n", l_str)
         End Sub
 
         ' "nuevo" en un navegador no exige los campos que el programa llena (número del gasto, totales de la requisición,
